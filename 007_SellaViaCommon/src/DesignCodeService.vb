@@ -1,0 +1,4 @@
+''' <summary>
+''' Has the same shape as EventHandler but is a distinct delegate type.
+''' </summary>
+Public Delegate Sub DesignCodeChangedHandler(sender As Object, e As EventArgs)

@@ -1,0 +1,5 @@
+Imports System.ComponentModel
+<TypeConverter(GetType(ExpandableObjectConverter))> _
+Public Interface IService
+    ReadOnly Property Name() As String
+End Interface

@@ -1,0 +1,5 @@
+Imports System.ComponentModel
+<TypeConverter(GetType(ExpandableObjectConverter))> _
+Public Interface IServiceFactory
+    Function CreateService() As IService
+End Interface

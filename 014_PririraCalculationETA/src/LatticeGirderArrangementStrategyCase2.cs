@@ -1,0 +1,972 @@
+using System;
+using System.Linq;
+using SellaVia.Math;
+using Pririra.Contracts;
+using Pririra.Calculation.Contracts;
+using SellaVia.Common;
+using SellaVia.Clipping;
+using ProFi.Contracts;
+
+namespace Pririra.Calculation.ETA
+{
+    /// <summary>
+    /// Arrangement strategy for a column at a slab edge. It builds one candidate arrangement for
+    /// every combination of the beside-girder count and the front-girder count, for the girder
+    /// direction chosen in the model.
+    /// </summary>
+    internal class LatticeGirderArrangementStrategyCase2 : LatticeGirderArrangementStrategyCaseBase
+    {
+        /// <summary>
+        /// Konstruktor
+        /// </summary>
+        public LatticeGirderArrangementStrategyCase2()
+        {
+
+        }
+
+        /// <summary>
+        /// Reads the column geometry once per calculation. All later placement is measured from the
+        /// column centre, so a, a1, b and b1 must be set before any arrangement is built.
+        /// </summary>
+        protected override void InitializeCase(ILatticeGirderArrangementStrategyModel model)
+        {
+            this.edgeDistance = model.Column.e;
+
+            this.columnDimensionY = model.Column.b;
+            this.columnDimensionY1 = model.Column.b1;
+
+            this.columnDimensionX = model.Column.a;
+            this.columnDimensionX1 = model.Column.a1;
+
+            // The front width is the column side the front girders cross. It is b for
+            // perpendicular girders and a for girders parallel to the edge.
+            this.columnFrontWidth = this.columnDimensionY;
+            if (model.LatticeGirder.Direction == ELatticeGirderDirection.ParallelToFdb)
+                this.columnFrontWidth = this.columnDimensionX;
+        }
+        /// <summary>
+        /// Verschiebt den Anschlussmittelpunkt um <see cref="offsetX0"/> und <see cref="offsetY0"/>, 
+        /// wenn eine Positionierung mit Versatz festgelegt ist und der Anschluss nicht mittig im Stütz liegt.
+        /// </summary>
+        protected override void SetJointOffset(ILatticeGirderArrangementStrategyModel model)
+        {
+            this.offsetX0 = 0.0;
+            this.offsetY0 = 0.0;
+            if (model.LatticeGirder.JointPerpendicularToFDB)
+            {
+                if (model.LatticeGirder.Direction == ELatticeGirderDirection.Perpendicular)
+                {
+                    if (model.LatticeGirder.JointHorizontalAlignment == EJointHorizontalAlignment.Left)
+                    {
+                        this.offsetX0 = -(columnDimensionX1 - model.LatticeGirder.JointWidth) / 2;
+                    }
+                    else if (model.LatticeGirder.JointHorizontalAlignment == EJointHorizontalAlignment.Right)
+                    {
+                        this.offsetX0 = (columnDimensionX1 - model.LatticeGirder.JointWidth) / 2;
+                    }
+                }
+                if (model.LatticeGirder.Direction == ELatticeGirderDirection.ParallelToFdb)
+                {
+                    if (model.LatticeGirder.JointVerticalAlignment == EJointVerticalAlignment.Upper)
+                    {
+                        this.offsetY0 = (columnDimensionY1 - model.LatticeGirder.JointWidth) / 2;
+                    }
+                    else if (model.LatticeGirder.JointVerticalAlignment == EJointVerticalAlignment.Lower)
+                    {
+                        this.offsetY0 = -(columnDimensionY1 - model.LatticeGirder.JointWidth) / 2;
+                    }
+                }
+            }
+            // This block runs after the perpendicular-joint block. When both joint flags are set,
+            // any offset it assigns replaces the one set above.
+            if (model.LatticeGirder.JointParallelToFDB)
+            {
+                if (model.LatticeGirder.Direction == ELatticeGirderDirection.ParallelToFdb)
+                {
+                    if (model.LatticeGirder.JointHorizontalAlignment == EJointHorizontalAlignment.Left)
+                    {
+                        this.offsetX0 = -(columnDimensionX1 - model.LatticeGirder.JointWidth) / 2;
+                    }
+                    else if (model.LatticeGirder.JointHorizontalAlignment == EJointHorizontalAlignment.Right)
+                    {
+                        this.offsetX0 = (columnDimensionX1 - model.LatticeGirder.JointWidth) / 2;
+                    }
+                }
+                if (model.LatticeGirder.Direction == ELatticeGirderDirection.Perpendicular)
+                {
+                    if (model.LatticeGirder.JointVerticalAlignment == EJointVerticalAlignment.Upper)
+                    {
+                        this.offsetY0 = (columnDimensionY1 - model.LatticeGirder.JointWidth) / 2;
+                    }
+                    else if (model.LatticeGirder.JointVerticalAlignment == EJointVerticalAlignment.Lower)
+                    {
+                        this.offsetY0 = -(columnDimensionY1 - model.LatticeGirder.JointWidth) / 2;
+                    }
+                }
+            }
+        }
+
+        /// <summary>
+        /// Rounds the required length, less the diagonal distance, up to whole 200 steps and adds
+        /// one extra step. The result is never below minGirderLength.
+        /// </summary>
+        protected double GirderLengthFrontOfColumn(double ls)
+        {
+            return Math.Max(minGirderLength, (MathPlus.RoundUp<int>((ls - girderDiagonalDistance) / 200.0) + 1) * 200.0);
+        }
+
+        /// <summary>
+        /// Rounds up to whole 200 steps and adds one extra step, never below minGirderLength.
+        /// Example: ls = 950 gives RoundUp(4.75) = 5, then (5 + 1) * 200 = 1200.
+        /// </summary>
+        protected double GirderLengthBesideOfColumn(double ls)
+        {
+            return Math.Max(minGirderLength, (MathPlus.RoundUp<int>(ls / 200.0) + 1) * 200.0);
+        }
+
+        /// <summary>
+        /// Same as GirderLengthBesideOfColumn but with no extra step. Example: ls = 950 gives 5 *
+        /// 200 = 1000, still never below minGirderLength.
+        /// </summary>
+        protected double GirderLengthBesideOfColumnZoneD(double ls)
+        {
+            return Math.Max(minGirderLength, MathPlus.RoundUp<int>(ls / 200.0) * 200.0);
+        }
+        protected override void BuildArrangements(ILatticeGirderArrangementStrategyModel model)
+        {
+            // For left and right edges, every girder is rotated 180° about the origin after it is
+            // built. Negating the offsets first makes the joint offset land on its configured side
+            // after that rotation.
+            if (model.Column.PositionOfEdge == EPositionOfEdge.Right || model.Column.PositionOfEdge == EPositionOfEdge.Left)
+            {
+                offsetX0 = -offsetX0;
+                offsetY0 = -offsetY0;
+            }
+            // Effective girder height is the slab thickness minus both covers. A transverse bar
+            // thicker than 9 reduces it by the excess, so a diameter of 12 removes another 3. The
+            // result is then passed through MathPlus.Round with -1 digits.
+            double h = SellaVia.Math.MathPlus.Round(model.Slab.h - model.Slab.co - model.Slab.cu - Math.Max(0.0, model.DiameterTransverseReinforcement - 9.0), -1, System.MidpointRounding.AwayFromZero);
+            switch (model.LatticeGirder.Direction)
+            {
+                case ELatticeGirderDirection.Perpendicular:
+                    this.BuildArrangementsParallelA(model, h);
+                    break;
+                case ELatticeGirderDirection.ParallelToFdb:
+                    this.BuildArrangementsParallelB(model, h);
+                    break;
+            }
+            // Restores the offset sign, so the fields hold the values from SetJointOffset again
+            // after the build. A second call to BuildArrangements depends on this.
+            if (model.Column.PositionOfEdge == EPositionOfEdge.Right || model.Column.PositionOfEdge == EPositionOfEdge.Left)
+            {
+                offsetX0 = -offsetX0;
+                offsetY0 = -offsetY0;
+            }
+        }
+
+
+        /// <summary>
+        /// Top cover used for placement, 20 more than the slab's own top cover.
+        /// </summary>
+        protected virtual double GetConcreteCoverTop_co(ILatticeGirderArrangementStrategyModel model)
+        {
+            return model.Slab.co + 20.0;
+        }
+
+        protected virtual double GetConcreteCoverBottom_cu(ILatticeGirderArrangementStrategyModel model)
+        {
+            return model.Slab.cu;
+        }
+
+        /// <summary>
+        /// Builds the arrangements for girders running in x, perpendicular to the edge. Positive y
+        /// runs towards the free edge, so y is capped by the edge distance less cover.
+        /// </summary>
+        protected virtual void BuildArrangementsParallelA(ILatticeGirderArrangementStrategyModel model,double h)
+        {
+            direktion = new Vector2D(1.0, 0.0);
+
+            double cu = GetConcreteCoverBottom_cu(model);
+
+            // YMax limits how far the front and continuous beside girders may sit from the column
+            // face towards the edge. It is the smaller of 1.125 * d_crit and the edge distance
+            // less cover and half a girder width.
+            Double YMax = Math.Min(model.Slab.d_crit * 1.125, edgeDistance - cu - girderWidth/2);
+            // xMax limits the additional girders on the edge side. It is the smaller of ls_req and
+            // the edge distance less cover and a quarter girder width.
+            Double xMax = Math.Min(model.ls_req,edgeDistance - cu - girderWidth/4);
+
+            // (25) Anzahl durchlaufender Anschlussriegel
+            for (int numberOfBesidesGirders2 = minGirdBesidesCount; numberOfBesidesGirders2 <= maxGirdBesidesCount; numberOfBesidesGirders2++)
+            {
+                // (29) Anzahl Anschlussriegel vor dem Stützenkopf
+                for (int numberOfFrontGirders = minGirdFrontCount; numberOfFrontGirders <= maxGirdFrontCount; numberOfFrontGirders++)
+                {
+                    // The arrangement is added to the list before it is filled. Every count
+                    // combination therefore yields an arrangement, even if no girder fits.
+                    var latticeGirderArrangement = new LatticeGirderArrangement();
+                    base.Arrangements.Add(latticeGirderArrangement);
+
+                    double dx = Math.Min(model.LatticeGirder.DistanceToFaceOfColumn, 0.35 * model.Slab.d_crit);
+                    // Front girders are spread evenly over the column width plus the clearance on
+                    // both sides, with no girder at either end. Example: b = 400,
+                    // DistanceBesideColumn = 100 and two girders give spacing 600 / 3 = 200, at y
+                    // = -100 and +100.
+                    double num = (2.0 * model.LatticeGirder.DistanceBesideColumn + columnDimensionY) / (numberOfFrontGirders + 1.0);
+                    double num2 = -(columnDimensionY / 2.0 + model.LatticeGirder.DistanceBesideColumn);
+                    double ls = this.GirderLengthFrontOfColumn(model.ls_req);
+                    // val is the minimum front-girder length, derived from 1.125 * d_crit. The
+                    // actual length ls is never below it.
+                    double val = this.GirderLengthFrontOfColumn(model.Slab.d_crit * 1.125);
+                    ls = Math.Max(ls, val);
+
+                    for (int numFrontGirders = 0; numFrontGirders < numberOfFrontGirders; numFrontGirders++)
+                    {
+                        double num3 = num2 + (numFrontGirders + 1) * num;
+                        // A single front girder beyond YMax is pulled back onto YMax. The value is
+                        // rounded to 4 decimals so the 0.0001 tolerance in the next check accepts
+                        // it.
+                        if (num3 - columnDimensionY / 2.0 > YMax && numFrontGirders == 0 && numberOfFrontGirders == 1)  num3 = System.Math.Round(YMax + columnDimensionY / 2.0,4);
+                        if (num3 - columnDimensionY / 2.0 <= YMax + 0.0001)
+                        {
+                            // Each front position gets a mirrored pair, one in front of each
+                            // column face at distance dx, pointing away from the column.
+                            LatticeGirderFDBII latticeGirderFDB2 = new LatticeGirderFDBII(new Vector2D(columnDimensionX / 2.0 + dx, num3), new Vector2D(this.direktion), ls, h, model.LatticeGirder.UpperLoopOfDiagonals, model.LatticeGirder.DirectionOfLoad == EDirectionOfLoad.Compression);
+                            latticeGirderFDB2.IsInZoneC = true;
+                            latticeGirderFDB2.MinLength = val;
+                            latticeGirderFDB2.IsFrontOfColumn = true;
+                            LatticeGirderFDBII latticeGirderFDB3 = latticeGirderFDB2;
+                            latticeGirderArrangement.LatticeGirders.Add(latticeGirderFDB3);
+
+                            LatticeGirderFDBII latticeGirderFDB4 = new LatticeGirderFDBII(new Vector2D(-columnDimensionX / 2.0 - dx, num3), new Vector2D(this.direktion * (-1.0)), ls, h, model.LatticeGirder.UpperLoopOfDiagonals, model.LatticeGirder.DirectionOfLoad == EDirectionOfLoad.Compression);
+                            latticeGirderFDB4.IsInZoneC = true;
+                            latticeGirderFDB4.MinLength = val;
+                            latticeGirderFDB4.IsFrontOfColumn = true;
+                            LatticeGirderFDBII latticeGirderFDB5 = latticeGirderFDB4;
+                            latticeGirderArrangement.LatticeGirders.Add(latticeGirderFDB5);
+                        }
+                        else if (numFrontGirders == numberOfFrontGirders - 1 && num3 - columnDimensionY / 2.0 > edgeDistance - cu - girderWidth / 2.0 + 0.0001)
+                        {
+                            double YMax2 = edgeDistance - cu - girderWidth / 2.0 + columnDimensionY / 2.0;
+                            double num5 = num2 + numFrontGirders * num;
+                            // The replacement girder at the edge limit is placed only if it is at
+                            // least 60 from the previous regular position.
+                            if (YMax2 - num5 >= 60.0)
+                            {
+                                LatticeGirderFDBII latticeGirderFDB6 = new LatticeGirderFDBII(new Vector2D(columnDimensionX / 2.0 + dx, YMax2), new Vector2D(direktion), ls, h, model.LatticeGirder.UpperLoopOfDiagonals, model.LatticeGirder.DirectionOfLoad == EDirectionOfLoad.Compression);
+                                latticeGirderFDB6.IsInZoneC = true;
+                                latticeGirderFDB6.MinLength = val;
+                                latticeGirderFDB6.IsFrontOfColumn = true;
+                                LatticeGirderFDBII latticeGirderFDB7 = latticeGirderFDB6;
+                                latticeGirderArrangement.LatticeGirders.Add(latticeGirderFDB7);
+
+                                LatticeGirderFDBII latticeGirderFDB8 = new LatticeGirderFDBII(new Vector2D(-columnDimensionX / 2.0 - dx, YMax2), new Vector2D(direktion * (-1.0)), ls, h, model.LatticeGirder.UpperLoopOfDiagonals, model.LatticeGirder.DirectionOfLoad == EDirectionOfLoad.Compression);
+                                latticeGirderFDB8.IsInZoneC = true;
+                                latticeGirderFDB8.MinLength = val;
+                                latticeGirderFDB8.IsFrontOfColumn = true;
+                                LatticeGirderFDBII latticeGirderFDB9 = latticeGirderFDB8;
+                                latticeGirderArrangement.LatticeGirders.Add(latticeGirderFDB9);
+                            }
+                        }
+                    }
+                    // Beside girders must reach d_crit past the joint edge. ls3 and ls4 add the
+                    // joint offset to one side and remove it from the other, so each side's
+                    // minimum length follows its own distance to the joint.
+                    ls = GirderLengthBesideOfColumn(model.Slab.d_crit + (columnDimensionX - defaultJointWidth) / 2.0);
+                    double ls3 = GirderLengthBesideOfColumn(model.Slab.d_crit + (columnDimensionX - defaultJointWidth) / 2.0 - offsetX0);
+                    double ls4 = GirderLengthBesideOfColumn(model.Slab.d_crit + (columnDimensionX - defaultJointWidth) / 2.0 + offsetX0);
+
+                    double num6 = 0.0;
+                    num2 = columnDimensionY / 2.0 + DistanceBesideOfFirstGirder(model, numberOfBesidesGirders2);
+                    // num7 is the x position of the beside girders, at the joint edge corrected
+                    // for the difference between a and a1.
+                    double num7 = defaultJointWidth / 2.0 + (columnDimensionX - columnDimensionX1) / 2.0;
+
+                    // Continuous beside girders on the edge side (positive y). The first gap is
+                    // 0.5 * d_crit when there are at most two girders, otherwise axisDistance.
+                    // Every later gap is axisDistance.
+                    for (int numBesideGirders = 0; numBesideGirders < numberOfBesidesGirders2; numBesideGirders++)
+                    {
+                        // num6 keeps the last edge-side position, including the one that caused
+                        // the break. The additional-girder loop below continues from it.
+                        num6 = num2;
+                        // Stops at the first position beyond YMax, so the edge side may get fewer
+                        // continuous girders than requested.
+                        if (num6 - columnDimensionY / 2.0 > YMax)
+                        {
+                            break;
+                        }
+                        LatticeGirderFDBII latticeGirderFDB;
+                        ls = Math.Max(ls3, BesidesGirderLength(num7 + offsetX0, num2, model.ls_req));
+                        latticeGirderFDB = new LatticeGirderFDBII(new Vector2D(num7 + offsetX0, num2), new Vector2D(direktion), ls, h, model.LatticeGirder.UpperLoopOfDiagonals, false);
+                        latticeGirderFDB.IsInZoneC = true;
+                        latticeGirderFDB.MinLength = ls3;
+                        LatticeGirderFDBII latticeGirderFDB2 = latticeGirderFDB;
+                        latticeGirderArrangement.LatticeGirders.Add(latticeGirderFDB2);
+
+                        ls = Math.Max(ls4, BesidesGirderLength(num7 - offsetX0, num2, model.ls_req));
+                        latticeGirderFDB = new LatticeGirderFDBII(new Vector2D(-num7 + offsetX0, num2), new Vector2D(direktion * -1.0), ls, h, model.LatticeGirder.UpperLoopOfDiagonals, false);
+                        latticeGirderFDB.IsInZoneC = true;
+                        latticeGirderFDB.MinLength = ls4;
+                        latticeGirderFDB2 = latticeGirderFDB;
+                        latticeGirderArrangement.LatticeGirders.Add(latticeGirderFDB2);
+                        if (numBesideGirders == 0)
+                        {
+                            num2 += ((numberOfBesidesGirders2 <= 2) ? (0.5 * model.Slab.d_crit) : axisDistance);
+                        }
+                        else
+                        {
+                            num2 += axisDistance;
+                        }
+                    }
+                    double YMax3 = 0.0;
+                    num2 = columnDimensionY / 2.0 + DistanceBesideOfFirstGirder(model, numberOfBesidesGirders2);
+
+                    // The same continuous girders on the inner side (negative y). This side has no
+                    // YMax limit, and YMax3 ends at the last position for the next loop.
+                    for (int numBesideGirders = 0; numBesideGirders < numberOfBesidesGirders2; numBesideGirders++)
+                    {
+                        YMax3 = num2;
+                        ls = Math.Max(ls3, BesidesGirderLength(num7 + offsetX0, num2, model.ls_req));
+                        LatticeGirderFDBII latticeGirderFDB;
+                        latticeGirderFDB = new LatticeGirderFDBII(new Vector2D(num7 + offsetX0, -num2), new Vector2D(direktion), ls, h, model.LatticeGirder.UpperLoopOfDiagonals, false);
+                        latticeGirderFDB.IsInZoneC = true;
+                        latticeGirderFDB.MinLength = ls3;
+                        LatticeGirderFDBII latticeGirderFDB2 = latticeGirderFDB;
+                        latticeGirderArrangement.LatticeGirders.Add(latticeGirderFDB2);
+
+                        ls = Math.Max(ls4, BesidesGirderLength(num7 - offsetX0, num2, model.ls_req));
+                        latticeGirderFDB = new LatticeGirderFDBII(new Vector2D(-num7 + offsetX0, -num2), new Vector2D(direktion * -1.0), ls, h, model.LatticeGirder.UpperLoopOfDiagonals, false);
+                        latticeGirderFDB.IsInZoneC = true;
+                        latticeGirderFDB.MinLength = ls4;
+                        latticeGirderFDB2 = latticeGirderFDB;
+                        latticeGirderArrangement.LatticeGirders.Add(latticeGirderFDB2);
+                        if (numBesideGirders == 0)
+                        {
+                            num2 += ((numberOfBesidesGirders2 <= 2) ? (0.5 * model.Slab.d_crit) : axisDistance);
+                        }
+                        else
+                        {
+                            num2 += axisDistance;
+                        }
+                    }
+                    // From here on, additional girders are spaced 0.75 * d_crit apart.
+                    num = 0.75 * model.Slab.d_crit;
+
+                    double ls1;
+                    double ls2;
+
+                    // With an offset joint, each side's minimum length is its own distance to the
+                    // joint, rounded to 200 steps. With a joint within 1 of centre, both sides use
+                    // minGirderLength.
+                    if (Math.Abs(offsetX0) > 1)
+                    {
+                        ls1 = GirderLengthBesideOfColumnZoneD((columnDimensionX - defaultJointWidth) / 2.0 - offsetX0);
+                        ls2 = GirderLengthBesideOfColumnZoneD((columnDimensionX - defaultJointWidth) / 2.0 + offsetX0);
+                    }
+                    else
+                    {
+                        ls1 = minGirderLength;
+                        ls2 = minGirderLength;
+                    }
+
+                    // Adds girders on the edge side while another axisDistance step still stays
+                    // within xMax. When a full spacing would overshoot, the girder is placed at
+                    // the xMax limit.
+                    while (num6 + axisDistance - columnDimensionY / 2.0 <= xMax)
+                    {
+                        if (num6 + num + girderWidth / 4.0 - columnDimensionY / 2.0 > xMax)
+                        {
+                            num6 = columnDimensionY / 2.0 + xMax - girderWidth / 4.0;
+                        }
+                        else
+                        {
+                            num6 += num;
+                        }
+                        ls = BesidesGirderLength(num7 + offsetX0, num6, model.ls_req);
+                        LatticeGirderFDBII latticeGirderFDB4;
+                        latticeGirderFDB4 = new LatticeGirderFDBII(new Vector2D(num7 + offsetX0, num6), new Vector2D(direktion), ls, h, model.LatticeGirder.UpperLoopOfDiagonals, false);
+                        latticeGirderFDB4.MinLength = ls1;
+                        LatticeGirderFDBII item = latticeGirderFDB4;
+                        latticeGirderArrangement.LatticeGirders.Add(item);
+
+                        ls = BesidesGirderLength(num7 - offsetX0, num6, model.ls_req);
+                        latticeGirderFDB4 = new LatticeGirderFDBII(new Vector2D(-num7 + offsetX0, num6), new Vector2D(direktion * -1.0), ls, h, model.LatticeGirder.UpperLoopOfDiagonals, false);
+                        latticeGirderFDB4.MinLength = ls2;
+                        item = latticeGirderFDB4;
+                        latticeGirderArrangement.LatticeGirders.Add(item);
+                    }
+
+                    bool shortenCentrale = false;
+                    bool isOutermostGirder = false;
+                    // Inner-side additional girders continue until ls_req is covered. The loop
+                    // always places at least one girder, marked as the outermost.
+                    while (YMax3 + axisDistance - columnDimensionY / 2.0 <= model.ls_req || !isOutermostGirder)
+                    {
+                        if (YMax3 + num + girderWidth / 4.0 - columnDimensionY / 2.0 > model.ls_req)
+                        {
+                            double oldYMax3 = YMax3;
+                            // The outermost girder sits at ls_req less a quarter girder width from
+                            // the column face. It is never closer than axisDistance to the
+                            // previous girder.
+                            YMax3 = columnDimensionY / 2.0 + model.ls_req - girderWidth / 4.0;
+                            // A gap shorter than the regular spacing marks the outermost girder
+                            // for central shortening.
+                            shortenCentrale = YMax3 - oldYMax3 < num;
+                            if (YMax3 - oldYMax3 < axisDistance)
+                            {
+                                YMax3 = oldYMax3 + axisDistance;
+                            }
+                            isOutermostGirder = true;
+                        }
+                        else
+                        {
+                            YMax3 += num;
+                        }
+
+                        ls = BesidesGirderLength(num7 + offsetX0, YMax3, model.ls_req);
+                        // The shortened outermost girder gets minGirderLength only on a side whose
+                        // offset condition holds. It uses offsetX0 > -1 here and offsetX0 < 1 for
+                        // the other side.
+                        if (shortenCentrale && offsetX0 > -1)
+                            ls = minGirderLength;
+
+                        LatticeGirderFDBII latticeGirderFDB4 = new LatticeGirderFDBII(new Vector2D(num7 + offsetX0, -YMax3), new Vector2D(direktion), ls, h, model.LatticeGirder.UpperLoopOfDiagonals, false);
+                        latticeGirderFDB4.MinLength = ls1;
+                        latticeGirderFDB4.IsOutermostGirder = isOutermostGirder;
+                        LatticeGirderFDBII item = latticeGirderFDB4;
+                        latticeGirderArrangement.LatticeGirders.Add(item);
+
+                        ls = BesidesGirderLength(num7 - offsetX0, YMax3, model.ls_req);
+                        if (shortenCentrale && offsetX0 < 1)
+                            ls = minGirderLength;
+
+                        latticeGirderFDB4 = new LatticeGirderFDBII(new Vector2D(-num7 + offsetX0, -YMax3), new Vector2D(direktion * -1.0), ls, h, model.LatticeGirder.UpperLoopOfDiagonals, false);
+                        latticeGirderFDB4.MinLength = ls2;
+                        latticeGirderFDB4.IsOutermostGirder = isOutermostGirder;
+                        item = latticeGirderFDB4;
+                        latticeGirderArrangement.LatticeGirders.Add(item);
+                    }
+
+                    // Sorting by y places each left/right pair next to each other. The grading
+                    // below relies on this, stepping by pairs.
+                    latticeGirderArrangement.LatticeGirders = latticeGirderArrangement.LatticeGirders.OrderBy((ILatticeGirder n) => n.BasePoint.Y).ToList();
+
+                    // Abstufung der Riegel am Rand der Fertigteile:
+                    if (IsGradingOfGirdersAllowed && latticeGirderArrangement.LatticeGirders.Count > 0)
+                    {
+                        // The edge girder is the first girder on the positive-x side at or above
+                        // the joint nob height. If none qualifies, the girder with the largest y
+                        // is used.
+                        ILatticeGirder edgeGirder = latticeGirderArrangement.LatticeGirders
+                            .Where(n => n.BasePoint.X >= 0.0 && n.BasePoint.Y >= -JointNobHeight * 0.999)
+                            .FirstOrDefault();
+
+                        if (edgeGirder == null)
+                            edgeGirder = latticeGirderArrangement.LatticeGirders
+                                .OrderByDescending(n => n.BasePoint.Y).FirstOrDefault();
+                        int indexOfEdgeGirder = latticeGirderArrangement.LatticeGirders.IndexOf(edgeGirder);
+                        int limitLattGirds = indexOfEdgeGirder;
+
+                        // If the edge girder lies beyond the joint nob length, the lower grading
+                        // starts one pair further down.
+                        if (edgeGirder.BasePoint.Y > JointNobLength)
+                            limitLattGirds = indexOfEdgeGirder - 2;
+
+
+                        // With a joint parallel to the edge and the edge girder within the nob
+                        // length, the upper grading starts one pair later and the lower grading
+                        // two pairs earlier.
+                        if (model.LatticeGirder.JointParallelToFDB && edgeGirder.BasePoint.Y <= JointNobLength)
+                        {
+                            indexOfEdgeGirder = indexOfEdgeGirder + 2;
+                            limitLattGirds = indexOfEdgeGirder - 4;
+                        }
+
+                        // Shortens every other pair above the edge girder, stepping 4 entries,
+                        // that is two pairs, at a time.
+                        for (int i = indexOfEdgeGirder+2; i < latticeGirderArrangement.LatticeGirders.Count; i += 4)
+                        {
+                            (latticeGirderArrangement.LatticeGirders[i] as LatticeGirderFDBII).Shorten();
+                            (latticeGirderArrangement.LatticeGirders[i + 1] as LatticeGirderFDBII).Shorten();
+                        }
+                        // Shortens every other pair below the edge girder in the same pattern.
+                        for (int i = limitLattGirds - 2; i >= 0; i -= 4)
+                        {
+                            (latticeGirderArrangement.LatticeGirders[i] as LatticeGirderFDBII).Shorten();
+                            (latticeGirderArrangement.LatticeGirders[i + 1] as LatticeGirderFDBII).Shorten();
+                        }
+                    }
+
+                }
+            }
+            // Mirrors all arrangements about the origin for left and right edges, so the layout
+            // built for the base orientation faces the actual edge.
+            if (model.Column.PositionOfEdge == EPositionOfEdge.Right || model.Column.PositionOfEdge == EPositionOfEdge.Left)
+            {
+                SellaVia.Math.Vector2D v = new SellaVia.Math.Vector2D();
+                foreach (ILatticeGirderArrangement arrangement in base.Arrangements)
+                {
+                    foreach (LatticeGirderBase lattegirder in arrangement.LatticeGirders)
+                    {
+                        lattegirder.RotateAt(180, v);
+                    }
+                }
+            }
+        }
+
+        /// <summary>
+        /// Girders parallel to the edge. A joint perpendicular to the edge needs girders on both
+        /// sides of the joint, so it takes the separate builder.
+        /// </summary>
+        protected virtual void BuildArrangementsParallelB(ILatticeGirderArrangementStrategyModel model, double h)
+        {
+            if (model.LatticeGirder.JointPerpendicularToFDB)
+            {
+                this.BuildArrangementsParallelB_with_JointPerpendicularToFDB(model, h);
+            }
+            else
+            {
+                this.BuildArrangementsParallelB_withOut_JointPerpendicularToFDB(model, h);
+            }
+        }
+
+        #region creates Arrangements without double shear load cleats
+        /// <summary>
+        /// Girders running in -y. The beside girders all start at num7, measured from the edge less
+        /// the top cover returned by GetConcreteCoverTop_co.
+        /// </summary>
+        private void BuildArrangementsParallelB_withOut_JointPerpendicularToFDB(ILatticeGirderArrangementStrategyModel model, double h)
+        {
+            direktion = new Vector2D(0.0, -1.0);
+
+            double cu = GetConcreteCoverTop_co(model);
+
+            // (25) Anzahl durchlaufender Anschlussriegel
+            for (int numberOfBesidesGirders2 = minGirdBesidesCount; numberOfBesidesGirders2 <= maxGirdBesidesCount; numberOfBesidesGirders2++)
+            {
+                // (29) Anzahl Anschlussriegel vor dem Stützenkopf
+                for (int numberOfFrontGirders = minGirdFrontCount; numberOfFrontGirders <= maxGirdFrontCount; numberOfFrontGirders++)
+                {
+                    LatticeGirderArrangement latticeGirderArrangement = new LatticeGirderArrangement();
+                    base.Arrangements.Add(latticeGirderArrangement);
+                    // Front girders are spread evenly over a plus the clearance on both sides, the
+                    // same scheme as in ParallelA, but along x.
+                    double num5 = (2.0 * model.LatticeGirder.DistanceBesideColumn + this.columnDimensionX) / ((double)numberOfFrontGirders + 1.0);
+                    double dx = Math.Min(model.LatticeGirder.DistanceToFaceOfColumn, 0.35 * model.Slab.d_crit);
+                    double num6 = -(this.columnDimensionX / 2.0 + model.LatticeGirder.DistanceBesideColumn);
+                    // num7 is the common start y of the beside girders. It is the edge distance
+                    // plus half of b, less the cover.
+                    double num7 = edgeDistance + columnDimensionY / 2.0 - cu;
+                    double num8 = GirderLengthFrontOfColumn(model.ls_req);
+                    double val = GirderLengthFrontOfColumn(model.Slab.d_crit * 1.125);
+                    num8 = Math.Max(num8, val);
+                    for (int numFrontGirders = 0; numFrontGirders < numberOfFrontGirders; numFrontGirders++)
+                    {
+                        Pririra.Calculation.Contracts.LatticeGirderFDBII latticeGirderFDBII = new Pririra.Calculation.Contracts.LatticeGirderFDBII(new Vector2D(num6 + ((double)numFrontGirders + 1.0) * num5, -columnDimensionY / 2.0 - dx), new Vector2D(direktion), num8, h, model.LatticeGirder.UpperLoopOfDiagonals, model.LatticeGirder.DirectionOfLoad == EDirectionOfLoad.Compression);
+                        latticeGirderFDBII.IsInZoneC = true;
+                        latticeGirderFDBII.MinLength = val;
+                        latticeGirderFDBII.IsFrontOfColumn = true;
+                        Pririra.Calculation.Contracts.LatticeGirderFDBII latticeGirderFDB12 = latticeGirderFDBII;
+                        latticeGirderArrangement.LatticeGirders.Add(latticeGirderFDB12);
+                    }
+                    // Minimum length of the beside girders: the full depth from the edge past the
+                    // column plus d_crit, rounded up in 200 steps.
+                    val = GirderLengthBesideOfColumn(edgeDistance + model.Slab.d_crit + columnDimensionY - cu);
+                    double longGirderBesidesColumn1X = 0.0;
+                    num6 = this.columnDimensionX / 2.0 + DistanceBesideOfFirstGirder(model, numberOfBesidesGirders2);
+                    // Continuous beside girders on the positive-x side. Their first gap follows
+                    // the same rule as in ParallelA.
+                    for (int numBesideGirders = 0; numBesideGirders < numberOfBesidesGirders2; numBesideGirders++)
+                    {
+                        num8 = Math.Max(val, BesidesGirderLength_withOut_JointPerpendicularToFDB(num6, defaultJointWidth / 2.0, model.ls_req));
+                        longGirderBesidesColumn1X = num6;
+                        Pririra.Calculation.Contracts.LatticeGirderFDBII latticeGirderFDBII = new Pririra.Calculation.Contracts.LatticeGirderFDBII(new Vector2D(num6, num7), new Vector2D(direktion), num8, h, model.LatticeGirder.UpperLoopOfDiagonals, false);
+                        latticeGirderFDBII.IsInZoneC = true;
+                        latticeGirderFDBII.MinLength = val;
+                        Pririra.Calculation.Contracts.LatticeGirderFDBII latticeGirderFDB3 = latticeGirderFDBII;
+                        latticeGirderArrangement.LatticeGirders.Add(latticeGirderFDB3);
+                        if (numBesideGirders == 0)
+                        {
+                            num6 += ((numberOfBesidesGirders2 <= 2) ? (0.5 * model.Slab.d_crit) : axisDistance);
+                        }
+                        else
+                        {
+                            num6 += axisDistance;
+                        }
+                    }
+                    double longGirderBesidesColumn2X = 0.0;
+                    num6 = this.columnDimensionX / 2.0 + DistanceBesideOfFirstGirder(model, numberOfBesidesGirders2);
+                    for (int numBesideGirders = 0; numBesideGirders < numberOfBesidesGirders2; numBesideGirders++)
+                    {
+                        num8 = Math.Max(val, Math.Max(val, BesidesGirderLength_withOut_JointPerpendicularToFDB(num6, defaultJointWidth / 2.0, model.ls_req)));
+                        longGirderBesidesColumn2X = num6;
+                        Pririra.Calculation.Contracts.LatticeGirderFDBII latticeGirderFDBII = new Pririra.Calculation.Contracts.LatticeGirderFDBII(new Vector2D(-num6, num7), new Vector2D(direktion), num8, h, model.LatticeGirder.UpperLoopOfDiagonals, false);
+                        latticeGirderFDBII.IsInZoneC = true;
+                        latticeGirderFDBII.MinLength = val;
+                        Pririra.Calculation.Contracts.LatticeGirderFDBII latticeGirderFDB6 = latticeGirderFDBII;
+                        latticeGirderArrangement.LatticeGirders.Add(latticeGirderFDB6);
+                        if (numBesideGirders == 0)
+                        {
+                            num6 += ((numberOfBesidesGirders2 <= 2) ? (0.5 * model.Slab.d_crit) : axisDistance);
+                        }
+                        else
+                        {
+                            num6 += axisDistance;
+                        }
+                    }
+                    num5 = 0.75 * model.Slab.d_crit;
+
+                    bool isShortenCentrally = false;
+                    bool isOutermostGirder = false;
+                    // Additional girders continue until ls_req past the column face is covered,
+                    // with at least one outermost girder. The spacing rules are the same as in
+                    // ParallelA.
+                    while (longGirderBesidesColumn1X + axisDistance - columnDimensionX / 2.0 <= model.ls_req || !isOutermostGirder)
+                    {
+                        if (longGirderBesidesColumn1X + num5 + girderWidth / 4.0 - columnDimensionX / 2.0 > model.ls_req)
+                        {
+                            double oldYMax = longGirderBesidesColumn1X;
+                            longGirderBesidesColumn1X = columnDimensionX / 2.0 + model.ls_req - girderWidth / 4.0;
+                            isShortenCentrally = longGirderBesidesColumn1X - oldYMax < num5;
+                            if (longGirderBesidesColumn1X - oldYMax < axisDistance)
+                            {
+                                longGirderBesidesColumn1X = oldYMax + axisDistance;
+                            }
+                            isOutermostGirder = true;
+                        }
+                        else
+                        {
+                            longGirderBesidesColumn1X += num5;
+                        }
+                        num8 = BesidesGirderLength_withOut_JointPerpendicularToFDB(longGirderBesidesColumn1X, defaultJointWidth / 2.0, model.ls_req);
+                        // An outermost girder with a short final gap gets minGirderLength.
+                        if (isShortenCentrally) num8 = minGirderLength;
+
+                        Pririra.Calculation.Contracts.LatticeGirderFDBII latticeGirderFDBII = new Pririra.Calculation.Contracts.LatticeGirderFDBII(new Vector2D(longGirderBesidesColumn1X, num7), new Vector2D(direktion), num8, h, model.LatticeGirder.UpperLoopOfDiagonals, false);
+                        latticeGirderFDBII.IsShortenCentrally = true;
+                        latticeGirderFDBII.IsOutermostGirder = isOutermostGirder;
+                        Pririra.Calculation.Contracts.LatticeGirderFDBII item = latticeGirderFDBII;
+                        latticeGirderArrangement.LatticeGirders.Add(item);
+                    }
+                    isShortenCentrally = false;
+                    isOutermostGirder = false;
+                    while (longGirderBesidesColumn2X + axisDistance - columnDimensionX / 2.0 <= model.ls_req || !isOutermostGirder)
+                    {
+                        if (longGirderBesidesColumn2X + num5 + girderWidth / 4.0 - columnDimensionX / 2.0 > model.ls_req)
+                        {
+                            double num15 = longGirderBesidesColumn2X;
+                            longGirderBesidesColumn2X = columnDimensionX / 2.0 + model.ls_req - girderWidth / 4.0;
+                            isShortenCentrally = longGirderBesidesColumn2X - num15 < num5;
+                            if (longGirderBesidesColumn2X - num15 < axisDistance)
+                            {
+                                longGirderBesidesColumn2X = num15 + axisDistance;
+                            }
+                            isOutermostGirder = true;
+                        }
+                        else
+                        {
+                            longGirderBesidesColumn2X += num5;
+                        }
+                        num8 = BesidesGirderLength_withOut_JointPerpendicularToFDB(longGirderBesidesColumn2X, defaultJointWidth / 2.0, model.ls_req);
+                        if (isShortenCentrally) num8 = minGirderLength;
+
+                        Pririra.Calculation.Contracts.LatticeGirderFDBII latticeGirderFDB9 = new Pririra.Calculation.Contracts.LatticeGirderFDBII(new Vector2D(-longGirderBesidesColumn2X, num7), new Vector2D(direktion), num8, h, model.LatticeGirder.UpperLoopOfDiagonals, false);
+                        latticeGirderFDB9.IsShortenCentrally = true;
+                        latticeGirderFDB9.IsOutermostGirder = isOutermostGirder;
+                        Pririra.Calculation.Contracts.LatticeGirderFDBII item3 = latticeGirderFDB9;
+                        latticeGirderArrangement.LatticeGirders.Add(item3);
+                    }
+                    // Sorted by x. Each position holds a single girder here, so the grading below
+                    // steps by 2, not 4.
+                    latticeGirderArrangement.LatticeGirders = latticeGirderArrangement.LatticeGirders.OrderBy((ILatticeGirder n) => n.BasePoint.X).ToList();
+
+                    // Abstufung der Riegel am Rand der Fertigteile:
+                    if (IsGradingOfGirdersAllowed && latticeGirderArrangement.LatticeGirders.Count > 0)
+                    {
+                        // The edge girder is the first girder at or right of the negative joint
+                        // nob height, shifted by offsetX0. First() needs such a girder to exist.
+                        ILatticeGirder edgeGirder = latticeGirderArrangement.LatticeGirders
+                            .Where(n => n.BasePoint.X >= -JointNobHeight * 0.999 + offsetX0)
+                            .First();
+                        int indexOfEdgeGirder = latticeGirderArrangement.LatticeGirders.IndexOf(edgeGirder);
+                        int limitLattGirds = indexOfEdgeGirder;
+
+                        if (edgeGirder.BasePoint.X > JointNobLength + offsetX0)
+                            limitLattGirds = indexOfEdgeGirder - 1;
+
+                        if (model.LatticeGirder.JointParallelToFDB && edgeGirder.BasePoint.X <= JointNobLength + offsetX0)
+                        {
+                            indexOfEdgeGirder = indexOfEdgeGirder + 1;
+                            limitLattGirds = indexOfEdgeGirder - 2;
+                        }
+
+                        for (int i = indexOfEdgeGirder + 1; i < latticeGirderArrangement.LatticeGirders.Count; i += 2)
+                        {
+                            (latticeGirderArrangement.LatticeGirders[i] as LatticeGirderFDBII).Shorten();
+                        }
+                        for (int i = limitLattGirds - 1; i >= 0; i -= 2)
+                        {
+                            (latticeGirderArrangement.LatticeGirders[i] as LatticeGirderFDBII).Shorten();
+                        }
+                    }
+                }
+            }
+            if (model.Column.PositionOfEdge == EPositionOfEdge.Right || model.Column.PositionOfEdge == EPositionOfEdge.Left)
+            {
+                SellaVia.Math.Vector2D v = new SellaVia.Math.Vector2D();
+                foreach (ILatticeGirderArrangement arrangement in base.Arrangements)
+                {
+                    foreach (LatticeGirderBase lattegirder in arrangement.LatticeGirders)
+                    {
+                        lattegirder.RotateAt(180, v);
+                    }
+                }
+            }
+        }
+        #endregion
+        #region creates Arrangements with double shear load cleats
+        /// <summary>
+        /// Girders parallel to the edge with a joint perpendicular to it. Girders are placed along
+        /// the joint line at y = offsetY0 - JointWidth/2. A rotated copy of each is then added on
+        /// the other side of the joint.
+        /// </summary>
+        private void BuildArrangementsParallelB_with_JointPerpendicularToFDB(ILatticeGirderArrangementStrategyModel model, double h)
+        {
+            direktion = new Vector2D(0.0, -1.0);
+
+            double cu = GetConcreteCoverBottom_cu(model);
+
+            // (25) Anzahl durchlaufender Anschlussriegel
+            for (int numberOfBesidesGirders2 = minGirdBesidesCount; numberOfBesidesGirders2 <= maxGirdBesidesCount; numberOfBesidesGirders2++)
+            {
+                // (29) Anzahl Anschlussriegel vor dem Stützenkopf
+                for (int numberOfFrontGirders = minGirdFrontCount; numberOfFrontGirders <= maxGirdFrontCount; numberOfFrontGirders++)
+                {
+                    LatticeGirderArrangement latticeGirderArrangement0 = new LatticeGirderArrangement();
+                    base.Arrangements.Add(latticeGirderArrangement0);
+                    double xGirdersDist = (2.0 * model.LatticeGirder.DistanceBesideColumn + columnDimensionX) / ((double)numberOfFrontGirders + 1.0);
+                    double xFrontOfColumn = Math.Min(model.LatticeGirder.DistanceToFaceOfColumn, 0.35 * model.Slab.d_crit);
+                    double xStart1 = -(columnDimensionX / 2.0 + model.LatticeGirder.DistanceBesideColumn);
+                    double ls = GirderLengthFrontOfColumn(model.ls_req);
+                    double val = GirderLengthFrontOfColumn(model.Slab.d_crit * 1.125);
+                    ls = Math.Max(ls, val);
+                    for (int numFrontGirders = 0; numFrontGirders < numberOfFrontGirders; numFrontGirders++)
+                    {
+                        Pririra.Calculation.Contracts.LatticeGirderFDBII latticeGirderFDBII = new Pririra.Calculation.Contracts.LatticeGirderFDBII(new Vector2D(xStart1 + ((double)numFrontGirders + 1.0) * xGirdersDist, -columnDimensionY / 2.0 - xFrontOfColumn), new Vector2D(direktion), ls, h, model.LatticeGirder.UpperLoopOfDiagonals, model.LatticeGirder.DirectionOfLoad == EDirectionOfLoad.Compression);
+                        latticeGirderFDBII.IsInZoneC = true;
+                        latticeGirderFDBII.MinLength = val;
+                        latticeGirderFDBII.IsFrontOfColumn = true;
+                        Pririra.Calculation.Contracts.LatticeGirderFDBII latticeGirderFDB12 = latticeGirderFDBII;
+                        latticeGirderArrangement0.LatticeGirders.Add(latticeGirderFDB12);
+                    }
+                    // The beside-girder minimum length grows by offsetY0, the joint shift in y.
+                    double ls3 = GirderLengthBesideOfColumn(model.Slab.d_crit + (columnDimensionY - defaultJointWidth) / 2.0 + offsetY0);
+
+                    double YMax3 = 0.0;
+                    xStart1 = columnDimensionX / 2.0 + DistanceBesideOfFirstGirder(model, numberOfBesidesGirders2);
+
+                    for (int numBesideGirders = 0; numBesideGirders < numberOfBesidesGirders2; numBesideGirders++)
+                    {
+                        ls = Math.Max(ls3, BesidesGirderLength_with_JointPerpendicularToFDB(xStart1, defaultJointWidth / 2.0 - offsetY0, model.ls_req));
+                        YMax3 = xStart1;
+                        LatticeGirderFDBII latticeGirderFDB;
+                        latticeGirderFDB = new LatticeGirderFDBII(new Vector2D(xStart1, offsetY0 - defaultJointWidth / 2.0), new Vector2D(direktion), ls, h, model.LatticeGirder.UpperLoopOfDiagonals, false);
+                        latticeGirderFDB.IsInZoneC = true;
+                        latticeGirderFDB.MinLength = ls3;
+                        LatticeGirderFDBII latticeGirderFDB2 = latticeGirderFDB;
+                        latticeGirderArrangement0.LatticeGirders.Add(latticeGirderFDB2);
+
+                        if (numBesideGirders == 0)
+                        {
+                            xStart1 += ((numberOfBesidesGirders2 <= 2) ? (0.5 * model.Slab.d_crit) : axisDistance);
+                        }
+                        else
+                        {
+                            xStart1 += axisDistance;
+                        }
+                    }
+                    double longGirderBesidesColumn2Y = 0.0;
+                    xStart1 = columnDimensionX / 2.0 + DistanceBesideOfFirstGirder(model, numberOfBesidesGirders2);
+
+                    for (int numBesideGirders = 0; numBesideGirders < numberOfBesidesGirders2; numBesideGirders++)
+                    {
+                        ls = Math.Max(ls3, BesidesGirderLength_with_JointPerpendicularToFDB(xStart1, defaultJointWidth / 2.0 - offsetY0, model.ls_req));
+                        longGirderBesidesColumn2Y = xStart1;
+                        LatticeGirderFDBII latticeGirderFDB;
+                        latticeGirderFDB = new LatticeGirderFDBII(new Vector2D(-xStart1, offsetY0 - defaultJointWidth / 2.0), new Vector2D(direktion), ls, h, model.LatticeGirder.UpperLoopOfDiagonals, false);
+                        latticeGirderFDB.IsInZoneC = true;
+                        latticeGirderFDB.MinLength = ls3;
+                        LatticeGirderFDBII latticeGirderFDB2 = latticeGirderFDB;
+                        latticeGirderArrangement0.LatticeGirders.Add(latticeGirderFDB2);
+
+                        if (numBesideGirders == 0)
+                        {
+                            xStart1 += ((numberOfBesidesGirders2 <= 2) ? (0.5 * model.Slab.d_crit) : axisDistance);
+                        }
+                        else
+                        {
+                            xStart1 += axisDistance;
+                        }
+                    }
+                    // Additional girders from here on are spaced 0.75 * d_crit apart.
+                    xGirdersDist = 0.75 * model.Slab.d_crit;
+
+                    double ls1;
+
+                    // With a joint off centre by more than 1, the mirrored girders' minimum length
+                    // is the rounded distance to the joint. Otherwise it is minGirderLength.
+                    if (Math.Abs(offsetY0) > 1)
+                    {
+                        ls1 = GirderLengthBesideOfColumnZoneD((columnDimensionY - defaultJointWidth) / 2.0 + offsetY0);
+                    }
+                    else
+                    {
+                        ls1 = minGirderLength;
+                    }
+
+                    bool shortenCentrale = false;
+                    bool isOutermostGirder = false;
+                    // Same extension rule as the other builders, covering ls_req with at least one
+                    // outermost girder.
+                    while (YMax3 + axisDistance - columnDimensionX / 2.0 <= model.ls_req || !isOutermostGirder)
+                    {
+                        if (YMax3 + xGirdersDist + girderWidth / 4.0 - columnDimensionX / 2.0 > model.ls_req)
+                        {
+                            double oldYMax3 = YMax3;
+                            YMax3 = columnDimensionX / 2.0 + model.ls_req - girderWidth / 4.0;
+                            shortenCentrale = YMax3 - oldYMax3 < xGirdersDist;
+                            if (YMax3 - oldYMax3 < axisDistance)
+                            {
+                                YMax3 = oldYMax3 + axisDistance;
+                            }
+                            isOutermostGirder = true;
+                        }
+                        else
+                        {
+                            YMax3 += xGirdersDist;
+                        }
+
+                        ls = BesidesGirderLength_with_JointPerpendicularToFDB(YMax3, defaultJointWidth / 2.0 - offsetY0, model.ls_req);
+                        if (shortenCentrale && offsetY0 < 1)
+                            ls = minGirderLength;
+
+                        {
+                            LatticeGirderFDBII latticeGirderFDB;
+                            latticeGirderFDB = new LatticeGirderFDBII(new Vector2D(YMax3, offsetY0 - defaultJointWidth / 2.0), new Vector2D(direktion), ls, h, model.LatticeGirder.UpperLoopOfDiagonals, false);
+                            latticeGirderFDB.MinLength = ls1;
+                            latticeGirderFDB.IsOutermostGirder = isOutermostGirder;
+                            LatticeGirderFDBII item = latticeGirderFDB;
+                            latticeGirderArrangement0.LatticeGirders.Add(item);
+                        }
+                    }
+                    shortenCentrale = false;
+                    isOutermostGirder = false;
+                    while (longGirderBesidesColumn2Y + axisDistance - columnDimensionX / 2.0 <= model.ls_req || !isOutermostGirder)
+                    {
+                        if (longGirderBesidesColumn2Y + xGirdersDist + girderWidth / 4.0 - columnDimensionX / 2.0 > model.ls_req)
+                        {
+                            double oldYMax = longGirderBesidesColumn2Y;
+                            longGirderBesidesColumn2Y = columnDimensionX / 2.0 + model.ls_req - girderWidth / 4.0;
+                            shortenCentrale = longGirderBesidesColumn2Y - oldYMax < xGirdersDist;
+                            if (longGirderBesidesColumn2Y - oldYMax < axisDistance)
+                            {
+                                longGirderBesidesColumn2Y = oldYMax + axisDistance;
+                            }
+                            isOutermostGirder = true;
+                        }
+                        else
+                        {
+                            longGirderBesidesColumn2Y += xGirdersDist;
+                        }
+                        ls = BesidesGirderLength_with_JointPerpendicularToFDB(longGirderBesidesColumn2Y, defaultJointWidth / 2.0 - offsetY0, model.ls_req);
+                        if (shortenCentrale && offsetY0 < 1)
+                            ls = minGirderLength;
+
+                        LatticeGirderFDBII latticeGirderFDB;
+                        latticeGirderFDB = new LatticeGirderFDBII(new Vector2D(-longGirderBesidesColumn2Y, offsetY0 - defaultJointWidth / 2.0), new Vector2D(direktion), ls, h, model.LatticeGirder.UpperLoopOfDiagonals, false);
+                        latticeGirderFDB.MinLength = ls1;
+                        latticeGirderFDB.IsOutermostGirder = isOutermostGirder;
+                        LatticeGirderFDBII item = latticeGirderFDB;
+                        latticeGirderArrangement0.LatticeGirders.Add(item);
+                    }
+                    latticeGirderArrangement0.LatticeGirders = latticeGirderArrangement0.LatticeGirders.OrderBy((ILatticeGirder n) => n.BasePoint.X).ToList();
+
+                    // Abstufung der Riegel am Rand der Fertigteile:
+                    if (IsGradingOfGirdersAllowed && latticeGirderArrangement0.LatticeGirders.Count > 0)
+                    {
+                        // The grading uses the same single-girder pattern as the builder without a
+                        // perpendicular joint.
+                        ILatticeGirder edgeGirder = latticeGirderArrangement0.LatticeGirders
+                            .Where(n => n.BasePoint.X >= -JointNobHeight * 0.999 + offsetX0)
+                            .First();
+                        int indexOfEdgeGirder = latticeGirderArrangement0.LatticeGirders.IndexOf(edgeGirder);
+                        int limitLattGirds = indexOfEdgeGirder;
+
+                        if (edgeGirder.BasePoint.X > JointNobLength + offsetX0)
+                            limitLattGirds = indexOfEdgeGirder - 1;
+
+                        if (model.LatticeGirder.JointParallelToFDB && edgeGirder.BasePoint.X <= JointNobLength + offsetX0)
+                        {
+                            indexOfEdgeGirder = indexOfEdgeGirder + 1;
+                            limitLattGirds = indexOfEdgeGirder - 2;
+                        }
+
+
+                        for (int i = indexOfEdgeGirder + 1; i < latticeGirderArrangement0.LatticeGirders.Count; i += 2)
+                        {
+                            (latticeGirderArrangement0.LatticeGirders[i] as LatticeGirderFDBII).Shorten();
+                        }
+                        for (int i = limitLattGirds - 1; i >= 0; i -= 2)
+                        {
+                            (latticeGirderArrangement0.LatticeGirders[i] as LatticeGirderFDBII).Shorten();
+                        }
+                    }
+
+                    #region in der Zone D - Stütze - ohne Kraftfluss (Zuganker)
+                    //Stützenkopfanschlussbewehrung:
+                    double maxLengthZoneD = columnDimensionY / 2.0 - offsetY0 - defaultJointWidth / 2.0 + edgeDistance - cu;
+                    // Mirrored girders are added only if at least minGirderLength fits between the
+                    // joint and the edge cover.
+                    if (maxLengthZoneD > minGirderLength - 0.001)
+                    {
+                        // ToList takes a copy first, because clones are added to the same list
+                        // while it is being iterated.
+                        foreach (LatticeGirderFDBII fdb in latticeGirderArrangement0.LatticeGirders.OfType<LatticeGirderFDBII>().Where(n => !n.IsFrontOfColumn).ToList())
+                        {
+                            LatticeGirderFDBII latticeGirder = fdb.Clone<LatticeGirderFDBII>();
+                            // Each beside girder is copied and turned 180° about its own x at the
+                            // joint centre line, so the copy runs in +y on the other side of the
+                            // joint.
+                            latticeGirder.RotateAt(180.0, new Vector2D(fdb.BasePoint.X, offsetY0));
+                            latticeGirderArrangement0.LatticeGirders.Add(latticeGirder);
+                            if (latticeGirder.Length > maxLengthZoneD - 1e-4)
+                            {
+                                // Copies longer than the space available are cut to that space,
+                                // rounded down in 200 steps, and never below minGirderLength.
+                                latticeGirder.Length = Math.Max(minGirderLength, (double)(MathPlus.RoundDown<int>(maxLengthZoneD / 200.0) * 200));
+                            }
+                        }
+                    }
+                    // Sorts again because the clones were appended after the earlier sort.
+                    latticeGirderArrangement0.LatticeGirders = latticeGirderArrangement0.LatticeGirders.OrderBy((ILatticeGirder n) => n.BasePoint.X).ToList();
+                    #endregion
+                }
+            }
+            // Mirrors every arrangement about the origin for left and right edges, the same as in
+            // the other builders.
+            if (model.Column.PositionOfEdge == EPositionOfEdge.Right || model.Column.PositionOfEdge == EPositionOfEdge.Left)
+            {
+                SellaVia.Math.Vector2D v = new SellaVia.Math.Vector2D();
+                foreach (ILatticeGirderArrangement arrangement in base.Arrangements)
+                {
+                    foreach (LatticeGirderBase lattegirder in arrangement.LatticeGirders)
+                    {
+                        lattegirder.RotateAt(180, v);
+                    }
+                }
+            }
+        }
+        #endregion
+    }
+}

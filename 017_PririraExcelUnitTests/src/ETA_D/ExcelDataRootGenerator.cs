@@ -1,0 +1,316 @@
+using System;
+using System.Data;
+using System.Globalization;
+using System.IO;
+using System.Linq;
+using System.Windows.Forms;
+using Pririra.Contracts;
+using SellaVia.Data;
+using SellaVia.Measurement;
+using SellaVia.Common;
+using ProFi.Contracts;
+using ProFi.Contracts.EnumDictionary;
+using ProFi.Project;
+using ExcelDataReader;
+
+
+namespace Pririra.ExcelUnitTests.ETA_D
+{
+    public class ExcelDataRootGenerator
+    {
+        /// <summary>
+        /// Erzeugt eine Instanz.
+        /// </summary>
+        public ExcelDataRootGenerator()
+        {
+        }
+
+        /// <summary>
+        /// Gets or sets the design code.
+        /// </summary>
+        /// <value>The design code.</value>
+        public string DesignCode { get; set; }
+
+        /// <summary>
+        /// Gets or sets the first data row number.
+        /// </summary>
+        /// <value>The first data row number.</value>
+        public int FirstDataRowNumber { get; set; }
+        /// <summary>
+        /// Gets or sets the last data row number.
+        /// </summary>
+        /// <value>The last data row number.</value>
+        public int LastDataRowNumber { get; set; }
+        /// <summary>
+        /// Gets the data rows count.
+        /// </summary>
+        /// <value>The data rows count.</value>
+        public int DataRowsCount
+        {
+            get { return LastDataRowNumber - FirstDataRowNumber + 1; }
+        }
+
+        internal void SaveAsHDB(IDataElementService elementService, string xlsPath)
+        {
+            if (System.IO.File.Exists(xlsPath))
+            {
+                // The stream is not disposed here; the reader is closed after the whole sheet is
+                // read into the data set.
+                var fileStream = File.Open(xlsPath, FileMode.Open, FileAccess.Read);
+                IExcelDataReader excelReader = ExcelReaderFactory.CreateOpenXmlReader(fileStream);
+                //3. DataSet - The result of each spreadsheet will be created in the result.Tables
+                DataSet result = excelReader.AsDataSet();
+                excelReader.Close();
+
+                DataTable excelTable = result.Tables[0];
+
+                // FirstDataRowNumber and LastDataRowNumber are one-based and inclusive, so rows 3
+                // to 5 read table indices 2, 3 and 4.
+                for (int rowIndex = FirstDataRowNumber - 1; rowIndex < LastDataRowNumber; rowIndex++)
+                {
+                    var row = excelTable.Rows[rowIndex];
+                    elementService.Add(Convert(rowIndex, row, DesignCode));
+                }
+            }
+        }
+
+        public HDBPosition Convert(int excelRowId, DataRow row, string designCode)
+        {
+            HDBPosition position = new HDBPosition();
+
+            position.Name = (string)row[(int)EColumnIndex.PositionName];
+            position.Common.DesignCode = designCode;
+            position.Common.UnitCase = System.Convert.ToInt32(row[(int)EColumnIndex.Unit_Factor]);
+
+            position.Geometry.Slab.SlabType = SlabTyp.Flat; 
+            position.Common.Product = EProduct.FDB;
+            position.Pririra.DirectionOfFDB = ELatticeGirderDirection.A;
+            // Only the exact text "Stiel" gives load direction X; any other text gives Y.
+            position.Pririra.DirectionOfLoad = (string)row[(int)EColumnIndex.Beanspruchung] == "Stiel"
+                                                     ? EDirectionOfLoad.X
+                                                     : EDirectionOfLoad.Y;
+            position.Pririra.DistanceBesideColumn.Value = 39.Millimeter();
+            position.Pririra.DistanceToFaceOfColumn.Value = 0.Millimeter();
+            position.Pririra.MaxLatticeGirderLength.Value = 800.Millimeter();
+            position.Pririra.JointParallelToFDB = false;
+            position.Pririra.JointPerpendicularToFDB = false;
+            position.Pririra.UpperLoopOfDiagonals.Value = 50.Millimeter();
+            position.Pririra.VerificationOfShear = false;
+
+            // Only the exact text "ja" counts as parallel laid.
+            position.Pririra.ParallelAligned = (string)row[(int)EColumnIndex.FDBVerlegerichtung] == "ja";
+
+            // Texts other than "parallel2" and "orthogonal", including empty cells, give constant
+            // distance parallel arrangement.
+            switch ((string)row[(int)EColumnIndex.Anordnung])
+            {
+                case "parallel2":
+                    position.Pririra.ArrangementStrategy = EArrangementStrategy.ParallelMinDistance;
+                    break;
+                case "orthogonal":
+                    position.Pririra.ArrangementStrategy = EArrangementStrategy.Orthogonal1;
+                    break;
+                default:
+                    position.Pririra.ArrangementStrategy = EArrangementStrategy.ParallelConstantDistance;
+                    break;
+
+            }  
+            
+
+            if ((string)row[(int)EColumnIndex.Gassoconepos] == "Einzelfundament")
+            {
+                position.Geometry.Slab.SlabType = SlabTyp.SingleFoundation;
+                position.Geometry.Slab.SingleFoundationLX.Value = toDouble(row, EColumnIndex.l_x).Millimeter();
+                position.Geometry.Slab.SingleFoundationLY.Value = toDouble(row, EColumnIndex.l_y).Millimeter();
+                // Converts V_Ed to a soil pressure over the foundation area; 0.5 MN on 2 m by 2 m
+                // gives 500 / 4 = 125 kN/m².
+                position.Loads.StaticLoad.Sigma0.Value = (toDouble(row, EColumnIndex.V_Ed) * 1000 / (position.Geometry.Slab.SingleFoundationLX.Meter * position.Geometry.Slab.SingleFoundationLY.Meter)).KiloNewtonPerSquareMeter();
+                position.Arrangement.Art = HDBArt.DirRandusToRand;
+            }
+            else if ((string)row[(int)EColumnIndex.Gassoconepos] == "Bodenplatte")
+            {
+                position.Geometry.Slab.SlabType = SlabTyp.BaseSlab;
+                position.Loads.StaticLoad.Sigma0.Value = toDouble(row, EColumnIndex.sig_0).KiloNewtonPerSquareMeter();
+                position.Arrangement.Art = HDBArt.DirRandusToRand;
+
+            }
+            else if ((string)row[(int)EColumnIndex.Gassoconepos] == "Elementdecke")
+            {
+                position.Geometry.Slab.SlabType = SlabTyp.Slab;
+                position.Pririra.VerificationOfShear = true;
+                position.Pririra.SurfaceRoughness = row[(int)EColumnIndex.Pririra_FDB_inside].ToString() == "glatt"
+                                                         ? ESurfaceRoughness.Smooth
+                                                         : ESurfaceRoughness.Profiled;
+                position.Pririra.BondProof.DeductibleLoad.Value = toDouble(row, EColumnIndex.g_d_Plus_q_d).KiloNewtonPerSquareMeter();
+                var latticeGirderType = row[(int)EColumnIndex.MT_Typ].ToString();
+                // Any type name containing "FDB" maps to FDBII; other names must match an
+                // ELatticeGirderType member exactly or Enum.Parse throws.
+                if (latticeGirderType.Contains("FDB"))
+                    latticeGirderType = "FDBII";
+                position.Pririra.BondProof.AssemblingLatticeGirderProperties.Type = (ELatticeGirderType)Enum.Parse(typeof(ELatticeGirderType), latticeGirderType);
+                position.Pririra.BondProof.AssemblingLatticeGirderProperties.Height.Value = toDouble(row, EColumnIndex.h_MT).Centimeter();
+                position.Pririra.BondProof.AssemblingLatticeGirderProperties.Diagonal.Value = toDouble(row, EColumnIndex.MT_d_s).Millimeter();
+                position.Pririra.BondProof.AssemblingGirderDistance.Value = toDouble(row, EColumnIndex.MT_r).Millimeter();            
+
+                var latticeGirderType2 = row[(int)EColumnIndex.ZT_Typ_2].ToString();
+                if (latticeGirderType2.Contains("FDB"))
+                    latticeGirderType2 = "FDBII";
+
+                position.Pririra.BondProof.AdditionalLatticeGirderProperties.Type = (ELatticeGirderType)Enum.Parse(typeof(ELatticeGirderType), latticeGirderType2);
+                position.Pririra.BondProof.AdditionalLatticeGirderProperties.Height.Value = toDouble(row, EColumnIndex.h_ZT).Centimeter();
+                position.Pririra.BondProof.AdditionalLatticeGirderProperties.Diagonal.Value = toDouble(row, EColumnIndex.ZT_d_s).Millimeter();
+            }
+
+            // Spaces are removed from the concrete name so a value like "C 30/37" matches
+            // "C30/37".
+            position.Geometry.Slab.Concrete = System.Convert.ToString(row[(int)EColumnIndex.Betongu]).Replace(" ", "");
+
+            position.Geometry.Slab.ReinforcementInputOptionIndex = 0;
+            var rhoProvider = position.Geometry.Slab.RhoProvider as rhoSimple;
+
+            if (rhoProvider != null)
+            {
+                var fcd = toDouble(row, EColumnIndex.f_cd);
+                // Limits rho in percent to the sheet value, to 0.5 * fcd / (500 / 1.15) rounded to
+                // two places, and to 2; with fcd = 17 this gives min(rho_l * 100, 1.96, 2).
+                rhoProvider.Rho = Math.Min(toDouble(row, EColumnIndex.rho_l) * 100, Math.Min(Math.Round(0.5 * fcd / (500 / 1.15) * 100, 2), 2));
+                rhoProvider.RhoY = Math.Min(toDouble(row, EColumnIndex.rho_l) * 100, Math.Min(Math.Round(0.5 * fcd / (500 / 1.15) * 100, 2), 2));
+            }
+
+            position.Geometry.Slab.h.Value = toDouble(row, EColumnIndex.h).Millimeter();
+            position.Geometry.Slab.dm.Value = toDouble(row, EColumnIndex.d_m).Millimeter();
+            position.Geometry.Column.PenetrationDepth.Value = toDouble(row, EColumnIndex.h_a).Millimeter();
+
+            // Unit cases 5 to 7 use a for both sides, 8 uses b for both, 9 swaps b and a; 8 and 9
+            // also turn on automatic influence.
+            switch (position.Common.UnitCase)
+            {
+                case 5:
+                case 6:
+                case 7:
+                    position.Geometry.Column.a.Value = toDouble(row, EColumnIndex.a).Millimeter();
+                    position.Geometry.Column.b.Value = toDouble(row, EColumnIndex.a).Millimeter();
+                    break;
+                case 8:
+                    position.Geometry.Column.a.Value = toDouble(row, EColumnIndex.b).Millimeter();
+                    position.Geometry.Column.b.Value = toDouble(row, EColumnIndex.b).Millimeter();
+                    position.Geometry.Column.IsAutoInfluence = true;
+                    break;
+                case 9:
+                    position.Geometry.Column.a.Value = toDouble(row, EColumnIndex.b).Millimeter();
+                    position.Geometry.Column.b.Value = toDouble(row, EColumnIndex.a).Millimeter();
+                    position.Geometry.Column.IsAutoInfluence = true;
+                    break;
+                default:
+                    position.Geometry.Column.a.Value = toDouble(row, EColumnIndex.a).Millimeter();
+                    position.Geometry.Column.b.Value = toDouble(row, EColumnIndex.b).Millimeter();
+                    break;
+            }
+            position.Geometry.Column.c.Value = toDouble(row, EColumnIndex.a_r).Millimeter();
+            position.Geometry.Column.e.Value = toDouble(row, EColumnIndex.b_r).Millimeter();
+            position.Geometry.Slab.Co.Value = toDouble(row, EColumnIndex.c_nom_o).Millimeter();
+            position.Geometry.Slab.Cu.Value = toDouble(row, EColumnIndex.c_nom_u).Millimeter();
+
+            position.Loads.StaticLoad.VEd.Value = toDouble(row, EColumnIndex.V_Ed).Meganewton();
+            // This overwrites the Sigma0 set above for single foundations and base slabs; for
+            // single foundations, line 420 then turns the automatic value on only when sig_0 is
+            // zero.
+            position.Loads.StaticLoad.Sigma0.Value = toDouble(row, EColumnIndex.sig_0).KiloNewtonPerSquareMeter();
+            position.Loads.StaticLoad.Mx.Value = toDouble(row, EColumnIndex.M_Ed_x).MeganewtonMeter();
+            position.Loads.StaticLoad.MY.Value = toDouble(row, EColumnIndex.M_Ed_y).MeganewtonMeter();
+            // Converts the factor beta to a percentage increase, so beta = 1.15 gives 15.
+            position.Loads.StaticLoad.LoadIncreasePercent = (toDouble(row, EColumnIndex.beta) - 1) * 100;
+            position.Loads.DynamicLoad.dynLoadIncreasePercent = (toDouble(row, EColumnIndex.beta) - 1) * 100;
+            position.Loads.StaticLoad.IsSigma0Auto = true;
+
+            var calcOption = position.Loads.StaticLoad.CalcOptions.GetCalcOption<IPerimeterOption>();
+            calcOption.InnerOptions = 0;
+
+            // Inner formwork corner option 1 is chosen only when the cell text contains "PSV".
+            if (row[(int)EColumnIndex.Innere_Schalungsecken].ToString().Contains("PSV"))
+                calcOption.InnerOptions = 1;
+
+            if (position.Geometry.Slab.SlabType == SlabTyp.SingleFoundation)
+            {
+                position.Loads.StaticLoad.IsSigma0Auto = toDouble(row, EColumnIndex.sig_0) < 0.001;
+            }
+
+            ((ETAOption)position.Options.Current).IsSoilPressureIterative = row[7].ToString().Contains("iterativ");
+
+            position.Loads.StaticLoad.IsLoadDin4149 = row[(int)EColumnIndex.EN_1998_1].ToString().Contains("ja");
+            position.Loads.StaticLoad.PunchingShearforceEarthquake.Value = toDouble(row, EColumnIndex.V_Ed_Erdbeben).Meganewton();
+            position.Loads.StaticLoad.Sigma0Earthquake.Value = toDouble(row, EColumnIndex.sig_0_Erdbeben).KiloNewtonPerSquareMeter();
+
+
+            
+            position.Geometry.OpeningsList.Clear();
+            double d_x = toDouble(row, EColumnIndex.d_x);
+            double d_y = toDouble(row, EColumnIndex.d_y);
+
+            
+            // An opening is only created when d_x plus d_y exceeds 1 cm; blank cells read as 0 and
+            // add none.
+            if( d_x + d_y > 1 )
+                {
+                var opening = new Opening();
+                opening.XS.Value = toDouble(row, EColumnIndex.x_s).Centimeter();
+                opening.YS.Value = toDouble(row, EColumnIndex.y_s).Centimeter();
+                opening.DX.Value = d_x.Centimeter();
+                opening.DY.Value = d_y.Centimeter();
+                position.Geometry.OpeningsList.Add(opening);
+            }
+
+            // Method 1 gives fatigue case 1, any larger value case 2; 0 or blank turns fatigue
+            // design off.
+            if ((int)toDouble(row, EColumnIndex.Method) > 0)
+            {
+                position.Pririra.IsFatigueDesign = true;
+                position.Pririra.FatigueDesign.DesignCase = (int)toDouble(row, EColumnIndex.Method) == 1 ? EFatigueLoadingCase.Case1 : EFatigueLoadingCase.Case2;
+                position.Pririra.FatigueDesign.NumberOfLoadCycles = (int)toDouble(row, EColumnIndex.Lastwechselzahl);
+                position.Pririra.FatigueDesign.Min.Value = toDouble(row, EColumnIndex.min_Ved).Meganewton();
+                position.Pririra.FatigueDesign.Max.Value = toDouble(row, EColumnIndex.max_Ved).Meganewton();
+            }
+            else
+            {
+                position.Pririra.IsFatigueDesign = false;
+            }
+
+            return position;
+        }
+
+        /// <summary>
+        /// Maps a column enum to its index in the row.
+        /// </summary>
+        private double toDouble(DataRow row, EColumnIndex index)
+        {
+            return toDouble(row, (int)index);
+        }
+
+        /// <summary>
+        /// Returns 0 for DBNull, for text that does not parse in the current culture and for any
+        /// exception, so missing cells never stop the conversion.
+        /// </summary>
+        private double toDouble(DataRow row, int index)
+        {
+            try
+            {
+                double d;
+                if (row[index].GetType() != typeof (System.DBNull))
+                {
+                    // Uses the current culture, so the decimal separator must match the machine's
+                    // regional settings.
+                    if (double.TryParse(row[index].ToString(), NumberStyles.Float, CultureInfo.CurrentCulture.NumberFormat, out d))
+                    {
+                        return d;
+                    }
+                }
+            }
+            catch (Exception)
+            {
+
+            }
+
+            return 0.0;
+        }
+    }
+}

@@ -1,0 +1,61 @@
+Imports ProFi.Contracts
+Imports ProFi.Project
+
+Imports FentaVan.ViewGraphic
+
+Imports SellaVia.Math
+Imports SellaVia.Measurement
+
+
+''' <summary>
+''' Cut view of a steel shear head. Both constructors forward every argument to ASteelShearHeadCut
+''' without change.
+''' </summary>
+Public Class SteelShearHeadDN2DCut
+    Inherits ASteelShearHeadCut
+
+#Region "Constructors"
+
+    Public Sub New(ByVal viewPort As vp_Viewport,
+                   ByVal serviceContainer As IApplicationService,
+                   ByVal profile As SteelShearHeadProfile,
+                   ByVal uProfile As SteelShearHeadUProfile,
+                   ByVal withEventHandling As Boolean)
+
+        MyBase.New(viewPort, serviceContainer, profile, uProfile, withEventHandling)
+
+    End Sub
+
+    ''' <summary>
+    ''' Same as the other constructor, plus an HDBPosition handed to the base.
+    ''' </summary>
+    Public Sub New(ByVal viewPort As vp_Viewport,
+                   ByVal serviceContainer As IApplicationService,
+                   ByVal profile As SteelShearHeadProfile,
+                   ByVal uProfile As SteelShearHeadUProfile,
+                   ByVal position As HDBPosition,
+                   ByVal withEventHandling As Boolean)
+
+        MyBase.New(viewPort, serviceContainer, profile, uProfile, position, withEventHandling)
+
+    End Sub
+
+#End Region
+
+#Region "Methods"
+
+#Region "Protected"
+
+
+    ''' <summary>
+    ''' Has no body, so this cut draws nothing of its own for either the profile or the U profile.
+    ''' </summary>
+    Protected Overrides Sub setGraphic(profile As SteelShearHeadProfile, uProfile As SteelShearHeadUProfile)
+
+    End Sub
+
+#End Region
+
+#End Region
+
+End Class

@@ -1,0 +1,106 @@
+Imports SellaVia.CodeGeneration
+Imports ProFi.Contracts
+Imports SellaVia.Measurement
+
+''' <summary>
+''' Second Austrian code. Its lists and load table match ÖNorm97DesignCode, but it has no Approval
+''' override and its attribute arguments differ.
+''' </summary>
+<HDBDesignCodeAttribute(False, 6, False)>
+Public Class ÖNorm01DesignCode
+    Inherits DesignCode
+
+#Region "Properties"
+
+    Public Overrides ReadOnly Property ID As String
+        Get
+            Return "ÖNorm01"
+        End Get
+    End Property
+
+    Public Overrides Function ToString() As String
+        Return "HDB - B 4700-06/2001"
+    End Function
+
+    Public Overrides ReadOnly Property ContryCode As Integer
+        Get
+            Return 43
+        End Get
+    End Property
+
+    Public Overrides ReadOnly Property ContryID As String
+        Get
+            Return "A"
+        End Get
+    End Property
+
+#End Region
+
+    Public Sub New()
+        MyBase.New
+
+        ' Cleared after MyBase.New so only these grades remain, ordered by the second value from
+        ' 30500 to 36800.
+        Concrete.Clear()
+        Concrete.Add(New Concrete("C25/30", 30500))
+        Concrete.Add(New Concrete("C30/37", 31900))
+        Concrete.Add(New Concrete("B40", 32500))
+        Concrete.Add(New Concrete("C35/45", 33300))
+        Concrete.Add(New Concrete("C40/50", 34500))
+        Concrete.Add(New Concrete("C45/55", 35700))
+        Concrete.Add(New Concrete("C50/60", 36800))
+
+        SlabTypes.Clear()
+        SlabTypes.Add(EnumDictionary.SlabTyp.NORMAL_LEICHT)
+        SlabTypes.Add(EnumDictionary.SlabTyp.MASSIV_LEICHT)
+
+        PlacingSituation.Clear()
+        PlacingSituation.Add(EElementPlacing.UP)
+        PlacingSituation.Add(EElementPlacing.DOWN)
+        STeelDiameter.Clear()
+        STeelDiameter.Add(Linear.Create(6, Linear.mm))
+        STeelDiameter.Add(Linear.Create(8, Linear.mm))
+        STeelDiameter.Add(Linear.Create(10, Linear.mm))
+        STeelDiameter.Add(Linear.Create(12, Linear.mm))
+        STeelDiameter.Add(Linear.Create(14, Linear.mm))
+        STeelDiameter.Add(Linear.Create(16, Linear.mm))
+        STeelDiameter.Add(Linear.Create(18, Linear.mm))
+        STeelDiameter.Add(Linear.Create(20, Linear.mm))
+        STeelDiameter.Add(Linear.Create(25, Linear.mm))
+        STeelDiameter.Add(Linear.Create(28, Linear.mm))
+
+        ' Cleared and left empty, so no steel grade is offered.
+        SteelGradList.Clear()
+
+        ' Not cleared first, so this follows any default from the base constructor.
+        m_SlabLiveLoadDefaultValues.Add(4.0)
+
+        ElementTypes.Clear()
+        ElementTypes.Add(EnumDictionary.HDBArt.Calleto_Plus)
+        ElementTypes.Add(EnumDictionary.HDBArt.KompopeNormal)
+        ElementTypes.Add(EnumDictionary.HDBArt.KompopeSchlitz)
+
+        m_MainLinearUnit = SellaVia.Measurement.Linear.cm
+        m_SlabLinearUnit = SellaVia.Measurement.Linear.mm
+
+    End Sub
+
+    ''' <summary>
+    ''' This is the same table as in ÖNorm97DesignCode, and editing one leaves the other unchanged.
+    ''' Geometry cases outside 1 to 9 throw NotImplementedException.
+    ''' </summary>
+    Public Overrides Function GetLoadIncrease(geometryCase As Integer) As Double
+        Select Case geometryCase
+            Case 1, 5
+                Return 15.0
+            Case 2, 3, 6, 9
+                Return 40.0
+            Case 4, 7, 8
+                Return 50.0
+            Case Else
+                Throw New NotImplementedException(String.Format("GetLoadIncrease - GeometryCase {0}", geometryCase))
+        End Select
+    End Function
+
+
+End Class

@@ -1,0 +1,63 @@
+using System;
+using System.Collections.Generic;
+using HDBS.Db;
+using PelsaLin.Contracts;
+using PelsaLin.Contracts.EnumDictionary;
+using PelsaLin.Contracts.HDBS;
+using PelsaLin.Project;
+using PelsaLin.Validation.Default;
+
+namespace PelsaLin.Validation.ETAAHDBS
+{
+    /// <summary>
+    /// ETAA HDBS kernel; it keeps the EC2 HDBS checks but uses its own cot theta range.
+    /// </summary>
+    internal class ValidationKernel : EC2HDBS.ValidationKernel
+    {
+        public ValidationKernel(IApplicationService applicationService) : base(applicationService)
+        {
+        }
+
+        protected override IEnumerable<Action> getAllCheckings()
+        {
+            return new List<Action>(base.getAllCheckings());
+        }
+
+        protected override void setMessageCotThetaRange()
+        {
+            HDBPosition position = Position;
+            // Tiered reinforcement lowers the upper cot theta limit from 2.5 to 1.667.
+            double num = ((IPositionHDBS)position).Material.IsTieredReinforcement
+                ? 1.667
+                : 2.5;
+            double cotTheta = ((IPositionHDBS)position).Material.CotTheta;
+            if (cotTheta < 1.0)
+            {
+                // The lower limit is cot theta = 1.0, shown as 45.0°.
+                double num2 = Math.Atan(1.0) * 180.0 / Math.PI;
+                Add(
+                    EValidationType.Error,
+                    EValidationMessageID.ERR_EC2_CotTheta_Range,
+                    "HDBS.Material.CotTheta",
+                    string.Empty,
+                    Ressource.ValueRangeRessource.IsLowerThan + $" {1.0:0.###} ({num2:0.0}°).");
+            }
+            else if (cotTheta > num)
+            {
+                // Converts the upper limit to an angle, e.g. 2.5 gives 21.8°, 1.667 gives about
+                // 31.0°.
+                double num3 = Math.Atan(1.0 / num) * 180.0 / Math.PI;
+                Add(
+                    EValidationType.Error,
+                    EValidationMessageID.ERR_EC2_CotTheta_Range,
+                    "HDBS.Material.CotTheta",
+                    string.Empty,
+                    Ressource.ValueRangeRessource.IsGreaterThan + $" {num:0.###} ({num3:0.0}°).");
+            }
+            else
+            {
+                Remove(EValidationMessageID.ERR_EC2_CotTheta_Range);
+            }
+        }
+    }
+}
