@@ -1,0 +1,4 @@
+// Imported by BindingSourceManager; nothing of it is used there yet.
+namespace FentaVan.Bindings.Extensions.Expressions
+{
+}
