@@ -186,7 +186,7 @@ namespace ProFi.Validation
                 // Logging itself needs ServiceContainer and a Position; if either is null, this
                 // handler throws.
                 var service = ServiceContainer.GetService<IDataElementService>();
-                LogWriter.Write(ELogType.ERROR, exception,
+                LogWriter.Write(ELogType.Error, exception,
                     service.Root.GetDataXML(Position));
             }
         }
