@@ -244,7 +244,7 @@ namespace BrariTor.Calculation
 
                 switch (LatticeGirderModel.LatticeGriderServiceability.LatticeGirderDirection)
                 {
-                    case ELatticeGirderDirection.RANDN:
+                    case ELatticeGirderDirection.along:
                         if (IsShearReinforcement_necessary == false)
                         {
                             max_sG = 750.0;
@@ -254,7 +254,7 @@ namespace BrariTor.Calculation
                             max_sG = 400.0;
                         }
                         break;
-                    case ELatticeGirderDirection.QUER:
+                    case ELatticeGirderDirection.across:
 
                         if (IsShearReinforcement_necessary == false)
                         {
@@ -276,9 +276,9 @@ namespace BrariTor.Calculation
                     LatticeGirderModel.LatticeGriderServiceability.fyd == 0.0 ||
                     LatticeGirderModel.LatticeGriderServiceability.AlphaGeo1_RAD < (Math.PI / 4.0) ||
                     (SlabModel.IsFatigue == true && (
-                     LatticeGirderModel.LatticeGriderServiceability.LatticeGriderType == ELatticeGirderType.G1 ||
-                     LatticeGirderModel.LatticeGriderServiceability.LatticeGriderType == ELatticeGirderType.G2 |
-                     LatticeGirderModel.LatticeGriderServiceability.LatticeGriderType == ELatticeGirderType.G3))))
+                     LatticeGirderModel.LatticeGriderServiceability.LatticeGriderType == ELatticeGirderType.E ||
+                     LatticeGirderModel.LatticeGriderServiceability.LatticeGriderType == ELatticeGirderType.D |
+                     LatticeGirderModel.LatticeGriderServiceability.LatticeGriderType == ELatticeGirderType.EV))))
                 {
                     return max_sG;
                 }
@@ -316,10 +316,10 @@ namespace BrariTor.Calculation
 
             #endregion
 
-            if (LatticeGirderModel.LatticeGriderServiceability.LatticeGirderDirection == ELatticeGirderDirection.QUER)
+            if (LatticeGirderModel.LatticeGriderServiceability.LatticeGirderDirection == ELatticeGirderDirection.across)
             {
-                Footnotes.Add(ENoticesID.GitterträgerMaxAbstand);
-                Notices.Add(ENoticesID.GitterträgerMaxAbstand);
+                Footnotes.Add(ENoticesID.Shearforce_Across);
+                Notices.Add(ENoticesID.Shearforce_Across);
             }
 
             // A spacing already greater than 0 on entry counts as user-given, and the automatic
@@ -379,10 +379,10 @@ namespace BrariTor.Calculation
         {
             switch (SlabModel.Type)
             {
-                case ESlabType.Board:
+                case ESlabType.CastInSituSlab:
                     VRd = VRdc;
                     break;
-                case ESlabType.MVGK:
+                case ESlabType.PrefabricatedSlab:
                     VRd = VRdi * z * SlabModel.bw;
                     break;
                 default:
@@ -404,7 +404,7 @@ namespace BrariTor.Calculation
             // for the girder direction.
             if (VRds > 0.0001)
             {
-                if (SlabModel.Type == ESlabType.Board)
+                if (SlabModel.Type == ESlabType.CastInSituSlab)
                 {
                     VRd = VRds;
                 }
@@ -415,7 +415,7 @@ namespace BrariTor.Calculation
 
                 switch (LatticeGirderModel.LatticeGriderServiceability.LatticeGirderDirection)
                 {
-                    case ELatticeGirderDirection.RANDN:
+                    case ELatticeGirderDirection.along:
                         double alpha =
                             ValueFactoty.Alpha(LatticeGirderModel.LatticeGriderServiceability.h,
                                 LatticeGirderModel.LatticeGriderServiceability.LatticeGriderType);
@@ -426,7 +426,7 @@ namespace BrariTor.Calculation
                              (cotTheta + 1.0 / Math.Tan(alpha))) / (1.0 + Math.Pow(cotTheta, 2)));
 
                         break;
-                    case ELatticeGirderDirection.QUER:
+                    case ELatticeGirderDirection.across:
                         VRd = Math.Min(
                             VRd,
                             (1.0 / 3.0 * SlabModel.bw * z * 0.75 * SlabModel.Concrete.fcd) / (cotTheta + 1.0 / cotTheta));
@@ -466,8 +466,8 @@ namespace BrariTor.Calculation
             if (IsShearReinforcement_necessary == false && IsBoundReinforcement_necessary == false &&
                 VEdi < helper)
             {
-                Footnotes.Remove(ENoticesID.GitterträgerMaxAbstand);
-                Notices.Remove(ENoticesID.GitterträgerMaxAbstand);
+                Footnotes.Remove(ENoticesID.Shearforce_Across);
+                Notices.Remove(ENoticesID.Shearforce_Across);
             }
             else if (IsShearReinforcement_necessary == false || (IsShearReinforcement_necessary &&
                      LatticeGirderModel.LatticeGriderAgainstShear != null &&
@@ -484,15 +484,15 @@ namespace BrariTor.Calculation
 
                     if (LatticeGirderModel.LatticeGriderServiceability.sG > 750.0)
                     {
-                        Footnotes.Add(ENoticesID.GitterträgerKNBZUollGeneraleRegelKleinEsMüsste);
+                        Footnotes.Add(ENoticesID.LatticeGriderServiceability_sG_GT_750);
                     }
                 }
             }
 
-            if (SlabModel.Type == ESlabType.Board)
+            if (SlabModel.Type == ESlabType.CastInSituSlab)
             {
-                Footnotes.Remove(ENoticesID.GitterträgerMaxAbstand);
-                Notices.Remove(ENoticesID.GitterträgerMaxAbstand);
+                Footnotes.Remove(ENoticesID.Shearforce_Across);
+                Notices.Remove(ENoticesID.Shearforce_Across);
             }
         }
 
@@ -567,7 +567,7 @@ namespace BrariTor.Calculation
                 VRdBase = Math.Min(VRdBase_Sheardesign, Math.Max(VRdc,
                     VRdBase_BoundProof * (SlabModel.d - SlabModel.c - Math.Min(30.0, SlabModel.c)) / (0.9 * SlabModel.d)));
             }
-            else if (SlabModel.Type == ESlabType.Board)
+            else if (SlabModel.Type == ESlabType.CastInSituSlab)
             {
                 VRdBase = VRdBase_Sheardesign;
             }
@@ -580,11 +580,11 @@ namespace BrariTor.Calculation
             {
                 if (IsVEdGreater05VRdmax() == false)
                 {
-                    Footnotes.Add(ENoticesID.GitterträgerNBAbsinkenDurchFlächeneinwirkung);
+                    Footnotes.Add(ENoticesID.VEd_GT_VRdc_AND_VEd_LE_05VRdmax);
                 }
                 else
                 {
-                    Footnotes.Add(ENoticesID.GitterträgerNBMitErjöhten);
+                    Footnotes.Add(ENoticesID.VEd_GT_VRdc_AND_VEd_GT_05VRdmax);
                 }
             }
 
@@ -607,21 +607,21 @@ namespace BrariTor.Calculation
                 LatticeGirderModel.LatticeGriderAgainstShear != null &&
                 LatticeGirderModel.LatticeGriderAgainstShear.sG <= max_sG)
             {
-                Footnotes.Remove(ENoticesID.GitterträgerNBIst);
-                Notices.Remove(ENoticesID.GitterträgerNBIst);
+                Footnotes.Remove(ENoticesID.Shearforce_Along_AND_VEd_GT_VRdc);
+                Notices.Remove(ENoticesID.Shearforce_Along_AND_VEd_GT_VRdc);
 
-                if (LatticeGirderModel.LatticeGriderServiceability.LatticeGirderDirection == ELatticeGirderDirection.QUER &&
+                if (LatticeGirderModel.LatticeGriderServiceability.LatticeGirderDirection == ELatticeGirderDirection.across &&
                     LatticeGirderModel.LatticeGriderServiceability.sG <= Math.Min(200, cotTheta * z))
                 {
-                    Footnotes.Remove(ENoticesID.GitterträgerKNBNichtBenötigt);
-                    Notices.Remove(ENoticesID.GitterträgerKNBNichtBenötigt);
+                    Footnotes.Remove(ENoticesID.Shearforce_Across_AND_VEd_GT_VRdc);
+                    Notices.Remove(ENoticesID.Shearforce_Across_AND_VEd_GT_VRdc);
                 }
             }
 
-            if( Footnotes.Contains(ENoticesID.GitterträgerKNBNichtBenötigt) == true &&
-                Footnotes.Contains(ENoticesID.GitterträgerQUCotThetaMinimum) == true )
+            if( Footnotes.Contains(ENoticesID.Shearforce_Across_AND_VEd_GT_VRdc) == true &&
+                Footnotes.Contains(ENoticesID.sG_Req_EQ_cotTheta_x_z) == true )
             {
-                Footnotes.Remove(ENoticesID.GitterträgerKNBNichtBenötigt);
+                Footnotes.Remove(ENoticesID.Shearforce_Across_AND_VEd_GT_VRdc);
             }
 
 
@@ -629,7 +629,7 @@ namespace BrariTor.Calculation
                 LatticeGirderModel.LatticeGriderAgainstShear.sG > 0.0 &&
                 Math.Abs(ElementLength) < 0.0001 )
             {
-                Footnotes.Add(ENoticesID.PositionButElementlengthIsNull);
+                Footnotes.Add(ENoticesID.l_EQ_Null_LatticeGriderAgainstShear_IsNecessary);
             }
         }
 
@@ -825,7 +825,7 @@ namespace BrariTor.Calculation
 
                 z = Math.Min(0.9 * SlabModel.d, SlabModel.d - SlabModel.c - Math.Min(30.0, SlabModel.c));
 
-                if (LatticeGirderModel.LatticeGriderServiceability.LatticeGirderDirection == ELatticeGirderDirection.RANDN)
+                if (LatticeGirderModel.LatticeGriderServiceability.LatticeGirderDirection == ELatticeGirderDirection.along)
                 {
                     while (sumVRdsDivVRdmaxBuffer > 1.001 && cotTheta >= 1.001)
                     {
@@ -854,7 +854,7 @@ namespace BrariTor.Calculation
             var zBuffer2 = z;
             // The serviceability girder counts toward VRdBase only if its spacing is within this
             // limit: 400 for RANDN, min(200, cotθ·z) for QUER.
-            var distance = LatticeGirderModel.LatticeGriderServiceability.LatticeGirderDirection == ELatticeGirderDirection.RANDN ? 400 : Math.Min(200, cotTheta * z);
+            var distance = LatticeGirderModel.LatticeGriderServiceability.LatticeGirderDirection == ELatticeGirderDirection.along ? 400 : Math.Min(200, cotTheta * z);
 
             if (LatticeGirderModel.LatticeGriderServiceability.sG > distance ||
                 LatticeGirderModel.IsBaseLatticeGirder == false)
@@ -867,7 +867,7 @@ namespace BrariTor.Calculation
                 // wenn er größer ist, als vdk auf der gesamten trägerbreite.
                 VRdBase_Sheardesign = Math.Max(VRdc, Calculation_VRds_MT());
 
-                if (LatticeGirderModel.LatticeGriderServiceability.LatticeGirderDirection == ELatticeGirderDirection.QUER && sumVRdsDivVRdmaxBuffer > 1.0)
+                if (LatticeGirderModel.LatticeGriderServiceability.LatticeGirderDirection == ELatticeGirderDirection.across && sumVRdsDivVRdmaxBuffer > 1.0)
                 {
                     // A utilisation sum above 1 scales the base value down proportionally.
                     VRdBase_Sheardesign /= sumVRdsDivVRdmaxBuffer;
@@ -944,13 +944,13 @@ namespace BrariTor.Calculation
                     if (sG > max_sG)
                     {
                         if (IsShearReinforcement_necessary == true &&
-                            LatticeGirderModel.LatticeGriderServiceability.LatticeGirderDirection == ELatticeGirderDirection.QUER)
+                            LatticeGirderModel.LatticeGriderServiceability.LatticeGirderDirection == ELatticeGirderDirection.across)
                         {
                             ((LatticeGirderPropertiesModel) LatticeGirderModel.LatticeGriderAgainstShear).sG = max_sG;
                             Iteration_cotTheata(cotTheta);
                             // For QUER, the spacing cap forces a smaller spacing than the shear
                             // demand alone, which is noted in the footnotes.
-                            Footnotes.Add(ENoticesID.GitterträgerQUCotThetaMinimum);
+                            Footnotes.Add(ENoticesID.sG_Req_EQ_cotTheta_x_z);
                         }
                         else
                         {
@@ -979,7 +979,7 @@ namespace BrariTor.Calculation
         /// </summary>
         protected virtual void Calculation_BoundProof(bool isRepeatedCalculation = false)
         {
-            if (SlabModel.Type == ESlabType.Board)
+            if (SlabModel.Type == ESlabType.CastInSituSlab)
             {
                 IsBoundReinforcement_necessary = false;
                 return;
@@ -1019,7 +1019,7 @@ namespace BrariTor.Calculation
             VRdi_max = Math.Min(VRdi_max_Concrete, VRdi_max_LatticeGirder);
 
             double zBuffer = z;
-            double maxDistance = LatticeGirderModel.LatticeGriderServiceability.LatticeGirderDirection == ELatticeGirderDirection.RANDN
+            double maxDistance = LatticeGirderModel.LatticeGriderServiceability.LatticeGirderDirection == ELatticeGirderDirection.along
                 ? 750.0
                 : 2.0 * SlabModel.h;
 
@@ -1133,13 +1133,13 @@ namespace BrariTor.Calculation
 
                 switch (LatticeGirderModel.LatticeGriderServiceability.LatticeGirderDirection)
                 {
-                    case ELatticeGirderDirection.RANDN:
+                    case ELatticeGirderDirection.along:
                         if (LatticeGirderModel.LatticeGriderServiceability.sG > Math.Min(5.0 * SlabModel.h, 750.0))
                         {
                             value = 0.0;
                         }
                         break;
-                    case ELatticeGirderDirection.QUER:
+                    case ELatticeGirderDirection.across:
                         if (LatticeGirderModel.LatticeGriderServiceability.sG > 2.0 * SlabModel.h)
                         {
                             value = 0.0;
@@ -1242,19 +1242,19 @@ namespace BrariTor.Calculation
 
             switch (latticeGirderProperties.LatticeGriderType)
             {
-                case ELatticeGirderType.G1:
-                case ELatticeGirderType.G2:
-                case ELatticeGirderType.G3:
-                case ELatticeGirderType.G4_:
+                case ELatticeGirderType.E:
+                case ELatticeGirderType.D:
+                case ELatticeGirderType.EV:
+                case ELatticeGirderType.FIL:
                 {
                     double alpha = 0.0;
 
                     switch (latticeGirderProperties.LatticeGirderDirection)
                     {
-                        case ELatticeGirderDirection.RANDN:
+                        case ELatticeGirderDirection.along:
                             alpha = ValueFactoty.Alpha(latticeGirderProperties.h, latticeGirderProperties.LatticeGriderType);
                             break;
-                        case ELatticeGirderDirection.QUER:
+                        case ELatticeGirderDirection.across:
                             alpha = Math.PI / 2.0;
                             break;
                     }
@@ -1269,10 +1269,10 @@ namespace BrariTor.Calculation
                     storeVRdiValues(alpha, 0.0, vRdiStar);
                     return vRdiStar;
                 }
-                case ELatticeGirderType.G5_:
+                case ELatticeGirderType.EQ:
                     switch (latticeGirderProperties.LatticeGirderDirection)
                     {
-                        case ELatticeGirderDirection.RANDN:
+                        case ELatticeGirderDirection.along:
                         {
                             double alpha1 = ValueFactoty.Alpha(latticeGirderProperties.h, latticeGirderProperties.LatticeGriderType);
                             double alpha2 = Math.PI / 2.0;
@@ -1281,7 +1281,7 @@ namespace BrariTor.Calculation
                             storeVRdiValues(alpha1, alpha2, vRdiStar);
                             return vRdiStar;
                         }
-                        case ELatticeGirderDirection.QUER:
+                        case ELatticeGirderDirection.across:
                         {
                             double alpha = Math.PI / 2.0;
                             double vRdiStar = vRdiPart(alpha);
@@ -1291,10 +1291,10 @@ namespace BrariTor.Calculation
                         default:
                             throw new NotImplementedException();
                     }
-                case ELatticeGirderType.G6_:
+                case ELatticeGirderType.FDBII:
                     switch (latticeGirderProperties.LatticeGirderDirection)
                     {
-                        case ELatticeGirderDirection.RANDN:
+                        case ELatticeGirderDirection.along:
                         {
                             double alpha1 = ValueFactoty.Alpha1(latticeGirderProperties.h);
                             double vRdiStar = vRdiPart(alpha1);
@@ -1303,7 +1303,7 @@ namespace BrariTor.Calculation
                             storeVRdiValues(alpha1, alpha2, vRdiStar);
                             return vRdiStar;
                         }
-                        case ELatticeGirderDirection.QUER:
+                        case ELatticeGirderDirection.across:
                         {
                             double alpha = Math.PI / 2.0;
                             double vRdiStar = vRdiPart(alpha);
@@ -1333,20 +1333,20 @@ namespace BrariTor.Calculation
             // can overwrite ErrorCode.
             if (SlabModel.h < 160d)
             {
-                Footnotes.Add(ENoticesID.VEdisGTVRdc);
-                Notices.Add(ENoticesID.VEdisGTVRdc);
+                Footnotes.Add(ENoticesID.VEd_GT_VRdc_AND_h_LT_160);
+                Notices.Add(ENoticesID.VEd_GT_VRdc_AND_h_LT_160);
                 ErrorCode = EErrorCode.VEd_GT_VRdc_AND_h_LT_160;
             }
 
             switch (LatticeGirderModel.LatticeGriderServiceability.LatticeGirderDirection)
             {
-                case ELatticeGirderDirection.RANDN:
-                    Footnotes.Add(ENoticesID.GitterträgerNBIst);
-                    Notices.Add(ENoticesID.GitterträgerNBIst);
+                case ELatticeGirderDirection.along:
+                    Footnotes.Add(ENoticesID.Shearforce_Along_AND_VEd_GT_VRdc);
+                    Notices.Add(ENoticesID.Shearforce_Along_AND_VEd_GT_VRdc);
                     break;
-                case ELatticeGirderDirection.QUER:
-                    Footnotes.Add(ENoticesID.GitterträgerKNBNichtBenötigt);
-                    Notices.Add(ENoticesID.GitterträgerKNBNichtBenötigt);
+                case ELatticeGirderDirection.across:
+                    Footnotes.Add(ENoticesID.Shearforce_Across_AND_VEd_GT_VRdc);
+                    Notices.Add(ENoticesID.Shearforce_Across_AND_VEd_GT_VRdc);
                     break;
             }
 
@@ -1355,8 +1355,8 @@ namespace BrariTor.Calculation
             if ((LatticeGirderModel.LatticeGriderAgainstShear != null) &&
                 (LatticeGirderModel.LatticeGriderAgainstShear.AlphaGeo1_RAD < Math.PI / 4d))
             {
-                Footnotes.Add(ENoticesID.VEdisGTVRdcUndAlphaLT45);
-                Notices.Add(ENoticesID.VEdisGTVRdcUndAlphaLT45);
+                Footnotes.Add(ENoticesID.VEd_GT_VRdc_AND_Alpha_LT_45);
+                Notices.Add(ENoticesID.VEd_GT_VRdc_AND_Alpha_LT_45);
                 ErrorCode = EErrorCode.VEd_GT_VRdc_AND_Alpha_LT_45;
             }
 
@@ -1394,7 +1394,7 @@ namespace BrariTor.Calculation
                 return;
             }
 
-            if (LoadItemModel.VEd > 0.0001 && LatticeGirderModel.LatticeGriderServiceability.LatticeGirderDirection == ELatticeGirderDirection.QUER &&
+            if (LoadItemModel.VEd > 0.0001 && LatticeGirderModel.LatticeGriderServiceability.LatticeGirderDirection == ELatticeGirderDirection.across &&
                 Calculation_cotTheta_LatticeGirderDirectionAcross(LoadItemModel.VEd) == true)
             {
                 return;
@@ -1621,13 +1621,13 @@ namespace BrariTor.Calculation
 
             switch (latticeGirderProperties.LatticeGriderType)
             {
-                case ELatticeGirderType.G1:
-                case ELatticeGirderType.G2:
-                case ELatticeGirderType.G3:
-                case ELatticeGirderType.G4_:
+                case ELatticeGirderType.E:
+                case ELatticeGirderType.D:
+                case ELatticeGirderType.EV:
+                case ELatticeGirderType.FIL:
                     switch (latticeGirderProperties.LatticeGirderDirection)
                     {
-                        case ELatticeGirderDirection.RANDN:
+                        case ELatticeGirderDirection.along:
                         {
                             var values = addValues();
                             double alpha = ValueFactoty.Alpha(latticeGirderProperties.h, latticeGirderProperties.LatticeGriderType);
@@ -1645,7 +1645,7 @@ namespace BrariTor.Calculation
                             complete(values, aswPerDiagonal);
                             break;
                         }
-                        case ELatticeGirderDirection.QUER:
+                        case ELatticeGirderDirection.across:
                         {
                             var values = addValues();
                             double alpha = ValueFactoty.Alpha(latticeGirderProperties.h, latticeGirderProperties.LatticeGriderType);
@@ -1670,10 +1670,10 @@ namespace BrariTor.Calculation
                             throw new NotImplementedException();
                     }
                     break;
-                case ELatticeGirderType.G5_:
+                case ELatticeGirderType.EQ:
                     switch (latticeGirderProperties.LatticeGirderDirection)
                     {
-                        case ELatticeGirderDirection.RANDN:
+                        case ELatticeGirderDirection.along:
                         {
                             double alpha = ValueFactoty.Alpha(latticeGirderProperties.h, latticeGirderProperties.LatticeGriderType);
 
@@ -1693,7 +1693,7 @@ namespace BrariTor.Calculation
                             weight(bar1, bar2);
                             break;
                         }
-                        case ELatticeGirderDirection.QUER:
+                        case ELatticeGirderDirection.across:
                         {
                             double alpha = ValueFactoty.Alpha(latticeGirderProperties.h, latticeGirderProperties.LatticeGriderType);
                             double asw = aswPerDiagonal * Math.Sin(alpha);
@@ -1720,10 +1720,10 @@ namespace BrariTor.Calculation
                             throw new NotImplementedException();
                     }
                     break;
-                case ELatticeGirderType.G6_:
+                case ELatticeGirderType.FDBII:
                     switch (latticeGirderProperties.LatticeGirderDirection)
                     {
-                        case ELatticeGirderDirection.RANDN:
+                        case ELatticeGirderDirection.along:
                         {
                             double alpha1 = ValueFactoty.Alpha1(latticeGirderProperties.h);
 
@@ -1745,7 +1745,7 @@ namespace BrariTor.Calculation
                             weight(bar1, bar2);
                             break;
                         }
-                        case ELatticeGirderDirection.QUER:
+                        case ELatticeGirderDirection.across:
                         {
                             double alpha1 = ValueFactoty.Alpha1(latticeGirderProperties.h);
                             double asw1 = aswPerDiagonal * Math.Sin(alpha1);
@@ -1885,7 +1885,7 @@ namespace BrariTor.Calculation
 
         private bool Calculation_cotTheta_LatticeGirderDirectionAcross(double VEd)
         {
-            if(VEd > 0.0001 && LatticeGirderModel.LatticeGriderServiceability.LatticeGirderDirection == ELatticeGirderDirection.QUER)
+            if(VEd > 0.0001 && LatticeGirderModel.LatticeGriderServiceability.LatticeGirderDirection == ELatticeGirderDirection.across)
             {
                 // For vertical diagonals, VRds,max/3 = VEd leads to cotθ + 1/cotθ = r with r =
                 // bw·z·0.75·fcd/(3·VEd). A real root needs r ≥ 2. For example, r = 2.5 gives 1.25
@@ -1922,8 +1922,8 @@ namespace BrariTor.Calculation
                             // G1/G3 with height ≤ 90 or under fatigue do not count the
                             // serviceability girder. Under fatigue this limit is dropped and the
                             // root value is kept.
-                            if ((LatticeGirderModel.LatticeGriderServiceability.LatticeGriderType == ELatticeGirderType.G1 ||
-                                 LatticeGirderModel.LatticeGriderServiceability.LatticeGriderType == ELatticeGirderType.G3) &&
+                            if ((LatticeGirderModel.LatticeGriderServiceability.LatticeGriderType == ELatticeGirderType.E ||
+                                 LatticeGirderModel.LatticeGriderServiceability.LatticeGriderType == ELatticeGirderType.EV) &&
                                 (LatticeGirderModel.LatticeGriderServiceability.h <= 90 || SlabModel.IsFatigue == true))
                             {
                                 cotThetaBUFFER_AGAINST = 1.0 / (1.0 / Gitterträgerabstand_s * z);
@@ -2005,7 +2005,7 @@ namespace BrariTor.Calculation
             var datumVRdsD_sG_against_shear = LatticeGirderModel.LatticeGriderAgainstShear.sG;
 
 
-            if (LatticeGirderModel.LatticeGriderServiceability.LatticeGirderDirection == ELatticeGirderDirection.RANDN)
+            if (LatticeGirderModel.LatticeGriderServiceability.LatticeGirderDirection == ELatticeGirderDirection.along)
             {
                 var maxVRds = method();
 
@@ -2144,7 +2144,7 @@ namespace BrariTor.Calculation
             var datumVRdsD_VRds = VRds;
             var datumVRdsD_VRdsDivVRdsMaxDiv3 = VRds_Div_VRdsMaxDiv3;
 
-            if (LatticeGirderModel.LatticeGriderServiceability.LatticeGirderDirection == ELatticeGirderDirection.RANDN)
+            if (LatticeGirderModel.LatticeGriderServiceability.LatticeGirderDirection == ELatticeGirderDirection.along)
             {
                 cotTheta = 1.0;
                 var datum = method();
@@ -2262,7 +2262,7 @@ namespace BrariTor.Calculation
 
         private void Calculation_PSI_MT2(double VEd)
         {
-            if (LatticeGirderModel.LatticeGriderServiceability.LatticeGirderDirection == ELatticeGirderDirection.QUER)
+            if (LatticeGirderModel.LatticeGriderServiceability.LatticeGirderDirection == ELatticeGirderDirection.across)
             {
                 PSI_MT2_L = 1.0;
                 return;
@@ -2292,7 +2292,7 @@ namespace BrariTor.Calculation
         }
         private void Calculation_PSI_ZT2(double VEd)
         {
-            if (LatticeGirderModel.LatticeGriderServiceability.LatticeGirderDirection == ELatticeGirderDirection.QUER)
+            if (LatticeGirderModel.LatticeGriderServiceability.LatticeGirderDirection == ELatticeGirderDirection.across)
             {
                 PSI_ZT2_L = 1.0;
                 return;
@@ -2369,9 +2369,9 @@ namespace BrariTor.Calculation
 
             // The serviceability girder counts toward the length only within its spacing limit.
             // Its capacity is limited to the smallest VRds_max/3.
-            if ((direction == ELatticeGirderDirection.RANDN &&
+            if ((direction == ELatticeGirderDirection.along &&
                  LatticeGirderModel.LatticeGriderServiceability.sG <= 400.001) ||
-                (direction == ELatticeGirderDirection.QUER &&
+                (direction == ELatticeGirderDirection.across &&
                  LatticeGirderModel.LatticeGriderServiceability.sG <= Math.Min(200.0, z * cotTheta)))
             {
                 double val_2 = LatticeGriderServiceability_VRdsValues.Sum(n => n.VRds);

@@ -76,7 +76,7 @@ namespace BrariTor.Calculation
             #endregion Fill Properties for LatticeGriders
 
             if (IsShearReinforcement_necessary)
-                Footnotes.Add(ENoticesID._3_2_9_Hinweis_06);
+                Footnotes.Add(ENoticesID.VEd_GT_VRdc_AND_VEd_LE_05VRdmax);
 
             // Deduplicate before the removals below, because List.Remove deletes only the first
             // match and a repeated notice would otherwise stay in the list.
@@ -85,24 +85,24 @@ namespace BrariTor.Calculation
 
             if (IsShearReinforcement_necessary && LatticeGirderModel.LatticeGriderAgainstShear != null && LatticeGirderModel.LatticeGriderAgainstShear.sG <= max_sG)
             {
-                Footnotes.Remove(ENoticesID._3_2_9_Hinweis_04);
-                Notices.Remove(ENoticesID._3_2_9_Hinweis_04);
+                Footnotes.Remove(ENoticesID.Shearforce_Along_AND_VEd_GT_VRdc);
+                Notices.Remove(ENoticesID.Shearforce_Along_AND_VEd_GT_VRdc);
 
-                if (LatticeGirderModel.LatticeGriderServiceability.LatticeGirderDirection == ELatticeGirderDirection.Diagonal)
+                if (LatticeGirderModel.LatticeGriderServiceability.LatticeGirderDirection == ELatticeGirderDirection.across)
                 {
                     if (LatticeGirderModel.LatticeGriderServiceability.sG <= Math.Min(200, cotTheta * z))
                     {
-                        Footnotes.Remove(ENoticesID._3_2_9_Hinweis_03);
-                        Notices.Remove(ENoticesID._3_2_9_Hinweis_03);
+                        Footnotes.Remove(ENoticesID.Shearforce_Across_AND_VEd_GT_VRdc);
+                        Notices.Remove(ENoticesID.Shearforce_Across_AND_VEd_GT_VRdc);
                     }
                 }
             }
 
             if (LatticeGirderModel.LatticeGriderAgainstShear != null && LatticeGirderModel.LatticeGriderAgainstShear.sG > 0 && Math.Abs(ElementLength) < 0.0001)
-                Footnotes.Add(ENoticesID._RFI_ZT_r);
+                Footnotes.Add(ENoticesID.l_EQ_Null_LatticeGriderAgainstShear_IsNecessary);
 
             if (LatticeGirderModel.LatticeGriderAgainstShear != null && LatticeGirderModel.LatticeGriderAgainstShear.sG > 0)
-                Footnotes.Add(ENoticesID._LateralStiffness);
+                Footnotes.Add(ENoticesID.FatigueDesign_Pointloads_lengths_additional_Girder_must_be_adjusted_by_the_planner);
         }
 
         #region Überarbeitete Methode für Schubbemessung
@@ -279,15 +279,15 @@ namespace BrariTor.Calculation
             //Rechenwert bei Ermüdungslasten
             switch (latticeGirderProperties.LatticeGriderType)
             {
-                case ELatticeGirderType.Catalog_A:      //Diagonalstab Stahl 840
-                case ELatticeGirderType.Catalog_B:      //Diagonalstab Stahl 500
-                case ELatticeGirderType.Catalog_Cplsf:    //Diagonalstab Stahl 710
-                case ELatticeGirderType.Eurosteel:
+                case ELatticeGirderType.E:      //Diagonalstab Stahl 840
+                case ELatticeGirderType.D:      //Diagonalstab Stahl 500
+                case ELatticeGirderType.EV:    //Diagonalstab Stahl 710
+                case ELatticeGirderType.FIL:
                     // These types get no fatigue yield strength, so their stirrups add no VRds or
                     // VRdi here.
                     latticeGirderProperties.fyd = 0;
                     break;
-                case ELatticeGirderType.AReiStahl_abZ:
+                case ELatticeGirderType.EQ:
                     // Fatigue strength curve of the catalogue steel. The exponent is 5 up to 10^6
                     // cycles and 9 beyond. For example, 2·10^6 cycles gives 92 · 0.5^(1/9) ≈ 85.2
                     // before division by m_GAMMA_S, and the strength is capped at 500 below 10^6
@@ -295,10 +295,10 @@ namespace BrariTor.Calculation
                     double power_Corrected = LoadItemModel.NumberOfLoadCycles <= 1000000 ? 5d : 9d;
                     latticeGirderProperties.fyd = Math.Min(500, 92 * Math.Pow(1000000d / LoadItemModel.NumberOfLoadCycles, 1d / power_Corrected)) / m_GAMMA_S;
                     break;
-                case ELatticeGirderType.Jansen_aTypeZ:
+                case ELatticeGirderType.FDBII:
                     latticeGirderProperties.fyd = (66.86 + 336.91 * Math.Pow(0.999956911, Math.Pow(Math.Log10(LoadItemModel.NumberOfLoadCycles), 5.912631783))) / m_GAMMA_S;
 
-                    if (LoadItemModel.FatigueLoadingCase == EFatigueLoadingCase.DB2_Static)
+                    if (LoadItemModel.FatigueLoadingCase == EFatigueLoadingCase.StressRange)
                     {
                         // This load case adds a further 1.2 safety factor and records it in
                         // m_GAMMA_FAT.
@@ -364,10 +364,10 @@ namespace BrariTor.Calculation
                             // that need shear reinforcement is a footnote also recorded.
                             if (j > max_sG)
                             {
-                                if (IsShearReinforcement_necessary && LatticeGirderModel.LatticeGriderServiceability.LatticeGirderDirection == ELatticeGirderDirection.Diagonal)
+                                if (IsShearReinforcement_necessary && LatticeGirderModel.LatticeGriderServiceability.LatticeGirderDirection == ELatticeGirderDirection.across)
                                 {
                                     (LatticeGirderModel.LatticeGriderAgainstShear as LatticeGirderPropertiesModel).sG = max_sG;
-                                    Footnotes.Add(ENoticesID._RFI_Distance_800);
+                                    Footnotes.Add(ENoticesID.sG_Req_EQ_cotTheta_x_z);
                                 }
                                 else (LatticeGirderModel.LatticeGriderAgainstShear as LatticeGirderPropertiesModel).sG = max_sG;
                             }
@@ -411,7 +411,7 @@ namespace BrariTor.Calculation
         private void SetErrorCode(EErrorCode errorCode)
         {
             // Only the first error is kept. Direct assignments elsewhere overwrite it instead.
-            if (ErrorCode == EErrorCode.NoErrorCode)
+            if (ErrorCode == EErrorCode.None)
                 ErrorCode = errorCode;
         }
 
@@ -420,13 +420,13 @@ namespace BrariTor.Calculation
             double max = 0;
             switch (LatticeGirderModel.LatticeGriderServiceability.LatticeGirderDirection)
             {
-                case ELatticeGirderDirection.Vertical: 
+                case ELatticeGirderDirection.along: 
                         if (!IsShearReinforcement_necessary)
                             max = 750;
                         else
                             max = 400;
                     break;
-                case ELatticeGirderDirection.Diagonal: 
+                case ELatticeGirderDirection.across: 
                         if (!IsShearReinforcement_necessary)
                             max = 2 * SlabModel.h;
                         else
@@ -539,7 +539,7 @@ namespace BrariTor.Calculation
 
         protected override void Calculation_BoundProof(bool isRepeatedCalculation = false)
         {
-            if (SlabModel.Type == ESlabType.PureTorsion)
+            if (SlabModel.Type == ESlabType.CastInSituSlab)
             {
                 IsBoundReinforcement_necessary = false;
                 return;

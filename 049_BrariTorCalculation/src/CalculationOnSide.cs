@@ -102,14 +102,14 @@ namespace BrariTor.Calculation
         {
             Results = new RowResults { DetailResults = new DetailResults() };
             ((RowResults)Results).IsSuccessful = isSuccessful;
-            Results.VEd.Value = calculationItem.LoadItemModel.VEd;
+            Results.VEd[Lineload.N_m] = calculationItem.LoadItemModel.VEd;
             // -1 means "not required". SetResults_sG_req_And_l_req replaces it when a positive
             // value is found.
-            Results.sG_req.Value = -1;
-            Results.l_req.Value = -1;
-            Results.VRd.Value = calculationItem.VRd;
-            Results.VRdc.Value = calculationItem.VRdc;
-            Results.VRdBase.Value = calculationItem.VRdBase;
+            Results.sG_req[Linear.mm] = -1;
+            Results.l_req[Linear.mm] = -1;
+            Results.VRd[Lineload.N_m] = calculationItem.VRd;
+            Results.VRdc[Lineload.N_m] = calculationItem.VRdc;
+            Results.VRdBase[Lineload.N_m] = calculationItem.VRdBase;
             ((RowResults)Results).IsConstructiveReinforcement_necessary = calculationItem.IsConstructiveReinforcement_necessary;
             ((RowResults)Results).Footnotes = calculationItem.Footnotes.ToList();
             ((RowResults)Results).Notices = calculationItem.Notices.ToList();
@@ -140,7 +140,7 @@ namespace BrariTor.Calculation
                 {
                     // For skew girders the length is rounded up to a multiple of 200 before the
                     // cap. For example, 1230 becomes 1400, or maxLoadX0 if that is smaller.
-                    if (calculationItem.LatticeGirderModel.LatticeGriderServiceability.LatticeGirderDirection == ELatticeGirderDirection.Skew)
+                    if (calculationItem.LatticeGirderModel.LatticeGriderServiceability.LatticeGirderDirection == ELatticeGirderDirection.across)
                         lx_req = Math.Min(maxLoadX0, MathPlus.RoundUp<int>(calculationItem.lx_req / 200) * 200);
                     else
                     lx_req = Math.Min(maxLoadX0, calculationItem.lx_req);
@@ -181,44 +181,44 @@ namespace BrariTor.Calculation
 
                     // Skew girders get the same rounding to a multiple of 200 and the same cap by
                     // element length as in the two-item case.
-                    if(calculationItem.LatticeGirderModel.LatticeGriderServiceability.LatticeGirderDirection == ELatticeGirderDirection.Skew)
+                    if(calculationItem.LatticeGirderModel.LatticeGriderServiceability.LatticeGirderDirection == ELatticeGirderDirection.across)
                         lx_req = Math.Min(maxLoadX0, MathPlus.RoundUp<int>(lx_req / 200) * 200);
                 }
             }
 
             // sG_req is reported when a reinforced length is needed, or when the element length is
             // about zero. Otherwise it is -1.
-            Results.sG_req.Value = calculationItem.lx_req > 0.0001 || Math.Abs(maxLoadX0) < 0.0001 ? 
+            Results.sG_req[Linear.mm] = calculationItem.lx_req > 0.0001 || Math.Abs(maxLoadX0) < 0.0001 ? 
                                             calculationItem.LatticeGirderModel.LatticeGriderAgainstShear.sG_req : -1;
 
             // Skew girders have a minimum required length of 800. Other directions have no
             // minimum.
-            double min_l_req = calculationItem.LatticeGirderModel.LatticeGriderServiceability.LatticeGirderDirection == ELatticeGirderDirection.Skew ? 800 : 0;
+            double min_l_req = calculationItem.LatticeGirderModel.LatticeGriderServiceability.LatticeGirderDirection == ELatticeGirderDirection.across ? 800 : 0;
             // l_req stays -1 unless lx_req is positive. A positive value is raised to the skew
             // minimum where that applies.
-            Results.l_req.Value = lx_req > 0.0001 ? Math.Max(min_l_req, lx_req) : -1;
+            Results.l_req[Linear.mm] = lx_req > 0.0001 ? Math.Max(min_l_req, lx_req) : -1;
         }
 
         private void CreateShearDesignResults(CalculationLoadItem calculationItem)
         {
             ShearDesignDetailResults sdDetailResults = Results.DetailResults.ShearDesignDetailResults as ShearDesignDetailResults;
-            sdDetailResults.fck.Value = calculationItem.SlabModel.Concrete.fck;
-            sdDetailResults.fcd.Value = calculationItem.SlabModel.Concrete.fcd;
-            sdDetailResults.d.Value = calculationItem.SlabModel.d;
+            sdDetailResults.fck[Distributedload.N_mm2] = calculationItem.SlabModel.Concrete.fck;
+            sdDetailResults.fcd[Distributedload.N_mm2] = calculationItem.SlabModel.Concrete.fcd;
+            sdDetailResults.d[Linear.mm] = calculationItem.SlabModel.d;
             sdDetailResults.k = calculationItem.kappa;
-            sdDetailResults.bw.Value = calculationItem.SlabModel.bw;
-            sdDetailResults.As.Value = calculationItem.LoadItemModel.As;
+            sdDetailResults.bw[Linear.mm] = calculationItem.SlabModel.bw;
+            sdDetailResults.As[Surface.mm2] = calculationItem.LoadItemModel.As;
             // Roh comes from the calculation item as a percentage and is stored in the detail
             // results as a ratio.
             sdDetailResults.Roh = calculationItem.Roh / 100;
-            sdDetailResults.VEd.Value = calculationItem.LoadItemModel.VEd;
-            sdDetailResults.VRdc.Value = calculationItem.VRdc;
-            sdDetailResults.VRdcWithoutVRdc_min.Value = calculationItem.VRdcWithoutVRdc_min;
-            sdDetailResults.VRdc_min.Value = calculationItem.VRdc_min;
+            sdDetailResults.VEd[Lineload.N_m] = calculationItem.LoadItemModel.VEd;
+            sdDetailResults.VRdc[Lineload.N_m] = calculationItem.VRdc;
+            sdDetailResults.VRdcWithoutVRdc_min[Lineload.N_m] = calculationItem.VRdcWithoutVRdc_min;
+            sdDetailResults.VRdc_min[Lineload.N_m] = calculationItem.VRdc_min;
             sdDetailResults.IsShearReinforcement_necessary = calculationItem.IsShearReinforcement_necessary;
             sdDetailResults.c = calculationItem.c;
-            sdDetailResults.z.Value = calculationItem.z;
-            sdDetailResults.VRdcc.Value = calculationItem.VRdcc;
+            sdDetailResults.z[Linear.mm] = calculationItem.z;
+            sdDetailResults.VRdcc[Lineload.N_m] = calculationItem.VRdcc;
             sdDetailResults.cotTheta = calculationItem.cotTheta;
             sdDetailResults.cotTheta_cal = calculationItem.cotTheta_cal;
             sdDetailResults.cotTheta_cal_without_MaxValue = calculationItem.cotTheta_cal_without_MaxValue;
@@ -233,12 +233,12 @@ namespace BrariTor.Calculation
             // LatticeGriderServiceability            
             sdDetailResults.LatticeGriderServiceability.LatticeGriderType = calculationItem.LatticeGirderModel.LatticeGriderServiceability.LatticeGriderType;
             sdDetailResults.LatticeGriderServiceability.LatticeGirderDirection = calculationItem.LatticeGirderModel.LatticeGriderServiceability.LatticeGirderDirection;
-            sdDetailResults.LatticeGriderServiceability.fyd.Value = calculationItem.LatticeGirderModel.LatticeGriderServiceability.fyd;
-            sdDetailResults.LatticeGriderServiceability.h.Value = calculationItem.LatticeGirderModel.LatticeGriderServiceability.h;
-            sdDetailResults.LatticeGriderServiceability.ds_DIA.Value = calculationItem.LatticeGirderModel.LatticeGriderServiceability.ds_DIA;
-            sdDetailResults.LatticeGriderServiceability.sG.Value = calculationItem.LatticeGirderModel.LatticeGriderServiceability.sG;
-            sdDetailResults.LatticeGriderServiceability.AlphaGeo1.Value = calculationItem.LatticeGirderModel.LatticeGriderServiceability.AlphaGeo1_RAD;
-            sdDetailResults.LatticeGriderServiceability.AlphaGeo2.Value = calculationItem.LatticeGirderModel.LatticeGriderServiceability.AlphaGeo2_RAD;
+            sdDetailResults.LatticeGriderServiceability.fyd[Distributedload.N_mm2] = calculationItem.LatticeGirderModel.LatticeGriderServiceability.fyd;
+            sdDetailResults.LatticeGriderServiceability.h[Linear.mm] = calculationItem.LatticeGirderModel.LatticeGriderServiceability.h;
+            sdDetailResults.LatticeGriderServiceability.ds_DIA[Linear.mm] = calculationItem.LatticeGirderModel.LatticeGriderServiceability.ds_DIA;
+            sdDetailResults.LatticeGriderServiceability.sG[Linear.mm] = calculationItem.LatticeGirderModel.LatticeGriderServiceability.sG;
+            sdDetailResults.LatticeGriderServiceability.AlphaGeo1.Value_RAD = calculationItem.LatticeGirderModel.LatticeGriderServiceability.AlphaGeo1_RAD;
+            sdDetailResults.LatticeGriderServiceability.AlphaGeo2.Value_RAD = calculationItem.LatticeGirderModel.LatticeGriderServiceability.AlphaGeo2_RAD;
 
             // Each VRds value set is wrapped in a new result object. The list is added to, not
             // replaced.
@@ -251,12 +251,12 @@ namespace BrariTor.Calculation
             //LatticeGriderAgainstShear
             sdDetailResults.LatticeGriderAgainstShear.LatticeGriderType = calculationItem.LatticeGirderModel.LatticeGriderAgainstShear.LatticeGriderType;
             sdDetailResults.LatticeGriderAgainstShear.LatticeGirderDirection = calculationItem.LatticeGirderModel.LatticeGriderAgainstShear.LatticeGirderDirection;
-            sdDetailResults.LatticeGriderAgainstShear.fyd.Value = calculationItem.LatticeGirderModel.LatticeGriderAgainstShear.fyd;
-            sdDetailResults.LatticeGriderAgainstShear.h.Value = calculationItem.LatticeGirderModel.LatticeGriderAgainstShear.h;
-            sdDetailResults.LatticeGriderAgainstShear.ds_DIA.Value = calculationItem.LatticeGirderModel.LatticeGriderAgainstShear.ds_DIA;
-            sdDetailResults.LatticeGriderAgainstShear.sG.Value = calculationItem.LatticeGirderModel.LatticeGriderAgainstShear.sG;
-            sdDetailResults.LatticeGriderAgainstShear.AlphaGeo1.Value = calculationItem.LatticeGirderModel.LatticeGriderAgainstShear.AlphaGeo1_RAD;
-            sdDetailResults.LatticeGriderAgainstShear.AlphaGeo2.Value = calculationItem.LatticeGirderModel.LatticeGriderAgainstShear.AlphaGeo2_RAD;
+            sdDetailResults.LatticeGriderAgainstShear.fyd[Distributedload.N_mm2] = calculationItem.LatticeGirderModel.LatticeGriderAgainstShear.fyd;
+            sdDetailResults.LatticeGriderAgainstShear.h[Linear.mm] = calculationItem.LatticeGirderModel.LatticeGriderAgainstShear.h;
+            sdDetailResults.LatticeGriderAgainstShear.ds_DIA[Linear.mm] = calculationItem.LatticeGirderModel.LatticeGriderAgainstShear.ds_DIA;
+            sdDetailResults.LatticeGriderAgainstShear.sG[Linear.mm] = calculationItem.LatticeGirderModel.LatticeGriderAgainstShear.sG;
+            sdDetailResults.LatticeGriderAgainstShear.AlphaGeo1.Value_RAD = calculationItem.LatticeGirderModel.LatticeGriderAgainstShear.AlphaGeo1_RAD;
+            sdDetailResults.LatticeGriderAgainstShear.AlphaGeo2.Value_RAD = calculationItem.LatticeGirderModel.LatticeGriderAgainstShear.AlphaGeo2_RAD;
 
             foreach (VRdsValues VRdsValues in calculationItem.LatticeGriderAgainstShear_VRdsValues)
             {
@@ -264,7 +264,7 @@ namespace BrariTor.Calculation
                 sdDetailResults.LatticeGriderAgainstShear.VRdsValues.Add(vrdsValues);
             }
 
-            sdDetailResults.VRds.Value = calculationItem.VRds;
+            sdDetailResults.VRds[Lineload.N_m] = calculationItem.VRds;
             sdDetailResults.VRds_Div_VRdsMaxDiv3 = calculationItem.VRds_Div_VRdsMaxDiv3;
         }
 
@@ -272,7 +272,7 @@ namespace BrariTor.Calculation
         {
             // In-situ slabs have no bond proof, so the detail entry is set to null. Callers of
             // BondProofDetailResults must allow for that.
-            if (calculationItem.SlabModel.Type == ESlabType.InSitu)
+            if (calculationItem.SlabModel.Type == ESlabType.CastInSituSlab)
             {
                 (Results.DetailResults as DetailResults).BondProofDetailResults = null;
                 return; 
@@ -280,34 +280,34 @@ namespace BrariTor.Calculation
             
             BondProofDetailResults bpDetailResults = Results.DetailResults.BondProofDetailResults as BondProofDetailResults;
             bpDetailResults.IsBoundReinforcement_necessary = calculationItem.IsBoundReinforcement_necessary;
-            bpDetailResults.d.Value = calculationItem.SlabModel.d;
-            bpDetailResults.z.Value = calculationItem.z;
-            bpDetailResults.nom_c.Value = calculationItem.SlabModel.c;
-            bpDetailResults.VEd.Value = calculationItem.LoadItemModel.VEd;
-            bpDetailResults.VEdi.Value = calculationItem.VEdi;
-            bpDetailResults.VRdi.Value = calculationItem.VRdi;
-            bpDetailResults.VRdiMax.Value = calculationItem.VRdi_max;
-            bpDetailResults.VRdiMax_Concrete.Value = calculationItem.VRdi_max_Concrete;
-            bpDetailResults.VRdiMax_LatticeGirder.Value = calculationItem.VRdi_max_LatticeGirder;
-            bpDetailResults.bw.Value = calculationItem.SlabModel.bw;
+            bpDetailResults.d[Linear.mm] = calculationItem.SlabModel.d;
+            bpDetailResults.z[Linear.mm] = calculationItem.z;
+            bpDetailResults.nom_c[Linear.mm] = calculationItem.SlabModel.c;
+            bpDetailResults.VEd[Lineload.N_m] = calculationItem.LoadItemModel.VEd;
+            bpDetailResults.VEdi[Distributedload.N_mm2] = calculationItem.VEdi;
+            bpDetailResults.VRdi[Distributedload.N_mm2] = calculationItem.VRdi;
+            bpDetailResults.VRdiMax[Distributedload.N_mm2] = calculationItem.VRdi_max;
+            bpDetailResults.VRdiMax_Concrete[Distributedload.N_mm2] = calculationItem.VRdi_max_Concrete;
+            bpDetailResults.VRdiMax_LatticeGirder[Distributedload.N_mm2] = calculationItem.VRdi_max_LatticeGirder;
+            bpDetailResults.bw[Linear.mm] = calculationItem.SlabModel.bw;
             bpDetailResults.c = calculationItem.c;
             bpDetailResults.nue = calculationItem.nue;
             bpDetailResults.SurfaceRoughness = calculationItem.SlabModel.SurfaceRoughness;
             bpDetailResults.AlphaCC = calculationItem.SlabModel.Concrete.AlphaCC;
             bpDetailResults.GammaC = calculationItem.SlabModel.Concrete.GammaC;
-            bpDetailResults.fck.Value = calculationItem.SlabModel.Concrete.fck;
-            bpDetailResults.fctd.Value = calculationItem.SlabModel.Concrete.fctd;
-            bpDetailResults.fcd.Value = calculationItem.SlabModel.Concrete.fcd;
+            bpDetailResults.fck[Distributedload.N_mm2] = calculationItem.SlabModel.Concrete.fck;
+            bpDetailResults.fctd[Distributedload.N_mm2] = calculationItem.SlabModel.Concrete.fctd;
+            bpDetailResults.fcd[Distributedload.N_mm2] = calculationItem.SlabModel.Concrete.fcd;
 
             bpDetailResults.LatticeGriderServiceability.LatticeGriderName = calculationItem.LatticeGirderModel.LatticeGriderServiceability.LatticeGriderName;
             bpDetailResults.LatticeGriderServiceability.LatticeGriderType = calculationItem.LatticeGirderModel.LatticeGriderServiceability.LatticeGriderType;
             bpDetailResults.LatticeGriderServiceability.LatticeGirderDirection = calculationItem.LatticeGirderModel.LatticeGriderServiceability.LatticeGirderDirection;
-            bpDetailResults.LatticeGriderServiceability.fyd.Value = calculationItem.LatticeGirderModel.LatticeGriderServiceability.fyd;
-            bpDetailResults.LatticeGriderServiceability.h.Value = calculationItem.LatticeGirderModel.LatticeGriderServiceability.h;
-            bpDetailResults.LatticeGriderServiceability.ds_DIA.Value = calculationItem.LatticeGirderModel.LatticeGriderServiceability.ds_DIA;
-            bpDetailResults.LatticeGriderServiceability.sG.Value = calculationItem.LatticeGirderModel.LatticeGriderServiceability.sG;
-            bpDetailResults.LatticeGriderServiceability.AlphaGeo1.Value = calculationItem.LatticeGirderModel.LatticeGriderServiceability.AlphaGeo1_RAD;
-            bpDetailResults.LatticeGriderServiceability.AlphaGeo2.Value = calculationItem.LatticeGirderModel.LatticeGriderServiceability.AlphaGeo2_RAD;
+            bpDetailResults.LatticeGriderServiceability.fyd[Distributedload.N_mm2] = calculationItem.LatticeGirderModel.LatticeGriderServiceability.fyd;
+            bpDetailResults.LatticeGriderServiceability.h[Linear.mm] = calculationItem.LatticeGirderModel.LatticeGriderServiceability.h;
+            bpDetailResults.LatticeGriderServiceability.ds_DIA[Linear.mm] = calculationItem.LatticeGirderModel.LatticeGriderServiceability.ds_DIA;
+            bpDetailResults.LatticeGriderServiceability.sG[Linear.mm] = calculationItem.LatticeGirderModel.LatticeGriderServiceability.sG;
+            bpDetailResults.LatticeGriderServiceability.AlphaGeo1.Value_RAD = calculationItem.LatticeGirderModel.LatticeGriderServiceability.AlphaGeo1_RAD;
+            bpDetailResults.LatticeGriderServiceability.AlphaGeo2.Value_RAD = calculationItem.LatticeGirderModel.LatticeGriderServiceability.AlphaGeo2_RAD;
             // A fresh VRdiStarValuesResults is always created. It stays at its defaults when the
             // calculation produced no VRdi values.
             bpDetailResults.LatticeGriderServiceability.VRdiStarValuesResults = new VRdiStarValuesResults();
@@ -316,36 +316,36 @@ namespace BrariTor.Calculation
             // girder. In that case the fields are left unfilled.
             if (calculationItem.LatticeGriderServiceability_VRdiValues != null)
             {
-                bpDetailResults.LatticeGriderServiceability.VRdiStarValuesResults.Alpha1.Value = calculationItem.LatticeGriderServiceability_VRdiValues.Alpha1RAD;
-                bpDetailResults.LatticeGriderServiceability.VRdiStarValuesResults.Alpha2.Value = calculationItem.LatticeGriderServiceability_VRdiValues.Alpha2RAD;
+                bpDetailResults.LatticeGriderServiceability.VRdiStarValuesResults.Alpha1.Value_RAD = calculationItem.LatticeGriderServiceability_VRdiValues.Alpha1RAD;
+                bpDetailResults.LatticeGriderServiceability.VRdiStarValuesResults.Alpha2.Value_RAD = calculationItem.LatticeGriderServiceability_VRdiValues.Alpha2RAD;
                 bpDetailResults.LatticeGriderServiceability.VRdiStarValuesResults.Roh = calculationItem.LatticeGriderServiceability_VRdiValues.Roh;
                 bpDetailResults.LatticeGriderServiceability.VRdiStarValuesResults.mue = calculationItem.LatticeGriderServiceability_VRdiValues.mue;
-                bpDetailResults.LatticeGriderServiceability.VRdiStarValuesResults.fyd.Value = calculationItem.LatticeGriderServiceability_VRdiValues.fyd;
-                bpDetailResults.LatticeGriderServiceability.VRdiStarValuesResults.VRdiStar.Value = calculationItem.LatticeGriderServiceability_VRdiValues.vRdiStar;
-                bpDetailResults.LatticeGriderServiceability.VRdiStarValuesResults.VRdi.Value = calculationItem.LatticeGriderServiceability_VRdiValues.vRdi;
+                bpDetailResults.LatticeGriderServiceability.VRdiStarValuesResults.fyd[Distributedload.N_mm2] = calculationItem.LatticeGriderServiceability_VRdiValues.fyd;
+                bpDetailResults.LatticeGriderServiceability.VRdiStarValuesResults.VRdiStar[Distributedload.N_mm2] = calculationItem.LatticeGriderServiceability_VRdiValues.vRdiStar;
+                bpDetailResults.LatticeGriderServiceability.VRdiStarValuesResults.VRdi[Distributedload.N_mm2] = calculationItem.LatticeGriderServiceability_VRdiValues.vRdi;
             }
 
             bpDetailResults.LatticeGriderAgainstShear.LatticeGriderName = calculationItem.LatticeGirderModel.LatticeGriderAgainstShear.LatticeGriderName;
             bpDetailResults.LatticeGriderAgainstShear.LatticeGriderType = calculationItem.LatticeGirderModel.LatticeGriderAgainstShear.LatticeGriderType;
             bpDetailResults.LatticeGriderAgainstShear.LatticeGirderDirection = calculationItem.LatticeGirderModel.LatticeGriderAgainstShear.LatticeGirderDirection;
-            bpDetailResults.LatticeGriderAgainstShear.fyd.Value = calculationItem.LatticeGirderModel.LatticeGriderAgainstShear.fyd;
-            bpDetailResults.LatticeGriderAgainstShear.h.Value = calculationItem.LatticeGirderModel.LatticeGriderAgainstShear.h;
-            bpDetailResults.LatticeGriderAgainstShear.ds_DIA.Value = calculationItem.LatticeGirderModel.LatticeGriderAgainstShear.ds_DIA;
-            bpDetailResults.LatticeGriderAgainstShear.sG.Value = calculationItem.LatticeGirderModel.LatticeGriderAgainstShear.sG;
-            bpDetailResults.LatticeGriderAgainstShear.AlphaGeo1.Value = calculationItem.LatticeGirderModel.LatticeGriderAgainstShear.AlphaGeo1_RAD;
-            bpDetailResults.LatticeGriderAgainstShear.AlphaGeo2.Value = calculationItem.LatticeGirderModel.LatticeGriderAgainstShear.AlphaGeo2_RAD;
+            bpDetailResults.LatticeGriderAgainstShear.fyd[Distributedload.N_mm2] = calculationItem.LatticeGirderModel.LatticeGriderAgainstShear.fyd;
+            bpDetailResults.LatticeGriderAgainstShear.h[Linear.mm] = calculationItem.LatticeGirderModel.LatticeGriderAgainstShear.h;
+            bpDetailResults.LatticeGriderAgainstShear.ds_DIA[Linear.mm] = calculationItem.LatticeGirderModel.LatticeGriderAgainstShear.ds_DIA;
+            bpDetailResults.LatticeGriderAgainstShear.sG[Linear.mm] = calculationItem.LatticeGirderModel.LatticeGriderAgainstShear.sG;
+            bpDetailResults.LatticeGriderAgainstShear.AlphaGeo1.Value_RAD = calculationItem.LatticeGirderModel.LatticeGriderAgainstShear.AlphaGeo1_RAD;
+            bpDetailResults.LatticeGriderAgainstShear.AlphaGeo2.Value_RAD = calculationItem.LatticeGirderModel.LatticeGriderAgainstShear.AlphaGeo2_RAD;
             bpDetailResults.LatticeGriderAgainstShear.VRdiStarValuesResults = new VRdiStarValuesResults();
 
             // This is the same null guard for the girder against shear.
             if (calculationItem.LatticeGriderAgainstShear_VRdiValues != null)
             {
-                bpDetailResults.LatticeGriderAgainstShear.VRdiStarValuesResults.Alpha1.Value = calculationItem.LatticeGriderAgainstShear_VRdiValues.Alpha1RAD;
-                bpDetailResults.LatticeGriderAgainstShear.VRdiStarValuesResults.Alpha2.Value = calculationItem.LatticeGriderAgainstShear_VRdiValues.Alpha2RAD;
+                bpDetailResults.LatticeGriderAgainstShear.VRdiStarValuesResults.Alpha1.Value_RAD = calculationItem.LatticeGriderAgainstShear_VRdiValues.Alpha1RAD;
+                bpDetailResults.LatticeGriderAgainstShear.VRdiStarValuesResults.Alpha2.Value_RAD = calculationItem.LatticeGriderAgainstShear_VRdiValues.Alpha2RAD;
                 bpDetailResults.LatticeGriderAgainstShear.VRdiStarValuesResults.Roh = calculationItem.LatticeGriderAgainstShear_VRdiValues.Roh;
                 bpDetailResults.LatticeGriderAgainstShear.VRdiStarValuesResults.mue = calculationItem.LatticeGriderAgainstShear_VRdiValues.mue;
-                bpDetailResults.LatticeGriderAgainstShear.VRdiStarValuesResults.fyd.Value = calculationItem.LatticeGriderAgainstShear_VRdiValues.fyd;
-                bpDetailResults.LatticeGriderAgainstShear.VRdiStarValuesResults.VRdiStar.Value = calculationItem.LatticeGriderAgainstShear_VRdiValues.vRdiStar;
-                bpDetailResults.LatticeGriderAgainstShear.VRdiStarValuesResults.VRdi.Value = calculationItem.LatticeGriderAgainstShear_VRdiValues.vRdi;
+                bpDetailResults.LatticeGriderAgainstShear.VRdiStarValuesResults.fyd[Distributedload.N_mm2] = calculationItem.LatticeGriderAgainstShear_VRdiValues.fyd;
+                bpDetailResults.LatticeGriderAgainstShear.VRdiStarValuesResults.VRdiStar[Distributedload.N_mm2] = calculationItem.LatticeGriderAgainstShear_VRdiValues.vRdiStar;
+                bpDetailResults.LatticeGriderAgainstShear.VRdiStarValuesResults.VRdi[Distributedload.N_mm2] = calculationItem.LatticeGriderAgainstShear_VRdiValues.vRdi;
             }
         }        
 

@@ -52,15 +52,15 @@ internal class CalculationOnSideFatigueDesign : CalculationOnSide
         Results = runResults;
         runResults.IsSuccessful = isSuccessful;
 
-        Results.VEd.Value = calculationItem.LoadItemModel.VEd;
+        Results.VEd[Lineload.N_m] = calculationItem.LoadItemModel.VEd;
         // -1 means "not required". These are placeholders until SetResults_sG_req_And_l_req writes
         // the real values.
-        Results.sG_req.Value = -1;
-        Results.l_req.Value = -1;
+        Results.sG_req[Linear.mm] = -1;
+        Results.l_req[Linear.mm] = -1;
 
-        Results.VRd.Value = calculationItem.VRd;
-        Results.VRdc.Value = calculationItem.VRdc;
-        Results.VRdBase.Value = calculationItem.VRdBase;
+        Results.VRd[Lineload.N_m] = calculationItem.VRd;
+        Results.VRdc[Lineload.N_m] = calculationItem.VRdc;
+        Results.VRdBase[Lineload.N_m] = calculationItem.VRdBase;
 
         runResults.IsConstructiveReinforcement_necessary = calculationItem.IsConstructiveReinforcement_necessary;
         runResults.Footnotes = calculationItem.Footnotes.ToList();
@@ -90,36 +90,36 @@ internal class CalculationOnSideFatigueDesign : CalculationOnSide
 
         shearDesignDetailResults.IsShearReinforcement_necessary = calculationItem.IsShearReinforcement_necessary;
 
-        shearDesignDetailResults.fck.Value = calculationItem.SlabModel.Concrete.fck;
-        shearDesignDetailResults.fcd.Value = calculationItem.SlabModel.Concrete.fcd;
+        shearDesignDetailResults.fck[Distributedload.N_mm2] = calculationItem.SlabModel.Concrete.fck;
+        shearDesignDetailResults.fcd[Distributedload.N_mm2] = calculationItem.SlabModel.Concrete.fcd;
 
-        shearDesignDetailResults.bw.Value = calculationItem.SlabModel.bw;
+        shearDesignDetailResults.bw[Linear.mm] = calculationItem.SlabModel.bw;
 
-        shearDesignDetailResults.VEd.Value = calculationItem.LoadItemModel.VEd;
+        shearDesignDetailResults.VEd[Lineload.N_m] = calculationItem.LoadItemModel.VEd;
         // The range between maximum and minimum shear is the fatigue-relevant shear amplitude.
-        shearDesignDetailResults.DeltaVEd.Value = calculationItem.LoadItemModel.VEd_max - calculationItem.LoadItemModel.VEd_min;
-        shearDesignDetailResults.VEd_max.Value = calculationItem.LoadItemModel.VEd_max;
-        shearDesignDetailResults.VEd_min.Value = calculationItem.LoadItemModel.VEd_min;
+        shearDesignDetailResults.DeltaVEd[Lineload.N_m] = calculationItem.LoadItemModel.VEd_max - calculationItem.LoadItemModel.VEd_min;
+        shearDesignDetailResults.VEd_max[Lineload.N_m] = calculationItem.LoadItemModel.VEd_max;
+        shearDesignDetailResults.VEd_min[Lineload.N_m] = calculationItem.LoadItemModel.VEd_min;
         shearDesignDetailResults.NumberOfLoadCycles = calculationItem.LoadItemModel.NumberOfLoadCycles;
 
-        shearDesignDetailResults.VRdc.Value = calculationItem.VRdc;
+        shearDesignDetailResults.VRdc[Lineload.N_m] = calculationItem.VRdc;
 
         shearDesignDetailResults.IsShearReinforcement_necessary = calculationItem.IsShearReinforcement_necessary;
 
-        shearDesignDetailResults.z.Value = calculationItem.z;
+        shearDesignDetailResults.z[Linear.mm] = calculationItem.z;
 
-        shearDesignDetailResults.VRdcc.Value = calculationItem.VRdcc;
+        shearDesignDetailResults.VRdcc[Lineload.N_m] = calculationItem.VRdcc;
 
         shearDesignDetailResults.cotTheta = calculationItem.cotTheta;
         shearDesignDetailResults.cotTheta_cal = calculationItem.cotTheta_cal;
         shearDesignDetailResults.IsCotThetaIterative = calculationItem.IsCotThetaIterative;
 
-        shearDesignDetailResults.VRds.Value = calculationItem.VRds;
+        shearDesignDetailResults.VRds[Lineload.N_m] = calculationItem.VRds;
 
         // For monolithic rectangular slabs the reported maximum interface resistance is half of
         // VRdi_max.
-        shearDesignDetailResults.VRdiMax.Value = calculationItem.SlabModel.Type == ESlabType.MonolithicRectangular ? calculationItem.VRdi_max * 0.5 : calculationItem.VRdi_max;
-        shearDesignDetailResults.VEdi.Value = calculationItem.VEdi;
+        shearDesignDetailResults.VRdiMax[Distributedload.N_mm2] = calculationItem.SlabModel.Type == ESlabType.CastInSituSlab ? calculationItem.VRdi_max * 0.5 : calculationItem.VRdi_max;
+        shearDesignDetailResults.VEdi[Distributedload.N_mm2] = calculationItem.VEdi;
 
         shearDesignDetailResults.GammaC = calculationItem.SlabModel.Concrete.GammaC;
         shearDesignDetailResults.GammaS_fat = calculationItem.GAMMA_S;
@@ -139,7 +139,7 @@ internal class CalculationOnSideFatigueDesign : CalculationOnSide
     {
         // Monolithic rectangular slabs have no construction joint, so no bond proof is reported
         // and the record is set to null.
-        if (calculationItem.SlabModel.Type == ESlabType.MonolithicRectangular)
+        if (calculationItem.SlabModel.Type == ESlabType.CastInSituSlab)
         {
             (Results.FatigueDetailResults as FatigueDetailResults).BondProofDetailResults = null;
             return;
@@ -150,31 +150,31 @@ internal class CalculationOnSideFatigueDesign : CalculationOnSide
 
         boundDesignDetailResults.IsBoundReinforcement_necessary = calculationItem.IsBoundReinforcement_necessary;
 
-        boundDesignDetailResults.d.Value = calculationItem.SlabModel.d;
-        boundDesignDetailResults.z.Value = calculationItem.z;
+        boundDesignDetailResults.d[Linear.mm] = calculationItem.SlabModel.d;
+        boundDesignDetailResults.z[Linear.mm] = calculationItem.z;
 
-        boundDesignDetailResults.nom_c.Value = calculationItem.SlabModel.c;
+        boundDesignDetailResults.nom_c[Linear.mm] = calculationItem.SlabModel.c;
 
         //VEd
-        boundDesignDetailResults.VEd.Value = calculationItem.LoadItemModel.VEd;
-        boundDesignDetailResults.DeltaVEd.Value = calculationItem.LoadItemModel.VEd_max - calculationItem.LoadItemModel.VEd_min;
-        boundDesignDetailResults.VEd_max.Value = calculationItem.LoadItemModel.VEd_max;
-        boundDesignDetailResults.VEd_min.Value = calculationItem.LoadItemModel.VEd_min;
+        boundDesignDetailResults.VEd[Lineload.N_m] = calculationItem.LoadItemModel.VEd;
+        boundDesignDetailResults.DeltaVEd[Lineload.N_m] = calculationItem.LoadItemModel.VEd_max - calculationItem.LoadItemModel.VEd_min;
+        boundDesignDetailResults.VEd_max[Lineload.N_m] = calculationItem.LoadItemModel.VEd_max;
+        boundDesignDetailResults.VEd_min[Lineload.N_m] = calculationItem.LoadItemModel.VEd_min;
         boundDesignDetailResults.NumberOfLoadCycles = calculationItem.LoadItemModel.NumberOfLoadCycles;
 
         //VEdi
-        boundDesignDetailResults.VEdi.Value = calculationItem.VEdi;
+        boundDesignDetailResults.VEdi[Distributedload.N_mm2] = calculationItem.VEdi;
 
         //VRdi
-        boundDesignDetailResults.VRdi.Value = calculationItem.VRdi;
+        boundDesignDetailResults.VRdi[Distributedload.N_mm2] = calculationItem.VRdi;
 
         //VRdiMax
-        boundDesignDetailResults.VRdiMax.Value = calculationItem.VRdi_max;
-        boundDesignDetailResults.VRdiMax_Concrete.Value = calculationItem.VRdi_max_Concrete;
-        boundDesignDetailResults.VRdiMax_LatticeGirder.Value = calculationItem.VRdi_max_LatticeGirder;
+        boundDesignDetailResults.VRdiMax[Distributedload.N_mm2] = calculationItem.VRdi_max;
+        boundDesignDetailResults.VRdiMax_Concrete[Distributedload.N_mm2] = calculationItem.VRdi_max_Concrete;
+        boundDesignDetailResults.VRdiMax_LatticeGirder[Distributedload.N_mm2] = calculationItem.VRdi_max_LatticeGirder;
 
         //bw
-        boundDesignDetailResults.bw.Value = calculationItem.SlabModel.bw;
+        boundDesignDetailResults.bw[Linear.mm] = calculationItem.SlabModel.bw;
 
         //Rauigkeits Parameter c,8.2.5  Tabelle 8.2
         boundDesignDetailResults.c = calculationItem.c;
@@ -188,9 +188,9 @@ internal class CalculationOnSideFatigueDesign : CalculationOnSide
 
         boundDesignDetailResults.GammaC = calculationItem.SlabModel.Concrete.GammaC;
 
-        boundDesignDetailResults.fck.Value = calculationItem.SlabModel.Concrete.fck;
-        boundDesignDetailResults.fctd.Value = calculationItem.SlabModel.Concrete.fctd;
-        boundDesignDetailResults.fcd.Value = calculationItem.SlabModel.Concrete.fcd;
+        boundDesignDetailResults.fck[Distributedload.N_mm2] = calculationItem.SlabModel.Concrete.fck;
+        boundDesignDetailResults.fctd[Distributedload.N_mm2] = calculationItem.SlabModel.Concrete.fctd;
+        boundDesignDetailResults.fcd[Distributedload.N_mm2] = calculationItem.SlabModel.Concrete.fcd;
 
         boundDesignDetailResults.GammaS_fat = calculationItem.GAMMA_S;
         boundDesignDetailResults.Gamma_fat = calculationItem.GAMMA_FAT;
@@ -217,12 +217,12 @@ internal class CalculationOnSideFatigueDesign : CalculationOnSide
         results.LatticeGriderType = properties.LatticeGriderType;
         results.LatticeGirderDirection = properties.LatticeGirderDirection;
 
-        results.fyd.Value = properties.fyd;
+        results.fyd[Distributedload.N_mm2] = properties.fyd;
 
-        results.h.Value = properties.h;
-        results.ds_DIA.Value = properties.ds_DIA;
+        results.h[Linear.mm] = properties.h;
+        results.ds_DIA[Linear.mm] = properties.ds_DIA;
 
-        results.sG.Value = properties.sG;
+        results.sG[Linear.mm] = properties.sG;
         results.AlphaGeo1.Value_RAD = properties.AlphaGeo1_RAD;
         results.AlphaGeo2.Value_RAD = properties.AlphaGeo2_RAD;
 
@@ -239,9 +239,9 @@ internal class CalculationOnSideFatigueDesign : CalculationOnSide
             results.VRdiStarValuesResults.Alpha2.Value_RAD = vrdiValues.Alpha2RAD;
             results.VRdiStarValuesResults.Roh = vrdiValues.Roh;
             results.VRdiStarValuesResults.mue = vrdiValues.mue;
-            results.VRdiStarValuesResults.fyd.Value = vrdiValues.fyd;
-            results.VRdiStarValuesResults.VRdiStar.Value = vrdiValues.vRdiStar;
-            results.VRdiStarValuesResults.VRdi.Value = vrdiValues.vRdi;
+            results.VRdiStarValuesResults.fyd[Distributedload.N_mm2] = vrdiValues.fyd;
+            results.VRdiStarValuesResults.VRdiStar[Distributedload.N_mm2] = vrdiValues.vRdiStar;
+            results.VRdiStarValuesResults.VRdi[Distributedload.N_mm2] = vrdiValues.vRdi;
         }
     }
 
@@ -252,7 +252,7 @@ internal class CalculationOnSideFatigueDesign : CalculationOnSide
         // length.
         if (calculationItem.lx_req > 0.0001)
         {
-            if (calculationItem.LatticeGirderModel.LatticeGriderServiceability.LatticeGirderDirection == ELatticeGirderDirection.Perpendicular)
+            if (calculationItem.LatticeGirderModel.LatticeGriderServiceability.LatticeGirderDirection == ELatticeGirderDirection.across)
             {
                 //lattice girders are mounted perpendicular to the exceeding of lx_req:
                 lx_req = Math.Min(totalLength, MathPlus.RoundUp<int>(calculationItem.lx_req / 200) * 200);
@@ -265,13 +265,13 @@ internal class CalculationOnSideFatigueDesign : CalculationOnSide
         }
         // The required spacing is only reported when a reinforced length exists or the element
         // length is zero. Otherwise -1 marks it as not required.
-        Results.sG_req.Value = (calculationItem.lx_req > 0.0001 || Math.Abs(totalLength) < 0.0001) ? calculationItem.LatticeGirderModel.LatticeGriderAgainstShear.sG_req : -1;
+        Results.sG_req[Linear.mm] = (calculationItem.lx_req > 0.0001 || Math.Abs(totalLength) < 0.0001) ? calculationItem.LatticeGirderModel.LatticeGriderAgainstShear.sG_req : -1;
 
         // Perpendicular girders get a minimum reported length of 800. Parallel girders have no
         // minimum.
-        double cl = calculationItem.LatticeGirderModel.LatticeGriderServiceability.LatticeGirderDirection == ELatticeGirderDirection.Perpendicular ? 800 : 0;
+        double cl = calculationItem.LatticeGirderModel.LatticeGriderServiceability.LatticeGirderDirection == ELatticeGirderDirection.across ? 800 : 0;
         // A length at or below the 0.0001 tolerance counts as none and is reported as -1.
-        Results.l_req.Value = lx_req > 0.0001 ? Math.Max(cl, lx_req) : -1;
+        Results.l_req[Linear.mm] = lx_req > 0.0001 ? Math.Max(cl, lx_req) : -1;
     }
     #endregion Methods
 }

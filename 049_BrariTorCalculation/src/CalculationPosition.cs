@@ -4,9 +4,7 @@ using System.Linq;
 using System.Threading.Tasks;
 using FentaVan.Bindings;
 
-using BrariTor.Contracts;
 using BrariTor.Calculation.Models;
-using BrariTor.Contracts.UserInputs;
 using SellaVia.Measurement;
 
 namespace BrariTor.Calculation

@@ -3,7 +3,6 @@ using SellaVia.Measurement;
 using System.Security.Permissions;
 using BrariTor.Calculation.Contracts;
 using BrariTor.Calculation.Factories;
-using BrariTor.LoadCase;
 using BrariTor.Manager;
 using BrariTor.Project;
 

@@ -20,18 +20,18 @@ namespace BrariTor
         /// Mirrors the view controller's model one way. A model that is not a StructureComponent
         /// sets Model to null.
         /// </summary>
-        public ComponentProvider(IViewController viewController, bool initSync = true)
+        public ComponentProvider(Services.IViewController viewController, bool initSync = true)
         {
             viewController.ThrowIfNull("viewController");
 
             var binding = new LambdaBindingDescriptor<IModel, StructureComponent>(
                 () => viewController.Model,
-                () => Model,
+                () => Model, false, null,
                 model => model as StructureComponent);
 
             m_modelBinding = new LambdaBindingNode<IModel, StructureComponent>(binding)
             {
-                Mode = BindingMode.OneWay
+                Mode = BindingMode.Actived
             };
             // Without this forced update, Model keeps its default until the binding next pushes a
             // value.

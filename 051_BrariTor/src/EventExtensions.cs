@@ -6,7 +6,7 @@ using System.Linq.Expressions;
 namespace BrariTor
 {
     /// <summary>
-    /// Handlers go through the WPF weak event managers, so a subscription does not keep the
+    /// Handlers go through weak forwarders (WeakEvents), so a subscription does not keep the
     /// listener alive. Remove with the same handler and property name used to add.
     /// </summary>
     public static class EventExtensions
@@ -31,7 +31,7 @@ namespace BrariTor
 
         public static void AddHandler(this INotifyPropertyChanged source, EventHandler<PropertyChangedEventArgs> handler, string propertyName)
         {
-            PropertyChangedEventManager.AddHandler(source, handler, propertyName);
+            source.PropertyChanged += WeakEvents.Add(source, handler, propertyName, f => source.PropertyChanged -= f.OnEvent).OnEvent;
         }
 
         public static void RemoveHandler(this INotifyPropertyChanged source, EventHandler<PropertyChangedEventArgs> handler)
@@ -41,17 +41,17 @@ namespace BrariTor
 
         public static void RemoveHandler(this INotifyPropertyChanged source, EventHandler<PropertyChangedEventArgs> handler, string propertyName)
         {
-            PropertyChangedEventManager.RemoveHandler(source, handler, propertyName);
+            WeakEvents.Remove(source, handler, propertyName);
         }
 
         public static void AddHandler(this INotifyCollectionChanged source, EventHandler<NotifyCollectionChangedEventArgs> handler)
         {
-            CollectionChangedEventManager.AddHandler(source, handler);
+            source.CollectionChanged += WeakEvents.Add(source, handler, null, f => source.CollectionChanged -= f.OnEvent).OnEvent;
         }
 
         public static void RemoveHandler(this INotifyCollectionChanged source, EventHandler<NotifyCollectionChangedEventArgs> handler)
         {
-            CollectionChangedEventManager.RemoveHandler(source, handler);
+            WeakEvents.Remove(source, handler, null);
         }
 
         #endregion Methods

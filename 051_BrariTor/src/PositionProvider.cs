@@ -20,17 +20,17 @@ namespace BrariTor
         /// Mirrors the view controller's model one way. A model that is not an IPosition sets Model
         /// to null.
         /// </summary>
-        public PositionProvider(IViewController viewController, bool initSync = true)
+        public PositionProvider(Services.IViewController viewController, bool initSync = true)
         {
             viewController.ThrowIfNull("viewController");
 
             var binding = new LambdaBindingDescriptor<IModel, IPosition>(
                 () => viewController.Model,
-                () => Model,
+                () => Model, false, null,
                 model => model as IPosition);
             m_modelBinding = new LambdaBindingNode<IModel, IPosition>(binding)
             {
-                Mode = BindingMode.OneWay
+                Mode = BindingMode.Actived
             };
             // When initSync is false, Model keeps its default until the binding pushes a value.
             if (initSync)

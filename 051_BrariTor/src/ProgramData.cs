@@ -82,7 +82,7 @@ namespace BrariTor
                 }
                 else
                 {
-                    MessageBox.Show(@"The file """ + _ConfigFileName + @""" was not found!", "BrariTor", MessageBoxButton.OK, MessageBoxImage.Stop);
+                    System.Windows.Forms.MessageBox.Show(@"The file """ + _ConfigFileName + @""" was not found!", "BrariTor", System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Stop);
                     // Exit ends the process, so XDocument.Load below never receives an empty path.
                     Environment.Exit(-1);
                 }

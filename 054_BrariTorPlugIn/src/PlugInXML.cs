@@ -74,7 +74,7 @@ namespace BrariTor.PlugIn
                 Directory = fileinfo.DirectoryName;
                 if (Directory[Directory.Length - 1].ToString() != "\\") Directory += "\\";
 
-                Directory += sassembly;
+                Directory = Path.Combine(fileinfo.DirectoryName, sassembly.TrimStart('\\'));
                 // A missing DLL skips the entry without any trace.
                 if (!File.Exists(Directory)) return;
                 //載入PlugIn組件

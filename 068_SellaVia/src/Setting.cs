@@ -15,7 +15,7 @@ namespace SellaVia
     {
         private static readonly object s_lock = new object();
         private static XElement s_root = new XElement("Setting");
-        private static string s_path;
+        private static string m_FileName;
 
         /// <summary>
         /// Reads the file; a missing or unreadable one starts empty settings.
@@ -24,7 +24,7 @@ namespace SellaVia
         {
             lock (s_lock)
             {
-                s_path = path;
+                m_FileName = path;
                 try
                 {
                     s_root = XElement.Load(path);
@@ -43,12 +43,12 @@ namespace SellaVia
         {
             lock (s_lock)
             {
-                if (s_path == null)
+                if (m_FileName == null)
                     return;
                 try
                 {
-                    Directory.CreateDirectory(Path.GetDirectoryName(Path.GetFullPath(s_path)));
-                    s_root.Save(s_path);
+                    Directory.CreateDirectory(Path.GetDirectoryName(Path.GetFullPath(m_FileName)));
+                    s_root.Save(m_FileName);
                 }
                 catch (Exception e) when (e is IOException || e is UnauthorizedAccessException)
                 {

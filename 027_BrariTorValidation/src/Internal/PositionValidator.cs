@@ -14,7 +14,7 @@ namespace BrariTor.Validation.Internal
             // provider, not built here.
             RuleFor(p => p.Slab).SetValidator(provider.GetService<IValidator<ISlab>>());
             RuleFor(p => p.LatticeGirder).SetValidator(provider.GetService<IValidator<ILatticeGirder>>());
-            RuleFor(p => p.LoadAreas).SetCollectionValidator(provider.GetService<IValidator<ILoadArea>>());
+            RuleForEach(p => p.LoadAreas).SetValidator(provider.GetService<IValidator<ILoadArea>>());
         }
     }
 }

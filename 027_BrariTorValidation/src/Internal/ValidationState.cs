@@ -9,7 +9,7 @@ namespace BrariTor.Validation.Internal
         public readonly EValidationStatus m_state;
         public readonly int? m_errorId;
 
-        public ValidationState(EValidationStatus state, int errorId)
+        public ValidationState(EValidationStatus state, int? errorId = null)
         {
             m_state = state;
             m_errorId = errorId;

@@ -14,7 +14,7 @@ namespace BrariTor.Validation.Internal
             // position validator.
             provider.ThrowIfNull("provider");
             // Each view controller's Model is validated with the provider's IValidator<IPosition>.
-            RuleFor(vc => vc.Model).SetValidator(provider.GetService<IValidator<IPosition>>());
+            RuleFor(vc => vc.Model as IPosition).SetValidator(provider.GetService<IValidator<IPosition>>());
         }
     }
 }

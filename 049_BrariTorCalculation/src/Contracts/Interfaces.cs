@@ -1,6 +1,5 @@
 using System;
 using BrariTor.Calculation.Contracts;
-using BrariTor.LoadCase;
 
 namespace BrariTor.Calculation.Contracts
 {
@@ -43,7 +42,7 @@ namespace BrariTor.Calculation.Contracts
 
         string LatticeGriderName { get; }
 
-        ELatticeGirderDirection LatticeGirderDirection { get; }
+        ELatticeGirderDirection LatticeGirderDirection { get; set; }
 
         double h { get; }
 

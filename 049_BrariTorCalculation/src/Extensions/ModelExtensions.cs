@@ -2,7 +2,6 @@ using System;
 using BrariTor.Calculation.Models;
 using BrariTor.Project;
 using BrariTor.Manager;
-using BrariTor.Project.Extensions;
 
 namespace BrariTor.Calculation.Extensions
 {
@@ -48,7 +47,7 @@ namespace BrariTor.Calculation.Extensions
             retVal.IsBaseLatticeGirder = latticeGirder.IsBaseLatticeGirder;
             // Overwritten below by the input option of the girder; this value holds only until
             // then.
-            retVal.LatticeGriderServiceabilityInputOption = ELatticeGriderServiceabilityInputOption.Distance;
+            retVal.LatticeGriderServiceabilityInputOption = ELatticeGriderServiceabilityInputOption.GirderDistance;
             var latticeG0 = new LatticeGirderPropertiesModel();
             // Type is set before the diameters and h, so Init runs again on each triggering
             // setter; ds_DIA reaches Roh only through the later h and sG setters.
@@ -61,12 +60,12 @@ namespace BrariTor.Calculation.Extensions
             retVal.LatticeGriderServiceabilityInputOption = latticeGirder.AssemblingGirderInput;
             switch (latticeGirder.AssemblingGirderInput)
             {
-                case ELatticeGriderServiceabilityInputOption.Count:
+                case ELatticeGriderServiceabilityInputOption.SlabWidthAndGirderCount:
                     // Spreads the girder count over the slab width: 2400 mm with 4 girders gives
                     // sG = 600 mm; a count of 0 gives an infinite spacing.
                     latticeG0.sG = latticeGirder.SlabWidth[SellaVia.Measurement.Linear.mm] / latticeGirder.AssemblingGirderCount;
                     break;
-                case ELatticeGriderServiceabilityInputOption.Distance:
+                case ELatticeGriderServiceabilityInputOption.GirderDistance:
                     latticeG0.sG = latticeGirder.AssemblingGirderDistance[SellaVia.Measurement.Linear.mm];
                     break;
             }

@@ -124,15 +124,15 @@ namespace BrariTor.Calculation.Factories
         {
             switch (girderType)
             {
-                case ELatticeGirderType.DE:
-                case ELatticeGirderType.ED:
-                case ELatticeGirderType.ED_D:
+                case ELatticeGirderType.E:
+                case ELatticeGirderType.D:
+                case ELatticeGirderType.EV:
                     return Alpha_E_D(height);
-                case ELatticeGirderType.Gaensefuss:
+                case ELatticeGirderType.FIL:
                     throw new NotImplementedException();
                 case ELatticeGirderType.EQ:
                     return Alpha_EQ(height);
-                case ELatticeGirderType.FDB:
+                case ELatticeGirderType.FDBII:
                     return Alpha1(height);
                 default:
                     throw new NotImplementedException();
@@ -197,9 +197,9 @@ namespace BrariTor.Calculation.Factories
         {
             switch (surfaceRoughness)
             {
-                case ESurfaceRoughness.Smooth:
+                case ESurfaceRoughness.smooth:
                     return 0.2;
-                case ESurfaceRoughness.RoughFormed:
+                case ESurfaceRoughness.rough:
                     return 0.4;
                 default:
                     throw new NotImplementedException(string.Format("SurfaceRoughness \"{0}\"not implemented.", surfaceRoughness));
@@ -214,9 +214,9 @@ namespace BrariTor.Calculation.Factories
         {
             switch (surfaceRoughness)
             {
-                case ESurfaceRoughness.Smooth:
+                case ESurfaceRoughness.smooth:
                     return 0.6;
-                case ESurfaceRoughness.RoughFormed:
+                case ESurfaceRoughness.rough:
                     return 0.7;
                 default:
                     throw new NotImplementedException(string.Format("SurfaceRoughness \"{0}\"not implemented.", surfaceRoughness));
@@ -231,9 +231,9 @@ namespace BrariTor.Calculation.Factories
         {
             switch (surfaceRoughness)
             {
-                case ESurfaceRoughness.Smooth:
+                case ESurfaceRoughness.smooth:
                     return 0.2;
-                case ESurfaceRoughness.RoughFormed:
+                case ESurfaceRoughness.rough:
                     return 0.5;
                 default:
                     throw new NotImplementedException(string.Format("SurfaceRoughness \"{0}\"not implemented.", surfaceRoughness));
@@ -252,11 +252,11 @@ namespace BrariTor.Calculation.Factories
         {
             switch (girderType)
             {
-                case ELatticeGirderType.DE:
-                case ELatticeGirderType.ED:
-                case ELatticeGirderType.ED_D:
-                case ELatticeGirderType.FDB:
-                case ELatticeGirderType.Gaensefuss:
+                case ELatticeGirderType.E:
+                case ELatticeGirderType.D:
+                case ELatticeGirderType.EV:
+                case ELatticeGirderType.FDBII:
+                case ELatticeGirderType.FIL:
                 case ELatticeGirderType.EQ:
                     switch (concrete)
                     {

@@ -3,7 +3,6 @@ using System;
 using BrariTor.Calculation.Contracts;
 using BrariTor.Calculation.Extensions;
 using BrariTor.Calculation.Factories;
-using BrariTor.LoadCase;
 using BrariTor.Manager;
 using BrariTor.Project;
 using System.Text.RegularExpressions;
@@ -102,7 +101,7 @@ namespace BrariTor.Calculation.Models
     {
         private ELatticeGirderType latticeGriderType;
 
-        private ELatticeGirderDirection latticeGirderDirection = ELatticeGirderDirection.PushThrough;
+        private ELatticeGirderDirection latticeGirderDirection = ELatticeGirderDirection.along;
 
         private double _fyd;
 
@@ -189,7 +188,7 @@ namespace BrariTor.Calculation.Models
             get
             {
                 // h is in mm and shown in cm: FDB with h = 200 reads "FDB 20".
-                if (this.latticeGriderType == ELatticeGirderType.FDB)
+                if (this.latticeGriderType == ELatticeGirderType.FDBII)
                     return string.Format("FDB {0}", this.h / 10.0);
                 else
                     return string.Format("{0} {1} - {2:00} {3} {4:00}", this.latticeGriderType, this.h / 10.0, this.ds_UG, this.ds_DIA, this.ds_OG);
@@ -212,26 +211,26 @@ namespace BrariTor.Calculation.Models
         {
             switch (this.latticeGriderType)
             {
-                case ELatticeGirderType.DE:
-                case ELatticeGirderType.ED:
-                case ELatticeGirderType.ED_D:
+                case ELatticeGirderType.E:
+                case ELatticeGirderType.D:
+                case ELatticeGirderType.EV:
                     this._fyd = 365.21739130434787;
                     this.AlphaGeo1_RAD = ValueFactoty.Alpha(this.h, this.LatticeGriderType);
                     switch (this.latticeGirderDirection)
                     {
-                        case ELatticeGirderDirection.PushThrough:
+                        case ELatticeGirderDirection.along:
                             // Two diagonals of ds_DIA per spacing sG over the 200 width; sG = 0
                             // here divides by zero, unlike the other types.
                             this._Roh = 2.0 * HDFunc.PI * Math.Pow(this.ds_DIA, 2) / 4.0 / 200.0 / this.sG;
                             break;
-                        case ELatticeGirderDirection.PushDown:
+                        case ELatticeGirderDirection.across:
                             // Push-down takes four diagonal sections scaled by the sine of the
                             // diagonal angle.
                             this._Roh = 2.0 * 2.0 * HDFunc.PI * Math.Pow(this.ds_DIA, 2) / 4.0 / 200.0 / this.sG * Math.Sin(this.AlphaGeo1_RAD);
                             break;
                     }
                     break;
-                case ELatticeGirderType.Gaensefuss:
+                case ELatticeGirderType.FIL:
                     throw new NotImplementedException();
                 case ELatticeGirderType.EQ:
                     this._fyd = 365.21739130434787;
@@ -242,27 +241,27 @@ namespace BrariTor.Calculation.Models
                     if (this.sG > 0)
                         switch (this.latticeGirderDirection)
                         {
-                            case ELatticeGirderDirection.PushThrough:
+                            case ELatticeGirderDirection.along:
                                 this._Roh = 2.0 * HDFunc.PI * Math.Pow(this.ds_DIA, 2) / 4.0 / 200.0 / this.sG;
                                 break;
-                            case ELatticeGirderDirection.PushDown:
+                            case ELatticeGirderDirection.across:
                                 this._Roh = 2.0 * HDFunc.PI * Math.Pow(this.ds_DIA, 2) / 4.0 / 200.0 / this.sG * (Math.Sin(this.AlphaGeo1_RAD) + Math.Sin(this.AlphaGeo2_RAD));
                                 break;
                         }
                     else
                         this._Roh = 0;
                     break;
-                case ELatticeGirderType.FDB:
+                case ELatticeGirderType.FDBII:
                     this._fyd = 434.7826086956522;
                     this.AlphaGeo1_RAD = ValueFactoty.Alpha1(this.h);
                     this.AlphaGeo2_RAD = ValueFactoty.Alpha2(this.h);
                     if (this.sG > 0)
                         switch (this.latticeGirderDirection)
                         {
-                            case ELatticeGirderDirection.PushThrough:
+                            case ELatticeGirderDirection.along:
                                 this._Roh = 2 * HDFunc.PI * Math.Pow(this.ds_DIA, 2) / 4 / 200.0 / this.sG;
                                 break;
-                            case ELatticeGirderDirection.PushDown:
+                            case ELatticeGirderDirection.across:
                                 // Push-down sums the vertical parts of both diagonal angles.
                                 this._Roh = 2 * HDFunc.PI * Math.Pow(this.ds_DIA, 2) / 4 / 200.0 / this.sG * (Math.Sin(this.AlphaGeo1_RAD) + Math.Sin(this.AlphaGeo2_RAD));
                                 break;
@@ -342,6 +341,6 @@ namespace BrariTor.Calculation.Models
         public bool IsFatigue { get; set; }
 
         public double cotThetaFormStaticLoads { get; set; }
-        public ESlabType Type { get; set; } = ESlabType.InSitu;
+        public ESlabType Type { get; set; } = ESlabType.CastInSituSlab;
     }
 }

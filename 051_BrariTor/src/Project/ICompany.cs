@@ -5,7 +5,7 @@ namespace BrariTor.Project
     /// <summary>
     /// Bindable company data for the project, which replaces the obsolete ConcretePlant string.
     /// </summary>
-    public interface ICompany : INotifyPropertyChanged
+    public interface ICompany : INotifyPropertyChanged, System.ICloneable
     {
         string Name { get; set; }
         string PhoneNumber { get; set; }

@@ -7,7 +7,7 @@ namespace BrariTor.Project
     /// <summary>
     /// Bindable lattice girder input for one position.
     /// </summary>
-    public interface ILatticeGirder : INotifyPropertyChanged
+    public interface ILatticeGirder : INotifyPropertyChanged, ICloneable
     {
         bool IsBaseLatticeGirder { get; set; }
         ELatticeGirderDirection Direction { get; set; }

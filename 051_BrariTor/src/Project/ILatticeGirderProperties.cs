@@ -6,7 +6,7 @@ namespace BrariTor.Project
     /// <summary>
     /// Dimensions come as measurement properties with units, not as plain numbers.
     /// </summary>
-    public interface ILatticeGirderProperties : INotifyPropertyChanged
+    public interface ILatticeGirderProperties : INotifyPropertyChanged, System.ICloneable
     {
         ELatticeGirderType Type { get; set; }
         IMeasurementProperty<Linear> Height { get; }

@@ -7,7 +7,7 @@ namespace BrariTor.Project
     /// One load area: shear forces and bending reinforcement are given separately at the left and
     /// right ends.
     /// </summary>
-    public interface ILoadArea: INotifyPropertyChanged
+    public interface ILoadArea: INotifyPropertyChanged, System.ICloneable
     {
         string Position { get; set; }
         string Comment { get; set; }

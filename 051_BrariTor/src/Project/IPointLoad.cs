@@ -6,7 +6,7 @@ namespace BrariTor.Project
     /// <summary>
     /// Schnittstellenbeschreibung für IPointLoad
     /// </summary>
-    public interface IPointLoad : INotifyPropertyChanged
+    public interface IPointLoad : INotifyPropertyChanged, System.ICloneable
     {
         /// <summary>
         /// Distance places the load along the load area Length.

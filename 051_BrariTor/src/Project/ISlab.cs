@@ -3,7 +3,7 @@ using SellaVia.Measurement;
 
 namespace BrariTor.Project
 {
-    public interface ISlab : INotifyPropertyChanged
+    public interface ISlab : INotifyPropertyChanged, System.ICloneable
     {
         ESlabType Type { get; set; }
         string Concrete { get; set; }

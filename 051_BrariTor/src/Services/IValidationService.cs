@@ -7,7 +7,7 @@ namespace BrariTor.Services
     /// <summary>
     /// Result changes are announced through PropertyChanged.
     /// </summary>
-    public interface IValidationService : INotifyPropertyChanged
+    public interface IValidationService : SellaVia.Common.IService, IDelayLoadService, INotifyPropertyChanged
     {
         IValidator<T> GetValidator<T>();
         ValidationResult Result { get; }

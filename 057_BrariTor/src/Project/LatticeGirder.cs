@@ -36,8 +36,8 @@ namespace BrariTor.Project
 		/// The count starts at 0.
 		/// </summary>
 		private bool m_isBaseLatticeGirder = true;
-		private ELatticeGirderDirection m_direction = ELatticeGirderDirection.MainGirder;
-		private ELatticeGriderServiceabilityInputOption m_assemblingGirderInput = ELatticeGriderServiceabilityInputOption.UserDefinded;
+		private ELatticeGirderDirection m_direction = ELatticeGirderDirection.along;
+		private ELatticeGriderServiceabilityInputOption m_assemblingGirderInput = ELatticeGriderServiceabilityInputOption.GirderDistance;
 
 
 		/// <inheritdoc />

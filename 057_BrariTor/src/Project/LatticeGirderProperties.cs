@@ -22,7 +22,7 @@ namespace BrariTor.Project
 		/// <summary>
 		/// A new instance starts as KL, with freshly constructed measurements set below.
 		/// </summary>
-		private ELatticeGirderType m_type = ELatticeGirderType.KL;
+		private ELatticeGirderType m_type = ELatticeGirderType.E;
 		private MeasurementProperty<SellaVia.Measurement.Linear> m_height;
 		private MeasurementProperty<SellaVia.Measurement.Linear> m_bottomChord;
 		private MeasurementProperty<SellaVia.Measurement.Linear> m_diagonal;
@@ -156,7 +156,7 @@ namespace BrariTor.Project
 				// Other types list the type, the height in cm and the three chord and diagonal
 				// sizes in mm. The "00" format pads to two digits, so KL with 20 cm, 8, 5 and 10
 				// mm gives "KL 20 - 08 5 10". The diagonal is not padded.
-				if (this.Type == ELatticeGirderType.ConcreteBlockGirder)
+				if (this.Type == ELatticeGirderType.FDBII)
 				{
 					return String.Format("FDB {0}", this.Height[SellaVia.Measurement.Linear.cm]);
 				}
@@ -177,11 +177,11 @@ namespace BrariTor.Project
 				// never null.
 				switch (Type)
 				{
-					case ELatticeGirderType.KL: return "Z-15.1-147";
-					case ELatticeGirderType.KLT: return "Z-15.1-90";
-					case ELatticeGirderType.QS: return "Z-15.1-147";
-					case ELatticeGirderType.QST: return "Z-15.1-93";
-					case ELatticeGirderType.ConcreteBlockGirder: return "ETA 13/0521";
+					case ELatticeGirderType.E: return "Z-15.1-147";
+					case ELatticeGirderType.EV: return "Z-15.1-90";
+					case ELatticeGirderType.EQ: return "Z-15.1-147";
+					case ELatticeGirderType.FIL: return "Z-15.1-93";
+					case ELatticeGirderType.FDBII: return "ETA 13/0521";
 
 					default: return string.Empty;
 				}

@@ -145,7 +145,9 @@ namespace BrariTor.Project
       return new PointLoad()
       {
         Distance = { Value = this.Distance.Value },
-        Value = { Value = this.Value.Value }
+        Value = { Value = this.Value.Value },
+        VEd_fat_min = { Value = this.VEd_fat_min.Value },
+        VEd_fat_max = { Value = this.VEd_fat_max.Value }
       };
     }
     #endregion

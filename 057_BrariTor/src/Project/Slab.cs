@@ -18,11 +18,11 @@ namespace BrariTor.Project
     /// A new slab starts as an edge slab of C20/25 with a rough joint. Fatigue is off, with case
     /// WithToe and 1,000,000 load cycles. Clone copies each of these explicitly.
     /// </summary>
-    private ESlabType m_type = ESlabType.EdgeSlab;
+    private ESlabType m_type = ESlabType.PrefabricatedSlab;
     private string m_concrete = "C20/25";
-    private ESurfaceRoughness m_jointRoughness = ESurfaceRoughness.Rough;
+    private ESurfaceRoughness m_jointRoughness = ESurfaceRoughness.rough;
 
-    private EFatigueLoadingCase m_fatigueLoadingCase = EFatigueLoadingCase.WithToe;
+    private EFatigueLoadingCase m_fatigueLoadingCase = EFatigueLoadingCase.NumberOfLoadCycles;
     private int m_numberOfLoadCycles = 1000000;
 
 

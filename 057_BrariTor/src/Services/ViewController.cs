@@ -4,7 +4,6 @@ using System.ComponentModel;
 using System.ComponentModel.Design;
 using BrariTor.Commands;
 using BrariTor.Project;
-using BrariTor.Project.Legacy;
 using BrariTor.Services;
 using SellaVia;
 using SellaVia.Common;
@@ -17,7 +16,7 @@ namespace BrariTor.Services
   /// <summary>
   ///   Controls the presentation of the model in the attached views.
   /// </summary>
-  internal sealed class ViewController : AbstractNotifyPropertyChanged, IViewController
+  internal sealed class ViewController : AbstractNotifyPropertyChanged, IViewController, IDelayLoadService
   {
     #region Notification arguments
     private static readonly PropertyChangedEventArgs m_modelArgs = EventExtensions.CreatePropertyChangedArgs<ViewController>(o => o.Model);

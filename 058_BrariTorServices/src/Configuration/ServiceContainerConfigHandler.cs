@@ -33,7 +33,7 @@ namespace BrariTor.Services.Configuration
             // configured entry using the same key type.
             serviceProvider.AddService<IApplicationService>((IApplicationService)new ApplicationService(serviceProvider));
             serviceProvider.AddService<IApplicationServices>((IApplicationServices)new ApplicationServices(serviceProvider, references));
-            serviceProvider.AddService<IViewController>((IViewController)new ViewController(serviceProvider));
+            serviceProvider.AddService<SellaVia.Common.IViewController>((SellaVia.Common.IViewController)new ViewController(serviceProvider));
 
             // This runs last, so late-initialising services can see the configured and built-in
             // services alike.

@@ -5,7 +5,7 @@ using SellaVia.Common;
 
 namespace BrariTor.Services.Interop
 {
-    internal class ViewController : IViewController, IWorkPlace
+    internal class ViewController : SellaVia.Common.IViewController, IWorkPlace
     {
         // Fields
         private bool m_enabled = true;

@@ -115,7 +115,7 @@ namespace BrariTor.Services
         private LatticeGirderModel SetLatticeGirderModel(IPosition position)
         {
             var latticeGirderModel = new LatticeGirderModel();
-            latticeGirderModel.LatticeGriderServiceabilityInputOption = ELatticeGriderServiceabilityInputOption.sG;
+            latticeGirderModel.LatticeGriderServiceabilityInputOption = ELatticeGriderServiceabilityInputOption.GirderDistance;
 
             var latticeGirder = new LatticeGirderPropertiesModel();
             {
@@ -132,10 +132,10 @@ namespace BrariTor.Services
                 // its default.
                 switch (position.LatticeGirder.AssemblingGirderInput)
                 {
-                    case ELatticeGriderServiceabilityInputOption.NumberOfGirders:
+                    case ELatticeGriderServiceabilityInputOption.SlabWidthAndGirderCount:
                         latticeGirder.sG = position.LatticeGirder.SlabWidth[Linear.mm] / position.LatticeGirder.AssemblingGirderCount;
                         break;
-                    case ELatticeGriderServiceabilityInputOption.sG:
+                    case ELatticeGriderServiceabilityInputOption.GirderDistance:
                         latticeGirder.sG = position.LatticeGirder.AssemblingGirderDistance[Linear.mm];
                         break;
                 }
@@ -201,7 +201,7 @@ namespace BrariTor.Services
                 // The fatigue sides are null when fatigue is off or the loading case is Static.
                 // This condition must match the early return in both fatigue setup methods, or
                 // First() would be called on null.
-                if (position.Slab.IsFatigue && position.Slab.FatigueLoadingCase != EFatigueLoadingCase.Static)
+                if (position.Slab.IsFatigue && position.Slab.FatigueLoadingCase != EFatigueLoadingCase.None)
                 {
                     leftFatigueDesign.LoadItemModels.Add(rightFatigueDesign.LoadItemModels.First());
                     rightFatigueDesign.LoadItemModels.Add(leftFatigueDesign.LoadItemModels.First());
@@ -216,8 +216,8 @@ namespace BrariTor.Services
                 side.Side = ESide.Left;
                 side.SlabModel = slabModel;
                 side.LatticeGirderModel = latticeGirderModel.Clone() ;
-                side.LatticeGirderModel.LatticeGriderServiceability.LatticeGirderDirection = item.ShearLoadAcrossToLatticeGirderLengthways ? ELatticeGirderDirection.Transverse : ELatticeGirderDirection.Longitudinal; 
-                side.LatticeGirderModel.LatticeGriderAgainstShear.LatticeGirderDirection = item.ShearLoadAcrossToLatticeGirderLengthways ? ELatticeGirderDirection.Transverse : ELatticeGirderDirection.Longitudinal;
+                side.LatticeGirderModel.LatticeGriderServiceability.LatticeGirderDirection = item.ShearLoadAcrossToLatticeGirderLengthways ? ELatticeGirderDirection.across : ELatticeGirderDirection.along; 
+                side.LatticeGirderModel.LatticeGriderAgainstShear.LatticeGirderDirection = item.ShearLoadAcrossToLatticeGirderLengthways ? ELatticeGirderDirection.across : ELatticeGirderDirection.along;
             }
 
             LoadItemModel load = new LoadItemModel();
@@ -257,7 +257,7 @@ namespace BrariTor.Services
 
         private CalculationOnSide SetLoadsLeftFatigueDesign(ILoadArea item, IPosition position, Calculation.Calculation calculation, SlabModel slabModel, LatticeGirderModel latticeGirderModel)
         {
-            if (!position.Slab.IsFatigue || position.Slab.FatigueLoadingCase == EFatigueLoadingCase.Static)
+            if (!position.Slab.IsFatigue || position.Slab.FatigueLoadingCase == EFatigueLoadingCase.None)
             {
                 return null;
             }
@@ -267,8 +267,8 @@ namespace BrariTor.Services
                 side.Side = ESide.Left;
                 side.SlabModel = slabModel;
                 side.LatticeGirderModel = latticeGirderModel.Clone();
-                side.LatticeGirderModel.LatticeGriderServiceability.LatticeGirderDirection = item.ShearLoadAcrossToLatticeGirderLengthways ? ELatticeGirderDirection.Transverse : ELatticeGirderDirection.Longitudinal;
-                side.LatticeGirderModel.LatticeGriderAgainstShear.LatticeGirderDirection = item.ShearLoadAcrossToLatticeGirderLengthways ? ELatticeGirderDirection.Transverse : ELatticeGirderDirection.Longitudinal;
+                side.LatticeGirderModel.LatticeGriderServiceability.LatticeGirderDirection = item.ShearLoadAcrossToLatticeGirderLengthways ? ELatticeGirderDirection.across : ELatticeGirderDirection.along;
+                side.LatticeGirderModel.LatticeGriderAgainstShear.LatticeGirderDirection = item.ShearLoadAcrossToLatticeGirderLengthways ? ELatticeGirderDirection.across : ELatticeGirderDirection.along;
             }
 
             LoadItemModel load = new LoadItemModel();
@@ -337,8 +337,8 @@ namespace BrariTor.Services
                 side.Side = ESide.Right;
                 side.SlabModel = slabModel;
                 side.LatticeGirderModel = latticeGirderModel.Clone();
-                side.LatticeGirderModel.LatticeGriderServiceability.LatticeGirderDirection = item.ShearLoadAcrossToLatticeGirderLengthways ? ELatticeGirderDirection.Transverse : ELatticeGirderDirection.Longitudinal;
-                side.LatticeGirderModel.LatticeGriderAgainstShear.LatticeGirderDirection = item.ShearLoadAcrossToLatticeGirderLengthways ? ELatticeGirderDirection.Transverse : ELatticeGirderDirection.Longitudinal;
+                side.LatticeGirderModel.LatticeGriderServiceability.LatticeGirderDirection = item.ShearLoadAcrossToLatticeGirderLengthways ? ELatticeGirderDirection.across : ELatticeGirderDirection.along;
+                side.LatticeGirderModel.LatticeGriderAgainstShear.LatticeGirderDirection = item.ShearLoadAcrossToLatticeGirderLengthways ? ELatticeGirderDirection.across : ELatticeGirderDirection.along;
             }
 
             LoadItemModel load = new LoadItemModel();
@@ -376,7 +376,7 @@ namespace BrariTor.Services
 
         private CalculationOnSide SetLoadsRightFatigueDesign(ILoadArea item, IPosition position, Calculation.Calculation calculation, SlabModel slabModel, LatticeGirderModel latticeGirderModel)
         {
-            if (!position.Slab.IsFatigue || position.Slab.FatigueLoadingCase == EFatigueLoadingCase.Static)
+            if (!position.Slab.IsFatigue || position.Slab.FatigueLoadingCase == EFatigueLoadingCase.None)
             {
                 return null;
             }
@@ -386,8 +386,8 @@ namespace BrariTor.Services
                 side.Side = ESide.Right;
                 side.SlabModel = slabModel;
                 side.LatticeGirderModel = latticeGirderModel.Clone();
-                side.LatticeGirderModel.LatticeGriderServiceability.LatticeGirderDirection = item.ShearLoadAcrossToLatticeGirderLengthways ? ELatticeGirderDirection.Transverse : ELatticeGirderDirection.Longitudinal;
-                side.LatticeGirderModel.LatticeGriderAgainstShear.LatticeGirderDirection = item.ShearLoadAcrossToLatticeGirderLengthways ? ELatticeGirderDirection.Transverse : ELatticeGirderDirection.Longitudinal;
+                side.LatticeGirderModel.LatticeGriderServiceability.LatticeGirderDirection = item.ShearLoadAcrossToLatticeGirderLengthways ? ELatticeGirderDirection.across : ELatticeGirderDirection.along;
+                side.LatticeGirderModel.LatticeGriderAgainstShear.LatticeGirderDirection = item.ShearLoadAcrossToLatticeGirderLengthways ? ELatticeGirderDirection.across : ELatticeGirderDirection.along;
             }
 
             LoadItemModel load = new LoadItemModel();

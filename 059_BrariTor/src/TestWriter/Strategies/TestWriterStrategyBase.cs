@@ -141,11 +141,11 @@ namespace BrariTor.TestWriter.Strategies
             // writes neither width, count nor spacing.
             switch (position.LatticeGirder.AssemblingGirderInput)
             {
-                case ELatticeGriderServiceabilityInputOption.Count:
+                case ELatticeGriderServiceabilityInputOption.SlabWidthAndGirderCount:
                     sb.AppendLine($"            position.LatticeGirder.SlabWidth[Linear.mm] = {position.LatticeGirder.SlabWidth[Linear.mm]};");
                     sb.AppendLine($"            position.LatticeGirder.AssemblingGirderCount = {position.LatticeGirder.AssemblingGirderCount};");
                     break;
-                case ELatticeGriderServiceabilityInputOption.Spacing:
+                case ELatticeGriderServiceabilityInputOption.GirderDistance:
                     // Infinity would be formatted as a culture symbol rather than a C# literal, so
                     // the named constant is emitted instead.
                     if (double.IsInfinity(position.LatticeGirder.AssemblingGirderDistance[Linear.mm]))

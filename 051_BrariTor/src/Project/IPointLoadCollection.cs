@@ -1,0 +1,11 @@
+using System;
+
+namespace BrariTor.Project
+{
+    /// <summary>
+    /// The point loads of a load area.
+    /// </summary>
+    public interface IPointLoadCollection : IElementCollection<IPointLoad>, ICloneable
+    {
+    }
+}

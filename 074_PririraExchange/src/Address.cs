@@ -1,0 +1,8 @@
+namespace Pririra
+{
+    public class Address
+    {
+        public string StreetAndNumber { get; set; }
+        public string PostalCodeAndCity { get; set; }
+    }
+}
