@@ -34,7 +34,7 @@ namespace BrariTor.Commands
 
         public override void Execute(IPosition parameter)
         {
-            var viewController = m_serviceProvider.GetService<IViewController>();
+            var viewController = m_serviceProvider.GetService<BrariTor.Services.IViewController>();
             var dataElementService = m_serviceProvider.GetService<BrariTor.Services.IDataElementService>();
 
             dataElementService.Root.CurrentComponentContains(parameter.Name);
