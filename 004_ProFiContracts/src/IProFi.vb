@@ -110,6 +110,8 @@ End Interface
 
     Default ReadOnly Property length(unit As MeasurementUnit(Of Linear)) As Double
 
+    Sub SetValues(ByVal xA As Double, ByVal yA As Double, ByVal xE As Double, ByVal yE As Double)
+
 End Interface
 
 ''' <summary>
@@ -162,6 +164,8 @@ End Interface
     <TypeConverter(GetType(ExpandableObjectConverter))> ReadOnly Property StartPoint As PointD
     <TypeConverter(GetType(ExpandableObjectConverter))> ReadOnly Property EndPoint As PointD
 
+    Sub SetValues(ByVal mX As Double, ByVal mY As Double, ByVal r As Double, ByVal startAngle As Double, ByVal endAngle As Double)
+
 End Interface
 
 Public Interface IPerimeterDimensions
@@ -189,6 +193,10 @@ Public Interface ISlab
 
     ReadOnly Property DmY As IMeasurementProperty(Of Linear)
 
+    Property SlabType As EnumDictionary.SlabTyp
+    Property IsMembraneEffect As Boolean
+    ReadOnly Property RhoProvider As IRho
+    Event PropertyChanged As PropertyChangedEventHandler
 
 End Interface
 
@@ -251,6 +259,12 @@ Public Interface IAddress
     ''' Nothing in the type enforces the three-element length, so check Length before indexing.
     ''' </summary>
     ReadOnly Property AddressArray As String() 'Array Noted 3 Strings' 
+    ReadOnly Property Name As String
+    ReadOnly Property Person As String
+    ReadOnly Property Street As String
+    ReadOnly Property PostalCode As String
+    ReadOnly Property Phone As String
+    ReadOnly Property Fax As String
 End Interface
 
 #End Region
@@ -259,8 +273,6 @@ End Interface
 
 Public Interface IPosition
     Inherits IBasePosition
-
-    Property Name As String
 
     ReadOnly Property Geometry As IGeometry
 
@@ -274,6 +286,9 @@ Public Interface IPosition
     ReadOnly Property Pririra As IPririra
 
     ReadOnly Property Common As ICommon
+
+    Property RailList As IRailList
+    Property Results As ICalculationResult
 
     ''' <summary>
     ''' This is an overload, not an override of Object.Equals. IPosition does not inherit
@@ -332,7 +347,7 @@ Public Interface IPrintingItem
 
     Property PrintOptions As IPrintOption
 
-    Sub Print(ByVal subject As EPrintSubject, ByVal position As IPosition, ByVal serviceContainer As IApplicationService)
+    Overloads Sub Print(ByVal subject As EPrintSubject, ByVal position As IPosition, ByVal serviceContainer As IApplicationService)
 
     Sub Preview(ByVal subject As EPrintSubject, ByVal position As IPosition, ByVal serviceContainer As IApplicationService)
 
@@ -342,6 +357,7 @@ Public Interface IPrintingItem
     ''' Returns the pages as images instead of sending them to a printer.
     ''' </summary>
     Function PrintEMF(ByVal subject As EPrintSubject, ByVal position As IPosition, ByVal serviceContainer As IApplicationService) As IList(Of Image)
+    Function GetPrintImages() As IList(Of Image)
 
 End Interface
 
@@ -350,17 +366,22 @@ Public Interface IPrintingService
     Inherits IMergedPrintingItem
 
 
-    Sub Print(ByVal subject As EPrintSubject)
+    Overloads Sub Print(ByVal subject As EPrintSubject)
 
 
     Sub PreView(ByVal subject As EPrintSubject)
+    Overloads Sub Print(ByVal subject As EPrintSubject, ByVal position As IPosition, ByVal serviceContainer As IApplicationService)
+    Sub PreView(ByVal subject As EPrintSubject, ByVal position As IPosition, ByVal serviceContainer As IApplicationService)
 
     Sub PageSettings()
 
 
     ReadOnly Property Options As IPrintOption
 
+    Sub PrintEmf(ByVal subject As EPrintSubject)
     Sub PrintEmf(ByVal subject As EPrintSubject, ByVal path As String, ByVal prefix As String)
+    Sub PrintJpg(ByVal subject As EPrintSubject)
+    Sub PrintGif(ByVal subject As EPrintSubject)
     Sub PrintImage(ByVal subject As EPrintSubject, ByVal path As String)
 
     ''' <summary>
@@ -452,3 +473,20 @@ Public Interface IAccessory
 
 End Interface
 End Namespace
+
+Public Interface IAccessorySpacer
+    Inherits Common.Types.Elements.Interfaces.IAccessory
+    ReadOnly Property Count As Integer
+    ReadOnly Property Marking As String
+End Interface
+
+Public Interface IAccessoryClampingBracket
+    Inherits Common.Types.Elements.Interfaces.IAccessory
+    ReadOnly Property Count As Integer
+    ReadOnly Property Marking As String
+End Interface
+
+Public Interface IAccessoryInfoText
+    Inherits Common.Types.Elements.Interfaces.IAccessory
+    ReadOnly Property Text As String
+End Interface

@@ -27,6 +27,7 @@ Imports SellaVia.Data
     ''' Clone is typed to return IRailList, so no cast is needed.
     ''' </summary>
     Function Clone() As IRailList
+    Function GetEnumeratorNonGeneric() As Collections.IEnumerator
 
     Sub Sort()
 

@@ -28,8 +28,16 @@ Imports SellaVia.Data
     ReadOnly Property RailType As StudRailType
 
     ''' <summary>
-    ''' The only member here for changing the rail's location.
+    ''' Moves the insert point to (x, y).
     ''' </summary>
     Sub MoveTo(ByVal x As Double, ByVal y As Double)
+
+    Sub MoveDrive(ByVal dx As Double, ByVal dy As Double, ByVal angle As Double)
+    Sub MoveDrive(ByVal dx As Double, ByVal dy As Double, ByVal angle As Double, ByVal pivot As SellaVia.Math.Vector2D)
+
+    Sub Create(ByVal xP As Double, ByVal yP As Double, ByVal results As ICalculationResultsHDB)
+    Sub Create(ByVal xP As Double, ByVal yP As Double, ByVal results As ICalculationResultsHDB, ByVal railType As StudRailType)
+    Sub Create(ByVal xP As Double, ByVal yP As Double, ByVal results As ICalculationResultsHDB, ByVal startDistance As Double)
+    Sub Create(ByVal xP As Double, ByVal yP As Double, ByVal results As ICalculationResultsHDB, ByVal startDistance As Double, ByVal railType As StudRailType)
 
 End Interface

@@ -21,4 +21,6 @@ Public Interface IStudRailElement
 
     Property Marking As String
 
+    Sub Create(ByVal xP As Double, ByVal yP As Double, ByVal studrailType As String, ByVal type As EnumDictionary.HDBArt)
+
 End Interface

@@ -8,6 +8,7 @@ Imports SellaVia.Math
 
     ReadOnly Property Name As String
     ReadOnly Property PositionList As List(Of IStudrailPosition)
+    Sub Clear()
 
     ''' <summary>
     ''' Takes only the distance, because the arrangement is this instance.

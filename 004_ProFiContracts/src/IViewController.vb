@@ -7,6 +7,8 @@ Imports SellaVia.Common
 Public Interface IViewController
     Inherits IService
     Inherits SellaVia.Common.IViewController
+    Inherits IDataElementService
+    Inherits IWorkPlace
 
 #Region "Event"
 
@@ -19,6 +21,8 @@ Public Interface IViewController
 
 
     ReadOnly Property IsDataWritingBack() As Boolean
+    ReadOnly Property AttachViews As List(Of IView)
+    ReadOnly Property DataHasChanged As Boolean
 
 
 #End Region
@@ -32,6 +36,13 @@ Public Interface IViewController
     Sub StartCalculation()
 
     Sub Clear()
+
+    Overloads Sub Add(ByVal element As SellaVia.Data.StructureElement, ByVal doSelect As Boolean, ByVal doCalculate As Boolean)
+    Sub ReplaceDataElement(ByVal oldElement As SellaVia.Data.StructureElement, ByVal newElement As SellaVia.Data.StructureElement)
+    Function Contains(ByVal element As SellaVia.Data.DataElement) As Boolean
+    Function GetCurrentComponentElement(ByVal element As SellaVia.Data.DataElement) As SellaVia.Data.StructureElement
+    Sub DataSelectedElementChanged(ByVal sender As Object, ByVal e As EventArgs)
+    Sub DataSelectedElementChanging(ByVal sender As Object, ByVal e As EventArgs)
 
 
     ''' <summary>

@@ -1,4 +1,4 @@
-using HDB.Contracts;
+using ProFi.Contracts;
 
 namespace Pririra.Contracts
 {

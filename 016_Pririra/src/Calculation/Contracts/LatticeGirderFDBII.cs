@@ -17,13 +17,13 @@ namespace Pririra.Calculation.Contracts
         public LatticeGirderFDBII(Vector2D basePoint, Vector2D direction, double length, double height, bool isIncludingDiagonals)
             : base(basePoint, direction, length, height, 50, isIncludingDiagonals)
         {
-            LatticeGirderType = ELatticeGirderType.FDBII;
+            LatticeGirderType = ELatticeGirderType.FDB;
         }
 
         public LatticeGirderFDBII(Vector2D basePoint, Vector2D direction, double length, double height, double upperLoopOfDiagonals, bool isIncludingDiagonals)
             : base(basePoint, direction, length, height, upperLoopOfDiagonals, isIncludingDiagonals)
         {
-            LatticeGirderType = ELatticeGirderType.FDBII;
+            LatticeGirderType = ELatticeGirderType.FDB;
         }
 
         #region ILatticeGirder Members

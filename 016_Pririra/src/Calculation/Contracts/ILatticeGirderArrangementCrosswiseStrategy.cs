@@ -1,0 +1,9 @@
+namespace Pririra.Calculation.Contracts
+{
+    /// <summary>
+    /// MEF contract type of the crosswise arrangement strategy.
+    /// </summary>
+    public interface ILatticeGirderArrangementCrosswiseStrategy : ILatticeGirderArrangementStrategy
+    {
+    }
+}
