@@ -9,7 +9,7 @@ Public MustInherit Class AbstractServiceProviderCommand(Of T)
 
 #Region "private data"
 
-    Private _Services As IServiceProvider
+    Private _Services As System.IServiceProvider
 
 #End Region 'private data
 
@@ -22,11 +22,11 @@ Public MustInherit Class AbstractServiceProviderCommand(Of T)
     ''' <summary>
     ''' Set from outside. Stays Nothing until assigned.
     ''' </summary>
-    Public Property Services() As IServiceProvider
+    Public Property Services() As System.IServiceProvider
         Get
             Return _Services
         End Get
-        Set(ByVal value As IServiceProvider)
+        Set(ByVal value As System.IServiceProvider)
             _Services = value
         End Set
     End Property

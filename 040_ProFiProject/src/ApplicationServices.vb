@@ -152,7 +152,7 @@ Public Class ApplicationServices
     ''' Liefert einen Service vom Type T.
     ''' </summary>
     <System.Diagnostics.DebuggerStepThrough>
-    Public Function GetService(Of T As {Class, ProFi.Contracts.IService})() As T Implements ProFi.Contracts.IService.GetService
+    Public Overloads Function GetService(Of T As {Class, ProFi.Contracts.IService})() As T Implements ProFi.Contracts.IApplicationService.GetService
 
         ' Returns the first match in list order: configured services first, then those found by
         ' the assembly scan.
@@ -170,7 +170,7 @@ Public Class ApplicationServices
     ''' Überladung von GetService(Of T)
     ''' </summary>
     <System.Diagnostics.DebuggerStepThrough>
-    Public Function GetService(Of T As {Class, ProFi.Contracts.IService, R}, R As {Class})() As R Implements ProFi.Contracts.IService.GetService
+    Public Overloads Function GetService(Of T As {Class, ProFi.Contracts.IService, R}, R As {Class})() As R Implements ProFi.Contracts.IApplicationService.GetService
         ' T is constrained to R, so a found service always casts. The result is Nothing only when
         ' no T is registered.
         Return TryCast(GetService(Of T)(), R)
@@ -200,7 +200,7 @@ Public Class ApplicationServices
 
 #Region "Service Handling"
 
-    Public Sub AddService(ByVal service As SellaVia.Common.IService)
+    Public Overloads Sub AddService(ByVal service As SellaVia.Common.IService)
         ' ProFi services go into the searchable list. Other services are stored in
         ' _ServiceContainer under their concrete type. A Nothing argument throws at GetType.
         If TypeOf (service) Is ProFi.Contracts.IService Then
@@ -257,7 +257,7 @@ Public Class ApplicationServices
         _ServiceContainer.RemoveService(serviceType, promote)
     End Sub
 
-    Public Overloads Function GetService(serviceType As Type) As Object Implements IServiceProvider.GetService
+    Public Overloads Function GetService(serviceType As Type) As Object Implements System.IServiceProvider.GetService
 
         For Each srv As ProFi.Contracts.IService In m_serviceContainer
             ' Matches the exact type or an implemented interface by full name, ignoring case. Only

@@ -53,8 +53,8 @@ Public Class SIA262DesignCode
         Concrete.Add(New Concrete("C50/60", 38700))
 
         SlabTypes.Clear()
-        SlabTypes.Add(EnumDictionary.SlabTyp.DVM)
-        SlabTypes.Add(EnumDictionary.SlabTyp.FD)
+        SlabTypes.Add(EnumDictionary.SlabTyp.SlabConsole)
+        SlabTypes.Add(EnumDictionary.SlabTyp.Slab)
 
         PlacingSituation.Clear()
         PlacingSituation.Add(EElementPlacing.UP)
@@ -85,9 +85,9 @@ Public Class SIA262DesignCode
 
         ElementTypes.Clear()
 
-        ElementTypes.Add(HDBArt.HDB_T1)
-        ElementTypes.Add(HDBArt.HDB_T3)
-        ElementTypes.Add(HDBArt.HDB_T7)
+        ElementTypes.Add(HDBArt.VOLLELEMENT)
+        ElementTypes.Add(HDBArt.BALKEN)
+        ElementTypes.Add(HDBArt.STEGELEMENT)
 
         Me.m_MainLinearUnit = Linear.mm
         Me.m_SlabLinearUnit = Linear.mm
@@ -191,8 +191,8 @@ Public Class SIA262Art03DesignCode
         Concrete.Add(New Concrete("C50/60", 38700))
 
         SlabTypes.Clear()
-        SlabTypes.Add(EnumDictionary.SlabTyp.DVM)
-        SlabTypes.Add(EnumDictionary.SlabTyp.FD)
+        SlabTypes.Add(EnumDictionary.SlabTyp.SlabConsole)
+        SlabTypes.Add(EnumDictionary.SlabTyp.Slab)
 
         SteelGradList.Clear()
 
@@ -221,9 +221,9 @@ Public Class SIA262Art03DesignCode
 
         ' The 0.3 variant adds HDB_T0 ahead of the element types offered by plain 2003.
         ElementTypes.Add(HDBArt.HDB_T0)
-        ElementTypes.Add(HDBArt.HDB_T1)
-        ElementTypes.Add(HDBArt.HDB_T3)
-        ElementTypes.Add(HDBArt.HDB_T7)
+        ElementTypes.Add(HDBArt.VOLLELEMENT)
+        ElementTypes.Add(HDBArt.BALKEN)
+        ElementTypes.Add(HDBArt.STEGELEMENT)
 
         Me.m_MainLinearUnit = Linear.mm
         Me.m_SlabLinearUnit = Linear.mm
@@ -309,10 +309,10 @@ Public Class SIA2622013DesignCode
         Concrete.Add(New Concrete("C50/60", 38700))
 
         SlabTypes.Clear()
-        SlabTypes.Add(EnumDictionary.SlabTyp.DVM)
-        SlabTypes.Add(EnumDictionary.SlabTyp.FD)
+        SlabTypes.Add(EnumDictionary.SlabTyp.SlabConsole)
+        SlabTypes.Add(EnumDictionary.SlabTyp.Slab)
         ' Stichzahl is offered only by the 2013 classes.
-        SlabTypes.Add(EnumDictionary.SlabTyp.Stichzahl)
+        SlabTypes.Add(EnumDictionary.SlabTyp.Composite)
 
         PlacingSituation.Clear()
         PlacingSituation.Add(EElementPlacing.UP)
@@ -344,9 +344,9 @@ Public Class SIA2622013DesignCode
 
         ElementTypes.Clear()
 
-        ElementTypes.Add(HDBArt.HDB_T1)
-        ElementTypes.Add(HDBArt.HDB_T3)
-        ElementTypes.Add(HDBArt.HDB_T7)
+        ElementTypes.Add(HDBArt.VOLLELEMENT)
+        ElementTypes.Add(HDBArt.BALKEN)
+        ElementTypes.Add(HDBArt.STEGELEMENT)
         Me.m_MainLinearUnit = Linear.mm
         Me.m_SlabLinearUnit = Linear.mm
         Me.m_AsSurfaceUnit = Surface.mm2
@@ -446,9 +446,9 @@ Public Class SIA2622013Art03DesignCode
         Concrete.Add(New Concrete("C50/60", 38700))
 
         SlabTypes.Clear()
-        SlabTypes.Add(EnumDictionary.SlabTyp.DVM)
-        SlabTypes.Add(EnumDictionary.SlabTyp.FD)
-        SlabTypes.Add(EnumDictionary.SlabTyp.Stichzahl)
+        SlabTypes.Add(EnumDictionary.SlabTyp.SlabConsole)
+        SlabTypes.Add(EnumDictionary.SlabTyp.Slab)
+        SlabTypes.Add(EnumDictionary.SlabTyp.Composite)
 
         SteelGradList.Clear()
         SteelGradList.Add(ESteelGrad.B500)
@@ -480,9 +480,9 @@ Public Class SIA2622013Art03DesignCode
         ElementTypes.Clear()
 
         ElementTypes.Add(HDBArt.HDB_T0)
-        ElementTypes.Add(HDBArt.HDB_T1)
-        ElementTypes.Add(HDBArt.HDB_T3)
-        ElementTypes.Add(HDBArt.HDB_T7)
+        ElementTypes.Add(HDBArt.VOLLELEMENT)
+        ElementTypes.Add(HDBArt.BALKEN)
+        ElementTypes.Add(HDBArt.STEGELEMENT)
         Me.m_MainLinearUnit = Linear.mm
         Me.m_SlabLinearUnit = Linear.mm
         Me.m_AsSurfaceUnit = Surface.mm2
@@ -567,8 +567,8 @@ Public Class BSDesignCode
         Concrete.Add(New Concrete("B55", 39000))
 
         SlabTypes.Clear()
-        SlabTypes.Add(EnumDictionary.SlabTyp.DVM)
-        SlabTypes.Add(EnumDictionary.SlabTyp.FD)
+        SlabTypes.Add(EnumDictionary.SlabTyp.SlabConsole)
+        SlabTypes.Add(EnumDictionary.SlabTyp.Slab)
 
         ' The list is left empty and no DefaultSteelGrade is set here.
         SteelGradList.Clear()

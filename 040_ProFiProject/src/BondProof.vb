@@ -175,6 +175,21 @@ Public Class BondProof : Implements IModel
             .ToString()
     End Function
     ''' <summary>
+    ''' Reads what GetXMLValues writes; a missing element keeps the current value. A LatticeBeam
+    ''' converted from an old file holds one girder's values directly, read into the
+    ''' serviceability girder.
+    ''' </summary>
+    Public Sub SetXMLValues(xmlNode As System.Xml.XmlNode) Implements SellaVia.Data.IDataXMLValues.SetXMLValues
+        If xmlNode Is Nothing Then Return
+        _ProofAccordanceDIN1045_1_2008 = SellaVia.XML.GetAttributes(xmlNode.SelectSingleNode("ProofAccordanceDIN1045_1_2008"), "value", _ProofAccordanceDIN1045_1_2008)
+        _BoundProofType = SellaVia.XML.ParseEnum(xmlNode, "BoundProofType", "value", _BoundProofType)
+        _DeductibleLoad.Value(Distributedload.N_mm2) = SellaVia.XML.GetAttributes(xmlNode.SelectSingleNode("DeductibleLoad"), "value", _DeductibleLoad.Value(Distributedload.N_mm2))
+        _IntermediaRailsAllow = SellaVia.XML.GetAttributes(xmlNode.SelectSingleNode("IntermediaRailsAllow"), "value", _IntermediaRailsAllow)
+        _LatticeGriderOrientation = SellaVia.XML.ParseEnum(xmlNode, "LatticeGriderOrientation", "value", _LatticeGriderOrientation)
+        DirectCast(_LatticeGriderServiceability, LatticeGrider).SetXMLValues(If(xmlNode.SelectSingleNode("LatticeGriderServiceability"), xmlNode))
+        DirectCast(_LatticeGriderAgainstShear, LatticeGrider).SetXMLValues(xmlNode.SelectSingleNode("LatticeGriderAgainstShear"))
+    End Sub
+    ''' <summary>
     ''' Setups count as equal when their XML text matches exactly. Nothing returns False; an
     ''' argument that does not implement IDataXMLValues makes DirectCast throw.
     ''' </summary>

@@ -16,7 +16,7 @@ Imports ProFi.Contracts
 <TypeConverter(GetType(ExpandableObjectConverter))>
 Public Class BondProofPririra
 	Inherits AbstractNotifyPropertyChanged
-	Implements IBondProofPririra
+	Implements IBondProofPririra, SellaVia.Data.IDataXMLValues
 
 	''' <summary>
 	''' These names serve both as change-notification names and as XML element names. Renaming
@@ -197,7 +197,7 @@ Public Class BondProofPririra
 	''' Both girders are written as child elements inside an element named after the runtime
 	''' type. SetXMLValues looks for exactly this layout.
 	''' </summary>
-	Public Function GetXMLValues() As String
+	Public Function GetXMLValues() As String Implements SellaVia.Data.IDataXMLValues.GetXMLValues
 		Dim sb As New StringBuilder()
 		sb.Append(String.Format("<{0}>", Me.GetType().Name))
 		' The spacing is written in mm and the load in N/mm2. SetXMLValues reads them back in
@@ -228,7 +228,7 @@ Public Class BondProofPririra
 	''' xmlNode is the parent of this object's element. If the parent or the element is absent,
 	''' the names in failFunc are added to m_missingProperties and no value changes.
 	''' </summary>
-	Public Sub SetXMLValues(ByVal xmlNode As XmlNode)
+	Public Sub SetXMLValues(ByVal xmlNode As XmlNode) Implements SellaVia.Data.IDataXMLValues.SetXMLValues
 		Dim failFunc = Sub()
 						   m_missingProperties.Add(m_assemblingGirderDistanceArgs.PropertyName)
 						   m_missingProperties.Add(m_deductibleLoadArgs.PropertyName)
@@ -312,7 +312,7 @@ End Class
 <TypeConverter(GetType(ExpandableObjectConverter))>
 Public Class FatigueDesign
 	Inherits AbstractNotifyPropertyChanged
-	Implements IFatigueDesign
+	Implements IFatigueDesign, SellaVia.Data.IDataXMLValues
 
 	''' <summary>
 	''' These names are taken from this class's own members and double as XML element names.
@@ -332,7 +332,7 @@ Public Class FatigueDesign
 	''' measurements whose values are not set here.
 	''' </summary>
 	Public Sub New()
-		Me.DesignCase = EFatigueLoadingCase.Two_point_bending
+		Me.DesignCase = EFatigueLoadingCase.Case2_2Directions
 		Me.Min = New MeasurementProperty(Of Pointload)(m_minArgs.PropertyName)
 		Me.Max = New MeasurementProperty(Of Pointload)(m_maxArgs.PropertyName)
 		Me.NumberOfLoadCycles = 1000000
@@ -419,7 +419,7 @@ Public Class FatigueDesign
 		End Set
 	End Property
 
-	Public Function GetXMLValues() As String
+	Public Function GetXMLValues() As String Implements SellaVia.Data.IDataXMLValues.GetXMLValues
 		Dim sb As New StringBuilder()
 		sb.Append(String.Format("<{0}>", Me.GetType().Name))
 		' The load case is stored as its enum member name. Renaming an enum member means
@@ -439,7 +439,7 @@ Public Class FatigueDesign
 	''' As in BondProofPririra, a missing element only records the four names in
 	''' m_missingProperties. Missing single entries fall back to the current values.
 	''' </summary>
-	Public Sub SetXMLValues(ByVal xmlNode As XmlNode)
+	Public Sub SetXMLValues(ByVal xmlNode As XmlNode) Implements SellaVia.Data.IDataXMLValues.SetXMLValues
 		Dim failFunc = Sub()
 						   m_missingProperties.Add(m_designCaseArgs.PropertyName)
 						   m_missingProperties.Add(m_minArgs.PropertyName)

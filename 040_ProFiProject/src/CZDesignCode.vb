@@ -59,8 +59,8 @@ Public Class CZDesignCode
 
 
         SlabTypes.Clear()
-        SlabTypes.Add(EnumDictionary.SlabTyp.NORMAL_LEICHT)
-        SlabTypes.Add(EnumDictionary.SlabTyp.MASSIV_LEICHT)
+        SlabTypes.Add(EnumDictionary.SlabTyp.Slab)
+        SlabTypes.Add(EnumDictionary.SlabTyp.SlabConsole)
 
         STeelDiameter.Clear()
         STeelDiameter.Add(Linear.Create(6, Linear.mm))
@@ -86,9 +86,9 @@ Public Class CZDesignCode
 
 
         ElementTypes.Clear()
-        ElementTypes.Add(EnumDictionary.HDBArt.Calleto_Plus)
-        ElementTypes.Add(EnumDictionary.HDBArt.KompopeNormal)
-        ElementTypes.Add(EnumDictionary.HDBArt.KompopeSchlitz)
+        ElementTypes.Add(EnumDictionary.HDBArt.VOLLELEMENT)
+        ElementTypes.Add(EnumDictionary.HDBArt.BALKEN)
+        ElementTypes.Add(EnumDictionary.HDBArt.STEGELEMENT)
 
         m_MainLinearUnit = SellaVia.Measurement.Linear.cm
         m_SlabLinearUnit = SellaVia.Measurement.Linear.mm

@@ -181,8 +181,8 @@ Public Class Common
 
             ' These two are read from the "value" attribute of child nodes and fall back to fixed
             ' defaults, so a missing node resets them instead of keeping the current value.
-            m_supportType = SellaVia.XML.ParseEnum(Of ESupportType)(xmlNode.SelectSingleNode("SupportType"), "value", ESupportType.Sliding)
-            m_shearReinforcementInputType = SellaVia.XML.ParseEnum(Of EShearReinforcementInputType)(xmlNode.SelectSingleNode("ShearReinforcementInputType"), "value", EShearReinforcementInputType.Minimal)
+            m_supportType = SellaVia.XML.ParseEnum(Of ESupportType)(xmlNode.SelectSingleNode("SupportType"), "value", ESupportType.EndSupport)
+            m_shearReinforcementInputType = SellaVia.XML.ParseEnum(Of EShearReinforcementInputType)(xmlNode.SelectSingleNode("ShearReinforcementInputType"), "value", EShearReinforcementInputType.Calculation)
 
         End If
     End Sub

@@ -45,9 +45,9 @@ Public Class DINDesignCode
         Me.Concrete.Add(New Concrete("B55", 39000.0R))
 
         Me.SlabTypes.Clear()
-        Me.SlabTypes.Add(EnumDictionary.SlabTyp.Beton)
-        Me.SlabTypes.Add(EnumDictionary.SlabTyp.Leichtbeton)
-        Me.SlabTypes.Add(EnumDictionary.SlabTyp.Porenbeton)
+        Me.SlabTypes.Add(EnumDictionary.SlabTyp.Slab)
+        Me.SlabTypes.Add(EnumDictionary.SlabTyp.SlabConsole)
+        Me.SlabTypes.Add(EnumDictionary.SlabTyp.Composite)
 
         Me.STeelDiameter.Clear()
         Me.STeelDiameter.Add(MeasurementBase(Of Linear, MeasurementUnit(Of Linear)).Create(6.0R, Linear.mm))
@@ -72,9 +72,9 @@ Public Class DINDesignCode
         m_SlabLiveLoadDefaultValues.Add(4.0R)
 
         Me.ElementTypes.Clear()
-        Me.ElementTypes.Add(EnumDictionary.HDBArt.Deckenfertigteil)
-        Me.ElementTypes.Add(EnumDictionary.HDBArt.Rippe)
-        Me.ElementTypes.Add(EnumDictionary.HDBArt.Binder)
+        Me.ElementTypes.Add(EnumDictionary.HDBArt.VOLLELEMENT)
+        Me.ElementTypes.Add(EnumDictionary.HDBArt.STEGELEMENT)
+        Me.ElementTypes.Add(EnumDictionary.HDBArt.BALKEN)
 
         ' Main lengths use cm and slab lengths use mm.
         m_MainLinearUnit = Linear.cm

@@ -44,9 +44,9 @@ Public Class EC2FRADesignCode
         MyBase.Concrete.Add(New Concrete("C45/55", 37500))
         MyBase.Concrete.Add(New Concrete("C50/60", 38700))
         MyBase.SlabTypes.Clear()
-        MyBase.SlabTypes.Add(SlabTyp.VoutesEnT)
-        MyBase.SlabTypes.Add(SlabTyp.EOtons)
-        MyBase.SlabTypes.Add(SlabTyp.EMonotons)
+        MyBase.SlabTypes.Add(SlabTyp.Slab)
+        MyBase.SlabTypes.Add(SlabTyp.SlabConsole)
+        MyBase.SlabTypes.Add(SlabTyp.Composite)
         MyBase.PlacingSituation.Clear()
         MyBase.PlacingSituation.Add(EElementPlacing.UP)
         MyBase.PlacingSituation.Add(EElementPlacing.DOWN)
@@ -68,9 +68,9 @@ Public Class EC2FRADesignCode
         ' ahead of 4.0.
         MyBase.m_SlabLiveLoadDefaultValues.Add(4.0)
         MyBase.ElementTypes.Clear()
-        MyBase.ElementTypes.Add(HDBArt.VH)
-        MyBase.ElementTypes.Add(HDBArt.FP)
-        MyBase.ElementTypes.Add(HDBArt.TP)
+        MyBase.ElementTypes.Add(HDBArt.BALKEN)
+        MyBase.ElementTypes.Add(HDBArt.VOLLELEMENT)
+        MyBase.ElementTypes.Add(HDBArt.STEGELEMENT)
         MyBase.m_MainLinearUnit = Linear.cm
         MyBase.m_SlabLinearUnit = Linear.mm
     End Sub
@@ -138,9 +138,9 @@ Public Class EC2DEDesignCode
         MyBase.Concrete.Add(New Concrete("C45/55", 37500))
         MyBase.Concrete.Add(New Concrete("C50/60", 38700))
         MyBase.SlabTypes.Clear()
-        MyBase.SlabTypes.Add(SlabTyp.VoutesEnT)
-        MyBase.SlabTypes.Add(SlabTyp.EOtons)
-        MyBase.SlabTypes.Add(SlabTyp.EMonotons)
+        MyBase.SlabTypes.Add(SlabTyp.Slab)
+        MyBase.SlabTypes.Add(SlabTyp.SlabConsole)
+        MyBase.SlabTypes.Add(SlabTyp.Composite)
         MyBase.PlacingSituation.Clear()
         MyBase.PlacingSituation.Add(EElementPlacing.UP)
         MyBase.PlacingSituation.Add(EElementPlacing.DOWN)
@@ -159,9 +159,9 @@ Public Class EC2DEDesignCode
 
         MyBase.m_SlabLiveLoadDefaultValues.Add(4.0)
         MyBase.ElementTypes.Clear()
-        MyBase.ElementTypes.Add(HDBArt.VH)
-        MyBase.ElementTypes.Add(HDBArt.FP)
-        MyBase.ElementTypes.Add(HDBArt.TP)
+        MyBase.ElementTypes.Add(HDBArt.BALKEN)
+        MyBase.ElementTypes.Add(HDBArt.VOLLELEMENT)
+        MyBase.ElementTypes.Add(HDBArt.STEGELEMENT)
         MyBase.m_MainLinearUnit = Linear.cm
         MyBase.m_SlabLinearUnit = Linear.mm
     End Sub
@@ -229,8 +229,8 @@ Public Class SWEDesignCode
         MyBase.Concrete.Add(New Concrete("C50/60", 38700))
         MyBase.SlabTypes.Clear()
         ' No EOtons slab type here. BEL and DIN10451DesignCode leave it out as well.
-        MyBase.SlabTypes.Add(SlabTyp.VoutesEnT)
-        MyBase.SlabTypes.Add(SlabTyp.EMonotons)
+        MyBase.SlabTypes.Add(SlabTyp.Slab)
+        MyBase.SlabTypes.Add(SlabTyp.Composite)
         MyBase.STeelDiameter.Clear()
         MyBase.STeelDiameter.Add(MeasurementBase(Of Linear, MeasurementUnit(Of Linear)).Create(6, Linear.mm))
         MyBase.STeelDiameter.Add(MeasurementBase(Of Linear, MeasurementUnit(Of Linear)).Create(8, Linear.mm))
@@ -258,9 +258,9 @@ Public Class SWEDesignCode
         MyBase.m_SlabLiveLoadDefaultValues.Add(2.0)
         MyBase.m_SlabLiveLoadDefaultValues.Add(4.0)
         MyBase.ElementTypes.Clear()
-        MyBase.ElementTypes.Add(HDBArt.VH)
-        MyBase.ElementTypes.Add(HDBArt.FP)
-        MyBase.ElementTypes.Add(HDBArt.TP)
+        MyBase.ElementTypes.Add(HDBArt.BALKEN)
+        MyBase.ElementTypes.Add(HDBArt.VOLLELEMENT)
+        MyBase.ElementTypes.Add(HDBArt.STEGELEMENT)
     End Sub
     Public Overrides Function GetLoadIncrease(geometryCase As Integer) As Double
         ' Returns 0 for every geometry case, including 101 and cases the other codes reject,
@@ -310,8 +310,8 @@ Public Class BELDesignCode
         MyBase.Concrete.Add(New Concrete("C50/60", 38700))
 
         MyBase.SlabTypes.Clear()
-        MyBase.SlabTypes.Add(SlabTyp.VoutesEnT)
-        MyBase.SlabTypes.Add(SlabTyp.EMonotons)
+        MyBase.SlabTypes.Add(SlabTyp.Slab)
+        MyBase.SlabTypes.Add(SlabTyp.Composite)
         MyBase.SteelGradList.Clear()
 
         MyBase.PlacingSituation.Clear()
@@ -332,9 +332,9 @@ Public Class BELDesignCode
         MyBase.m_SlabLiveLoadDefaultValues.Add(4.0)
 
         MyBase.ElementTypes.Clear()
-        MyBase.ElementTypes.Add(HDBArt.VH)
-        MyBase.ElementTypes.Add(HDBArt.FP)
-        MyBase.ElementTypes.Add(HDBArt.TP)
+        MyBase.ElementTypes.Add(HDBArt.BALKEN)
+        MyBase.ElementTypes.Add(HDBArt.VOLLELEMENT)
+        MyBase.ElementTypes.Add(HDBArt.STEGELEMENT)
 
         MyBase.m_MainLinearUnit = Linear.cm
         MyBase.m_SlabLinearUnit = Linear.mm
@@ -415,9 +415,9 @@ Public Class DIN10451HDBDesignCode
         MyBase.Concrete.Add(New Concrete("C50/60", 36800))
 
         MyBase.SlabTypes.Clear()
-        MyBase.SlabTypes.Add(SlabTyp.VoutesEnT)
-        MyBase.SlabTypes.Add(SlabTyp.EOtons)
-        MyBase.SlabTypes.Add(SlabTyp.EMonotons)
+        MyBase.SlabTypes.Add(SlabTyp.Slab)
+        MyBase.SlabTypes.Add(SlabTyp.SlabConsole)
+        MyBase.SlabTypes.Add(SlabTyp.Composite)
 
         MyBase.STeelDiameter.Clear()
         MyBase.STeelDiameter.Add(MeasurementBase(Of Linear, MeasurementUnit(Of Linear)).Create(6, Linear.mm))
@@ -439,9 +439,9 @@ Public Class DIN10451HDBDesignCode
         MyBase.m_SlabLiveLoadDefaultValues.Add(4.0)
 
         MyBase.ElementTypes.Clear()
-        MyBase.ElementTypes.Add(HDBArt.VH)
-        MyBase.ElementTypes.Add(HDBArt.FP)
-        MyBase.ElementTypes.Add(HDBArt.TP)
+        MyBase.ElementTypes.Add(HDBArt.BALKEN)
+        MyBase.ElementTypes.Add(HDBArt.VOLLELEMENT)
+        MyBase.ElementTypes.Add(HDBArt.STEGELEMENT)
 
 
         MyBase.m_MainLinearUnit = Linear.cm
@@ -517,8 +517,8 @@ Public Class DIN10451DesignCode
         MyBase.Concrete.Add(New Concrete("C50/60", 36800))
 
         MyBase.SlabTypes.Clear()
-        MyBase.SlabTypes.Add(SlabTyp.VoutesEnT)
-        MyBase.SlabTypes.Add(SlabTyp.EMonotons)
+        MyBase.SlabTypes.Add(SlabTyp.Slab)
+        MyBase.SlabTypes.Add(SlabTyp.Composite)
         MyBase.PlacingSituation.Clear()
         MyBase.PlacingSituation.Add(EElementPlacing.UP)
         MyBase.PlacingSituation.Add(EElementPlacing.DOWN)
@@ -537,9 +537,9 @@ Public Class DIN10451DesignCode
         MyBase.m_SlabLiveLoadDefaultValues.Add(4.0)
 
         MyBase.ElementTypes.Clear()
-        MyBase.ElementTypes.Add(HDBArt.VH)
-        MyBase.ElementTypes.Add(HDBArt.FP)
-        MyBase.ElementTypes.Add(HDBArt.TP)
+        MyBase.ElementTypes.Add(HDBArt.BALKEN)
+        MyBase.ElementTypes.Add(HDBArt.VOLLELEMENT)
+        MyBase.ElementTypes.Add(HDBArt.STEGELEMENT)
 
 
         MyBase.m_MainLinearUnit = Linear.cm

@@ -83,7 +83,7 @@ Public MustInherit Class DesignCode
                     _ListOfAnchorDiameters.Add(MeasurementBase(Of Linear, MeasurementUnit(Of Linear)).Create(16, Linear.mm))
                     _ListOfAnchorDiameters.Add(MeasurementBase(Of Linear, MeasurementUnit(Of Linear)).Create(18, Linear.mm))
                     _ListOfAnchorDiameters.Add(MeasurementBase(Of Linear, MeasurementUnit(Of Linear)).Create(20, Linear.mm))
-                    If Not slabTyp = ProFi.Contracts.EnumDictionary.SlabTyp.OpenwoodenFloor Then
+                    If Not slabTyp = ProFi.Contracts.EnumDictionary.SlabTyp.Composite Then
                         _ListOfAnchorDiameters.Add(MeasurementBase(Of Linear, MeasurementUnit(Of Linear)).Create(25, Linear.mm))
                     End If
             End Select
@@ -121,7 +121,7 @@ Public MustInherit Class DesignCode
         End Get
     End Property
 
-    Public ReadOnly Property Concrete As List(Of Project.Concrete) Implements ProFi.Contracts.IHDBDesignCode.Concrete
+    Public ReadOnly Property Concrete As List(Of Project.Concrete)
         Get
             Return _concrete
         End Get
@@ -132,7 +132,7 @@ Public MustInherit Class DesignCode
     ''' Exact, case-sensitive match on "C25/30", else the first entry, and Nothing when the list is
     ''' empty. Example: C20/25 and C25/30 give C25/30, while C30/37 and C35/45 give C30/37.
     ''' </summary>
-    Public Overridable ReadOnly Property DefaultConcrete As Project.Concrete Implements ProFi.Contracts.IHDBDesignCode.DefaultConcrete
+    Public Overridable ReadOnly Property DefaultConcrete As Project.Concrete
         Get
             If _concrete.Count > 0 Then
                 For i = 0 To _concrete.Count - 1
@@ -144,7 +144,7 @@ Public MustInherit Class DesignCode
             End If
         End Get
     End Property
-    Public ReadOnly Property PlacingSituation As List(Of EElementPlacing) Implements ProFi.Contracts.IHDBDesignCode.PlacingSituation
+    Public ReadOnly Property PlacingSituation As List(Of EElementPlacing)
         Get
             Return _placingSituation
         End Get
@@ -160,7 +160,7 @@ Public MustInherit Class DesignCode
     Private _STeelDiameter As New List(Of Linear)
     Private _placingSituation As New List(Of EElementPlacing)
     Private _SteelGradList As New List(Of ESteelGrad)
-    Private m_defaultSteelGrade As ESteelGrad 'No default value.
+    Private m_defaultSteelGrade As ESteelGrad? 'No default value.
 #End Region
 
 #Region "Units"

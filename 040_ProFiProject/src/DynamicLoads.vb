@@ -172,7 +172,7 @@ Public Class DynamicLoads
 
         ' If the service or the design code is missing, the increase keeps its previous value. It
         ' is written to the field, so no PropertyChanged is raised for it.
-        Dim desCodeService As IDesignCodeService = ApplicationServices.GetInstance().GetService(GetType(IDesignCodeService))
+        Dim desCodeService As Contracts.IDesignCodeService = ApplicationServices.GetInstance().GetService(GetType(Contracts.IDesignCodeService))
         If Not desCodeService Is Nothing Then
             Dim desCode As DesignCode = desCodeService(designCode)
             If (Not desCode Is Nothing) Then

@@ -4,7 +4,7 @@ Imports SellaVia
 ''' load-increase table as the other three classes in this file, so a change to shared data must
 ''' be repeated in each class.
 ''' </summary>
-<HDBDesignCode(True, HDBX.Objects.Enums.EProjectDesignCode.ETAD, True)>
+<HDBDesignCode(True, EHDBDesignCodeID.ETAD, True)>
 Public Class ETANORDesignCode
   Inherits DesignCode
 
@@ -71,10 +71,10 @@ Public Class ETANORDesignCode
 
 
     SlabTypes.Clear()
-    SlabTypes.Add(Contracts.EnumDictionary.SlabTyp.Standard)
-    SlabTypes.Add(Contracts.EnumDictionary.SlabTyp.Flat)
-    SlabTypes.Add(Contracts.EnumDictionary.SlabTyp.Line)
-    SlabTypes.Add(Contracts.EnumDictionary.SlabTyp.Pile)
+    SlabTypes.Add(Contracts.EnumDictionary.SlabTyp.Slab)
+    SlabTypes.Add(Contracts.EnumDictionary.SlabTyp.SlabConsole)
+    SlabTypes.Add(Contracts.EnumDictionary.SlabTyp.Composite)
+    SlabTypes.Add(Contracts.EnumDictionary.SlabTyp.SlabDampProof)
 
     PlacingSituation.Clear()
     PlacingSituation.Add(EElementPlacing.UP)
@@ -142,7 +142,7 @@ End Class
 ''' <summary>
 ''' Variant with NationalAnnex "EU", ContryID "D" and ContryCode 0.
 ''' </summary>
-<HDBDesignCode(True, HDBX.Objects.Enums.EProjectDesignCode.ETAD, True)>
+<HDBDesignCode(True, EHDBDesignCodeID.ETAD, True)>
 Public Class ETADesignCode
   Inherits DesignCode
 
@@ -207,10 +207,10 @@ Public Class ETADesignCode
     Concrete.Add(New Concrete("C50/60", 38700))
 
     SlabTypes.Clear()
-    SlabTypes.Add(Contracts.EnumDictionary.SlabTyp.Standard)
-    SlabTypes.Add(Contracts.EnumDictionary.SlabTyp.Flat)
-    SlabTypes.Add(Contracts.EnumDictionary.SlabTyp.Line)
-    SlabTypes.Add(Contracts.EnumDictionary.SlabTyp.Pile)
+    SlabTypes.Add(Contracts.EnumDictionary.SlabTyp.Slab)
+    SlabTypes.Add(Contracts.EnumDictionary.SlabTyp.SlabConsole)
+    SlabTypes.Add(Contracts.EnumDictionary.SlabTyp.Composite)
+    SlabTypes.Add(Contracts.EnumDictionary.SlabTyp.SlabDampProof)
 
     PlacingSituation.Clear()
     PlacingSituation.Add(EElementPlacing.UP)
@@ -275,7 +275,7 @@ End Class
 ''' <summary>
 ''' Variant with ContryID and NationalAnnex "A".
 ''' </summary>
-<HDBDesignCode(True, HDBX.Objects.Enums.EProjectDesignCode.ETAA, True)>
+<HDBDesignCode(True, EHDBDesignCodeID.ETAA, True)>
 Public Class ETAADesignCode
   Inherits DesignCode
 
@@ -339,10 +339,10 @@ Public Class ETAADesignCode
     Concrete.Add(New Concrete("C50/60", 38700))
 
     SlabTypes.Clear()
-    SlabTypes.Add(Contracts.EnumDictionary.SlabTyp.Standard)
-    SlabTypes.Add(Contracts.EnumDictionary.SlabTyp.Flat)
-    SlabTypes.Add(Contracts.EnumDictionary.SlabTyp.Line)
-    SlabTypes.Add(Contracts.EnumDictionary.SlabTyp.Pile)
+    SlabTypes.Add(Contracts.EnumDictionary.SlabTyp.Slab)
+    SlabTypes.Add(Contracts.EnumDictionary.SlabTyp.SlabConsole)
+    SlabTypes.Add(Contracts.EnumDictionary.SlabTyp.Composite)
+    SlabTypes.Add(Contracts.EnumDictionary.SlabTyp.SlabDampProof)
 
     PlacingSituation.Clear()
     PlacingSituation.Add(EElementPlacing.UP)
@@ -407,7 +407,7 @@ End Class
 ''' Variant with ContryID and NationalAnnex "SWE". It takes the C-grade concrete list of
 ''' ETADesignCode and the bar diameters of ETANORDesignCode.
 ''' </summary>
-<HDBDesignCode(True, HDBX.Objects.Enums.EProjectDesignCode.ETASWE, True)>
+<HDBDesignCode(True, EHDBDesignCodeID.ETASWE, True)>
 Public Class ETASWEDesignCode
   Inherits DesignCode
 
@@ -472,10 +472,10 @@ Public Class ETASWEDesignCode
     Concrete.Add(New Concrete("C50/60", 38700))
 
     SlabTypes.Clear()
-    SlabTypes.Add(Contracts.EnumDictionary.SlabTyp.Standard)
-    SlabTypes.Add(Contracts.EnumDictionary.SlabTyp.Flat)
-    SlabTypes.Add(Contracts.EnumDictionary.SlabTyp.Line)
-    SlabTypes.Add(Contracts.EnumDictionary.SlabTyp.Pile)
+    SlabTypes.Add(Contracts.EnumDictionary.SlabTyp.Slab)
+    SlabTypes.Add(Contracts.EnumDictionary.SlabTyp.SlabConsole)
+    SlabTypes.Add(Contracts.EnumDictionary.SlabTyp.Composite)
+    SlabTypes.Add(Contracts.EnumDictionary.SlabTyp.SlabDampProof)
 
     PlacingSituation.Clear()
     PlacingSituation.Add(EElementPlacing.UP)

@@ -42,17 +42,17 @@ Public Class ETAOption
 
     ' Writes a single entry named after the property. SetXMLValues reads it back by that same
     ' name.
-    SavingString &= ValueString(NameOf(Me.IsSoilPressureIterative), Me.IsSoilPressureIterative.ToString)
+    SavingString &= XML.ValueString(NameOf(Me.IsSoilPressureIterative), Me.IsSoilPressureIterative.ToString)
 
     Return SavingString
   End Function
 
-  Public Sub SetXMLValues(xmlNode As Xml.XmlNode) Implements IBaseOption.SetXMLValues
+  Public Sub SetXMLValues(xmlNode As System.Xml.XmlNode) Implements IBaseOption.SetXMLValues
     ' A missing node, or a missing Current child, leaves the value as it was.
     If xmlNode Is Nothing Then Return
     xmlNode = xmlNode.SelectSingleNode("Current")
     If xmlNode Is Nothing Then Return
-    Me.IsSoilPressureIterative = GetAttributes(xmlNode.SelectSingleNode(NameOf(Me.IsSoilPressureIterative)), "value", Me.IsSoilPressureIterative)
+    Me.IsSoilPressureIterative = XML.GetAttributes(xmlNode.SelectSingleNode(NameOf(Me.IsSoilPressureIterative)), "value", Me.IsSoilPressureIterative)
 
   End Sub
 

@@ -142,14 +142,21 @@ Friend Class FocusService : Implements ProFi.Contracts.IFocusService
                     ' so other handlers of the unit change run first. The lambda reads m_obj and
                     ' m_FocusedElement when it runs, not when it is queued. An UnFocus in between
                     ' therefore sends an empty name and Nothing.
-                    System.Windows.Application.Current.Dispatcher.BeginInvoke(
-                    New Action(Sub()
-                                   Call fireGotFocusEvent(m_obj, m_FocusedElement)
-                               End Sub))
+                    Call refireGotFocusLater()
                 End If
 
         End Select
 
+    End Sub
+
+    ''' <summary>
+    ''' Apart from OnPropertyChanged, so that only this needs WPF's dispatcher.
+    ''' </summary>
+    Private Sub refireGotFocusLater()
+        System.Windows.Application.Current.Dispatcher.BeginInvoke(
+        New Action(Sub()
+                       Call fireGotFocusEvent(m_obj, m_FocusedElement)
+                   End Sub))
     End Sub
 
     Private Sub fireGotFocusEvent(obj As Object, propertyName As String)

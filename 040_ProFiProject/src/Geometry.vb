@@ -100,7 +100,7 @@ Imports System.Text
     ''' <value>A list of all openings. Items are sorted by their index.</value>
     ''' <returns>A list of all openings. Items are sorted by their index.</returns>
     ''' <remarks>Exists as property to provide legacy versions of the system.</remarks>
-    Public ReadOnly Property OpeningsList As Project.OpeningList Implements IGeometry.OpeningsList
+    Public ReadOnly Property OpeningsList As Project.OpeningList
         Get
             Return _openingsList
 
@@ -112,7 +112,7 @@ Imports System.Text
     ''' </summary>
     ''' <value>Die einzelne Stütze.</value>
     ''' <returns>Die einzelne Stütze.</returns>
-    Public ReadOnly Property Column As Project.Column Implements IGeometry.Column
+    Public ReadOnly Property Column As Project.Column
         Get
             Return _column
 
@@ -124,10 +124,22 @@ Imports System.Text
     ''' </summary>
     ''' <value>Die einzelne Decke</value>
     ''' <returns>Die einzelne Decke</returns>
-    Public ReadOnly Property Slab As Project.Slab Implements IGeometry.Slab, IBaseGeometry.Slab
+    Public ReadOnly Property Slab As Project.Slab
         Get
             Return _slab
 
+        End Get
+    End Property
+
+    Private ReadOnly Property ContractSlab As ISlab Implements IGeometry.Slab
+        Get
+            Return _slab
+        End Get
+    End Property
+
+    Private ReadOnly Property BaseSlab As IBaseSlab Implements IBaseGeometry.Slab
+        Get
+            Return _slab
         End Get
     End Property
 
@@ -191,7 +203,7 @@ Imports System.Text
     ''' strings, and openings must appear in the same order. Nothing returns False.
     ''' </summary>
     Public Overloads Function Equals(geometry As IGeometry) As Boolean Implements IGeometry.Equals
-        If Not geometry Is Nothing AndAlso String.Equals(GetXMLValues, geometry.GetXMLValues) Then
+        If Not geometry Is Nothing AndAlso String.Equals(GetXMLValues, DirectCast(geometry, IDataXMLValues).GetXMLValues) Then
             Return True
         Else
             Return False

@@ -1,5 +1,4 @@
 Imports SellaVia
-Imports SellaVia.Common
 Imports SellaVia.Measurement
 Imports ProFi.Contracts
 
@@ -9,7 +8,7 @@ Public Class HDBDesignCode
     Implements IDesignCodeService
 
 
-    Public Event DesignCodeChanged As DesignCodeChangedHandler
+    Public Event DesignCodeChanged As DesignCodeChangedHandler Implements IDesignCodeService.DesignCodeChanged
     Private mAvailableCodes As New List(Of IDesignCode)
     Private mCode As IDesignCode = Nothing
     Private mSettingCode As String

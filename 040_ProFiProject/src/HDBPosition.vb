@@ -13,7 +13,7 @@ Imports Pririra.Contracts
 <TypeConverter(GetType(ExpandableObjectConverter))>
 Public Class HDBPosition
     Inherits SellaVia.Data.StructurePosition
-    Implements ProFi.Contracts.IPosition, ProFi.Contracts.HDBS.IPositionHDBS, System.Runtime.Serialization.ISerializable, SellaVia.Data.IDataXMLValues
+    Implements ProFi.Contracts.IPosition, ProFi.Contracts.HDBS.IPositionHDBS, System.Runtime.Serialization.ISerializable, SellaVia.Data.IDataXMLValues, INotifyPropertyChanged
 
 #Region "Private Fields"
 
@@ -33,6 +33,7 @@ Public Class HDBPosition
     Private _CAD As CAD
     Private _Common As Common
     Private m_ReinforcementGridOptions As ProFi.Contracts.IReinforcementGridOptions
+    Private m_options As OptionProvider
     ''' <summary>
     ''' Results are not stored. After deserialization Results is Nothing while Status may still be
     ''' restored as CalculationFinished or Error.
@@ -648,11 +649,11 @@ Public Class HDBPosition
     ''' The swap happens only when the old and new values differ by Object.Equals. The handler moves
     ''' from the old instance to the new one, and the event carries the bare property name.
     ''' </summary>
-    Protected Sub ChangePropertyChangeAttachment(Of T As INotifyPropertyChanged)(ByRef source As T, newValue As T, propertyName As String, eventHandler As PropertyChangedEventHandler)
+    Protected Sub ChangePropertyChangeAttachment(Of T)(ByRef source As T, newValue As T, propertyName As String, eventHandler As PropertyChangedEventHandler)
         If Not Object.Equals(source, newValue) Then
-            If source IsNot Nothing Then RemoveHandler source.PropertyChanged, eventHandler
+            If source IsNot Nothing Then RemoveHandler DirectCast(source, INotifyPropertyChanged).PropertyChanged, eventHandler
             source = newValue
-            If source IsNot Nothing Then AddHandler source.PropertyChanged, eventHandler
+            If source IsNot Nothing Then AddHandler DirectCast(source, INotifyPropertyChanged).PropertyChanged, eventHandler
             firePropertyChangedEvent(propertyName)
         End If
     End Sub

@@ -9,7 +9,7 @@ Imports SellaVia.XML
 ''' </summary>
 <Serializable>
 <TypeConverter(GetType(ExpandableObjectConverter))>
-Public Class LatticeGirderProperties : Inherits AbstractNotifyPropertyChanged : Implements ILatticeGirderProperties
+Public Class LatticeGirderProperties : Inherits AbstractNotifyPropertyChanged : Implements ILatticeGirderProperties, SellaVia.Data.IDataXMLValues
 
     ''' <summary>
     ''' Contains the PropertyChangedEventArgs to be used for PropertyChangedEvent of Property <see cref="Type"/>.
@@ -40,7 +40,7 @@ Public Class LatticeGirderProperties : Inherits AbstractNotifyPropertyChanged : 
     ''' <summary>
     ''' The contained <see cref="ELatticeGirderType"/>.
     ''' </summary>
-    Private m_type As ELatticeGirderType = ELatticeGirderType._11L_75
+    Private m_type As ELatticeGirderType = ELatticeGirderType.E
 
     ''' <summary>
     ''' The contained height MeasurementProperty.
@@ -239,7 +239,7 @@ Public Class LatticeGirderProperties : Inherits AbstractNotifyPropertyChanged : 
     ''' Creates a string with the XML contained values.
     ''' </summary>
     ''' <returns>A string containing the XML representation.</returns>
-    Public Function GetXMLValues() As String Implements IXML.GetXMLValues
+    Public Function GetXMLValues() As String Implements SellaVia.Data.IDataXMLValues.GetXMLValues
         Dim builder As New Text.StringBuilder
         ' The element is named after the runtime type. SetXMLValues looks up the same name, so
         ' output from one type is only read back by that type.
@@ -260,7 +260,7 @@ Public Class LatticeGirderProperties : Inherits AbstractNotifyPropertyChanged : 
     ''' Reads the XML values and applies the contained values to this <see cref="LatticeGirderProperties"/>.
     ''' </summary>
     ''' <param name="xmlNode">The node which contains the values.</param>
-    Public Sub SetXMLValues(xmlNode As System.Xml.XmlNode) Implements IXML.SetXMLValues
+    Public Sub SetXMLValues(xmlNode As System.Xml.XmlNode) Implements SellaVia.Data.IDataXMLValues.SetXMLValues
 
         ' Used when the whole element is absent, to record every property as missing in one step.
         Dim CreateMissingStack = Sub()

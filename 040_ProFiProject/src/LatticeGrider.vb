@@ -111,7 +111,7 @@ Public Class LatticeGrider
 #Region "NotifyPropertyChanged"
 
     ''' <summary> Erzeugt ein PropertyChanged Event. </summary>
-    Public Event PropertyChanged As PropertyChangedEventHandler
+    Public Event PropertyChanged As PropertyChangedEventHandler Implements INotifyPropertyChanged.PropertyChanged
     ''' <summary>
     ''' Event names carry the class name as a prefix, so a change to Alfa is reported as
     ''' "LatticeGrider.Alfa". Listeners that compare against the bare property name will not
@@ -358,7 +358,7 @@ Public Class LatticeGrider
         If _InputInclinationDiagonalBar <> Contracts.EInputInclinationDiagonalBar.InputInclination Then
             ' Math.Round without a MidpointRounding argument rounds halves to even, so 90.5 mm
             ' becomes 90 mm and 91.5 mm becomes 92 mm.
-            Dim _rHeight As Integer = CInt(Math.Round(Me.Height(Linear.mm), 0))
+            Dim _rHeight As Integer = CInt(System.Math.Round(Me.Height(Linear.mm), 0))
             Select Case _LatticeGriderType
                 Case Contracts.ELatticeGriderType.KT
                     If InclinationDiagonalBar_KT.ContainsKey(_rHeight) = True Then
@@ -389,11 +389,11 @@ Public Class LatticeGrider
                 ' Writes the field directly rather than through the Height setter. No Height
                 ' event is raised, and RefreshAlfa is not triggered again.
                 _Height.Value(Linear.mm) = (From n In InclinationDiagonalBar_KT
-                                            Order By Math.Abs(n.Value - Me.Alfa(Degree.DEG))
+                                            Order By System.Math.Abs(n.Value - Me.Alfa(Degree.DEG))
                                             Select n).First().Key
             Case Contracts.ELatticeGriderType.KTS
                 _Height.Value(Linear.mm) = (From n In InclinationDiagonalBar_KTS
-                                            Order By Math.Abs(n.Value - Me.Alfa(Degree.DEG))
+                                            Order By System.Math.Abs(n.Value - Me.Alfa(Degree.DEG))
                                             Select n).First().Key
         End Select
 

@@ -57,7 +57,7 @@ Public Class LoadFileCommand
         '
         ' reset change status
         '
-        Dim service = Services.GetService(Of IDataElementService)()
+        Dim service = Services.GetService(Of Contracts.IDataElementService)()
         ' Freshly loaded data must not count as modified.
         If (Not Object.ReferenceEquals(service, Nothing)) Then service.Root.Changed = False
         '
@@ -77,9 +77,9 @@ Public Class LoadFileCommand
         Input.Mouse.OverrideCursor = Cursors.Wait
         Try
             Dim serviceProvider = Me.Services
-            Dim dataElementService = serviceProvider.GetService(Of IDataElementService)
+            Dim dataElementService = serviceProvider.GetService(Of Contracts.IDataElementService)
             Dim data = dataElementService.Root
-            Dim controller = serviceProvider.GetService(Of IViewController)
+            Dim controller = serviceProvider.GetService(Of Contracts.IViewController)
             Dim model = controller.Model
             ' The controller is cleared, disabled and detached from its model while the data
             ' loads. The previous model is restored afterwards only if loading set no new one.

@@ -60,13 +60,13 @@ Public Class Loads
 #End Region
 
 #Region "Properties"
-    Public ReadOnly Property DynamicLoad() As DynamicLoads Implements ILoads.DynamicLoads
+    Public ReadOnly Property DynamicLoad() As DynamicLoads
         Get
             Return Me._dynamicLoad
         End Get
     End Property
 
-    Public ReadOnly Property StaticLoad() As StaticLoad Implements ILoads.StaticLoad
+    Public ReadOnly Property StaticLoad() As StaticLoad
         Get
             Return Me._staticLoad
         End Get
@@ -104,9 +104,9 @@ Public Class Loads
     ''' Equality is by serialized XML text, so the static and dynamic values must format
     ''' identically. _Common is not compared, and a Nothing argument gives False.
     ''' </summary>
-    Public Overloads Function Equals(ByVal loads As ILoads) As Boolean Implements IDataXMLValues.Equals
+    Public Overloads Function Equals(ByVal loads As ILoads) As Boolean
         If Not loads Is Nothing Then
-            Return String.Equals(Me.GetXMLValues, loads.GetXMLValues)
+            Return String.Equals(Me.GetXMLValues, DirectCast(loads, IDataXMLValues).GetXMLValues)
         End If
         Return False
     End Function

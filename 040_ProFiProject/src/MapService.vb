@@ -14,7 +14,7 @@ Imports System.Xml
 ''' This service keeps each calc and material option's XML, keyed by type, across a design code or
 ''' unit change and writes it back afterwards, so the option values survive.
 ''' </summary>
-Public Class MapService : Implements IMapService
+Public Class MapService : Implements IMapService, IView
 
 #Region " Constructor "
     
@@ -72,7 +72,7 @@ Public Class MapService : Implements IMapService
 
 #Region " Model / Service Calls "
 
-    Public Sub ModelPropertyChanged(sender As Object, e As PropertyChangedEventArgs)
+    Public Sub ModelPropertyChanged(sender As Object, e As PropertyChangedEventArgs) Implements IView.ModelPropertyChanged
 
         Select Case e.PropertyName
             Case "IModel"
@@ -111,7 +111,7 @@ Public Class MapService : Implements IMapService
 
                 Dim MaterialOptions = .Geometry.Slab.MaterialOptions
                 If MaterialOptions IsNot Nothing Then
-                    For Each m In MaterialOptions.MaterialOptions
+                    For Each m As IDataXMLValues In MaterialOptions.MaterialOptions
                         Dim xmlString = m.GetXMLValues
                         Dim typ = m.GetType
 

@@ -27,7 +27,7 @@ Public Class MeasurementProperty(Of MeasurementType As {New, MeasurementBase})
     ''' </summary>
     Public Sub New(propertyName As String)
         Me.m_propertyName = propertyName
-        Me.m_value = Activator.CreateInstance(Of MeasurementType)()
+        Me.m_value = CObj(Activator.CreateInstance(Of MeasurementType)())
     End Sub
 
 #End Region 'Constructors
@@ -55,7 +55,7 @@ Public Class MeasurementProperty(Of MeasurementType As {New, MeasurementBase})
 
 #Region "Methods"
 
-    Public Property Value(unit As MeasurementUnit(Of MeasurementType)) As Double Implements IMeasurementProperty(Of MeasurementType).Value
+    Default Public Property Value(unit As MeasurementUnit(Of MeasurementType)) As Double Implements IMeasurementProperty(Of MeasurementType).Value
         <DebuggerStepThrough>
         Get
             Return Me.m_value.Value(unit)

@@ -49,8 +49,8 @@ Public Class NLDesignCode
         Concrete.Add(New Concrete("B65", 38500))
 
         SlabTypes.Clear()
-        SlabTypes.Add(EnumDictionary.SlabTyp.NORMAL_LEICHT)
-        SlabTypes.Add(EnumDictionary.SlabTyp.MASSIV_LEICHT)
+        SlabTypes.Add(EnumDictionary.SlabTyp.Slab)
+        SlabTypes.Add(EnumDictionary.SlabTyp.SlabConsole)
 
         PlacingSituation.Clear()
         PlacingSituation.Add(EElementPlacing.UP)
@@ -76,9 +76,9 @@ Public Class NLDesignCode
         m_SlabLiveLoadDefaultValues.Add(2.5)
 
         ElementTypes.Clear()
-        ElementTypes.Add(EnumDictionary.HDBArt.Calleto_Plus)
-        ElementTypes.Add(EnumDictionary.HDBArt.KompopeNormal)
-        ElementTypes.Add(EnumDictionary.HDBArt.KompopeSchlitz)
+        ElementTypes.Add(EnumDictionary.HDBArt.VOLLELEMENT)
+        ElementTypes.Add(EnumDictionary.HDBArt.BALKEN)
+        ElementTypes.Add(EnumDictionary.HDBArt.STEGELEMENT)
 
         m_MainLinearUnit = SellaVia.Measurement.Linear.cm
         m_SlabLinearUnit = SellaVia.Measurement.Linear.mm

@@ -45,15 +45,15 @@ Public Class NotifyPropertyChanged
     ''' replaced child stops forwarding. Old or new may be Nothing. If the two are Equal,
     ''' nothing is re-attached and no event is raised.
     ''' </summary>
-    Protected Sub ChangePropertyChangeAttachment(Of T As System.ComponentModel.INotifyPropertyChanged)(ByRef source As T, ByVal newValue As T, ByVal propertyName As String, ByVal eventHandler As System.ComponentModel.PropertyChangedEventHandler)
+    Protected Sub ChangePropertyChangeAttachment(Of T)(ByRef source As T, ByVal newValue As T, ByVal propertyName As String, ByVal eventHandler As System.ComponentModel.PropertyChangedEventHandler)
         If Not Object.Equals(source, newValue) Then
             Dim oldValue As T = source
             If source IsNot Nothing Then
-                RemoveHandler source.PropertyChanged, eventHandler
+                RemoveHandler DirectCast(source, System.ComponentModel.INotifyPropertyChanged).PropertyChanged, eventHandler
             End If
             source = newValue
             If source IsNot Nothing Then
-                AddHandler source.PropertyChanged, eventHandler
+                AddHandler DirectCast(source, System.ComponentModel.INotifyPropertyChanged).PropertyChanged, eventHandler
             End If
             Me.firePropertyChanged(Of T)(propertyName, oldValue, newValue)
         End If

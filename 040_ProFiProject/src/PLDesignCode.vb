@@ -56,8 +56,8 @@ Public Class PLDesignCode
         Concrete.Add(New Concrete("B50", 35000))
         Concrete.Add(New Concrete("B55", 36000))
         SlabTypes.Clear()
-        SlabTypes.Add(EnumDictionary.SlabTyp.NORMAL_LEICHT)
-        SlabTypes.Add(EnumDictionary.SlabTyp.MASSIV_LEICHT)
+        SlabTypes.Add(EnumDictionary.SlabTyp.Slab)
+        SlabTypes.Add(EnumDictionary.SlabTyp.SlabConsole)
 
         PlacingSituation.Clear()
         PlacingSituation.Add(EElementPlacing.UP)
@@ -85,8 +85,8 @@ Public Class PLDesignCode
 
         ' Calleto_Plus is not offered here. Every other code except SIA 162 offers it.
         ElementTypes.Clear()
-        ElementTypes.Add(EnumDictionary.HDBArt.KompopeNormal)
-        ElementTypes.Add(EnumDictionary.HDBArt.KompopeSchlitz)
+        ElementTypes.Add(EnumDictionary.HDBArt.BALKEN)
+        ElementTypes.Add(EnumDictionary.HDBArt.STEGELEMENT)
 
         m_MainLinearUnit = SellaVia.Measurement.Linear.cm
         m_SlabLinearUnit = SellaVia.Measurement.Linear.mm

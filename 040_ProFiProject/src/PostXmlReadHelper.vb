@@ -44,9 +44,9 @@ Module PostXmlReadHelper
     ''' </summary>
     Private Sub SetValuesFromHdb(ByVal properties As ILatticeGirderProperties, ByVal position As HDBPosition, ByVal latticeGrider As ILatticeGrider)
         Select Case latticeGrider.LatticeGriderType
-            Case ELatticeGriderType.E
+            Case ELatticeGriderType.KT
                 properties.Type = ELatticeGirderType.E
-            Case ELatticeGriderType.Q
+            Case ELatticeGriderType.KTS
                 properties.Type = ELatticeGirderType.EQ
         End Select
 

@@ -17,7 +17,7 @@ Public Class Pririra
     Inherits AMissingPropertyBase
     Implements INotifyPropertyChanged
     Implements IPririra
-    Implements IModel
+    Implements IModel, IDataXMLValues
 
 #Region "Fields"
     ''' <summary>
@@ -47,7 +47,7 @@ Public Class Pririra
 
     Private m_VerificationOfShear As Boolean = True
 
-    Private m_SurfaceRoughness As Global.Pririra.Contracts.ESurfaceRoughness = Global.Pririra.Contracts.ESurfaceRoughness.Gering
+    Private m_SurfaceRoughness As Global.Pririra.Contracts.ESurfaceRoughness = Global.Pririra.Contracts.ESurfaceRoughness.smooth
 
     Private m_JointHorizontalAlignment As EJointHorizontalAlignment = Nothing
     Private m_JointVerticalAlignment As EJointVerticalAlignment = Nothing
@@ -64,7 +64,7 @@ Public Class Pririra
     ''' </summary>
     Private Shared ReadOnly m_bondProofArgs As PropertyChangedEventArgs = EventExtensions.CreatePropertyChangedArgs(Of Pririra)(Function(o) o.BondProof)
 
-    Private m_upperLoopOfDiagonalsInputOption As Global.Pririra.Contracts.UpperLoopOfDiagonalsInputOption = Global.Pririra.Contracts.UpperLoopOfDiagonalsInputOption.Automatic
+    Private m_upperLoopOfDiagonalsInputOption As Global.Pririra.Contracts.UpperLoopOfDiagonalsInputOption = Global.Pririra.Contracts.UpperLoopOfDiagonalsInputOption.Default
 
     Private m_arrangeFdbIIConstructively As Boolean
     Private Shared ReadOnly m_arrangeFdbIIConstructivelyArgs As PropertyChangedEventArgs = EventExtensions.CreatePropertyChangedArgs(Of Pririra)(Function(o) o.ArrangeFdbIIConstructively)
@@ -166,10 +166,10 @@ Public Class Pririra
             AddHandler m_minLatticeGirderLength.PropertyChanged, AddressOf OnMeasurementPropertyChanged
         End If
         If Not Object.ReferenceEquals(m_bondProof, Nothing) Then
-            AddHandler m_bondProof.PropertyChanged, AddressOf OnBondProofPropertyChanged
+            AddHandler DirectCast(m_bondProof, INotifyPropertyChanged).PropertyChanged, AddressOf OnBondProofPropertyChanged
         End If
         If Not Object.ReferenceEquals(m_fatigueDesign, Nothing) Then
-            AddHandler m_fatigueDesign.PropertyChanged, AddressOf OnFatigueDesignPropertyChanged
+            AddHandler DirectCast(m_fatigueDesign, INotifyPropertyChanged).PropertyChanged, AddressOf OnFatigueDesignPropertyChanged
         End If
         If Not Object.ReferenceEquals(m_JointWidth, Nothing) Then
             AddHandler m_JointWidth.PropertyChanged, AddressOf OnMeasurementPropertyChanged
@@ -381,7 +381,7 @@ Public Class Pririra
             End If
         End Set
     End Property
-    Public Property SurfaceRoughness As Global.Pririra.Contracts.ESurfaceRoughness Implements IPririra.SurfaceRoughness
+    Public Property SurfaceRoughness As Global.Pririra.Contracts.ESurfaceRoughness
         Get
             Return Me.m_SurfaceRoughness
         End Get
@@ -708,7 +708,7 @@ Public Class Pririra
         ' Absent enums and booleans fall back to fixed defaults. Absent measured values fall back
         ' to their current value, which comes from the constructor or the options service. Every
         ' setter below raises a change event whenever the read value differs.
-        Me.DirectionOfFDB = Me.ParseEnum(Of ELatticeGirderDirection)(abNode, NameOf(DirectionOfFDB), ELatticeGirderDirection.[Single], missing)
+        Me.DirectionOfFDB = Me.ParseEnum(Of ELatticeGirderDirection)(abNode, NameOf(DirectionOfFDB), ELatticeGirderDirection.Horizontal, missing)
         Me.JointParallelToFDB = Me.GetXMLAttribut(abNode, NameOf(JointParallelToFDB), False, missing)
         Me.JointPerpendicularToFDB = Me.GetXMLAttribut(abNode, NameOf(JointPerpendicularToFDB), False, missing)
         Me.DirectionOfLoad = Me.ParseEnum(Of EDirectionOfLoad)(abNode, NameOf(DirectionOfLoad), EDirectionOfLoad.Compression, missing)
@@ -718,7 +718,7 @@ Public Class Pririra
         Me.YieldStrengthFykFDBII.Value(Distributedload.N_mm2) = Me.GetXMLAttribut(abNode, NameOf(YieldStrengthFykFDBII), Me.YieldStrengthFykFDBII.Value(Distributedload.N_mm2), missing)
         Me.YieldStrengthFyk.Value(Distributedload.N_mm2) = Me.GetXMLAttribut(abNode, NameOf(YieldStrengthFyk), Me.YieldStrengthFyk.Value(Distributedload.N_mm2), missing)
         Me.VerificationOfShear = Me.GetXMLAttribut(abNode, NameOf(VerificationOfShear), True, missing)
-        Me.SurfaceRoughness = Me.ParseEnum(Of Global.Pririra.Contracts.ESurfaceRoughness)(abNode, NameOf(SurfaceRoughness), Global.Pririra.Contracts.ESurfaceRoughness.Gering, missing)
+        Me.SurfaceRoughness = Me.ParseEnum(Of Global.Pririra.Contracts.ESurfaceRoughness)(abNode, NameOf(SurfaceRoughness), Global.Pririra.Contracts.ESurfaceRoughness.smooth, missing)
         Me.DistanceBesideColumn.Value(Linear.mm) = Me.GetXMLAttribut(abNode, NameOf(DistanceBesideColumn), Me.DistanceBesideColumn.Value(Linear.mm), missing)
         Me.DistanceToFaceOfColumn.Value(Linear.mm) = Me.GetXMLAttribut(abNode, NameOf(DistanceToFaceOfColumn), Me.DistanceToFaceOfColumn.Value(Linear.mm), missing)
         Me.JointWidth.Value(Linear.mm) = Me.GetXMLAttribut(abNode, NameOf(JointWidth), Me.JointWidth.Value(Linear.mm), missing)
@@ -730,9 +730,9 @@ Public Class Pririra
         Me.IsManualInputMaxGirdFrontCount = Me.GetXMLAttribut(abNode, NameOf(IsManualInputMaxGirdFrontCount), Me.IsManualInputMaxGirdFrontCount, missing)
         Me.MaxGirdBesidesCount = Me.GetXMLAttribut(abNode, NameOf(MaxGirdBesidesCount), Me.MaxGirdBesidesCount, missing)
         Me.MaxGirdFrontCount = Me.GetXMLAttribut(abNode, NameOf(MaxGirdFrontCount), Me.MaxGirdFrontCount, missing)
-        Me.JointHorizontalAlignment = Me.ParseEnum(Of EJointHorizontalAlignment)(abNode, NameOf(JointHorizontalAlignment), EJointHorizontalAlignment.Both, missing)
+        Me.JointHorizontalAlignment = Me.ParseEnum(Of EJointHorizontalAlignment)(abNode, NameOf(JointHorizontalAlignment), EJointHorizontalAlignment.Center, missing)
         Me.JointVerticalAlignment = Me.ParseEnum(Of EJointVerticalAlignment)(abNode, NameOf(JointVerticalAlignment), EJointVerticalAlignment.Bottom, missing)
-        Me.ArrangementStrategy = Me.ParseEnum(Of EArrangementStrategy)(abNode, NameOf(ArrangementStrategy), EArrangementStrategy.Live, missing)
+        Me.ArrangementStrategy = Me.ParseEnum(Of EArrangementStrategy)(abNode, NameOf(ArrangementStrategy), EArrangementStrategy.Standard, missing)
         ' These fall back to their current values, like the counts above.
         Me.ElementStaggering = Me.GetXMLAttribut(abNode, NameOf(ElementStaggering), ElementStaggering, missing)
         Me.ParallelAligned = Me.GetXMLAttribut(abNode, NameOf(ParallelAligned), ParallelAligned, missing)
@@ -796,7 +796,7 @@ Public Class Pririra
         OnPropertyChanged(String.Format("{0}.{1}", m_fatigueDesignArgs.PropertyName, e.PropertyName))
     End Sub
 
-    Public Overloads Function Equals(other As IPririra) As Boolean Implements IModel.Equals, IPririra.Equals
+    Public Overloads Function Equals(other As IPririra) As Boolean Implements IPririra.Equals
         ' Equality is decided by comparing the XML strings, so anything GetXMLValues leaves out or
         ' rounds away does not count. Matrix offsets never count, and joint widths of 40.01 mm and
         ' 40.04 mm both write "40" and compare equal. The other instance must also implement

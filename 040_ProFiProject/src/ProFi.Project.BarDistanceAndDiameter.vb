@@ -1,6 +1,5 @@
 Imports FentaVan.DataModel
 Imports SellaVia.Common
-Imports SellaVia.Common.IModel
 Imports SellaVia.Measurement
 Imports SellaVia.XML
 Imports System

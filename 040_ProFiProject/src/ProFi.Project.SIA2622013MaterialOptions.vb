@@ -24,7 +24,7 @@ Public Class [SIA2622013MaterialOption]
 #End Region 'Fields
 
 #Region "Properties"
-    Private Shared ReadOnly m_reinforcementStretchingArgs As PropertyChangedEventArgs = CreatePropertyChangedArgs(Of SIA2622013MaterialOption)(Function(o) o.ReinforcementStretching)
+    Private Shared ReadOnly m_reinforcementStretchingArgs As PropertyChangedEventArgs = EventExtensions.CreatePropertyChangedArgs(Of SIA2622013MaterialOption)(Function(o) o.ReinforcementStretching)
 
     Public Property ReinforcementStretching() As EReinforcementStretching
         Get
@@ -38,7 +38,7 @@ Public Class [SIA2622013MaterialOption]
         End Set
     End Property
 
-    Private Shared ReadOnly m_totalCollapseOptionArgs As PropertyChangedEventArgs = CreatePropertyChangedArgs(Of SIA2622013MaterialOption)(Function(o) o.TotalCollapseOption)
+    Private Shared ReadOnly m_totalCollapseOptionArgs As PropertyChangedEventArgs = EventExtensions.CreatePropertyChangedArgs(Of SIA2622013MaterialOption)(Function(o) o.TotalCollapseOption)
     Public Property TotalCollapseOption() As SIA2622013TotalCollapseMaterialOption
         Get
             Return m_totalCollapseOption
@@ -102,7 +102,7 @@ Public Class [SIA2622013MaterialOption]
 
             ' The current value is the fallback, so a missing element keeps the present
             ' setting.
-            ReinforcementStretching = ParseEnum(Of EReinforcementStretching)(xmlNode.SelectSingleNode("ReinforcementStretching"), "value", ReinforcementStretching)
+            ReinforcementStretching = SellaVia.XML.ParseEnum(Of EReinforcementStretching)(xmlNode.SelectSingleNode("ReinforcementStretching"), "value", ReinforcementStretching)
             m_totalCollapseOption.SetXMLValues(xmlNode)
         End If
     End Sub

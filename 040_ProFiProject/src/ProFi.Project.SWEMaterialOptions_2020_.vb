@@ -25,7 +25,7 @@ Public Class SWEMaterialOptions
     ''' <summary>
     ''' Property Changed Args
     ''' </summary>
-    Private Shared ReadOnly m_safetyClassArgs As PropertyChangedEventArgs = CreatePropertyChangedArgs(Of SWEMaterialOptions)(Function(o) o.SafetyClass)
+    Private Shared ReadOnly m_safetyClassArgs As PropertyChangedEventArgs = EventExtensions.CreatePropertyChangedArgs(Of SWEMaterialOptions)(Function(o) o.SafetyClass)
 
     Public Property SafetyClass() As Integer
         Get

@@ -26,6 +26,8 @@ Public Class ProgramOptions
     Public Sub ReadXML(xmlDoc As XmlDocument)
 
         Dim opts = CType(ApplicationServices.GetInstance().GetService(GetType(IOptionsService)), IOptionsService)
+        ' Like GetXML: without IOptionsService there is no option to set.
+        If opts Is Nothing Then Return
         Try
 
 

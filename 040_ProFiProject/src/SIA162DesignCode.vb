@@ -55,8 +55,8 @@ Public Class SIA162DesignCode
         Concrete.Add(New Concrete("B50/40", 38700))
 
         SlabTypes.Clear()
-        SlabTypes.Add(EnumDictionary.SlabTyp.NORMAL_LEICHT)
-        SlabTypes.Add(EnumDictionary.SlabTyp.MASSIV_LEICHT)
+        SlabTypes.Add(EnumDictionary.SlabTyp.Slab)
+        SlabTypes.Add(EnumDictionary.SlabTyp.SlabConsole)
 
         PlacingSituation.Clear()
         PlacingSituation.Add(EElementPlacing.UP)

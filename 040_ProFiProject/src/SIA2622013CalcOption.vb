@@ -34,6 +34,7 @@ Public Class SIA2622013CalcOption
 	''' Zero selects whichever ColumnTypeKeSIA member has the value 0.
 	''' </summary>
 	Private m_ColumnType As ColumnTypeKeSIA = 0
+	Private m_compareMoments As CompareMomentsSIA2622013
 	Public Sub New()
 		m_innerOptions = InnerPerimeterOptions.InputLoadReductionFactor
 		m_outerOptions = OuterPerimeterOptions.None

@@ -105,7 +105,7 @@ Public Class SIA262_2013Option
   ''' <value>
   ''' The line moment for the disturbed zone in x direction.
   ''' </value>
-  Public Property MsdX As IMeasurementProperty(Of LineMoment) Implements IBaseOption.MsdX
+  Public Property MsdX As IMeasurementProperty(Of LineMoment)
     <DebuggerStepThrough()>
     Get
       Return m_msdX
@@ -124,7 +124,7 @@ Public Class SIA262_2013Option
   ''' <value>
   ''' The line moment for the disturbed zone in y direction.
   ''' </value>
-  Public Property MsdY As IMeasurementProperty(Of LineMoment) Implements IBaseOption.MsdY
+  Public Property MsdY As IMeasurementProperty(Of LineMoment)
     <DebuggerStepThrough()>
     Get
       Return m_msdY
@@ -141,7 +141,7 @@ Public Class SIA262_2013Option
   ''' <value>
   ''' The rs X.
   ''' </value>
-  Public Property RsX As IMeasurementProperty(Of Linear) Implements IBaseOption.RsX
+  Public Property RsX As IMeasurementProperty(Of Linear)
     <DebuggerStepThrough()>
     Get
       Return m_rsX
@@ -157,7 +157,7 @@ Public Class SIA262_2013Option
   ''' <value>
   ''' The rs Y.
   ''' </value>
-  Public Property RsY As IMeasurementProperty(Of Linear) Implements IBaseOption.RsY
+  Public Property RsY As IMeasurementProperty(Of Linear)
     <DebuggerStepThrough()>
     Get
       Return m_rsY

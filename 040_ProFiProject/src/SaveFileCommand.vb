@@ -50,7 +50,7 @@ Public Class SaveFileCommand
         '
         ' reset change status
         '
-        Dim service = Services.GetService(Of IDataElementService)()
+        Dim service = Services.GetService(Of Contracts.IDataElementService)()
         ' SaveFile shows its own errors and does not rethrow, so this line also runs after a
         ' failed save.
         If (Not Object.ReferenceEquals(service, Nothing)) Then service.Root.Changed = False
@@ -63,7 +63,7 @@ Public Class SaveFileCommand
     Public Function SaveFile(ByVal fileName As String) As Boolean
         Input.Mouse.OverrideCursor = Cursors.Wait
         Try
-            Dim data = Services.GetService(Of IDataElementService)().Root
+            Dim data = Services.GetService(Of Contracts.IDataElementService)().Root
             data.Save(fileName)
             Input.Mouse.OverrideCursor = Nothing
             ' Cleared only after Save returned without throwing.

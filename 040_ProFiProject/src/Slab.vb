@@ -73,7 +73,7 @@ Partial Public Class Slab
         _SingleFoundationlY.Value(Linear.cm) = 200.0
         _grainSize.Value(Linear.mm) = 32.0
 
-        _slabType = ProFi.Contracts.EnumDictionary.SlabTyp.RECTANGULAR_SLAB
+        _slabType = ProFi.Contracts.EnumDictionary.SlabTyp.Slab
         _Steel = ESteelGrad.IIIV
 
 
@@ -544,7 +544,7 @@ Partial Public Class Slab
 
             ' Any run of trailing "A", "B" or "C" letters is stripped from the stored steel
             ' text before it is assigned to the steel grade.
-            _Steel = GetXMLAttribut(Of String)(xmlNode, "Steel", _Steel.ToString, RecalculateNeeded).TrimEnd("A"c, "B"c, "C"c)
+            _Steel = [Enum].Parse(GetType(ESteelGrad), GetXMLAttribut(Of String)(xmlNode, "Steel", _Steel.ToString, RecalculateNeeded).TrimEnd("A"c, "B"c, "C"c))
             _Concrete = GetXMLAttribut(Of String)(xmlNode, "Concrete", _Concrete, RecalculateNeeded)
 
             _IsAlfaUcrit = GetXMLAttribut(Of Boolean)(xmlNode, "IsAlfaUcrit", _IsAlfaUcrit, RecalculateNeeded)

@@ -363,7 +363,7 @@ Public Class StaticLoad
         Set(ByVal value As Double)
             ' The tolerance applies in the unit passed in. For example, 0.00001 in kNm is 10
             ' Nmm, while in Nmm it is 0.00001 Nmm.
-            If Math.Abs(_Mx.Value(unit) - value) <= 0.00001 Then Return
+            If System.Math.Abs(_Mx.Value(unit) - value) <= 0.00001 Then Return
             _Mx.Value(unit) = value
             OnPropertyChanged("Mx")
         End Set
@@ -375,7 +375,7 @@ Public Class StaticLoad
             Return _My.Value(unit)
         End Get
         Set(ByVal value As Double)
-            If Math.Abs(_My.Value(unit) - value) <= 0.00001 Then Return
+            If System.Math.Abs(_My.Value(unit) - value) <= 0.00001 Then Return
             _My.Value(unit) = value
             ' This raises "My", which is also the XML key, not the property name M_Y.
             ' Listeners see "StaticLoad.My".
@@ -392,7 +392,7 @@ Public Class StaticLoad
             Return _LoadIncreasePercent
         End Get
         Set(value As Double)
-            If Math.Abs(_LoadIncreasePercent - value) <= 0.00001 Then Return
+            If System.Math.Abs(_LoadIncreasePercent - value) <= 0.00001 Then Return
 
             _LoadIncreasePercent = value
             OnPropertyChanged("LoadIncreasePercent")

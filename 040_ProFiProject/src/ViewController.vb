@@ -1,6 +1,5 @@
 Imports System.ComponentModel
 Imports System.Text.RegularExpressions
-Imports SellaVia.Common
 Imports SellaVia.Data
 Imports ProFi.Contracts
 
@@ -62,7 +61,7 @@ Imports FentaVan.Extensions
     End Get
   End Property
 
-  Public ReadOnly Property Name() As String Implements IController.Name
+  Public ReadOnly Property Name() As String Implements IService.Name
     <DebuggerStepThrough()> _
     Get
       Return Me.GetType.Name
@@ -84,7 +83,7 @@ Imports FentaVan.Extensions
     End Set
   End Property
 
-  Public Property Enabled As Boolean
+  Public Property Enabled As Boolean Implements IController.Enabled
     <DebuggerStepThrough()> Get
       Return m_enabled
     End Get
@@ -133,7 +132,7 @@ Imports FentaVan.Extensions
   ''' <summary>
   ''' Lädt ein Model
   ''' </summary>
-  Public ReadOnly Property LoadModelCommand As AbstractCommand(Of String)
+  Public ReadOnly Property LoadModelCommand As AbstractCommand(Of String) Implements IViewController.LoadModelCommand
     Get
       Return m_loadModelCommand
     End Get
@@ -141,7 +140,7 @@ Imports FentaVan.Extensions
   ''' <summary>
   ''' Speichert ein Model
   ''' </summary>
-  Public ReadOnly Property SaveModelCommand As AbstractCommand(Of String)
+  Public ReadOnly Property SaveModelCommand As AbstractCommand(Of String) Implements IViewController.SaveModelCommand
     Get
       Return m_saveModelCommand
     End Get
@@ -149,7 +148,7 @@ Imports FentaVan.Extensions
   ''' <summary>
   ''' Erzeugt ein neues Model
   ''' </summary>
-  Public ReadOnly Property NewModelCommand As AbstractCommand(Of Object)
+  Public ReadOnly Property NewModelCommand As AbstractCommand(Of Object) Implements IViewController.NewModelCommand
     Get
       Return m_newModelCommand
     End Get
@@ -203,7 +202,7 @@ Imports FentaVan.Extensions
 
 #Region " Interface ISerializewss "
 #Region " Methods "
-  Public Sub GetObjectData(ByVal info As System.Runtime.Serialization.SerializationInfo, ByVal context As System.Runtime.Serialization.StreamingContext) Implements System.Runtime.Serialization.ISerializable.GetObjectData
+  Public Sub GetObjectData(ByVal info As System.Runtime.Serialization.SerializationInfo, ByVal context As System.Runtime.Serialization.StreamingContext)
     ' The controller cannot be serialized; any attempt throws.
     Throw New InvalidOperationException
 
@@ -252,7 +251,14 @@ Imports FentaVan.Extensions
 
 #Region " Methods "
 
-  Public Sub Detach(ByVal view As IView) Implements IControllerBinder.Detach
+  Public Sub Attach(ByVal view As IView) Implements IController.Attach
+    If Not m_AttachViews.Contains(view) Then
+      AddHandler PropertyChanged, AddressOf view.ModelPropertyChanged
+      m_AttachViews.Add(view)
+    End If
+  End Sub
+
+  Public Sub Detach(ByVal view As IView) Implements IController.Detach
 
     If m_AttachViews.Contains(view) Then
       ' A new delegate to the same target and method removes the existing subscription; removal
@@ -527,7 +533,7 @@ Imports FentaVan.Extensions
   ''' <summary>
   ''' Ein Event das eine weitere UI für die Positions-Änderung auslöst
   ''' </summary>
-  Public Event PositionChangeDialogRequested As EventHandler(Of PositionChangeEventArgs)
+  Public Event PositionChangeDialogRequested As EventHandler(Of PositionChangeEventArgs) Implements IViewController.PositionChangeDialogRequested
   ''' <summary>
   ''' Position ändern?
   ''' </summary>
@@ -537,7 +543,7 @@ Imports FentaVan.Extensions
     If Not current Is Nothing Then
       Dim positionChangeResult As PositionChangeEventArgs = getPositionChangeResult(current.Name)
       ' Any answer other than Cancel lets the change proceed.
-      Return positionChangeResult.Result <> EPositionChangeEventResult.Cancel
+      Return positionChangeResult.Result <> EPositionChangeEventResult.CancelChanging
     End If
     Return False
   End Function

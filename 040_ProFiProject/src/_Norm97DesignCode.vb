@@ -56,8 +56,8 @@ Public Class ÖNorm97DesignCode
         Concrete.Add(New Concrete("C50/60", 36800))
 
         SlabTypes.Clear()
-        SlabTypes.Add(EnumDictionary.SlabTyp.NORMAL_LEICHT)
-        SlabTypes.Add(EnumDictionary.SlabTyp.MASSIV_LEICHT)
+        SlabTypes.Add(EnumDictionary.SlabTyp.Slab)
+        SlabTypes.Add(EnumDictionary.SlabTyp.SlabConsole)
 
         PlacingSituation.Clear()
         PlacingSituation.Add(EElementPlacing.UP)
@@ -82,9 +82,9 @@ Public Class ÖNorm97DesignCode
         m_SlabLiveLoadDefaultValues.Add(4.0)
 
         ElementTypes.Clear()
-        ElementTypes.Add(EnumDictionary.HDBArt.Calleto_Plus)
-        ElementTypes.Add(EnumDictionary.HDBArt.KompopeNormal)
-        ElementTypes.Add(EnumDictionary.HDBArt.KompopeSchlitz)
+        ElementTypes.Add(EnumDictionary.HDBArt.VOLLELEMENT)
+        ElementTypes.Add(EnumDictionary.HDBArt.BALKEN)
+        ElementTypes.Add(EnumDictionary.HDBArt.STEGELEMENT)
 
         m_MainLinearUnit = Linear.cm
         m_SlabLinearUnit = Linear.mm

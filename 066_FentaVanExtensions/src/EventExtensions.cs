@@ -25,7 +25,7 @@ namespace FentaVan.Extensions
             var handlers = s_handlers.GetOrCreateValue(source);
             if (handlers.ContainsKey(handler))
                 return;
-            PropertyChangedEventHandler relay = (sender, e) => handler(sender, e);
+            PropertyChangedEventHandler relay = new Relay(handler).Invoke;
             handlers.Add(handler, relay);
             source.PropertyChanged += relay;
         }
@@ -37,6 +37,17 @@ namespace FentaVan.Extensions
                 handlers.Remove(handler);
                 source.PropertyChanged -= relay;
             }
+        }
+
+        // Serializable, so that an object whose event holds the relay can still be copied by serialization.
+        [Serializable]
+        private sealed class Relay
+        {
+            private readonly EventHandler<PropertyChangedEventArgs> m_handler;
+
+            public Relay(EventHandler<PropertyChangedEventArgs> handler) { m_handler = handler; }
+
+            public void Invoke(object sender, PropertyChangedEventArgs e) => m_handler(sender, e);
         }
     }
 }

@@ -77,7 +77,7 @@ Namespace HDBS
       End Get
     End Property
 
-    Public Property InputOptions As EAnchorInputOption
+    Public Property InputOptions As EAnchorInputOption Implements IAnchorConfig.InputOptions
       <DebuggerStepThrough()>
       Get
         Return m_inputOptions
@@ -94,7 +94,7 @@ Namespace HDBS
       End Set
     End Property
 
-    Public Property Alignment As EAnchorAlignment
+    Public Property Alignment As EAnchorAlignment Implements IAnchorConfig.Alignment
       <DebuggerStepThrough()>
       Get
         Return m_alignment
@@ -109,7 +109,7 @@ Namespace HDBS
       End Set
     End Property
 
-    Public Property MaxAnchorCount As Integer
+    Public Property MaxAnchorCount As Integer Implements IAnchorConfig.MaxAnchorCount
       <DebuggerStepThrough()>
       Get
         Return m_maxAnchorCount
@@ -242,7 +242,7 @@ Namespace HDBS
     ''' <summary>
     ''' Compares AnchorConfig to equatable object
     ''' </summary>
-    Public Overloads Function Equals(ByVal anchorConfig As IAnchorConfig) As Boolean Implements IEquatable(Of IAnchorConfig).Equals
+    Public Overloads Function Equals(ByVal anchorConfig As IAnchorConfig) As Boolean Implements IAnchorConfig.Equals
       'Implementation by comparing XML string
       ' XML(me) to XML(parameter)
         Return (anchorConfig IsNot Nothing AndAlso String.Equals(Me.GetXMLValues, CType(anchorConfig, IDataXMLValues).GetXMLValues))
@@ -274,7 +274,7 @@ Namespace HDBS
     ''' <summary>
     ''' These defaults hold for new instances and survive an XML load that lacks the element.
     ''' </summary>
-    Private m_alignment As EAnchorAlignment = EAnchorAlignment.Start
+    Private m_alignment As EAnchorAlignment = EAnchorAlignment.Plumb
     Private m_maxAnchorCount As Integer = 6
 
 #End Region

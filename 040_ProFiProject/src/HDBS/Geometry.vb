@@ -4,7 +4,6 @@ Option Strict On
 Imports System.ComponentModel
 Imports System.Runtime.Serialization
 Imports SellaVia.Data
-Imports ProFi.Contracts
 Imports ProFi.Contracts.HDBS
 
 Namespace HDBS
@@ -16,7 +15,7 @@ Namespace HDBS
   <Serializable()>
   Public Class Geometry
     Inherits NotifyPropertyChanged
-    Implements Contracts.HDBS.IGeometry, ISerializable
+    Implements Contracts.HDBS.IGeometry, ISerializable, IDataXMLValues
     Implements ProFi.Contracts.IBaseGeometry
 
 
@@ -173,7 +172,7 @@ Namespace HDBS
     '''   <c>true</c> if this Geometry is equal to other
     ''' parameter; otherwise, <c>false</c>.
     ''' </returns>
-    Public Overloads Function Equals(ByVal geometry As IGeometry) As Boolean Implements IEquatable(Of IGeometry).Equals
+    Public Overloads Function Equals(ByVal geometry As IGeometry) As Boolean Implements IGeometry.Equals
       'Implementation by comparing XML string
       ' XML(Me) to XML(parameter)
         Return (geometry IsNot Nothing AndAlso String.Equals(Me.GetXMLValues, CType(geometry, IDataXMLValues).GetXMLValues))

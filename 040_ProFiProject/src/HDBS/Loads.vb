@@ -4,7 +4,6 @@ Imports SellaVia
 
 Imports SellaVia.Data
 
-Imports ProFi.Contracts
 Imports ProFi.Contracts.HDBS
 
 
@@ -136,7 +135,7 @@ Namespace HDBS
         ''' <summary>
         ''' Check if loads have same context properties as this instance
         ''' </summary>
-        Public Overloads Function Equals(loads As ILoads) As Boolean
+        Public Overloads Function Equals(loads As ILoads) As Boolean Implements ILoads.Equals
             ' Equal only when the XML text of both is identical, and Nothing gives False. This is
             ' an overload, so Object.Equals and GetHashCode are unaffected.
             Return (loads IsNot Nothing AndAlso String.Equals(GetXMLValues(), loads.GetXMLValues))

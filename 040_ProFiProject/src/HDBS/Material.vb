@@ -30,7 +30,7 @@ Namespace HDBS
         Private m_cotThetaOption As EMaterialCotOption = EMaterialCotOption.Simplifed_theta_at_Md_max
         Private m_cotTheta As Double = 1.2
         Private m_rhoL As Double = 1
-        Private m_transversReinforcementOption As EMaterialTransversReinforcement = EMaterialTransversReinforcement.Steel_reinforcement_grate
+        Private m_transversReinforcementOption As EMaterialTransversReinforcement = EMaterialTransversReinforcement.GreaterOrEqual20Percent
         Private m_Steel As ESteelGrad = ESteelGrad.B500
         Private m_bendingReinforcementPlasticDeformation As Boolean = False
         Private m_isTieredReinforcement As Boolean = True

@@ -5,7 +5,6 @@ Imports SellaVia.Measurement
 Imports System.Runtime.Serialization
 Imports System.Text
 
-Imports ProFi.Contracts
 Imports ProFi.Contracts.EnumDictionary
 Imports ProFi.Contracts.HDBS
 
@@ -20,7 +19,7 @@ Namespace HDBS
     Public Class Slab
 
         Inherits NotifyPropertyChanged
-        Implements ISlab, ISerializable
+        Implements ISlab, ISerializable, IDataXMLValues
 
 #Region "Construction"
 
@@ -61,7 +60,7 @@ Namespace HDBS
             ' This must come after Beff. When the restored option is Combined, the setter writes
             ' Beff, so Beff must already exist, and the saved Beff is replaced by 1000 mm. The
             ' saved width survives only with another option.
-            SlabWidthOption = GetValue(Of ESlabWidthOption)(info, "SlabWidthOption")
+            m_slabWidthOption = GetValue(Of ESlabWidthOption)(info, "SlabWidthOption")
             SlabType = GetValue(Of SlabTyp)(info, "SlabType")
             Co = GetValue(Of IMeasurementProperty(Of Linear))(info, "Co")
             Cu = GetValue(Of IMeasurementProperty(Of Linear))(info, "Cu")

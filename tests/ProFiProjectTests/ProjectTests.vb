@@ -1,0 +1,81 @@
+Imports System.IO
+Imports System.Xml
+Imports Microsoft.VisualStudio.TestTools.UnitTesting
+Imports ProFi.Contracts
+Imports SellaVia.Data
+Imports SellaVia.Measurement
+
+<TestClass> Public Class ProjectTests
+    Private Shared ReadOnly Services As ApplicationServices = ApplicationServices.GetInstance()
+    Private Shared ReadOnly Controller As IViewController = Services.GetService(Of IViewController)()
+    Private Shared ReadOnly Root As StructureData = Controller.Root
+    Private Shared ReadOnly FileName As String = Path.Combine(Path.GetTempPath(), "ProjectTests")
+
+    <TestMethod> Public Sub RegistryLoadsConfiguredAndOwnServices()
+        Dim codes = Services.GetService(Of IDesignCodeService)()
+        Assert.IsInstanceOfType(Controller, GetType(ViewController))
+        Assert.IsNotNull(Services.GetService(Of IMapService)())
+        Assert.AreEqual(codes.Code.ID, DirectCast(Controller.Model, HDBPosition).Common.DesignCode)
+        Assert.AreSame(DirectCast(codes.Code, DesignCode).MainLinearUnit, Services.GetService(Of AppMeasureUnit)().MainLinearUnit)
+    End Sub
+
+    <TestMethod> Public Sub ChangesOfUnitCaseAndDesignCodeRefillThePosition()
+        Dim p As New HDBPosition
+        Controller.Model = p
+        Dim etaOption = p.Loads.StaticLoad.CalcOptions.CalcOptions.OfType(Of ETACalcOption).Single()
+        etaOption.InnerOptions = EC2CalcOption.InnerPerimeterOptions.PlasticLoadIncrease
+        p.Common.UnitCase = 2
+        Dim refilled = p.Loads.StaticLoad.CalcOptions.CalcOptions.OfType(Of ETACalcOption).Single()
+        Assert.AreNotSame(etaOption, refilled)
+        Assert.AreEqual(EC2CalcOption.InnerPerimeterOptions.PlasticLoadIncrease, refilled.InnerOptions)
+        p.Common.DesignCode = "SIA 262:2013"
+        Assert.IsInstanceOfType(p.Options.Current, GetType(SIA262_2013Option))
+    End Sub
+
+    <TestMethod> Public Sub SavedPositionOpensWithTheSameValues()
+        Root.Clear()
+        Dim p As New HDBPosition With {.Text = "P1"}
+        For Each x In {300, 900}
+            p.Geometry.OpeningsList.Add(New Opening(Linear.Create(200, Linear.mm), Linear.Create(100, Linear.mm), Linear.Create(x, Linear.mm), Linear.Create(-x, Linear.mm)))
+        Next
+        p.Loads.StaticLoad.VEd.Value(Pointload.kN) = 850
+        p.Loads.StaticLoad.Mx(PointMoment.kNm) = 40
+        Controller.Add(p, True)
+        Root.Save(FileName & ".ProFi")
+        Root.Load(FileName & ".ProFi")
+        Dim q = DirectCast(Root.RootComponent.List.Single(), HDBPosition)
+        Assert.AreEqual(2, q.Geometry.OpeningsList.Count)
+        Assert.AreEqual(-900, q.Geometry.OpeningsList(1).ys(Linear.mm), 0.001)
+        Assert.AreEqual(850, q.Loads.StaticLoad.VEd.Value(Pointload.kN), 0.001)
+        Assert.AreEqual(40, q.Loads.StaticLoad.Mx(PointMoment.kNm), 0.001)
+    End Sub
+
+    <TestMethod> Public Sub OldHdbFileOpensConverted()
+        File.WriteAllText(FileName & ".hdb", "<DOCUMENT><HEADER><Version HDB=""8.1""/><Building_Project BP1="""" BP2="""" BP3=""""/><Address A1="""" A2=""""/><Project_Number PN=""""/></HEADER>" &
+            "<HDB_CALCULATION><POSITION Label=""P7"" Basis=""6"" Case=""Fall2"" Note="""" Count=""1""/><SLAB><Edge e=""----""/><Thickness d0=""25""/><Effective_height hm=""21""/>" &
+            "<Reinforcement_ratio mue=""1"" mue_y=""1"" mue_erf=""0"" as_x=""5"" as_y=""5""/><Reinforcement Value=""0""/><Cover co=""2"" cu=""2""/><Span_lengths lx=""6"" ly=""6""/><Concrete Bk=""C 30/37""/>" &
+            "<K1K2 k=""0""/><Art Value=""0""/><syma s=""0""/><Steel AlfaS=""1.3""/><AngleF9 alfa=""0""/><Membrane_effect m=""False""/><Soil_pressure Sigma0=""0""/></SLAB>" &
+            "<COLUMN><Dimension d=""40"" b=""30""/><Distance rd="""" rb=""""/><Load Q=""500""/><Load_dyn Qdyn=""""/><Load_increase LEF=""15""/><Load_pg gp=""0""/><Load_increase_BS l=""1""/></COLUMN>" &
+            "<OPENINGS><OPENING_LIST/></OPENINGS><ARRANGEMENT><Arrangement_combination Combi_cell="""" Combination="""" Combi_spez=""0"" Num_of_Elements=""0"" Combi_Pos=""0""/>" &
+            "<Designation Inside="""" Outside="""" Between="""" Num_Between=""0""/><Art_of_Elements Art=""0""/><Save_Arrangement a=""0""/><Anchor_diameter choice=""automat.""/></ARRANGEMENT></HDB_CALCULATION></DOCUMENT>")
+        ' As LoadModelCommand opens a .hdb file (its cursor and message box need WPF).
+        StructurePosition.PositionTag = "HDB_CALCULATION"
+        Try
+            Root.Load(FileName & ".hdb")
+        Finally
+            StructurePosition.PositionTag = "CALCULATION"
+        End Try
+        Dim q = DirectCast(Root.RootComponent.List.Single(), HDBPosition)
+        Assert.AreEqual("P7", q.Text)
+        Assert.AreEqual("DIN 1045-1", q.Common.DesignCode)
+        Assert.AreEqual(2, q.Common.UnitCase)
+        Assert.AreEqual(250, q.Geometry.Slab.h.Value(Linear.mm), 0.001)
+        Assert.AreEqual(400, q.Geometry.Column.a.Value(Linear.mm), 0.001)
+        Assert.AreEqual(500000, q.Loads.StaticLoad.VEd.Value(Pointload.N), 0.001)
+    End Sub
+
+    <TestMethod> Public Sub FileThatIsNoXmlIsRefused()
+        File.WriteAllText(FileName & ".ProFi", "no XML")
+        Assert.ThrowsException(Of XmlException)(Sub() Root.Load(FileName & ".ProFi"))
+    End Sub
+End Class
