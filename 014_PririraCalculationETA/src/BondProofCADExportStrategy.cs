@@ -65,23 +65,23 @@ namespace Pririra.Calculation.ETA
             double erf_lBondProof = this.erf_lBondProof;
 
             //Setzt die Randbedingung für die Abstände zu vorhandenen Feldern (Pfetten)
-            double bondProofDistanceFilled = Model.Arrangement?.ls_prov.Value.Value < erf_lBondProof ? Model.Arrangement.ls_prov.Value.Value : 0;
+            double bondProofDistanceFilled = Model.Arrangement?.ls_prov.get_Value(Linear.mm) < erf_lBondProof ? Model.Arrangement.ls_prov.get_Value(Linear.mm) : 0;
 
             double bondProofDistance = erf_lBondProof - bondProofDistanceFilled;
 
             // fixed values 
-            if (Model.Column.GeoCase == EColumnGeoCase.Trapeze || Model.Column.GeoCase == EColumnGeoCase.HarBoMax || Model.Column.GeoCase == EColumnGeoCase.HA39)
+            if (Model.Column.GeoCase == EColumnGeoCase.Circular || Model.Column.GeoCase == EColumnGeoCase.EdgeTopBottom || Model.Column.GeoCase == EColumnGeoCase.CircularEdge)
             {
                 columnWidth_X = Model.Column.a;
                 columnWidth_Y = Model.Column.a;
             }
             else
             {
-                columnWidth_Y = Model.Column.GeoCase == EColumnGeoCase.HarBoAds ? Model.Column.a : Model.Column.b;
+                columnWidth_Y = Model.Column.GeoCase == EColumnGeoCase.Corner ? Model.Column.a : Model.Column.b;
                 columnWidth_X = Model.Column.a;
 
                 // Problem bei Richtung senkrecht
-                if (Model.LatticeGirder.Direction == ELatticeGirderDirection.Vertical && Model.Column.GeoCase != EColumnGeoCase.HarBoAds)
+                if (Model.LatticeGirder.Direction == ELatticeGirderDirection.Vertical && Model.Column.GeoCase != EColumnGeoCase.Corner)
                 {
                     columnWidth_Y = Model.Column.a;
                     columnWidth_X = Model.Column.b;
@@ -99,26 +99,26 @@ namespace Pririra.Calculation.ETA
             {
                 switch (Model.Column.GeoCase)
                 {
-                    case EColumnGeoCase.Ring:
-                    case EColumnGeoCase.Quad:
-                    case EColumnGeoCase.HarBoAds:
+                    case EColumnGeoCase.CornerFlush:
+                    case EColumnGeoCase.CircularCorner:
+                    case EColumnGeoCase.Corner:
                         return false;
 
-                    case EColumnGeoCase.Trenched:
+                    case EColumnGeoCase.EdgeFlush:
                         // Abstand zum Rand bzw. des längeren Felds
-                        if ((Model.Column.PositionOfEdge & EPositionOfEdge.BorderYP) == EPositionOfEdge.BorderYP)
+                        if ((Model.Column.PositionOfEdge & EPositionOfEdge.Top) == EPositionOfEdge.Top)
                         {
                             return Model.LatticeGirder.Direction == ELatticeGirderDirection.Horizontal;
                         }
-                        if ((Model.Column.PositionOfEdge & EPositionOfEdge.BorderYN) == EPositionOfEdge.BorderYN)
+                        if ((Model.Column.PositionOfEdge & EPositionOfEdge.Bottom) == EPositionOfEdge.Bottom)
                         {
                             return Model.LatticeGirder.Direction == ELatticeGirderDirection.Horizontal;
                         }
-                        if ((Model.Column.PositionOfEdge & EPositionOfEdge.BorderXP) == EPositionOfEdge.BorderXP)
+                        if ((Model.Column.PositionOfEdge & EPositionOfEdge.Right) == EPositionOfEdge.Right)
                         {
                             return Model.LatticeGirder.Direction != ELatticeGirderDirection.Horizontal;
                         }
-                        if ((Model.Column.PositionOfEdge & EPositionOfEdge.BorderXN) == EPositionOfEdge.BorderXN)
+                        if ((Model.Column.PositionOfEdge & EPositionOfEdge.Left) == EPositionOfEdge.Left)
                         {
                             return Model.LatticeGirder.Direction != ELatticeGirderDirection.Horizontal;
                         }
@@ -130,7 +130,7 @@ namespace Pririra.Calculation.ETA
 
             // Zero distances are ignored and duplicates removed. If nothing is left, no girders
             // are produced.
-            var valuesList = BondProofValuesList.Select(n => n.req_Distance_ZT.Value.Value).Where(m => m != 0).Distinct();
+            var valuesList = BondProofValuesList.Select(n => n.req_Distance_ZT.get_Value(Linear.mm)).Where(m => m != 0).Distinct();
 
             if (valuesList.Count() == 0)
             {
@@ -145,7 +145,7 @@ namespace Pririra.Calculation.ETA
             var latticeGirderType = Model.BondProofPririra.AdditionalLatticeGirderProperties.Type;
             // Minimum girder length depends on the girder type: 800 for Type0080 and Type1090,
             // otherwise 600.
-            double halfLatticeGirderLength = latticeGirderType == ELatticeGirderType.Type0080 || latticeGirderType == ELatticeGirderType.Type1090 ? 800 : 600;
+            double halfLatticeGirderLength = latticeGirderType == ELatticeGirderType.D || latticeGirderType == ELatticeGirderType.EQ ? 800 : 600;
 
             //Länge
             double girderLength = Math.Max((int)(bondProofDistance / 200 + 1) * 200, halfLatticeGirderLength);
@@ -198,10 +198,10 @@ namespace Pririra.Calculation.ETA
             //Is Checking
             if (BondProof.LatticeGriderAgainstShear.IsCalculated)
             {
-                realMinimalLatticeGirderLength = BondProof.LatticeGriderAgainstShear.ds.Value.Value;
+                realMinimalLatticeGirderLength = BondProof.LatticeGriderAgainstShear.get_ds(Linear.mm);
             }
 
-            double m_Height = Model.BondProofPririra.AdditionalLatticeGirderProperties.Height.Value.Value;
+            double m_Height = Model.BondProofPririra.AdditionalLatticeGirderProperties.Height.get_Value(Linear.mm);
             double jointY = GetJointY();
             CADExportGirders = new List<ISimpleLatticeGirder>();
 
@@ -384,26 +384,26 @@ namespace Pririra.Calculation.ETA
 
             switch (Model.Column.GeoCase)
             {
-                case EColumnGeoCase.HarBoMax:
-                case EColumnGeoCase.HarBoMin:
-                case EColumnGeoCase.HarBoAds:
+                case EColumnGeoCase.EdgeTopBottom:
+                case EColumnGeoCase.EdgeLeftRight:
+                case EColumnGeoCase.Corner:
 
-                    if ((Model.Column.PositionOfEdge & EPositionOfEdge.BorderXP) == EPositionOfEdge.BorderXP)
+                    if ((Model.Column.PositionOfEdge & EPositionOfEdge.Right) == EPositionOfEdge.Right)
                     {
                         max.X = Model.Column.a / 2 + Model.Column.c - factorLimitToleranzPerSparren;
                     }
 
-                    if ((Model.Column.PositionOfEdge & EPositionOfEdge.BorderXN) == EPositionOfEdge.BorderXN)
+                    if ((Model.Column.PositionOfEdge & EPositionOfEdge.Left) == EPositionOfEdge.Left)
                     {
                         min.X = -Model.Column.a / 2 - Model.Column.c + factorLimitToleranzPerSparren;
                     }
 
-                    if ((Model.Column.PositionOfEdge & EPositionOfEdge.BorderYP) == EPositionOfEdge.BorderYP)
+                    if ((Model.Column.PositionOfEdge & EPositionOfEdge.Top) == EPositionOfEdge.Top)
                     {
                         max.Y = Model.Column.b / 2 + Model.Column.e - factorLimitToleranzPerSparren;
                     }
 
-                    if ((Model.Column.PositionOfEdge & EPositionOfEdge.BorderYN) == EPositionOfEdge.BorderYN)
+                    if ((Model.Column.PositionOfEdge & EPositionOfEdge.Bottom) == EPositionOfEdge.Bottom)
                     {
                         min.Y = -Model.Column.b / 2 - Model.Column.e + factorLimitToleranzPerSparren;
                     }
@@ -411,25 +411,25 @@ namespace Pririra.Calculation.ETA
                     break;
 
                 // Quad and HA39 use a for both axes.
-                case EColumnGeoCase.Quad:
-                case EColumnGeoCase.HA39:
+                case EColumnGeoCase.CircularCorner:
+                case EColumnGeoCase.CircularEdge:
 
-                    if ((Model.Column.PositionOfEdge & EPositionOfEdge.BorderXP) == EPositionOfEdge.BorderXP)
+                    if ((Model.Column.PositionOfEdge & EPositionOfEdge.Right) == EPositionOfEdge.Right)
                     {
                         max.X = Model.Column.a / 2 + Model.Column.c - factorLimitToleranzPerSparren;
                     }
 
-                    if ((Model.Column.PositionOfEdge & EPositionOfEdge.BorderXN) == EPositionOfEdge.BorderXN)
+                    if ((Model.Column.PositionOfEdge & EPositionOfEdge.Left) == EPositionOfEdge.Left)
                     {
                         min.X = -Model.Column.a / 2 - Model.Column.c + factorLimitToleranzPerSparren;
                     }
 
-                    if ((Model.Column.PositionOfEdge & EPositionOfEdge.BorderYP) == EPositionOfEdge.BorderYP)
+                    if ((Model.Column.PositionOfEdge & EPositionOfEdge.Top) == EPositionOfEdge.Top)
                     {
                         max.Y = Model.Column.a / 2 + Model.Column.e - factorLimitToleranzPerSparren;
                     }
 
-                    if ((Model.Column.PositionOfEdge & EPositionOfEdge.BorderYN) == EPositionOfEdge.BorderYN)
+                    if ((Model.Column.PositionOfEdge & EPositionOfEdge.Bottom) == EPositionOfEdge.Bottom)
                     {
                         min.Y = -Model.Column.a / 2 - Model.Column.e + factorLimitToleranzPerSparren;
                     }
@@ -437,24 +437,24 @@ namespace Pririra.Calculation.ETA
                     break;
 
                 // Ring uses only its half-size a/2, with no added edge distance.
-                case EColumnGeoCase.Ring:
+                case EColumnGeoCase.CornerFlush:
 
-                    if ((Model.Column.PositionOfEdge & EPositionOfEdge.BorderXP) == EPositionOfEdge.BorderXP)
+                    if ((Model.Column.PositionOfEdge & EPositionOfEdge.Right) == EPositionOfEdge.Right)
                     {
                         max.X = Model.Column.a / 2 - factorLimitToleranzPerSparren;
                     }
 
-                    if ((Model.Column.PositionOfEdge & EPositionOfEdge.BorderXN) == EPositionOfEdge.BorderXN)
+                    if ((Model.Column.PositionOfEdge & EPositionOfEdge.Left) == EPositionOfEdge.Left)
                     {
                         min.X = -Model.Column.a / 2 + factorLimitToleranzPerSparren;
                     }
 
-                    if ((Model.Column.PositionOfEdge & EPositionOfEdge.BorderYP) == EPositionOfEdge.BorderYP)
+                    if ((Model.Column.PositionOfEdge & EPositionOfEdge.Top) == EPositionOfEdge.Top)
                     {
                         max.Y = Model.Column.a / 2 - factorLimitToleranzPerSparren;
                     }
 
-                    if ((Model.Column.PositionOfEdge & EPositionOfEdge.BorderYN) == EPositionOfEdge.BorderYN)
+                    if ((Model.Column.PositionOfEdge & EPositionOfEdge.Bottom) == EPositionOfEdge.Bottom)
                     {
                         min.Y = -Model.Column.a / 2 + factorLimitToleranzPerSparren;
                     }
@@ -462,14 +462,14 @@ namespace Pririra.Calculation.ETA
                     break;
 
                 // Trenched limits only the Y axis, using b.
-                case EColumnGeoCase.Trenched:
+                case EColumnGeoCase.EdgeFlush:
 
-                    if ((Model.Column.PositionOfEdge & EPositionOfEdge.BorderYP) == EPositionOfEdge.BorderYP)
+                    if ((Model.Column.PositionOfEdge & EPositionOfEdge.Top) == EPositionOfEdge.Top)
                     {
                         max.Y = Model.Column.b / 2 - factorLimitToleranzPerSparren;
                     }
 
-                    if ((Model.Column.PositionOfEdge & EPositionOfEdge.BorderYN) == EPositionOfEdge.BorderYN)
+                    if ((Model.Column.PositionOfEdge & EPositionOfEdge.Bottom) == EPositionOfEdge.Bottom)
                     {
                         min.Y = -Model.Column.b / 2 + factorLimitToleranzPerSparren;
                     }
@@ -581,10 +581,10 @@ namespace Pririra.Calculation.ETA
             {
                 switch (Model.LatticeGirder.JointVerticalAlignment)
                 {
-                    case EJointVerticalAlignment.Up:
+                    case EJointVerticalAlignment.Top:
                         offsetJoint = -(columnWidth_X - Model.LatticeGirder.JointWidth) / 2;
                         break;
-                    case EJointVerticalAlignment.Down:
+                    case EJointVerticalAlignment.Bottom:
                         offsetJoint = (columnWidth_X - Model.LatticeGirder.JointWidth) / 2;
                         break;
                     default:
@@ -616,9 +616,9 @@ namespace Pririra.Calculation.ETA
             {
                 switch (Model.LatticeGirder.JointVerticalAlignment)
                 {
-                    case EJointVerticalAlignment.Up:
+                    case EJointVerticalAlignment.Top:
                         return (columnWidth_Y - Model.LatticeGirder.JointWidth) / 2;
-                    case EJointVerticalAlignment.Down:
+                    case EJointVerticalAlignment.Bottom:
                         return -(columnWidth_Y - Model.LatticeGirder.JointWidth) / 2;
                     default:
                         return 0;

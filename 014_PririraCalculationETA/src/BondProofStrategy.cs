@@ -162,11 +162,11 @@ namespace Pririra.Calculation.ETA
 
             if (Model.Arrangement == null || Model.Arrangement.LatticeGirders.Count == 0)
             {
-                bondProof.BoundProofType = EBondProofTypes.FDB_I;
+                bondProof.BoundProofType = EBondProofTypes.LatticeGridersOnly;
             }
             else
             {
-                bondProof.BoundProofType = EBondProofTypes.FDB_II;
+                bondProof.BoundProofType = EBondProofTypes.HdbOptionalLatticeGriders;
             }
 
 
@@ -333,13 +333,9 @@ namespace Pririra.Calculation.ETA
             {
                 switch (girder.LatticeGriderType)
                 {
-                    case ELatticeGriderType.EG_20_200:
-                    case ELatticeGriderType.EG_25_200:
+                    case ELatticeGriderType.KT:
                     return Calculation_V_Rdj_sy_E(girder);
-                    case ELatticeGriderType.EQ_25_200:
-                    case ELatticeGriderType.EQ_25_200_E14:
-                    case ELatticeGriderType.EQ_30_200_E14:
-                    case ELatticeGriderType.EQ_34_200:
+                    case ELatticeGriderType.KTS:
                     return Calculation_V_Rdj_sy_EQ(girder);
                 }
 
@@ -365,9 +361,9 @@ namespace Pririra.Calculation.ETA
             double VRdsy_1 = 0;
             double VRdsy_2 = 0;
 
-            VRdsy_1 = (Math.PI / 2.0) * Math.Pow(girder.get_ds(Linear.mm), 2) * girder.get_fyk(Distributedload.N_mm2) / gamma_S * (m_mue_Factor * mue * Math.Sin(girder.get_Alfa(Degree.RAD)) + Math.Cos(girder.get_Alfa(Degree.RAD))) / (1000.0 * girder.get_b(Linear.mm));
+            VRdsy_1 = (Math.PI / 2.0) * Math.Pow(girder.get_ds(Linear.mm), 2) * girder.get_fyk(Distributedload.N_mm2) / gamma_S * (m_mue_Factor * mue * Math.Sin(girder.get_Alfa(Degree.RAD)) + Math.Cos(girder.get_Alfa(Degree.RAD))) / (1000.0 * girder.get_B(Linear.mm));
             // Both sine terms use the same angle, so this works out to 2·sin(alpha).
-            VRdsy_2 = (Math.PI / 2.0) * (Math.Sin(girder.get_Alfa(Degree.RAD)) + Math.Sin(girder.get_Alfa(Degree.RAD))) * Math.Pow(girder.get_ds(Linear.mm), 2) * girder.get_fyk(Distributedload.N_mm2) / gamma_S * (m_mue_Factor * mue) / (1000.0 * girder.get_b(Linear.mm));
+            VRdsy_2 = (Math.PI / 2.0) * (Math.Sin(girder.get_Alfa(Degree.RAD)) + Math.Sin(girder.get_Alfa(Degree.RAD))) * Math.Pow(girder.get_ds(Linear.mm), 2) * girder.get_fyk(Distributedload.N_mm2) / gamma_S * (m_mue_Factor * mue) / (1000.0 * girder.get_B(Linear.mm));
 
             // Resistance per girder spacing: the smaller of the two checks is divided by the
             // girder spacing in metres.
@@ -388,15 +384,15 @@ namespace Pririra.Calculation.ETA
             // For any other load direction both values stay zero and the method returns zero.
             switch (Model.LatticeGirder.DirectionOfLoad)
             {
-                case EDirectionOfLoad.Compressionside:
-                    VRdsy_1 = (Math.PI / 2.0) * Math.Pow(girder.get_ds(Linear.mm), 2) * girder.get_fyk(Distributedload.N_mm2) / gamma_S * (m_mue_Factor * mue * Math.Sin(girder.get_Alfa(Degree.RAD)) + Math.Cos(girder.get_Alfa(Degree.RAD)) + m_mue_Factor * mue) / (1000.0 * girder.get_b(Linear.mm));
-                    VRdsy_2 = (Math.PI / 2.0) * (1.0 + Math.Sin(girder.get_Alfa(Degree.RAD))) * Math.Pow(girder.get_ds(Linear.mm), 2) * girder.get_fyk(Distributedload.N_mm2) / gamma_S * (m_mue_Factor * mue) / (1000.0 * girder.get_b(Linear.mm));
+                case EDirectionOfLoad.Compression:
+                    VRdsy_1 = (Math.PI / 2.0) * Math.Pow(girder.get_ds(Linear.mm), 2) * girder.get_fyk(Distributedload.N_mm2) / gamma_S * (m_mue_Factor * mue * Math.Sin(girder.get_Alfa(Degree.RAD)) + Math.Cos(girder.get_Alfa(Degree.RAD)) + m_mue_Factor * mue) / (1000.0 * girder.get_B(Linear.mm));
+                    VRdsy_2 = (Math.PI / 2.0) * (1.0 + Math.Sin(girder.get_Alfa(Degree.RAD))) * Math.Pow(girder.get_ds(Linear.mm), 2) * girder.get_fyk(Distributedload.N_mm2) / gamma_S * (m_mue_Factor * mue) / (1000.0 * girder.get_B(Linear.mm));
                     break;
-                case EDirectionOfLoad.Tensionside:
+                case EDirectionOfLoad.Tension:
                     // On the tension side the mu·sin term is multiplied by zero, leaving only
                     // cos(alpha) and mu.
-                    VRdsy_1 = (Math.PI / 2.0) * Math.Pow(girder.get_ds(Linear.mm), 2) * girder.get_fyk(Distributedload.N_mm2) / gamma_S * (0 * mue * Math.Sin(girder.get_Alfa(Degree.RAD)) + Math.Cos(girder.get_Alfa(Degree.RAD)) + m_mue_Factor * mue) / (1000.0 * girder.get_b(Linear.mm));
-                    VRdsy_2 = (Math.PI / 2.0) * Math.Pow(girder.get_ds(Linear.mm), 2) * girder.get_fyk(Distributedload.N_mm2) / gamma_S * (m_mue_Factor * mue) / (1000.0 * girder.get_b(Linear.mm));
+                    VRdsy_1 = (Math.PI / 2.0) * Math.Pow(girder.get_ds(Linear.mm), 2) * girder.get_fyk(Distributedload.N_mm2) / gamma_S * (0 * mue * Math.Sin(girder.get_Alfa(Degree.RAD)) + Math.Cos(girder.get_Alfa(Degree.RAD)) + m_mue_Factor * mue) / (1000.0 * girder.get_B(Linear.mm));
+                    VRdsy_2 = (Math.PI / 2.0) * Math.Pow(girder.get_ds(Linear.mm), 2) * girder.get_fyk(Distributedload.N_mm2) / gamma_S * (m_mue_Factor * mue) / (1000.0 * girder.get_B(Linear.mm));
                     break;
             }
 
@@ -626,12 +622,12 @@ namespace Pririra.Calculation.ETA
 
             // On the tension side the deductible load counts with a negative sign, so it adds to
             // the load instead of reducing it.
-            if (Model.LatticeGirder.DirectionOfLoad == EDirectionOfLoad.Tensionside)
+            if (Model.LatticeGirder.DirectionOfLoad == EDirectionOfLoad.Tension)
             {
-                return -bondProof.get_DeductibleLoad(Distributedload.N_mm2);
+                return -bondProof[Distributedload.N_mm2];
             }
 
-            return bondProof.get_DeductibleLoad(Distributedload.N_mm2);
+            return bondProof[Distributedload.N_mm2];
         }
 
         protected virtual BondProofValues GetBondProofValues(double asValue, double lu, double la)
@@ -670,7 +666,7 @@ namespace Pririra.Calculation.ETA
                     {
                         switch (Model.LatticeGirder.DirectionOfLoad)
                         {
-                            case EDirectionOfLoad.Tensionside:
+                            case EDirectionOfLoad.Tension:
                                 d_vRds = Math.Min(0.9 * m_d, m_d - m_co - Math.Min(m_co, 30));
                                 break;
 
@@ -725,7 +721,7 @@ namespace Pririra.Calculation.ETA
 
             switch (bondProof.BoundProofType)
             {
-                case EBondProofTypes.FDB_I:
+                case EBondProofTypes.LatticeGridersOnly:
                     V_Rdj_Txy = 0;
                     // FDB_I: no horizontal bond reinforcement contributes, so its term is set to
                     // zero before the remaining load is worked out.
@@ -757,7 +753,7 @@ namespace Pririra.Calculation.ETA
                     }
 
                     break;
-                case EBondProofTypes.FDB_II:
+                case EBondProofTypes.HdbOptionalLatticeGriders:
                     V_Rd_s = Math.Max(0.0, V_Ed_as - V_Rdc - V_Rdj_SY - V_Rdj_Txy);
 
                     if (V_Rd_s > 0.001)
@@ -783,7 +779,7 @@ namespace Pririra.Calculation.ETA
                     }
 
                     break;
-                case EBondProofTypes.FDB_III:
+                case EBondProofTypes.HdbWithoutLatticeGriders:
                     break;
             }
 
@@ -816,7 +812,7 @@ namespace Pririra.Calculation.ETA
                 ErrorCode = 230;
             }
 
-            return new BondProofValues(lu, la, Center, lus, lua, G1, deltaLoad, V_Ed_as, V_Ed_as_i, V_Ed_as_a, V_Rd_j_Max, V_Rdc, V_Rdj_Txy, V_Rdj_SY, V_Rdj_u, V_Rd_s, aFinal, sFinal, intermediaryRingWidth, intermediarySFinal, d_vRds);
+            return new BondProofValues(lu, la, Center, lus, lua, G1, V_Ed_as_i, V_Ed_as, V_Ed_as_a, V_Rd_j_Max, V_Rdc, V_Rdj_Txy, V_Rdj_SY, V_Rdj_u, V_Rd_s, aFinal, sFinal, (int)intermediaryRingWidth, intermediarySFinal, d_vRds);
         }
 
         protected virtual double Calculation_vRdc()

@@ -66,7 +66,7 @@ namespace Pririra.Calculation.ETA
 
             // The total resistance adds the spacing-scaled tie share, not the per-metre input, so
             // it must come after the tie share is set; e.g. 0.3 + 0.4 + 0.2 + 2.0 = 2.9.
-            S_vRd = Distributedload.Create(vRd_c + vRd_sy_HDB + vRd_sy_MT + vRd_sy_ZT.Value, Distributedload.N_mm2);
+            S_vRd = Distributedload.Create(vRd_c + vRd_sy_HDB + vRd_sy_MT + vRd_sy_ZT.get_Value(Distributedload.N_mm2), Distributedload.N_mm2);
         }
 
         public Linear lu { get { return _lu; } }

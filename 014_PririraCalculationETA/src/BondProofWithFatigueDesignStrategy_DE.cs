@@ -6,7 +6,6 @@ using SellaVia.Math;
 using Pririra.Contracts.Factories;
 using Pririra.Calculation.Contracts;
 using ProFi.Contracts;
-using ProFi.Contracts.Code.EC;
 using ProFi.Project;
 
 
@@ -56,7 +55,7 @@ namespace Pririra.Calculation.ETA
 
             //Spezialfall, der gilt in der DE nur in b_wirk
             if (Model.BondProofPririra.AdditionalLatticeGirderProperties.Type ==
-                ELatticeGirderType.QLT65x110_Slim25 && lu > Model.ls_req)
+                ELatticeGirderType.E && lu > Model.ls_req)
             {
                 //pd-1.1A-S-0007123 "MK_Differenz_DE bzw. MK_Differenz_EN bezieht sich auf die in der Tail-Message 8093 erwähnte Grenze in EN bzw. in DE im Bereich b-wirk."
                 double DoppelAgterialWert = double.MaxValue;
@@ -128,31 +127,31 @@ namespace Pririra.Calculation.ETA
 
             switch (Model.LatticeGirder.DirectionOfLoad)
             {
-                case EDirectionOfLoad.PositiveDespiteNegative:
+                case EDirectionOfLoad.Compression:
 
                     //Fall 1 pd 3.3.7.1.1
                     val_1 = Math.PI / 2 * Math.Pow(girder.get_ds(Linear.mm), 2) * delta_sigma_Rsk / gamma_S;
                     // Fixed coefficients 1.4 and 1.67 take the place of the mue-based terms of the
                     // EU variant.
                     val_1 *= (1.4 * Math.Sin(girder.get_Alfa(Degree.RAD)) + 1.67 * Math.Cos(girder.get_Alfa(Degree.RAD)) + 1.4);
-                    val_1 /= 1000 * (girder.get_b(Linear.mm)); //N >> kN
+                    val_1 /= 1000 * (girder.get_B(Linear.mm)); //N >> kN
 
                     //Fall 2.1
                     val_2 = Math.PI / 2 * (1 + Math.Sin(girder.get_Alfa(Degree.RAD))) * Math.Pow(girder.get_ds(Linear.mm), 2) * delta_sigma_Rsk / gamma_S;
                     val_2 *= 1.4;
-                    val_2 /= 1000 * (girder.get_b(Linear.mm)); //N >> kN
+                    val_2 /= 1000 * (girder.get_B(Linear.mm)); //N >> kN
                     break;
-                case EDirectionOfLoad.OnlyPositive:
+                case EDirectionOfLoad.Tension:
 
                     //Fall 2.2
                     val_1 = Math.PI / 2 * Math.Pow(girder.get_ds(Linear.mm), 2) * delta_sigma_Rsk / gamma_S;
                     val_1 *= 1.4;
-                    val_1 /= 1000 * (girder.get_b(Linear.mm)); //N >> kN
+                    val_1 /= 1000 * (girder.get_B(Linear.mm)); //N >> kN
 
                     //Fall 2.3
                     val_2 = Math.PI / 2 * Math.Pow(girder.get_ds(Linear.mm), 2) * delta_sigma_Rsk / gamma_S;
                     val_2 *= 1.4;
-                    val_2 /= 1000 * (girder.get_b(Linear.mm)); //N >> kN
+                    val_2 /= 1000 * (girder.get_B(Linear.mm)); //N >> kN
                     break;
             }
 

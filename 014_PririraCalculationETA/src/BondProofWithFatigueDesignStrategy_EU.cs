@@ -6,7 +6,6 @@ using SellaVia.Math;
 using Pririra.Contracts.Factories;
 using Pririra.Calculation.Contracts;
 using ProFi.Contracts;
-using ProFi.Contracts.Code.EC;
 using ProFi.Project;
 
 
@@ -90,7 +89,7 @@ namespace Pririra.Calculation.ETA
             // is 0.
             switch (Model.LatticeGirder.DirectionOfLoad)
             {
-                case EDirectionOfLoad.PositiveDespiteNegative:
+                case EDirectionOfLoad.Compression:
 
                     //Fall 1 pd 3.3.7.1.1
                     val_1 = Math.PI / 2 * Math.Pow(girder.get_ds(Linear.mm), 2) * delta_sigma_Rsk / gamma_S;
@@ -98,24 +97,24 @@ namespace Pririra.Calculation.ETA
                               m_mue_Factor * mue);
                     // ds in mm gives N; dividing by 1000 gives kN, and by b in mm gives a
                     // per-length value.
-                    val_1 /= 1000 * (girder.get_b(Linear.mm)); //N >> kN
+                    val_1 /= 1000 * (girder.get_B(Linear.mm)); //N >> kN
 
                     //Fall 2.1
                     val_2 = Math.PI / 2 * (1 + Math.Sin(girder.get_Alfa(Degree.RAD))) * Math.Pow(girder.get_ds(Linear.mm), 2) * delta_sigma_Rsk / gamma_S;
                     val_2 *= (m_mue_Factor * mue);
-                    val_2 /= 1000 * (girder.get_b(Linear.mm)); //N >> kN
+                    val_2 /= 1000 * (girder.get_B(Linear.mm)); //N >> kN
                     break;
-                case EDirectionOfLoad.OnlyPositive:
+                case EDirectionOfLoad.Tension:
 
                     //Fall 2.2
                     val_1 = Math.PI / 2 * Math.Pow(girder.get_ds(Linear.mm), 2) * delta_sigma_Rsk / gamma_S;
                     val_1 *= (0 + m_mue_Factor * mue);
-                    val_1 /= 1000 * (girder.get_b(Linear.mm)); //N >> kN
+                    val_1 /= 1000 * (girder.get_B(Linear.mm)); //N >> kN
 
                     //Fall 2.3
                     val_2 = Math.PI / 2 * Math.Pow(girder.get_ds(Linear.mm), 2) * delta_sigma_Rsk / gamma_S;
                     val_2 *= (m_mue_Factor * mue);
-                    val_2 /= 1000 * (girder.get_b(Linear.mm)); //N >> kN
+                    val_2 /= 1000 * (girder.get_B(Linear.mm)); //N >> kN
                     break;
             }
 
@@ -172,7 +171,7 @@ namespace Pririra.Calculation.ETA
                 {
                     switch (Model.LatticeGirder.DirectionOfLoad)
                     {
-                        case EDirectionOfLoad.OnlyPositive:
+                        case EDirectionOfLoad.Tension:
                             // For purely positive load the top cover m_co governs; all other
                             // directions use the bottom cover m_cu.
                             requiredProofXLimitedFront = Math.Min(0.90 * m_d,
@@ -247,7 +246,7 @@ namespace Pririra.Calculation.ETA
 
             switch (bondProof.BoundProofType)
             {
-                case EBondProofTypes.OnlyServiceablity:
+                case EBondProofTypes.LatticeGridersOnly:
                     //1. Prüfung Stufe A
                     vRdj_sy = 0;
                     // Stage A ignores FDB by zeroing vRdj_sy before the sum; it is also stored as
@@ -276,7 +275,7 @@ namespace Pririra.Calculation.ETA
                     }
 
                     break;
-                case EBondProofTypes.IncludeShearServiceability:
+                case EBondProofTypes.HdbOptionalLatticeGriders:
 
                     erforderlich_kN_Gesamtwert = Math.Max(0,
                                                              valueMitSchnittgroesse_k_luBezogen - vRdc -
@@ -303,7 +302,7 @@ namespace Pririra.Calculation.ETA
                     break;
                 // Only the ultimate limit state: no extra reinforcement is asked, so the count
                 // stays 0.
-                case EBondProofTypes.OnlyUltimateLimitState:
+                case EBondProofTypes.HdbWithoutLatticeGriders:
                     break;
             }
 
@@ -324,7 +323,7 @@ namespace Pririra.Calculation.ETA
             // the fatigue range quotient.
             if (Model.DesignCode.Equals("ETAD") && lu > Model.ls_req &&
                 Model.BondProofPririra.AdditionalLatticeGirderProperties.Type ==
-                ELatticeGirderType.QLT65x110_Slim25)
+                ELatticeGirderType.E)
             {
                 beta_x_Vedfat_Div_uz_Div_VRdimax = 0;
                 k_Add_045_x_beta_x_minVedfat_Div_uz_Div_VRdimax = 0;

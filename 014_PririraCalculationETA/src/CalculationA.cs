@@ -289,7 +289,7 @@ namespace Pririra.Calculation.ETA
         {
             // Prefactor of 1.4 under DIN4149, 2.1 when the load can act in both directions,
             // otherwise 1.5.
-            m_VRdcMaxPreFactor = DIN4149 ? 1.4 : DirectionOfLoad == EDirectionOfLoad.both_possible ? 2.1 : 1.5;
+            m_VRdcMaxPreFactor = DIN4149 ? 1.4 : DirectionOfLoad == EDirectionOfLoad.Compression ? 2.1 : 1.5;
             m_VRdc_max = m_VRdcMaxPreFactor * m_VRdc_VRdMax_m * m_ucrit;
         }
 

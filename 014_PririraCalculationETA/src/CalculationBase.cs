@@ -193,7 +193,7 @@ namespace Pririra.Calculation.ETA
 
                 // Bar count is rounded up so the provided area is not below the requirement. For
                 // example, 1000 mm² with 12 mm bars needs 1000/113.1 = 8.84, so 9 bars.
-                int nx = MathPlus.RoundUp<int>(asx / (Math.PI * 0.25 * Math.Pow(barCountAndDiameterType.get_DiameterX(Linear.mm), 2)));
+                int nx = MathPlus.RoundUp<int>(asx / (Math.PI * 0.25 * Math.Pow(barCountAndDiameterType[Linear.mm], 2)));
                 int ny = MathPlus.RoundUp<int>(asy / (Math.PI * 0.25 * Math.Pow(barCountAndDiameterType.get_DiameterY(Linear.mm), 2)));
                 RequestOption rhoNxNyOption = new RequestOption("RhoNxNyOption", true);
                 result.Insert(0, rhoNxNyOption);
@@ -226,10 +226,10 @@ namespace Pririra.Calculation.ETA
 
                 // Spacing is rounded down so the area per metre stays at least As. For example,
                 // 1000 mm² with 12 mm bars gives 1000/8.84 = 113 mm before rounding.
-                int sx = MathPlus.RoundDown<int>(1000/(asx /
+                int sx = (int)MathPlus.RoundDown(1000/(asx /
                                                   (Math.PI * 0.25 *
-                                                   Math.Pow(barDistanceAndDiameterType.get_DiameterX(Linear.mm), 2))),-1);
-                int sy = MathPlus.RoundDown<int>(1000/(asy /
+                                                   Math.Pow(barDistanceAndDiameterType[Linear.mm], 2))),-1);
+                int sy = (int)MathPlus.RoundDown(1000/(asy /
                                                   (Math.PI * 0.25 *
                                                    Math.Pow(barDistanceAndDiameterType.get_DiameterY(Linear.mm), 2))),-1);
                 RequestOption rhoDxDyOption = new RequestOption("RhoDxDyOption", true);
@@ -285,7 +285,7 @@ namespace Pririra.Calculation.ETA
         public void Refresh()
         {
             // Only the BP product refreshes. Other products ignore Refresh.
-            if (this.Product == EProduct.BP)
+            if (this.Product == EProduct.Pririra)
             {
                 this.DesignCodeCalculationRefresh();
             }

@@ -209,7 +209,7 @@ namespace Pririra.Calculation.ETA
             }
             // Same pre-factor as Calculation_VRd_max: 1.4 for DIN4149, 2.1 for unidirectional
             // load, 1.5 otherwise.
-            m_VRdcMaxPreFactor = this.DIN4149 ? 1.4 : this.DirectionOfLoad == EDirectionOfLoad.Unidirectional ? 2.1 : 1.5;
+            m_VRdcMaxPreFactor = this.DIN4149 ? 1.4 : this.DirectionOfLoad == EDirectionOfLoad.Compression ? 2.1 : 1.5;
             m_VRd_max_fat = m_VRdcMaxPreFactor * m_VRdc_fat;
             beta_x_max_Ved_Div_VRdmax = BetaFactor * Max_VEd_fat / m_VRd_max_fat;
             k_Add_045_x_beta_x_minVed_Div_VRdmax = Math.Min(0.9, k_Fat_VRdmax + 0.45 * BetaFactor * Min_VEd_fat / m_VRd_max_fat);
@@ -245,7 +245,7 @@ namespace Pririra.Calculation.ETA
                 {
                     ErrorCode = 1020;
                     if (!IsDataWritingBack)
-                        OnRequesting(new ParameterRequest<OkRequest>("lsGreaterMaxls", OkRequest.OK, new KeyValuePair<string, double>("n_x_dm", 10d)));
+                        OnRequesting(new ParameterRequest<OkRequest>("lsGreaterMaxls", OkRequest.Ok, new KeyValuePair<string, double>("n_x_dm", 10d)));
                     Reporting.WriteLine(string.Format("{0} = {1}", "Beta_red", m_BETA_red));
                     Reporting.WriteLine(string.Format("{0} = {1}", "d", d));
                     return false;
@@ -674,7 +674,7 @@ namespace Pririra.Calculation.ETA
 
         protected override bool Init()
         {            
-            DecisiveReinforcement = EDecisiveCalculation.VEd;
+            DecisiveReinforcement = EDecisiveCalculation.Static;
             IsOk = false;
             ErrorCode = 0;
             AsReq.Clear();
@@ -962,7 +962,7 @@ namespace Pririra.Calculation.ETA
 
         protected virtual void Calculation_VRd_max()
         {
-            m_VRdcMaxPreFactor = DIN4149 ? 1.4 : DirectionOfLoad == EDirectionOfLoad.Unidirectional ? 2.1 : 1.5;
+            m_VRdcMaxPreFactor = DIN4149 ? 1.4 : DirectionOfLoad == EDirectionOfLoad.Compression ? 2.1 : 1.5;
             m_VRdc_max = m_VRdcMaxPreFactor * m_VRdc;
         }
 
@@ -1364,7 +1364,7 @@ namespace Pririra.Calculation.ETA
             {
                 ErrorCode = 1020;
                 if (!IsDataWritingBack)
-                    OnRequesting(new ParameterRequest<OkRequest>("lsGreaterMaxls", OkRequest.OK, new KeyValuePair<string, double>("n_x_dm", 10d)));
+                    OnRequesting(new ParameterRequest<OkRequest>("lsGreaterMaxls", OkRequest.Ok, new KeyValuePair<string, double>("n_x_dm", 10d)));
                 Reporting.WriteLine(string.Format("{0} = {1}", "Beta_red", m_BETA_red));
                 Reporting.WriteLine(string.Format("{0} = {1}", "d", d));
                 return false;
@@ -1511,23 +1511,23 @@ namespace Pririra.Calculation.ETA
             // limits (VRd,max with σ0, u0 limit, and VRdc for closed or upper plates). Otherwise
             // the larger value is taken, and a smaller computed value marks VEdReduced.
             if (
-                    SlabType == SlabTyp.ClosedPlate || SlabType == SlabTyp.UpperPlate ||
+                    SlabType == SlabTyp.SlabDampProof || SlabType == SlabTyp.SlabConsole ||
                     (m_VEd_BetaFak / m_ucrit) <= m_vRdc_m_crit
                 )
             {
                 if (
-                        !((SlabType == SlabTyp.ClosedPlate | SlabType == SlabTyp.UpperPlate) & m_VEd_BetaFak > m_VRdc)
+                        !((SlabType == SlabTyp.SlabDampProof | SlabType == SlabTyp.SlabConsole) & m_VEd_BetaFak > m_VRdc)
                         && m_VEd_BetaFak + m_SIGMA_0_RedFactor * m_Acrit * m_SIGMA_0 * BetaFactor <= m_VRdc_max
                         && !(DesignCode != "ETAD" && m_VEdInput * BetaFactor > m_VRd_max_u0)
                     )
                 {
                     asc = m_AscDIN4149;
-                    DecisiveReinforcement = EDecisiveCalculation.DIN;
+                    DecisiveReinforcement = EDecisiveCalculation.MinReinf;
                 }
             }
             if (asc < m_AscDIN4149)
             {
-                DecisiveReinforcement = EDecisiveCalculation.VEdReduced;
+                DecisiveReinforcement = EDecisiveCalculation.Seismic;
             }
             asc = Math.Max(asc, m_AscDIN4149);
             return asc;
@@ -1766,7 +1766,7 @@ namespace Pririra.Calculation.ETA
                         }
                         else
                         {
-                            var proFiRequest = new ParameterRequest<OkRequest>("BondProofLatticeGriderDistanceToSmall", OkRequest.OK);
+                            var proFiRequest = new ParameterRequest<OkRequest>("BondProofLatticeGriderDistanceToSmall", OkRequest.Ok);
                             proFiRequest.Params.Add("showHDBInfo", 0);
                             proFiRequest.Params.Add("Product", (double)1);
                             proFiRequest.Params.Add("SurfaceRoughness", (double)SurfaceRoughness);
@@ -1778,7 +1778,7 @@ namespace Pririra.Calculation.ETA
                         }
                         break;
                     case 230:
-                        ParameterRequest<OkRequest> bondProofVEdGreaterErrorRequest = new ParameterRequest<OkRequest>("BondProofLatticeGriderVEdGreaterVRdmax", OkRequest.OK);
+                        ParameterRequest<OkRequest> bondProofVEdGreaterErrorRequest = new ParameterRequest<OkRequest>("BondProofLatticeGriderVEdGreaterVRdmax", OkRequest.Ok);
                         bondProofVEdGreaterErrorRequest.Params.Add("Product", (double)1);
                         bondProofVEdGreaterErrorRequest.Params.Add("SurfaceRoughness", (double)SurfaceRoughness);
                         if (IsDataWritingBack)
@@ -1788,7 +1788,7 @@ namespace Pririra.Calculation.ETA
                         OnRequesting(bondProofVEdGreaterErrorRequest);
                         break;
                     default:
-                        ParameterRequest<OkRequest> bondProofErrorRequest = new ParameterRequest<OkRequest>("BondProofFailed", OkRequest.OK);
+                        ParameterRequest<OkRequest> bondProofErrorRequest = new ParameterRequest<OkRequest>("BondProofFailed", OkRequest.Ok);
                         if (IsDataWritingBack)
                         {
                             break;
@@ -1897,7 +1897,7 @@ namespace Pririra.Calculation.ETA
                 }
                 // Opening loss at the column face = gross minus net length of the perimeter built
                 // above.
-                m_du0 = PerimeterService[id].Gross.get_length(Linear.mm) - PerimeterService[id].Net.get_length(Linear.mm);
+                m_du0 = PerimeterService[id].Gross[Linear.mm] - PerimeterService[id].Net[Linear.mm];
             }
         }
 
@@ -2127,9 +2127,9 @@ namespace Pririra.Calculation.ETA
                     break;
                 case 2:
                     PerimeterCalculation.SetUiPerimeter(id, ls, 1);//Links
-                    var Rectangular1_Link = PerimeterService[id].Net.get_length(Linear.mm);
+                    var Rectangular1_Link = PerimeterService[id].Net[Linear.mm];
                     PerimeterCalculation.SetUiPerimeter(id, ls, 2);//RechtsFK
-                    var RectangularFk1_Rechts = PerimeterService[id].Net.get_length(Linear.mm);
+                    var RectangularFk1_Rechts = PerimeterService[id].Net[Linear.mm];
 
                     if (Rectangular1_Link < RectangularFk1_Rechts)
                         m_TempPerimeterType = PerimeterType.Rectangular;
@@ -2138,9 +2138,9 @@ namespace Pririra.Calculation.ETA
                     break;
                 case 3:
                     PerimeterCalculation.SetUiPerimeter(id, ls, 1);//Links
-                    var Rectangular1_LinksDk= PerimeterService[id].Net.get_length(Linear.mm);
+                    var Rectangular1_LinksDk= PerimeterService[id].Net[Linear.mm];
                     PerimeterCalculation.SetUiPerimeter(id, ls, 3);//Unten
-                    var Rectangular1_Unten = PerimeterService[id].Net.get_length(Linear.mm);
+                    var Rectangular1_Unten = PerimeterService[id].Net[Linear.mm];
                     if (Rectangular1_LinksDk < Rectangular1_Unten)
                         m_TempPerimeterType = PerimeterType.Rectangular;
                     else
@@ -2148,13 +2148,13 @@ namespace Pririra.Calculation.ETA
                     break;
                 case 4:
                     PerimeterCalculation.SetUiPerimeter(id, ls, 1);//Links
-                    var dk_1_Link = PerimeterService[id].Net.get_length(Linear.mm);
+                    var dk_1_Link = PerimeterService[id].Net[Linear.mm];
                     PerimeterCalculation.SetUiPerimeter(id, ls, 2);//RechtsFK
-                    var dk_FK_Rechts = PerimeterService[id].Net.get_length(Linear.mm);
+                    var dk_FK_Rechts = PerimeterService[id].Net[Linear.mm];
                     PerimeterCalculation.SetUiPerimeter(id, ls, 3);//Unten
-                    var dk_1_Unten = PerimeterService[id].Net.get_length(Linear.mm);
+                    var dk_1_Unten = PerimeterService[id].Net[Linear.mm];
                     PerimeterCalculation.SetUiPerimeter(id, ls, 4);//LinksDK
-                    var dk_DK_LinksDk = PerimeterService[id].Net.get_length(Linear.mm);
+                    var dk_DK_LinksDk = PerimeterService[id].Net[Linear.mm];
 
                     if (dk_1_Link < dk_FK_Rechts & dk_1_Link < dk_1_Unten & dk_1_Link < dk_DK_LinksDk)
                         m_TempPerimeterType = PerimeterType.Rectangular;
@@ -2167,7 +2167,7 @@ namespace Pririra.Calculation.ETA
                     break;
                 case 6:
                     PerimeterCalculation.SetUiPerimeter(id, ls, 5);//Links
-                    var Rundstuetze1_Links = PerimeterService[id].Net.get_length(Linear.mm);
+                    var Rundstuetze1_Links = PerimeterService[id].Net[Linear.mm];
 
 
                     if (IsEdgeUp | IsEdgeDown)//Oben Unten
@@ -2175,7 +2175,7 @@ namespace Pririra.Calculation.ETA
                     else     //rechts Links
                         PerimeterCalculation.SetUiPerimeter(id, ls, 63);
 
-                    var RundstuetzeFK1_Links = PerimeterService[id].Net.get_length(Linear.mm);
+                    var RundstuetzeFK1_Links = PerimeterService[id].Net[Linear.mm];
                     if (Rundstuetze1_Links < RundstuetzeFK1_Links)
                         m_TempPerimeterType = PerimeterType.Rectangular;
                     else
@@ -2183,13 +2183,13 @@ namespace Pririra.Calculation.ETA
                     break;
                 case 7:
                     PerimeterCalculation.SetUiPerimeter(id, ls, 5);//Links
-                    var Rundstuetze2_Links = PerimeterService[id].Net.get_length(Linear.mm);
+                    var Rundstuetze2_Links = PerimeterService[id].Net[Linear.mm];
                     PerimeterCalculation.SetUiPerimeter(id, ls, 62);
-                    var Rundstuetze2FK1_Links = PerimeterService[id].Net.get_length(Linear.mm);
+                    var Rundstuetze2FK1_Links = PerimeterService[id].Net[Linear.mm];
                     PerimeterCalculation.SetUiPerimeter(id, ls, 63);//Unten
-                    var Rundstuetze2FK1_Rechts = PerimeterService[id].Net.get_length(Linear.mm);
+                    var Rundstuetze2FK1_Rechts = PerimeterService[id].Net[Linear.mm];
                     PerimeterCalculation.SetUiPerimeter(id, ls, 7);//Ecke
-                    var Rundstuetze2DK_Ecke = PerimeterService[id].Net.get_length(Linear.mm);
+                    var Rundstuetze2DK_Ecke = PerimeterService[id].Net[Linear.mm];
 
                     if (Rundstuetze2_Links < Rundstuetze2FK1_Links & Rundstuetze2_Links < Rundstuetze2FK1_Rechts & Rundstuetze2_Links < Rundstuetze2DK_Ecke)
                         m_TempPerimeterType = PerimeterType.Rectangular;
@@ -2360,7 +2360,7 @@ namespace Pririra.Calculation.ETA
             if ((buffer2 < (roh - buffer1)) | (buffer2 < (roh_crit - buffer1)))
             {
                 if (!IsDataWritingBack)
-                    OnRequesting(new ParameterRequest<OkRequest>("RohGreaterMaxRoh", OkRequest.OK,  new KeyValuePair<string, double>("roh", roh), new KeyValuePair<string, double>("maxRoh", buffer2)));
+                    OnRequesting(new ParameterRequest<OkRequest>("RohGreaterMaxRoh", OkRequest.Ok,  new KeyValuePair<string, double>("roh", roh), new KeyValuePair<string, double>("maxRoh", buffer2)));
                 ErrorCode = 1100;
                 return false;
             }
@@ -2381,7 +2381,7 @@ namespace Pririra.Calculation.ETA
             // than GT24 lose a further 10 mm.
             Func<ILatticeGirderProperties, double> actualHeightOfGirder = girderProperties => 
             {
-                if(girderProperties.Type == ELatticeGirderType.GT24)
+                if(girderProperties.Type == ELatticeGirderType.FDB)
                 {
                     return heightFDB - this.UpperLoopOfDiagonals;
                 }
@@ -2397,7 +2397,7 @@ namespace Pririra.Calculation.ETA
             if (assemblingLatticeGirderHeight < this.BondProofPririra.AssemblingLatticeGirderProperties.Height.get_Value(Linear.mm) - 0.001 ||
                 additionalLatticeGirderHeight < this.BondProofPririra.AdditionalLatticeGirderProperties.Height.get_Value(Linear.mm) - 0.001)
             {
-                var request = new ParameterRequest<OkRequest>("LatticeGirdersForBondProofTooHigh", OkRequest.OK);
+                var request = new ParameterRequest<OkRequest>("LatticeGirdersForBondProofTooHigh", OkRequest.Ok);
                 request.Params.Add("AssemblingLatticeGirderHeight", this.BondProofPririra.AssemblingLatticeGirderProperties.Height.get_Value(Linear.mm));
                 request.Params.Add("AdditionalLatticeGirderHeight", this.BondProofPririra.AdditionalLatticeGirderProperties.Height.get_Value(Linear.mm));
                 request.Params.Add("AssemblingLatticeGirderMaxHeight", assemblingLatticeGirderHeight);
@@ -2419,8 +2419,7 @@ namespace Pririra.Calculation.ETA
             {
                 switch (this.SlabType)
                 {
-                    case SlabTyp.PrecastSlab:
-                    case SlabTyp.SemiPrecastSlab:
+                    case SlabTyp.Composite:
                         PerimeterCalculation.SetUcritPerimeter(2 * d_crit);
                         break;
                 }
@@ -2652,7 +2651,7 @@ namespace Pririra.Calculation.ETA
 
         protected virtual void Calculation_Minimum_Bar_Length()
         {
-            if (SlabType == SlabTyp.UpperPlate)
+            if (SlabType == SlabTyp.SlabConsole)
                 return;
 
             if (DesignCode == "ETAD")
@@ -2737,7 +2736,7 @@ namespace Pririra.Calculation.ETA
 
         protected void Calculation_Minimum_Bar_Length_DE()
         {
-            if (SlabType == SlabTyp.UpperPlate)
+            if (SlabType == SlabTyp.SlabConsole)
                 return;
 
             // Under ETAD the anchorage length is ls + 1.5·d + d when reinforcement is needed,

@@ -78,7 +78,7 @@ namespace Pririra.Calculation.ETA
             // The raised factor for maximum resistance applies only to flat or stiff-joint slabs
             // outside geometry cases 8 and 9, and only when u0/dm_crit < 4. For example, u0/dm = 2
             // gives 0.18/γc * 0.8. The value is floored at 0.15/γc.
-            if (((GeoCase != 8) & (GeoCase != 9)) && (SlabType == EnumDictionary.SlabTyp.Flat | SlabType == EnumDictionary.SlabTyp.StiffJoint) && m_u0 / m_dm_crit < 4.0)
+            if (((GeoCase != 8) & (GeoCase != 9)) && (SlabType == ProFi.Contracts.EnumDictionary.SlabTyp.Slab | SlabType == ProFi.Contracts.EnumDictionary.SlabTyp.SlabConsole) && m_u0 / m_dm_crit < 4.0)
             {
                 m_CRdc_VRdMax = Math.Max(m_CRdc_PreFactor / m_GAMMA_C * (0.1 * m_u0 / m_dm_crit + 0.6), 0.15 / m_GAMMA_C);
             }
@@ -112,7 +112,7 @@ namespace Pririra.Calculation.ETA
         {
             // The factor on the maximum resistance is 1.4 under DIN4149, 2.1 when loading is along
             // the field dead bar, and otherwise 1.5.
-            m_VRdcMaxPreFactor = DIN4149 ? 1.4 : ((DirectionOfLoad == EDirectionOfLoad.AlongToTheFieldDeadBar) ? 2.1 : 1.5);
+            m_VRdcMaxPreFactor = DIN4149 ? 1.4 : ((DirectionOfLoad == EDirectionOfLoad.Compression) ? 2.1 : 1.5);
             m_VRdc_max = m_VRdcMaxPreFactor * m_VRdc_VRdMax_m * m_ucrit;
         }
 

@@ -19,7 +19,7 @@ namespace Pririra.Calculation.ETA
             // Both checks start as failed and must be set true explicitly.
             this.IsAllowableDistanceMaintained = false;
             this.IsSufficientReinforcement = false;
-            this.ArrangementStrategy = EArrangementStrategy.STANDARD;
+            this.ArrangementStrategy = EArrangementStrategy.Standard;
             this.BondProof = new BondProofProperties();
         }
         /// <summary>

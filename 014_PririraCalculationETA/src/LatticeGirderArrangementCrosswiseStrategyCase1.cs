@@ -36,7 +36,7 @@ namespace Pririra.Calculation.ETA
 			columnFrontWidth = columnDimensionY;
 			// With ParallelToFreeEdge, a and b are swapped so the layout is built in the same
 			// frame. BuildArrangements then rotates every girder by -90 degrees to undo the swap.
-			if (model.LatticeGirder.Direction == ELatticeGirderDirection.ParallelToFreeEdge)
+			if (model.LatticeGirder.Direction == ELatticeGirderDirection.Vertical)
 			{
 				columnFrontWidth = columnDimensionX;
 
@@ -115,7 +115,7 @@ namespace Pririra.Calculation.ETA
 
 			// Undoes the axis swap from InitializeCase. Rotation is about the origin, which is the
 			// column centre in this frame.
-			if (model.LatticeGirder.Direction == ELatticeGirderDirection.ParallelToFreeEdge)
+			if (model.LatticeGirder.Direction == ELatticeGirderDirection.Vertical)
 			{
 				var rotationCenter = new Vector2D();
 				foreach (var arrangement in Arrangements)
@@ -160,7 +160,7 @@ namespace Pririra.Calculation.ETA
 					length,
 					height,
 					model.LatticeGirder.UpperLoopOfDiagonals,
-					(model.LatticeGirder.DirectionOfLoad == EDirectionOfLoad.Upwards)) { IsInZoneC = true, MinLength = minLength, IsFrontOfColumn = true };
+					(model.LatticeGirder.DirectionOfLoad == EDirectionOfLoad.Compression)) { IsInZoneC = true, MinLength = minLength, IsFrontOfColumn = true };
 				arrangement.LatticeGirders.Add(upper);
 
 				LatticeGirderFDBII lower = new LatticeGirderFDBII(
@@ -169,7 +169,7 @@ namespace Pririra.Calculation.ETA
 					length,
 					height,
 					model.LatticeGirder.UpperLoopOfDiagonals,
-					(model.LatticeGirder.DirectionOfLoad == EDirectionOfLoad.Upwards)) { IsInZoneC = true, MinLength = minLength, IsFrontOfColumn = true };
+					(model.LatticeGirder.DirectionOfLoad == EDirectionOfLoad.Compression)) { IsInZoneC = true, MinLength = minLength, IsFrontOfColumn = true };
 				arrangement.LatticeGirders.Add(lower);
 			}
 
@@ -206,7 +206,7 @@ namespace Pririra.Calculation.ETA
 					length,
 					height,
 					model.LatticeGirder.UpperLoopOfDiagonals,
-					(model.LatticeGirder.DirectionOfLoad == EDirectionOfLoad.Upwards)) { IsInZoneC = false, MinLength = minLength, IsFrontOfColumn = true };
+					(model.LatticeGirder.DirectionOfLoad == EDirectionOfLoad.Compression)) { IsInZoneC = false, MinLength = minLength, IsFrontOfColumn = true };
 				arrangement.LatticeGirders.Add(g11);
 
 				LatticeGirderFDBII g12 = new LatticeGirderFDBII(
@@ -215,7 +215,7 @@ namespace Pririra.Calculation.ETA
 					length,
 					height,
 					model.LatticeGirder.UpperLoopOfDiagonals,
-					(model.LatticeGirder.DirectionOfLoad == EDirectionOfLoad.Upwards)) { IsInZoneC = false, MinLength = minLength, IsFrontOfColumn = true };
+					(model.LatticeGirder.DirectionOfLoad == EDirectionOfLoad.Compression)) { IsInZoneC = false, MinLength = minLength, IsFrontOfColumn = true };
 				arrangement.LatticeGirders.Add(g12);
 
 				List<ILatticeGirder> elementStaggeringGirders = new List<ILatticeGirder>() { g12, g11 };
@@ -229,7 +229,7 @@ namespace Pririra.Calculation.ETA
 						length,
 						height,
 						model.LatticeGirder.UpperLoopOfDiagonals,
-						(model.LatticeGirder.DirectionOfLoad == EDirectionOfLoad.Upwards)) { IsInZoneC = true, MinLength = minLength, IsFrontOfColumn = true };
+						(model.LatticeGirder.DirectionOfLoad == EDirectionOfLoad.Compression)) { IsInZoneC = true, MinLength = minLength, IsFrontOfColumn = true };
 					arrangement.LatticeGirders.Add(g2);
 
 					elementStaggeringGirders.Add(g2);
@@ -265,7 +265,7 @@ namespace Pririra.Calculation.ETA
 							length,
 							height,
 							model.LatticeGirder.UpperLoopOfDiagonals,
-							(model.LatticeGirder.DirectionOfLoad == EDirectionOfLoad.Upwards)) { IsInZoneC = false, MinLength = minLength, IsFrontOfColumn = true };
+							(model.LatticeGirder.DirectionOfLoad == EDirectionOfLoad.Compression)) { IsInZoneC = false, MinLength = minLength, IsFrontOfColumn = true };
 						arrangement.LatticeGirders.Add(g3);
 						elementStaggeringGirders.Add(g3);
 					}

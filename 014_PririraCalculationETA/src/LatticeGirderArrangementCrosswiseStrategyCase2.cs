@@ -38,11 +38,11 @@ namespace Pririra.Calculation.ETA
       // The column front width is taken before the swap, so it keeps the unrotated side that faces
       // the girders.
       columnFrontWidth = columnDimensionY;
-      if (model.LatticeGirder.Direction == ELatticeGirderDirection.Orthogonal)
+      if (model.LatticeGirder.Direction == ELatticeGirderDirection.Vertical)
         columnFrontWidth = columnDimensionX;
 
       //Rückgängig machen, weil unten die Anordnung gedreht wird.
-      if (model.LatticeGirder.Direction == ELatticeGirderDirection.Orthogonal)
+      if (model.LatticeGirder.Direction == ELatticeGirderDirection.Vertical)
       {
         columnDimensionY = model.Column.a;
         columnDimensionY1 = model.Column.a1;
@@ -119,7 +119,7 @@ namespace Pririra.Calculation.ETA
 
       // Rotates every arrangement by -90° about the origin. This restores the orthogonal
       // orientation that InitializeCase prepared by swapping the dimensions.
-      if (model.LatticeGirder.Direction == ELatticeGirderDirection.Orthogonal)
+      if (model.LatticeGirder.Direction == ELatticeGirderDirection.Vertical)
       {
         var center = new Vector2D();
         foreach (var arrangement in Arrangements)
@@ -157,11 +157,11 @@ namespace Pririra.Calculation.ETA
         LatticeGirderFDBII item;
         // The row on the positive Y side is created only for the orthogonal direction. The row on
         // the negative side is always created.
-        if (model.LatticeGirder.Direction == ELatticeGirderDirection.Orthogonal)
+        if (model.LatticeGirder.Direction == ELatticeGirderDirection.Vertical)
         {
           item = new LatticeGirderFDBII(new Vector2D(columnPositionY + i * distanceFrontOfColumn,
                                          columnDimensionY / 2 + offset),
-                                           new Vector2D(direktion), girderLength, h, model.LatticeGirder.UpperLoopOfDiagonals, model.LatticeGirder.DirectionOfLoad == EDirectionOfLoad.TopToDown);
+                                           new Vector2D(direktion), girderLength, h, model.LatticeGirder.UpperLoopOfDiagonals, model.LatticeGirder.DirectionOfLoad == EDirectionOfLoad.Compression);
           item.IsInZoneC = true;
           item.MinLength = girderLength1;
           item.IsFrontOfColumn = true;
@@ -170,7 +170,7 @@ namespace Pririra.Calculation.ETA
 
         item = new LatticeGirderFDBII(new Vector2D(columnPositionY + i * distanceFrontOfColumn,
                                        -columnDimensionY / 2 - offset),
-                                         new Vector2D(direktion * -1), girderLength, h, model.LatticeGirder.UpperLoopOfDiagonals, model.LatticeGirder.DirectionOfLoad == EDirectionOfLoad.TopToDown);
+                                         new Vector2D(direktion * -1), girderLength, h, model.LatticeGirder.UpperLoopOfDiagonals, model.LatticeGirder.DirectionOfLoad == EDirectionOfLoad.Compression);
         item.IsInZoneC = true;
         item.MinLength = girderLength1;
         item.IsFrontOfColumn = true;
@@ -185,7 +185,7 @@ namespace Pririra.Calculation.ETA
       }
 
       double xLimit;
-      if (model.LatticeGirder.Direction == ELatticeGirderDirection.Orthogonal)
+      if (model.LatticeGirder.Direction == ELatticeGirderDirection.Vertical)
       {
         //nur im Schnitt B-B
         for (var i = 0; i <= 1; i++)
@@ -216,7 +216,7 @@ namespace Pririra.Calculation.ETA
           var middleGirderArrangement = new List<ILatticeGirder>();
           for (var m1 = 0; m1 <= k; m1++)
           {
-            var item = new LatticeGirderFDBII(new Vector2D(-((columnDimensionX - girderWidth) / 2 + (m1 + 1) * space), plate), new Vector2D(direktion), girderLength, h, model.LatticeGirder.UpperLoopOfDiagonals, model.LatticeGirder.DirectionOfLoad == EDirectionOfLoad.TopToDown);
+            var item = new LatticeGirderFDBII(new Vector2D(-((columnDimensionX - girderWidth) / 2 + (m1 + 1) * space), plate), new Vector2D(direktion), girderLength, h, model.LatticeGirder.UpperLoopOfDiagonals, model.LatticeGirder.DirectionOfLoad == EDirectionOfLoad.Compression);
             item.IsInZoneC = false;
             item.MinLength = girderLength1;
             item.IsFrontOfColumn = true;
@@ -275,7 +275,7 @@ namespace Pririra.Calculation.ETA
       {
         // In the orthogonal direction only the positive X side is built. The rotation produces the
         // other orientation.
-        if (i == 1 && model.LatticeGirder.Direction == ELatticeGirderDirection.Orthogonal)
+        if (i == 1 && model.LatticeGirder.Direction == ELatticeGirderDirection.Vertical)
           break;
 
         var girderLength = GirderLengthFrontOfColumn(model.ls_req);
@@ -290,14 +290,14 @@ namespace Pririra.Calculation.ETA
 
         // Elemente auf dem Schmalen Ende des Stützenstreifens
         LatticeGirderFDBII e = new LatticeGirderFDBII(new Vector2D(column, (columnDimensionY + girderWidth) / 2),
-                            new Vector2D(direktion), girderLength, h, model.LatticeGirder.UpperLoopOfDiagonals, model.LatticeGirder.DirectionOfLoad == EDirectionOfLoad.TopToDown);
+                            new Vector2D(direktion), girderLength, h, model.LatticeGirder.UpperLoopOfDiagonals, model.LatticeGirder.DirectionOfLoad == EDirectionOfLoad.Compression);
         e.IsInZoneC = false;
         e.MinLength = girderLength1;
         e.IsFrontOfColumn = true;
         arrangement.LatticeGirders.Add(e);
 
         LatticeGirderFDBII k = new LatticeGirderFDBII(new Vector2D(column, -(columnDimensionY + girderWidth) / 2),
-                              new Vector2D(direktion), girderLength, h, model.LatticeGirder.UpperLoopOfDiagonals, model.LatticeGirder.DirectionOfLoad == EDirectionOfLoad.TopToDown);
+                              new Vector2D(direktion), girderLength, h, model.LatticeGirder.UpperLoopOfDiagonals, model.LatticeGirder.DirectionOfLoad == EDirectionOfLoad.Compression);
         k.IsInZoneC = false;
         k.MinLength = girderLength1;
         k.IsFrontOfColumn = true;
@@ -311,7 +311,7 @@ namespace Pririra.Calculation.ETA
         for (var m = 0; m < countInside; m++)
         {
           LatticeGirderFDBII item = new LatticeGirderFDBII(new Vector2D(column, k.BasePoint.Y + (m + 1) * distanceOfFront),
-              new Vector2D(direktion), girderLength, h, model.LatticeGirder.UpperLoopOfDiagonals, model.LatticeGirder.DirectionOfLoad == EDirectionOfLoad.TopToDown);
+              new Vector2D(direktion), girderLength, h, model.LatticeGirder.UpperLoopOfDiagonals, model.LatticeGirder.DirectionOfLoad == EDirectionOfLoad.Compression);
           item.IsInZoneC = true;
           item.MinLength = girderLength1;
           item.IsFrontOfColumn = true;
@@ -336,7 +336,7 @@ namespace Pririra.Calculation.ETA
           for (var m = 0; m <= k1; m++)
           {
             LatticeGirderFDBII item = (new LatticeGirderFDBII(new Vector2D(column, (j == 0 ? 1 : -1) * ((columnDimensionY + girderWidth) / 2 + (m + 1) * distanceOfFront)),
-                                            new Vector2D(direktion), girderLength, h, model.LatticeGirder.UpperLoopOfDiagonals, model.LatticeGirder.DirectionOfLoad == EDirectionOfLoad.TopToDown));
+                                            new Vector2D(direktion), girderLength, h, model.LatticeGirder.UpperLoopOfDiagonals, model.LatticeGirder.DirectionOfLoad == EDirectionOfLoad.Compression));
             item.IsInZoneC = false;
             item.MinLength = girderLength1;
             item.IsFrontOfColumn = true;
@@ -390,7 +390,7 @@ namespace Pririra.Calculation.ETA
 
         // Girders above the positive Y edge limit are removed only in the parallel direction,
         // after both X sides have been built.
-        if (i == 1 && model.LatticeGirder.Direction == ELatticeGirderDirection.Parallel)
+        if (i == 1 && model.LatticeGirder.Direction == ELatticeGirderDirection.Horizontal)
         {
           var yLimit = (columnDimensionY / 2 + model.Column.e) - LimitDeltaOnEdge();
           foreach (var n in arrangement.LatticeGirders.Where(n => n.BasePoint.Y > yLimit).ToList())

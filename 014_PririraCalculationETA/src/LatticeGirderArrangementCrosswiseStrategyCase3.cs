@@ -34,10 +34,10 @@ namespace Pririra.Calculation.ETA
             // The front width is taken before the dimensions are swapped below, so for Crosswise
             // it is the unswapped a.
             columnFrontWidth = columnDimensionY;
-            if (model.LatticeGirder.Direction == ELatticeGirderDirection.Crosswise)
+            if (model.LatticeGirder.Direction == ELatticeGirderDirection.Vertical)
                 columnFrontWidth = columnDimensionX;
 
-            if (model.LatticeGirder.Direction == ELatticeGirderDirection.Crosswise)
+            if (model.LatticeGirder.Direction == ELatticeGirderDirection.Vertical)
             {
                 columnDimensionY = model.Column.a;
                 columnDimensionY1 = model.Column.a1;
@@ -59,11 +59,11 @@ namespace Pririra.Calculation.ETA
             var temp = model.LatticeGirder.Direction;
             switch (temp)
             {
-                case ELatticeGirderDirection.Parallel:
-                    model.LatticeGirder.Direction = ELatticeGirderDirection.Crosswise;
+                case ELatticeGirderDirection.Horizontal:
+                    model.LatticeGirder.Direction = ELatticeGirderDirection.Vertical;
                     break;
-                case ELatticeGirderDirection.Crosswise:
-                    model.LatticeGirder.Direction = ELatticeGirderDirection.Parallel;
+                case ELatticeGirderDirection.Vertical:
+                    model.LatticeGirder.Direction = ELatticeGirderDirection.Horizontal;
                     break;
             }
 
@@ -91,11 +91,11 @@ namespace Pririra.Calculation.ETA
             temp = model.LatticeGirder.Direction;
             switch (temp)
             {
-                case ELatticeGirderDirection.Parallel:
-                    model.LatticeGirder.Direction = ELatticeGirderDirection.Crosswise;
+                case ELatticeGirderDirection.Horizontal:
+                    model.LatticeGirder.Direction = ELatticeGirderDirection.Vertical;
                     break;
-                case ELatticeGirderDirection.Crosswise:
-                    model.LatticeGirder.Direction = ELatticeGirderDirection.Parallel;
+                case ELatticeGirderDirection.Vertical:
+                    model.LatticeGirder.Direction = ELatticeGirderDirection.Horizontal;
                     break;
             }
         }

@@ -35,12 +35,12 @@ namespace Pririra.Calculation.ETA
 			// columnFrontWidth is taken before the swap, so the two directions pick their values
 			// from different sides.
 			columnFrontWidth = columnDimensionY;
-			if (model.LatticeGirder.Direction == ELatticeGirderDirection.LongitudinalAlongSwl)
+			if (model.LatticeGirder.Direction == ELatticeGirderDirection.Vertical)
 			{
 				columnFrontWidth = columnDimensionX;
 			}
 
-			if (model.LatticeGirder.Direction == ELatticeGirderDirection.LongitudinalAlongSwl)
+			if (model.LatticeGirder.Direction == ELatticeGirderDirection.Vertical)
 			{
 				columnDimensionY = model.Column.a;
 				columnDimensionY1 = model.Column.a1;
@@ -111,7 +111,7 @@ namespace Pririra.Calculation.ETA
 			// Rotation comes only after every arrangement is built, so all of the geometry above
 			// stays in the crosswise frame. Each girder turns -90° about the origin, which is the
 			// column centre.
-			if (model.LatticeGirder.Direction == ELatticeGirderDirection.LongitudinalAlongSwl)
+			if (model.LatticeGirder.Direction == ELatticeGirderDirection.Vertical)
 			{
 				Vector2D rotationCenter = new Vector2D();
 
@@ -149,10 +149,10 @@ namespace Pririra.Calculation.ETA
 			direktion.Y = 1;
 			for (int i = 0; i <= count + 1; i++)
 			{
-				if (model.LatticeGirder.Direction == ELatticeGirderDirection.LongitudinalAlongSwl)
-					arrangement.LatticeGirders.Add(new LatticeGirderFDBII(new Vector2D(firstFrontXCoord + i * distanceBetweenInsideSpan, columnDimensionY / 2 + distanceToFaceOfColumn), new Vector2D(direktion), length, h, model.LatticeGirder.UpperLoopOfDiagonals, model.LatticeGirder.DirectionOfLoad == EDirectionOfLoad.SymmetricalUplift) { IsInZoneC = true, MinLength = lengthZone3, IsFrontOfColumn = true });
+				if (model.LatticeGirder.Direction == ELatticeGirderDirection.Vertical)
+					arrangement.LatticeGirders.Add(new LatticeGirderFDBII(new Vector2D(firstFrontXCoord + i * distanceBetweenInsideSpan, columnDimensionY / 2 + distanceToFaceOfColumn), new Vector2D(direktion), length, h, model.LatticeGirder.UpperLoopOfDiagonals, model.LatticeGirder.DirectionOfLoad == EDirectionOfLoad.Compression) { IsInZoneC = true, MinLength = lengthZone3, IsFrontOfColumn = true });
 				else
-					arrangement.LatticeGirders.Add(new LatticeGirderFDBII(new Vector2D(firstFrontXCoord + i * distanceBetweenInsideSpan, -columnDimensionY / 2 - distanceToFaceOfColumn), new Vector2D(direktion * -1), length, h, model.LatticeGirder.UpperLoopOfDiagonals, model.LatticeGirder.DirectionOfLoad == EDirectionOfLoad.SymmetricalUplift) { IsInZoneC = true, MinLength = lengthZone3, IsFrontOfColumn = true });
+					arrangement.LatticeGirders.Add(new LatticeGirderFDBII(new Vector2D(firstFrontXCoord + i * distanceBetweenInsideSpan, -columnDimensionY / 2 - distanceToFaceOfColumn), new Vector2D(direktion * -1), length, h, model.LatticeGirder.UpperLoopOfDiagonals, model.LatticeGirder.DirectionOfLoad == EDirectionOfLoad.Compression) { IsInZoneC = true, MinLength = lengthZone3, IsFrontOfColumn = true });
 			}
 
 			if (model.ElementStaggering)
@@ -164,7 +164,7 @@ namespace Pririra.Calculation.ETA
 			}
 
 			// If the lattice girders are lying on the longitudinal direction, than create additional transverse girders.
-			if (model.LatticeGirder.Direction == ELatticeGirderDirection.LongitudinalAlongSwl)
+			if (model.LatticeGirder.Direction == ELatticeGirderDirection.Vertical)
 			{
 				for (int k = 0; k < 1; k++)
 				{
@@ -192,7 +192,7 @@ namespace Pririra.Calculation.ETA
 					List<ILatticeGirder> FrontInCenter = new List<ILatticeGirder>();
 					for (int i = 0; i <= count2; i++)
 					{
-						LatticeGirderFDBII currZone3 = new LatticeGirderFDBII(new Vector2D(-((columnDimensionX - girderWidth) / 2 + (i + 1) * zone3Distance), sideFactor), new Vector2D(direktion), length, h, model.LatticeGirder.UpperLoopOfDiagonals, model.LatticeGirder.DirectionOfLoad == EDirectionOfLoad.SymmetricalUplift) { IsInZoneC = false, MinLength = lengthZone3, IsFrontOfColumn = true };
+						LatticeGirderFDBII currZone3 = new LatticeGirderFDBII(new Vector2D(-((columnDimensionX - girderWidth) / 2 + (i + 1) * zone3Distance), sideFactor), new Vector2D(direktion), length, h, model.LatticeGirder.UpperLoopOfDiagonals, model.LatticeGirder.DirectionOfLoad == EDirectionOfLoad.Compression) { IsInZoneC = false, MinLength = lengthZone3, IsFrontOfColumn = true };
 						arrangement.LatticeGirders.Add(currZone3);
 						// The outermost girder of the band is left out, so it keeps its full
 						// length while the inner ones are shortened.
@@ -242,7 +242,7 @@ namespace Pririra.Calculation.ETA
 			// Create 2 X-GIRDERS
 			for (int k = 0; k < 1; k++)
 			{
-				if (k == 1 && model.LatticeGirder.Direction == ELatticeGirderDirection.LongitudinalAlongSwl)
+				if (k == 1 && model.LatticeGirder.Direction == ELatticeGirderDirection.Vertical)
 					break;
 
 				var length = GirderLengthFrontOfColumn(model.ls_req);
@@ -254,10 +254,10 @@ namespace Pririra.Calculation.ETA
 					direktion *= -1;
 
 				double sideFactor = k == 0 ? columnDimensionX / 2 : -columnDimensionX / 2;
-				LatticeGirderFDBII far = new LatticeGirderFDBII(new Vector2D(sideFactor, (columnDimensionY + girderWidth) / 2), new Vector2D(direktion), length, h, model.LatticeGirder.UpperLoopOfDiagonals, model.LatticeGirder.DirectionOfLoad == EDirectionOfLoad.SymmetricalUplift) { IsInZoneC = false, MinLength = lengthZone3, IsFrontOfColumn = true };
+				LatticeGirderFDBII far = new LatticeGirderFDBII(new Vector2D(sideFactor, (columnDimensionY + girderWidth) / 2), new Vector2D(direktion), length, h, model.LatticeGirder.UpperLoopOfDiagonals, model.LatticeGirder.DirectionOfLoad == EDirectionOfLoad.Compression) { IsInZoneC = false, MinLength = lengthZone3, IsFrontOfColumn = true };
 				arrangement.LatticeGirders.Add(far);
 
-				LatticeGirderFDBII near = new LatticeGirderFDBII(new Vector2D(sideFactor, -(columnDimensionY + girderWidth) / 2), new Vector2D(direktion), length, h, model.LatticeGirder.UpperLoopOfDiagonals, model.LatticeGirder.DirectionOfLoad == EDirectionOfLoad.SymmetricalUplift) { IsInZoneC = false, MinLength = lengthZone3, IsFrontOfColumn = true };
+				LatticeGirderFDBII near = new LatticeGirderFDBII(new Vector2D(sideFactor, -(columnDimensionY + girderWidth) / 2), new Vector2D(direktion), length, h, model.LatticeGirder.UpperLoopOfDiagonals, model.LatticeGirder.DirectionOfLoad == EDirectionOfLoad.Compression) { IsInZoneC = false, MinLength = lengthZone3, IsFrontOfColumn = true };
 				arrangement.LatticeGirders.Add(near);
 
 				// Inside lattice girders parallel x direction
@@ -267,7 +267,7 @@ namespace Pririra.Calculation.ETA
 				double partDistanceInside = ((far.BasePoint - near.BasePoint).Length) / (countInside + 1);
 				for (int i = 0; i < countInside; i++)
 				{
-					LatticeGirderFDBII currZone3 = new LatticeGirderFDBII(new Vector2D(sideFactor, near.BasePoint.Y + (i + 1) * partDistanceInside), new Vector2D(direktion), length, h, model.LatticeGirder.UpperLoopOfDiagonals, model.LatticeGirder.DirectionOfLoad == EDirectionOfLoad.SymmetricalUplift) { IsInZoneC = true, MinLength = lengthZone3, IsFrontOfColumn = true };
+					LatticeGirderFDBII currZone3 = new LatticeGirderFDBII(new Vector2D(sideFactor, near.BasePoint.Y + (i + 1) * partDistanceInside), new Vector2D(direktion), length, h, model.LatticeGirder.UpperLoopOfDiagonals, model.LatticeGirder.DirectionOfLoad == EDirectionOfLoad.Compression) { IsInZoneC = true, MinLength = lengthZone3, IsFrontOfColumn = true };
 					arrangement.LatticeGirders.Add(currZone3);
 					staggeringParall2y1.Add(currZone3);
 				}
@@ -290,7 +290,7 @@ namespace Pririra.Calculation.ETA
 
 					for (int i = 0; i <= count2; i++)
 					{
-						LatticeGirderFDBII girderZone3 = new LatticeGirderFDBII(new Vector2D(sideFactor, ((j == 0 ? 1 : -1)) * ((columnDimensionY + girderWidth) / 2 + (i + 1) * zone3Distance)), new Vector2D(direktion), length, h, model.LatticeGirder.UpperLoopOfDiagonals, model.LatticeGirder.DirectionOfLoad == EDirectionOfLoad.SymmetricalUplift) { IsInZoneC = false, MinLength = lengthZone3, IsFrontOfColumn = true };
+						LatticeGirderFDBII girderZone3 = new LatticeGirderFDBII(new Vector2D(sideFactor, ((j == 0 ? 1 : -1)) * ((columnDimensionY + girderWidth) / 2 + (i + 1) * zone3Distance)), new Vector2D(direktion), length, h, model.LatticeGirder.UpperLoopOfDiagonals, model.LatticeGirder.DirectionOfLoad == EDirectionOfLoad.Compression) { IsInZoneC = false, MinLength = lengthZone3, IsFrontOfColumn = true };
 						arrangement.LatticeGirders.Add(girderZone3);
 						staggeringParall2y1.Add(girderZone3);
 					}
@@ -337,7 +337,7 @@ namespace Pririra.Calculation.ETA
 				// both sides. The outer 400 rows are not included.
 				LatticeGirderShortenX(model, staggeringParall2y1);
 
-				if (model.LatticeGirder.Direction == ELatticeGirderDirection.LongitudinalAlongWall)
+				if (model.LatticeGirder.Direction == ELatticeGirderDirection.Horizontal)
 				{
 					// The side that is trimmed depends on the direction: Y above the limit from e
 					// is cut for LongitudinalAlongWall, and Y below the limit from c otherwise.
@@ -355,7 +355,7 @@ namespace Pririra.Calculation.ETA
 						arrangement.LatticeGirders.Remove(latticeGirder);
 				}
 
-				if (model.LatticeGirder.Direction == ELatticeGirderDirection.LongitudinalAlongWall)
+				if (model.LatticeGirder.Direction == ELatticeGirderDirection.Horizontal)
 				{
 					for (int j = 0; j < 1; j++)
 					{
@@ -379,7 +379,7 @@ namespace Pririra.Calculation.ETA
 						staggeringParall2y1 = new List<ILatticeGirder>();
 						for (int i = 0; i <= count2; i++)
 						{
-							var currZone3 = new LatticeGirderFDBII(new Vector2D(-((columnDimensionX - girderWidth) / 2 + (i + 1) * zone3Distance), sideFactor), new Vector2D(direktion), length, h, model.LatticeGirder.UpperLoopOfDiagonals, model.LatticeGirder.DirectionOfLoad == EDirectionOfLoad.SymmetricalUplift) { IsInZoneC = false, MinLength = lengthZone3, IsFrontOfColumn = true };
+							var currZone3 = new LatticeGirderFDBII(new Vector2D(-((columnDimensionX - girderWidth) / 2 + (i + 1) * zone3Distance), sideFactor), new Vector2D(direktion), length, h, model.LatticeGirder.UpperLoopOfDiagonals, model.LatticeGirder.DirectionOfLoad == EDirectionOfLoad.Compression) { IsInZoneC = false, MinLength = lengthZone3, IsFrontOfColumn = true };
 							arrangement.LatticeGirders.Add(currZone3);
 							if (i != count2)
 								staggeringParall2y1.Add(currZone3);

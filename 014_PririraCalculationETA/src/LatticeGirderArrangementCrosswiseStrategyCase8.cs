@@ -24,7 +24,7 @@ namespace Pririra.Calculation.ETA
 			direktion = new Vector2D(1.0, 0.0);
 
 			columnFrontWidth = columnDimensionY;
-			if (model.LatticeGirder.Direction == ELatticeGirderDirection.ParallelToFreeEdge)
+			if (model.LatticeGirder.Direction == ELatticeGirderDirection.Vertical)
 			{
 				columnFrontWidth = columnDimensionX;
 			}

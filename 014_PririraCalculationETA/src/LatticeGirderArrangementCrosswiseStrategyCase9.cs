@@ -26,10 +26,10 @@ namespace Pririra.Calculation.ETA
 			// Changes the caller's model. For NW with right-aligned joints, or SE with
 			// left-aligned joints, JointPerpendicularToFDB is cleared before the layout is built,
 			// and it stays cleared afterwards.
-			if (model.LatticeGirder.Direction == ELatticeGirderDirection.ParallelToFreeEdge && model.LatticeGirder.JointPerpendicularToFDB)
+			if (model.LatticeGirder.Direction == ELatticeGirderDirection.Vertical && model.LatticeGirder.JointPerpendicularToFDB)
 			{
-				if ((model.Column.PositionOfEdge == EPositionOfEdge.NW && model.LatticeGirder.JointVerticalAlignment == EJointVerticalAlignment.RightAligned) ||
-						(model.Column.PositionOfEdge == EPositionOfEdge.SE && model.LatticeGirder.JointVerticalAlignment == EJointVerticalAlignment.LeftAligned))
+				if ((model.Column.PositionOfEdge == EPositionOfEdge.Top && model.LatticeGirder.JointVerticalAlignment == EJointVerticalAlignment.Bottom) ||
+						(model.Column.PositionOfEdge == EPositionOfEdge.Bottom && model.LatticeGirder.JointVerticalAlignment == EJointVerticalAlignment.Top))
 				{
 					model.LatticeGirder.JointPerpendicularToFDB = false;
 				}
@@ -46,7 +46,7 @@ namespace Pririra.Calculation.ETA
 			direktion = new Vector2D(1.0, 0.0);
 
 			columnFrontWidth = columnDimensionY;
-			if (model.LatticeGirder.Direction == ELatticeGirderDirection.ParallelToFreeEdge)
+			if (model.LatticeGirder.Direction == ELatticeGirderDirection.Vertical)
 			{
 				columnFrontWidth = columnDimensionX;
 			}

@@ -30,14 +30,14 @@ namespace Pririra.Calculation.ETA
             direktion = new Vector2D(1, 0);
             columnFrontWidth = columnDimensionY;
 
-            if (model.LatticeGirder.Direction == ELatticeGirderDirection.Orthogonal)
+            if (model.LatticeGirder.Direction == ELatticeGirderDirection.Vertical)
             {
                 // columnFrontWidth is taken before the swap, so for orthogonal girders it holds
                 // the a dimension.
                 columnFrontWidth = columnDimensionX;
             }
 
-            if (model.LatticeGirder.Direction == ELatticeGirderDirection.Orthogonal)
+            if (model.LatticeGirder.Direction == ELatticeGirderDirection.Vertical)
             {
                 columnDimensionY = model.Column.a;
                 columnDimensionY1 = model.Column.a1;
@@ -95,7 +95,7 @@ namespace Pririra.Calculation.ETA
                             l_front,
                             d,
                             model.LatticeGirder.UpperLoopOfDiagonals,
-                            model.LatticeGirder.DirectionOfLoad == EDirectionOfLoad.UpwardsLoad) { IsInZoneC = true, MinLength = minFrontGirderLength, IsFrontOfColumn = true };
+                            model.LatticeGirder.DirectionOfLoad == EDirectionOfLoad.Compression) { IsInZoneC = true, MinLength = minFrontGirderLength, IsFrontOfColumn = true };
                         la.LatticeGirders.Add(front_gird_right);
 
                         var front_gird_left = new LatticeGirderFDBII(new Vector2D(-columnDimensionX / 2 - distanceFrontGirderToColumn, y_FirstFrontGirder + (i + 1) * d_frontAxis)
@@ -103,7 +103,7 @@ namespace Pririra.Calculation.ETA
                             l_front,
                             d,
                             model.LatticeGirder.UpperLoopOfDiagonals,
-                            model.LatticeGirder.DirectionOfLoad == EDirectionOfLoad.UpwardsLoad) { IsInZoneC = true, MinLength = minFrontGirderLength, IsFrontOfColumn = true };
+                            model.LatticeGirder.DirectionOfLoad == EDirectionOfLoad.Compression) { IsInZoneC = true, MinLength = minFrontGirderLength, IsFrontOfColumn = true };
                         la.LatticeGirders.Add(front_gird_left);
                     }
                     #endregion
@@ -330,7 +330,7 @@ namespace Pririra.Calculation.ETA
 
             // Rotates about the origin by -90°, which undoes the dimension swap made in
             // InitializeCase.
-            if (model.LatticeGirder.Direction == ELatticeGirderDirection.Orthogonal)
+            if (model.LatticeGirder.Direction == ELatticeGirderDirection.Vertical)
             {
                 var center = new Vector2D();
                 foreach (var arr in Arrangements)

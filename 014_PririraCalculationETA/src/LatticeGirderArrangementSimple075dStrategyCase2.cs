@@ -5,10 +5,7 @@ namespace Pririra.Calculation.ETA
     using System.Linq;
 
     using Pririra.Calculation.Contracts;
-    using Pririra.Calculation.Properties;
     using Pririra.Contracts;
-    using ProFi.Calculation.Contracts;
-    using ProFi.Calculation.Shear;
     using ProFi.Contracts;
     using static SellaVia.Math.MathPlus;
     using SellaVia.Math;
@@ -32,7 +29,7 @@ namespace Pririra.Calculation.ETA
             // The front width is the column side the girders face. In direction B this is the X
             // dimension.
             columnFrontWidth = columnDimensionY;
-            if (model.LatticeGirder.Direction == ELatticeGirderDirection.ParallelB)
+            if (model.LatticeGirder.Direction == ELatticeGirderDirection.Vertical)
             {
                 columnFrontWidth = columnDimensionX;
             }
@@ -50,31 +47,31 @@ namespace Pririra.Calculation.ETA
 
             if (model.LatticeGirder.JointPerpendicularToFDB)
             {
-                if (model.LatticeGirder.Direction == ELatticeGirderDirection.ParallelA)
+                if (model.LatticeGirder.Direction == ELatticeGirderDirection.Horizontal)
                 {
                     switch (model.LatticeGirder.JointHorizontalAlignment)
                     {
-                        case EJointHorizontalAlignment.left:
+                        case EJointHorizontalAlignment.Left:
                             // The joint is shifted by half the gap between the column dimension
                             // and the joint width. Example: a1 400 and joint 100 give 150.
                             offsetX0 = -(columnDimensionX1 - model.LatticeGirder.JointWidth) / 2;
                             break;
 
-                        case EJointHorizontalAlignment.right:
+                        case EJointHorizontalAlignment.Right:
                             offsetX0 = (columnDimensionX1 - model.LatticeGirder.JointWidth) / 2;
                             break;
                     }
                 }
 
-                if (model.LatticeGirder.Direction == ELatticeGirderDirection.ParallelB)
+                if (model.LatticeGirder.Direction == ELatticeGirderDirection.Vertical)
                 {
                     switch (model.LatticeGirder.JointVerticalAlignment)
                     {
-                        case EJointVerticalAlignment.top:
+                        case EJointVerticalAlignment.Top:
                             offsetY0 = (columnDimensionY1 - model.LatticeGirder.JointWidth) / 2;
                             break;
 
-                        case EJointVerticalAlignment.bottom:
+                        case EJointVerticalAlignment.Bottom:
                             offsetY0 = -(columnDimensionY1 - model.LatticeGirder.JointWidth) / 2;
                             break;
                     }
@@ -83,29 +80,29 @@ namespace Pririra.Calculation.ETA
 
             if (model.LatticeGirder.JointParallelToFDB)
             {
-                if (model.LatticeGirder.Direction == ELatticeGirderDirection.ParallelB)
+                if (model.LatticeGirder.Direction == ELatticeGirderDirection.Vertical)
                 {
                     switch (model.LatticeGirder.JointHorizontalAlignment)
                     {
-                        case EJointHorizontalAlignment.left:
+                        case EJointHorizontalAlignment.Left:
                             offsetX0 = -(columnDimensionX1 - model.LatticeGirder.JointWidth) / 2;
                             break;
 
-                        case EJointHorizontalAlignment.right:
+                        case EJointHorizontalAlignment.Right:
                             offsetX0 = (columnDimensionX1 - model.LatticeGirder.JointWidth) / 2;
                             break;
                     }
                 }
 
-                if (model.LatticeGirder.Direction == ELatticeGirderDirection.ParallelA)
+                if (model.LatticeGirder.Direction == ELatticeGirderDirection.Horizontal)
                 {
                     switch (model.LatticeGirder.JointVerticalAlignment)
                     {
-                        case EJointVerticalAlignment.top:
+                        case EJointVerticalAlignment.Top:
                             offsetY0 = (columnDimensionY1 - model.LatticeGirder.JointWidth) / 2;
                             break;
 
-                        case EJointVerticalAlignment.bottom:
+                        case EJointVerticalAlignment.Bottom:
                             offsetY0 = -(columnDimensionY1 - model.LatticeGirder.JointWidth) / 2;
                             break;
                     }
@@ -163,11 +160,11 @@ namespace Pririra.Calculation.ETA
 
             switch (model.LatticeGirder.Direction)
             {
-                case ELatticeGirderDirection.ParallelA:
+                case ELatticeGirderDirection.Horizontal:
                     BuildArrangementsParallelA(model, h);
                     break;
 
-                case ELatticeGirderDirection.ParallelB:
+                case ELatticeGirderDirection.Vertical:
                     BuildArrangementsParallelB(model, h);
                     break;
             }
@@ -248,13 +245,13 @@ namespace Pririra.Calculation.ETA
                         // above is still accepted after rounding.
                         if (itemDistance - columnDimensionY / 2 <= jointD + 0.0001)
                         {
-                            LatticeGirderFDBII girder1 = new LatticeGirderFDBII(new Vector2D(columnDimensionX / 2 + lgOffsetX, itemDistance), new Vector2D(direktion), front_Width, h, model.LatticeGirder.UpperLoopOfDiagonals, model.LatticeGirder.DirectionOfLoad == EDirectionOfLoad.Centric);
+                            LatticeGirderFDBII girder1 = new LatticeGirderFDBII(new Vector2D(columnDimensionX / 2 + lgOffsetX, itemDistance), new Vector2D(direktion), front_Width, h, model.LatticeGirder.UpperLoopOfDiagonals, model.LatticeGirder.DirectionOfLoad == EDirectionOfLoad.Compression);
                             girder1.IsInZoneC = true;
                             girder1.MinLength = tmp_Width;
                             girder1.IsFrontOfColumn = true;
 
                             arrangement.LatticeGirders.Add(girder1);
-                            LatticeGirderFDBII girder2 = new LatticeGirderFDBII(new Vector2D(-columnDimensionX / 2 - lgOffsetX, itemDistance), new Vector2D(direktion * (-1)), front_Width, h, model.LatticeGirder.UpperLoopOfDiagonals, model.LatticeGirder.DirectionOfLoad == EDirectionOfLoad.Centric);
+                            LatticeGirderFDBII girder2 = new LatticeGirderFDBII(new Vector2D(-columnDimensionX / 2 - lgOffsetX, itemDistance), new Vector2D(direktion * (-1)), front_Width, h, model.LatticeGirder.UpperLoopOfDiagonals, model.LatticeGirder.DirectionOfLoad == EDirectionOfLoad.Compression);
                             girder2.IsInZoneC = true;
                             girder2.MinLength = tmp_Width;
                             girder2.IsFrontOfColumn = true;
@@ -267,13 +264,13 @@ namespace Pririra.Calculation.ETA
                             double deltaDistance = firstDistanceFront + (minFrontCountCurrent) * frontDist;
                             if ((itemDistance - deltaDistance) >= 60)
                             {
-                                LatticeGirderFDBII girder1 = new LatticeGirderFDBII(new Vector2D(columnDimensionX / 2 + lgOffsetX, itemDistance), new Vector2D(direktion), front_Width, h, model.LatticeGirder.UpperLoopOfDiagonals, model.LatticeGirder.DirectionOfLoad == EDirectionOfLoad.Centric);
+                                LatticeGirderFDBII girder1 = new LatticeGirderFDBII(new Vector2D(columnDimensionX / 2 + lgOffsetX, itemDistance), new Vector2D(direktion), front_Width, h, model.LatticeGirder.UpperLoopOfDiagonals, model.LatticeGirder.DirectionOfLoad == EDirectionOfLoad.Compression);
                                 girder1.IsInZoneC = true;
                                 girder1.MinLength = tmp_Width;
                                 girder1.IsFrontOfColumn = true;
 
                                 arrangement.LatticeGirders.Add(girder1);
-                                LatticeGirderFDBII girder2 = new LatticeGirderFDBII(new Vector2D(-columnDimensionX / 2 - lgOffsetX, itemDistance), new Vector2D(direktion * (-1)), front_Width, h, model.LatticeGirder.UpperLoopOfDiagonals, model.LatticeGirder.DirectionOfLoad == EDirectionOfLoad.Centric);
+                                LatticeGirderFDBII girder2 = new LatticeGirderFDBII(new Vector2D(-columnDimensionX / 2 - lgOffsetX, itemDistance), new Vector2D(direktion * (-1)), front_Width, h, model.LatticeGirder.UpperLoopOfDiagonals, model.LatticeGirder.DirectionOfLoad == EDirectionOfLoad.Compression);
                                 girder2.IsInZoneC = true;
                                 girder2.MinLength = tmp_Width;
                                 girder2.IsFrontOfColumn = true;
@@ -572,7 +569,7 @@ namespace Pririra.Calculation.ETA
                     {
                         itemDistance = firstDistanceFront + (minFrontCountCurrent + 1) * frontDist;
 
-                        LatticeGirderFDBII girder = new LatticeGirderFDBII(new Vector2D(itemDistance, -columnDimensionY / 2 - lgOffsetX), new Vector2D(direktion), front_Width, h, model.LatticeGirder.UpperLoopOfDiagonals, model.LatticeGirder.DirectionOfLoad == EDirectionOfLoad.Centric);
+                        LatticeGirderFDBII girder = new LatticeGirderFDBII(new Vector2D(itemDistance, -columnDimensionY / 2 - lgOffsetX), new Vector2D(direktion), front_Width, h, model.LatticeGirder.UpperLoopOfDiagonals, model.LatticeGirder.DirectionOfLoad == EDirectionOfLoad.Compression);
                         girder.IsInZoneC = true;
                         girder.MinLength = tmp_Width;
                         girder.IsFrontOfColumn = true;
@@ -783,7 +780,7 @@ namespace Pririra.Calculation.ETA
                     {
                         double itemDistance = firstDistanceFront + (minFrontCountCurrent + 1) * frontDist;
 
-                        LatticeGirderFDBII girder = new LatticeGirderFDBII(new Vector2D(itemDistance, -columnDimensionY / 2 - lgOffsetX), new Vector2D(direktion), front_Width, h, model.LatticeGirder.UpperLoopOfDiagonals, model.LatticeGirder.DirectionOfLoad == EDirectionOfLoad.Centric);
+                        LatticeGirderFDBII girder = new LatticeGirderFDBII(new Vector2D(itemDistance, -columnDimensionY / 2 - lgOffsetX), new Vector2D(direktion), front_Width, h, model.LatticeGirder.UpperLoopOfDiagonals, model.LatticeGirder.DirectionOfLoad == EDirectionOfLoad.Compression);
                         girder.IsInZoneC = true;
                         girder.MinLength = tmp_Width;
                         girder.IsFrontOfColumn = true;

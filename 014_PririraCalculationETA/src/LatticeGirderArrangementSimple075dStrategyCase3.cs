@@ -26,7 +26,7 @@ namespace Pririra.Calculation.ETA
 			this.columnFrontWidth = this.columnDimensionX;
 			// The front width is the column side that the girders face. It is b by default and a
 			// for transverse girders.
-			if (model.LatticeGirder.Direction == ELatticeGirderDirection.TransverseToFDB)
+			if (model.LatticeGirder.Direction == ELatticeGirderDirection.Vertical)
 				this.columnFrontWidth = this.columnDimensionY;
 		}
 
@@ -42,7 +42,7 @@ namespace Pririra.Calculation.ETA
 
 			if (model.LatticeGirder.JointPerpendicularToFDB)
 			{
-				if (model.LatticeGirder.Direction == ELatticeGirderDirection.LongitudinalLeftToFDB)
+				if (model.LatticeGirder.Direction == ELatticeGirderDirection.Horizontal)
 				{
 					switch (model.LatticeGirder.JointHorizontalAlignment)
 					{
@@ -57,11 +57,11 @@ namespace Pririra.Calculation.ETA
 					}
 				}
 
-				if (model.LatticeGirder.Direction == ELatticeGirderDirection.TransverseToFDB)
+				if (model.LatticeGirder.Direction == ELatticeGirderDirection.Vertical)
 				{
 					switch (model.LatticeGirder.JointVerticalAlignment)
 					{
-						case EJointVerticalAlignment.Center:
+						case EJointVerticalAlignment.Bottom:
 							this.offsetY0 = (this.columnDimensionX1 - model.LatticeGirder.JointWidth) / 2;
 							break;
 						case EJointVerticalAlignment.Top:
@@ -73,7 +73,7 @@ namespace Pririra.Calculation.ETA
 
 			if (model.LatticeGirder.JointParallelToFDB)
 			{
-				if (model.LatticeGirder.Direction == ELatticeGirderDirection.TransverseToFDB)
+				if (model.LatticeGirder.Direction == ELatticeGirderDirection.Vertical)
 				{
 					switch (model.LatticeGirder.JointHorizontalAlignment)
 					{
@@ -86,11 +86,11 @@ namespace Pririra.Calculation.ETA
 					}
 				}
 
-				if (model.LatticeGirder.Direction == ELatticeGirderDirection.LongitudinalLeftToFDB)
+				if (model.LatticeGirder.Direction == ELatticeGirderDirection.Horizontal)
 				{
 					switch (model.LatticeGirder.JointVerticalAlignment)
 					{
-						case EJointVerticalAlignment.Center:
+						case EJointVerticalAlignment.Bottom:
 							this.offsetY0 = (this.columnDimensionX1 - model.LatticeGirder.JointWidth) / 2;
 							break;
 						case EJointVerticalAlignment.Top:

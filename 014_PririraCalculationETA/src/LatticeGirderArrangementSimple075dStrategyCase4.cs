@@ -36,7 +36,7 @@ namespace Pririra.Calculation.ETA
             columnFrontWidth = columnDimensionY;
             // For direction B the girders run across the other column side, so the front width is
             // taken from X.
-            if (model.LatticeGirder.Direction == ELatticeGirderDirection.B)
+            if (model.LatticeGirder.Direction == ELatticeGirderDirection.Vertical)
             {
                 columnFrontWidth = columnDimensionX;
             }
@@ -51,7 +51,7 @@ namespace Pririra.Calculation.ETA
             // joint along it. The two blocks are otherwise the same with the directions swapped.
             if (model.LatticeGirder.JointPerpendicularToFDB)
             {
-                if (model.LatticeGirder.Direction == ELatticeGirderDirection.A)
+                if (model.LatticeGirder.Direction == ELatticeGirderDirection.Horizontal)
                 {
                     switch (model.LatticeGirder.JointHorizontalAlignment)
                     {
@@ -66,11 +66,11 @@ namespace Pririra.Calculation.ETA
                     }
                 }
 
-                if (model.LatticeGirder.Direction == ELatticeGirderDirection.B)
+                if (model.LatticeGirder.Direction == ELatticeGirderDirection.Vertical)
                 {
                     switch (model.LatticeGirder.JointVerticalAlignment)
                     {
-                        case EJointVerticalAlignment.Up:
+                        case EJointVerticalAlignment.Top:
                             offsetY0 = (columnDimensionY1 - model.LatticeGirder.JointWidth) / 2.0;
                             break;
                         case EJointVerticalAlignment.Bottom:
@@ -82,7 +82,7 @@ namespace Pririra.Calculation.ETA
 
             if (model.LatticeGirder.JointParallelToFDB)
             {
-                if (model.LatticeGirder.Direction == ELatticeGirderDirection.B)
+                if (model.LatticeGirder.Direction == ELatticeGirderDirection.Vertical)
                 {
                     switch (model.LatticeGirder.JointHorizontalAlignment)
                     {
@@ -95,11 +95,11 @@ namespace Pririra.Calculation.ETA
                     }
                 }
                 
-                if (model.LatticeGirder.Direction == ELatticeGirderDirection.A)
+                if (model.LatticeGirder.Direction == ELatticeGirderDirection.Horizontal)
                 {
                     switch (model.LatticeGirder.JointVerticalAlignment)
                     {
-                        case EJointVerticalAlignment.Up:
+                        case EJointVerticalAlignment.Top:
                             offsetY0 = (columnDimensionY1 - model.LatticeGirder.JointWidth) / 2.0;
                             break;
                         case EJointVerticalAlignment.Bottom:
@@ -141,18 +141,18 @@ namespace Pririra.Calculation.ETA
             // Left and top boundaries are built as the mirror of the right and bottom ones. The
             // joint offset is negated here so that the mirror transform applied later puts the
             // joint back on its real side.
-            if (model.Column.PositionOfEdge == EPositionOfEdge._6_LeftBoundary)
+            if (model.Column.PositionOfEdge == (EPositionOfEdge.Top | EPositionOfEdge.Left))
             {
                 offsetX0 = -offsetX0;
             }
 
-            if (model.Column.PositionOfEdge == EPositionOfEdge._9_TopBoundary)
+            if (model.Column.PositionOfEdge == (EPositionOfEdge.Bottom | EPositionOfEdge.Right))
             {
                 offsetY0 = - offsetY0;
             }
 
             // The top-left corner flips both axes, as a combination of the two single boundaries.
-            if (model.Column.PositionOfEdge == EPositionOfEdge._10_CornerTopLeft)
+            if (model.Column.PositionOfEdge == (EPositionOfEdge.Bottom | EPositionOfEdge.Left))
             {
                 offsetX0 = -offsetX0;
                 offsetY0 = -offsetY0;
@@ -164,10 +164,10 @@ namespace Pririra.Calculation.ETA
             double h = MathPlus.Round(model.Slab.h - model.Slab.co - model.Slab.cu - Math.Max(0.0, model.DiameterTransverseReinforcement - 9), -1, MidpointRounding.AwayFromZero);
             switch (model.LatticeGirder.Direction)
             {
-                case ELatticeGirderDirection.A:
+                case ELatticeGirderDirection.Horizontal:
                     BuildArrangementsParallelA(model, h);
                     break;
-                case ELatticeGirderDirection.B:
+                case ELatticeGirderDirection.Vertical:
                     BuildArrangementsParallelB(model, h);
                     break;
             }
@@ -216,12 +216,12 @@ namespace Pririra.Calculation.ETA
             // The B builder has already mirrored for the edge position in its own frame. After the
             // rotation, left and top boundaries need an extra point reflection so that they land
             // on the correct side.
-            if (model.Column.PositionOfEdge != EPositionOfEdge._5_Center)
+            if (model.Column.PositionOfEdge != (EPositionOfEdge.Top | EPositionOfEdge.Right))
             {
                 mx = new Matrix();
                 int directionX = 1;
                 int directionY = 1;
-                if (model.Column.PositionOfEdge == EPositionOfEdge._6_LeftBoundary || model.Column.PositionOfEdge == EPositionOfEdge._9_TopBoundary)
+                if (model.Column.PositionOfEdge == (EPositionOfEdge.Top | EPositionOfEdge.Left) || model.Column.PositionOfEdge == (EPositionOfEdge.Bottom | EPositionOfEdge.Right))
                 {
                     directionX = -1;
                     directionY = -1;
@@ -340,7 +340,7 @@ namespace Pririra.Calculation.ETA
                                 girderLength,
                                 h,
                                 model.LatticeGirder.UpperLoopOfDiagonals,
-                                model.LatticeGirder.DirectionOfLoad == EDirectionOfLoad.Vertical);
+                                model.LatticeGirder.DirectionOfLoad == EDirectionOfLoad.Compression);
                             girder.IsInZoneC = true;
                             girder.MinLength = girderLength3;
                             girder.IsFrontOfColumn = true;
@@ -360,7 +360,7 @@ namespace Pririra.Calculation.ETA
                                         girderLength,
                                         h,
                                         model.LatticeGirder.UpperLoopOfDiagonals,
-                                        model.LatticeGirder.DirectionOfLoad == EDirectionOfLoad.Vertical);
+                                        model.LatticeGirder.DirectionOfLoad == EDirectionOfLoad.Compression);
                                     girder.IsInZoneC = true;
                                     girder.MinLength = girderLength3;
                                     girder.IsFrontOfColumn = true;
@@ -604,16 +604,16 @@ namespace Pririra.Calculation.ETA
 
             // The layout is built for one edge orientation. Positions with the top-right or right
             // boundary flag are mirrored in y or x respectively, and Center is left as built.
-            if (model.Column.PositionOfEdge != EPositionOfEdge._5_Center)
+            if (model.Column.PositionOfEdge != (EPositionOfEdge.Top | EPositionOfEdge.Right))
             {
                 Matrix mx = new Matrix();
                 int directionX = 1;
                 int directionY = 1;
-                if (model.Column.PositionOfEdge.HasFlag(EPositionOfEdge._8_TopRightBoundary))
+                if (model.Column.PositionOfEdge.HasFlag(EPositionOfEdge.Bottom))
                 {
                     directionY = -1;
                 }
-                if (model.Column.PositionOfEdge.HasFlag(EPositionOfEdge._2_RightBoundary))
+                if (model.Column.PositionOfEdge.HasFlag(EPositionOfEdge.Left))
                 {
                     directionX = -1;
                 }
@@ -674,7 +674,7 @@ namespace Pririra.Calculation.ETA
                                 girderLength,
                                 h,
                                 model.LatticeGirder.UpperLoopOfDiagonals,
-                                model.LatticeGirder.DirectionOfLoad == EDirectionOfLoad.Vertical);
+                                model.LatticeGirder.DirectionOfLoad == EDirectionOfLoad.Compression);
                             girder.IsInZoneC = true;
                             girder.MinLength = girderLength3;
                             girder.IsFrontOfColumn = true;
@@ -694,7 +694,7 @@ namespace Pririra.Calculation.ETA
                                         girderLength,
                                         h,
                                         model.LatticeGirder.UpperLoopOfDiagonals,
-                                        model.LatticeGirder.DirectionOfLoad == EDirectionOfLoad.Vertical);
+                                        model.LatticeGirder.DirectionOfLoad == EDirectionOfLoad.Compression);
                                     girder.IsInZoneC = true;
                                     girder.MinLength = girderLength3;
                                     girder.IsFrontOfColumn = true;
@@ -958,16 +958,16 @@ namespace Pririra.Calculation.ETA
 
             // Mirrors the whole layout for the edge position, using the same flags as the builder
             // without a perpendicular joint.
-            if (model.Column.PositionOfEdge != EPositionOfEdge._5_Center)
+            if (model.Column.PositionOfEdge != (EPositionOfEdge.Top | EPositionOfEdge.Right))
             {
                 Matrix mx = new Matrix();
                 int directionX = 1;
                 int directionY = 1;
-                if (model.Column.PositionOfEdge.HasFlag(EPositionOfEdge._8_TopRightBoundary))
+                if (model.Column.PositionOfEdge.HasFlag(EPositionOfEdge.Bottom))
                 {
                     directionY = -1;
                 }
-                if (model.Column.PositionOfEdge.HasFlag(EPositionOfEdge._2_RightBoundary))
+                if (model.Column.PositionOfEdge.HasFlag(EPositionOfEdge.Left))
                 {
                     directionX = -1;
                 }

@@ -26,7 +26,7 @@ namespace Pririra.Calculation.ETA
             // Front width is the column side the girders meet: the Y side by default, the X side
             // when the girders run in Y.
             columnFrontWidth = columnDimensionY;
-            if (model.LatticeGirder.Direction == ELatticeGirderDirection.Y)
+            if (model.LatticeGirder.Direction == ELatticeGirderDirection.Vertical)
             {
                 columnFrontWidth = columnDimensionX;
             }

@@ -26,7 +26,7 @@ namespace Pririra.Calculation.ETA
             columnDimensionX1 = model.Column.a;
 
             columnFrontWidth = columnDimensionY;
-            if (model.LatticeGirder.Direction == ELatticeGirderDirection.Y)
+            if (model.LatticeGirder.Direction == ELatticeGirderDirection.Vertical)
             {
                 columnFrontWidth = columnDimensionX;
             }

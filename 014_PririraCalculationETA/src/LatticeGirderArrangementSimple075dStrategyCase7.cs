@@ -28,7 +28,7 @@ namespace Pririra.Calculation.ETA
             columnDimensionX1 = model.Column.a;
 
             columnFrontWidth = columnDimensionY;
-            if (model.LatticeGirder.Direction == ELatticeGirderDirection.Y)
+            if (model.LatticeGirder.Direction == ELatticeGirderDirection.Vertical)
             {
                 columnFrontWidth = columnDimensionX;
             }
@@ -76,14 +76,14 @@ namespace Pririra.Calculation.ETA
 
             // At an edge or corner the layout is mirrored so the girders face away from the slab
             // edge. Interior columns skip this.
-            if (model.Column.PositionOfEdge != EPositionOfEdge.Interior)
+            if (model.Column.PositionOfEdge != EPositionOfEdge.None)
             {
                 m = new Matrix();
                 int signX = 1;
                 int signY = 1;
                 // These two corners take a point reflection through the column centre (both axes
                 // negated). The other edge positions keep the identity scale.
-                if (model.Column.PositionOfEdge == EPositionOfEdge.TopRightCorner || model.Column.PositionOfEdge == EPositionOfEdge.BottomLeftCorner)
+                if (model.Column.PositionOfEdge == (EPositionOfEdge.Top | EPositionOfEdge.Right) || model.Column.PositionOfEdge == (EPositionOfEdge.Bottom | EPositionOfEdge.Left))
                 {
                     signX = -1;
                     signY = -1;

@@ -41,7 +41,7 @@ namespace Pririra.Calculation.ETA
 
             // Only a perpendicular joint that is off centre along the girder direction gets a
             // nonzero E distance; a centred joint keeps it at 0.
-            if ((model.LatticeGirder.Direction == ELatticeGirderDirection.X && model.LatticeGirder.JointPerpendicularToFDB && model.LatticeGirder.JointHorizontalAlignment != EJointHorizontalAlignment.Center) || (model.LatticeGirder.Direction == ELatticeGirderDirection.Y && model.LatticeGirder.JointPerpendicularToFDB && model.LatticeGirder.JointVerticalAlignment != EJointVerticalAlignment.Center))
+            if ((model.LatticeGirder.Direction == ELatticeGirderDirection.Horizontal && model.LatticeGirder.JointPerpendicularToFDB && model.LatticeGirder.JointHorizontalAlignment != EJointHorizontalAlignment.Center) || (model.LatticeGirder.Direction == ELatticeGirderDirection.Vertical && model.LatticeGirder.JointPerpendicularToFDB && model.LatticeGirder.JointVerticalAlignment != EJointVerticalAlignment.Center))
             {
                 edgeDistanceE = 450 - model.Column.a + 40;
             }
@@ -53,7 +53,7 @@ namespace Pririra.Calculation.ETA
             columnDimensionX1 = model.Column.a1;
 
             columnFrontWidth = columnDimensionY;
-            if (model.LatticeGirder.Direction == ELatticeGirderDirection.Y)
+            if (model.LatticeGirder.Direction == ELatticeGirderDirection.Vertical)
             {
                 columnFrontWidth = columnDimensionX;
             }
@@ -92,12 +92,12 @@ namespace Pririra.Calculation.ETA
 
             // Edge and corner columns are mirrored. The two listed corners negate both axes; other
             // edge positions get the identity scale.
-            if (model.Column.PositionOfEdge != EPositionOfEdge.Interior)
+            if (model.Column.PositionOfEdge != EPositionOfEdge.None)
             {
                 m = new Matrix();
                 int signX = 1;
                 int signY = 1;
-                if (model.Column.PositionOfEdge == EPositionOfEdge.TopRightCorner || model.Column.PositionOfEdge == EPositionOfEdge.BottomLeftCorner)
+                if (model.Column.PositionOfEdge == (EPositionOfEdge.Top | EPositionOfEdge.Right) || model.Column.PositionOfEdge == (EPositionOfEdge.Bottom | EPositionOfEdge.Left))
                 {
                     signX = -1;
                     signY = -1;

@@ -31,14 +31,14 @@ namespace Pririra.Calculation.ETA
             edgeDistance = 0;
 
             // nom_cr is zeroed only for X girders; for Y it keeps the inherited value.
-            if (model.LatticeGirder.Direction == ELatticeGirderDirection.X)
+            if (model.LatticeGirder.Direction == ELatticeGirderDirection.Horizontal)
             { 
                 nom_cr = 0;
             }
 
             // Only Y girders with an off-centre perpendicular joint get an edge distance, based on
             // the column's b side.
-            if (model.LatticeGirder.Direction == ELatticeGirderDirection.Y && model.LatticeGirder.JointPerpendicularToFDB && model.LatticeGirder.JointVerticalAlignment != EJointVerticalAlignment.Center)
+            if (model.LatticeGirder.Direction == ELatticeGirderDirection.Vertical && model.LatticeGirder.JointPerpendicularToFDB && model.LatticeGirder.JointVerticalAlignment != EJointVerticalAlignment.Center)
             {
                 edgeDistance = 450 - model.Column.b + 40;
             }
@@ -50,7 +50,7 @@ namespace Pririra.Calculation.ETA
             columnDimensionX1 = model.Column.a1;
 
             columnFrontWidth = columnDimensionY;
-            if (model.LatticeGirder.Direction == ELatticeGirderDirection.Y)
+            if (model.LatticeGirder.Direction == ELatticeGirderDirection.Vertical)
             {
                 columnFrontWidth = columnDimensionX;
             }

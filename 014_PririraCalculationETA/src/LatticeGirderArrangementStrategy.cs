@@ -3,7 +3,6 @@ using System.ComponentModel.Composition;
 using Pririra.Calculation.Contracts;
 using ProFi.Project;
 using ProFi.Contracts;
-using ProFi.Project.Model;
 using Pririra.Contracts;
 using Pririra.Contracts.Factories;
 using SellaVia.Measurement;

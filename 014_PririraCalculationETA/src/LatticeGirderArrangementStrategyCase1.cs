@@ -34,13 +34,13 @@ namespace Pririra.Calculation.ETA
             // ahead of the swap.
             columnFrontWidth = columnDimensionY;
 
-            if (model.LatticeGirder.Direction == ProFi.Contracts.ELatticeGirderDirection.Transverse)
+            if (model.LatticeGirder.Direction == ProFi.Contracts.ELatticeGirderDirection.Vertical)
             {
                 columnFrontWidth = columnDimensionX;
             }
 
             //Bei transverser Richtung (senkrecht zum FT) swappen 
-            if (model.LatticeGirder.Direction == ProFi.Contracts.ELatticeGirderDirection.Transverse)
+            if (model.LatticeGirder.Direction == ProFi.Contracts.ELatticeGirderDirection.Vertical)
             {
                 columnDimensionY = model.Column.a;
                 columnDimensionY1 = model.Column.a1;
@@ -98,14 +98,14 @@ namespace Pririra.Calculation.ETA
                             // Front girders come in mirrored pairs at x = ±(columnDimensionX/2 +
                             // e), the second pointing the other way; each j fills one of the nZ0
                             // inner slots of dst.
-                            var girder = new LatticeGirderFDBII(new Vector2D(columnDimensionX / 2 + e, ysp + (j + 1) * dst), new Vector2D(direktion), frontLength, eckstuetzenkopf, model.LatticeGirder.UpperLoopOfDiagonals, model.LatticeGirder.DirectionOfLoad == ProFi.Contracts.EDirectionOfLoad.Up);
+                            var girder = new LatticeGirderFDBII(new Vector2D(columnDimensionX / 2 + e, ysp + (j + 1) * dst), new Vector2D(direktion), frontLength, eckstuetzenkopf, model.LatticeGirder.UpperLoopOfDiagonals, model.LatticeGirder.DirectionOfLoad == ProFi.Contracts.EDirectionOfLoad.Compression);
                             girder.IsInZoneC = true; //Zonenzuweisung
                             girder.MinLength = frontMinLength;
                             girder.IsFrontOfColumn = true;
                             arrangement.LatticeGirders.Add(girder);
                         }
                         {
-                            var girder = new LatticeGirderFDBII(new Vector2D(-columnDimensionX / 2 - e, ysp + (j + 1) * dst), new Vector2D(direktion * -1), frontLength, eckstuetzenkopf, model.LatticeGirder.UpperLoopOfDiagonals, model.LatticeGirder.DirectionOfLoad == ProFi.Contracts.EDirectionOfLoad.Up);
+                            var girder = new LatticeGirderFDBII(new Vector2D(-columnDimensionX / 2 - e, ysp + (j + 1) * dst), new Vector2D(direktion * -1), frontLength, eckstuetzenkopf, model.LatticeGirder.UpperLoopOfDiagonals, model.LatticeGirder.DirectionOfLoad == ProFi.Contracts.EDirectionOfLoad.Compression);
                             girder.IsInZoneC = true;
                             girder.MinLength = frontMinLength;
                             girder.IsFrontOfColumn = true;
@@ -314,7 +314,7 @@ namespace Pririra.Calculation.ETA
 
 
             //Bei transverser Richtung (senkrecht zum FT) im Uhrzeiger um 90° rotieren 
-            if (model.LatticeGirder.Direction == ProFi.Contracts.ELatticeGirderDirection.Transverse)
+            if (model.LatticeGirder.Direction == ProFi.Contracts.ELatticeGirderDirection.Vertical)
             {
                 // Rotating each girder by -90° about the origin turns the axis-swapped layout into
                 // the transverse orientation.

@@ -17,6 +17,13 @@ namespace Pririra.Calculation.ETA
     internal class LatticeGirderArrangementStrategyCase2 : LatticeGirderArrangementStrategyCaseBase
     {
         /// <summary>
+        /// Band around the joint axis used by the grading of the edge girders, as in the corner
+        /// case: a girder counts from -0.999 on, and one beyond 10 lies past the joint.
+        /// </summary>
+        protected const double JointNobHeight = 1.0;
+        protected const double JointNobLength = 10.0;
+
+        /// <summary>
         /// Konstruktor
         /// </summary>
         public LatticeGirderArrangementStrategyCase2()
@@ -41,7 +48,7 @@ namespace Pririra.Calculation.ETA
             // The front width is the column side the front girders cross. It is b for
             // perpendicular girders and a for girders parallel to the edge.
             this.columnFrontWidth = this.columnDimensionY;
-            if (model.LatticeGirder.Direction == ELatticeGirderDirection.ParallelToFdb)
+            if (model.LatticeGirder.Direction == ELatticeGirderDirection.Vertical)
                 this.columnFrontWidth = this.columnDimensionX;
         }
         /// <summary>
@@ -54,7 +61,7 @@ namespace Pririra.Calculation.ETA
             this.offsetY0 = 0.0;
             if (model.LatticeGirder.JointPerpendicularToFDB)
             {
-                if (model.LatticeGirder.Direction == ELatticeGirderDirection.Perpendicular)
+                if (model.LatticeGirder.Direction == ELatticeGirderDirection.Horizontal)
                 {
                     if (model.LatticeGirder.JointHorizontalAlignment == EJointHorizontalAlignment.Left)
                     {
@@ -65,13 +72,13 @@ namespace Pririra.Calculation.ETA
                         this.offsetX0 = (columnDimensionX1 - model.LatticeGirder.JointWidth) / 2;
                     }
                 }
-                if (model.LatticeGirder.Direction == ELatticeGirderDirection.ParallelToFdb)
+                if (model.LatticeGirder.Direction == ELatticeGirderDirection.Vertical)
                 {
-                    if (model.LatticeGirder.JointVerticalAlignment == EJointVerticalAlignment.Upper)
+                    if (model.LatticeGirder.JointVerticalAlignment == EJointVerticalAlignment.Top)
                     {
                         this.offsetY0 = (columnDimensionY1 - model.LatticeGirder.JointWidth) / 2;
                     }
-                    else if (model.LatticeGirder.JointVerticalAlignment == EJointVerticalAlignment.Lower)
+                    else if (model.LatticeGirder.JointVerticalAlignment == EJointVerticalAlignment.Bottom)
                     {
                         this.offsetY0 = -(columnDimensionY1 - model.LatticeGirder.JointWidth) / 2;
                     }
@@ -81,7 +88,7 @@ namespace Pririra.Calculation.ETA
             // any offset it assigns replaces the one set above.
             if (model.LatticeGirder.JointParallelToFDB)
             {
-                if (model.LatticeGirder.Direction == ELatticeGirderDirection.ParallelToFdb)
+                if (model.LatticeGirder.Direction == ELatticeGirderDirection.Vertical)
                 {
                     if (model.LatticeGirder.JointHorizontalAlignment == EJointHorizontalAlignment.Left)
                     {
@@ -92,13 +99,13 @@ namespace Pririra.Calculation.ETA
                         this.offsetX0 = (columnDimensionX1 - model.LatticeGirder.JointWidth) / 2;
                     }
                 }
-                if (model.LatticeGirder.Direction == ELatticeGirderDirection.Perpendicular)
+                if (model.LatticeGirder.Direction == ELatticeGirderDirection.Horizontal)
                 {
-                    if (model.LatticeGirder.JointVerticalAlignment == EJointVerticalAlignment.Upper)
+                    if (model.LatticeGirder.JointVerticalAlignment == EJointVerticalAlignment.Top)
                     {
                         this.offsetY0 = (columnDimensionY1 - model.LatticeGirder.JointWidth) / 2;
                     }
-                    else if (model.LatticeGirder.JointVerticalAlignment == EJointVerticalAlignment.Lower)
+                    else if (model.LatticeGirder.JointVerticalAlignment == EJointVerticalAlignment.Bottom)
                     {
                         this.offsetY0 = -(columnDimensionY1 - model.LatticeGirder.JointWidth) / 2;
                     }
@@ -148,10 +155,10 @@ namespace Pririra.Calculation.ETA
             double h = SellaVia.Math.MathPlus.Round(model.Slab.h - model.Slab.co - model.Slab.cu - Math.Max(0.0, model.DiameterTransverseReinforcement - 9.0), -1, System.MidpointRounding.AwayFromZero);
             switch (model.LatticeGirder.Direction)
             {
-                case ELatticeGirderDirection.Perpendicular:
+                case ELatticeGirderDirection.Horizontal:
                     this.BuildArrangementsParallelA(model, h);
                     break;
-                case ELatticeGirderDirection.ParallelToFdb:
+                case ELatticeGirderDirection.Vertical:
                     this.BuildArrangementsParallelB(model, h);
                     break;
             }

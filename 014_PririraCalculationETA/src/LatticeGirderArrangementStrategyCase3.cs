@@ -39,7 +39,7 @@ namespace Pririra.Calculation.ETA
             // The column face seen by the girders is b unless the girders run in the Default
             // direction, where it is a.
             columnFrontWidth = columnDimensionX;
-            if (model.LatticeGirder.Direction == ELatticeGirderDirection.Default)
+            if (model.LatticeGirder.Direction == ELatticeGirderDirection.Vertical)
                 columnFrontWidth = columnDimensionY;
         }
 
@@ -53,28 +53,28 @@ namespace Pririra.Calculation.ETA
 
             if (model.LatticeGirder.JointPerpendicularToFDB)
             {
-                if (model.LatticeGirder.Direction == ELatticeGirderDirection.Orthogonal)
+                if (model.LatticeGirder.Direction == ELatticeGirderDirection.Horizontal)
                 {
                     switch (model.LatticeGirder.JointHorizontalAlignment)
                     {
-                        case EJointHorizontalAlignment.Center:
+                        case EJointHorizontalAlignment.Left:
                             // For example, with a1 = 300 and JointWidth = 20, Center gives -140
                             // and Outside gives 140.
                             offsetX0 = (-columnDimensionY1 + model.LatticeGirder.JointWidth) / 2;
                             break;
-                        case EJointHorizontalAlignment.Outside:
+                        case EJointHorizontalAlignment.Right:
                             offsetX0 = (columnDimensionY1 - model.LatticeGirder.JointWidth) / 2;
                             break;
                     }
                 }
-                if (model.LatticeGirder.Direction == ELatticeGirderDirection.Default)
+                if (model.LatticeGirder.Direction == ELatticeGirderDirection.Vertical)
                 {
                     switch (model.LatticeGirder.JointVerticalAlignment)
                     {
-                        case EJointVerticalAlignment.Inside:
+                        case EJointVerticalAlignment.Bottom:
                             offsetY0 = (columnDimensionX1 - model.LatticeGirder.JointWidth) / 2;
                             break;
-                        case EJointVerticalAlignment.Center:
+                        case EJointVerticalAlignment.Top:
                             offsetY0 = (-columnDimensionX1 + model.LatticeGirder.JointWidth) / 2;
                             break;
                     }
@@ -86,26 +86,26 @@ namespace Pririra.Calculation.ETA
             // above for the same axis.
             if (model.LatticeGirder.JointParallelToFDB)
             {
-                if (model.LatticeGirder.Direction == ELatticeGirderDirection.Default)
+                if (model.LatticeGirder.Direction == ELatticeGirderDirection.Vertical)
                 {
                     switch (model.LatticeGirder.JointHorizontalAlignment)
                     {
-                        case EJointHorizontalAlignment.Center:
+                        case EJointHorizontalAlignment.Left:
                             offsetX0 = (-columnDimensionY1 + model.LatticeGirder.JointWidth) / 2;
                             break;
-                        case EJointHorizontalAlignment.Outside:
+                        case EJointHorizontalAlignment.Right:
                             offsetX0 = (columnDimensionY1 - model.LatticeGirder.JointWidth) / 2;
                             break;
                     }
                 }
-                if (model.LatticeGirder.Direction == ELatticeGirderDirection.Orthogonal)
+                if (model.LatticeGirder.Direction == ELatticeGirderDirection.Horizontal)
                 {
                     switch (model.LatticeGirder.JointVerticalAlignment)
                     {
-                        case EJointVerticalAlignment.Inside:
+                        case EJointVerticalAlignment.Bottom:
                             offsetY0 = (columnDimensionX1 - model.LatticeGirder.JointWidth) / 2;
                             break;
-                        case EJointVerticalAlignment.Center:
+                        case EJointVerticalAlignment.Top:
                             offsetY0 = (-columnDimensionX1 + model.LatticeGirder.JointWidth) / 2;
                             break;
                     }

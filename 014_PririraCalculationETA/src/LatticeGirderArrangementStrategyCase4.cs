@@ -27,7 +27,7 @@ namespace Pririra.Calculation.ETA
             columnDimensionX = model.Column.a;
             columnDimensionX1 = model.Column.a1;
             columnFrontWidth = columnDimensionY;
-            if (model.LatticeGirder.Direction == ELatticeGirderDirection.Direction_B)
+            if (model.LatticeGirder.Direction == ELatticeGirderDirection.Vertical)
             {
                 columnFrontWidth = columnDimensionX;
             }
@@ -39,29 +39,29 @@ namespace Pririra.Calculation.ETA
             offsetY0 = 0.0;
             if (model.LatticeGirder.JointPerpendicularToFDB)
             {
-                if (model.LatticeGirder.Direction == ELatticeGirderDirection.Direction_A)
+                if (model.LatticeGirder.Direction == ELatticeGirderDirection.Horizontal)
                 {
                     switch (model.LatticeGirder.JointHorizontalAlignment)
                     {
-                        case EJointHorizontalAlignment.left:
+                        case EJointHorizontalAlignment.Left:
                             // The joint is shifted toward the chosen side by half the gap between
                             // the column dimension and the joint width. Example: a1 400 and joint
                             // width 100 give an offset of -150 for the left side.
                             offsetX0 = (0.0 - (columnDimensionX1 - model.LatticeGirder.JointWidth)) / 2.0;
                             break;
-                        case EJointHorizontalAlignment.right:
+                        case EJointHorizontalAlignment.Right:
                             offsetX0 = (columnDimensionX1 - model.LatticeGirder.JointWidth) / 2.0;
                             break;
                     }
                 }
-                if (model.LatticeGirder.Direction == ELatticeGirderDirection.Direction_B)
+                if (model.LatticeGirder.Direction == ELatticeGirderDirection.Vertical)
                 {
                     switch (model.LatticeGirder.JointVerticalAlignment)
                     {
-                        case EJointVerticalAlignment.top:
+                        case EJointVerticalAlignment.Top:
                             offsetY0 = (columnDimensionY1 - model.LatticeGirder.JointWidth) / 2.0;
                             break;
-                        case EJointVerticalAlignment.bottom:
+                        case EJointVerticalAlignment.Bottom:
                             offsetY0 = (0.0 - (columnDimensionY1 - model.LatticeGirder.JointWidth)) / 2.0;
                             break;
                     }
@@ -73,28 +73,28 @@ namespace Pririra.Calculation.ETA
             {
                 return;
             }
-            if (model.LatticeGirder.Direction == ELatticeGirderDirection.Direction_B)
+            if (model.LatticeGirder.Direction == ELatticeGirderDirection.Vertical)
             {
                 switch (model.LatticeGirder.JointHorizontalAlignment)
                 {
-                    case EJointHorizontalAlignment.left:
+                    case EJointHorizontalAlignment.Left:
                         offsetX0 = (0.0 - (columnDimensionX1 - model.LatticeGirder.JointWidth)) / 2.0;
                         break;
-                    case EJointHorizontalAlignment.right:
+                    case EJointHorizontalAlignment.Right:
                         offsetX0 = (columnDimensionX1 - model.LatticeGirder.JointWidth) / 2.0;
                         break;
                 }
             }
-            if (model.LatticeGirder.Direction != ELatticeGirderDirection.Direction_A)
+            if (model.LatticeGirder.Direction != ELatticeGirderDirection.Horizontal)
             {
                 return;
             }
             switch (model.LatticeGirder.JointVerticalAlignment)
             {
-                case EJointVerticalAlignment.top:
+                case EJointVerticalAlignment.Top:
                     offsetY0 = (columnDimensionY1 - model.LatticeGirder.JointWidth) / 2.0;
                     return;
-                case EJointVerticalAlignment.bottom:
+                case EJointVerticalAlignment.Bottom:
                     offsetY0 = (0.0 - (columnDimensionY1 - model.LatticeGirder.JointWidth)) / 2.0;
                     return;
             }
@@ -125,15 +125,15 @@ namespace Pririra.Calculation.ETA
             // afterwards, so BuildArrangements can be called again without the flips adding up.
             var save_offsetX0 = offsetX0;
             var save_offsetY0 = offsetY0;
-            if (model.Column.PositionOfEdge == EPositionOfEdge.TopLeft)
+            if (model.Column.PositionOfEdge == (EPositionOfEdge.Top | EPositionOfEdge.Left))
             {
                 offsetX0 = -offsetX0;
             }
-            if (model.Column.PositionOfEdge == EPositionOfEdge.BottomRight)
+            if (model.Column.PositionOfEdge == (EPositionOfEdge.Bottom | EPositionOfEdge.Right))
             {
                 offsetY0 = -offsetY0;
             }
-            if (model.Column.PositionOfEdge == EPositionOfEdge.BottomLeft)
+            if (model.Column.PositionOfEdge == (EPositionOfEdge.Bottom | EPositionOfEdge.Left))
             {
                 offsetX0 = -offsetX0;
                 offsetY0 = -offsetY0;
@@ -144,10 +144,10 @@ namespace Pririra.Calculation.ETA
             double h = MathPlus.Round((model.Slab.h - model.Slab.co - model.Slab.cu - Math.Max(0.0, model.DiameterTransverseReinforcement - 9.0)), -1, MidpointRounding.AwayFromZero);
             switch (model.LatticeGirder.Direction)
             {
-                case ELatticeGirderDirection.Direction_A:
+                case ELatticeGirderDirection.Horizontal:
                     BuildArrangementsParallelA(model, h);
                     break;
-                case ELatticeGirderDirection.Direction_B:
+                case ELatticeGirderDirection.Vertical:
                     BuildArrangementsParallelB(model, h);
                     break;
             }
@@ -182,7 +182,7 @@ namespace Pririra.Calculation.ETA
                     (girder as LatticeGirderBase).Transform(rotateScale);
                 }
             }
-            if (model.Column.PositionOfEdge != EPositionOfEdge.TopRight)
+            if (model.Column.PositionOfEdge != (EPositionOfEdge.Top | EPositionOfEdge.Right))
             {
                 rotateScale = new Matrix();
                 int scaleX = 1;
@@ -191,7 +191,7 @@ namespace Pririra.Calculation.ETA
                 // rotated frame, so both axes are flipped together. BottomLeft needs no flip here
                 // because BuildArrangementsParallelB has already mirrored by its own Bottom and
                 // Left flags.
-                if (model.Column.PositionOfEdge == EPositionOfEdge.TopLeft || model.Column.PositionOfEdge == EPositionOfEdge.BottomRight)
+                if (model.Column.PositionOfEdge == (EPositionOfEdge.Top | EPositionOfEdge.Left) || model.Column.PositionOfEdge == (EPositionOfEdge.Bottom | EPositionOfEdge.Right))
                 {
                     scaleX = -1;
                     scaleY = -1;
@@ -273,7 +273,7 @@ namespace Pririra.Calculation.ETA
                         }
                         if (frontX >= -frontLimit - columnDimensionX / 2.0 - 0.0001)
                         {
-                            LatticeGirderFDBII frontGirder = new LatticeGirderFDBII(new Vector2D(frontX, -columnDimensionY / 2.0 - distanceToFaceOfColumn), new Vector2D(direktion), girderLength, h, model.LatticeGirder.UpperLoopOfDiagonals, model.LatticeGirder.DirectionOfLoad == EDirectionOfLoad.Bottom)
+                            LatticeGirderFDBII frontGirder = new LatticeGirderFDBII(new Vector2D(frontX, -columnDimensionY / 2.0 - distanceToFaceOfColumn), new Vector2D(direktion), girderLength, h, model.LatticeGirder.UpperLoopOfDiagonals, model.LatticeGirder.DirectionOfLoad == EDirectionOfLoad.Compression)
                             {
                                 IsInZoneC = true,
                                 MinLength = minLength,
@@ -286,7 +286,7 @@ namespace Pririra.Calculation.ETA
                             double edgeX = -(edgeDistanceC - cu - girderWidth / 2.0) - columnDimensionX / 2.0;
                             if (posX + 2.0 * spacing - edgeX >= 60.0)
                             {
-                                LatticeGirderFDBII edgeGirder = new LatticeGirderFDBII(new Vector2D(edgeX, -columnDimensionY / 2.0 - distanceToFaceOfColumn), new Vector2D(direktion), girderLength, h, model.LatticeGirder.UpperLoopOfDiagonals, model.LatticeGirder.DirectionOfLoad == EDirectionOfLoad.Bottom)
+                                LatticeGirderFDBII edgeGirder = new LatticeGirderFDBII(new Vector2D(edgeX, -columnDimensionY / 2.0 - distanceToFaceOfColumn), new Vector2D(direktion), girderLength, h, model.LatticeGirder.UpperLoopOfDiagonals, model.LatticeGirder.DirectionOfLoad == EDirectionOfLoad.Compression)
                                 {
                                     IsInZoneC = true,
                                     MinLength = minLength,
@@ -455,7 +455,7 @@ namespace Pririra.Calculation.ETA
                     }
                 }
             }
-            if (model.Column.PositionOfEdge != EPositionOfEdge.TopRight)
+            if (model.Column.PositionOfEdge != (EPositionOfEdge.Top | EPositionOfEdge.Right))
             {
                 Matrix rotateScale = new Matrix();
                 int scaleX = 1;
@@ -511,7 +511,7 @@ namespace Pririra.Calculation.ETA
                         double frontX = posX + (k + 1) * spacing;
                         if (frontX >= -frontLimit - columnDimensionX / 2.0)
                         {
-                            LatticeGirderFDBII frontGirder = new LatticeGirderFDBII(new Vector2D(frontX, -columnDimensionY / 2.0 - distanceToFaceOfColumn), new Vector2D(direktion), girderLength, h, model.LatticeGirder.UpperLoopOfDiagonals, model.LatticeGirder.DirectionOfLoad == EDirectionOfLoad.Bottom)
+                            LatticeGirderFDBII frontGirder = new LatticeGirderFDBII(new Vector2D(frontX, -columnDimensionY / 2.0 - distanceToFaceOfColumn), new Vector2D(direktion), girderLength, h, model.LatticeGirder.UpperLoopOfDiagonals, model.LatticeGirder.DirectionOfLoad == EDirectionOfLoad.Compression)
                             {
                                 IsInZoneC = true,
                                 MinLength = frontMinLength,
@@ -524,7 +524,7 @@ namespace Pririra.Calculation.ETA
                             double edgeX = -(edgeDistanceC - cu - girderWidth / 2.0) - columnDimensionX / 2.0;
                             if (posX + 2.0 * spacing - edgeX >= 60.0)
                             {
-                                LatticeGirderFDBII edgeGirder = new LatticeGirderFDBII(new Vector2D(edgeX, -columnDimensionY / 2.0 - distanceToFaceOfColumn), new Vector2D(direktion), girderLength, h, model.LatticeGirder.UpperLoopOfDiagonals, model.LatticeGirder.DirectionOfLoad == EDirectionOfLoad.Bottom)
+                                LatticeGirderFDBII edgeGirder = new LatticeGirderFDBII(new Vector2D(edgeX, -columnDimensionY / 2.0 - distanceToFaceOfColumn), new Vector2D(direktion), girderLength, h, model.LatticeGirder.UpperLoopOfDiagonals, model.LatticeGirder.DirectionOfLoad == EDirectionOfLoad.Compression)
                                 {
                                     IsInZoneC = true,
                                     MinLength = frontMinLength,
@@ -713,7 +713,7 @@ namespace Pririra.Calculation.ETA
                         select n).ToList<ILatticeGirder>();
                 }
             }
-            if (model.Column.PositionOfEdge != EPositionOfEdge.TopRight)
+            if (model.Column.PositionOfEdge != (EPositionOfEdge.Top | EPositionOfEdge.Right))
             {
                 Matrix rotateScale = new Matrix();
                 int scaleX = 1;

@@ -27,7 +27,7 @@ namespace Pririra.Calculation.ETA
             this.columnDimensionX1 = model.Column.a;
             this.direktion = new Vector2D(1.0, 0.0);
             this.columnFrontWidth = this.columnDimensionY;
-            if (model.LatticeGirder.Direction == ELatticeGirderDirection.X)
+            if (model.LatticeGirder.Direction == ELatticeGirderDirection.Vertical)
                 this.columnFrontWidth = this.columnDimensionX;
         }
 

@@ -28,7 +28,7 @@ namespace Pririra.Calculation.ETA
             this.columnDimensionX = model.Column.a;
             this.columnDimensionX1 = model.Column.a;
             this.columnFrontWidth = this.columnDimensionY;
-            if (model.LatticeGirder.Direction == ELatticeGirderDirection.X)
+            if (model.LatticeGirder.Direction == ELatticeGirderDirection.Vertical)
                 this.columnFrontWidth = this.columnDimensionX;
         }
 

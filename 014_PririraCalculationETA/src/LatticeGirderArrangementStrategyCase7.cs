@@ -28,7 +28,7 @@ namespace Pririra.Calculation.ETA
             columnDimensionX1 = model.Column.a;
 
             columnFrontWidth = columnDimensionY;
-            if (model.LatticeGirder.Direction == ELatticeGirderDirection.Y)
+            if (model.LatticeGirder.Direction == ELatticeGirderDirection.Vertical)
             {
                 columnFrontWidth = columnDimensionX;
             }
@@ -74,12 +74,12 @@ namespace Pririra.Calculation.ETA
 
             // Edge and corner columns are mirrored. The two listed corners flip both axes; others
             // keep the identity scale.
-            if (model.Column.PositionOfEdge != EPositionOfEdge.Interior)
+            if (model.Column.PositionOfEdge != EPositionOfEdge.None)
             {
                 m = new Matrix();
                 int signX = 1;
                 int signY = 1;
-                if (model.Column.PositionOfEdge == EPositionOfEdge.TopRightCorner || model.Column.PositionOfEdge == EPositionOfEdge.BottomLeftCorner)
+                if (model.Column.PositionOfEdge == (EPositionOfEdge.Top | EPositionOfEdge.Right) || model.Column.PositionOfEdge == (EPositionOfEdge.Bottom | EPositionOfEdge.Left))
                 {
                     signX = -1;
                     signY = -1;

@@ -40,7 +40,7 @@ namespace Pririra.Calculation.ETA
 
             // Only an off-centre perpendicular joint along the girder direction gets a nonzero E
             // distance.
-            if ((model.LatticeGirder.Direction == ELatticeGirderDirection.X && model.LatticeGirder.JointPerpendicularToFDB && model.LatticeGirder.JointHorizontalAlignment != EJointHorizontalAlignment.Center) || (model.LatticeGirder.Direction == ELatticeGirderDirection.Y && model.LatticeGirder.JointPerpendicularToFDB && model.LatticeGirder.JointVerticalAlignment != EJointVerticalAlignment.Center))
+            if ((model.LatticeGirder.Direction == ELatticeGirderDirection.Horizontal && model.LatticeGirder.JointPerpendicularToFDB && model.LatticeGirder.JointHorizontalAlignment != EJointHorizontalAlignment.Center) || (model.LatticeGirder.Direction == ELatticeGirderDirection.Vertical && model.LatticeGirder.JointPerpendicularToFDB && model.LatticeGirder.JointVerticalAlignment != EJointVerticalAlignment.Center))
             {
                 edgeDistanceE = 450 - model.Column.a + 40;
             }
@@ -51,7 +51,7 @@ namespace Pririra.Calculation.ETA
             columnDimensionX1 = model.Column.a1;
 
             columnFrontWidth = columnDimensionY;
-            if (model.LatticeGirder.Direction == ELatticeGirderDirection.Y)
+            if (model.LatticeGirder.Direction == ELatticeGirderDirection.Vertical)
             {
                 columnFrontWidth = columnDimensionX;
             }
@@ -87,12 +87,12 @@ namespace Pririra.Calculation.ETA
             }
 
             // Edge and corner columns are mirrored; the two listed corners negate both axes.
-            if (model.Column.PositionOfEdge != EPositionOfEdge.Interior)
+            if (model.Column.PositionOfEdge != EPositionOfEdge.None)
             {
                 m = new Matrix();
                 int signX = 1;
                 int signY = 1;
-                if (model.Column.PositionOfEdge == EPositionOfEdge.TopRightCorner || model.Column.PositionOfEdge == EPositionOfEdge.BottomLeftCorner)
+                if (model.Column.PositionOfEdge == (EPositionOfEdge.Top | EPositionOfEdge.Right) || model.Column.PositionOfEdge == (EPositionOfEdge.Bottom | EPositionOfEdge.Left))
                 {
                     signX = -1;
                     signY = -1;

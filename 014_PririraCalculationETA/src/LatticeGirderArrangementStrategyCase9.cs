@@ -36,7 +36,7 @@ namespace Pririra.Calculation.ETA
 
             this.edgeDistance = 0;
             this.nom_cr = default_nom_cr;
-            if (model.LatticeGirder.Direction == ELatticeGirderDirection.X && model.LatticeGirder.JointPerpendicularToFDB && model.LatticeGirder.JointVerticalAlignment != EJointVerticalAlignment.NOT_CENTRAL)
+            if (model.LatticeGirder.Direction == ELatticeGirderDirection.Vertical && model.LatticeGirder.JointPerpendicularToFDB && model.LatticeGirder.JointVerticalAlignment != EJointVerticalAlignment.Center)
             {                
                 // Example: with b = 300 the edge distance is 450 - 300 + 40 = 190; a b above 490
                 // gives a negative value.
@@ -47,7 +47,7 @@ namespace Pririra.Calculation.ETA
             this.columnDimensionX = model.Column.a;
             this.columnDimensionX1 = model.Column.a1;
             this.columnFrontWidth = this.columnDimensionY;
-            if (model.LatticeGirder.Direction == ELatticeGirderDirection.X)
+            if (model.LatticeGirder.Direction == ELatticeGirderDirection.Vertical)
                 this.columnFrontWidth = this.columnDimensionX;
         }
     }

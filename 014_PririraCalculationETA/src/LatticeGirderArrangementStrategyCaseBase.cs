@@ -169,13 +169,13 @@ namespace Pririra.Calculation.ETA
                         {
                             switch (model.LatticeGirder.JointVerticalAlignment)
                             {
-                                case EJointVerticalAlignment.Up:
+                                case EJointVerticalAlignment.Top:
                                     {
                                         this.offsetX0 = -(this.columnDimensionX1 - model.LatticeGirder.JointWidth) / 2;
 
                                         break;
                                     }
-                                case EJointVerticalAlignment.Down:
+                                case EJointVerticalAlignment.Bottom:
                                     {
                                         this.offsetX0 = (this.columnDimensionX1 - model.LatticeGirder.JointWidth) / 2;
 
@@ -224,13 +224,13 @@ namespace Pririra.Calculation.ETA
                         {
                             switch (model.LatticeGirder.JointVerticalAlignment)
                             {
-                                case EJointVerticalAlignment.Up:
+                                case EJointVerticalAlignment.Top:
                                     {
                                         this.offsetY0 = (this.columnDimensionY1 - model.LatticeGirder.JointWidth) / 2;
 
                                         break;
                                     }
-                                case EJointVerticalAlignment.Down:
+                                case EJointVerticalAlignment.Bottom:
                                     {
                                         this.offsetY0 = -(this.columnDimensionY1 - model.LatticeGirder.JointWidth) / 2;
 
@@ -342,7 +342,7 @@ namespace Pririra.Calculation.ETA
                     maxDistance = Math.Max(maxDistance, VectorGeo.Distance(latticeGirders[index].BasePoint, VectorGeo.GetPlumbPointOnLine(latticeGirders[index + 1].BasePoint, latticeGirders[index + 1].BasePoint + latticeGirders[index].Direction, latticeGirders[index].BasePoint)));
                 }
 
-                arrangement.MaxDistanceZoneC.Value[EMeasurementUnit.mm] = maxDistance;
+                arrangement.MaxDistanceZoneC[EMeasurementUnit.mm] = maxDistance;
 
                 if (model.LatticeGirder.Direction == ELatticeGirderDirection.Horizontal)
                 {
@@ -380,9 +380,9 @@ namespace Pririra.Calculation.ETA
                     maxDistance = Math.Max(maxDistance, VectorGeo.Distance(latticeGirders[index].BasePoint, VectorGeo.GetPlumbPointOnLine(latticeGirders[index + 1].BasePoint, latticeGirders[index + 1].BasePoint + latticeGirders[index].Direction, latticeGirders[index].BasePoint)));
                 }
 
-                arrangement.MaxDistanceZoneD.Value[EMeasurementUnit.mm] = maxDistance;
+                arrangement.MaxDistanceZoneD[EMeasurementUnit.mm] = maxDistance;
 
-                (arrangement as LatticeGirderArrangement).IsAllowableDistanceMaintained = arrangement.MaxDistanceZoneC.Value[EMeasurementUnit.mm] <= (model.Slab.d * 1.701) && arrangement.MaxDistanceZoneD.Value[EMeasurementUnit.mm] <= (model.Slab.d * 3.501);
+                (arrangement as LatticeGirderArrangement).IsAllowableDistanceMaintained = arrangement.MaxDistanceZoneC[EMeasurementUnit.mm] <= (model.Slab.d * 1.701) && arrangement.MaxDistanceZoneD[EMeasurementUnit.mm] <= (model.Slab.d * 3.501);
             }
         }
 
@@ -500,7 +500,7 @@ namespace Pririra.Calculation.ETA
                         }
                     }
 
-                    (arrangement as LatticeGirderArrangement).ls_prov.Value[EMeasurementUnit.mm] = model.ls_req + index * 10;
+                    (arrangement as LatticeGirderArrangement).ls_prov[EMeasurementUnit.mm] = model.ls_req + index * 10;
 
                     if (forceExit)
                     {
@@ -592,8 +592,8 @@ namespace Pririra.Calculation.ETA
         /// </summary>
         protected void DisplacementOfOuterGirderInFrontOfColumn(ILatticeGirderArrangementStrategyModel model)
         {
-            if (!model.ParallelAligned || model.ArrangementStrategy == EArrangementStrategy.Iterative)
-                if (model.Column.GeoCase != 5 && model.Column.GeoCase != 6 && model.Column.GeoCase != 7 || model.ArrangementStrategy == EArrangementStrategy.Iterative)
+            if (!model.ParallelAligned || model.ArrangementStrategy == EArrangementStrategy.Crosswise)
+                if (model.Column.GeoCase != 5 && model.Column.GeoCase != 6 && model.Column.GeoCase != 7 || model.ArrangementStrategy == EArrangementStrategy.Crosswise)
                     return;
 
             int geoCase = model.Column.GeoCase;
@@ -1611,14 +1611,14 @@ namespace Pririra.Calculation.ETA
 
                             switch (model.LatticeGirder.JointVerticalAlignment)
                             {
-                                case EJointVerticalAlignment.Up:
+                                case EJointVerticalAlignment.Top:
                                     {
                                         moveVerticalTo = (dim - model.LatticeGirder.JointWidth) / 2;
 
                                         break;
                                     }
 
-                                case EJointVerticalAlignment.Down:
+                                case EJointVerticalAlignment.Bottom:
                                     {
                                         moveVerticalTo = -(dim - model.LatticeGirder.JointWidth) / 2;
 
@@ -1888,8 +1888,8 @@ namespace Pririra.Calculation.ETA
                 return;
             }
 
-            if (model.LatticeGirder.Direction == ELatticeGirderDirection.Horizontal && model.LatticeGirder.JointHorizontalAlignment == EJointHorizontalAlignment.None
-                 || model.LatticeGirder.Direction == ELatticeGirderDirection.Vertical && model.LatticeGirder.JointVerticalAlignment == EJointVerticalAlignment.None)
+            if (model.LatticeGirder.Direction == ELatticeGirderDirection.Horizontal && model.LatticeGirder.JointHorizontalAlignment == EJointHorizontalAlignment.Center
+                 || model.LatticeGirder.Direction == ELatticeGirderDirection.Vertical && model.LatticeGirder.JointVerticalAlignment == EJointVerticalAlignment.Center)
             {
                 return;
             }
@@ -1919,14 +1919,14 @@ namespace Pririra.Calculation.ETA
             {
                 switch (model.LatticeGirder.JointVerticalAlignment)
                 {
-                    case EJointVerticalAlignment.Up:
+                    case EJointVerticalAlignment.Top:
                         {
                             vDirection.Y = 1;
 
                             break;
                         }
 
-                    case EJointVerticalAlignment.Down:
+                    case EJointVerticalAlignment.Bottom:
                         {
                             vDirection.Y = -1;
 
@@ -2032,8 +2032,8 @@ namespace Pririra.Calculation.ETA
                 return;
             }
 
-            if (model.LatticeGirder.Direction == ELatticeGirderDirection.Horizontal && model.LatticeGirder.JointHorizontalAlignment == EJointHorizontalAlignment.None
-                 || model.LatticeGirder.Direction == ELatticeGirderDirection.Vertical && model.LatticeGirder.JointVerticalAlignment == EJointVerticalAlignment.None)
+            if (model.LatticeGirder.Direction == ELatticeGirderDirection.Horizontal && model.LatticeGirder.JointHorizontalAlignment == EJointHorizontalAlignment.Center
+                 || model.LatticeGirder.Direction == ELatticeGirderDirection.Vertical && model.LatticeGirder.JointVerticalAlignment == EJointVerticalAlignment.Center)
             {
                 return;
             }
@@ -2055,11 +2055,11 @@ namespace Pririra.Calculation.ETA
         {
             if (model.LatticeGirder.Direction == ELatticeGirderDirection.Vertical)
             {
-                if (model.LatticeGirder.JointVerticalAlignment == EJointVerticalAlignment.Down || model.LatticeGirder.JointVerticalAlignment == EJointVerticalAlignment.Up)
+                if (model.LatticeGirder.JointVerticalAlignment == EJointVerticalAlignment.Bottom || model.LatticeGirder.JointVerticalAlignment == EJointVerticalAlignment.Top)
                 {
                     // d is +1 for Up and -1 for Down. The affected back girders point away from
                     // the joint.
-                    double d = model.LatticeGirder.JointVerticalAlignment == EJointVerticalAlignment.Up ? 1 : -1;
+                    double d = model.LatticeGirder.JointVerticalAlignment == EJointVerticalAlignment.Top ? 1 : -1;
 
                     Vector2D direction = new Vector2D(0, -1 * d);
 

@@ -12,7 +12,7 @@ using ProFi.Contracts.EnumDictionary;
 namespace Pririra.Calculation.ETA
 {
     [Serializable]
-    public abstract class MultipleCalculation : IDesignCodeMultipleCalculation, IETAMultipleResults
+    public abstract class MultipleCalculation : IDesignCodeMultipleCalculation, IETAMultipleResults, IValuesForCalculationOfPerimeter
     {
         #region properties
 
@@ -281,7 +281,7 @@ namespace Pririra.Calculation.ETA
         {
             bool aIsBladeColumn = staticCalculation.aIsBladeColumn;
             bool bIsBladeColumn = staticCalculation.bIsBladeColumn;
-            if (staticCalculation.Product == EProduct.DCC_ETAG)
+            if (staticCalculation.Product == EProduct.Pririra)
             {
                 staticCalculation.DesignCodeCalculationRefresh();
             }

@@ -39,7 +39,7 @@ namespace Pririra.Calculation.ETA
                 // This assumes the view controller's model is an HDBPosition. Any other type gives
                 // null here, which fails on the next line.
                 var position = (viewController as IController).Model as HDBPosition;
-                this.seismicCalculation.VEd = position.Loads.StaticLoad.PunchingShearforceEarthquake.Value(Pointload.N);
+                this.seismicCalculation.VEd = position.Loads.StaticLoad.PunchingShearforceEarthquake.get_Value(Pointload.N);
             }
 
             if (this.staticCalculation.IsFatigueDesign)

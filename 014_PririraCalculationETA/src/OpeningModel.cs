@@ -13,10 +13,10 @@ namespace Pririra.Calculation.ETA
         /// </summary>
         public OpeningModel(Opening opening)
         {
-            xs = opening.xs(Linear.mm);
-            ys = opening.ys(Linear.mm);
-            dx = opening.dx(Linear.mm);
-            dy = opening.dy(Linear.mm);
+            xs = opening[Linear.mm];
+            ys = opening.get_ys(Linear.mm);
+            dx = opening.get_dx(Linear.mm);
+            dy = opening.get_dy(Linear.mm);
         }
         public double xs { get; set; }
         public double ys { get; set; }

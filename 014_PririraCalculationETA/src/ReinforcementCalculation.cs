@@ -243,15 +243,15 @@ namespace Pririra.Calculation.ETA
         {
             List<ICircularRingSection> sections = new List<ICircularRingSection>();
 
-            AddRectangleSection(sections, ls, height, EPositionOfEdge.HorizontalTop);
-            AddRectangleSection(sections, ls, height, EPositionOfEdge.HorizontalBottom);
-            AddRectangleSection(sections, ls, height, EPositionOfEdge.VerticalLeft);
-            AddRectangleSection(sections, ls, height, EPositionOfEdge.VerticalRight);
+            AddRectangleSection(sections, ls, height, EPositionOfEdge.Top);
+            AddRectangleSection(sections, ls, height, EPositionOfEdge.Bottom);
+            AddRectangleSection(sections, ls, height, EPositionOfEdge.Left);
+            AddRectangleSection(sections, ls, height, EPositionOfEdge.Right);
 
-            AddCircularRingSection(sections, ls, height, EPositionOfEdge.TopLeft);
-            AddCircularRingSection(sections, ls, height, EPositionOfEdge.BottomLeft);
-            AddCircularRingSection(sections, ls, height, EPositionOfEdge.TopRight);
-            AddCircularRingSection(sections, ls, height, EPositionOfEdge.BottomRight);
+            AddCircularRingSection(sections, ls, height, (EPositionOfEdge.Top | EPositionOfEdge.Left));
+            AddCircularRingSection(sections, ls, height, (EPositionOfEdge.Bottom | EPositionOfEdge.Left));
+            AddCircularRingSection(sections, ls, height, (EPositionOfEdge.Top | EPositionOfEdge.Right));
+            AddCircularRingSection(sections, ls, height, (EPositionOfEdge.Bottom | EPositionOfEdge.Right));
 
             return sections;
         }
@@ -266,14 +266,14 @@ namespace Pririra.Calculation.ETA
 
             switch (PositionOfEdge)
             {
-                case EPositionOfEdge.HorizontalTop:
+                case EPositionOfEdge.Top:
                 {
-                    AddRectangleSection(sections, ls, height, EPositionOfEdge.HorizontalBottom);
-                    AddRectangleSection(sections, ls, height, EPositionOfEdge.VerticalLeft);
-                    AddRectangleSection(sections, ls, height, EPositionOfEdge.VerticalRight);
+                    AddRectangleSection(sections, ls, height, EPositionOfEdge.Bottom);
+                    AddRectangleSection(sections, ls, height, EPositionOfEdge.Left);
+                    AddRectangleSection(sections, ls, height, EPositionOfEdge.Right);
 
-                    AddCircularRingSection(sections, ls, height, EPositionOfEdge.BottomLeft);
-                    AddCircularRingSection(sections, ls, height, EPositionOfEdge.BottomRight);
+                    AddCircularRingSection(sections, ls, height, (EPositionOfEdge.Bottom | EPositionOfEdge.Left));
+                    AddCircularRingSection(sections, ls, height, (EPositionOfEdge.Bottom | EPositionOfEdge.Right));
 
                     // When the edge distance e is at least 0.1, the slab continues past the column
                     // for a while. The diagonal half of each corner sector is then added back,
@@ -316,14 +316,14 @@ namespace Pririra.Calculation.ETA
 
                     break;
                 }
-                case EPositionOfEdge.HorizontalBottom:
+                case EPositionOfEdge.Bottom:
                 {
-                    AddRectangleSection(sections, ls, height, EPositionOfEdge.HorizontalTop);
-                    AddRectangleSection(sections, ls, height, EPositionOfEdge.VerticalLeft);
-                    AddRectangleSection(sections, ls, height, EPositionOfEdge.VerticalRight);
+                    AddRectangleSection(sections, ls, height, EPositionOfEdge.Top);
+                    AddRectangleSection(sections, ls, height, EPositionOfEdge.Left);
+                    AddRectangleSection(sections, ls, height, EPositionOfEdge.Right);
 
-                    AddCircularRingSection(sections, ls, height, EPositionOfEdge.TopLeft);
-                    AddCircularRingSection(sections, ls, height, EPositionOfEdge.TopRight);
+                    AddCircularRingSection(sections, ls, height, (EPositionOfEdge.Top | EPositionOfEdge.Left));
+                    AddCircularRingSection(sections, ls, height, (EPositionOfEdge.Top | EPositionOfEdge.Right));
 
                     if (e >= 0.1)
                     {
@@ -375,14 +375,14 @@ namespace Pririra.Calculation.ETA
 
             switch (PositionOfEdge)
             {
-                case EPositionOfEdge.VerticalLeft:
+                case EPositionOfEdge.Left:
                 {
-                    AddRectangleSection(sections, ls, height, EPositionOfEdge.HorizontalTop);
-                    AddRectangleSection(sections, ls, height, EPositionOfEdge.HorizontalBottom);
-                    AddRectangleSection(sections, ls, height, EPositionOfEdge.VerticalRight);
+                    AddRectangleSection(sections, ls, height, EPositionOfEdge.Top);
+                    AddRectangleSection(sections, ls, height, EPositionOfEdge.Bottom);
+                    AddRectangleSection(sections, ls, height, EPositionOfEdge.Right);
 
-                    AddCircularRingSection(sections, ls, height, EPositionOfEdge.TopRight);
-                    AddCircularRingSection(sections, ls, height, EPositionOfEdge.BottomRight);
+                    AddCircularRingSection(sections, ls, height, (EPositionOfEdge.Top | EPositionOfEdge.Right));
+                    AddCircularRingSection(sections, ls, height, (EPositionOfEdge.Bottom | EPositionOfEdge.Right));
 
                     if (c >= 0.1)
                     {
@@ -417,14 +417,14 @@ namespace Pririra.Calculation.ETA
 
                     break;
                 }
-                case EPositionOfEdge.VerticalRight:
+                case EPositionOfEdge.Right:
                 {
-                    AddRectangleSection(sections, ls, height, EPositionOfEdge.HorizontalTop);
-                    AddRectangleSection(sections, ls, height, EPositionOfEdge.HorizontalBottom);
-                    AddRectangleSection(sections, ls, height, EPositionOfEdge.VerticalLeft);
+                    AddRectangleSection(sections, ls, height, EPositionOfEdge.Top);
+                    AddRectangleSection(sections, ls, height, EPositionOfEdge.Bottom);
+                    AddRectangleSection(sections, ls, height, EPositionOfEdge.Left);
 
-                    AddCircularRingSection(sections, ls, height, EPositionOfEdge.TopLeft);
-                    AddCircularRingSection(sections, ls, height, EPositionOfEdge.BottomLeft);
+                    AddCircularRingSection(sections, ls, height, (EPositionOfEdge.Top | EPositionOfEdge.Left));
+                    AddCircularRingSection(sections, ls, height, (EPositionOfEdge.Bottom | EPositionOfEdge.Left));
 
                     if (c >= 0.1)
                     {
@@ -474,12 +474,12 @@ namespace Pririra.Calculation.ETA
         {
             List<ICircularRingSection> sections = new List<ICircularRingSection>();
 
-            if (PositionOfEdge == EPositionOfEdge.TopLeft)
+            if (PositionOfEdge == (EPositionOfEdge.Top | EPositionOfEdge.Left))
             {
-                AddRectangleSection(sections, ls, height, EPositionOfEdge.HorizontalBottom);
-                AddRectangleSection(sections, ls, height, EPositionOfEdge.VerticalRight);
+                AddRectangleSection(sections, ls, height, EPositionOfEdge.Bottom);
+                AddRectangleSection(sections, ls, height, EPositionOfEdge.Right);
 
-                AddCircularRingSection(sections, ls, height, EPositionOfEdge.BottomRight);
+                AddCircularRingSection(sections, ls, height, (EPositionOfEdge.Bottom | EPositionOfEdge.Right));
 
                 if (e >= 0.1)
                 {
@@ -527,12 +527,12 @@ namespace Pririra.Calculation.ETA
                         opening));
                 }
             }
-            else if (PositionOfEdge == EPositionOfEdge.BottomLeft)
+            else if (PositionOfEdge == (EPositionOfEdge.Bottom | EPositionOfEdge.Left))
             {
-                AddRectangleSection(sections, ls, height, EPositionOfEdge.HorizontalTop);
-                AddRectangleSection(sections, ls, height, EPositionOfEdge.VerticalRight);
+                AddRectangleSection(sections, ls, height, EPositionOfEdge.Top);
+                AddRectangleSection(sections, ls, height, EPositionOfEdge.Right);
 
-                AddCircularRingSection(sections, ls, height, EPositionOfEdge.TopRight);
+                AddCircularRingSection(sections, ls, height, (EPositionOfEdge.Top | EPositionOfEdge.Right));
 
                 if (e >= 0.1)
                 {
@@ -580,12 +580,12 @@ namespace Pririra.Calculation.ETA
                         opening));
                 }
             }
-            else if (PositionOfEdge == EPositionOfEdge.TopRight)
+            else if (PositionOfEdge == (EPositionOfEdge.Top | EPositionOfEdge.Right))
             {
-                AddRectangleSection(sections, ls, height, EPositionOfEdge.HorizontalBottom);
-                AddRectangleSection(sections, ls, height, EPositionOfEdge.VerticalLeft);
+                AddRectangleSection(sections, ls, height, EPositionOfEdge.Bottom);
+                AddRectangleSection(sections, ls, height, EPositionOfEdge.Left);
 
-                AddCircularRingSection(sections, ls, height, EPositionOfEdge.BottomLeft);
+                AddCircularRingSection(sections, ls, height, (EPositionOfEdge.Bottom | EPositionOfEdge.Left));
 
                 if (e >= 0.1)
                 {
@@ -633,12 +633,12 @@ namespace Pririra.Calculation.ETA
                         opening));
                 }
             }
-            else if (PositionOfEdge == EPositionOfEdge.BottomRight)
+            else if (PositionOfEdge == (EPositionOfEdge.Bottom | EPositionOfEdge.Right))
             {
-                AddRectangleSection(sections, ls, height, EPositionOfEdge.HorizontalTop);
-                AddRectangleSection(sections, ls, height, EPositionOfEdge.VerticalLeft);
+                AddRectangleSection(sections, ls, height, EPositionOfEdge.Top);
+                AddRectangleSection(sections, ls, height, EPositionOfEdge.Left);
 
-                AddCircularRingSection(sections, ls, height, EPositionOfEdge.TopLeft);
+                AddCircularRingSection(sections, ls, height, (EPositionOfEdge.Top | EPositionOfEdge.Left));
 
                 if (e >= 0.1)
                 {
@@ -721,7 +721,7 @@ namespace Pririra.Calculation.ETA
 
             switch (PositionOfEdge)
             {
-                case EPositionOfEdge.VerticalLeft:
+                case EPositionOfEdge.Left:
                 {
                     float distance = (float)(2d * (ls + height));
                     float x1 = (float)(c + a / 2d);
@@ -741,7 +741,7 @@ namespace Pririra.Calculation.ETA
 
                     break;
                 }
-                case EPositionOfEdge.VerticalRight:
+                case EPositionOfEdge.Right:
                 {
                     float distance = (float)(2d * (ls + height));
                     float x1 = (float)(c + a / 2d);
@@ -760,7 +760,7 @@ namespace Pririra.Calculation.ETA
                     sections.Add(new CircularSection(new Vector2D(0d, 0d), new Vector2D(-1d, -1d), new Vector2D(1d, -1d), a / 2d + ls, a / 2d + ls + height, opening));
                     break;
                 }
-                case EPositionOfEdge.HorizontalTop:
+                case EPositionOfEdge.Top:
                 {
                     float distance = (float)(2d * (ls + height));
                     float dim = (float)(2f * distance + a / 2d);
@@ -781,7 +781,7 @@ namespace Pririra.Calculation.ETA
                     sections.Add(new CircularSection(new Vector2D(0d, 0d), new Vector2D(-1d, -1d), new Vector2D(1d, -1d), a / 2d + ls, a / 2d + ls + height));
                     break;
                 }
-                case EPositionOfEdge.HorizontalBottom:
+                case EPositionOfEdge.Bottom:
                 {
                     float distance = (float)(2d * (ls + height));
                     float dim = (float)(2f * distance + a / 2d);
@@ -816,7 +816,7 @@ namespace Pririra.Calculation.ETA
         {
             List<ICircularRingSection> sections = new List<ICircularRingSection>();
 
-            if (PositionOfEdge == EPositionOfEdge.TopLeft)
+            if (PositionOfEdge == (EPositionOfEdge.Top | EPositionOfEdge.Left))
             {
                 float distance = (float)(2d * (ls + height));
                 float x = (float)(2f * distance + a / 2d);
@@ -858,7 +858,7 @@ namespace Pririra.Calculation.ETA
                     a / 2d + ls + height,
                     opening1));
             }
-            else if (PositionOfEdge == EPositionOfEdge.BottomLeft)
+            else if (PositionOfEdge == (EPositionOfEdge.Bottom | EPositionOfEdge.Left))
             {
                 float distance = (float)(2d * (ls + height));
                 float x1 = (float)(c + a / 2d);
@@ -899,7 +899,7 @@ namespace Pririra.Calculation.ETA
                     a / 2d + ls + height,
                     opening1));
             }
-            else if (PositionOfEdge == EPositionOfEdge.TopRight)
+            else if (PositionOfEdge == (EPositionOfEdge.Top | EPositionOfEdge.Right))
             {
                 float distance = (float)(2d * (ls + height));
                 float x = (float)(2f * distance + a / 2d);
@@ -941,7 +941,7 @@ namespace Pririra.Calculation.ETA
                     a / 2d + ls + height,
                     opening1));
             }
-            else if (PositionOfEdge == EPositionOfEdge.BottomRight)
+            else if (PositionOfEdge == (EPositionOfEdge.Bottom | EPositionOfEdge.Right))
             {
                 float distance = (float)(2d * (ls + height));
                 float x1 = (float)(2f * distance + a / 2d);
@@ -1002,33 +1002,33 @@ namespace Pririra.Calculation.ETA
             b = a;
             b1 = a1;
 
-            if (PositionOfEdge == EPositionOfEdge.TopLeft)
+            if (PositionOfEdge == (EPositionOfEdge.Top | EPositionOfEdge.Left))
             {
-                AddRectangleSection(sections, ls, height, EPositionOfEdge.HorizontalBottom);
-                AddRectangleSection(sections, ls, height, EPositionOfEdge.VerticalRight);
+                AddRectangleSection(sections, ls, height, EPositionOfEdge.Bottom);
+                AddRectangleSection(sections, ls, height, EPositionOfEdge.Right);
 
-                AddCircularRingSection(sections, ls, height, EPositionOfEdge.BottomRight);
+                AddCircularRingSection(sections, ls, height, (EPositionOfEdge.Bottom | EPositionOfEdge.Right));
             }
-            else if (PositionOfEdge == EPositionOfEdge.BottomLeft)
+            else if (PositionOfEdge == (EPositionOfEdge.Bottom | EPositionOfEdge.Left))
             {
-                AddRectangleSection(sections, ls, height, EPositionOfEdge.HorizontalTop);
-                AddRectangleSection(sections, ls, height, EPositionOfEdge.VerticalRight);
+                AddRectangleSection(sections, ls, height, EPositionOfEdge.Top);
+                AddRectangleSection(sections, ls, height, EPositionOfEdge.Right);
 
-                AddCircularRingSection(sections, ls, height, EPositionOfEdge.TopRight);
+                AddCircularRingSection(sections, ls, height, (EPositionOfEdge.Top | EPositionOfEdge.Right));
             }
-            else if (PositionOfEdge == EPositionOfEdge.TopRight)
+            else if (PositionOfEdge == (EPositionOfEdge.Top | EPositionOfEdge.Right))
             {
-                AddRectangleSection(sections, ls, height, EPositionOfEdge.HorizontalBottom);
-                AddRectangleSection(sections, ls, height, EPositionOfEdge.VerticalLeft);
+                AddRectangleSection(sections, ls, height, EPositionOfEdge.Bottom);
+                AddRectangleSection(sections, ls, height, EPositionOfEdge.Left);
 
-                AddCircularRingSection(sections, ls, height, EPositionOfEdge.BottomLeft);
+                AddCircularRingSection(sections, ls, height, (EPositionOfEdge.Bottom | EPositionOfEdge.Left));
             }
-            else if (PositionOfEdge == EPositionOfEdge.BottomRight)
+            else if (PositionOfEdge == (EPositionOfEdge.Bottom | EPositionOfEdge.Right))
             {
-                AddRectangleSection(sections, ls, height, EPositionOfEdge.HorizontalTop);
-                AddRectangleSection(sections, ls, height, EPositionOfEdge.VerticalLeft);
+                AddRectangleSection(sections, ls, height, EPositionOfEdge.Top);
+                AddRectangleSection(sections, ls, height, EPositionOfEdge.Left);
 
-                AddCircularRingSection(sections, ls, height, EPositionOfEdge.TopLeft);
+                AddCircularRingSection(sections, ls, height, (EPositionOfEdge.Top | EPositionOfEdge.Left));
             }
 
             b = bRes;
@@ -1046,24 +1046,24 @@ namespace Pririra.Calculation.ETA
 
             switch (PositionOfEdge)
             {
-                case EPositionOfEdge.HorizontalTop:
+                case EPositionOfEdge.Top:
                 {
-                    AddRectangleSection(sections, ls, height, EPositionOfEdge.HorizontalBottom);
-                    AddRectangleSection(sections, ls, height, EPositionOfEdge.VerticalLeft);
-                    AddRectangleSection(sections, ls, height, EPositionOfEdge.VerticalRight);
+                    AddRectangleSection(sections, ls, height, EPositionOfEdge.Bottom);
+                    AddRectangleSection(sections, ls, height, EPositionOfEdge.Left);
+                    AddRectangleSection(sections, ls, height, EPositionOfEdge.Right);
 
-                    AddCircularRingSection(sections, ls, height, EPositionOfEdge.BottomLeft);
-                    AddCircularRingSection(sections, ls, height, EPositionOfEdge.BottomRight);
+                    AddCircularRingSection(sections, ls, height, (EPositionOfEdge.Bottom | EPositionOfEdge.Left));
+                    AddCircularRingSection(sections, ls, height, (EPositionOfEdge.Bottom | EPositionOfEdge.Right));
                     break;
                 }
-                case EPositionOfEdge.HorizontalBottom:
+                case EPositionOfEdge.Bottom:
                 {
-                    AddRectangleSection(sections, ls, height, EPositionOfEdge.HorizontalTop);
-                    AddRectangleSection(sections, ls, height, EPositionOfEdge.VerticalLeft);
-                    AddRectangleSection(sections, ls, height, EPositionOfEdge.VerticalRight);
+                    AddRectangleSection(sections, ls, height, EPositionOfEdge.Top);
+                    AddRectangleSection(sections, ls, height, EPositionOfEdge.Left);
+                    AddRectangleSection(sections, ls, height, EPositionOfEdge.Right);
 
-                    AddCircularRingSection(sections, ls, height, EPositionOfEdge.TopLeft);
-                    AddCircularRingSection(sections, ls, height, EPositionOfEdge.TopRight);
+                    AddCircularRingSection(sections, ls, height, (EPositionOfEdge.Top | EPositionOfEdge.Left));
+                    AddCircularRingSection(sections, ls, height, (EPositionOfEdge.Top | EPositionOfEdge.Right));
                     break;
                 }
                 default:
@@ -1178,7 +1178,7 @@ namespace Pririra.Calculation.ETA
 
             switch (position)
             {
-                case EPositionOfEdge.VerticalLeft:
+                case EPositionOfEdge.Left:
                 {
                     // When b1 is at least 1 less than b, the face strip becomes two end pieces of
                     // b1/2 each. For example, b = 4 and b1 = 2 give pieces from y = -2 to -1 and
@@ -1198,7 +1198,7 @@ namespace Pririra.Calculation.ETA
 
                     break;
                 }
-                case EPositionOfEdge.VerticalRight:
+                case EPositionOfEdge.Right:
                 {
                     if (b - b1 >= 1d)
                     {
@@ -1215,7 +1215,7 @@ namespace Pririra.Calculation.ETA
 
                     break;
                 }
-                case EPositionOfEdge.HorizontalTop:
+                case EPositionOfEdge.Top:
                 {
                     if (a - a1 >= 1d)
                     {
@@ -1232,7 +1232,7 @@ namespace Pririra.Calculation.ETA
 
                     break;
                 }
-                case EPositionOfEdge.HorizontalBottom:
+                case EPositionOfEdge.Bottom:
                 {
                     if (a - a1 >= 1d)
                     {
@@ -1262,19 +1262,19 @@ namespace Pririra.Calculation.ETA
         private void AddCircularRingSection(List<ICircularRingSection> sections, double ls, double height, EPositionOfEdge position)
         {
             CircularSection section = null;
-            if (position == EPositionOfEdge.TopLeft)
+            if (position == (EPositionOfEdge.Top | EPositionOfEdge.Left))
             {
                 section = new CircularSection(new Vector2D(-a / 2d, b / 2d), new Vector2D(0d, 1d), new Vector2D(-1d, 0d), ls, ls + height);
             }
-            else if (position == EPositionOfEdge.BottomLeft)
+            else if (position == (EPositionOfEdge.Bottom | EPositionOfEdge.Left))
             {
                 section = new CircularSection(new Vector2D(-a / 2d, -b / 2d), new Vector2D(-1d, 0d), new Vector2D(0d, -1d), ls, ls + height);
             }
-            else if (position == EPositionOfEdge.TopRight)
+            else if (position == (EPositionOfEdge.Top | EPositionOfEdge.Right))
             {
                 section = new CircularSection(new Vector2D(a / 2d, b / 2d), new Vector2D(1d, 0d), new Vector2D(0d, 1d), ls, ls + height);
             }
-            else if (position == EPositionOfEdge.BottomRight)
+            else if (position == (EPositionOfEdge.Bottom | EPositionOfEdge.Right))
             {
                 section = new CircularSection(new Vector2D(a / 2d, -b / 2d), new Vector2D(0d, -1d), new Vector2D(1d, 0d), ls, ls + height);
             }
@@ -1341,18 +1341,18 @@ namespace Pririra.Calculation.ETA
 
             switch (PositionOfEdge)
             {
-                case EPositionOfEdge.HorizontalTop:
+                case EPositionOfEdge.Top:
                 {
-                    AddRectangleSection(sections, 0d, e, EPositionOfEdge.HorizontalTop);
+                    AddRectangleSection(sections, 0d, e, EPositionOfEdge.Top);
 
                     sections.Add(new CircularSection(new Vector2D(-a / 2d, b / 2d), new Vector2D(-1d, 1d), new Vector2D(0d, 1d), 0d, distance));
                     sections.Add(new CircularSection(new Vector2D(a / 2d, b / 2d), new Vector2D(1d, 1d), new Vector2D(0d, 1d), 0d, distance));
 
                     break;
                 }
-                case EPositionOfEdge.HorizontalBottom:
+                case EPositionOfEdge.Bottom:
                 {
-                    AddRectangleSection(sections, 0d, e, EPositionOfEdge.HorizontalBottom);
+                    AddRectangleSection(sections, 0d, e, EPositionOfEdge.Bottom);
 
                     sections.Add(new CircularSection(new Vector2D(-a / 2d, -b / 2d), new Vector2D(-1d, -1d), new Vector2D(0d, -1d), 0d, distance));
                     sections.Add(new CircularSection(new Vector2D(a / 2d, -b / 2d), new Vector2D(1d, -1d), new Vector2D(0d, -1d), 0d, distance));
@@ -1379,18 +1379,18 @@ namespace Pririra.Calculation.ETA
 
             switch (PositionOfEdge)
             {
-                case EPositionOfEdge.VerticalLeft:
+                case EPositionOfEdge.Left:
                 {
-                    AddRectangleSection(sections, 0d, c, EPositionOfEdge.VerticalLeft);
+                    AddRectangleSection(sections, 0d, c, EPositionOfEdge.Left);
 
                     sections.Add(new CircularSection(new Vector2D(-a / 2d, b / 2d), new Vector2D(-1d, 1d), new Vector2D(-1d, 0d), 0d, distance));
                     sections.Add(new CircularSection(new Vector2D(-a / 2d, -b / 2d), new Vector2D(-1d, -1d), new Vector2D(-1d, 0d), 0d, distance));
 
                     break;
                 }
-                case EPositionOfEdge.VerticalRight:
+                case EPositionOfEdge.Right:
                 {
-                    AddRectangleSection(sections, 0d, c, EPositionOfEdge.VerticalRight);
+                    AddRectangleSection(sections, 0d, c, EPositionOfEdge.Right);
 
                     sections.Add(new CircularSection(new Vector2D(a / 2d, b / 2d), new Vector2D(1d, 1d), new Vector2D(1d, 0d), 0d, distance));
                     sections.Add(new CircularSection(new Vector2D(a / 2d, -b / 2d), new Vector2D(1d, -1d), new Vector2D(1d, 0d), 0d, distance));
@@ -1419,18 +1419,18 @@ namespace Pririra.Calculation.ETA
 
             double distance = 2d * CircularRingWidths.Sum();
 
-            if (PositionOfEdge == EPositionOfEdge.TopLeft)
+            if (PositionOfEdge == (EPositionOfEdge.Top | EPositionOfEdge.Left))
             {
                 if (e >= 0.1)
                 {
-                    AddRectangleSection(sections, 0d, e, EPositionOfEdge.HorizontalTop);
+                    AddRectangleSection(sections, 0d, e, EPositionOfEdge.Top);
 
                     sections.Add(new CircularSection(new Vector2D(a / 2d, b / 2d), new Vector2D(1d, 1d), new Vector2D(0d, 1d), 0d, distance));
                 }
 
                 if (c >= 0.1)
                 {
-                    AddRectangleSection(sections, 0d, c, EPositionOfEdge.VerticalLeft);
+                    AddRectangleSection(sections, 0d, c, EPositionOfEdge.Left);
 
                     sections.Add(new CircularSection(new Vector2D(-a / 2d, -b / 2d), new Vector2D(-1d, -1d), new Vector2D(-1d, 0d), 0d, distance));
                 }
@@ -1440,18 +1440,18 @@ namespace Pririra.Calculation.ETA
                     sections.Add(new CircularSection(new Vector2D(-a / 2d, b / 2d), new Vector2D(-1d, 0d), new Vector2D(0d, 1d), 0d, distance));
                 }
             }
-            else if (PositionOfEdge == EPositionOfEdge.BottomLeft)
+            else if (PositionOfEdge == (EPositionOfEdge.Bottom | EPositionOfEdge.Left))
             {
                 if (e >= 0.1)
                 {
-                    AddRectangleSection(sections, 0d, e, EPositionOfEdge.HorizontalBottom);
+                    AddRectangleSection(sections, 0d, e, EPositionOfEdge.Bottom);
 
                     sections.Add(new CircularSection(new Vector2D(a / 2d, -b / 2d), new Vector2D(1d, -1d), new Vector2D(0d, -1d), 0d, distance));
                 }
 
                 if (c >= 0.1)
                 {
-                    AddRectangleSection(sections, 0d, c, EPositionOfEdge.VerticalLeft);
+                    AddRectangleSection(sections, 0d, c, EPositionOfEdge.Left);
 
                     sections.Add(new CircularSection(new Vector2D(-a / 2d, b / 2d), new Vector2D(-1d, 1d), new Vector2D(-1d, 0d), 0d, distance));
                 }
@@ -1461,18 +1461,18 @@ namespace Pririra.Calculation.ETA
                     sections.Add(new CircularSection(new Vector2D(-a / 2d, -b / 2d), new Vector2D(-1d, 0d), new Vector2D(0d, -1d), 0d, distance));
                 }
             }
-            else if (PositionOfEdge == EPositionOfEdge.TopRight)
+            else if (PositionOfEdge == (EPositionOfEdge.Top | EPositionOfEdge.Right))
             {
                 if (e >= 0.1)
                 {
-                    AddRectangleSection(sections, 0d, e, EPositionOfEdge.HorizontalTop);
+                    AddRectangleSection(sections, 0d, e, EPositionOfEdge.Top);
 
                     sections.Add(new CircularSection(new Vector2D(-a / 2d, b / 2d), new Vector2D(-1d, 1d), new Vector2D(0d, 1d), 0d, distance));
                 }
 
                 if (c >= 0.1)
                 {
-                    AddRectangleSection(sections, 0d, c, EPositionOfEdge.VerticalRight);
+                    AddRectangleSection(sections, 0d, c, EPositionOfEdge.Right);
 
                     sections.Add(new CircularSection(new Vector2D(a / 2d, -b / 2d), new Vector2D(1d, -1d), new Vector2D(1d, 0d), 0d, distance));
                 }
@@ -1482,18 +1482,18 @@ namespace Pririra.Calculation.ETA
                     sections.Add(new CircularSection(new Vector2D(a / 2d, b / 2d), new Vector2D(1d, 0d), new Vector2D(0d, 1d), 0d, distance));
                 }
             }
-            else if (PositionOfEdge == EPositionOfEdge.BottomRight)
+            else if (PositionOfEdge == (EPositionOfEdge.Bottom | EPositionOfEdge.Right))
             {
                 if (e >= 0.1)
                 {
-                    AddRectangleSection(sections, 0d, e, EPositionOfEdge.HorizontalBottom);
+                    AddRectangleSection(sections, 0d, e, EPositionOfEdge.Bottom);
 
                     sections.Add(new CircularSection(new Vector2D(-a / 2d, -b / 2d), new Vector2D(-1d, -1d), new Vector2D(0d, -1d), 0d, distance));
                 }
 
                 if (c >= 0.1)
                 {
-                    AddRectangleSection(sections, 0d, c, EPositionOfEdge.VerticalRight);
+                    AddRectangleSection(sections, 0d, c, EPositionOfEdge.Right);
 
                     sections.Add(new CircularSection(new Vector2D(a / 2d, b / 2d), new Vector2D(1d, 1d), new Vector2D(1d, 0d), 0d, distance));
                 }

@@ -34,7 +34,7 @@ namespace Pririra.Calculation.ETA.Test
             column.b1 = 250;
             column.c = 0;
             column.e = 0;
-            column.PositionOfEdge = EPositionOfEdge.Interior;
+            column.PositionOfEdge = EPositionOfEdge.None;
 
             ISlabGeometryModel slab = new SlabGeometryModel();
             slab.h = 250;
@@ -43,12 +43,12 @@ namespace Pririra.Calculation.ETA.Test
             slab.cu = 20;
 
             ILatticeGirderModel girder = new LatticeGirderModel();
-            girder.Direction = ELatticeGirderDirection.AlwaysCrucial;           
+            girder.Direction = ELatticeGirderDirection.Horizontal;           
             girder.JointParallelToFDB = false;
             girder.JointPerpendicularToFDB = false;
             girder.DistanceBesideColumn = 40;
             girder.DistanceToFaceOfColumn = 0;
-            girder.DirectionOfLoad = EDirectionOfLoad.Up;
+            girder.DirectionOfLoad = EDirectionOfLoad.Tension;
 
             ILatticeGirderArrangementStrategyModel strategy = new LatticeGirderArrangementStrategyModel();
             strategy.Column = column;

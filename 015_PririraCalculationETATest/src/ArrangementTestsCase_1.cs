@@ -26,7 +26,7 @@ namespace Pririra.Calculation.ETA.Test
                 b1 = 250,
                 c = 0,
                 e = 0,
-                PositionOfEdge = Pririra.Contracts.EPositionOfEdge.Inner
+                PositionOfEdge = Pririra.Contracts.EPositionOfEdge.None
             };
             var slabModel = new SlabGeometryModel
             {
@@ -38,12 +38,12 @@ namespace Pririra.Calculation.ETA.Test
             };
             var latticeGirderModel = new LatticeGirderModel
             {
-                Direction = ProFi.Contracts.ELatticeGirderDirection.A,
+                Direction = ProFi.Contracts.ELatticeGirderDirection.Horizontal,
                 JointParallelToFDB = false,
                 JointPerpendicularToFDB = false,
                 DistanceBesideColumn = 40,
                 DistanceToFaceOfColumn = 0,
-                DirectionOfLoad = ProFi.Contracts.EDirectionOfLoad.Downwards
+                DirectionOfLoad = ProFi.Contracts.EDirectionOfLoad.Compression
             };
             // ls_req equals the sum of CircularRingWidths: 225 + 150 + 150 + 35 = 560. AsReq holds
             // one required value per ring, so both lists have four entries. Changing one list
@@ -182,7 +182,7 @@ namespace Pririra.Calculation.ETA.Test
                 b1 = 250,
                 c = 0,
                 e = 0,
-                PositionOfEdge = Pririra.Contracts.EPositionOfEdge.Inner
+                PositionOfEdge = Pririra.Contracts.EPositionOfEdge.None
             };
             var slabModel = new SlabGeometryModel
             {
@@ -193,12 +193,12 @@ namespace Pririra.Calculation.ETA.Test
             };
             var latticeGirderModel = new LatticeGirderModel
             {
-                Direction = ProFi.Contracts.ELatticeGirderDirection.A,
+                Direction = ProFi.Contracts.ELatticeGirderDirection.Horizontal,
                 JointParallelToFDB = false,
                 JointPerpendicularToFDB = false,
                 DistanceBesideColumn = 40,
                 DistanceToFaceOfColumn = 0,
-                DirectionOfLoad = ProFi.Contracts.EDirectionOfLoad.Downwards
+                DirectionOfLoad = ProFi.Contracts.EDirectionOfLoad.Compression
             };
             // AsReqUaDelta1cm is zero here, unlike in TestMethodAsValues. The ring widths again
             // sum to ls_req (560).
@@ -254,7 +254,7 @@ namespace Pririra.Calculation.ETA.Test
                 a1 = 500,
                 c = 0,
                 e = 0,
-                PositionOfEdge = Pririra.Contracts.EPositionOfEdge.Inner
+                PositionOfEdge = Pririra.Contracts.EPositionOfEdge.None
             };
             var slabModel = new SlabGeometryModel
             {
@@ -265,12 +265,12 @@ namespace Pririra.Calculation.ETA.Test
             };
             var latticeGirderModel = new LatticeGirderModel
             {
-                Direction = ProFi.Contracts.ELatticeGirderDirection.B,
+                Direction = ProFi.Contracts.ELatticeGirderDirection.Vertical,
                 JointParallelToFDB = false,
                 JointPerpendicularToFDB = false,
                 DistanceBesideColumn = 40,
                 DistanceToFaceOfColumn = 0,
-                DirectionOfLoad = ProFi.Contracts.EDirectionOfLoad.Downwards
+                DirectionOfLoad = ProFi.Contracts.EDirectionOfLoad.Compression
             };
             var model = new LatticeGirderArrangementStrategyModel
             {
@@ -317,7 +317,7 @@ namespace Pririra.Calculation.ETA.Test
                 b1 = 500,
                 c = 0,
                 e = 0,
-                PositionOfEdge = Pririra.Contracts.EPositionOfEdge.Inner
+                PositionOfEdge = Pririra.Contracts.EPositionOfEdge.None
             };
             var slabModel = new SlabGeometryModel
             {
@@ -328,12 +328,12 @@ namespace Pririra.Calculation.ETA.Test
             };
             var latticeGirderModel = new LatticeGirderModel
             {
-                Direction = ProFi.Contracts.ELatticeGirderDirection.B,
+                Direction = ProFi.Contracts.ELatticeGirderDirection.Vertical,
                 JointParallelToFDB = false,
                 JointPerpendicularToFDB = false,
                 DistanceBesideColumn = 40,
                 DistanceToFaceOfColumn = 0,
-                DirectionOfLoad = ProFi.Contracts.EDirectionOfLoad.Downwards
+                DirectionOfLoad = ProFi.Contracts.EDirectionOfLoad.Compression
             };
             var model = new LatticeGirderArrangementStrategyModel
             {
@@ -381,7 +381,7 @@ namespace Pririra.Calculation.ETA.Test
                 b1 = 250,
                 c = 0,
                 e = 0,
-                PositionOfEdge = Pririra.Contracts.EPositionOfEdge.Inner
+                PositionOfEdge = Pririra.Contracts.EPositionOfEdge.None
             };
             var slabModel = new SlabGeometryModel
             {
@@ -394,12 +394,12 @@ namespace Pririra.Calculation.ETA.Test
             // runs with joints in both directions on a 500 by 250 column.
             var latticeGirderModel = new LatticeGirderModel
             {
-                Direction = ProFi.Contracts.ELatticeGirderDirection.A,
+                Direction = ProFi.Contracts.ELatticeGirderDirection.Horizontal,
                 JointParallelToFDB = true,
                 JointPerpendicularToFDB = true,
                 DistanceBesideColumn = 40,
                 DistanceToFaceOfColumn = 0,
-                DirectionOfLoad = ProFi.Contracts.EDirectionOfLoad.Downwards
+                DirectionOfLoad = ProFi.Contracts.EDirectionOfLoad.Compression
             };
             var model = new LatticeGirderArrangementStrategyModel
             {
@@ -447,7 +447,7 @@ namespace Pririra.Calculation.ETA.Test
                 b1 = 300,
                 c = 0,
                 e = 0,
-                PositionOfEdge = Pririra.Contracts.EPositionOfEdge.Inner
+                PositionOfEdge = Pririra.Contracts.EPositionOfEdge.None
             };
             // This case uses a thicker slab, h 320 with d 280 and covers of 25, and a side
             // distance of 39 instead of 40.
@@ -460,12 +460,12 @@ namespace Pririra.Calculation.ETA.Test
             };
             var latticeGirderModel = new LatticeGirderModel
             {
-                Direction = ProFi.Contracts.ELatticeGirderDirection.A,
+                Direction = ProFi.Contracts.ELatticeGirderDirection.Horizontal,
                 JointParallelToFDB = false,
                 JointPerpendicularToFDB = false,
                 DistanceBesideColumn = 39,
                 DistanceToFaceOfColumn = 0,
-                DirectionOfLoad = ProFi.Contracts.EDirectionOfLoad.Downwards
+                DirectionOfLoad = ProFi.Contracts.EDirectionOfLoad.Compression
             };
             // There are only two rings here. Their widths sum to ls_req: 315 + 169.2418909072876 =
             // 484.2418909072876. AsReq has two matching entries.

@@ -26,7 +26,7 @@ namespace Pririra.Calculation.ETA.Test
             colGeoM.a1                    = 500.0;
             colGeoM.c                     = 0.0;
             colGeoM.e                     = 0.0;
-            colGeoM.PositionOfEdge        = EPositionOfEdge.Case1;
+            colGeoM.PositionOfEdge        = EPositionOfEdge.None;
 
             ISlabGeometryModel slabGeoM = new SlabGeometryModel();
             slabGeoM.h                     = 250.0;
@@ -35,12 +35,12 @@ namespace Pririra.Calculation.ETA.Test
             slabGeoM.cu                    = 20.0;
 
             ILatticeGirderModel latticeGirderModel = new LatticeGirderModel();
-            latticeGirderModel.Direction = ProFi.Contracts.ELatticeGirderDirection.AlongSpan;
+            latticeGirderModel.Direction = ProFi.Contracts.ELatticeGirderDirection.Horizontal;
             latticeGirderModel.JointParallelToFDB = false;
             latticeGirderModel.JointPerpendicularToFDB = false;
             latticeGirderModel.DistanceBesideColumn = 40;
             latticeGirderModel.DistanceToFaceOfColumn = 0;
-            latticeGirderModel.DirectionOfLoad = ProFi.Contracts.EDirectionOfLoad.VertikalCoveringLayerAbove;
+            latticeGirderModel.DirectionOfLoad = ProFi.Contracts.EDirectionOfLoad.Compression;
 
 
             ILatticeGirderArrangementStrategyModel strategyModel = new LatticeGirderArrangementStrategyModel();
@@ -97,7 +97,7 @@ namespace Pririra.Calculation.ETA.Test
             colGeoM.a1 = 500.0;
             colGeoM.c = 0.0;
             colGeoM.e = 0.0;
-            colGeoM.PositionOfEdge = EPositionOfEdge.Case1;
+            colGeoM.PositionOfEdge = EPositionOfEdge.None;
 
             ISlabGeometryModel slabGeoM = new SlabGeometryModel();
             slabGeoM.h = 250.0;
@@ -106,12 +106,12 @@ namespace Pririra.Calculation.ETA.Test
             slabGeoM.cu = 20.0;
 
             ILatticeGirderModel latticeGirderModel = new LatticeGirderModel();
-            latticeGirderModel.Direction = ProFi.Contracts.ELatticeGirderDirection.CrossSpan;
+            latticeGirderModel.Direction = ProFi.Contracts.ELatticeGirderDirection.Vertical;
             latticeGirderModel.JointParallelToFDB = false;
             latticeGirderModel.JointPerpendicularToFDB = false;
             latticeGirderModel.DistanceBesideColumn = 40;
             latticeGirderModel.DistanceToFaceOfColumn = 0;
-            latticeGirderModel.DirectionOfLoad = ProFi.Contracts.EDirectionOfLoad.VertikalCoveringLayerAbove;
+            latticeGirderModel.DirectionOfLoad = ProFi.Contracts.EDirectionOfLoad.Compression;
 
 
             ILatticeGirderArrangementStrategyModel strategyModel = new LatticeGirderArrangementStrategyModel();
@@ -157,7 +157,7 @@ namespace Pririra.Calculation.ETA.Test
             colGeoM.b1 = 500.0;
             colGeoM.c = 0.0;
             colGeoM.e = 0.0;
-            colGeoM.PositionOfEdge = EPositionOfEdge.Case1;
+            colGeoM.PositionOfEdge = EPositionOfEdge.None;
 
             ISlabGeometryModel slabGeoM = new SlabGeometryModel();
             slabGeoM.h = 250.0;
@@ -166,12 +166,12 @@ namespace Pririra.Calculation.ETA.Test
             slabGeoM.cu = 20.0;
 
             ILatticeGirderModel latticeGirderModel = new LatticeGirderModel();
-            latticeGirderModel.Direction = ProFi.Contracts.ELatticeGirderDirection.CrossSpan;
+            latticeGirderModel.Direction = ProFi.Contracts.ELatticeGirderDirection.Vertical;
             latticeGirderModel.JointParallelToFDB = false;
             latticeGirderModel.JointPerpendicularToFDB = false;
             latticeGirderModel.DistanceBesideColumn = 40;
             latticeGirderModel.DistanceToFaceOfColumn = 0;
-            latticeGirderModel.DirectionOfLoad = ProFi.Contracts.EDirectionOfLoad.VertikalCoveringLayerAbove;
+            latticeGirderModel.DirectionOfLoad = ProFi.Contracts.EDirectionOfLoad.Compression;
 
 
             ILatticeGirderArrangementStrategyModel strategyModel = new LatticeGirderArrangementStrategyModel();

@@ -43,7 +43,7 @@ namespace Pririra.Calculation.ETA.Test
             column.e = 400;
             // TestCreateArrangementCase2_No4 matches this test except that it uses
             // left_lower_corner, so the two drawings can be compared for the mirrored corner.
-            column.PositionOfEdge = Pririra.Contracts.EPositionOfEdge.right_lower_corner;
+            column.PositionOfEdge = Pririra.Contracts.EPositionOfEdge.Bottom;
 
             #endregion
 
@@ -62,12 +62,12 @@ namespace Pririra.Calculation.ETA.Test
             // TestCreateArrangementCase2_No6 and TestCreateArrangementCase2_No7 use direction y
             // instead of x. TestCreateArrangementCase2_No6 also sets JointPerpendicularToFDB to
             // true.
-            lg1.Direction = ELatticeGirderDirection.x;
+            lg1.Direction = ELatticeGirderDirection.Horizontal;
             lg1.JointParallelToFDB = false;
             lg1.JointPerpendicularToFDB = false;
             lg1.DistanceBesideColumn = 40;
             lg1.DistanceToFaceOfColumn = 0;
-            lg1.DirectionOfLoad = EDirectionOfLoad.negative;
+            lg1.DirectionOfLoad = EDirectionOfLoad.Tension;
 
             #endregion
 
@@ -141,7 +141,7 @@ namespace Pririra.Calculation.ETA.Test
             // Midway between the 400 in TestCreateArrangementCase2_No1 and the 0 in
             // TestCreateArrangementCase2_No3.
             column.e = 200;
-            column.PositionOfEdge = Pririra.Contracts.EPositionOfEdge.right_lower_corner;
+            column.PositionOfEdge = Pririra.Contracts.EPositionOfEdge.Bottom;
 
             #endregion
 
@@ -157,12 +157,12 @@ namespace Pririra.Calculation.ETA.Test
             #region FDB 1
 
             ILatticeGirderModel lg1 = new LatticeGirderModel();
-            lg1.Direction = ELatticeGirderDirection.x;
+            lg1.Direction = ELatticeGirderDirection.Horizontal;
             lg1.JointParallelToFDB = false;
             lg1.JointPerpendicularToFDB = false;
             lg1.DistanceBesideColumn = 40;
             lg1.DistanceToFaceOfColumn = 0;
-            lg1.DirectionOfLoad = EDirectionOfLoad.negative;
+            lg1.DirectionOfLoad = EDirectionOfLoad.Tension;
 
             #endregion
 
@@ -219,7 +219,7 @@ namespace Pririra.Calculation.ETA.Test
             column.c = 0;
             // Zero is the lower end of the e values tried in these tests.
             column.e = 0;
-            column.PositionOfEdge = Pririra.Contracts.EPositionOfEdge.right_lower_corner;
+            column.PositionOfEdge = Pririra.Contracts.EPositionOfEdge.Bottom;
 
             #endregion
 
@@ -235,12 +235,12 @@ namespace Pririra.Calculation.ETA.Test
             #region FDB 1
 
             ILatticeGirderModel lg1 = new LatticeGirderModel();
-            lg1.Direction = ELatticeGirderDirection.x;
+            lg1.Direction = ELatticeGirderDirection.Horizontal;
             lg1.JointParallelToFDB = false;
             lg1.JointPerpendicularToFDB = false;
             lg1.DistanceBesideColumn = 40;
             lg1.DistanceToFaceOfColumn = 0;
-            lg1.DirectionOfLoad = EDirectionOfLoad.negative;
+            lg1.DirectionOfLoad = EDirectionOfLoad.Tension;
 
             #endregion
 
@@ -297,7 +297,7 @@ namespace Pririra.Calculation.ETA.Test
             column.b1 = 250;
             column.c = 0;
             column.e = 400;
-            column.PositionOfEdge = Pririra.Contracts.EPositionOfEdge.left_lower_corner;
+            column.PositionOfEdge = Pririra.Contracts.EPositionOfEdge.Bottom;
 
             #endregion
 
@@ -313,12 +313,12 @@ namespace Pririra.Calculation.ETA.Test
             #region FDB 1
 
             ILatticeGirderModel lg1 = new LatticeGirderModel();
-            lg1.Direction = ELatticeGirderDirection.x;
+            lg1.Direction = ELatticeGirderDirection.Horizontal;
             lg1.JointParallelToFDB = false;
             lg1.JointPerpendicularToFDB = false;
             lg1.DistanceBesideColumn = 40;
             lg1.DistanceToFaceOfColumn = 0;
-            lg1.DirectionOfLoad = EDirectionOfLoad.negative;
+            lg1.DirectionOfLoad = EDirectionOfLoad.Tension;
 
             #endregion
 
@@ -377,7 +377,7 @@ namespace Pririra.Calculation.ETA.Test
             column.a1 = 250;
             column.c = 0;
             column.e = 400;
-            column.PositionOfEdge = Pririra.Contracts.EPositionOfEdge.right_lower_corner;
+            column.PositionOfEdge = Pririra.Contracts.EPositionOfEdge.Bottom;
 
             #endregion
 
@@ -393,12 +393,12 @@ namespace Pririra.Calculation.ETA.Test
             #region FDB 1
 
             ILatticeGirderModel lg1 = new LatticeGirderModel();
-            lg1.Direction = ELatticeGirderDirection.x;
+            lg1.Direction = ELatticeGirderDirection.Horizontal;
             lg1.JointParallelToFDB = false;
             lg1.JointPerpendicularToFDB = false;
             lg1.DistanceBesideColumn = 40;
             lg1.DistanceToFaceOfColumn = 0;
-            lg1.DirectionOfLoad = EDirectionOfLoad.negative;
+            lg1.DirectionOfLoad = EDirectionOfLoad.Tension;
 
             #endregion
 
@@ -455,7 +455,7 @@ namespace Pririra.Calculation.ETA.Test
             column.b1 = 250;
             column.c = 0;
             column.e = 400;
-            column.PositionOfEdge = Pririra.Contracts.EPositionOfEdge.right_lower_corner;
+            column.PositionOfEdge = Pririra.Contracts.EPositionOfEdge.Bottom;
 
             #endregion
 
@@ -471,13 +471,13 @@ namespace Pririra.Calculation.ETA.Test
             #region FDB 1
 
             ILatticeGirderModel lg1 = new LatticeGirderModel();
-            lg1.Direction = ELatticeGirderDirection.y;
+            lg1.Direction = ELatticeGirderDirection.Vertical;
             lg1.JointParallelToFDB = false;
             // This is the only test here with a joint flag set to true.
             lg1.JointPerpendicularToFDB = true;
             lg1.DistanceBesideColumn = 40;
             lg1.DistanceToFaceOfColumn = 0;
-            lg1.DirectionOfLoad = EDirectionOfLoad.negative;
+            lg1.DirectionOfLoad = EDirectionOfLoad.Tension;
 
 
             #endregion
@@ -537,7 +537,7 @@ namespace Pririra.Calculation.ETA.Test
             column.b1 = 250;
             column.c = 0;
             column.e = 400;
-            column.PositionOfEdge = Pririra.Contracts.EPositionOfEdge.right_lower_corner;
+            column.PositionOfEdge = Pririra.Contracts.EPositionOfEdge.Bottom;
 
             #endregion
 
@@ -553,12 +553,12 @@ namespace Pririra.Calculation.ETA.Test
             #region FDB 1
 
             ILatticeGirderModel lg1 = new LatticeGirderModel();
-            lg1.Direction = ELatticeGirderDirection.y;
+            lg1.Direction = ELatticeGirderDirection.Vertical;
             lg1.JointParallelToFDB = false;
             lg1.JointPerpendicularToFDB = false;
             lg1.DistanceBesideColumn = 40;
             lg1.DistanceToFaceOfColumn = 0;
-            lg1.DirectionOfLoad = EDirectionOfLoad.negative;
+            lg1.DirectionOfLoad = EDirectionOfLoad.Tension;
             #endregion
 
             #region Strategy Model

@@ -31,7 +31,7 @@ namespace Pririra.Calculation.ETA.Test
                 b1 = 500,
                 c = 400,
                 e = 0,
-                PositionOfEdge = Pririra.Contracts.EPositionOfEdge.WW
+                PositionOfEdge = Pririra.Contracts.EPositionOfEdge.Left
             };
 
             ISlabGeometryModel slabModel = new SlabGeometryModel() {
@@ -44,12 +44,12 @@ namespace Pririra.Calculation.ETA.Test
             // DistanceToFaceOfColumn stays 0 in every case, and DirectionOfLoad is always
             // Negative. Neither of them is exercised by this class.
             ILatticeGirderModel latticeModel = new LatticeGirderModel() {
-                Direction = ProFi.Contracts.ELatticeGirderDirection.OuterSide,
+                Direction = ProFi.Contracts.ELatticeGirderDirection.Horizontal,
                 JointParallelToFDB = false,
                 JointPerpendicularToFDB = false,
                 DistanceBesideColumn = 40,
                 DistanceToFaceOfColumn = 0,
-                DirectionOfLoad = ProFi.Contracts.EDirectionOfLoad.Negative
+                DirectionOfLoad = ProFi.Contracts.EDirectionOfLoad.Tension
             };
 
             // The four AsReq entries line up in count with the four CircularRingWidths entries.
@@ -104,7 +104,7 @@ namespace Pririra.Calculation.ETA.Test
                 b1 = 500,
                 c = 200,
                 e = 0,
-                PositionOfEdge = Pririra.Contracts.EPositionOfEdge.WW
+                PositionOfEdge = Pririra.Contracts.EPositionOfEdge.Left
             };
 
             ISlabGeometryModel slabModel = new SlabGeometryModel()
@@ -117,12 +117,12 @@ namespace Pririra.Calculation.ETA.Test
 
             ILatticeGirderModel latticeModel = new LatticeGirderModel()
             {
-                Direction = ProFi.Contracts.ELatticeGirderDirection.OuterSide,
+                Direction = ProFi.Contracts.ELatticeGirderDirection.Horizontal,
                 JointParallelToFDB = false,
                 JointPerpendicularToFDB = false,
                 DistanceBesideColumn = 40,
                 DistanceToFaceOfColumn = 0,
-                DirectionOfLoad = ProFi.Contracts.EDirectionOfLoad.Negative
+                DirectionOfLoad = ProFi.Contracts.EDirectionOfLoad.Tension
             };
 
             ILatticeGirderArrangementStrategyModel strategyModel = new LatticeGirderArrangementStrategyModel()
@@ -166,7 +166,7 @@ namespace Pririra.Calculation.ETA.Test
                 b1 = 500,
                 c = 0,
                 e = 0,
-                PositionOfEdge = Pririra.Contracts.EPositionOfEdge.WW
+                PositionOfEdge = Pririra.Contracts.EPositionOfEdge.Left
             };
 
             ISlabGeometryModel slabModel = new SlabGeometryModel()
@@ -179,12 +179,12 @@ namespace Pririra.Calculation.ETA.Test
 
             ILatticeGirderModel latticeModel = new LatticeGirderModel()
             {
-                Direction = ProFi.Contracts.ELatticeGirderDirection.OuterSide,
+                Direction = ProFi.Contracts.ELatticeGirderDirection.Horizontal,
                 JointParallelToFDB = false,
                 JointPerpendicularToFDB = false,
                 DistanceBesideColumn = 40,
                 DistanceToFaceOfColumn = 0,
-                DirectionOfLoad = ProFi.Contracts.EDirectionOfLoad.Negative
+                DirectionOfLoad = ProFi.Contracts.EDirectionOfLoad.Tension
             };
 
             ILatticeGirderArrangementStrategyModel strategyModel = new LatticeGirderArrangementStrategyModel()
@@ -228,7 +228,7 @@ namespace Pririra.Calculation.ETA.Test
                 b1 = 500,
                 c = 0,
                 e = 400,
-                PositionOfEdge = Pririra.Contracts.EPositionOfEdge.ST
+                PositionOfEdge = Pririra.Contracts.EPositionOfEdge.Right
             };
 
             ISlabGeometryModel slabModel = new SlabGeometryModel()
@@ -241,12 +241,12 @@ namespace Pririra.Calculation.ETA.Test
 
             ILatticeGirderModel latticeModel = new LatticeGirderModel()
             {
-                Direction = ProFi.Contracts.ELatticeGirderDirection.OuterSide,
+                Direction = ProFi.Contracts.ELatticeGirderDirection.Horizontal,
                 JointParallelToFDB = false,
                 JointPerpendicularToFDB = false,
                 DistanceBesideColumn = 40,
                 DistanceToFaceOfColumn = 0,
-                DirectionOfLoad = ProFi.Contracts.EDirectionOfLoad.Negative
+                DirectionOfLoad = ProFi.Contracts.EDirectionOfLoad.Tension
             };
 
             ILatticeGirderArrangementStrategyModel strategyModel = new LatticeGirderArrangementStrategyModel()
@@ -289,7 +289,7 @@ namespace Pririra.Calculation.ETA.Test
                 b1 = 500,
                 c = 400,
                 e = 0,
-                PositionOfEdge = Pririra.Contracts.EPositionOfEdge.WW
+                PositionOfEdge = Pririra.Contracts.EPositionOfEdge.Left
             };
 
             ISlabGeometryModel slabModel = new SlabGeometryModel()
@@ -302,12 +302,12 @@ namespace Pririra.Calculation.ETA.Test
 
             ILatticeGirderModel latticeModel = new LatticeGirderModel()
             {
-                Direction = ProFi.Contracts.ELatticeGirderDirection.InnerSide,
+                Direction = ProFi.Contracts.ELatticeGirderDirection.Vertical,
                 JointParallelToFDB = false,
                 JointPerpendicularToFDB = false,
                 DistanceBesideColumn = 40,
                 DistanceToFaceOfColumn = 0,
-                DirectionOfLoad = ProFi.Contracts.EDirectionOfLoad.Negative
+                DirectionOfLoad = ProFi.Contracts.EDirectionOfLoad.Tension
             };
 
             ILatticeGirderArrangementStrategyModel strategyModel = new LatticeGirderArrangementStrategyModel()
@@ -354,7 +354,7 @@ namespace Pririra.Calculation.ETA.Test
                 a1 = 250,
                 c = 400,
                 e = 0,
-                PositionOfEdge = Pririra.Contracts.EPositionOfEdge.WW
+                PositionOfEdge = Pririra.Contracts.EPositionOfEdge.Left
             };
 
             ISlabGeometryModel slabModel = new SlabGeometryModel()
@@ -367,12 +367,12 @@ namespace Pririra.Calculation.ETA.Test
 
             ILatticeGirderModel latticeModel = new LatticeGirderModel()
             {
-                Direction = ProFi.Contracts.ELatticeGirderDirection.InnerSide,
+                Direction = ProFi.Contracts.ELatticeGirderDirection.Vertical,
                 JointParallelToFDB = false,
                 JointPerpendicularToFDB = true,
                 DistanceBesideColumn = 40,
                 DistanceToFaceOfColumn = 0,
-                DirectionOfLoad = ProFi.Contracts.EDirectionOfLoad.Negative
+                DirectionOfLoad = ProFi.Contracts.EDirectionOfLoad.Tension
             };
 
             ILatticeGirderArrangementStrategyModel strategyModel = new LatticeGirderArrangementStrategyModel()

@@ -1,5 +1,4 @@
 using Pririra.Calculation.Contracts;
-using Pririra.Calculation.Enumerations;
 using Pririra.Contracts;
 using SellaVia.Measurement;
 using Microsoft.VisualStudio.TestTools.UnitTesting;
@@ -35,14 +34,14 @@ namespace Pririra.Calculation.ETA.Test
             column.b1 = 250.0;
             column.c = 600.0;
             column.e = 400.0;
-            column.PositionOfEdge = EPositionOfEdge.CTLeft_EdgeT;
+            column.PositionOfEdge = EPositionOfEdge.Top | EPositionOfEdge.Left;
             ISlabGeometryModel slab = new SlabGeometryModel();
             slab.h = 250.0;
             slab.d = 200.0;
             slab.co = 20.0; slab.cu = 20.0;
             ILatticeGirderModel FDB = new LatticeGirderModel();
 
-            FDB.Direction = ELatticeGirderDirection.DirectionOppositeOfLoad;
+            FDB.Direction = ELatticeGirderDirection.Horizontal;
             FDB.JointParallelToFDB = false;
             FDB.JointPerpendicularToFDB = false;
 
@@ -51,7 +50,7 @@ namespace Pririra.Calculation.ETA.Test
             FDB.DistanceBesideColumn = 40.0;
             FDB.DistanceToFaceOfColumn = 0.0;
 
-            FDB.DirectionOfLoad = EDirectionOfLoad.Unknown;
+            FDB.DirectionOfLoad = EDirectionOfLoad.Compression;
             ILatticeGirderArrangementStrategyModel model = new LatticeGirderArrangementStrategyModel();
 
             model.Column = column;
@@ -113,21 +112,21 @@ namespace Pririra.Calculation.ETA.Test
             column.b1 = 250.0;
             column.c = 200.0;
             column.e = 200.0;
-            column.PositionOfEdge = EPositionOfEdge.CTLeft_EdgeT;
+            column.PositionOfEdge = EPositionOfEdge.Top | EPositionOfEdge.Left;
             ISlabGeometryModel slab = new SlabGeometryModel();
             slab.h = 250.0;
             slab.d = 200.0;
             slab.co = 20.0; slab.cu = 20.0;
             ILatticeGirderModel FDB = new LatticeGirderModel();
 
-            FDB.Direction = ELatticeGirderDirection.DirectionOppositeOfLoad;
+            FDB.Direction = ELatticeGirderDirection.Horizontal;
             FDB.JointParallelToFDB = false;
             FDB.JointPerpendicularToFDB = false;
 
             FDB.DistanceBesideColumn = 40.0;
             FDB.DistanceToFaceOfColumn = 0.0;
 
-            FDB.DirectionOfLoad = EDirectionOfLoad.Unknown;
+            FDB.DirectionOfLoad = EDirectionOfLoad.Compression;
             ILatticeGirderArrangementStrategyModel model = new LatticeGirderArrangementStrategyModel();
 
             model.Column = column;
@@ -174,21 +173,21 @@ namespace Pririra.Calculation.ETA.Test
             column.c = 200.0;
             // e = 0 is the smallest value tried in this file. All other cases use 200 or 400.
             column.e = 0.0;
-            column.PositionOfEdge = EPositionOfEdge.CTLeft_EdgeT;
+            column.PositionOfEdge = EPositionOfEdge.Top | EPositionOfEdge.Left;
             ISlabGeometryModel slab = new SlabGeometryModel();
             slab.h = 250.0;
             slab.d = 200.0;
             slab.co = 20.0; slab.cu = 20.0;
             ILatticeGirderModel FDB = new LatticeGirderModel();
 
-            FDB.Direction = ELatticeGirderDirection.DirectionOppositeOfLoad;
+            FDB.Direction = ELatticeGirderDirection.Horizontal;
             FDB.JointParallelToFDB = false;
             FDB.JointPerpendicularToFDB = false;
 
             FDB.DistanceBesideColumn = 40.0;
             FDB.DistanceToFaceOfColumn = 0.0;
 
-            FDB.DirectionOfLoad = EDirectionOfLoad.Unknown;
+            FDB.DirectionOfLoad = EDirectionOfLoad.Compression;
             ILatticeGirderArrangementStrategyModel model = new LatticeGirderArrangementStrategyModel();
 
             model.Column = column;
@@ -236,21 +235,21 @@ namespace Pririra.Calculation.ETA.Test
             column.e = 400.0;
             // Only this case puts the edge at EdgeR. Apart from that it matches the shared No2–No6
             // settings.
-            column.PositionOfEdge = EPositionOfEdge.CTLeft_EdgeR;
+            column.PositionOfEdge = EPositionOfEdge.Bottom | EPositionOfEdge.Right;
             ISlabGeometryModel slab = new SlabGeometryModel();
             slab.h = 250.0;
             slab.d = 200.0;
             slab.co = 20.0; slab.cu = 20.0;
             ILatticeGirderModel FDB = new LatticeGirderModel();
 
-            FDB.Direction = ELatticeGirderDirection.DirectionOppositeOfLoad;
+            FDB.Direction = ELatticeGirderDirection.Horizontal;
             FDB.JointParallelToFDB = false;
             FDB.JointPerpendicularToFDB = false;
 
             FDB.DistanceBesideColumn = 40.0;
             FDB.DistanceToFaceOfColumn = 0.0;
 
-            FDB.DirectionOfLoad = EDirectionOfLoad.Unknown;
+            FDB.DirectionOfLoad = EDirectionOfLoad.Compression;
             ILatticeGirderArrangementStrategyModel model = new LatticeGirderArrangementStrategyModel();
 
             model.Column = column;
@@ -297,21 +296,21 @@ namespace Pririra.Calculation.ETA.Test
             column.a1 = 250.0;
             column.c = 200.0;
             column.e = 400.0;
-            column.PositionOfEdge = EPositionOfEdge.CTLeft_EdgeT;
+            column.PositionOfEdge = EPositionOfEdge.Top | EPositionOfEdge.Left;
             ISlabGeometryModel slab = new SlabGeometryModel();
             slab.h = 250.0;
             slab.d = 200.0;
             slab.co = 20.0; slab.cu = 20.0;
             ILatticeGirderModel FDB = new LatticeGirderModel();
 
-            FDB.Direction = ELatticeGirderDirection.DirectionOppositeOfLoad;
+            FDB.Direction = ELatticeGirderDirection.Horizontal;
             FDB.JointParallelToFDB = false;
             FDB.JointPerpendicularToFDB = false;
 
             FDB.DistanceBesideColumn = 40.0;
             FDB.DistanceToFaceOfColumn = 0.0;
 
-            FDB.DirectionOfLoad = EDirectionOfLoad.Unknown;
+            FDB.DirectionOfLoad = EDirectionOfLoad.Compression;
             ILatticeGirderArrangementStrategyModel model = new LatticeGirderArrangementStrategyModel();
 
             model.Column = column;
@@ -357,7 +356,7 @@ namespace Pririra.Calculation.ETA.Test
             column.b1 = 250.0;
             column.c = 200.0;
             column.e = 400.0;
-            column.PositionOfEdge = EPositionOfEdge.CTLeft_EdgeT;
+            column.PositionOfEdge = EPositionOfEdge.Top | EPositionOfEdge.Left;
             ISlabGeometryModel slab = new SlabGeometryModel();
             slab.h = 250.0;
             slab.d = 200.0;
@@ -365,14 +364,14 @@ namespace Pririra.Calculation.ETA.Test
             ILatticeGirderModel FDB = new LatticeGirderModel();
 
             // Only the girder direction changes against the shared No2–No6 settings.
-            FDB.Direction = ELatticeGirderDirection.Perpendicular;
+            FDB.Direction = ELatticeGirderDirection.Vertical;
             FDB.JointParallelToFDB = false;
             FDB.JointPerpendicularToFDB = false;
 
             FDB.DistanceBesideColumn = 40.0;
             FDB.DistanceToFaceOfColumn = 0.0;
 
-            FDB.DirectionOfLoad = EDirectionOfLoad.Unknown;
+            FDB.DirectionOfLoad = EDirectionOfLoad.Compression;
             ILatticeGirderArrangementStrategyModel model = new LatticeGirderArrangementStrategyModel();
 
             model.Column = column;
@@ -420,20 +419,20 @@ namespace Pririra.Calculation.ETA.Test
             column.b1 = 250.0;
             column.c = 200.0;
             column.e = 400.0;
-            column.PositionOfEdge = EPositionOfEdge.CTLeft_EdgeT;
+            column.PositionOfEdge = EPositionOfEdge.Top | EPositionOfEdge.Left;
             ISlabGeometryModel slab = new SlabGeometryModel();
             slab.h = 250.0;
             slab.d = 200.0;
             slab.co = 20.0; slab.cu = 20.0;
             ILatticeGirderModel FDB = new LatticeGirderModel();
 
-            FDB.Direction = ELatticeGirderDirection.DirectionOppositeOfLoad;
+            FDB.Direction = ELatticeGirderDirection.Horizontal;
             FDB.JointParallelToFDB = false;
             FDB.JointPerpendicularToFDB = true;
             FDB.DistanceBesideColumn = 40.0;
             FDB.DistanceToFaceOfColumn = 0.0;
 
-            FDB.DirectionOfLoad = EDirectionOfLoad.Unknown;
+            FDB.DirectionOfLoad = EDirectionOfLoad.Compression;
             ILatticeGirderArrangementStrategyModel model = new LatticeGirderArrangementStrategyModel();
 
             model.Column = column;
@@ -481,20 +480,20 @@ namespace Pririra.Calculation.ETA.Test
             column.e = 400.0;
             // CTRight appears only in this case. The case also combines c = 250 with the
             // perpendicular direction and a perpendicular joint.
-            column.PositionOfEdge = EPositionOfEdge.CTRight;
+            column.PositionOfEdge = EPositionOfEdge.Top | EPositionOfEdge.Right;
             ISlabGeometryModel slab = new SlabGeometryModel();
             slab.h = 250.0;
             slab.d = 200.0;
             slab.co = 20.0; slab.cu = 20.0;
             ILatticeGirderModel FDB = new LatticeGirderModel();
 
-            FDB.Direction = ELatticeGirderDirection.Perpendicular;
+            FDB.Direction = ELatticeGirderDirection.Vertical;
             FDB.JointParallelToFDB = false;
             FDB.JointPerpendicularToFDB = true;
             FDB.DistanceBesideColumn = 40.0;
             FDB.DistanceToFaceOfColumn = 0.0;
 
-            FDB.DirectionOfLoad = EDirectionOfLoad.Unknown;
+            FDB.DirectionOfLoad = EDirectionOfLoad.Compression;
             ILatticeGirderArrangementStrategyModel model = new LatticeGirderArrangementStrategyModel();
 
             model.Column = column;

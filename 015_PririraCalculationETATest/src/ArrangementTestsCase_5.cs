@@ -32,10 +32,10 @@ namespace Pririra.Calculation.ETA.Test
                 b1 = 250,
                 c = 0,
                 e = 0,
-                PositionOfEdge = EPositionOfEdge.NoStraightEdge
+                PositionOfEdge = EPositionOfEdge.None
             };
 
-            var slab = new Contracts.SlabGeometryModel()
+            var slab = new SlabGeometryModel()
             {
                 h = 250,
                 d = 200,
@@ -45,12 +45,12 @@ namespace Pririra.Calculation.ETA.Test
 
             var latticeGirder = new LatticeGirderModel()
             {
-                Direction = ELatticeGirderDirection.ParallelToFDB,
+                Direction = ELatticeGirderDirection.Horizontal,
                 JointParallelToFDB = false,
                 JointPerpendicularToFDB = false,
                 DistanceBesideColumn = 40,
                 DistanceToFaceOfColumn = 0,
-                DirectionOfLoad = EDirectionOfLoad.Down
+                DirectionOfLoad = EDirectionOfLoad.Compression
             };
 
             ILatticeGirderArrangementStrategyModel arrangementStrategyModel = new LatticeGirderArrangementStrategyModel()

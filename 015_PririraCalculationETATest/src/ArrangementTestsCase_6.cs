@@ -34,12 +34,12 @@ namespace Pririra.Calculation.ETA.Test
                 b1 = 250,
                 c = 0,
                 e = 400,
-                PositionOfEdge = EPositionOfEdge.StraightEdgeCompleteMulti
+                PositionOfEdge = EPositionOfEdge.Top
             };
 
             // Slab values are the same in every test here: h = 250, d = 200, co = 20, cu = 20,
             // which gives h - co - cu = 210 between the covers.
-            var slab = new Contracts.SlabGeometryModel()
+            var slab = new SlabGeometryModel()
             {
                 h = 250,
                 d = 200,
@@ -51,12 +51,12 @@ namespace Pririra.Calculation.ETA.Test
             // DistanceBesideColumn = 40 sets the side gap for every test in this file.
             var latticeGirder = new LatticeGirderModel()
             {
-                Direction = ELatticeGirderDirection.ParallelToFDB,
+                Direction = ELatticeGirderDirection.Horizontal,
                 JointParallelToFDB = false,
                 JointPerpendicularToFDB = false,
                 DistanceBesideColumn = 40,
                 DistanceToFaceOfColumn = 0,
-                DirectionOfLoad = EDirectionOfLoad.Down
+                DirectionOfLoad = EDirectionOfLoad.Compression
             };
 
             // AsReq and CircularRingWidths both hold four entries here, in matching order; the
@@ -118,10 +118,10 @@ namespace Pririra.Calculation.ETA.Test
                 b1 = 250,
                 c = 0,
                 e = 200,
-                PositionOfEdge = EPositionOfEdge.StraightEdgeCompleteMulti
+                PositionOfEdge = EPositionOfEdge.Top
             };
 
-            var slab = new Contracts.SlabGeometryModel()
+            var slab = new SlabGeometryModel()
             {
                 h = 250,
                 d = 200,
@@ -131,12 +131,12 @@ namespace Pririra.Calculation.ETA.Test
 
             var latticeGirder = new LatticeGirderModel()
             {
-                Direction = ELatticeGirderDirection.ParallelToFDB,
+                Direction = ELatticeGirderDirection.Horizontal,
                 JointParallelToFDB = false,
                 JointPerpendicularToFDB = false,
                 DistanceBesideColumn = 40,
                 DistanceToFaceOfColumn = 0,
-                DirectionOfLoad = EDirectionOfLoad.Down
+                DirectionOfLoad = EDirectionOfLoad.Compression
             };
 
             ILatticeGirderArrangementStrategyModel arrangementStrategyModel = new LatticeGirderArrangementStrategyModel()
@@ -186,10 +186,10 @@ namespace Pririra.Calculation.ETA.Test
                 b1 = 250,
                 c = 0,
                 e = 0,
-                PositionOfEdge = EPositionOfEdge.StraightEdgeCompleteMulti
+                PositionOfEdge = EPositionOfEdge.Top
             };
 
-            var slab = new Contracts.SlabGeometryModel()
+            var slab = new SlabGeometryModel()
             {
                 h = 250,
                 d = 200,
@@ -199,12 +199,12 @@ namespace Pririra.Calculation.ETA.Test
 
             var latticeGirder = new LatticeGirderModel()
             {
-                Direction = ELatticeGirderDirection.ParallelToFDB,
+                Direction = ELatticeGirderDirection.Horizontal,
                 JointParallelToFDB = false,
                 JointPerpendicularToFDB = false,
                 DistanceBesideColumn = 40,
                 DistanceToFaceOfColumn = 0,
-                DirectionOfLoad = EDirectionOfLoad.Down
+                DirectionOfLoad = EDirectionOfLoad.Compression
             };
 
             ILatticeGirderArrangementStrategyModel arrangementStrategyModel = new LatticeGirderArrangementStrategyModel()
@@ -255,10 +255,10 @@ namespace Pririra.Calculation.ETA.Test
                 b1 = 250,
                 c = 0,
                 e = 400,
-                PositionOfEdge = EPositionOfEdge.StraightEdgeCompleteFree
+                PositionOfEdge = EPositionOfEdge.Bottom
             };
 
-            var slab = new Contracts.SlabGeometryModel()
+            var slab = new SlabGeometryModel()
             {
                 h = 250,
                 d = 200,
@@ -268,12 +268,12 @@ namespace Pririra.Calculation.ETA.Test
 
             var latticeGirder = new LatticeGirderModel()
             {
-                Direction = ELatticeGirderDirection.ParallelToFDB,
+                Direction = ELatticeGirderDirection.Horizontal,
                 JointParallelToFDB = false,
                 JointPerpendicularToFDB = false,
                 DistanceBesideColumn = 40,
                 DistanceToFaceOfColumn = 0,
-                DirectionOfLoad = EDirectionOfLoad.Down
+                DirectionOfLoad = EDirectionOfLoad.Compression
             };
 
             ILatticeGirderArrangementStrategyModel arrangementStrategyModel = new LatticeGirderArrangementStrategyModel()
@@ -324,10 +324,10 @@ namespace Pririra.Calculation.ETA.Test
                 b1 = 250,
                 c = 0,
                 e = 400,
-                PositionOfEdge = EPositionOfEdge.StraightEdgeCompleteMulti
+                PositionOfEdge = EPositionOfEdge.Top
             };
 
-            var slab = new Contracts.SlabGeometryModel()
+            var slab = new SlabGeometryModel()
             {
                 h = 250,
                 d = 200,
@@ -337,12 +337,12 @@ namespace Pririra.Calculation.ETA.Test
 
             var latticeGirder = new LatticeGirderModel()
             {
-                Direction = ELatticeGirderDirection.PerpendicularToFDB,
+                Direction = ELatticeGirderDirection.Vertical,
                 JointParallelToFDB = false,
                 JointPerpendicularToFDB = true,
                 DistanceBesideColumn = 40,
                 DistanceToFaceOfColumn = 0,
-                DirectionOfLoad = EDirectionOfLoad.Down
+                DirectionOfLoad = EDirectionOfLoad.Compression
             };
 
             ILatticeGirderArrangementStrategyModel arrangementStrategyModel = new LatticeGirderArrangementStrategyModel()
@@ -392,10 +392,10 @@ namespace Pririra.Calculation.ETA.Test
                 b1 = 250,
                 c = 0,
                 e = 400,
-                PositionOfEdge = EPositionOfEdge.StraightEdgeCompleteMulti
+                PositionOfEdge = EPositionOfEdge.Top
             };
 
-            var slab = new Contracts.SlabGeometryModel()
+            var slab = new SlabGeometryModel()
             {
                 h = 250,
                 d = 200,
@@ -405,12 +405,12 @@ namespace Pririra.Calculation.ETA.Test
 
             var latticeGirder = new LatticeGirderModel()
             {
-                Direction = ELatticeGirderDirection.PerpendicularToFDB,
+                Direction = ELatticeGirderDirection.Vertical,
                 JointParallelToFDB = false,
                 JointPerpendicularToFDB = false,
                 DistanceBesideColumn = 40,
                 DistanceToFaceOfColumn = 0,
-                DirectionOfLoad = EDirectionOfLoad.Down
+                DirectionOfLoad = EDirectionOfLoad.Compression
             };
 
             ILatticeGirderArrangementStrategyModel arrangementStrategyModel = new LatticeGirderArrangementStrategyModel()

@@ -33,7 +33,7 @@ namespace Pririra.Calculation.ETA.Test
             colGeoM.b1 = 250;
             colGeoM.c = 600;
             colGeoM.e = 400;
-            colGeoM.PositionOfEdge = EPositionOfEdge.Case5;
+            colGeoM.PositionOfEdge = EPositionOfEdge.Top | EPositionOfEdge.Right;
 
             ISlabGeometryModel slabGeoM = new SlabGeometryModel();
             slabGeoM.h = 250;
@@ -42,12 +42,12 @@ namespace Pririra.Calculation.ETA.Test
             slabGeoM.cu = 20.0;
 
             ILatticeGirderModel latticeGirderModel = new LatticeGirderModel();
-            latticeGirderModel.Direction = ProFi.Contracts.ELatticeGirderDirection.CrossSpan;
+            latticeGirderModel.Direction = ProFi.Contracts.ELatticeGirderDirection.Vertical;
             latticeGirderModel.JointParallelToFDB = false;
             latticeGirderModel.JointPerpendicularToFDB = false;
             latticeGirderModel.DistanceBesideColumn = 40;
             latticeGirderModel.DistanceToFaceOfColumn = 0;
-            latticeGirderModel.DirectionOfLoad = ProFi.Contracts.EDirectionOfLoad.VertikalCoveringLayerAbove;
+            latticeGirderModel.DirectionOfLoad = ProFi.Contracts.EDirectionOfLoad.Compression;
 
             ILatticeGirderArrangementStrategyModel strategyModel = new LatticeGirderArrangementStrategyModel();
             strategyModel.Column = colGeoM;
@@ -101,7 +101,7 @@ namespace Pririra.Calculation.ETA.Test
             colGeoM.b1 = 200;
             colGeoM.c = 200;
             colGeoM.e = 200;
-            colGeoM.PositionOfEdge = EPositionOfEdge.Case5;
+            colGeoM.PositionOfEdge = EPositionOfEdge.Top | EPositionOfEdge.Right;
 
             ISlabGeometryModel slabGeoM = new SlabGeometryModel();
             slabGeoM.h = 250;
@@ -110,12 +110,12 @@ namespace Pririra.Calculation.ETA.Test
             slabGeoM.cu = 20.0;
 
             ILatticeGirderModel latticeGirderModel = new LatticeGirderModel();
-            latticeGirderModel.Direction = ProFi.Contracts.ELatticeGirderDirection.CrossSpan;
+            latticeGirderModel.Direction = ProFi.Contracts.ELatticeGirderDirection.Vertical;
             latticeGirderModel.JointParallelToFDB = false;
             latticeGirderModel.JointPerpendicularToFDB = false;
             latticeGirderModel.DistanceBesideColumn = 40;
             latticeGirderModel.DistanceToFaceOfColumn = 0;
-            latticeGirderModel.DirectionOfLoad = ProFi.Contracts.EDirectionOfLoad.VertikalCoveringLayerAbove;
+            latticeGirderModel.DirectionOfLoad = ProFi.Contracts.EDirectionOfLoad.Compression;
 
             ILatticeGirderArrangementStrategyModel strategyModel = new LatticeGirderArrangementStrategyModel();
             strategyModel.Column = colGeoM;
@@ -161,7 +161,7 @@ namespace Pririra.Calculation.ETA.Test
             colGeoM.b1 = 250;
             colGeoM.c = 50;
             colGeoM.e = 0;
-            colGeoM.PositionOfEdge = EPositionOfEdge.Case9;
+            colGeoM.PositionOfEdge = EPositionOfEdge.Bottom | EPositionOfEdge.Right;
 
             ISlabGeometryModel slabGeoM = new SlabGeometryModel();
             slabGeoM.h = 250;
@@ -170,12 +170,12 @@ namespace Pririra.Calculation.ETA.Test
             slabGeoM.cu = 20.0;
 
             ILatticeGirderModel latticeGirderModel = new LatticeGirderModel();
-            latticeGirderModel.Direction = ProFi.Contracts.ELatticeGirderDirection.CrossSpan;
+            latticeGirderModel.Direction = ProFi.Contracts.ELatticeGirderDirection.Vertical;
             latticeGirderModel.JointParallelToFDB = false;
             latticeGirderModel.JointPerpendicularToFDB = false;
             latticeGirderModel.DistanceBesideColumn = 40;
             latticeGirderModel.DistanceToFaceOfColumn = 0;
-            latticeGirderModel.DirectionOfLoad = ProFi.Contracts.EDirectionOfLoad.VertikalCoveringLayerAbove;
+            latticeGirderModel.DirectionOfLoad = ProFi.Contracts.EDirectionOfLoad.Compression;
 
             ILatticeGirderArrangementStrategyModel strategyModel = new LatticeGirderArrangementStrategyModel();
             strategyModel.Column = colGeoM;
@@ -221,7 +221,7 @@ namespace Pririra.Calculation.ETA.Test
             colGeoM.b1 = 250;
             colGeoM.c = 200;
             colGeoM.e = 400;
-            colGeoM.PositionOfEdge = EPositionOfEdge.Case9;
+            colGeoM.PositionOfEdge = EPositionOfEdge.Bottom | EPositionOfEdge.Right;
 
             ISlabGeometryModel slabGeoM = new SlabGeometryModel();
             slabGeoM.h = 250;
@@ -230,12 +230,12 @@ namespace Pririra.Calculation.ETA.Test
             slabGeoM.cu = 20.0;
 
             ILatticeGirderModel latticeGirderModel = new LatticeGirderModel();
-            latticeGirderModel.Direction = ProFi.Contracts.ELatticeGirderDirection.CrossSpan;
+            latticeGirderModel.Direction = ProFi.Contracts.ELatticeGirderDirection.Vertical;
             latticeGirderModel.JointParallelToFDB = false;
             latticeGirderModel.JointPerpendicularToFDB = false;
             latticeGirderModel.DistanceBesideColumn = 40;
             latticeGirderModel.DistanceToFaceOfColumn = 0;
-            latticeGirderModel.DirectionOfLoad = ProFi.Contracts.EDirectionOfLoad.VertikalCoveringLayerAbove;
+            latticeGirderModel.DirectionOfLoad = ProFi.Contracts.EDirectionOfLoad.Compression;
 
             ILatticeGirderArrangementStrategyModel strategyModel = new LatticeGirderArrangementStrategyModel();
             strategyModel.Column = colGeoM;
@@ -281,7 +281,7 @@ namespace Pririra.Calculation.ETA.Test
             colGeoM.b1 = 250;
             colGeoM.c = 200;
             colGeoM.e = 400;
-            colGeoM.PositionOfEdge = EPositionOfEdge.Case5;
+            colGeoM.PositionOfEdge = EPositionOfEdge.Top | EPositionOfEdge.Right;
 
             ISlabGeometryModel slabGeoM = new SlabGeometryModel();
             slabGeoM.h = 250;
@@ -290,12 +290,12 @@ namespace Pririra.Calculation.ETA.Test
             slabGeoM.cu = 20.0;
 
             ILatticeGirderModel latticeGirderModel = new LatticeGirderModel();
-            latticeGirderModel.Direction = ProFi.Contracts.ELatticeGirderDirection.AlongSpan;
+            latticeGirderModel.Direction = ProFi.Contracts.ELatticeGirderDirection.Horizontal;
             latticeGirderModel.JointParallelToFDB = false;
             latticeGirderModel.JointPerpendicularToFDB = false;
             latticeGirderModel.DistanceBesideColumn = 40;
             latticeGirderModel.DistanceToFaceOfColumn = 0;
-            latticeGirderModel.DirectionOfLoad = ProFi.Contracts.EDirectionOfLoad.VertikalCoveringLayerAbove;
+            latticeGirderModel.DirectionOfLoad = ProFi.Contracts.EDirectionOfLoad.Compression;
 
             ILatticeGirderArrangementStrategyModel strategyModel = new LatticeGirderArrangementStrategyModel();
             strategyModel.Column = colGeoM;
@@ -341,7 +341,7 @@ namespace Pririra.Calculation.ETA.Test
             colGeoM.b1 = 250;
             colGeoM.c = 200;
             colGeoM.e = 400;
-            colGeoM.PositionOfEdge = EPositionOfEdge.Case5;
+            colGeoM.PositionOfEdge = EPositionOfEdge.Top | EPositionOfEdge.Right;
 
             ISlabGeometryModel slabGeoM = new SlabGeometryModel();
             slabGeoM.h = 250;
@@ -350,14 +350,14 @@ namespace Pririra.Calculation.ETA.Test
             slabGeoM.cu = 20.0;
 
             ILatticeGirderModel latticeGirderModel = new LatticeGirderModel();
-            latticeGirderModel.Direction = ProFi.Contracts.ELatticeGirderDirection.CrossSpan;
+            latticeGirderModel.Direction = ProFi.Contracts.ELatticeGirderDirection.Vertical;
             latticeGirderModel.JointParallelToFDB = false;
             // Only No6 and No7 set this flag to true. Every other test in both classes leaves both
             // joint flags false.
             latticeGirderModel.JointPerpendicularToFDB = true;
             latticeGirderModel.DistanceBesideColumn = 40;
             latticeGirderModel.DistanceToFaceOfColumn = 0;
-            latticeGirderModel.DirectionOfLoad = ProFi.Contracts.EDirectionOfLoad.VertikalCoveringLayerAbove;
+            latticeGirderModel.DirectionOfLoad = ProFi.Contracts.EDirectionOfLoad.Compression;
 
 
             ILatticeGirderArrangementStrategyModel strategyModel = new LatticeGirderArrangementStrategyModel();
@@ -404,7 +404,7 @@ namespace Pririra.Calculation.ETA.Test
             colGeoM.b1 = 250;
             colGeoM.c = 250;
             colGeoM.e = 400;
-            colGeoM.PositionOfEdge = EPositionOfEdge.Case10;
+            colGeoM.PositionOfEdge = EPositionOfEdge.Bottom | EPositionOfEdge.Left;
 
             ISlabGeometryModel slabGeoM = new SlabGeometryModel();
             slabGeoM.h = 250;
@@ -413,14 +413,14 @@ namespace Pririra.Calculation.ETA.Test
             slabGeoM.cu = 20.0;
 
             ILatticeGirderModel latticeGirderModel = new LatticeGirderModel();
-            latticeGirderModel.Direction = ProFi.Contracts.ELatticeGirderDirection.AlongSpan;
+            latticeGirderModel.Direction = ProFi.Contracts.ELatticeGirderDirection.Horizontal;
             latticeGirderModel.JointParallelToFDB = false;
             // With AlongSpan here and CrossSpan in No6, the perpendicular joint is run once for
             // each girder direction.
             latticeGirderModel.JointPerpendicularToFDB = true;
             latticeGirderModel.DistanceBesideColumn = 40;
             latticeGirderModel.DistanceToFaceOfColumn = 0;
-            latticeGirderModel.DirectionOfLoad = ProFi.Contracts.EDirectionOfLoad.VertikalCoveringLayerAbove;
+            latticeGirderModel.DirectionOfLoad = ProFi.Contracts.EDirectionOfLoad.Compression;
 
 
             ILatticeGirderArrangementStrategyModel strategyModel = new LatticeGirderArrangementStrategyModel();

@@ -1,5 +1,4 @@
 using Pririra.Calculation.Contracts;
-using Pririra.Calculation.Enumerations;
 using Pririra.Contracts;
 using SellaVia.Measurement;
 using Microsoft.VisualStudio.TestTools.UnitTesting;
@@ -31,20 +30,20 @@ namespace Pririra.Calculation.ETA.Test
             column.c = 0.0;
             column.e = 0.0;
             // AllRound is used in No1, No3 and No4. Only No2 places the column at an edge.
-            column.PositionOfEdge = EPositionOfEdge.AllRound;
+            column.PositionOfEdge = EPositionOfEdge.Top;
             ISlabGeometryModel slab = new SlabGeometryModel();
             slab.h = 250.0;
             slab.d = 200.0;
             slab.co = 20.0; slab.cu = 20.0;
             ILatticeGirderModel FDB = new LatticeGirderModel();
 
-            FDB.Direction = ELatticeGirderDirection.Perpendicular;
+            FDB.Direction = ELatticeGirderDirection.Vertical;
             FDB.JointParallelToFDB = false;
             FDB.JointPerpendicularToFDB = false;
             FDB.DistanceBesideColumn = 40.0;
             FDB.DistanceToFaceOfColumn = 0.0;
 
-            FDB.DirectionOfLoad = EDirectionOfLoad.Unknown;
+            FDB.DirectionOfLoad = EDirectionOfLoad.Compression;
             ILatticeGirderArrangementStrategyModel model = new LatticeGirderArrangementStrategyModel();
 
             model.Column = column;
@@ -95,20 +94,20 @@ namespace Pririra.Calculation.ETA.Test
             column.c = 0.0;
             column.e = 0.0;
             // Only the edge position differs from No1.
-            column.PositionOfEdge = EPositionOfEdge.CTLeft_EdgeLB;
+            column.PositionOfEdge = EPositionOfEdge.Bottom;
             ISlabGeometryModel slab = new SlabGeometryModel();
             slab.h = 250.0;
             slab.d = 200.0;
             slab.co = 20.0; slab.cu = 20.0;
             ILatticeGirderModel FDB = new LatticeGirderModel();
 
-            FDB.Direction = ELatticeGirderDirection.Perpendicular;
+            FDB.Direction = ELatticeGirderDirection.Vertical;
             FDB.JointParallelToFDB = false;
             FDB.JointPerpendicularToFDB = false;
             FDB.DistanceBesideColumn = 40.0;
             FDB.DistanceToFaceOfColumn = 0.0;
 
-            FDB.DirectionOfLoad = EDirectionOfLoad.Unknown;
+            FDB.DirectionOfLoad = EDirectionOfLoad.Compression;
             ILatticeGirderArrangementStrategyModel model = new LatticeGirderArrangementStrategyModel();
 
             model.Column = column;
@@ -155,20 +154,20 @@ namespace Pririra.Calculation.ETA.Test
             column.a1 = 250.0;
             column.c = 0.0;
             column.e = 0.0;
-            column.PositionOfEdge = EPositionOfEdge.AllRound;
+            column.PositionOfEdge = EPositionOfEdge.Top;
             ISlabGeometryModel slab = new SlabGeometryModel();
             slab.h = 250.0;
             slab.d = 200.0;
             slab.co = 20.0; slab.cu = 20.0;
             ILatticeGirderModel FDB = new LatticeGirderModel();
 
-            FDB.Direction = ELatticeGirderDirection.Perpendicular;
+            FDB.Direction = ELatticeGirderDirection.Vertical;
             FDB.JointParallelToFDB = false;
             FDB.JointPerpendicularToFDB = false;
             FDB.DistanceBesideColumn = 40.0;
             FDB.DistanceToFaceOfColumn = 0.0;
 
-            FDB.DirectionOfLoad = EDirectionOfLoad.Unknown;
+            FDB.DirectionOfLoad = EDirectionOfLoad.Compression;
             ILatticeGirderArrangementStrategyModel model = new LatticeGirderArrangementStrategyModel();
 
             model.Column = column;
@@ -214,7 +213,7 @@ namespace Pririra.Calculation.ETA.Test
             column.b1 = 250.0;
             column.c = 0.0;
             column.e = 0.0;
-            column.PositionOfEdge = EPositionOfEdge.AllRound;
+            column.PositionOfEdge = EPositionOfEdge.Top;
             ISlabGeometryModel slab = new SlabGeometryModel();
             slab.h = 250.0;
             slab.d = 200.0;
@@ -223,13 +222,13 @@ namespace Pririra.Calculation.ETA.Test
 
             // This case differs from No1 in girder direction and in the joint perpendicular to the
             // girders.
-            FDB.Direction = ELatticeGirderDirection.DirectionOppositeOfLoad;
+            FDB.Direction = ELatticeGirderDirection.Horizontal;
             FDB.JointParallelToFDB = false;
             FDB.JointPerpendicularToFDB = true;
             FDB.DistanceBesideColumn = 40.0;
             FDB.DistanceToFaceOfColumn = 0.0;
 
-            FDB.DirectionOfLoad = EDirectionOfLoad.Unknown;
+            FDB.DirectionOfLoad = EDirectionOfLoad.Compression;
             ILatticeGirderArrangementStrategyModel model = new LatticeGirderArrangementStrategyModel();
 
             model.Column = column;

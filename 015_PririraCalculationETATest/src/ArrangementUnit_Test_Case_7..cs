@@ -37,7 +37,7 @@ namespace Pririra.Calculation.ETA.Test
         b1 = 250,
         c = 600,
         e = 400,
-        PositionOfEdge = EPositionOfEdge.Corner
+        PositionOfEdge = EPositionOfEdge.Top | EPositionOfEdge.Right
       };
       // The same slab values are used in every case in this class, so only the column and girder
       // settings change from test to test.
@@ -52,12 +52,12 @@ namespace Pririra.Calculation.ETA.Test
       // 0 to the column face. Later tests change one or two of these values at a time.
       ILatticeGirderModel lattGirdModel = new LatticeGirderModel
       {
-        Direction = ELatticeGirderDirection.Parallel,
+        Direction = ELatticeGirderDirection.Horizontal,
         JointParallelToFDB = false,
         JointPerpendicularToFDB = false,
         DistanceBesideColumn = 40,
         DistanceToFaceOfColumn = 0,
-        DirectionOfLoad = EDirectionOfLoad.PosZ
+        DirectionOfLoad = EDirectionOfLoad.Compression
       };
       // The four ring widths add up to ls_req: 225 + 150 + 150 + 35 = 560. The first AsReq value
       // is twice the next two (1265 = 2 × 632.5). Keep these relations when editing the data, or
@@ -127,7 +127,7 @@ namespace Pririra.Calculation.ETA.Test
         b1 = 0,
         c = 200,
         e = 200,
-        PositionOfEdge = EPositionOfEdge.Corner
+        PositionOfEdge = EPositionOfEdge.Top | EPositionOfEdge.Right
       };
       ISlabGeometryModel slabGeoModel = new SlabGeometryModel
       {
@@ -138,12 +138,12 @@ namespace Pririra.Calculation.ETA.Test
       };
       ILatticeGirderModel lattGirdModel = new LatticeGirderModel
       {
-        Direction = ELatticeGirderDirection.Parallel,
+        Direction = ELatticeGirderDirection.Horizontal,
         JointParallelToFDB = false,
         JointPerpendicularToFDB = false,
         DistanceBesideColumn = 40,
         DistanceToFaceOfColumn = 0,
-        DirectionOfLoad = EDirectionOfLoad.PosZ
+        DirectionOfLoad = EDirectionOfLoad.Compression
       };
       ILatticeGirderArrangementStrategyModel strategyArgs = new LatticeGirderArrangementStrategyModel
       {
@@ -204,7 +204,7 @@ namespace Pririra.Calculation.ETA.Test
         b1 = 250,
         c = 50,
         e = 0,
-        PositionOfEdge = EPositionOfEdge.SidePositiveY
+        PositionOfEdge = EPositionOfEdge.Top | EPositionOfEdge.Right
       };
       ISlabGeometryModel slabGeoModel = new SlabGeometryModel
       {
@@ -215,12 +215,12 @@ namespace Pririra.Calculation.ETA.Test
       };
       ILatticeGirderModel lattGirdModel = new LatticeGirderModel
       {
-        Direction = ELatticeGirderDirection.Parallel,
+        Direction = ELatticeGirderDirection.Horizontal,
         JointParallelToFDB = false,
         JointPerpendicularToFDB = false,
         DistanceBesideColumn = 40,
         DistanceToFaceOfColumn = 0,
-        DirectionOfLoad = EDirectionOfLoad.PosZ
+        DirectionOfLoad = EDirectionOfLoad.Compression
       };
       ILatticeGirderArrangementStrategyModel strategyArgs = new LatticeGirderArrangementStrategyModel
       {
@@ -283,7 +283,7 @@ namespace Pririra.Calculation.ETA.Test
         b1 = diameter - 250,
         c = 200,
         e = 400,
-        PositionOfEdge = EPositionOfEdge.SidePositiveY
+        PositionOfEdge = EPositionOfEdge.Top | EPositionOfEdge.Right
       };
       ISlabGeometryModel slabGeoModel = new SlabGeometryModel
       {
@@ -294,12 +294,12 @@ namespace Pririra.Calculation.ETA.Test
       };
       ILatticeGirderModel lattGirdModel = new LatticeGirderModel
       {
-        Direction = ELatticeGirderDirection.Parallel,
+        Direction = ELatticeGirderDirection.Horizontal,
         JointParallelToFDB = false,
         JointPerpendicularToFDB = false,
         DistanceBesideColumn = 40,
         DistanceToFaceOfColumn = 0,
-        DirectionOfLoad = EDirectionOfLoad.PosZ
+        DirectionOfLoad = EDirectionOfLoad.Compression
       };
       ILatticeGirderArrangementStrategyModel strategyArgs = new LatticeGirderArrangementStrategyModel
       {
@@ -361,7 +361,7 @@ namespace Pririra.Calculation.ETA.Test
         a1 = diameter - 250,
         c = 200,
         e = 400,
-        PositionOfEdge = EPositionOfEdge.Corner
+        PositionOfEdge = EPositionOfEdge.Top | EPositionOfEdge.Right
       };
       ISlabGeometryModel slabGeoModel = new SlabGeometryModel
       {
@@ -372,12 +372,12 @@ namespace Pririra.Calculation.ETA.Test
       };
       ILatticeGirderModel lattGirdModel = new LatticeGirderModel
       {
-        Direction = ELatticeGirderDirection.Parallel,
+        Direction = ELatticeGirderDirection.Horizontal,
         JointParallelToFDB = false,
         JointPerpendicularToFDB = false,
         DistanceBesideColumn = 40,
         DistanceToFaceOfColumn = 0,
-        DirectionOfLoad = EDirectionOfLoad.PosZ
+        DirectionOfLoad = EDirectionOfLoad.Compression
       };
       ILatticeGirderArrangementStrategyModel strategyArgs = new LatticeGirderArrangementStrategyModel
       {
@@ -438,7 +438,7 @@ namespace Pririra.Calculation.ETA.Test
         b1 = diameter - 250,
         c = 200,
         e = 400,
-        PositionOfEdge = EPositionOfEdge.Corner
+        PositionOfEdge = EPositionOfEdge.Top | EPositionOfEdge.Right
       };
       ISlabGeometryModel slabGeoModel = new SlabGeometryModel
       {
@@ -450,12 +450,12 @@ namespace Pririra.Calculation.ETA.Test
       // Direction is Perpendicular here. It is the only girder setting changed from the baseline.
       ILatticeGirderModel lattGirdModel = new LatticeGirderModel
       {
-        Direction = ELatticeGirderDirection.Perpendicular,
+        Direction = ELatticeGirderDirection.Vertical,
         JointParallelToFDB = false,
         JointPerpendicularToFDB = false,
         DistanceBesideColumn = 40,
         DistanceToFaceOfColumn = 0,
-        DirectionOfLoad = EDirectionOfLoad.PosZ
+        DirectionOfLoad = EDirectionOfLoad.Compression
       };
       ILatticeGirderArrangementStrategyModel strategyArgs = new LatticeGirderArrangementStrategyModel
       {
@@ -515,7 +515,7 @@ namespace Pririra.Calculation.ETA.Test
         b1 = 250,
         c = 200,
         e = 400,
-        PositionOfEdge = EPositionOfEdge.Corner
+        PositionOfEdge = EPositionOfEdge.Top | EPositionOfEdge.Right
       };
       ISlabGeometryModel slabGeoModel = new SlabGeometryModel
       {
@@ -528,12 +528,12 @@ namespace Pririra.Calculation.ETA.Test
       // under test.
       ILatticeGirderModel lattGirdModel = new LatticeGirderModel
       {
-        Direction = ELatticeGirderDirection.Parallel,
+        Direction = ELatticeGirderDirection.Horizontal,
         JointParallelToFDB = false,
         JointPerpendicularToFDB = true,
         DistanceBesideColumn = 40,
         DistanceToFaceOfColumn = 0,
-        DirectionOfLoad = EDirectionOfLoad.PosZ
+        DirectionOfLoad = EDirectionOfLoad.Compression
       };
       ILatticeGirderArrangementStrategyModel strategyArgs = new LatticeGirderArrangementStrategyModel
       {
@@ -595,7 +595,7 @@ namespace Pririra.Calculation.ETA.Test
         b1 = diameter - 250,
         c = 250,
         e = 400,
-        PositionOfEdge = EPositionOfEdge.SidePositiveYNegX
+        PositionOfEdge = EPositionOfEdge.Top | EPositionOfEdge.Left
       };
       ISlabGeometryModel slabGeoModel = new SlabGeometryModel
       {
@@ -607,12 +607,12 @@ namespace Pririra.Calculation.ETA.Test
       // This test combines the perpendicular direction with JointPerpendicularToFDB = true.
       ILatticeGirderModel lattGirdModel = new LatticeGirderModel
       {
-        Direction = ELatticeGirderDirection.Perpendicular,
+        Direction = ELatticeGirderDirection.Vertical,
         JointParallelToFDB = false,
         JointPerpendicularToFDB = true,
         DistanceBesideColumn = 40,
         DistanceToFaceOfColumn = 0,
-        DirectionOfLoad = EDirectionOfLoad.PosZ
+        DirectionOfLoad = EDirectionOfLoad.Compression
       };
       ILatticeGirderArrangementStrategyModel strategyArgs = new LatticeGirderArrangementStrategyModel
       {

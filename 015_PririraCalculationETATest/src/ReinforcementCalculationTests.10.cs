@@ -14,8 +14,7 @@ namespace Pririra.Calculation.ETA.Test
     /// GeoCase and PositionOfEdge. The expected AsProv values therefore show how edge position and
     /// geometry case change the area credited per ring.
     /// </summary>
-    [TestClass]
-    public class ReinforcementCalculationTests
+    public partial class ReinforcementCalculationTests
     {
         [TestMethod]
         [TestCategory("FDB II")]
@@ -29,7 +28,7 @@ namespace Pririra.Calculation.ETA.Test
             column.b1 = 250;
             column.c = 500;
             column.e = 300;
-            column.PositionOfEdge = Pririra.Contracts.EPositionOfEdge.BottomRight;
+            column.PositionOfEdge = Pririra.Contracts.EPositionOfEdge.Bottom | EPositionOfEdge.Right;
 
             var slab = new SlabGeometryModel();
             slab.h = 250;
@@ -38,12 +37,12 @@ namespace Pririra.Calculation.ETA.Test
             slab.cu = 20;
 
             var latticeGirder = new LatticeGirderModel();
-            latticeGirder.Direction = ELatticeGirderDirection.Any;
+            latticeGirder.Direction = ELatticeGirderDirection.Horizontal;
             latticeGirder.JointParallelToFDB = false;
             latticeGirder.JointPerpendicularToFDB = false;
             latticeGirder.DistanceBesideColumn = 40;
             latticeGirder.DistanceToFaceOfColumn = 0;
-            latticeGirder.DirectionOfLoad = EDirectionOfLoad.NoUse;
+            latticeGirder.DirectionOfLoad = EDirectionOfLoad.Compression;
 
             var model = new LatticeGirderArrangementStrategyModel();
             model.Column = column;
@@ -151,7 +150,7 @@ namespace Pririra.Calculation.ETA.Test
             column.b1 = 250;
             column.c = 500;
             column.e = 300;
-            column.PositionOfEdge = Pririra.Contracts.EPositionOfEdge.BottomLeft;
+            column.PositionOfEdge = Pririra.Contracts.EPositionOfEdge.Bottom | EPositionOfEdge.Left;
 
             var slab = new SlabGeometryModel();
             slab.h = 250;
@@ -160,12 +159,12 @@ namespace Pririra.Calculation.ETA.Test
             slab.cu = 20;
 
             var latticeGirder = new LatticeGirderModel();
-            latticeGirder.Direction = ELatticeGirderDirection.Any;
+            latticeGirder.Direction = ELatticeGirderDirection.Horizontal;
             latticeGirder.JointParallelToFDB = false;
             latticeGirder.JointPerpendicularToFDB = false;
             latticeGirder.DistanceBesideColumn = 40;
             latticeGirder.DistanceToFaceOfColumn = 0;
-            latticeGirder.DirectionOfLoad = EDirectionOfLoad.NoUse;
+            latticeGirder.DirectionOfLoad = EDirectionOfLoad.Compression;
 
             var model = new LatticeGirderArrangementStrategyModel();
             model.Column = column;
@@ -257,7 +256,7 @@ namespace Pririra.Calculation.ETA.Test
             column.e = 0;
             // GeoCase 5 uses c = 0 and e = 0, and places the column at the centre rather than at
             // an edge.
-            column.PositionOfEdge = Pririra.Contracts.EPositionOfEdge.Center;
+            column.PositionOfEdge = Pririra.Contracts.EPositionOfEdge.None;
 
             var slab = new SlabGeometryModel();
             slab.h = 250;
@@ -266,12 +265,12 @@ namespace Pririra.Calculation.ETA.Test
             slab.cu = 20;
 
             var latticeGirder = new LatticeGirderModel();
-            latticeGirder.Direction = ELatticeGirderDirection.Any;
+            latticeGirder.Direction = ELatticeGirderDirection.Horizontal;
             latticeGirder.JointParallelToFDB = false;
             latticeGirder.JointPerpendicularToFDB = false;
             latticeGirder.DistanceBesideColumn = 40;
             latticeGirder.DistanceToFaceOfColumn = 0;
-            latticeGirder.DirectionOfLoad = EDirectionOfLoad.NoUse;
+            latticeGirder.DirectionOfLoad = EDirectionOfLoad.Compression;
 
             var model = new LatticeGirderArrangementStrategyModel();
             model.Column = column;

@@ -15,8 +15,7 @@ namespace Pririra.Calculation.ETA.Test
     /// Each test builds the same lattice-girder layout around one column and only varies the column
     /// case and edge position. This lets the expected provided areas be compared across positions.
     /// </summary>
-    [TestClass]
-    public class ReinforcementCalculationTests
+    public partial class ReinforcementCalculationTests
     {
         [TestMethod]
         [TestCategory("FDB II")]
@@ -33,7 +32,7 @@ namespace Pririra.Calculation.ETA.Test
             columnGeometryModel.b1 = 250;
             columnGeometryModel.c = 0;
             columnGeometryModel.e = 500;
-            columnGeometryModel.PositionOfEdge = EPositionOfEdge.TopEdgeWithHalfColumn;
+            columnGeometryModel.PositionOfEdge = EPositionOfEdge.Top;
 
             ISlabGeometryModel slabGeometryModel = new SlabGeometryModel();
             slabGeometryModel.h = 250;
@@ -43,12 +42,12 @@ namespace Pririra.Calculation.ETA.Test
             slabGeometryModel.cu = 20;
 
             ILatticeGirderModel latticeGirderTypeModel = new LatticeGirderModel();
-            latticeGirderTypeModel.Direction = ELatticeGirderDirection.PositiveXAxis;
+            latticeGirderTypeModel.Direction = ELatticeGirderDirection.Horizontal;
             latticeGirderTypeModel.JointParallelToFDB = false;
             latticeGirderTypeModel.JointPerpendicularToFDB = false;
             latticeGirderTypeModel.DistanceBesideColumn = 40;
             latticeGirderTypeModel.DistanceToFaceOfColumn = 0;
-            latticeGirderTypeModel.DirectionOfLoad = EDirectionOfLoad.FromTop;
+            latticeGirderTypeModel.DirectionOfLoad = EDirectionOfLoad.Compression;
 
             ILatticeGirderArrangementStrategyModel latticeGirderArrangementStrategyModel = new LatticeGirderArrangementStrategyModel();
             latticeGirderArrangementStrategyModel.Column = columnGeometryModel;
@@ -155,7 +154,7 @@ namespace Pririra.Calculation.ETA.Test
             columnGeometryModel.e = 500;
             // This is the only change from the top-edge test. Because the girder layout is
             // symmetric about y = 0, the expected areas are identical.
-            columnGeometryModel.PositionOfEdge = EPositionOfEdge.BottomEdgeWithHalfColumn;
+            columnGeometryModel.PositionOfEdge = EPositionOfEdge.Bottom;
 
             ISlabGeometryModel slabGeometryModel = new SlabGeometryModel();
             slabGeometryModel.h = 250;
@@ -164,12 +163,12 @@ namespace Pririra.Calculation.ETA.Test
             slabGeometryModel.cu = 20;
 
             ILatticeGirderModel latticeGirderTypeModel = new LatticeGirderModel();
-            latticeGirderTypeModel.Direction = ELatticeGirderDirection.PositiveXAxis;
+            latticeGirderTypeModel.Direction = ELatticeGirderDirection.Horizontal;
             latticeGirderTypeModel.JointParallelToFDB = false;
             latticeGirderTypeModel.JointPerpendicularToFDB = false;
             latticeGirderTypeModel.DistanceBesideColumn = 40;
             latticeGirderTypeModel.DistanceToFaceOfColumn = 0;
-            latticeGirderTypeModel.DirectionOfLoad = EDirectionOfLoad.FromTop;
+            latticeGirderTypeModel.DirectionOfLoad = EDirectionOfLoad.Compression;
 
             ILatticeGirderArrangementStrategyModel latticeGirderArrangementStrategyModel = new LatticeGirderArrangementStrategyModel();
             latticeGirderArrangementStrategyModel.Column = columnGeometryModel;
@@ -253,7 +252,7 @@ namespace Pririra.Calculation.ETA.Test
             // the case 6 tests.
             columnGeometryModel.c = 700;
             columnGeometryModel.e = 500;
-            columnGeometryModel.PositionOfEdge = EPositionOfEdge.TopEdge;
+            columnGeometryModel.PositionOfEdge = EPositionOfEdge.Top | EPositionOfEdge.Left;
 
             ISlabGeometryModel slabGeometryModel = new SlabGeometryModel();
             slabGeometryModel.h = 250;
@@ -262,12 +261,12 @@ namespace Pririra.Calculation.ETA.Test
             slabGeometryModel.cu = 20;
 
             ILatticeGirderModel latticeGirderTypeModel = new LatticeGirderModel();
-            latticeGirderTypeModel.Direction = ELatticeGirderDirection.PositiveXAxis;
+            latticeGirderTypeModel.Direction = ELatticeGirderDirection.Horizontal;
             latticeGirderTypeModel.JointParallelToFDB = false;
             latticeGirderTypeModel.JointPerpendicularToFDB = false;
             latticeGirderTypeModel.DistanceBesideColumn = 40;
             latticeGirderTypeModel.DistanceToFaceOfColumn = 0;
-            latticeGirderTypeModel.DirectionOfLoad = EDirectionOfLoad.FromTop;
+            latticeGirderTypeModel.DirectionOfLoad = EDirectionOfLoad.Compression;
 
             ILatticeGirderArrangementStrategyModel latticeGirderArrangementStrategyModel = new LatticeGirderArrangementStrategyModel();
             latticeGirderArrangementStrategyModel.Column = columnGeometryModel;

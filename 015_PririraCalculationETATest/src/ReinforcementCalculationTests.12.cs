@@ -28,7 +28,7 @@ namespace Pririra.Calculation.ETA.Test
             c.c =  700;
             c.e = 500;
             // This is the only input that differs from the bottom right and bottom left tests.
-            c.PositionOfEdge = EPositionOfEdge.TopRightCorner;
+            c.PositionOfEdge = EPositionOfEdge.Top | EPositionOfEdge.Right;
 
             ISlabGeometryModel slabGeo = new SlabGeometryModel();
             slabGeo.h = 250;
@@ -37,12 +37,12 @@ namespace Pririra.Calculation.ETA.Test
             slabGeo.cu = 20;
 
             ILatticeGirderModel model = new LatticeGirderModel();
-            model.Direction = ELatticeGirderDirection.DirectionOfSlabMainReinforcement;
+            model.Direction = ELatticeGirderDirection.Horizontal;
             model.JointParallelToFDB = false;
             model.JointPerpendicularToFDB = false;
             model.DistanceBesideColumn = 40;
             model.DistanceToFaceOfColumn = 0;
-            model.DirectionOfLoad = EDirectionOfLoad.PositiveVerticalLoad;
+            model.DirectionOfLoad = EDirectionOfLoad.Compression;
 
             ILatticeGirderArrangementStrategyModel latticeGirderArrangementStrategyModel = new LatticeGirderArrangementStrategyModel();
             latticeGirderArrangementStrategyModel.Column = c;
@@ -187,7 +187,7 @@ namespace Pririra.Calculation.ETA.Test
             c.c = 700;
             c.e = 500;
             // This is the only input that differs from the top right test.
-            c.PositionOfEdge = EPositionOfEdge.BottomRightCorner;
+            c.PositionOfEdge = EPositionOfEdge.Bottom | EPositionOfEdge.Right;
 
             ISlabGeometryModel slabGeo = new SlabGeometryModel();
             slabGeo.h = 250;
@@ -196,12 +196,12 @@ namespace Pririra.Calculation.ETA.Test
             slabGeo.cu = 20;
 
             ILatticeGirderModel model = new LatticeGirderModel();
-            model.Direction = ELatticeGirderDirection.DirectionOfSlabMainReinforcement;
+            model.Direction = ELatticeGirderDirection.Horizontal;
             model.JointParallelToFDB = false;
             model.JointPerpendicularToFDB = false;
             model.DistanceBesideColumn = 40;
             model.DistanceToFaceOfColumn = 0;
-            model.DirectionOfLoad = EDirectionOfLoad.PositiveVerticalLoad;
+            model.DirectionOfLoad = EDirectionOfLoad.Compression;
 
             ILatticeGirderArrangementStrategyModel latticeGirderArrangementStrategyModel = new LatticeGirderArrangementStrategyModel();
             latticeGirderArrangementStrategyModel.Column = c;
@@ -321,7 +321,7 @@ namespace Pririra.Calculation.ETA.Test
             c.c = 700;
             c.e = 500;
             // This is the only input that differs from the other two corner tests.
-            c.PositionOfEdge = EPositionOfEdge.BottomLeftCorner;
+            c.PositionOfEdge = EPositionOfEdge.Bottom | EPositionOfEdge.Left;
 
             ISlabGeometryModel slabGeo = new SlabGeometryModel();
             slabGeo.h = 250;
@@ -330,12 +330,12 @@ namespace Pririra.Calculation.ETA.Test
             slabGeo.cu = 20;
 
             ILatticeGirderModel model = new LatticeGirderModel();
-            model.Direction = ELatticeGirderDirection.DirectionOfSlabMainReinforcement;
+            model.Direction = ELatticeGirderDirection.Horizontal;
             model.JointParallelToFDB = false;
             model.JointPerpendicularToFDB = false;
             model.DistanceBesideColumn = 40;
             model.DistanceToFaceOfColumn = 0;
-            model.DirectionOfLoad = EDirectionOfLoad.PositiveVerticalLoad;
+            model.DirectionOfLoad = EDirectionOfLoad.Compression;
 
             ILatticeGirderArrangementStrategyModel latticeGirderArrangementStrategyModel = new LatticeGirderArrangementStrategyModel();
             latticeGirderArrangementStrategyModel.Column = c;

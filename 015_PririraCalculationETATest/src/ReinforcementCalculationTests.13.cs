@@ -28,7 +28,7 @@ namespace Pririra.Calculation.ETA.Test
             column.e = 0;
             // Only this edge position differs between the three tests. Changing any other input
             // here without changing it in the sibling tests breaks that comparison.
-            column.PositionOfEdge = Pririra.Contracts.EPositionOfEdge.RightBottom;
+            column.PositionOfEdge = Pririra.Contracts.EPositionOfEdge.Bottom | EPositionOfEdge.Right;
 
             ISlabGeometryModel slab = new SlabGeometryModel();
             slab.h = 250;
@@ -38,12 +38,12 @@ namespace Pririra.Calculation.ETA.Test
             slab.cu = 20;
 
             ILatticeGirderModel latticeGirder = new LatticeGirderModel();
-            latticeGirder.Direction = ProFi.Contracts.ELatticeGirderDirection.X;
+            latticeGirder.Direction = ProFi.Contracts.ELatticeGirderDirection.Horizontal;
             latticeGirder.JointParallelToFDB = false;
             latticeGirder.JointPerpendicularToFDB = false;
             latticeGirder.DistanceBesideColumn = 40;
             latticeGirder.DistanceToFaceOfColumn = 0;
-            latticeGirder.DirectionOfLoad = ProFi.Contracts.EDirectionOfLoad.Up;
+            latticeGirder.DirectionOfLoad = ProFi.Contracts.EDirectionOfLoad.Tension;
 
             ILatticeGirderArrangementStrategyModel arrangement = new LatticeGirderArrangementStrategyModel();
             arrangement.Column = column;
@@ -159,7 +159,7 @@ namespace Pririra.Calculation.ETA.Test
             column.c = 0;
             column.e = 0;
             // The mirrored edge position must still give the same four values as the other tests.
-            column.PositionOfEdge = Pririra.Contracts.EPositionOfEdge.LeftBottom;
+            column.PositionOfEdge = Pririra.Contracts.EPositionOfEdge.Bottom | EPositionOfEdge.Left;
 
             ISlabGeometryModel slab = new SlabGeometryModel();
             slab.h = 250;
@@ -168,12 +168,12 @@ namespace Pririra.Calculation.ETA.Test
             slab.cu = 20;
 
             ILatticeGirderModel latticeGirder = new LatticeGirderModel();
-            latticeGirder.Direction = ProFi.Contracts.ELatticeGirderDirection.X;
+            latticeGirder.Direction = ProFi.Contracts.ELatticeGirderDirection.Horizontal;
             latticeGirder.JointParallelToFDB = false;
             latticeGirder.JointPerpendicularToFDB = false;
             latticeGirder.DistanceBesideColumn = 40;
             latticeGirder.DistanceToFaceOfColumn = 0;
-            latticeGirder.DirectionOfLoad = ProFi.Contracts.EDirectionOfLoad.Up;
+            latticeGirder.DirectionOfLoad = ProFi.Contracts.EDirectionOfLoad.Tension;
 
             ILatticeGirderArrangementStrategyModel arrangement = new LatticeGirderArrangementStrategyModel();
             arrangement.Column = column;
@@ -265,7 +265,7 @@ namespace Pririra.Calculation.ETA.Test
             column.c = 0;
             column.e = 0;
             // The edge position is the only input that differs from the other two tests.
-            column.PositionOfEdge = Pririra.Contracts.EPositionOfEdge.RightTop;
+            column.PositionOfEdge = Pririra.Contracts.EPositionOfEdge.Top | EPositionOfEdge.Right;
 
             ISlabGeometryModel slab = new SlabGeometryModel();
             slab.h = 250;
@@ -274,12 +274,12 @@ namespace Pririra.Calculation.ETA.Test
             slab.cu = 20;
 
             ILatticeGirderModel latticeGirder = new LatticeGirderModel();
-            latticeGirder.Direction = ProFi.Contracts.ELatticeGirderDirection.X;
+            latticeGirder.Direction = ProFi.Contracts.ELatticeGirderDirection.Horizontal;
             latticeGirder.JointParallelToFDB = false;
             latticeGirder.JointPerpendicularToFDB = false;
             latticeGirder.DistanceBesideColumn = 40;
             latticeGirder.DistanceToFaceOfColumn = 0;
-            latticeGirder.DirectionOfLoad = ProFi.Contracts.EDirectionOfLoad.Up;
+            latticeGirder.DirectionOfLoad = ProFi.Contracts.EDirectionOfLoad.Tension;
 
             ILatticeGirderArrangementStrategyModel arrangement = new LatticeGirderArrangementStrategyModel();
             arrangement.Column = column;

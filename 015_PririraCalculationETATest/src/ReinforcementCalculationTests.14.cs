@@ -27,7 +27,7 @@ namespace Pririra.Calculation.ETA.Test
             column.b1 = 250;
             column.c = 0;
             column.e = 0;
-            column.PositionOfEdge = EPositionOfEdge.BottomLeft;
+            column.PositionOfEdge = EPositionOfEdge.Bottom | EPositionOfEdge.Left;
 
             ISlabGeometryModel slab = new SlabGeometryModel();
             slab.h = 250;
@@ -36,12 +36,12 @@ namespace Pririra.Calculation.ETA.Test
             slab.cu = 20;
 
             ILatticeGirderModel latticeGirder_Model = new LatticeGirderModel();
-            latticeGirder_Model.Direction = ELatticeGirderDirection.POSITIVE;
+            latticeGirder_Model.Direction = ELatticeGirderDirection.Horizontal;
             latticeGirder_Model.JointParallelToFDB = false;
             latticeGirder_Model.JointPerpendicularToFDB = false;
             latticeGirder_Model.DistanceBesideColumn = 40;
             latticeGirder_Model.DistanceToFaceOfColumn = 0;
-            latticeGirder_Model.DirectionOfLoad = EDirectionOfLoad.TopToBottom;
+            latticeGirder_Model.DirectionOfLoad = EDirectionOfLoad.Compression;
 
             ILatticeGirderArrangementStrategyModel latticeGirder_ModelStrategy = new LatticeGirderArrangementStrategyModel();
 
@@ -166,12 +166,12 @@ namespace Pririra.Calculation.ETA.Test
             slab.cu = 20;
 
             ILatticeGirderModel latticeGirder_Model = new LatticeGirderModel();
-            latticeGirder_Model.Direction = ELatticeGirderDirection.POSITIVE;
+            latticeGirder_Model.Direction = ELatticeGirderDirection.Horizontal;
             latticeGirder_Model.JointParallelToFDB = false;
             latticeGirder_Model.JointPerpendicularToFDB = false;
             latticeGirder_Model.DistanceBesideColumn = 40;
             latticeGirder_Model.DistanceToFaceOfColumn = 0;
-            latticeGirder_Model.DirectionOfLoad = EDirectionOfLoad.TopToBottom;
+            latticeGirder_Model.DirectionOfLoad = EDirectionOfLoad.Compression;
 
             ILatticeGirderArrangementStrategyModel latticeGirder_ModelStrategy = new LatticeGirderArrangementStrategyModel();
 
@@ -279,12 +279,12 @@ namespace Pririra.Calculation.ETA.Test
             slab.cu = 20;
 
             ILatticeGirderModel latticeGirder_Model = new LatticeGirderModel();
-            latticeGirder_Model.Direction = ELatticeGirderDirection.POSITIVE;
+            latticeGirder_Model.Direction = ELatticeGirderDirection.Horizontal;
             latticeGirder_Model.JointParallelToFDB = false;
             latticeGirder_Model.JointPerpendicularToFDB = false;
             latticeGirder_Model.DistanceBesideColumn = 40;
             latticeGirder_Model.DistanceToFaceOfColumn = 0;
-            latticeGirder_Model.DirectionOfLoad = EDirectionOfLoad.TopToBottom;
+            latticeGirder_Model.DirectionOfLoad = EDirectionOfLoad.Compression;
 
             ILatticeGirderArrangementStrategyModel latticeGirder_ModelStrategy = new LatticeGirderArrangementStrategyModel();
 

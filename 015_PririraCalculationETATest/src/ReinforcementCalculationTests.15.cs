@@ -13,8 +13,7 @@ namespace Pririra.Calculation.ETA.Test
     /// pairs about x = 0, runs ReinforcementCalculation and checks four ring values to 0.0001. It
     /// then writes one SVG per ring.
     /// </summary>
-    [TestClass]
-    public class ReinforcementCalculationTests
+    public partial class ReinforcementCalculationTests
     {
         /// <summary>
         /// This is the reference case with a square column, 250 x 250. The two non-square tests
@@ -35,16 +34,16 @@ namespace Pririra.Calculation.ETA.Test
             cg.b1 = 250;
             cg.c = 0.0;
             cg.e = 0.0;
-            cg.PositionOfEdge = EPositionOfEdge.exact_edge;
+            cg.PositionOfEdge = EPositionOfEdge.None;
             ISlabGeometryModel sg = new SlabGeometryModel();
             sg.h = 250; sg.d = 200.0; sg.co = 20.0; sg.cu = 20.0;
             ILatticeGirderModel lg = new LatticeGirderModel();
-            lg.Direction = ELatticeGirderDirection.unknown;
+            lg.Direction = ELatticeGirderDirection.Horizontal;
             lg.JointParallelToFDB = false;
             lg.JointPerpendicularToFDB = false;
             lg.DistanceBesideColumn = 40;
             lg.DistanceToFaceOfColumn = 0;
-            lg.DirectionOfLoad = EDirectionOfLoad.parallel_to_FDB;
+            lg.DirectionOfLoad = EDirectionOfLoad.Compression;
             ILatticeGirderArrangementStrategyModel ls = new LatticeGirderArrangementStrategyModel();
             ls.Column = cg;
             ls.Slab = sg;
@@ -140,16 +139,16 @@ namespace Pririra.Calculation.ETA.Test
             cg.b1 = 250;
             cg.c = 0.0;
             cg.e = 0.0;
-            cg.PositionOfEdge = EPositionOfEdge.exact_edge;
+            cg.PositionOfEdge = EPositionOfEdge.None;
             ISlabGeometryModel sg = new SlabGeometryModel();
             sg.h = 250; sg.d = 200.0; sg.co = 20.0; sg.cu = 20.0;
             ILatticeGirderModel lg = new LatticeGirderModel();
-            lg.Direction = ELatticeGirderDirection.unknown;
+            lg.Direction = ELatticeGirderDirection.Horizontal;
             lg.JointParallelToFDB = false;
             lg.JointPerpendicularToFDB = false;
             lg.DistanceBesideColumn = 40;
             lg.DistanceToFaceOfColumn = 0;
-            lg.DirectionOfLoad = EDirectionOfLoad.parallel_to_FDB;
+            lg.DirectionOfLoad = EDirectionOfLoad.Compression;
             ILatticeGirderArrangementStrategyModel ls = new LatticeGirderArrangementStrategyModel();
             ls.Column = cg;
             ls.Slab = sg;
@@ -226,18 +225,18 @@ namespace Pririra.Calculation.ETA.Test
             cg.b1 = 500;
             cg.c = 0.0;
             cg.e = 0.0;
-            cg.PositionOfEdge = EPositionOfEdge.exact_edge;
+            cg.PositionOfEdge = EPositionOfEdge.None;
             ISlabGeometryModel sg = new SlabGeometryModel();
             sg.h = 250; sg.d = 200.0; sg.co = 20.0; sg.cu = 20.0;
             ILatticeGirderModel lg = new LatticeGirderModel();
             // Direction is set to perpendicular here, unlike the other tests. This model reaches
             // only the SVG output, not the calculation.
-            lg.Direction = ELatticeGirderDirection.perpendicular_to_FDB;
+            lg.Direction = ELatticeGirderDirection.Vertical;
             lg.JointParallelToFDB = false;
             lg.JointPerpendicularToFDB = false;
             lg.DistanceBesideColumn = 40;
             lg.DistanceToFaceOfColumn = 0;
-            lg.DirectionOfLoad = EDirectionOfLoad.parallel_to_FDB;
+            lg.DirectionOfLoad = EDirectionOfLoad.Compression;
             ILatticeGirderArrangementStrategyModel ls = new LatticeGirderArrangementStrategyModel();
             ls.Column = cg;
             ls.Slab = sg;

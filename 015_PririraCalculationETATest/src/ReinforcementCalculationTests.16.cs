@@ -25,7 +25,7 @@ namespace Pririra.Calculation.ETA.Test
             // 0 / 2 is integer division and gives 0, so c has the same value as in the B>A test.
             column.c = 0 / 2;
             column.e = 0;
-            column.PositionOfEdge = EPositionOfEdge.EdgeColumnInterior;
+            column.PositionOfEdge = EPositionOfEdge.None;
 
             var slab = new SlabGeometryModel();
             slab.h = 250;
@@ -34,12 +34,12 @@ namespace Pririra.Calculation.ETA.Test
             slab.cu = 20;
 
             var latticeGirder = new LatticeGirderModel();
-            latticeGirder.Direction = ELatticeGirderDirection.ColumnStrip; //spalte und Feld
+            latticeGirder.Direction = ELatticeGirderDirection.Horizontal; //spalte und Feld
             latticeGirder.JointParallelToFDB = false; //länge der Gitterträger wird anders berechnet...
             latticeGirder.JointPerpendicularToFDB = false;
             latticeGirder.DistanceBesideColumn = 40;
             latticeGirder.DistanceToFaceOfColumn = 0; 
-            latticeGirder.DirectionOfLoad = EDirectionOfLoad.PosZ;
+            latticeGirder.DirectionOfLoad = EDirectionOfLoad.Compression;
 
             var arrangementModel = new LatticeGirderArrangementStrategyModel();
             arrangementModel.Column = column;
@@ -159,7 +159,7 @@ namespace Pririra.Calculation.ETA.Test
             column.b1 = 500;
             column.c = 0;
             column.e = 0;
-            column.PositionOfEdge = EPositionOfEdge.EdgeColumnInterior;
+            column.PositionOfEdge = EPositionOfEdge.None;
 
             var slab = new SlabGeometryModel();
             slab.h = 250;
@@ -170,12 +170,12 @@ namespace Pririra.Calculation.ETA.Test
             var latticeGirder = new LatticeGirderModel();
             // Field is used here where the A>B test uses ColumnStrip. The girder coordinates are
             // still entered the same way and are then rotated.
-            latticeGirder.Direction = ELatticeGirderDirection.Field; //spalte und Feld
+            latticeGirder.Direction = ELatticeGirderDirection.Vertical; //spalte und Feld
             latticeGirder.JointParallelToFDB = false; //länge der Gitterträger wird anders berechnet...
             latticeGirder.JointPerpendicularToFDB = false;
             latticeGirder.DistanceBesideColumn = 40;
             latticeGirder.DistanceToFaceOfColumn = 0;
-            latticeGirder.DirectionOfLoad = EDirectionOfLoad.PosZ;
+            latticeGirder.DirectionOfLoad = EDirectionOfLoad.Compression;
 
             var arrangementModel = new LatticeGirderArrangementStrategyModel();
             arrangementModel.Column = column;

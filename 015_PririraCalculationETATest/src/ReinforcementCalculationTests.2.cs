@@ -33,7 +33,7 @@ namespace Pririra.Calculation.ETA.Test
             // The first edge position checked. The three later positions must give exactly the
             // same ring values, so in this geometry case the result does not depend on which
             // corner or side is the edge.
-            fdb.PositionOfEdge = EPositionOfEdge.LowerMiddle;
+            fdb.PositionOfEdge = EPositionOfEdge.Bottom | EPositionOfEdge.Right;
 
             // The ring widths are listed from the column outward. Their sum, 225 + 150 + 150 + 35
             // = 560, is asserted first, so a mistyped width fails here rather than in the area
@@ -93,7 +93,7 @@ namespace Pririra.Calculation.ETA.Test
 
             // Changing only PositionOfEdge and calling AsProv again relies on AsProv recomputing
             // from the current properties, not from an earlier result.
-            fdb.PositionOfEdge = EPositionOfEdge.LowerLeft;
+            fdb.PositionOfEdge = EPositionOfEdge.Bottom | EPositionOfEdge.Left;
             prov = fdb.AsProv();
             Assert.AreEqual(4, prov.Count);
             Assert.AreEqual(1361.73589280384, prov[0], 0.0001);
@@ -101,14 +101,14 @@ namespace Pririra.Calculation.ETA.Test
             Assert.AreEqual(1109.16438323879, prov[2], 0.0001);
             Assert.AreEqual(378.857264347569, prov[3], 0.0001);
 
-            fdb.PositionOfEdge = EPositionOfEdge.UpperRight;
+            fdb.PositionOfEdge = EPositionOfEdge.Top | EPositionOfEdge.Right;
             prov = fdb.AsProv();
             Assert.AreEqual(1361.73589280384, prov[0], 0.0001);
             Assert.AreEqual(1109.16438323879, prov[1], 0.0001);
             Assert.AreEqual(1109.16438323879, prov[2], 0.0001);
             Assert.AreEqual(378.857264347569, prov[3], 0.0001);
 
-            fdb.PositionOfEdge = EPositionOfEdge.UpperLeft;
+            fdb.PositionOfEdge = EPositionOfEdge.Top | EPositionOfEdge.Left;
             prov = fdb.AsProv();
             Assert.AreEqual(4, prov.Count);
             Assert.AreEqual(1361.73589280384, prov[0], 0.0001);
@@ -249,7 +249,7 @@ namespace Pririra.Calculation.ETA.Test
             // case 5 for every ring.
             fdb.e = 500;
 
-            fdb.PositionOfEdge = EPositionOfEdge.LowerRight;
+            fdb.PositionOfEdge = EPositionOfEdge.Bottom;
 
             var rings = new List<double> { 225, 150, 150, 35 };
             Assert.AreEqual(560, rings.Sum(), 0.0001);
@@ -300,7 +300,7 @@ namespace Pririra.Calculation.ETA.Test
 
             // UpperMiddle must give the same values as LowerRight, so in case 6 the result is
             // independent of these two edge positions.
-            fdb.PositionOfEdge = EPositionOfEdge.UpperMiddle;
+            fdb.PositionOfEdge = EPositionOfEdge.Top;
             prov = fdb.AsProv();
             Assert.AreEqual(4, prov.Count);
             Assert.AreEqual(1839.47150213002, prov[0], 0.0001);

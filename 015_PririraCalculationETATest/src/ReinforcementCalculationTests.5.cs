@@ -11,8 +11,7 @@ namespace Pririra.Calculation.ETA.Test
     /// Tests private placement methods through PrivateObject by name. A renamed method or changed
     /// parameter list fails only at run time, not at compile time.
     /// </summary>
-    [TestClass]
-    public class ReinforcementCalculationTests
+    public partial class ReinforcementCalculationTests
     {
         /// <summary>
         /// Dans cette unit test, on cherche à vérifier la section rectangulaire 
@@ -41,7 +40,7 @@ namespace Pririra.Calculation.ETA.Test
             // right corner. For Up with a = 500, b = 300, t = 100 and s = 200, that gives p1
             // (-250, 250) and p2 (250, 450). The strip starts t beyond the face and is s deep.
             ReinforcementCalculationPrivate.Invoke("AddRectangleSection", ringSections,
-                 t, s, EPositionOfEdge.Up);
+                 t, s, EPositionOfEdge.Top);
             var rectSection = ringSections[0] as RectangleSection;
 
             Assert.AreEqual(-calculation.a / 2, rectSection.p1.X, 0.0001);
@@ -51,7 +50,7 @@ namespace Pririra.Calculation.ETA.Test
 
             ringSections.Clear();
             ReinforcementCalculationPrivate.Invoke("AddRectangleSection", ringSections,
-                 t, s, EPositionOfEdge.Down);
+                 t, s, EPositionOfEdge.Bottom);
             rectSection = ringSections[0] as RectangleSection;
             Assert.AreEqual(-calculation.a / 2, rectSection.p1.X, 0.0001);
             Assert.AreEqual(-calculation.b / 2 - t - s, rectSection.p1.Y, 0.0001);
@@ -105,7 +104,7 @@ namespace Pririra.Calculation.ETA.Test
             double height = 100;
             double width = 200;
             ReinforcementCalculationPrivate.Invoke("AddRectangleSection", ringSections,
-                 height, width, EPositionOfEdge.Up);
+                 height, width, EPositionOfEdge.Top);
 
             // Exactly two pieces are expected per face, with the piece on the negative side of the
             // axis first and the positive side second.
@@ -124,7 +123,7 @@ namespace Pririra.Calculation.ETA.Test
 
             ringSections.Clear();
             ReinforcementCalculationPrivate.Invoke("AddRectangleSection", ringSections,
-                 height, width, EPositionOfEdge.Down);
+                 height, width, EPositionOfEdge.Bottom);
 
             Assert.AreEqual(2, ringSections.Count);
             rectSection = ringSections[0] as RectangleSection;
@@ -184,13 +183,13 @@ namespace Pririra.Calculation.ETA.Test
             // Corners are passed as combined flags, so EPositionOfEdge values must be distinct
             // bits. These checks fail if two members share a bit or if a combination compares
             // equal to another corner.
-            EPositionOfEdge nn = EPositionOfEdge.Up | EPositionOfEdge.Left;
-            Assert.IsTrue((nn & EPositionOfEdge.Up) != 0);
+            EPositionOfEdge nn = EPositionOfEdge.Top | EPositionOfEdge.Left;
+            Assert.IsTrue((nn & EPositionOfEdge.Top) != 0);
             Assert.IsTrue((nn & EPositionOfEdge.Left) != 0);
             Assert.IsFalse((nn & EPositionOfEdge.Right) != 0);
-            Assert.IsFalse((nn & EPositionOfEdge.Down) != 0);
-            Assert.IsTrue(nn == (EPositionOfEdge.Up | EPositionOfEdge.Left));
-            Assert.IsFalse(nn == (EPositionOfEdge.Up | EPositionOfEdge.Right));
+            Assert.IsFalse((nn & EPositionOfEdge.Bottom) != 0);
+            Assert.IsTrue(nn == (EPositionOfEdge.Top | EPositionOfEdge.Left));
+            Assert.IsFalse(nn == (EPositionOfEdge.Top | EPositionOfEdge.Right));
 
             var calculation = new ReinforcementCalculation();
             calculation.GeoCase = 1;
@@ -210,7 +209,7 @@ namespace Pririra.Calculation.ETA.Test
             // along the two bounding directions. v2E is always v1E turned 90 degrees
             // counterclockwise about M, for example +X then +Y at Up | Right.
             ReinforcementCalculationPrivate.Invoke("AddCircularRingSection", ringSections,
-                 t, s, EPositionOfEdge.Up | EPositionOfEdge.Right);
+                 t, s, EPositionOfEdge.Top | EPositionOfEdge.Right);
             var circSection = ringSections[0] as CircularSection;
             // These circular checks use exact equality without a tolerance. They hold only because
             // the inputs give values that are exact in double arithmetic.
@@ -225,7 +224,7 @@ namespace Pririra.Calculation.ETA.Test
 
             ringSections.Clear();
             ReinforcementCalculationPrivate.Invoke("AddCircularRingSection", ringSections,
-                 t, s, EPositionOfEdge.Down | EPositionOfEdge.Right);
+                 t, s, EPositionOfEdge.Bottom | EPositionOfEdge.Right);
             circSection = ringSections[0] as CircularSection;
             Assert.AreEqual(calculation.a / 2, circSection.M.X);
             Assert.AreEqual(-calculation.b / 2, circSection.M.Y);
@@ -238,7 +237,7 @@ namespace Pririra.Calculation.ETA.Test
 
             ringSections.Clear();
             ReinforcementCalculationPrivate.Invoke("AddCircularRingSection", ringSections,
-                 t, s, EPositionOfEdge.Down | EPositionOfEdge.Left);
+                 t, s, EPositionOfEdge.Bottom | EPositionOfEdge.Left);
             circSection = ringSections[0] as CircularSection;
             Assert.AreEqual(-calculation.a / 2, circSection.M.X);
             Assert.AreEqual(-calculation.b / 2, circSection.M.Y);
@@ -251,7 +250,7 @@ namespace Pririra.Calculation.ETA.Test
 
             ringSections.Clear();
             ReinforcementCalculationPrivate.Invoke("AddCircularRingSection", ringSections,
-                 t, s, EPositionOfEdge.Up | EPositionOfEdge.Left);
+                 t, s, EPositionOfEdge.Top | EPositionOfEdge.Left);
             circSection = ringSections[0] as CircularSection;
             Assert.AreEqual(-calculation.a / 2, circSection.M.X);
             Assert.AreEqual(calculation.b / 2, circSection.M.Y);

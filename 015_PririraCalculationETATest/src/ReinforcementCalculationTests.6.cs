@@ -249,7 +249,7 @@ namespace Pririra.Calculation.ETA.Test
 
             var privateCalc = new Microsoft.VisualStudio.TestTools.UnitTesting.PrivateObject(calc);
 
-            calc.PositionOfEdge = Pririra.Contracts.EPositionOfEdge.LeftTop;
+            calc.PositionOfEdge = Pririra.Contracts.EPositionOfEdge.Top | Pririra.Contracts.EPositionOfEdge.Left;
 
             var resultList = privateCalc.Invoke("CreateDeductionsCase4", Array.Empty<object>()) as List<Contracts.ICircularRingSection>;
             // The count is checked before any indexing, so a shorter list fails here rather than
@@ -336,7 +336,7 @@ namespace Pririra.Calculation.ETA.Test
 
             // This test uses the same values as LeftTop, so only PositionOfEdge drives the
             // differences in the expected geometry.
-            calc.PositionOfEdge = Pririra.Contracts.EPositionOfEdge.LeftBottom;
+            calc.PositionOfEdge = Pririra.Contracts.EPositionOfEdge.Bottom | Pririra.Contracts.EPositionOfEdge.Left;
 
             var resultList = privateCalc.Invoke("CreateDeductionsCase4", Array.Empty<object>()) as List<Contracts.ICircularRingSection>;
             Assert.AreEqual(5, resultList.Count);

@@ -9,8 +9,7 @@ using ProFi.Contracts;
 
 namespace Pririra.Calculation.ETA.Test
 {
-    [TestClass]
-    public class ReinforcementCalculationTests
+    public partial class ReinforcementCalculationTests
     {
         [TestMethod]
         [TestCategory("FDB II")]
@@ -26,7 +25,7 @@ namespace Pririra.Calculation.ETA.Test
             // PrivateObject calls the private method by its name as a string. A rename in
             // ReinforcementCalculation compiles fine but fails only when the test runs.
             var accesor = new Microsoft.VisualStudio.TestTools.UnitTesting.PrivateObject(cal);
-            cal.PositionOfEdge = EPositionOfEdge.RightTop;
+            cal.PositionOfEdge = EPositionOfEdge.Top | EPositionOfEdge.Right;
             var sections = accesor.Invoke("CreateDeductionsCase4") as List<ICircularRingSection>;
             // At a corner edge position there are five deductions, in this order: the strip beyond
             // the top or bottom edge (width e), the segment at its free corner, the strip beyond
@@ -102,7 +101,7 @@ namespace Pririra.Calculation.ETA.Test
             cal.CircularRingWidths = new List<double> { 300, 200, 200, 200, 200, 200, 100 };
 
             var accesor = new Microsoft.VisualStudio.TestTools.UnitTesting.PrivateObject(cal);
-            cal.PositionOfEdge = EPositionOfEdge.RightBottom;
+            cal.PositionOfEdge = EPositionOfEdge.Bottom | EPositionOfEdge.Right;
             var sections = accesor.Invoke("CreateDeductionsCase4") as List<ICircularRingSection>;
             Assert.AreEqual(5, sections.Count);
 
@@ -201,19 +200,19 @@ namespace Pririra.Calculation.ETA.Test
             Assert.IsNull(result);
 
             cal.c = 100; cal.GeoCase = 4;
-            cal.PositionOfEdge = EPositionOfEdge.LeftTop;
+            cal.PositionOfEdge = EPositionOfEdge.Top | EPositionOfEdge.Left;
             result = accesor.Invoke("CreateDeductions") as List<ICircularRingSection>;
             Assert.AreEqual(5, result.Count);
 
-            cal.PositionOfEdge = EPositionOfEdge.RightTop;
+            cal.PositionOfEdge = EPositionOfEdge.Top | EPositionOfEdge.Right;
             result = accesor.Invoke("CreateDeductions") as List<ICircularRingSection>;
             Assert.AreEqual(5, result.Count);
 
-            cal.PositionOfEdge = EPositionOfEdge.LeftBottom;
+            cal.PositionOfEdge = EPositionOfEdge.Bottom | EPositionOfEdge.Left;
             result = accesor.Invoke("CreateDeductions") as List<ICircularRingSection>;
             Assert.AreEqual(5, result.Count);
 
-            cal.PositionOfEdge = EPositionOfEdge.RightBottom;
+            cal.PositionOfEdge = EPositionOfEdge.Bottom | EPositionOfEdge.Right;
             result = accesor.Invoke("CreateDeductions") as List<ICircularRingSection>;
             Assert.AreEqual(5, result.Count);
 
@@ -235,11 +234,11 @@ namespace Pririra.Calculation.ETA.Test
             ISlabGeometryModel slab = new SlabGeometryModel();
             slab.h = 250; slab.d = 200; slab.co = 20; slab.cu = 20;
             ILatticeGirderModel latticeGirder = new LatticeGirderModel();
-            latticeGirder.Direction = ELatticeGirderDirection.X;
+            latticeGirder.Direction = ELatticeGirderDirection.Horizontal;
             latticeGirder.JointParallelToFDB = false; latticeGirder.JointPerpendicularToFDB = false;
             latticeGirder.DistanceBesideColumn = 40;
             latticeGirder.DistanceToFaceOfColumn = 0;
-            latticeGirder.DirectionOfLoad = EDirectionOfLoad.Up;
+            latticeGirder.DirectionOfLoad = EDirectionOfLoad.Tension;
 
             ILatticeGirderArrangementStrategyModel planing = new LatticeGirderArrangementStrategyModel();
             planing.Column = column;

@@ -15,8 +15,7 @@ namespace Pririra.Calculation.ETA.Test
 	/// lattice-girder layout, and checks the provided area per ring against reference values within
 	/// 0.0001.
 	/// </summary>
-	[TestClass]
-	public class ReinforcementCalculationTests
+	public partial class ReinforcementCalculationTests
 	{
 		/// <summary>
 		/// Edge column with the slab edge above the column. The expected values are the same as in
@@ -33,19 +32,19 @@ namespace Pririra.Calculation.ETA.Test
 			c.b1 = 250;
 			c.c = 0;
 			c.e = 300;
-			c.PositionOfEdge = Pririra.Contracts.EPositionOfEdge.Upper; // Position der FDB inkl. Rand beliebig!
+			c.PositionOfEdge = Pririra.Contracts.EPositionOfEdge.Top; // Position der FDB inkl. Rand beliebig!
 			var m = new SlabGeometryModel();
 			m.h = 250;
 			m.d = 200;
 			m.co = 20;
 			m.cu = 20;
 			var g = new LatticeGirderModel();
-			g.Direction = ProFi.Contracts.ELatticeGirderDirection.Column;
+			g.Direction = ProFi.Contracts.ELatticeGirderDirection.Horizontal;
 			g.JointParallelToFDB = false;
 			g.JointPerpendicularToFDB = false;
 			g.DistanceBesideColumn = 40;
 			g.DistanceToFaceOfColumn = 0;
-			g.DirectionOfLoad = ProFi.Contracts.EDirectionOfLoad.DownWards;
+			g.DirectionOfLoad = ProFi.Contracts.EDirectionOfLoad.Compression;
 			// Only ls_req from this model reaches the calculation path, and only through the SVG
 			// call. The other fields set on it do not feed into AsProv here.
 			var f = new LatticeGirderArrangementStrategyModel();
@@ -155,19 +154,19 @@ namespace Pririra.Calculation.ETA.Test
 			c.b1 = 250;
 			c.c = 0;
 			c.e = 300;
-			c.PositionOfEdge = Pririra.Contracts.EPositionOfEdge.Lower; // Position der FDB inkl. Rand beliebig!
+			c.PositionOfEdge = Pririra.Contracts.EPositionOfEdge.Bottom; // Position der FDB inkl. Rand beliebig!
 			var m = new SlabGeometryModel();
 			m.h = 250;
 			m.d = 200;
 			m.co = 20;
 			m.cu = 20;
 			var g = new LatticeGirderModel();
-			g.Direction = ProFi.Contracts.ELatticeGirderDirection.Column;
+			g.Direction = ProFi.Contracts.ELatticeGirderDirection.Horizontal;
 			g.JointParallelToFDB = false;
 			g.JointPerpendicularToFDB = false;
 			g.DistanceBesideColumn = 40;
 			g.DistanceToFaceOfColumn = 0;
-			g.DirectionOfLoad = ProFi.Contracts.EDirectionOfLoad.DownWards;
+			g.DirectionOfLoad = ProFi.Contracts.EDirectionOfLoad.Compression;
 			var f = new LatticeGirderArrangementStrategyModel();
 			f.Column = c;
 			f.Slab = m;
@@ -261,12 +260,12 @@ namespace Pririra.Calculation.ETA.Test
 			m.co = 20;
 			m.cu = 20;
 			var g = new LatticeGirderModel();
-			g.Direction = ProFi.Contracts.ELatticeGirderDirection.Slab;
+			g.Direction = ProFi.Contracts.ELatticeGirderDirection.Vertical;
 			g.JointParallelToFDB = false;
 			g.JointPerpendicularToFDB = false;
 			g.DistanceBesideColumn = 40;
 			g.DistanceToFaceOfColumn = 0;
-			g.DirectionOfLoad = ProFi.Contracts.EDirectionOfLoad.DownWards;
+			g.DirectionOfLoad = ProFi.Contracts.EDirectionOfLoad.Compression;
 			var f = new LatticeGirderArrangementStrategyModel();
 			f.Column = c;
 			f.Slab = m;

@@ -13,8 +13,7 @@ using SellaVia.Math;
 
 namespace Pririra.Calculation.ETA.Test
 {
-    [TestClass]
-    public class ReinforcementCalculationTests
+    public partial class ReinforcementCalculationTests
     {
         #region FDB II
 
@@ -42,12 +41,12 @@ namespace Pririra.Calculation.ETA.Test
 
             ILatticeGirderModel latticeGirderModel = new LatticeGirderModel();
 
-            latticeGirderModel.Direction = ELatticeGirderDirection.Tangential;
+            latticeGirderModel.Direction = ELatticeGirderDirection.Horizontal;
             latticeGirderModel.JointParallelToFDB = false;      // Fuss in paralleler Richtung am FDB
             latticeGirderModel.JointPerpendicularToFDB = false; // Fuss in senkrechter Richtung am FDB
             latticeGirderModel.DistanceBesideColumn = 40;       // Fachwerkträgerfuss neben Stütze
             latticeGirderModel.DistanceToFaceOfColumn = 0;      // Fachwerkträgerfuss von der Stützenkante weg
-            latticeGirderModel.DirectionOfLoad = EDirectionOfLoad.Negative;
+            latticeGirderModel.DirectionOfLoad = EDirectionOfLoad.Tension;
 
             ILatticeGirderArrangementStrategyModel latticeGirderArrangementStrategyModel = new LatticeGirderArrangementStrategyModel();
             latticeGirderArrangementStrategyModel.Column = column;
@@ -174,7 +173,7 @@ namespace Pririra.Calculation.ETA.Test
             column.b1 = 250;
             column.c = 500;
             column.e = 300;
-            column.PositionOfEdge = EPositionOfEdge.LeftTop;
+            column.PositionOfEdge = EPositionOfEdge.Top | EPositionOfEdge.Left;
 
             ISlabGeometryModel slab = new SlabGeometryModel();
             slab.h = 250;
@@ -184,12 +183,12 @@ namespace Pririra.Calculation.ETA.Test
 
             ILatticeGirderModel latticeGirderModel = new LatticeGirderModel();
 
-            latticeGirderModel.Direction = ELatticeGirderDirection.Perpendicular;
+            latticeGirderModel.Direction = ELatticeGirderDirection.Vertical;
             latticeGirderModel.JointParallelToFDB = false;      // Fuss in paralleler Richtung am FDB
             latticeGirderModel.JointPerpendicularToFDB = false; // Fuss in senkrechter Richtung am FDB
             latticeGirderModel.DistanceBesideColumn = 40;       // Fachwerkträgerfuss neben Stütze
             latticeGirderModel.DistanceToFaceOfColumn = 0;      // Fachwerkträgerfuss von der Stützenkante weg
-            latticeGirderModel.DirectionOfLoad = EDirectionOfLoad.Negative;
+            latticeGirderModel.DirectionOfLoad = EDirectionOfLoad.Tension;
 
             ILatticeGirderArrangementStrategyModel latticeGirderArrangementStrategyModel = new LatticeGirderArrangementStrategyModel();
             latticeGirderArrangementStrategyModel.Column = column;
@@ -285,7 +284,7 @@ namespace Pririra.Calculation.ETA.Test
             column.b1 = 250;
             column.c = 500;
             column.e = 300;
-            column.PositionOfEdge = EPositionOfEdge.RightTop;
+            column.PositionOfEdge = EPositionOfEdge.Top | EPositionOfEdge.Right;
 
             ISlabGeometryModel slab = new SlabGeometryModel();
             slab.h = 250;
@@ -295,12 +294,12 @@ namespace Pririra.Calculation.ETA.Test
 
             ILatticeGirderModel latticeGirderModel = new LatticeGirderModel();
 
-            latticeGirderModel.Direction = ELatticeGirderDirection.Perpendicular;
+            latticeGirderModel.Direction = ELatticeGirderDirection.Vertical;
             latticeGirderModel.JointParallelToFDB = false;      // Fuss in paralleler Richtung am FDB
             latticeGirderModel.JointPerpendicularToFDB = false; // Fuss in senkrechter Richtung am FDB
             latticeGirderModel.DistanceBesideColumn = 40;       // Fachwerkträgerfuss neben Stütze
             latticeGirderModel.DistanceToFaceOfColumn = 0;      // Fachwerkträgerfuss von der Stützenkante weg
-            latticeGirderModel.DirectionOfLoad = EDirectionOfLoad.Negative;
+            latticeGirderModel.DirectionOfLoad = EDirectionOfLoad.Tension;
 
             ILatticeGirderArrangementStrategyModel latticeGirderArrangementStrategyModel = new LatticeGirderArrangementStrategyModel();
             latticeGirderArrangementStrategyModel.Column = column;

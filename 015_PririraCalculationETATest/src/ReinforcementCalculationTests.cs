@@ -29,7 +29,7 @@ namespace Pririra.Calculation.ETA.Test
             calculation.b1 = calculation.b;
             calculation.c = 0;
             calculation.e = 0;
-            calculation.PositionOfEdge = Pririra.Contracts.EPositionOfEdge.leftTop;
+            calculation.PositionOfEdge = Pririra.Contracts.EPositionOfEdge.Top | Pririra.Contracts.EPositionOfEdge.Left;
             List<double> circularRingWidths = new List<double>();
             // The ring widths are widths of successive bands, not radii. Their running totals 225,
             // 375, 525 and 560 are the outer offsets of each ring from the column face.
@@ -140,7 +140,7 @@ namespace Pririra.Calculation.ETA.Test
             calculation.b1 = calculation.b;
             calculation.c = 0;
             calculation.e = 500;
-            calculation.PositionOfEdge = Pririra.Contracts.EPositionOfEdge.botRight;
+            calculation.PositionOfEdge = Pririra.Contracts.EPositionOfEdge.Bottom;
             List<double> circularRingWidths = new List<double>();
             circularRingWidths.Add(225);
             circularRingWidths.Add(150);
@@ -184,7 +184,7 @@ namespace Pririra.Calculation.ETA.Test
             // The same instance is reused with only the edge side changed. AsProv must give the
             // same result on a second call, and the mirrored edge position must give identical
             // areas because the girder layout is symmetric about x = 0.
-            calculation.PositionOfEdge = Pririra.Contracts.EPositionOfEdge.botLeft;
+            calculation.PositionOfEdge = Pririra.Contracts.EPositionOfEdge.Bottom;
             var asProvs2 = calculation.AsProv();
             Assert.AreEqual(4, asProvs2.Count);
             Assert.AreEqual(1965.75725691254, asProvs2[0], 0.0001);
@@ -208,7 +208,7 @@ namespace Pririra.Calculation.ETA.Test
             calculation.b1 = calculation.b;
             calculation.c = 500;
             calculation.e = 0;
-            calculation.PositionOfEdge = Pririra.Contracts.EPositionOfEdge.rightTop;
+            calculation.PositionOfEdge = Pririra.Contracts.EPositionOfEdge.Right;
             List<double> circularRingWidths = new List<double>();
             circularRingWidths.Add(225);
             circularRingWidths.Add(150);
@@ -249,7 +249,7 @@ namespace Pririra.Calculation.ETA.Test
 
             // This flips the edge from top to bottom on the same instance. The expected values are
             // unchanged because the girders are mirrored about y = 0.
-            calculation.PositionOfEdge = Pririra.Contracts.EPositionOfEdge.rightBot;
+            calculation.PositionOfEdge = Pririra.Contracts.EPositionOfEdge.Right;
             var asProvs2 = calculation.AsProv();
             Assert.AreEqual(4, asProvs2.Count);
             Assert.AreEqual(2119.45042149898, asProvs2[0], 0.0001);

@@ -67,32 +67,32 @@ namespace Pririra.Calculation.ETA.Test
         {
             // These comparisons have no tolerance, so the factory must return exactly these double
             // literals. A computed value that differs in the last bit fails.
-            Assert.AreEqual(0.5, ValueFactoty.c(ESurfaceRoughness.hdz));
-            Assert.AreEqual(0.4, ValueFactoty.c(ESurfaceRoughness.@as));
-            Assert.AreEqual(0.2, ValueFactoty.c(ESurfaceRoughness.s));
+            Assert.AreEqual(0.5, ValueFactoty.c(ESurfaceRoughness.indented));
+            Assert.AreEqual(0.4, ValueFactoty.c(ESurfaceRoughness.rough));
+            Assert.AreEqual(0.2, ValueFactoty.c(ESurfaceRoughness.smooth));
             // ESurfaceRoughness.m gives zero for c here and for nue below. Only mue stays above
             // zero for every roughness.
-            Assert.AreEqual(0.0, ValueFactoty.c(ESurfaceRoughness.m));
+            Assert.AreEqual(0.0, ValueFactoty.c(ESurfaceRoughness.verySmooth));
         }
 
         [TestMethod, TestCategory("FDB II")]
         public void mueTest()
         {
             // The values fall from hdz to m in the same order in c, mue and nue.
-            Assert.AreEqual(0.9, ValueFactoty.mue(ESurfaceRoughness.hdz));
-            Assert.AreEqual(0.7, ValueFactoty.mue(ESurfaceRoughness.@as));
-            Assert.AreEqual(0.6, ValueFactoty.mue(ESurfaceRoughness.s));
-            Assert.AreEqual(0.5, ValueFactoty.mue(ESurfaceRoughness.m));
+            Assert.AreEqual(0.9, ValueFactoty.mue(ESurfaceRoughness.indented));
+            Assert.AreEqual(0.7, ValueFactoty.mue(ESurfaceRoughness.rough));
+            Assert.AreEqual(0.6, ValueFactoty.mue(ESurfaceRoughness.smooth));
+            Assert.AreEqual(0.5, ValueFactoty.mue(ESurfaceRoughness.verySmooth));
         }
 
 
         [TestMethod, TestCategory("FDB II")]
         public void nueTest()
         {
-            Assert.AreEqual(0.75, ValueFactoty.nue(ESurfaceRoughness.hdz));
-            Assert.AreEqual(0.5, ValueFactoty.nue(ESurfaceRoughness.@as));
-            Assert.AreEqual(0.2, ValueFactoty.nue(ESurfaceRoughness.s));
-            Assert.AreEqual(0.0, ValueFactoty.nue(ESurfaceRoughness.m));
+            Assert.AreEqual(0.75, ValueFactoty.nue(ESurfaceRoughness.indented));
+            Assert.AreEqual(0.5, ValueFactoty.nue(ESurfaceRoughness.rough));
+            Assert.AreEqual(0.2, ValueFactoty.nue(ESurfaceRoughness.smooth));
+            Assert.AreEqual(0.0, ValueFactoty.nue(ESurfaceRoughness.verySmooth));
         }
     }
 }

@@ -79,7 +79,7 @@ namespace Pririra.Calculation.ETA.Test
             cG2.e = 400; //mm
             cG2.co = 25.0; //mm
             cG2.cu = 25.0; //mm
-            cG2.PositionOfEdge = EPositionOfEdge.Right;
+            cG2.PositionOfEdge = EPositionOfEdge.Top;
             cG2.Beta = 40;  //°
 
             // --- Material/Design
@@ -118,7 +118,7 @@ namespace Pririra.Calculation.ETA.Test
             cG3.c = 400; //mm
             cG3.co = 25.0; //mm
             cG3.cu = 25.0; //mm
-            cG3.PositionOfEdge = EPositionOfEdge.Bottom;
+            cG3.PositionOfEdge = EPositionOfEdge.Right;
             cG3.Beta = 40;  //°
 
             // --- Material/Design
@@ -157,7 +157,7 @@ namespace Pririra.Calculation.ETA.Test
             cG4.e = 400; //mm
             cG4.co = 25.0; //mm
             cG4.cu = 25.0; //mm
-            cG4.PositionOfEdge = EPositionOfEdge.BottomRight;
+            cG4.PositionOfEdge = EPositionOfEdge.Bottom | EPositionOfEdge.Right;
             cG4.Beta = 50;  //°
 
             // --- Material/Design
@@ -346,7 +346,7 @@ namespace Pririra.Calculation.ETA.Test
             cG8.e = 400; //mm
             cG8.co = 25.0; //mm
             cG8.cu = 25.0; //mm
-            cG8.PositionOfEdge = EPositionOfEdge.Right;
+            cG8.PositionOfEdge = EPositionOfEdge.Top;
             cG8.Beta = 35;  //°
 
             // --- Material/Design

@@ -7,7 +7,7 @@ using System.Text.RegularExpressions;
 using System.Threading;
 using Pririra.Calculation.Contracts;
 using Pririra.Calculation.ETA;
-using HDB.Contracts;
+using ProFi.Contracts;
 using SellaVia.Math;
 using System.Xml.Linq;
 using Pririra.Contracts;
@@ -1738,8 +1738,8 @@ namespace Pririra.GraphicSVG
             // Parallel and perpendicular swap meaning with the girder direction, so an X girder
             // with a parallel joint and a Y girder with a perpendicular joint both get the left
             // and right strips.
-            if ((girder.Direction == ELatticeGirderDirection.X_Axis && girder.JointParallelToFDB) ||
-                (girder.Direction == ELatticeGirderDirection.Y_Axis && girder.JointPerpendicularToFDB))
+            if ((girder.Direction == ELatticeGirderDirection.Horizontal && girder.JointParallelToFDB) ||
+                (girder.Direction == ELatticeGirderDirection.Vertical && girder.JointPerpendicularToFDB))
             {
                 maskToApplyToTheContent = new XElement(aw + "g");
 
@@ -1816,8 +1816,8 @@ namespace Pririra.GraphicSVG
 
             // The same strips turned by 90°, for the top and bottom sides. They share the group
             // with the side strips when both flag combinations apply.
-            if ((girder.Direction == ELatticeGirderDirection.Y_Axis && girder.JointParallelToFDB) ||
-                (girder.Direction == ELatticeGirderDirection.X_Axis && girder.JointPerpendicularToFDB))
+            if ((girder.Direction == ELatticeGirderDirection.Vertical && girder.JointParallelToFDB) ||
+                (girder.Direction == ELatticeGirderDirection.Horizontal && girder.JointPerpendicularToFDB))
             {
                 if (maskToApplyToTheContent == null)
                 {
@@ -2063,31 +2063,31 @@ namespace Pririra.GraphicSVG
             // the column size so the strips start at the centre line.
             if (girder.JointPerpendicularToFDB)
             {
-                if (girder.Direction == ELatticeGirderDirection.X_Axis)
+                if (girder.Direction == ELatticeGirderDirection.Horizontal)
                 {
                     // Alignments other than the two named ones leave the offsets at 0, so the
                     // strips stay centred on the column axis.
                     switch (girder.JointHorizontalAlignment)
                     {
-                        case EJointHorizontalAlignment.DownLeft:
+                        case EJointHorizontalAlignment.Left:
                             offsetX0 = -(width - 40d) / 2;
                             offsetStartY = height / 2;
                             break;
-                        case EJointHorizontalAlignment.TopRight:
+                        case EJointHorizontalAlignment.Right:
                             offsetX0 = (width - 40d) / 2;
                             offsetStartY = height / 2;
                             break;
                     }
                 }
-                if (girder.Direction == ELatticeGirderDirection.Y_Axis)
+                if (girder.Direction == ELatticeGirderDirection.Vertical)
                 {
                     switch (girder.JointVerticalAlignment)
                     {
-                        case EJointVerticalAlignment.DownRight:
+                        case EJointVerticalAlignment.Bottom:
                             offsetY0 = (height - 40d) / 2;
                             offsetStartX = width / 2;
                             break;
-                        case EJointVerticalAlignment.TopLeft:
+                        case EJointVerticalAlignment.Top:
                             offsetY0 = -(height - 40d) / 2;
                             offsetStartX = width / 2;
                             break;
@@ -2099,29 +2099,29 @@ namespace Pririra.GraphicSVG
             // the ones set above for the same offsets.
             if (girder.JointParallelToFDB)
             {
-                if (girder.Direction == ELatticeGirderDirection.Y_Axis)
+                if (girder.Direction == ELatticeGirderDirection.Vertical)
                 {
                     switch (girder.JointHorizontalAlignment)
                     {
-                        case EJointHorizontalAlignment.DownLeft:
+                        case EJointHorizontalAlignment.Left:
                             offsetX0 = -(width - 40d) / 2;
                             offsetStartY = height / 2;
                             break;
-                        case EJointHorizontalAlignment.TopRight:
+                        case EJointHorizontalAlignment.Right:
                             offsetX0 = (width - 40d) / 2;
                             offsetStartY = height / 2;
                             break;
                     }
                 }
-                if (girder.Direction == ELatticeGirderDirection.X_Axis)
+                if (girder.Direction == ELatticeGirderDirection.Horizontal)
                 {
                     switch (girder.JointVerticalAlignment)
                     {
-                        case EJointVerticalAlignment.DownRight:
+                        case EJointVerticalAlignment.Bottom:
                             offsetY0 = (height - 40d) / 2;
                             offsetStartX = width / 2;
                             break;
-                        case EJointVerticalAlignment.TopLeft:
+                        case EJointVerticalAlignment.Top:
                             offsetY0 = -(height - 40d) / 2;
                             offsetStartX = width / 2;
                             break;

@@ -1,15 +1,10 @@
-using Pririra.Calculation.ETA.BondProof;
 using Pririra.Calculation.Contracts;
 using System;
 using Microsoft.VisualStudio.TestTools.UnitTesting;
 using Pririra.Contracts;
 using System.Reflection;
-using Pririra.Calculation.Contracts.CAD;
 using SellaVia.Math;
-using Pririra.Common.Facade;
 using System.Collections.Generic;
-using Pririra.Calculation.ETA.BondProof.Common.Geometry;
-using Pririra.Calculation.ETA.Models.Load;
 
 namespace Pririra.Calculation.ETA.Test.BondProof
 {
@@ -92,7 +87,7 @@ namespace Pririra.Calculation.ETA.Test.BondProof
             girderList.Add(new LatticeGirderFDBII(new Vector2D(20, -670.00001), new Vector2D(1, 0), 400, 210, false));
             girderList.Add(new LatticeGirderFDBII(new Vector2D(-20, -670.00001), new Vector2D(-1, 0), 400, 210, false));
 
-            model.SurfaceRoughness = ESurfaceRoughness.ExtremelySmooth;
+            model.SurfaceRoughness = ESurfaceRoughness.smooth;
 
             // d_crit is set equal to d, so the critical effective depth used by the check is 200.
             ISlabGeometryModel slab = new SlabGeometryModel

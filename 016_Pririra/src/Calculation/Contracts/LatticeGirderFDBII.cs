@@ -14,7 +14,7 @@ namespace Pririra.Calculation.Contracts
         /// <summary>
         /// When no loop value is given, the upper loop of the diagonals defaults to 50.
         /// </summary>
-        public LatticeGirderFDBII(Vector2D basePoint, Vector2D direction, double length, double height, bool isIncludingDiagonals)
+        public LatticeGirderFDBII(Vector2D basePoint, Vector2D direction, double length, double height, bool isIncludingDiagonals = false)
             : base(basePoint, direction, length, height, 50, isIncludingDiagonals)
         {
             LatticeGirderType = ELatticeGirderType.FDB;
