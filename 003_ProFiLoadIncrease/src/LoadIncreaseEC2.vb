@@ -75,7 +75,7 @@ Public Class LoadIncreaseEC2
     Protected WriteOnly Property k_x As Double
         Set(value As Double)
             ' Changes no larger than eps neither update the field nor raise a notification.
-            If Math.Abs(_kx - value) > eps Then
+            If System.Math.Abs(_kx - value) > eps Then
                 _kx = value
                 OnPropertyChanged("kx")
             End If
@@ -84,7 +84,7 @@ Public Class LoadIncreaseEC2
 
     Protected WriteOnly Property k_y As Double
         Set(value As Double)
-            If Math.Abs(_ky - value) > eps Then
+            If System.Math.Abs(_ky - value) > eps Then
                 _ky = value
                 OnPropertyChanged("ky")
             End If
@@ -92,7 +92,7 @@ Public Class LoadIncreaseEC2
     End Property
     Protected WriteOnly Property W1x As Double
         Set(value As Double)
-            If Math.Abs(_W1x - value) > eps Then
+            If System.Math.Abs(_W1x - value) > eps Then
                 _W1x = value
                 OnPropertyChanged("W1x")
             End If
@@ -101,7 +101,7 @@ Public Class LoadIncreaseEC2
 
     Protected WriteOnly Property W1y As Double
         Set(value As Double)
-            If Math.Abs(_W1y - value) > eps Then
+            If System.Math.Abs(_W1y - value) > eps Then
                 _W1y = value
                 OnPropertyChanged("W1y")
             End If
@@ -438,9 +438,9 @@ Public Class LoadIncreaseEC2
         ' eccentricity in mm and by W1 in mm². Multiplied by u1 in mm, the result has no unit.
         ' Example: u1=3862, kx=0.6, MEdx=50, VEd=500, W1x=2.0e6, MEdy=0 gives beta = 1 +
         ' 3862·0.6·100/2.0e6 ≈ 1.116.
-        _beta = 1.0 + _u1 * Math.Sqrt(Pow(_kx * _MEdx * 1000 / _VEd / _W1x, 2.0) + Pow(_ky * _MEdy * 1000 / _VEd / _W1y, 2.0))
+        _beta = 1.0 + _u1 * System.Math.Sqrt(Pow(_kx * _MEdx * 1000 / _VEd / _W1x, 2.0) + Pow(_ky * _MEdy * 1000 / _VEd / _W1y, 2.0))
         ' Beta never goes below 1.1, even when there is no moment.
-        _beta = Math.Max(_beta, 1.1)
+        _beta = System.Math.Max(_beta, 1.1)
         'Beta intern und für die Schnittstelle speichern
         Beta = _beta 'OnPropertyChanged("Beta") wird aufgerufen! 
 
@@ -471,9 +471,9 @@ Public Class LoadIncreaseEC2
         ' the lower bound. The code branches on which argument is larger, whatever the
         ' parameter comment says.
         If c1 > c2 Then
-            Return Math.Min(0.6 + (c1 / c2 - 1.0) * 0.1, 0.8)
+            Return System.Math.Min(0.6 + (c1 / c2 - 1.0) * 0.1, 0.8)
         Else
-            Return Math.Max(0.6 + (c1 / c2 - 1.0) * 0.3, 0.45)
+            Return System.Math.Max(0.6 + (c1 / c2 - 1.0) * 0.3, 0.45)
         End If
 
     End Function

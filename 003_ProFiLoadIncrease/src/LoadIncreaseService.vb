@@ -13,13 +13,13 @@ Imports SellaVia.Common
 Public Class LoadIncreaseService
     Implements ILoadIncreaseService, IView
 
-    Public Event PropertyChanged As PropertyChangedEventHandler Implements IView.PropertyChanged
-    Private m_viewController As IViewController = Nothing
+    Public Event PropertyChanged As PropertyChangedEventHandler
+    Private m_viewController As ProFi.Contracts.IViewController = Nothing
     Protected position As HDBPosition = Nothing
     Private currentLoadIncreaseProvider As LoadIncreaseBase = Nothing
 
 
-    Public ReadOnly Property Name As String Implements IService.Name
+    Public ReadOnly Property Name As String Implements ProFi.Contracts.IService.Name
         Get
             Return Me.GetType.Name
         End Get
@@ -54,13 +54,13 @@ Public Class LoadIncreaseService
     End Property
 
 
-    Private Property ViewController As IViewController
+    Private Property ViewController As ProFi.Contracts.IViewController
         <DebuggerStepThrough()>
         Get
             Return Me.m_viewController
         End Get
 
-        Set(value As IViewController)
+        Set(value As ProFi.Contracts.IViewController)
             ' Detach from the old controller before storing the new one, so this service is
             ' never registered with two controllers.
             If Me.ViewController IsNot Nothing Then
@@ -92,14 +92,14 @@ Public Class LoadIncreaseService
     End Sub
 
     ' Dieser Code wurde von Visual Basic hinzugefügt, um das Dispose-Modell richtig zu implementieren.
-    Public Sub Dispose() Implements IService.Dispose
+    Public Sub Dispose() Implements ProFi.Contracts.IService.Dispose
         ' Ändern Sie diesen Code nicht. Fügen Sie Bereinigungscode in Dispose(ByVal disposing As Boolean) weiter oben ein.
         Dispose(True)
         GC.SuppressFinalize(Me)
     End Sub
 
-    Private Sub OnApplicationServiceLoadFinished(sender As IApplicationService) Implements IService.OnApplicationServiceLoadFinished
-        Me.ViewController = sender.GetService(Of IViewController)
+    Private Sub OnApplicationServiceLoadFinished(sender As IApplicationService) Implements ProFi.Contracts.IService.OnApplicationServiceLoadFinished
+        Me.ViewController = sender.GetService(Of ProFi.Contracts.IViewController)
 
     End Sub
 

@@ -1,5 +1,5 @@
 Imports System.ComponentModel
-Imports SellaVia.Common.IController
+Imports IController = SellaVia.Common.IController
 Imports SellaVia.Common
 Imports ProFi.Contracts
 Imports ProFi.Contracts.EnumDictionary
@@ -53,12 +53,12 @@ Public Class RequestManager_SIA262
 
                 ' Read the current ratios before switching to linear input, because after the
                 ' switch RhoProvider is cast to rhoSimple.
-                If Me.Position.Geometry.Slab.ReinforcementInputOptionIndex <> EInputOptionsReinforcement.Linear Then
+                If Me.Position.Geometry.Slab.ReinforcementInputOptionIndex <> EInputOptionsReinforcement.Ratio Then
                     rohx_tmp = Me.Position.Geometry.Slab.RhoProvider.GetRohX
                     rohy_tmp = Me.Position.Geometry.Slab.RhoProvider.GetRohY
                 End If
 
-                Me.Position.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.Linear
+                Me.Position.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.Ratio
                 Dim rho = TryCast(Me.Position.Geometry.Slab.RhoProvider, ProFi.Project.rhoSimple)
                 ' Both ratios must be positive to be carried over. If only one is, neither is
                 ' copied and rhoSimple keeps its own values.
@@ -86,12 +86,12 @@ Public Class RequestManager_SIA262
                 Dim rohx_tmp As Double = -1
                 Dim rohy_tmp As Double = -1
 
-                If Me.Position.Geometry.Slab.ReinforcementInputOptionIndex <> EInputOptionsReinforcement.Linear Then
+                If Me.Position.Geometry.Slab.ReinforcementInputOptionIndex <> EInputOptionsReinforcement.Ratio Then
                     rohx_tmp = Me.Position.Geometry.Slab.RhoProvider.GetRohX
                     rohy_tmp = Me.Position.Geometry.Slab.RhoProvider.GetRohY
                 End If
 
-                Me.Position.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.Linear
+                Me.Position.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.Ratio
                 Dim rho = TryCast(Me.Position.Geometry.Slab.RhoProvider, ProFi.Project.rhoSimple)
                 If rohx_tmp > 0 And rohy_tmp > 0 Then
                     rho.Rho = rohx_tmp
@@ -162,12 +162,12 @@ Public Class RequestManager_SIA262
         Dim rohx_tmp As Double = -1
         Dim rohy_tmp As Double = -1
 
-        If Me.Position.Geometry.Slab.ReinforcementInputOptionIndex <> EInputOptionsReinforcement.Linear Then
+        If Me.Position.Geometry.Slab.ReinforcementInputOptionIndex <> EInputOptionsReinforcement.Ratio Then
             rohx_tmp = Me.Position.Geometry.Slab.RhoProvider.GetRohX
             rohy_tmp = Me.Position.Geometry.Slab.RhoProvider.GetRohY
         End If
 
-        Me.Position.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.Linear
+        Me.Position.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.Ratio
         Dim rho = TryCast(Me.Position.Geometry.Slab.RhoProvider, ProFi.Project.rhoSimple)
 
         If rohx_tmp > 0 And rohy_tmp > 0 Then
@@ -269,7 +269,7 @@ Public Class RequestService
 #End Region
 
 
-    Public Sub OnApplicationServiceLoadFinished(sender As ProFi.Contracts.IApplicationService) Implements ProFi.Contracts.IApplicationService.OnApplicationServiceLoadFinished
+    Public Sub OnApplicationServiceLoadFinished(sender As ProFi.Contracts.IApplicationService) Implements ProFi.Contracts.IService.OnApplicationServiceLoadFinished
 
         Me.ViewController = sender.GetService(Of ProFi.Contracts.IViewController)()
 

@@ -77,7 +77,7 @@ Public Class RequestManagerBase
 
         If request.Answer = YesNoRequest.Yes Then
             ' Einstellung, damit im Slab auch ohne Spannweitenangabe die Bemessung ohne weitere Fragen des Programms durchlaufen kann. (Aufruf der RequestManager-Routine entfällt, diese wird immer noch gebraucht für die Ermittlung der Options
-            Position.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.Rho
+            Position.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.Ratio
 
             Dim rhoData As rhoSimple = TryCast(Position.Geometry.Slab.RhoProvider, rhoSimple)
             ' The same ratio is written for both directions, Rho for x and RhoY for y.
@@ -94,7 +94,7 @@ Public Class RequestManagerBase
 
         If request.Answer = YesNoRequest.Yes Then
             ' Einstellung, damit im Slab auch ohne Spannweitenangabe die Bemessung ohne weitere Fragen des Programms durchlaufen kann. (Aufruf der RequestManager-Routine entfällt, diese wird immer noch gebraucht für die Ermittlung der Options
-            Position.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.Rho
+            Position.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.Ratio
 
             Dim rhoData As rhoSimple = TryCast(Position.Geometry.Slab.RhoProvider, rhoSimple)
             rhoData.Rho = erfRoh
@@ -122,8 +122,8 @@ Public Class RequestManagerBase
             Dim caobj As IPerimeterOption = Position.Loads.StaticLoad.CalcOptions.GetCalcOption(Of IPerimeterOption)
             ' NOInner is kept as it is. The continuous option only replaces an inner perimeter
             ' that already exists and never adds one.
-            If caobj.InnerOptions <> EInnerPerimeterOptions.NOInner Then
-                caobj.InnerOptions = EInnerPerimeterOptions.ContinousInnerPerimeter
+            If caobj.InnerOptions <> EC2CalcOption.InnerPerimeterOptions.InputLoadIncreaseFactor Then
+                caobj.InnerOptions = EC2CalcOption.InnerPerimeterOptions.InputLoadIncreaseFactor
             End If
             ' The one factor is applied to both the static and the dynamic load increase.
             Position.Loads.StaticLoad.LoadIncreasePercent = loadIncreaseFactor
@@ -172,7 +172,7 @@ Public Class RequestManagerBase
         minRho = requestOption.Params("min_rho_M")
 
         ' Einstellung, damit im Slab auch ohne Spannweitenangabe die Bemessung ohne weitere Fragen des Programms durchlaufen kann. (Aufruf der RequestManager-Routine entfällt, diese wird immer noch gebraucht für die Ermittlung der Options
-        Position.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.Rho
+        Position.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.Ratio
 
         Dim rhoData As rhoSimple = TryCast(Position.Geometry.Slab.RhoProvider, rhoSimple)
         rhoData.Rho = minRho

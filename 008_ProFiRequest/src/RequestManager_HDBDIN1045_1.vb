@@ -52,7 +52,7 @@ Public Class RequestManager_HDBDIN1045_1
             Dim erfRoh As Double = request.Answer.Params("erf_roh")
 
             ' Einstellung, damit im Slab auch ohne Spannweitenangabe die Bemessung ohne weitere Fragen des Programms durchlaufen kann. (Aufruf der RequestManager-Routine entfällt, diese wird immer noch gebraucht für die Ermittlung der Options
-            Position.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.Rho
+            Position.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.Ratio
 
             Dim rhoData As rhoSimple = TryCast(Position.Geometry.Slab.RhoProvider, rhoSimple)
             rhoData.Rho = erfRoh

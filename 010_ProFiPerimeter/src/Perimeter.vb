@@ -27,7 +27,7 @@ Public Class Perimeter
     Private _Gross As IPerimeterLineArcs = New PerimeterLineArcs()
     Private _Net As IPerimeterLineArcs = New PerimeterLineArcs()
 
-    Public Sub Clear()
+    Public Sub Clear() Implements IPerimeter.Clear
         _Gross.Clear()
         _Net.Clear()
     End Sub
@@ -53,7 +53,7 @@ Public Class Perimeter
             Return -1.0
         End Get
     End Property
-    ReadOnly Property deltaU(ByVal unit As MeasurementUnit(Of Linear)) As Double
+    ReadOnly Property deltaU(ByVal unit As MeasurementUnit(Of Linear)) As Double Implements IPerimeter.deltaU
         Get
             ' Both lengths must be non-negative. For example, gross 1000 mm and net 940 mm
             ' give 60 mm.
@@ -69,7 +69,7 @@ Public Class Perimeter
     ''' <summary>
     ''' Net can be replaced as a whole, while Gross can only be changed through its contents.
     ''' </summary>
-    Public Property Net As IPerimeterLineArcs
+    Public Property Net As IPerimeterLineArcs Implements IPerimeter.Net
         Get
             Return _Net
         End Get
@@ -77,7 +77,7 @@ Public Class Perimeter
             _Net = value
         End Set
     End Property
-    Public ReadOnly Property Gross As IPerimeterLineArcs
+    Public ReadOnly Property Gross As IPerimeterLineArcs Implements IPerimeter.Gross
         Get
             Return _Gross
         End Get

@@ -53,13 +53,13 @@ Partial Public Class PerimeterCalculation
     ''' <summary>
     ''' Holds the value from the last SetUiPerimeter call, and False before the first call.
     ''' </summary>
-    Public ReadOnly Property aIsBladeColumn As Boolean
+    Public ReadOnly Property aIsBladeColumn As Boolean Implements IPerimeterCalculation.aIsBladeColumn
         Get
             Return m_aIsBladeColumn
         End Get
     End Property
 
-    Public ReadOnly Property bIsBladeColumn As Boolean
+    Public ReadOnly Property bIsBladeColumn As Boolean Implements IPerimeterCalculation.bIsBladeColumn
         Get
             Return m_bIsBladeColumn
         End Get
@@ -236,7 +236,7 @@ Partial Public Class PerimeterCalculation
 
 #Region "SetUiPerimeter"
 
-    Public Sub SetUiPerimeter(ByVal id As String, ByVal ls As Double)
+    Public Sub SetUiPerimeter(ByVal id As String, ByVal ls As Double) Implements IPerimeterCalculation.SetUiPerimeter
         SetUiPerimeter(id, ls, True)
     End Sub
 
@@ -245,7 +245,7 @@ Partial Public Class PerimeterCalculation
     ''' </summary>
     ''' <param name="ls">space between Perimeter and Edge</param>
     ''' <remarks></remarks>
-    Public Overridable Sub SetUcritPerimeter(ByVal ls As Double)
+    Public Overridable Sub SetUcritPerimeter(ByVal ls As Double) Implements IPerimeterCalculation.SetUcritPerimeter
         SetUiPerimeter("ucrit", ls)
     End Sub
 
@@ -254,7 +254,7 @@ Partial Public Class PerimeterCalculation
     ''' </summary>
     ''' <param name="ls">space between Perimeter and Edge</param>
     ''' <remarks></remarks>
-    Public Overridable Sub SetUiPerimeter(ByVal id As String, ByVal ls As Double, affin As Boolean)
+    Public Overridable Sub SetUiPerimeter(ByVal id As String, ByVal ls As Double, affin As Boolean) Implements IPerimeterCalculation.SetUiPerimeter
 
         ' When the strategy is Nothing, the call does nothing: no perimeter is created or
         ' refreshed.
@@ -995,10 +995,10 @@ Partial Public Class PerimeterCalculation
             If ((u.ID <> "ua" AndAlso perimeterType = 0) Or (u.ID = "ua" AndAlso m_ValuesForCalculationOfPerimeter.OuterPerimeterType = 0)) And u.ID <> "uGTS" Then
                 SetUcritPerimeter_Case1(ls, u)
                 Exit Sub
-            ElseIf perimeterType = EnumDictionary.PerimeterType.TwoCircleAndTwoRectangels Then
+            ElseIf perimeterType = EnumDictionary.PerimeterType.RectangularFkLeft Then
                 SetUcritPerimeter_Case2(ls, u)
                 Exit Sub
-            ElseIf perimeterType = EnumDictionary.PerimeterType.CircleAndRectandel Then
+            ElseIf perimeterType = EnumDictionary.PerimeterType.RectangularFkUp Then
                 SetUcritPerimeter_Case3(ls, u)
                 Exit Sub
             End If
@@ -1066,7 +1066,7 @@ Partial Public Class PerimeterCalculation
 
         Dim add As Double = m_e
         ' With the c flag, the lines run out by m_c instead of m_e.
-        If (perimeterType And ProFi.Contracts.EnumDictionary.PerimeterType.c) Then
+        If perimeterType = ProFi.Contracts.EnumDictionary.PerimeterType.RectangularFkUp Then
             add = m_c
         End If
 
@@ -1085,7 +1085,7 @@ Partial Public Class PerimeterCalculation
             ' Rotations add up if several edge tests are true. Rectangle considers all three
             ' edges, the a flag only Rand_Unten, and any other type only Rand_Links and
             ' Rand_Rechts.
-            If perimeterType = EnumDictionary.PerimeterType.Rectangle Then
+            If perimeterType = EnumDictionary.PerimeterType.RectangularFk Then
                 If Rand_Links() Then
                     iTransform.Rotate(90)
                 End If
@@ -1095,7 +1095,7 @@ Partial Public Class PerimeterCalculation
                 If Rand_Rechts() Then
                     iTransform.Rotate(270)
                 End If
-            ElseIf (perimeterType And ProFi.Contracts.EnumDictionary.PerimeterType.a) Then
+            ElseIf perimeterType = ProFi.Contracts.EnumDictionary.PerimeterType.RectangularFkLeft Then
                 'Perimeter is on the top side
                 If Rand_Unten() Then
                     iTransform.Rotate(180)
@@ -1194,7 +1194,7 @@ Partial Public Class PerimeterCalculation
             If ((u.ID <> "ua" AndAlso perimeterType = 0) Or (u.ID = "ua" AndAlso m_ValuesForCalculationOfPerimeter.OuterPerimeterType = 0)) And u.ID <> "uGTS" Then
                 SetUcritPerimeter_Case5(ls, u)
                 Exit Sub
-            ElseIf (perimeterType And ProFi.Contracts.EnumDictionary.PerimeterType.RotatedRectangle) Then
+            ElseIf perimeterType = ProFi.Contracts.EnumDictionary.PerimeterType.RectangularFkLeft OrElse perimeterType = ProFi.Contracts.EnumDictionary.PerimeterType.RectangularFkUp Then
                 SetUcritPerimeter_Case6(ls, u)
                 Exit Sub
             End If

@@ -3,10 +3,10 @@ Imports System.Collections.Generic
 Imports System.Linq
 
 Public Class PerimeterService
-    Implements IPerimeterRefreshService
+    Implements IPerimeterRefreshService, IRefresh
     Implements System.IDisposable
 
-    Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements IService.PropertyChanged
+    Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements IPerimeterService.PropertyChanged
 
     Private m_PerimeterList As New List(Of IPerimeter)
     Private m_PerimeterCalculationFactory As New PerimeterCalculationFactory()
@@ -24,7 +24,7 @@ Public Class PerimeterService
     ''' <summary>
     ''' Returns the live list, so changes by callers alter the service's own state.
     ''' </summary>
-    Public ReadOnly Property PerimeterList As List(Of IPerimeter)
+    Public ReadOnly Property PerimeterList As List(Of IPerimeter) Implements IPerimeterService.PerimeterList
         Get
             Return m_PerimeterList
         End Get
@@ -33,7 +33,7 @@ Public Class PerimeterService
     ''' <summary>
     ''' Linear search by ID; returns the first match, or Nothing if none matches.
     ''' </summary>
-    Default Public ReadOnly Property Item(id As String) As IPerimeter
+    Default Public ReadOnly Property Item(id As String) As IPerimeter Implements IPerimeterService.Item
         Get
             For i = 0 To m_PerimeterList.Count - 1
                 If (m_PerimeterList(i).ID = id) Then
@@ -45,7 +45,7 @@ Public Class PerimeterService
 
     End Property
 
-    Public Property ServiceContainer As IApplicationService Implements IService.ServiceContainer
+    Public Property ServiceContainer As IApplicationService
         <DebuggerStepThrough()>
         Get
             Return Me.m_serviceContainer
@@ -78,7 +78,7 @@ Public Class PerimeterService
         AddHandler sender.GetService(Of ICalculationService)().Cleared, AddressOf Calculation_Cleared
     End Sub
 
-    Public Sub Refresh() Implements IPerimeterRefreshService.Refresh
+    Public Sub Refresh() Implements IPerimeterRefreshService.Refresh, IRefresh.Refresh
         ' Raises PropertyChanged with the name "Refresh", which is not a property; listeners must
         ' match that exact string.
         OnPropertyChanged("Refresh")

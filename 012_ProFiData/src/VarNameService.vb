@@ -3,19 +3,19 @@ Imports SellaVia.DataBase
 Imports ProFi.Contracts
 Imports ProFi.Project
 Imports System.ComponentModel
-Imports System.Data.OleDb
+Imports System.Data.Odbc
 
 Public Class VarNameService
     Implements IVarNameService
     Implements IView
 
     Private m_dbService As IDatabaseService = Nothing
-    Private m_viewController As IViewController = Nothing
+    Private m_viewController As ProFi.Contracts.IViewController = Nothing
     Private m_designCodeService As ProFi.Contracts.IDesignCodeService = Nothing
     Private m_valueList As List(Of String) = Nothing
     Private m_varNameDictionary As Dictionary(Of String, IVarNameWrapper)
 
-    Public ReadOnly Property Name As String Implements IView.Name
+    Public ReadOnly Property Name As String Implements IVarNameService.Name
         <DebuggerStepThrough()>
         Get
             Return Me.GetType().FullName
@@ -26,12 +26,12 @@ Public Class VarNameService
     ''' <summary>
     ''' property gives access to <see cref="IViewController"/>
     ''' </summary>
-    Private Property ViewController As IViewController
+    Private Property ViewController As ProFi.Contracts.IViewController
         <DebuggerStepThrough()>
         Get
             Return m_viewController
         End Get
-        Set(value As IViewController)
+        Set(value As ProFi.Contracts.IViewController)
             ' Detaching from the old controller before attaching to the new one keeps at most one
             ' registration. Assigning Nothing, as Dispose does, only detaches.
             If ViewController IsNot Nothing Then
@@ -124,10 +124,10 @@ Public Class VarNameService
 
 #End Region
 
-    Public Sub OnApplicationServiceLoadFinished(sender As IApplicationService) Implements IService.OnApplicationServiceLoadFinished
+    Public Sub OnApplicationServiceLoadFinished(sender As IApplicationService) Implements ProFi.Contracts.IService.OnApplicationServiceLoadFinished
         ' The services must be assigned before init runs, because loading uses the database and
         ' the controller's model.
-        Me.ViewController = sender.GetService(Of IViewController)()
+        Me.ViewController = sender.GetService(Of ProFi.Contracts.IViewController)()
         Me.DataBaseService = sender.GetService(Of IDatabaseService)()
         Me.DesignCodeService = sender.GetService(Of ProFi.Contracts.IDesignCodeService)
 
@@ -226,7 +226,7 @@ Public Class VarNameService
     '''     <see cref="DataTable" />
     ''' </returns>
     Private Function loadVars() As DataTable
-        Dim Query As New OleDbCommand("QueryVarEnums") With {.CommandType = CommandType.StoredProcedure}
+        Dim Query As New OdbcCommand("QueryVarEnums") With {.CommandType = CommandType.StoredProcedure}
 
         Return m_dbService.readDataTable(Query, "TAB_VALUEVARENUM")
     End Function
@@ -238,7 +238,7 @@ Public Class VarNameService
     '''     <see cref="DataTable" />
     ''' </returns>
     Private Function loadBy(propertyName As String, designCodeID As String) As DataTable
-        Dim Query As OleDbCommand = Me.createVarNameQuery(propertyName, designCodeID)
+        Dim Query As OdbcCommand = Me.createVarNameQuery(propertyName, designCodeID)
 
         Return m_dbService.readDataTable(Query, "TAB_VARNAMES")
     End Function
@@ -250,7 +250,7 @@ Public Class VarNameService
     '''     <see cref="DataTable" />
     ''' </returns>
     Private Function loadBy(propertyName As String, designCodeID As String, unitCase As Integer) As DataTable
-        Dim Query As OleDbCommand = Me.createVarNameQuery(propertyName, designCodeID, unitCase)
+        Dim Query As OdbcCommand = Me.createVarNameQuery(propertyName, designCodeID, unitCase)
 
         Return m_dbService.readDataTable(Query, "TAB_VARNAMES")
     End Function
@@ -263,7 +263,7 @@ Public Class VarNameService
     ''' </returns>
     Private Function loadBy(propertyName As String) As DataTable
         ' "ALL" selects the general entries used when nothing matches the current design code.
-        Dim Query As OleDbCommand = Me.createVarNameQuery(propertyName, "ALL")
+        Dim Query As OdbcCommand = Me.createVarNameQuery(propertyName, "ALL")
 
         Return m_dbService.readDataTable(Query, "TAB_VARNAMES")
     End Function
@@ -274,9 +274,9 @@ Public Class VarNameService
     ''' <param name="propertyName"></param>
     ''' <param name="designCodeID"></param>
     ''' <returns>
-    '''     <see cref="OleDbCommand" />
+    '''     <see cref="OdbcCommand" />
     ''' </returns>
-    Protected Function createVarNameQuery(propertyName As String, designCodeID As String) As OleDbCommand
+    Protected Function createVarNameQuery(propertyName As String, designCodeID As String) As OdbcCommand
         ' Case 0 selects entries that depend on the design code alone.
         Return Me.createVarNameQuery(propertyName, designCodeID, 0)
     End Function
@@ -288,20 +288,20 @@ Public Class VarNameService
     ''' <param name="designCodeID"></param>
     ''' <param name="unitCase"></param>
     ''' <returns>
-    '''     <see cref="OleDbCommand" />
+    '''     <see cref="OdbcCommand" />
     ''' </returns>
-    Protected Function createVarNameQuery(propertyName As String, designCodeID As String, unitCase As Integer) As OleDbCommand
-        Dim Query = New OleDbCommand("QueryVarNameByNameAndCase") With {.CommandType = CommandType.StoredProcedure}
+    Protected Function createVarNameQuery(propertyName As String, designCodeID As String, unitCase As Integer) As OdbcCommand
+        Dim Query = New OdbcCommand("QueryVarNameByNameAndCase") With {.CommandType = CommandType.StoredProcedure}
 
         ' OLE DB binds parameters by position, not by name, so these three must be added in the
         ' order the stored procedure declares them.
-        Dim ParamPropertyName = New OleDbParameter("@PropertyName", OleDbType.VarChar) With {.Value = propertyName}
+        Dim ParamPropertyName = New OdbcParameter("@PropertyName", OdbcType.VarChar) With {.Value = propertyName}
         Query.Parameters.Add(ParamPropertyName)
 
-        Dim ParamDesignCode = New OleDbParameter("@DesignCode", OleDbType.VarChar) With {.Value = designCodeID}
+        Dim ParamDesignCode = New OdbcParameter("@DesignCode", OdbcType.VarChar) With {.Value = designCodeID}
         Query.Parameters.Add(ParamDesignCode)
 
-        Dim ParamCase = New OleDbParameter("@Case", OleDbType.Integer) With {.Value = unitCase}
+        Dim ParamCase = New OdbcParameter("@Case", OdbcType.Int) With {.Value = unitCase}
         Query.Parameters.Add(ParamCase)
 
         Return Query

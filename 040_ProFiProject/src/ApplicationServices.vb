@@ -5,7 +5,7 @@ Imports System.Configuration
 Imports System.ComponentModel.Design
 
 Public Class ApplicationServices
-    Implements System.ComponentModel.Design.IServiceContainer, ProFi.Contracts.IApplicationService
+    Implements System.ComponentModel.Design.IServiceContainer, ProFi.Contracts.IApplicationService, SellaVia.Common.IApplicationServices
 
     Private Event m_loadFinishedEvent As Action(Of ProFi.Contracts.IApplicationService)
 
@@ -200,7 +200,7 @@ Public Class ApplicationServices
 
 #Region "Service Handling"
 
-    Public Overloads Sub AddService(ByVal service As SellaVia.Common.IService)
+    Public Overloads Sub AddService(ByVal service As SellaVia.Common.IService) Implements SellaVia.Common.IApplicationServices.AddService
         ' ProFi services go into the searchable list. Other services are stored in
         ' _ServiceContainer under their concrete type. A Nothing argument throws at GetType.
         If TypeOf (service) Is ProFi.Contracts.IService Then
@@ -210,7 +210,7 @@ Public Class ApplicationServices
         End If
     End Sub
 
-    Public Sub AddService_ApplicationServices(ByVal serviceType As System.Type)
+    Public Sub AddService_ApplicationServices(ByVal serviceType As System.Type) Implements SellaVia.Common.IApplicationServices.AddService
 
         If Me.GetService(serviceType) Is Nothing Then
             ' Needs a parameterless constructor and an SellaVia.Common.IService result, else this
@@ -221,11 +221,11 @@ Public Class ApplicationServices
 
     End Sub
 
-    Public Function GetService_ApplicationServices(ByVal serviceType As System.Type) As SellaVia.Common.IService
+    Public Function GetService_ApplicationServices(ByVal serviceType As System.Type) As SellaVia.Common.IService Implements SellaVia.Common.IApplicationServices.GetService
         Return CType(Me.GetService(serviceType), SellaVia.Common.IService)
     End Function
 
-    Public Sub RemoveService_ApplicationServices(ByVal serviceType As System.Type)
+    Public Sub RemoveService_ApplicationServices(ByVal serviceType As System.Type) Implements SellaVia.Common.IApplicationServices.RemoveService
         If Me.GetService(serviceType) IsNot Nothing Then
             Me.RemoveService(serviceType)
         End If
