@@ -193,8 +193,8 @@ Namespace EnumDictionary
 
     Public Enum SlabTyp
         Slab
-        SlabConsole
         Composite
+        SlabConsole
         SlabDampProof
     End Enum
 

@@ -47,7 +47,7 @@ Public Class Pririra
 
     Private m_VerificationOfShear As Boolean = True
 
-    Private m_SurfaceRoughness As Global.Pririra.Contracts.ESurfaceRoughness = Global.Pririra.Contracts.ESurfaceRoughness.smooth
+    Private m_SurfaceRoughness As Global.Pririra.Contracts.ESurfaceRoughness = Global.Pririra.Contracts.ESurfaceRoughness.rough
 
     Private m_JointHorizontalAlignment As EJointHorizontalAlignment = Nothing
     Private m_JointVerticalAlignment As EJointVerticalAlignment = Nothing
@@ -718,7 +718,7 @@ Public Class Pririra
         Me.YieldStrengthFykFDBII.Value(Distributedload.N_mm2) = Me.GetXMLAttribut(abNode, NameOf(YieldStrengthFykFDBII), Me.YieldStrengthFykFDBII.Value(Distributedload.N_mm2), missing)
         Me.YieldStrengthFyk.Value(Distributedload.N_mm2) = Me.GetXMLAttribut(abNode, NameOf(YieldStrengthFyk), Me.YieldStrengthFyk.Value(Distributedload.N_mm2), missing)
         Me.VerificationOfShear = Me.GetXMLAttribut(abNode, NameOf(VerificationOfShear), True, missing)
-        Me.SurfaceRoughness = Me.ParseEnum(Of Global.Pririra.Contracts.ESurfaceRoughness)(abNode, NameOf(SurfaceRoughness), Global.Pririra.Contracts.ESurfaceRoughness.smooth, missing)
+        Me.SurfaceRoughness = Me.ParseEnum(Of Global.Pririra.Contracts.ESurfaceRoughness)(abNode, NameOf(SurfaceRoughness), Global.Pririra.Contracts.ESurfaceRoughness.rough, missing)
         Me.DistanceBesideColumn.Value(Linear.mm) = Me.GetXMLAttribut(abNode, NameOf(DistanceBesideColumn), Me.DistanceBesideColumn.Value(Linear.mm), missing)
         Me.DistanceToFaceOfColumn.Value(Linear.mm) = Me.GetXMLAttribut(abNode, NameOf(DistanceToFaceOfColumn), Me.DistanceToFaceOfColumn.Value(Linear.mm), missing)
         Me.JointWidth.Value(Linear.mm) = Me.GetXMLAttribut(abNode, NameOf(JointWidth), Me.JointWidth.Value(Linear.mm), missing)

@@ -4,19 +4,19 @@ using System.Globalization;
 namespace SellaVia.Math
 {
     /// <summary>
-    /// Rounding helpers. Digits may be negative (-1 rounds to tens). The value is first taken to
-    /// 15 significant digits, so that 0.1 + 0.2 rounds up to 0.3 and not to 0.4.
+    /// Rounding helpers. Digits may be negative (-1 rounds to tens). Round first takes the value to
+    /// 15 significant digits, so that a half is a half; RoundUp and RoundDown take it as it is.
     /// </summary>
     public static class MathPlus
     {
         public static double RoundUp(double value, int digits = 0)
         {
-            return Apply(value, digits, decimal.Ceiling);
+            return Apply(value, digits, (Func<double, double>)System.Math.Ceiling);
         }
 
         public static double RoundDown(double value, int digits = 0)
         {
-            return Apply(value, digits, decimal.Floor);
+            return Apply(value, digits, (Func<double, double>)System.Math.Floor);
         }
 
         /// <summary>Rounds half away from zero unless mode says otherwise.</summary>
@@ -67,6 +67,12 @@ namespace SellaVia.Math
             int integerDigits = a < 1 ? 0 : (int)System.Math.Floor(System.Math.Log10(a)) + 1;
             int decimals = System.Math.Max(decimalDigits, mainDigits - integerDigits);
             return value.ToString("0." + new string('#', decimals), CultureInfo.CurrentCulture);
+        }
+
+        static double Apply(double value, int digits, Func<double, double> round)
+        {
+            double factor = System.Math.Pow(10, digits);
+            return round(value * factor) / factor;
         }
 
         static double Apply(double value, int digits, Func<decimal, decimal> round)
