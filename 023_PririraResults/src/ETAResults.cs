@@ -301,8 +301,8 @@ namespace Pririra.Results
 
                 // W1x and W1y are asked for in the area unit current at build time, and Surface
                 // keeps that unit so a later unit change still converts correctly.
-                m_wx = Surface.Create(loadIncreaseEC2.W1x(MeasurementService.AsSurfaceUnit), MeasurementService.AsSurfaceUnit);
-                m_wy = Surface.Create(loadIncreaseEC2.W1y(MeasurementService.AsSurfaceUnit), MeasurementService.AsSurfaceUnit);
+                m_wx = Surface.Create(loadIncreaseEC2.get_W1x(MeasurementService.AsSurfaceUnit), MeasurementService.AsSurfaceUnit);
+                m_wy = Surface.Create(loadIncreaseEC2.get_W1y(MeasurementService.AsSurfaceUnit), MeasurementService.AsSurfaceUnit);
                 m_kx = loadIncreaseEC2.kx;
                 m_ky = loadIncreaseEC2.ky;
             }

@@ -125,7 +125,7 @@ Public Class Arrangement
             End If
         End If
         ' The enum names are compared as strings. Anything other than Head becomes Foot.
-        If (String.Equals(_Position.Arrangement.Combinations.Site.ToString, ProFi.Project.EElementPlacing.Head.ToString)) Then
+        If (String.Equals(_Position.Arrangement.Combinations.Site.ToString, ProFi.Project.EElementPlacing.UP.ToString)) Then
             _StudRailList.Placing() = ElementPlacing.Head
         Else
             _StudRailList.Placing() = ElementPlacing.Foot

@@ -32,7 +32,7 @@ Public Class DefaultStudrailPositionsStrategyHDBS
 
         'Create position
         Select Case arrangementHDBS
-            Case EAnchorAlignment.side_by_side
+            Case EAnchorAlignment.Plumb
                 Dim abstand As Double = sb
                 Dim anzahl As Integer = ny
                 ' Starts one step before the first rail because the loop adds sb before placing,
@@ -44,7 +44,7 @@ Public Class DefaultStudrailPositionsStrategyHDBS
                     Dim position As New StudrailPosition(New Vector2D(posX, posY), New Vector2D(1, 0))
                     positionsHDBS.PositionList.Add(position)
                 Next
-            Case EAnchorAlignment.one_after_another
+            Case EAnchorAlignment.Parallel
                 Dim ankerBreite As Double = sa
                 Dim anzahl As Integer = System.Math.Max(1, MathPlus.RoundUp(Of Integer)((lA - ankerBreite / 2) / ankerBreite) + 1)
                 Dim posY As Double = -sumAnchorCounts * sb / 2
@@ -65,12 +65,12 @@ Public Class DefaultStudrailPositionsStrategyHDBS
             ' Only CreatePositions clears the corridors; AddPositions appends to them.
             stdService.MotionCorridors.CorridorList.Clear()
             Select Case arrangementHDBS
-                Case EAnchorAlignment.side_by_side
+                Case EAnchorAlignment.Plumb
                     ' Reads the first and last rail, so ny must be at least 1.
                     stdService.MotionCorridors.CorridorList.Add(New TranslateCorridor(New Vector2D(t / 2, positionsHDBS.PositionList(0).InsertPoint.Y),
                                                                                   New Vector2D(t / 2, positionsHDBS.PositionList(positionsHDBS.PositionList.Count - 1).InsertPoint.Y)))
 
-                Case EAnchorAlignment.one_after_another
+                Case EAnchorAlignment.Parallel
 
                     'Translationskorridor ist pro Element konstant, unabhängig wie viele Anker neben einander gesetzt sind.
                     Dim y As Double = (beff - sumAnchorCounts * sb) / 2
@@ -105,7 +105,7 @@ Public Class DefaultStudrailPositionsStrategyHDBS
 
         'Create position
         Select Case arrangementHDBS
-            Case EAnchorAlignment.side_by_side
+            Case EAnchorAlignment.Plumb
                 Dim abstand As Double = sb
                 Dim anzahl As Integer = ny
                 Dim posY As Double = -(anzahl - 1) * abstand / 2 - abstand
@@ -115,7 +115,7 @@ Public Class DefaultStudrailPositionsStrategyHDBS
                     Dim position As New StudrailPosition(New Vector2D(posX, posY), New Vector2D(-1, 0))
                     positionsHDBS.PositionList.Add(position)
                 Next
-            Case EAnchorAlignment.one_after_another
+            Case EAnchorAlignment.Parallel
                 Dim ankerBreite As Double = sa
                 Dim anzahl As Integer = MathPlus.RoundUp(Of Integer)((lA - ankerBreite / 2) / ankerBreite) + 1
                 Dim posY As Double = -sumAnchorCounts * sb / 2
@@ -131,12 +131,12 @@ Public Class DefaultStudrailPositionsStrategyHDBS
         Dim stdService As IStudrailPositionService = m_serviceContainer.GetService(Of IStudrailPositionService)()
         If stdService IsNot Nothing Then
             Select Case arrangementHDBS
-                Case EAnchorAlignment.side_by_side
+                Case EAnchorAlignment.Plumb
                     ' Needs at least one new rail, or index anzahlBefore is out of range.
                     stdService.MotionCorridors.CorridorList.Add(New TranslateCorridor(New Vector2D(-t / 2, positionsHDBS.PositionList(positionsHDBS.PositionList.Count - 1).InsertPoint.Y),
                                                                                   New Vector2D(-t / 2, positionsHDBS.PositionList(anzahlBefore).InsertPoint.Y)))
 
-                Case EAnchorAlignment.one_after_another
+                Case EAnchorAlignment.Parallel
                     Dim y As Double = (beff - sumAnchorCounts * sb) / 2
                     stdService.MotionCorridors.CorridorList.Add(New TranslateCorridor(New Vector2D(positionsHDBS.PositionList(anzahlBefore).InsertPoint.X, y),
                                                                                   New Vector2D(positionsHDBS.PositionList(positionsHDBS.PositionList.Count - 1).InsertPoint.X, y)))

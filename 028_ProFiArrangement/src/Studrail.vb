@@ -350,7 +350,7 @@ Public Class Studrail
     ''' are not written. An element that does not implement IDataXMLValues makes the cast throw
     ''' InvalidCastException.
     ''' </summary>
-    Public Function GetXMLValues() As String
+    Public Function GetXMLValues() As String Implements SellaVia.Data.IDataXMLValues.GetXMLValues
         Dim s As String = String.Empty
         s &= SellaVia.XML.ValueString("RefPointX", m_InsertPoint.X.ToString())
         s &= SellaVia.XML.ValueString("RefPointY", m_InsertPoint.Y.ToString())
@@ -368,7 +368,7 @@ Public Class Studrail
     ''' <summary>
     ''' Nothing returns without clearing. Missing position or angle values read as 0.
     ''' </summary>
-    Public Sub SetXMLValues(xmlNode As XmlNode)
+    Public Sub SetXMLValues(xmlNode As XmlNode) Implements SellaVia.Data.IDataXMLValues.SetXMLValues
         If xmlNode Is Nothing Then Exit Sub
 
         Clear()

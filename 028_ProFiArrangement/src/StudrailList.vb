@@ -88,7 +88,7 @@ Public Class StudrailList
         Get
             Dim a As Integer = 0
             For i As Integer = 0 To _RailList.Count - 1
-                If _RailList(i).RailType = StudRailType.Constructive Then
+                If _RailList(i).RailType = StudRailType.ConstructiveRail Then
                     a += 1
                 End If
             Next
@@ -101,7 +101,7 @@ Public Class StudrailList
         Get
             Dim a As Integer = 0
             For i As Integer = 0 To _RailList.Count - 1
-                If _RailList(i).RailType = StudRailType.Default Then
+                If _RailList(i).RailType = StudRailType.DefaultRail Then
                     a += 1
                 End If
             Next
@@ -114,7 +114,7 @@ Public Class StudrailList
         Get
             Dim a As Integer = 0
             For i As Integer = 0 To _RailList.Count - 1
-                If _RailList(i).RailType = StudRailType.Intermediate Then
+                If _RailList(i).RailType = StudRailType.IntermediateRail Then
                     a += 1
                 End If
             Next

@@ -465,7 +465,7 @@ Public Class StudrailPositionService
     Private Sub BreakpointsCreateBladeColumn(steelShearHead As ISSHProperties)
         Dim bladeColumn As IBladeColumn = Nothing
         If (_Calculation IsNot Nothing) Then
-            bladeColumn = _Calculation.CalculationStrategy
+            bladeColumn = _Calculation.PririraCalculationStrategy
         End If
 
         If (bladeColumn IsNot Nothing AndAlso bladeColumn.IsBladeColumn()) Then

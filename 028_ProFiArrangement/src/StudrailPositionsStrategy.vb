@@ -91,9 +91,9 @@ Public MustInherit Class StudrailPositionsStrategyHDBBase
     Protected Function GetBladeColumn() As IBladeColumn
         Dim calculationService As ICalculationService = m_serviceContainer.GetService(Of ICalculationService)()
         If Not calculationService Is Nothing Then
-            _BladeColumn = calculationService.CalculationStrategy
-            If TypeOf calculationService.CalculationStrategy Is IPerimeterDimensions Then
-                _PerimeterDimension = calculationService.CalculationStrategy
+            _BladeColumn = calculationService.PririraCalculationStrategy
+            If TypeOf calculationService.PririraCalculationStrategy Is IPerimeterDimensions Then
+                _PerimeterDimension = calculationService.PririraCalculationStrategy
             Else
                 _PerimeterDimension = Nothing
             End If
@@ -120,7 +120,7 @@ Public MustInherit Class StudrailPositionsStrategyHDBBase
         Dim T2 As PointD = Nothing
         Dim P As New PointD()
 
-        For Each opening In _Position.Geometry.OpeningsList
+        For Each opening In Enumerable.Range(0, _Position.Geometry.OpeningsList.Count).Select(Function(i) _Position.Geometry.OpeningsList(i))
             GetTangenteToOpening(opening, T1, T2)
             ' An opening with a missing tangent point removes no rails.
             If Not T1 Is Nothing And Not T2 Is Nothing Then
@@ -226,7 +226,7 @@ Public MustInherit Class StudrailPositionsStrategyHDBBase
         Dim t1 As PointD = Nothing
         Dim t2 As PointD = Nothing
         Dim P As PointD = New PointD()
-        For Each opening In _Position.Geometry.OpeningsList
+        For Each opening In Enumerable.Range(0, _Position.Geometry.OpeningsList.Count).Select(Function(i) _Position.Geometry.OpeningsList(i))
             Dim distZStudrailNearOpening = 180.0
             GetTangenteToOpening(opening, t1, t2)
             Dim tP1 As Vector2D = New Vector2D(t1)

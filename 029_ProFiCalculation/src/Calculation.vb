@@ -40,16 +40,16 @@ Public Class Calculation
    ''' repeated model edits clear results only once per calculation.
    ''' </summary>
    Dim IsCleared As Boolean = False
-   Private m_viewController As IViewController
+   Private m_viewController As ProFi.Contracts.IViewController
    Private validationService As IValidationService
    Private m_PririraCalculationStrategyProvider As ICalculationStrategyProvider = Nothing
    Private _CalculationResultFactory As CalculationResultFactory = New CalculationResultFactory
    Private _IsBusy As Boolean = False
-   Private m_serviceContainer As IApplicationService
+   Private m_serviceContainer As ProFi.Contracts.IApplicationService
    Private m_StopWatch As Stopwatch = New Stopwatch
 #End Region
 
-   Public ReadOnly Property Name() As String Implements IView.Name
+   Public ReadOnly Property Name() As String Implements ProFi.Contracts.IService.Name
       Get
          Return Me.GetType.Name
       End Get
@@ -57,7 +57,7 @@ Public Class Calculation
 
    Public ReadOnly Property Status() As IStatus Implements ProFi.Contracts.ICalculationService.Status
       Get
-         Return PririraCalculationStrategyProvider.Status
+         Return If(PririraCalculationStrategyProvider.Status, New ProFi.Calculation.Status())
       End Get
    End Property
 
@@ -68,27 +68,27 @@ Public Class Calculation
    End Property
 
 
-   Private Property ServiceContainer As IApplicationService
+   Private Property ServiceContainer As ProFi.Contracts.IApplicationService
       <DebuggerStepThrough>
       Get
          Return Me.m_serviceContainer
       End Get
-      Set(value As IApplicationService)
+      Set(value As ProFi.Contracts.IApplicationService)
          ' Setting Nothing leaves ViewController as it is, so Dispose clears ViewController
          ' itself.
          Me.m_serviceContainer = value
          If ServiceContainer IsNot Nothing Then
-            ViewController = ServiceContainer.GetService(Of IViewController)()
+            ViewController = ServiceContainer.GetService(Of ProFi.Contracts.IViewController)()
          End If
       End Set
    End Property
 
-   Private Property ViewController As IViewController
+   Private Property ViewController As ProFi.Contracts.IViewController
       <DebuggerStepThrough>
       Get
          Return Me.m_viewController
       End Get
-      Set(value As IViewController)
+      Set(value As ProFi.Contracts.IViewController)
          ' Detaching the old controller first keeps this view attached to at most one
          ' controller.
          If ViewController IsNot Nothing Then
@@ -149,7 +149,7 @@ Public Class Calculation
    ''' Forwards the change, clears stale results, then re-sizes the auto influence width when a
    ''' geometry, code or unit-case input changed.
    ''' </summary>
-   Public Sub ModelPropertyChanged(sender As Object, e As PropertyChangedEventArgs)
+   Public Sub ModelPropertyChanged(sender As Object, e As PropertyChangedEventArgs) Implements IView.ModelPropertyChanged
       OnPropertyChanged(sender, e)
       If Not IsCleared Then Clear()
       Select Case e.PropertyName
@@ -237,7 +237,7 @@ Public Class Calculation
       End Select
    End Sub
 
-   Private Sub OnApplicationServiceLoadFinished(sender As IApplicationService) Implements ProFi.Contracts.IService.OnApplicationServiceLoadFinished
+   Private Sub OnApplicationServiceLoadFinished(sender As ProFi.Contracts.IApplicationService) Implements ProFi.Contracts.IService.OnApplicationServiceLoadFinished
       ' The provider is created from the loaded services and attached before the container is
       ' stored and the view controller obtained.
       PririraCalculationStrategyProvider = CalculationStrategyProviderFactory.GetCalculationStrategyProvider(sender, Me)
@@ -266,14 +266,14 @@ Public Class Calculation
    ''' Returns without raising any event if an enabled validation service reports failure or the
    ''' user cancels the openings prompt.
    ''' </summary>
-   Public Sub Start() Implements ProFi.Contracts.ICalculationService.Calculate, SellaVia.Services.ICalculationService.Calculate
+   Public Sub Start() Implements ProFi.Contracts.ICalculationService.Start, SellaVia.Services.ICalculationService.Calculate
       Try
 
          ' Fetched on first use, since the container is only set after services finish loading.
          If validationService Is Nothing Then
             validationService = ServiceContainer.GetService(Of IValidationService)
          End If
-         If validationService.Enabled And validationService.IsSuccess = False Then
+         If validationService IsNot Nothing AndAlso (validationService.Enabled And validationService.IsSuccess = False) Then
             Exit Sub
          End If
 
@@ -282,8 +282,8 @@ Public Class Calculation
          ' data write-back or for HDBS positions.
          If Not hdbPos Is Nothing And
                Not ViewController.IsDataWritingBack AndAlso Not hdbPos.IsHDBS AndAlso
-               ((hdbPos.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.Flat_Plate _
-               Or hdbPos.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.Punching_Shear_Reinforcement_on_a_Drop_Panel) And
+               ((hdbPos.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.Slab _
+               Or hdbPos.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.SlabConsole) And
                hdbPos.Geometry.OpeningsList.Count > 0) Then
             Dim request As ParameterRequest(Of OkCancelRequest) = New ParameterRequest(Of OkCancelRequest)("OpeningAndSigma0", OkCancelRequest.Ok)
             OnRequesting(request)
@@ -298,7 +298,7 @@ Public Class Calculation
 
          OnCalculated()
       Catch ex As Exception
-         LogWriter.Write(ELogType.Error, ex, ServiceContainer.GetService(Of IDataElementService).Root.GetDataXML(CType(ViewController.Model, HDBPosition)))
+         LogWriter.Write(ELogType.Error, ex, ServiceContainer.GetService(Of ProFi.Contracts.IDataElementService).Root.GetDataXML(CType(ViewController.Model, HDBPosition)))
       End Try
    End Sub
 
@@ -328,13 +328,13 @@ Public Class Calculation
    End Sub
 
 
-   Public ReadOnly Property CalculationStrategy() As Contracts.ICalculationStrategy Implements Contracts.ICalculationService.Strategy
+   Public ReadOnly Property CalculationStrategy() As Contracts.ICalculationStrategy
       Get
          Return PririraCalculationStrategyProvider.CalculationStrategy
       End Get
    End Property
 
-   Public ReadOnly Property PririraCalculationStrategy As Contracts.ICalculationStrategy
+   Public ReadOnly Property PririraCalculationStrategy As Contracts.ICalculationStrategy Implements Contracts.ICalculationService.PririraCalculationStrategy
       Get
          Return PririraCalculationStrategyProvider.CalculationStrategy
       End Get
@@ -343,11 +343,11 @@ Public Class Calculation
    ''' <summary>
    ''' Always returns Nothing; this service offers no services of its own.
    ''' </summary>
-   Public Function GetService(serviceType As Type) As Object Implements IApplicationServices.GetService
+   Public Function GetService(serviceType As Type) As Object
       Return Nothing
    End Function
 
-   Public Function GetService(Of T)() As T Implements IApplicationServices.GetService
+   Public Function GetService(Of T)() As T
       Return Nothing
    End Function
 

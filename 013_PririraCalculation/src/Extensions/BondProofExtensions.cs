@@ -20,22 +20,22 @@ namespace Pririra.Calculation.Extensions
         {
             // Both the serviceability part and the shear part always get b = 200 mm and fyk = 420
             // N/mm², whatever the Pririra data holds.
-            bondProof.set_DeductibleLoad(Distributedload.N_mm2, bondProofPririra.DeductibleLoad.get_Value(Distributedload.N_mm2));
+            bondProof[Distributedload.N_mm2] = bondProofPririra.DeductibleLoad[Distributedload.N_mm2];
             // Estimation of loads for service-ability (Abschätzung Lasten für GZG)
-            bondProof.LatticeGriderServiceability.set_ds(Linear.mm, bondProofPririra.AssemblingLatticeGirderProperties.Diagonal.get_Value(Linear.mm));
-            bondProof.LatticeGriderServiceability.set_b(Linear.mm, 200d);
-            bondProof.LatticeGriderServiceability.set_r(Linear.mm, bondProofPririra.AssemblingGirderDistance.get_Value(Linear.mm));
+            bondProof.LatticeGriderServiceability.set_ds(Linear.mm, bondProofPririra.AssemblingLatticeGirderProperties.Diagonal[Linear.mm]);
+            bondProof.LatticeGriderServiceability.set_B(Linear.mm, 200d);
+            bondProof.LatticeGriderServiceability.set_r(Linear.mm, bondProofPririra.AssemblingGirderDistance[Linear.mm]);
 
             // Girder types other than these four leave the stored girder type unchanged.
             switch (bondProofPririra.AssemblingLatticeGirderProperties.Type)
             {
-                case ELatticeGirderType.GTEØ:
-                case ELatticeGirderType.TS:
-                    bondProof.LatticeGriderServiceability.LatticeGriderType = ELatticeGriderType.WG;
+                case ELatticeGirderType.E:
+                case ELatticeGirderType.D:
+                    bondProof.LatticeGriderServiceability.LatticeGriderType = ELatticeGriderType.KT;
                     break;
-                case ELatticeGirderType.SPREAD:
-                case ELatticeGirderType.SUPER:
-                    bondProof.LatticeGriderServiceability.LatticeGriderType = ELatticeGriderType.GT;
+                case ELatticeGirderType.EQ:
+                case ELatticeGirderType.FDB:
+                    bondProof.LatticeGriderServiceability.LatticeGriderType = ELatticeGriderType.KTS;
                     break;
             }
 
@@ -43,27 +43,27 @@ namespace Pririra.Calculation.Extensions
             // Height is compared in cm to within 0.001, so a height of 18 cm matches key 18. With
             // no match, FirstOrDefault yields the value type's default, and that default is set as
             // the angle.
-            var serviceabilityAngle = ProFi.Project.PririraDictionary.GetHeightAngleDictionary(bondProofPririra.AssemblingLatticeGirderProperties.Type).Where(kvp => Math.Abs(kvp.Key - bondProofPririra.AssemblingLatticeGirderProperties.Height.get_Value(Linear.cm)) < 0.001).Select(kvp => kvp.Value).FirstOrDefault();
+            var serviceabilityAngle = ProFi.Project.PririraDictionary.GetHeightAngleDictionary(bondProofPririra.AssemblingLatticeGirderProperties.Type).Where(kvp => Math.Abs(kvp.Key - bondProofPririra.AssemblingLatticeGirderProperties.Height[Linear.cm]) < 0.001).Select(kvp => kvp.Value).FirstOrDefault();
             bondProof.LatticeGriderServiceability.set_Alfa(Degree.DEG, serviceabilityAngle);
             // estimation of loads for load-carrying capacity (Abschätzung Lasten für GZT)
-            bondProof.LatticeGriderAgainstShear.set_ds(Linear.mm, bondProofPririra.AdditionalLatticeGirderProperties.Diagonal.get_Value(Linear.mm));
-            bondProof.LatticeGriderAgainstShear.set_b(Linear.mm, 200d);
+            bondProof.LatticeGriderAgainstShear.set_ds(Linear.mm, bondProofPririra.AdditionalLatticeGirderProperties.Diagonal[Linear.mm]);
+            bondProof.LatticeGriderAgainstShear.set_B(Linear.mm, 200d);
             switch (bondProofPririra.AdditionalLatticeGirderProperties.Type)
             {
-                case ELatticeGirderType.GTEØ:
-                case ELatticeGirderType.TS:
-                    bondProof.LatticeGriderAgainstShear.LatticeGriderType = ELatticeGriderType.WG;
+                case ELatticeGirderType.E:
+                case ELatticeGirderType.D:
+                    bondProof.LatticeGriderAgainstShear.LatticeGriderType = ELatticeGriderType.KT;
                     break;
-                case ELatticeGirderType.SPREAD:
-                case ELatticeGirderType.SUPER:
-                    bondProof.LatticeGriderAgainstShear.LatticeGriderType = ELatticeGriderType.GT;
+                case ELatticeGirderType.EQ:
+                case ELatticeGirderType.FDB:
+                    bondProof.LatticeGriderAgainstShear.LatticeGriderType = ELatticeGriderType.KTS;
                     break;
             }
 
             bondProof.LatticeGriderAgainstShear.set_fyk(Distributedload.N_mm2, 420d);
 
             // The same cm lookup as for serviceability, applied to the additional girder.
-            var shearAngle = ProFi.Project.PririraDictionary.GetHeightAngleDictionary(bondProofPririra.AdditionalLatticeGirderProperties.Type).Where(kvp => Math.Abs(kvp.Key - bondProofPririra.AdditionalLatticeGirderProperties.Height.get_Value(Linear.cm)) < 0.001).Select(kvp => kvp.Value).FirstOrDefault();
+            var shearAngle = ProFi.Project.PririraDictionary.GetHeightAngleDictionary(bondProofPririra.AdditionalLatticeGirderProperties.Type).Where(kvp => Math.Abs(kvp.Key - bondProofPririra.AdditionalLatticeGirderProperties.Height[Linear.cm]) < 0.001).Select(kvp => kvp.Value).FirstOrDefault();
             bondProof.LatticeGriderAgainstShear.set_Alfa(Degree.DEG, shearAngle);
         }
     }

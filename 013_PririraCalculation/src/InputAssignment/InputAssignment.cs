@@ -21,7 +21,7 @@ namespace Pririra.Calculation.InputAssignment
         /// <summary>
         /// Der aktuelle Controller der View
         /// </summary>
-        private IViewController viewController;
+        private ProFi.Contracts.IViewController viewController;
 
         /// <summary>
         /// Der Service für die Option
@@ -46,7 +46,7 @@ namespace Pririra.Calculation.InputAssignment
         {
             // The service container must not be null. The plus service may be missing; it then
             // counts as disabled.
-            this.viewController = serviceContainer.GetService<IViewController>();
+            this.viewController = serviceContainer.GetService<ProFi.Contracts.IViewController>();
             this.optionsService = serviceContainer.GetService<IOptionsService>();
             this.plusService = serviceContainer.GetService<IPlusService>();
         }
@@ -111,8 +111,8 @@ namespace Pririra.Calculation.InputAssignment
             eta.LatticeGirderDirection = position.Pririra.DirectionOfFDB;
             // Joint flags are passed only for Mono slabs; for every other slab type they are false
             // regardless of the stored values.
-            eta.JointParallelToFDB = position.Geometry.Slab.SlabType != SlabTyp.Mono ? false : position.Pririra.JointParallelToFDB;
-            eta.JointPerpendicularToFDB = position.Geometry.Slab.SlabType != SlabTyp.Mono ? false : position.Pririra.JointPerpendicularToFDB;
+            eta.JointParallelToFDB = position.Geometry.Slab.SlabType != ProFi.Contracts.EnumDictionary.SlabTyp.Composite ? false : position.Pririra.JointParallelToFDB;
+            eta.JointPerpendicularToFDB = position.Geometry.Slab.SlabType != ProFi.Contracts.EnumDictionary.SlabTyp.Composite ? false : position.Pririra.JointPerpendicularToFDB;
             eta.DistanceBesideColumn = position.Pririra.DistanceBesideColumn.get_Value(Linear.mm);
             eta.DistanceToFaceOfColumn = position.Pririra.DistanceToFaceOfColumn.get_Value(Linear.mm);
             eta.MinLatticeGirderLength = position.Pririra.MinLatticeGirderLength.get_Value(Linear.mm);
@@ -133,12 +133,12 @@ namespace Pririra.Calculation.InputAssignment
             eta.ParallelAligned = position.Pririra.ParallelAligned;
             eta.DiameterTransverseReinforcement = position.Pririra.DiameterTransverseReinforcement.get_Value(Linear.mm);
             eta.DiameterLongitudinalReinforcement = position.Pririra.DiameterLongitudinalReinforcement.get_Value(Linear.mm);
-            eta.IsVerificationOfShearAtTheInterface = position.Geometry.Slab.SlabType == SlabTyp.Mono;
+            eta.IsVerificationOfShearAtTheInterface = position.Geometry.Slab.SlabType == ProFi.Contracts.EnumDictionary.SlabTyp.Composite;
             eta.IsSkipBoundproofErrors = false;
             eta.SurfaceRoughness = position.Pririra.SurfaceRoughness;
             // For Mono slabs, position.Pririra.BondProof must be a BondProofPririra, and its
             // values are copied before the bond proof objects are handed over.
-            if (position.Geometry.Slab.SlabType == SlabTyp.Mono && !ProgramProperties.UseOldBoundProofData)
+            if (position.Geometry.Slab.SlabType == ProFi.Contracts.EnumDictionary.SlabTyp.Composite && !ProgramProperties.UseOldBoundProofData)
             {
                 position.BondProof.SetBondProofValues(position.Pririra.BondProof as BondProofPririra);
             }
@@ -201,30 +201,30 @@ namespace Pririra.Calculation.InputAssignment
                 case 6: // Eckfallfall
                 case 9: // Eckfallfall mit zusammenhängendem Stahl
                     if (position.Geometry.Column.IsEdgeDown)
-                        return EPositionOfEdge.RandS;
+                        return EPositionOfEdge.Bottom;
                     else
-                        return EPositionOfEdge.RandN;
+                        return EPositionOfEdge.Top;
                 case 3: // Randlastfall
                     if (position.Geometry.Column.IsEdgeRight)
-                        return EPositionOfEdge.RandW;
+                        return EPositionOfEdge.Left;
                     else
-                        return EPositionOfEdge.RandO;
+                        return EPositionOfEdge.Right;
                 case 4: // Eckfallfall
                 case 7: // Eckfallfall direkt
                 case 8: // Eckfallfall mit zusammenhängendem Stahl
                     // The values are combined as flags, so a corner with IsEdgeDown and
-                    // IsEdgeRight yields RandS | RandW.
-                    EPositionOfEdge positionOfEdge = EPositionOfEdge.RandN;
+                    // IsEdgeRight yields Bottom | Left.
+                    EPositionOfEdge positionOfEdge = EPositionOfEdge.Top;
                     if (position.Geometry.Column.IsEdgeDown)
-                        positionOfEdge = EPositionOfEdge.RandS;
+                        positionOfEdge = EPositionOfEdge.Bottom;
                     if (position.Geometry.Column.IsEdgeRight)
-                        positionOfEdge = positionOfEdge | EPositionOfEdge.RandW;
+                        positionOfEdge = positionOfEdge | EPositionOfEdge.Left;
                     else
-                        positionOfEdge = positionOfEdge | EPositionOfEdge.RandO;
+                        positionOfEdge = positionOfEdge | EPositionOfEdge.Right;
                     return positionOfEdge;
                 default:
                     // Every other unit case, including 1 and 5, counts as no special edge.
-                    return EPositionOfEdge.RandKeinSonderfall;
+                    return EPositionOfEdge.None;
             }
         }
 

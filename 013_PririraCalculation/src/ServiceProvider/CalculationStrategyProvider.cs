@@ -38,7 +38,7 @@ namespace Pririra.Calculation.ServiceProvider
         /// <summary>
         /// Der Controller des Ansichtelements
         /// </summary>
-        private IViewController viewController;
+        private ProFi.Contracts.IViewController viewController;
 
         /// <summary>
         /// Die Eingangszuweisung
@@ -80,7 +80,7 @@ namespace Pririra.Calculation.ServiceProvider
             this.notifyPropertyChangedController = notifyPropertyChangedController;
             if (serviceContainer != null)
             {
-                viewController = serviceContainer.GetService<IViewController>();
+                viewController = serviceContainer.GetService<ProFi.Contracts.IViewController>();
                 this.inputAssignment = new Calculation.InputAssignment.InputAssignment(serviceContainer);
             }
         }
@@ -88,7 +88,7 @@ namespace Pririra.Calculation.ServiceProvider
         /// <summary>
         /// Die Eigenschaft des Controllers der View.
         /// </summary>
-        private IViewController ViewController
+        private ProFi.Contracts.IViewController ViewController
         {
             get { return viewController; }
             set

@@ -1,0 +1,54 @@
+Imports Microsoft.VisualStudio.TestTools.UnitTesting
+Imports ProFi.Contracts
+Imports ProFi.Project
+Imports SellaVia.Measurement
+
+<TestClass> Public Class ServicesTests
+    Private Shared ReadOnly Services As ApplicationServices = ApplicationServices.GetInstance()
+
+    Private Shared Function NewPosition(designCode As String, unitCase As Integer) As HDBPosition
+        Dim p As New HDBPosition
+        p.Common.DesignCode = designCode
+        p.Common.UnitCase = unitCase
+        Services.GetService(Of IViewController)().Model = p
+        Return p
+    End Function
+
+    <TestMethod> Public Sub LoadIncreaseProviderFollowsDesignCodeAndUnitCase()
+        Dim p = NewPosition("ÖNorm97", 8)
+        p.Loads.StaticLoad.CalcOptions.GetCalcOption(Of IPerimeterOption)().InnerOptions = OeNormCalcOption.InnerPerimeterOptions.OeNormlxly
+        Assert.IsInstanceOfType(Services.GetService(Of ILoadIncreaseService)().LoadIncreaseProvider, GetType(LoadIncrease.LoadIncreaseONorm))
+        Assert.AreEqual(50, p.Loads.StaticLoad.LoadIncreasePercent, 0.001) ' β = 1.5 at an outer corner
+    End Sub
+
+    <TestMethod> Public Sub OpeningShortensTheNetPerimeter()
+        Dim p = NewPosition("ETAD", 1)
+        p.Geometry.OpeningsList.Add(New Opening(Linear.Create(200, Linear.mm), Linear.Create(200, Linear.mm), Linear.Create(600, Linear.mm), Linear.Create(0, Linear.mm)))
+        Dim perimeters = Services.GetService(Of IPerimeterService)()
+        perimeters.PerimeterCalculation.SetUiPerimeter("u1", 400.0, 1)
+        Dim u = perimeters("u1")
+        Assert.IsTrue(u.Net.length(Linear.mm) > 0 AndAlso u.Net.length(Linear.mm) < u.Gross.length(Linear.mm) - 100)
+    End Sub
+
+    <TestMethod> Public Sub VariableNameFallsBackToAllDesignCodes()
+        NewPosition("ETAD", 1)
+        Dim vEd = Services.GetService(Of IVarNameService)()("StaticLoad.VEd") ' no row for ETAD: the one for all codes
+        Assert.AreEqual("V Ed", vEd.Name & " " & vEd.Index)
+    End Sub
+
+    <TestMethod> Public Sub AnsweredRequestIsWrittenIntoThePosition()
+        Dim asked As String = Nothing
+        Dim answer As IRequesting.RequestingEventHandler = Sub(s, e)
+                                                               asked = e.Request.ID
+                                                               CType(e.Request, IRequest(Of YesNoRequest)).Answer = YesNoRequest.Yes
+                                                           End Sub
+        AddHandler Services.GetService(Of IRequestService)().Requesting, answer
+        Dim p As New HDBPosition
+        p.Common.Product = EProduct.Pririra
+        p.Geometry.Column.a.Value(Linear.mm) = 2000 ' a blade column: the calculation asks for a load increase
+        Services.GetService(Of IViewController)().Model = p
+        RemoveHandler Services.GetService(Of IRequestService)().Requesting, answer
+        Assert.AreEqual("ContinuousPerimeterIsNotPossible", asked)
+        Assert.AreEqual(35, p.Loads.StaticLoad.LoadIncreasePercent, 0.001)
+    End Sub
+End Class
