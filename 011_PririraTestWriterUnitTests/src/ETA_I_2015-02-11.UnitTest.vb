@@ -40,8 +40,8 @@ Partial Public Class ETA_I_2015_02_11
         model.Common.UnitCase = 9
         model.Common.Product = EProduct.Pririra
 
-        model.Pririra.DirectionOfFDB = ELatticeGirderDirection.Normal
-        model.Pririra.DirectionOfLoad = EDirectionOfLoad.parallel
+        model.Pririra.DirectionOfFDB = ELatticeGirderDirection.Horizontal
+        model.Pririra.DirectionOfLoad = EDirectionOfLoad.Compression
 
         model.Pririra.JointParallelToFDB = False
         model.Pririra.JointPerpendicularToFDB = False
@@ -72,13 +72,13 @@ Partial Public Class ETA_I_2015_02_11
         model.Geometry.Slab.LX(Linear.cm) = 1200
         model.Geometry.Slab.LY(Linear.cm) = 1000
 
-        model.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.Rectangular
+        model.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.Composite
 
         model.Loads.StaticLoad.VEd.Value(Pointload.kN) = 265
         model.Loads.StaticLoad.LoadIncreasePercent = 35.0
 
 
-        model.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.Simple
+        model.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.Ratio
         ' DirectCast throws InvalidCastException unless the provider is a rhoSimple. The
         ' simple input option is therefore set on the line before. Rho is a percentage and
         ' enters the resistance formulas as 0.0065.
@@ -93,7 +93,7 @@ Partial Public Class ETA_I_2015_02_11
         model.Arrangement.Combinations.IsSpecialArrangement = False
         model.Arrangement.Combinations.ElementsArrangement = "auto"
 
-        model.Arrangement.Art = EnumDictionary.HDBArt.Upper
+        model.Arrangement.Art = EnumDictionary.HDBArt.Undefiniert
 
         With model.Pririra.BondProof
             .DeductibleLoad.Value(Distributedload.kN_m2) = 0.0
@@ -103,7 +103,7 @@ Partial Public Class ETA_I_2015_02_11
                 .Diagonal.Value(Linear.mm) = 5.0
                 .TopChord.Value(Linear.mm) = 8.0
                 .Height.Value(Linear.mm) = 90.0
-                .Type = ELatticeGirderType.PririraGirder
+                .Type = ELatticeGirderType.FDB
             End With
 
             .AssemblingGirderDistance.Value(Linear.mm) = 625.0
@@ -113,13 +113,13 @@ Partial Public Class ETA_I_2015_02_11
                 .Diagonal.Value(Linear.mm) = 5.0
                 .TopChord.Value(Linear.mm) = 8.0
                 .Height.Value(Linear.mm) = 90.0
-                .Type = ELatticeGirderType.PririraGirder
+                .Type = ELatticeGirderType.FDB
             End With
 
         End With
 
         With DirectCast(model.Loads.StaticLoad.CalcOptions.GetCalcOption(Of IPerimeterOption)(), IPerimeterOption)
-            .InnerOptions = CalcOptions.EInnerPerimeterOptions.OuterPerimeter
+            .InnerOptions = ETACalcOption.InnerPerimeterOptions.InputLoadIncreaseFactor
         End With
 
         ' Calculation.Start works on the model held by ViewController, so the model must be
@@ -199,8 +199,8 @@ Partial Public Class ETA_I_2015_02_11
         ' match the zone C and D distances.
         Assert.AreEqual(207.0, st.Arrangement.MaxDistanceZoneC.Value(Linear.mm), 0.0001)
         Assert.AreEqual(332.0, st.Arrangement.MaxDistanceZoneD.Value(Linear.mm), 0.0001)
-        Assert.AreEqual(EnumDictionary.PerimeterType.OuterPerimeter, st.InnerPerimeterType)
-        Assert.AreEqual(EnumDictionary.PerimeterType.OuterPerimeter, st.OuterPerimeterType)
+        Assert.AreEqual(EnumDictionary.PerimeterType.RundstuetzeInnenlage, st.InnerPerimeterType)
+        Assert.AreEqual(EnumDictionary.PerimeterType.RundstuetzeInnenlage, st.OuterPerimeterType)
 
         ' Position 1
         Assert.AreEqual(20.0, st.Arrangement.LatticeGirders(0).BasePoint.X, 0.0001)

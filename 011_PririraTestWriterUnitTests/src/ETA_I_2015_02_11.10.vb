@@ -20,9 +20,9 @@ Partial Public Class ETA_I_2015_02_11
         Dim hdbItem As New ProFi.Project.HDBPosition()
         hdbItem.Common.DesignCode = "ETAD"
         hdbItem.Common.UnitCase = 10
-        hdbItem.Common.Product = EProduct.FDB_II
-        hdbItem.Pririra.DirectionOfFDB = ELatticeGirderDirection.PerpendicularToTopReinforcement
-        hdbItem.Pririra.DirectionOfLoad = EDirectionOfLoad.UpperSide
+        hdbItem.Common.Product = EProduct.Pririra
+        hdbItem.Pririra.DirectionOfFDB = ELatticeGirderDirection.Vertical
+        hdbItem.Pririra.DirectionOfLoad = EDirectionOfLoad.Compression
         hdbItem.Pririra.JointParallelToFDB = False
         hdbItem.Pririra.JointPerpendicularToFDB = False
         hdbItem.Pririra.UpperLoopOfDiagonals.Value(SellaVia.Measurement.Linear.cm) = 4.00000000000000
@@ -32,13 +32,13 @@ Partial Public Class ETA_I_2015_02_11
         hdbItem.Pririra.MinLatticeGirderLength.Value(SellaVia.Measurement.Linear.cm) = 40.0000000000000
         hdbItem.Pririra.MaxLatticeGirderLength.Value(SellaVia.Measurement.Linear.cm) = 80.0000000000000
         hdbItem.Pririra.ArrangeFdbIIConstructively = False
-        hdbItem.Pririra.ArrangementStrategy = EArrangementStrategy.DefaultAllowedDistance
+        hdbItem.Pririra.ArrangementStrategy = EArrangementStrategy.Standard
         hdbItem.Pririra.ElementStaggering = False
-        hdbItem.Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.AlignedWithTopReinforcement
-        hdbItem.Pririra.JointVerticalAlignment = EJointVerticalAlignment.FurringStrip
+        hdbItem.Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.Center
+        hdbItem.Pririra.JointVerticalAlignment = EJointVerticalAlignment.Center
         hdbItem.Pririra.JointWidth.Value(SellaVia.Measurement.Linear.cm) = 4.00000000000000
         hdbItem.Pririra.SurfaceRoughness = ESurfaceRoughness.Smooth
-        hdbItem.Pririra.UpperLoopOfDiagonalsInputOption = UpperLoopOfDiagonalsInputOption.Deflection
+        hdbItem.Pririra.UpperLoopOfDiagonalsInputOption = UpperLoopOfDiagonalsInputOption.Manual
         ' The required steel area As_Req(0) matches the 500 MN/m² value on the next line, not this
         ' 420.
         hdbItem.Pririra.YieldStrengthFyk.Value(SellaVia.Measurement.Distributedload.MN_m2) = 420.000000000000
@@ -61,11 +61,11 @@ Partial Public Class ETA_I_2015_02_11
         hdbItem.Geometry.Column.PenetrationDepth.Value(SellaVia.Measurement.Linear.cm) = 0.00000000000000
         hdbItem.Geometry.Slab.LX(SellaVia.Measurement.Linear.cm) = 600.000000000000
         hdbItem.Geometry.Slab.LY(SellaVia.Measurement.Linear.cm) = 600.000000000000
-        hdbItem.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.Regular
+        hdbItem.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.Slab
         hdbItem.Loads.StaticLoad.VEd.Value(SellaVia.Measurement.Pointload.kN) = 600.000000000000
         ' BetaFactor is 1 + 35/100 = 1.35, and it multiplies VEd in the required steel area.
         hdbItem.Loads.StaticLoad.LoadIncreasePercent = 35.0000000000000
-        hdbItem.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.ReinforcementRatio
+        hdbItem.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.Ratio
         ' CType throws InvalidCastException at run time if RhoProvider is not a rhoSimple. The
         ' value is a percentage: the resistance below uses ρ = 0.01445.
         CType(hdbItem.Geometry.Slab.RhoProvider, ProFi.Project.rhoSimple).Rho = 1.445
@@ -77,7 +77,7 @@ Partial Public Class ETA_I_2015_02_11
         hdbItem.Arrangement.AnchorChoice = "auto"
         hdbItem.Arrangement.Combinations.IsSpecialArrangement = False
         hdbItem.Arrangement.Combinations.ElementsArrangement = "auto"
-        hdbItem.Arrangement.Art = EnumDictionary.HDBArt.Cassette
+        hdbItem.Arrangement.Art = EnumDictionary.HDBArt.Undefiniert
         hdbItem.Loads.StaticLoad.CalcOptions.GetCalcOption(Of IPerimeterOption).InnerOptions = 0
 
         ' The model is assigned before Start so that the run uses these inputs.
@@ -180,8 +180,8 @@ Partial Public Class ETA_I_2015_02_11
         ' 301.33, which equals ZoneD.
         Assert.AreEqual(150.666666666700, eta.Arrangement.MaxDistanceZoneC.Value(SellaVia.Measurement.Linear.mm), 0.0001)
         Assert.AreEqual(301.333333333300, eta.Arrangement.MaxDistanceZoneD.Value(SellaVia.Measurement.Linear.mm), 0.0001)
-        Assert.AreEqual(EnumDictionary.PerimeterType.Default, eta.InnerPerimeterType)
-        Assert.AreEqual(EnumDictionary.PerimeterType.Default, eta.OuterPerimeterType)
+        Assert.AreEqual(EnumDictionary.PerimeterType.Rectangular, eta.InnerPerimeterType)
+        Assert.AreEqual(EnumDictionary.PerimeterType.Rectangular, eta.OuterPerimeterType)
         ' Girders come in pairs with the same X and Y = ∓, ordered by ascending X. Girder i
         ' mirrors girder 31 − i in X.
         Assert.AreEqual(-944.500000000000, eta.Arrangement.LatticeGirders(0).BasePoint.X, 0.0001)

@@ -19,12 +19,12 @@ Partial Public Class ETA_I_2015_02_11
         Dim position As HDBPosition = New HDBPosition
         position.Common.DesignCode = "ETAD"
         position.Common.UnitCase = 1
-        position.Common.Product = EProduct.HammerkopfPlatte
+        position.Common.Product = EProduct.Pririra
 
         ' All girders asserted below have Direction.X = 0 and Direction.Y = ±1, so the layout
         ' depends on this direction setting.
-        position.Pririra.DirectionOfFDB = ELatticeGirderDirection.LatticeGirdersParralelToColumn
-        position.Pririra.DirectionOfLoad = EDirectionOfLoad.Downwards
+        position.Pririra.DirectionOfFDB = ELatticeGirderDirection.Vertical
+        position.Pririra.DirectionOfLoad = EDirectionOfLoad.Tension
         position.Pririra.JointParallelToFDB = False
         position.Pririra.JointPerpendicularToFDB = False
         position.Pririra.UpperLoopOfDiagonals.Value(Linear.cm) = 5.0
@@ -35,13 +35,13 @@ Partial Public Class ETA_I_2015_02_11
         position.Pririra.MinLatticeGirderLength.Value(Linear.cm) = 40
         position.Pririra.MaxLatticeGirderLength.Value(Linear.cm) = 80
         position.Pririra.ArrangeFdbIIConstructively = False
-        position.Pririra.ArrangementStrategy = EArrangementStrategy.TrySimpleThenFlex
+        position.Pririra.ArrangementStrategy = EArrangementStrategy.Standard
         position.Pririra.ElementStaggering = False
-        position.Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.JointMiddle
-        position.Pririra.JointVerticalAlignment = EJointVerticalAlignment.JointDown
+        position.Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.Center
+        position.Pririra.JointVerticalAlignment = EJointVerticalAlignment.Bottom
         position.Pririra.JointWidth.Value(Linear.cm) = 4.0
-        position.Pririra.SurfaceRoughness = Pririra.Contracts.ESurfaceRoughness.Smooth
-        position.Pririra.UpperLoopOfDiagonalsInputOption = Pririra.Contracts.UpperLoopOfDiagonalsInputOption.Automatic
+        position.Pririra.SurfaceRoughness = Pririra.Contracts.ESurfaceRoughness.rough
+        position.Pririra.UpperLoopOfDiagonalsInputOption = Pririra.Contracts.UpperLoopOfDiagonalsInputOption.Default
         ' fyk = 500 N/mm² sets As_Req(0) below: 1045000 N / (500 / 1.15) = 2403.5 mm².
         position.Pririra.YieldStrengthFyk.Value(Distributedload.MN_m2) = 500.0
         position.Pririra.YieldStrengthFykFDBII.Value(Distributedload.MN_m2) = 500.0
@@ -67,14 +67,14 @@ Partial Public Class ETA_I_2015_02_11
         position.Geometry.Slab.LY(Linear.cm) = 600
         ' No edge flags are set, so u0 below is the full rectangle perimeter: 2 × (800 + 400) =
         ' 2400 mm.
-        position.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.InnerColumn
+        position.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.Composite
 
         position.Loads.StaticLoad.VEd.Value(Pointload.kN) = 950
         ' A 10 % increase gives the BetaFactor of 1.1 checked below, so the governing force is 1.1
         ' × 950 kN = 1045 kN.
         position.Loads.StaticLoad.LoadIncreasePercent = 10
 
-        position.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.SimplyRho
+        position.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.Ratio
         ' CType throws an InvalidCastException if RhoProvider is not a rhoSimple, so keep the
         ' SimplyRho option selected before this line. Rho is in percent: 0.624 × 35 (from C35/45)
         ' = 21.84 enters the cube root of vRdc1_m2.
@@ -89,7 +89,7 @@ Partial Public Class ETA_I_2015_02_11
         position.Arrangement.Combinations.ElementsArrangement = "auto"
 
 
-        position.Arrangement.Art = EnumDictionary.HDBArt.KRAFTPROFI
+        position.Arrangement.Art = EnumDictionary.HDBArt.Undefiniert
         Dim bfup As IBondProofPririra = position.Pririra.BondProof
         bfup.DeductibleLoad.Value(Distributedload.kN_m2) = 10.125
 
@@ -98,7 +98,7 @@ Partial Public Class ETA_I_2015_02_11
         upperParams.Diagonal.Value(Linear.mm) = 5.0
         upperParams.TopChord.Value(Linear.mm) = 8.0
         upperParams.Height.Value(Linear.mm) = 90.0
-        upperParams.Type = ELatticeGirderType.FDB26
+        upperParams.Type = ELatticeGirderType.E
         bfup.AssemblingGirderDistance.Value(Linear.mm) = 625.0
 
         Dim lowerParams As ILatticeGirderProperties = bfup.AdditionalLatticeGirderProperties
@@ -106,7 +106,7 @@ Partial Public Class ETA_I_2015_02_11
         lowerParams.Diagonal.Value(Linear.mm) = 7.0
         lowerParams.TopChord.Value(Linear.mm) = 5.0
         lowerParams.Height.Value(Linear.mm) = 80.0
-        lowerParams.Type = ELatticeGirderType.FDB22
+        lowerParams.Type = ELatticeGirderType.FDB
 
         ' The InnerPerimeterType result is asserted as 0 below, matching this setting.
         position.Loads.StaticLoad.CalcOptions.GetCalcOption(Of IPerimeterOption).InnerOptions = 0

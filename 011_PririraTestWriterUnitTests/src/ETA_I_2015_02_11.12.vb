@@ -12,9 +12,9 @@ Partial Public Class ETA_I_2015_02_11
         Dim pos As HDBPosition = New HDBPosition()
         pos.Common.DesignCode = "ETAD"
         pos.Common.UnitCase = 1
-        pos.Common.Product = EProduct.HDB
-        pos.Pririra.DirectionOfFDB = ELatticeGirderDirection._0
-        pos.Pririra.DirectionOfLoad = EDirectionOfLoad._Y
+        pos.Common.Product = EProduct.Pririra
+        pos.Pririra.DirectionOfFDB = ELatticeGirderDirection.Horizontal
+        pos.Pririra.DirectionOfLoad = EDirectionOfLoad.Tension
         pos.Pririra.JointParallelToFDB = False
         pos.Pririra.JointPerpendicularToFDB = False
         pos.Pririra.UpperLoopOfDiagonals.Value(SellaVia.Measurement.Linear.cm) = 6
@@ -37,10 +37,10 @@ Partial Public Class ETA_I_2015_02_11
         pos.Geometry.Column.PenetrationDepth.Value(SellaVia.Measurement.Linear.cm) = 0
         pos.Geometry.Slab.LX(SellaVia.Measurement.Linear.cm) = 600
         pos.Geometry.Slab.LY(SellaVia.Measurement.Linear.cm) = 600
-        pos.Geometry.Slab.SlabType = EnumDictionary.SlabTyp._0
+        pos.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.Slab
         pos.Loads.StaticLoad.VEd.Value(SellaVia.Measurement.Pointload.kN) = 1350
         pos.Loads.StaticLoad.LoadIncreasePercent = 10
-        pos.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.ρProvider
+        pos.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.Ratio
         ' This cast throws if RhoProvider is not a rhoSimple, so it relies on the reinforcement
         ' input option set just above.
         CType(pos.Geometry.Slab.RhoProvider, rhoSimple).Rho = 0.81
@@ -51,7 +51,7 @@ Partial Public Class ETA_I_2015_02_11
         pos.Arrangement.Combinations.IsSpecialArrangement = False
         pos.Arrangement.Combinations.ElementsArrangement = "auto"
         pos.Arrangement.Art = 0
-        pos.Loads.StaticLoad.CalcOptions.GetCalcOption(Of IPerimeterOption).InnerOptions = CType(0, EStaticLoadPerimeterAroundColumn)
+        pos.Loads.StaticLoad.CalcOptions.GetCalcOption(Of IPerimeterOption).InnerOptions = CType(0, ETACalcOption.InnerPerimeterOptions)
         ' The model must be assigned before Start, since the calculation reads its inputs from it.
         ViewController.Model = pos
         Calculation.Start()

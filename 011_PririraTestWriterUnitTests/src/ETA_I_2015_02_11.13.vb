@@ -26,11 +26,11 @@ Partial Public Class ETA_I_2015_02_11
         With HDBPosition
             .Common.DesignCode = "ETAD"
             .Common.UnitCase = 2
-            .Common.Product = ProFi.Contracts.EProduct.PririraEU
+            .Common.Product = ProFi.Contracts.EProduct.Pririra
 
             ' FDB
-            .Pririra.DirectionOfFDB = ProFi.Contracts.ELatticeGirderDirection.x_Direction
-            .Pririra.DirectionOfLoad = ProFi.Contracts.EDirectionOfLoad.T
+            .Pririra.DirectionOfFDB = ProFi.Contracts.ELatticeGirderDirection.Vertical
+            .Pririra.DirectionOfLoad = ProFi.Contracts.EDirectionOfLoad.Compression
             .Pririra.JointParallelToFDB = False
             .Pririra.JointPerpendicularToFDB = False
             .Pririra.UpperLoopOfDiagonals.Value(Linear.cm) = 4
@@ -43,14 +43,14 @@ Partial Public Class ETA_I_2015_02_11
             .Pririra.MinLatticeGirderLength.Value(Linear.cm) = 40
             .Pririra.MaxLatticeGirderLength.Value(Linear.cm) = 80
             .Pririra.ArrangeFdbIIConstructively = False
-            .Pririra.ArrangementStrategy = ProFi.Contracts.EArrangementStrategy.MinWorks
+            .Pririra.ArrangementStrategy = ProFi.Contracts.EArrangementStrategy.Standard
             .Pririra.ElementStaggering = False
-            .Pririra.JointHorizontalAlignment = ProFi.Contracts.EJointHorizontalAlignment.Middle
+            .Pririra.JointHorizontalAlignment = ProFi.Contracts.EJointHorizontalAlignment.Center
 
-            .Pririra.JointVerticalAlignment = ProFi.Contracts.EJointVerticalAlignment.Upper
+            .Pririra.JointVerticalAlignment = ProFi.Contracts.EJointVerticalAlignment.Top
             .Pririra.JointWidth.Value(Linear.cm) = 4
             .Pririra.SurfaceRoughness = Pririra.Contracts.ESurfaceRoughness.rough
-            .Pririra.UpperLoopOfDiagonalsInputOption = Pririra.Contracts.UpperLoopOfDiagonalsInputOption.Minimum
+            .Pririra.UpperLoopOfDiagonalsInputOption = Pririra.Contracts.UpperLoopOfDiagonalsInputOption.Default
             .Pririra.YieldStrengthFyk.Value(Distributedload.MN_m2) = 500.0
             .Pririra.YieldStrengthFykFDBII.Value(Distributedload.MN_m2) = 500
             .Pririra.DiameterTransverseReinforcement.Value(Linear.mm) = 8
@@ -73,14 +73,14 @@ Partial Public Class ETA_I_2015_02_11
             .Geometry.Slab.LX(Linear.cm) = 8 * 100
             .Geometry.Slab.LY(Linear.cm) = 8 * 100
             ' Slab
-            .Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.Flat
+            .Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.Composite
             ' Loads
             .Loads.StaticLoad.VEd.Value(Pointload.kN) = 450.00
             ' A 40 % increase gives the BetaFactor of 1.400 asserted below (1 + 40/100).
             .Loads.StaticLoad.LoadIncreasePercent = 40
 
             ' Beton
-            .Geometry.Slab.ReinforcementInputOptionIndex = ProFi.Project.EInputOptionsReinforcement.RhoSimple
+            .Geometry.Slab.ReinforcementInputOptionIndex = ProFi.Project.EInputOptionsReinforcement.Ratio
             ' CType throws InvalidCastException if RhoProvider is not a rhoSimple. The line above
             ' picks the RhoSimple input option first, so these two lines keep this order.
             CType(.Geometry.Slab.RhoProvider, ProFi.Project.rhoSimple).Rho = 1.2
@@ -92,7 +92,7 @@ Partial Public Class ETA_I_2015_02_11
             .Arrangement.AnchorChoice = "auto"
             .Arrangement.Combinations.IsSpecialArrangement = False
             .Arrangement.Combinations.ElementsArrangement = "auto"
-            .Arrangement.Art = ProFi.Contracts.EnumDictionary.HDBArt.SW_ohne_Kopfbolzen
+            .Arrangement.Art = ProFi.Contracts.EnumDictionary.HDBArt.Undefiniert
             With .Pririra.BondProof
 
                 .DeductibleLoad.Value(Distributedload.kN_m2) = 6.075         ' WLM
@@ -101,7 +101,7 @@ Partial Public Class ETA_I_2015_02_11
                     .Diagonal.Value(Linear.mm) = 5
                     .TopChord.Value(Linear.mm) = 8
                     .Height.Value(Linear.mm) = 90
-                    .Type = ProFi.Contracts.ELatticeGirderType.Fdb14_4
+                    .Type = ProFi.Contracts.ELatticeGirderType.E
                 End With
 
                 .AssemblingGirderDistance.Value(Linear.mm) = 625
@@ -111,13 +111,13 @@ Partial Public Class ETA_I_2015_02_11
                     .Diagonal.Value(Linear.mm) = 7
                     .TopChord.Value(Linear.mm) = 5
                     .Height.Value(Linear.mm) = 80
-                    .Type = ProFi.Contracts.ELatticeGirderType.Fdb14_4c
+                    .Type = ProFi.Contracts.ELatticeGirderType.EQ
                 End With
             End With
 
             ' This restricts the run to a single inner perimeter. The InnerPerimeterType asserted
             ' below is read under this option.
-            .Loads.StaticLoad.CalcOptions.GetCalcOption(Of ProFi.Project.IPerimeterOption)().InnerOptions = ProFi.Project.EPerimeterInnerOptions.UseOnlyOneInnerPerimeter
+            .Loads.StaticLoad.CalcOptions.GetCalcOption(Of ProFi.Project.IPerimeterOption)().InnerOptions = ProFi.Project.ETACalcOption.InnerPerimeterOptions.InputLoadIncreaseFactor
 
         End With
 
@@ -249,8 +249,8 @@ Partial Public Class ETA_I_2015_02_11
         ' 225 mm is 1.5 × d (150 mm).
         Assert.AreEqual(225, geweConstant.Arrangement.MaxDistanceZoneD.Value(Linear.mm), 0.0001)
 
-        Assert.AreEqual(ProFi.Contracts.EnumDictionary.PerimeterType.Rectangle, geweConstant.InnerPerimeterType)
-        Assert.AreEqual(ProFi.Contracts.EnumDictionary.PerimeterType.Rectangle, geweConstant.OuterPerimeterType)
+        Assert.AreEqual(ProFi.Contracts.EnumDictionary.PerimeterType.RectangularFk, geweConstant.InnerPerimeterType)
+        Assert.AreEqual(ProFi.Contracts.EnumDictionary.PerimeterType.RectangularFk, geweConstant.OuterPerimeterType)
 
         ' BasePoint, Direction, Height and Length are read through ISimpleLatticeGirder, while
         ' IsFrontOfColumn and Name are read from the list item itself. CType throws if an item

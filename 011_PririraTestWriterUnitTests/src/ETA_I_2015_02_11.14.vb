@@ -18,9 +18,9 @@ Partial Public Class ETA_I_2015_02_11
         Dim m As New HDBPosition
         m.Common.DesignCode = "ETAD"
         m.Common.UnitCase = 2
-        m.Common.Product = EProduct.PririraFDBII
-        m.Pririra.DirectionOfFDB = ELatticeGirderDirection.auto
-        m.Pririra.DirectionOfLoad = EDirectionOfLoad.auto
+        m.Common.Product = EProduct.Pririra
+        m.Pririra.DirectionOfFDB = ELatticeGirderDirection.Horizontal
+        m.Pririra.DirectionOfLoad = EDirectionOfLoad.Tension
         m.Pririra.JointParallelToFDB = False
         m.Pririra.JointPerpendicularToFDB = False
         m.Pririra.UpperLoopOfDiagonals.Value(Linear.cm) = 4
@@ -46,11 +46,11 @@ Partial Public Class ETA_I_2015_02_11
         m.Geometry.Slab.LY(Linear.cm) = 800
 
         ' Single span
-        m.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.SingleSpan
+        m.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.Slab
         m.Loads.StaticLoad.VEd.Value(Pointload.kN) = 420
         m.Loads.StaticLoad.LoadIncreasePercent = 40
         ' Reinforcement
-        m.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.Simple
+        m.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.Ratio
         ' The cast works only if RhoProvider is a rhoSimple, which is why the Simple input
         ' option is set on the line before.
         CType(m.Geometry.Slab.RhoProvider, rhoSimple).Rho = 0.8
@@ -65,7 +65,7 @@ Partial Public Class ETA_I_2015_02_11
         m.Arrangement.Combinations.IsSpecialArrangement = False
         ' Field rebar
         m.Arrangement.Combinations.ElementsArrangement = "auto"
-        m.Arrangement.Art = EnumDictionary.HDBArt.Solid
+        m.Arrangement.Art = EnumDictionary.HDBArt.Undefiniert
 
         m.Loads.StaticLoad.CalcOptions.GetCalcOption(Of IPerimeterOption).InnerOptions = 0 'Acc. to DIN (EC2 is default)
 

@@ -23,11 +23,11 @@ Partial Public Class ETA_I_2015_02_11
 		With doc
 			.Common.DesignCode = "ETAD"
 			.Common.UnitCase = 3
-			.Common.Product = EProduct.BF
+			.Common.Product = EProduct.Pririra
 
 			'Lage & Richtung
-			.Pririra.DirectionOfFDB = ELatticeGirderDirection.LY
-			.Pririra.DirectionOfLoad = EDirectionOfLoad.Belag
+			.Pririra.DirectionOfFDB = ELatticeGirderDirection.Vertical
+			.Pririra.DirectionOfLoad = EDirectionOfLoad.Compression
 			.Pririra.JointParallelToFDB = False
 			.Pririra.JointPerpendicularToFDB = False
 
@@ -69,7 +69,7 @@ Partial Public Class ETA_I_2015_02_11
 			.Geometry.Slab.LY(Linear.cm) = 12 * 100.0
 
 
-			.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.SingleSpan
+			.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.Composite
 
 			' 
 			' Loads
@@ -94,7 +94,7 @@ Partial Public Class ETA_I_2015_02_11
 			.Arrangement.AnchorChoice = "auto"
 			.Arrangement.Combinations.IsSpecialArrangement = False
 			.Arrangement.Combinations.ElementsArrangement = "auto"
-			.Arrangement.Art = HDBArt.FDB_Assembling
+			.Arrangement.Art = HDBArt.Undefiniert
 
 			Dim bondProof = .Pririra.BondProof
 			' No deductible load, so the bond proof uses the full load.
@@ -105,7 +105,7 @@ Partial Public Class ETA_I_2015_02_11
 			assemblingLatticeGirderProperties.Diagonal.Value(Linear.mm) = 5
 			assemblingLatticeGirderProperties.TopChord.Value(Linear.mm) = 8
 			assemblingLatticeGirderProperties.Height.Value(Linear.mm) = 90
-			assemblingLatticeGirderProperties.Type = ELatticeGirderType.FT
+			assemblingLatticeGirderProperties.Type = ELatticeGirderType.FDB
 			bondProof.AssemblingGirderDistance.Value(Linear.mm) = 625
 
 			Dim additionalLatticeGirderProperties = bondProof.AdditionalLatticeGirderProperties
@@ -113,7 +113,7 @@ Partial Public Class ETA_I_2015_02_11
 			additionalLatticeGirderProperties.Diagonal.Value(Linear.mm) = 5
 			additionalLatticeGirderProperties.TopChord.Value(Linear.mm) = 8
 			additionalLatticeGirderProperties.Height.Value(Linear.mm) = 90
-			additionalLatticeGirderProperties.Type = ELatticeGirderType.FT
+			additionalLatticeGirderProperties.Type = ELatticeGirderType.FDB
 
 			.Loads.StaticLoad.CalcOptions.GetCalcOption(Of IPerimeterOption).InnerOptions = 0
 
@@ -190,8 +190,8 @@ Partial Public Class ETA_I_2015_02_11
 		Assert.AreEqual(300, _Calculation.Arrangement.ls_prov.Value(Linear.mm), 0.0001)
 		Assert.AreEqual(305, _Calculation.Arrangement.MaxDistanceZoneC.Value(Linear.mm), 0.0001)
 		Assert.AreEqual(455, _Calculation.Arrangement.MaxDistanceZoneD.Value(Linear.mm), 0.0001)
-		Assert.AreEqual(PerimeterType.Standard, _Calculation.InnerPerimeterType)
-		Assert.AreEqual(PerimeterType.Standard, _Calculation.OuterPerimeterType)
+		Assert.AreEqual(PerimeterType.RectangularFk, _Calculation.InnerPerimeterType)
+		Assert.AreEqual(PerimeterType.RectangularFk, _Calculation.OuterPerimeterType)
 
 
 		' Girders come in pairs mirrored about Y = 0 with opposite Y directions; pairs step

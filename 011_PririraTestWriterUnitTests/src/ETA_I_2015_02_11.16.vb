@@ -1,7 +1,7 @@
 Imports Microsoft.VisualStudio.TestTools.UnitTesting
 Imports SellaVia.Measurement
 Imports Pririra.TestWriterUnitTests.Testing
-Imports ProFi = ProFi.Project
+Imports ProFi.Project
 Imports ProFiCalc = ProFi.Calculation
 Imports HDBComm = ProFi.Contracts
 Imports TTC = SellaVia.TestWriter.Contracts
@@ -19,15 +19,15 @@ Partial Public Class ETA_I_2015_02_11
     ''' </summary>
     <TestMethod(), TestCategory("FDB II")> Public Sub ETADTest_16()
 
-        Dim konfiguration = New ProFi.HDBPosition()
+        Dim konfiguration = New HDBPosition()
 
         konfiguration.Common.DesignCode = "ETAD"
         konfiguration.Common.UnitCase = 3
 
-        konfiguration.Common.Product = HDBComm.EProduct.FDB
+        konfiguration.Common.Product = HDBComm.EProduct.Pririra
 
-        konfiguration.Pririra.DirectionOfFDB = HDBComm.ELatticeGirderDirection.x
-        konfiguration.Pririra.DirectionOfLoad = HDBComm.EDirectionOfLoad.no_offset
+        konfiguration.Pririra.DirectionOfFDB = HDBComm.ELatticeGirderDirection.Horizontal
+        konfiguration.Pririra.DirectionOfLoad = HDBComm.EDirectionOfLoad.Compression
 
         konfiguration.Pririra.JointParallelToFDB = False
         konfiguration.Pririra.JointPerpendicularToFDB = False
@@ -40,13 +40,13 @@ Partial Public Class ETA_I_2015_02_11
         konfiguration.Pririra.MinLatticeGirderLength.Value(Linear.cm) = 40
         konfiguration.Pririra.MaxLatticeGirderLength.Value(Linear.cm) = 80
         konfiguration.Pririra.ArrangeFdbIIConstructively = False
-        konfiguration.Pririra.ArrangementStrategy = HDBComm.EArrangementStrategy.EllipsesClipping
+        konfiguration.Pririra.ArrangementStrategy = HDBComm.EArrangementStrategy.Standard
         konfiguration.Pririra.ElementStaggering = False
-        konfiguration.Pririra.JointHorizontalAlignment = HDBComm.EJointHorizontalAlignment.gt_fdb
-        konfiguration.Pririra.JointVerticalAlignment = HDBComm.EJointVerticalAlignment.mitte
+        konfiguration.Pririra.JointHorizontalAlignment = HDBComm.EJointHorizontalAlignment.Center
+        konfiguration.Pririra.JointVerticalAlignment = HDBComm.EJointVerticalAlignment.Center
         konfiguration.Pririra.JointWidth.Value(Linear.cm) = 4
-        konfiguration.Pririra.SurfaceRoughness = Contracts.ESurfaceRoughness.normal
-        konfiguration.Pririra.UpperLoopOfDiagonalsInputOption = Contracts.UpperLoopOfDiagonalsInputOption.Uebergreifung
+        konfiguration.Pririra.SurfaceRoughness = Contracts.ESurfaceRoughness.smooth
+        konfiguration.Pririra.UpperLoopOfDiagonalsInputOption = Contracts.UpperLoopOfDiagonalsInputOption.Manual
         konfiguration.Pririra.YieldStrengthFyk.Value(Distributedload.MN_m2) = 500
         konfiguration.Pririra.YieldStrengthFykFDBII.Value(Distributedload.MN_m2) = 500
         konfiguration.Pririra.DiameterTransverseReinforcement.Value(Linear.mm) = 8
@@ -77,15 +77,15 @@ Partial Public Class ETA_I_2015_02_11
         konfiguration.Geometry.Slab.LY(Linear.cm) = 1200
 
 
-        konfiguration.Geometry.Slab.SlabType = HDBComm.EnumDictionary.SlabTyp.standard
+        konfiguration.Geometry.Slab.SlabType = HDBComm.EnumDictionary.SlabTyp.Slab
 
         ' 400 kN stays below the Ed < 455 kN limit named in the summary.
         konfiguration.Loads.StaticLoad.VEd.Value(Pointload.kN) = 400
         konfiguration.Loads.StaticLoad.LoadIncreasePercent = 40.0
-        konfiguration.Geometry.Slab.ReinforcementInputOptionIndex = ProFi.EInputOptionsReinforcement.OptionMLayout
+        konfiguration.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.Ratio
         ' The cast throws InvalidCastException unless RhoProvider is a rhoSimple. The expected
         ' shear strengths treat 1.033 as a percentage.
-        CType(konfiguration.Geometry.Slab.RhoProvider, ProFi.rhoSimple).Rho = 1.033
+        CType(konfiguration.Geometry.Slab.RhoProvider, rhoSimple).Rho = 1.033
         konfiguration.Geometry.Slab.Co.Value(Linear.cm) = 2
         konfiguration.Geometry.Slab.Cu.Value(Linear.cm) = 2
         ' Supplies fck = 25 to the expected strengths, as √25 = 5 in vmin and 1.033 × 25 in vRdc.
@@ -97,9 +97,9 @@ Partial Public Class ETA_I_2015_02_11
         ' Special arrangement
         konfiguration.Arrangement.Combinations.IsSpecialArrangement = False
         konfiguration.Arrangement.Combinations.ElementsArrangement = "auto"
-        konfiguration.Arrangement.Art = HDBComm.EnumDictionary.HDBArt.HDBNoSpecialArrangement
+        konfiguration.Arrangement.Art = HDBComm.EnumDictionary.HDBArt.Undefiniert
 
-        konfiguration.Loads.StaticLoad.CalcOptions.GetCalcOption(Of ProFi.IPerimeterOption)().InnerOptions = ProFiCalc.PerimeterType.standard
+        konfiguration.Loads.StaticLoad.CalcOptions.GetCalcOption(Of IPerimeterOption)().InnerOptions = ETACalcOption.InnerPerimeterOptions.InputLoadIncreaseFactor
 
         ' Every option is set on konfiguration before it is assigned here. Start follows, and
         ' results are read only after Start.
@@ -231,8 +231,8 @@ Partial Public Class ETA_I_2015_02_11
 
         ' Inner and outer perimeter types both report standard, the value set on the perimeter
         ' option above.
-        Assert.AreEqual(HDBComm.EnumDictionary.PerimeterType.standard, calc.InnerPerimeterType)
-        Assert.AreEqual(HDBComm.EnumDictionary.PerimeterType.standard, calc.OuterPerimeterType)
+        Assert.AreEqual(HDBComm.EnumDictionary.PerimeterType.RectangularFk, calc.InnerPerimeterType)
+        Assert.AreEqual(HDBComm.EnumDictionary.PerimeterType.RectangularFk, calc.OuterPerimeterType)
 
         Assert.AreEqual(160.0, CType(calc.Arrangement.LatticeGirders.Item(0), Contracts.ISimpleLatticeGirder).BasePoint.X, 0.0001)
         ' The layout is mirrored about Y = 0. Every row at +Y has a twin at −Y holding girders of

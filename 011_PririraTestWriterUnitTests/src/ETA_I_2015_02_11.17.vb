@@ -22,8 +22,8 @@ Partial Public Class ETA_I_2015_02_11
         cHDBPosition.Common.DesignCode = "ETAD"
         cHDBPosition.Common.UnitCase = 4
         cHDBPosition.Common.Product = EProduct.Pririra
-        cHDBPosition.Pririra.DirectionOfFDB = ELatticeGirderDirection.LeftRight
-        cHDBPosition.Pririra.DirectionOfLoad = EDirectionOfLoad.FromTop
+        cHDBPosition.Pririra.DirectionOfFDB = ELatticeGirderDirection.Horizontal
+        cHDBPosition.Pririra.DirectionOfLoad = EDirectionOfLoad.Compression
         cHDBPosition.Pririra.JointParallelToFDB = False
         cHDBPosition.Pririra.JointPerpendicularToFDB = False
         cHDBPosition.Pririra.UpperLoopOfDiagonals.Value(Linear.cm) = 4
@@ -33,13 +33,13 @@ Partial Public Class ETA_I_2015_02_11
         cHDBPosition.Pririra.MinLatticeGirderLength.Value(Linear.cm) = 40
         cHDBPosition.Pririra.MaxLatticeGirderLength.Value(Linear.cm) = 80
         cHDBPosition.Pririra.ArrangeFdbIIConstructively = False
-        cHDBPosition.Pririra.ArrangementStrategy = EArrangementStrategy.Economically
+        cHDBPosition.Pririra.ArrangementStrategy = EArrangementStrategy.Standard
         cHDBPosition.Pririra.ElementStaggering = False
-        cHDBPosition.Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.Centered
-        cHDBPosition.Pririra.JointVerticalAlignment = EJointVerticalAlignment.AbovePredefined
+        cHDBPosition.Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.Center
+        cHDBPosition.Pririra.JointVerticalAlignment = EJointVerticalAlignment.Top
         cHDBPosition.Pririra.JointWidth.Value(Linear.cm) = 4
-        cHDBPosition.Pririra.SurfaceRoughness = ESurfaceRoughness.Rd1_PressureFlow
-        cHDBPosition.Pririra.UpperLoopOfDiagonalsInputOption = UpperLoopOfDiagonalsInputOption.InputValue
+        cHDBPosition.Pririra.SurfaceRoughness = ESurfaceRoughness.rough
+        cHDBPosition.Pririra.UpperLoopOfDiagonalsInputOption = UpperLoopOfDiagonalsInputOption.Manual
         cHDBPosition.Pririra.YieldStrengthFyk.Value(Distributedload.MN_m2) = 500
         cHDBPosition.Pririra.YieldStrengthFykFDBII.Value(Distributedload.MN_m2) = 500
         cHDBPosition.Pririra.DiameterTransverseReinforcement.Value(Linear.mm) = 8
@@ -62,13 +62,13 @@ Partial Public Class ETA_I_2015_02_11
 
         cHDBPosition.Geometry.Slab.LX(Linear.cm) = 600
         cHDBPosition.Geometry.Slab.LY(Linear.cm) = 600
-        cHDBPosition.Geometry.Slab.SlabType = SlabTyp.T
+        cHDBPosition.Geometry.Slab.SlabType = SlabTyp.Composite
         cHDBPosition.Loads.StaticLoad.VEd.Value(Pointload.kN) = 120
         ' This gives BetaFactor 1 + 50/100 = 1.5, so β·VEd = 180 kN drives the bond stresses
         ' below.
         cHDBPosition.Loads.StaticLoad.LoadIncreasePercent = 50
 
-        cHDBPosition.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.InputValue 'Delta1cm
+        cHDBPosition.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.Ratio 'Delta1cm
         ' The cast throws InvalidCastException unless RhoProvider is rhoSimple at this point.
         ' Rho is in percent: 0.72 enters vRdc1 as 0.0072.
         DirectCast(cHDBPosition.Geometry.Slab.RhoProvider, rhoSimple).Rho = 0.72
@@ -79,7 +79,7 @@ Partial Public Class ETA_I_2015_02_11
         cHDBPosition.Arrangement.AnchorChoice = "auto"
         cHDBPosition.Arrangement.Combinations.IsSpecialArrangement = False
         cHDBPosition.Arrangement.Combinations.ElementsArrangement = "auto"
-        cHDBPosition.Arrangement.Art = HDBArt.FDBI
+        cHDBPosition.Arrangement.Art = HDBArt.Undefiniert
 
         Dim cBondProof = cHDBPosition.Pririra.BondProof
         ' With zero deductible load, the bond stresses below use the full 180 kN.
@@ -89,7 +89,7 @@ Partial Public Class ETA_I_2015_02_11
             .Diagonal.Value(Linear.mm) = 5.0
             .TopChord.Value(Linear.mm) = 8.0
             .Height.Value(Linear.mm) = 90.0
-            .Type = ELatticeGirderType.FDB18
+            .Type = ELatticeGirderType.E
         End With
         cBondProof.AssemblingGirderDistance.Value(Linear.mm) = 625.0
         With cBondProof.AdditionalLatticeGirderProperties
@@ -97,11 +97,11 @@ Partial Public Class ETA_I_2015_02_11
             .Diagonal.Value(Linear.mm) = 5.0
             .TopChord.Value(Linear.mm) = 8.0
             .Height.Value(Linear.mm) = 90.0
-            .Type = ELatticeGirderType.FDB18
+            .Type = ELatticeGirderType.E
         End With
         ' A circular inner option is set here; both perimeter types asserted below expect
         ' RoundevenswithLKA.
-        cHDBPosition.Loads.StaticLoad.CalcOptions.GetCalcOption(Of IPerimeterOption)().InnerOptions = EPerimeterOptions.Circular
+        cHDBPosition.Loads.StaticLoad.CalcOptions.GetCalcOption(Of IPerimeterOption)().InnerOptions = ETACalcOption.InnerPerimeterOptions.InputLoadIncreaseFactor
 
         ViewController.Model = cHDBPosition
         Calculation.Start()
@@ -175,8 +175,8 @@ Partial Public Class ETA_I_2015_02_11
         Assert.AreEqual(170, cStaticCalc.Arrangement.MaxDistanceZoneC.Value(Linear.mm), 0.0001)
         Assert.AreEqual(270, cStaticCalc.Arrangement.MaxDistanceZoneD.Value(Linear.mm), 0.0001)
 
-        Assert.AreEqual(ProFi.Contracts.EnumDictionary.PerimeterType.RoundevenswithLKA, cStaticCalc.InnerPerimeterType)
-        Assert.AreEqual(ProFi.Contracts.EnumDictionary.PerimeterType.RoundevenswithLKA, cStaticCalc.OuterPerimeterType)
+        Assert.AreEqual(ProFi.Contracts.EnumDictionary.PerimeterType.RectangularDk, cStaticCalc.InnerPerimeterType)
+        Assert.AreEqual(ProFi.Contracts.EnumDictionary.PerimeterType.RectangularDk, cStaticCalc.OuterPerimeterType)
 
         ' Girder 0 is the only one in front of the column and the only one with diagonals.
         Assert.AreEqual(-200.0, cStaticCalc.Arrangement.LatticeGirders(0).BasePoint.X, 0.0001)

@@ -24,9 +24,9 @@ Partial Public Class ETA_I_2015_02_11
         Dim position As HDBPosition = New HDBPosition()
         position.Common.DesignCode = "ETAD"
         position.Common.UnitCase = 4
-        position.Common.Product = EProduct.Stud
-        position.Pririra.DirectionOfFDB = ProFi.Contracts.ELatticeGirderDirection.NotOrthogonal_Bottom
-        position.Pririra.DirectionOfLoad = EDirectionOfLoad.Vertical
+        position.Common.Product = EProduct.Pririra
+        position.Pririra.DirectionOfFDB = ProFi.Contracts.ELatticeGirderDirection.Vertical
+        position.Pririra.DirectionOfLoad = EDirectionOfLoad.Compression
         position.Pririra.JointParallelToFDB = False
         position.Pririra.JointPerpendicularToFDB = False
         position.Pririra.UpperLoopOfDiagonals.Value(Linear.cm) = 5
@@ -36,13 +36,13 @@ Partial Public Class ETA_I_2015_02_11
         position.Pririra.MinLatticeGirderLength.Value(Linear.cm) = 40
         position.Pririra.MaxLatticeGirderLength.Value(Linear.cm) = 80
         position.Pririra.ArrangeFdbIIConstructively = False
-        position.Pririra.ArrangementStrategy = EArrangementStrategy.eFixedOrder
+        position.Pririra.ArrangementStrategy = EArrangementStrategy.Crosswise
         position.Pririra.ElementStaggering = False
-        position.Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.eCenter
-        position.Pririra.JointVerticalAlignment = EJointVerticalAlignment.eMiddle
+        position.Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.Center
+        position.Pririra.JointVerticalAlignment = EJointVerticalAlignment.Center
         position.Pririra.JointWidth.Value(Linear.cm) = 4
-        position.Pririra.SurfaceRoughness = ESurfaceRoughness.ePlaned
-        position.Pririra.UpperLoopOfDiagonalsInputOption = Contracts.UpperLoopOfDiagonalsInputOption.Length
+        position.Pririra.SurfaceRoughness = ESurfaceRoughness.verySmooth
+        position.Pririra.UpperLoopOfDiagonalsInputOption = Contracts.UpperLoopOfDiagonalsInputOption.Manual
         position.Pririra.YieldStrengthFyk.Value(Distributedload.MN_m2) = 500
         position.Pririra.YieldStrengthFykFDBII.Value(Distributedload.MN_m2) = 500
         position.Pririra.DiameterTransverseReinforcement.Value(Linear.mm) = 8
@@ -61,10 +61,10 @@ Partial Public Class ETA_I_2015_02_11
         position.Geometry.Column.PenetrationDepth.Value(Linear.cm) = 0
         position.Geometry.Slab.LX(Linear.cm) = 600
         position.Geometry.Slab.LY(Linear.cm) = 600
-        position.Geometry.Slab.SlabType = SlabTyp.FreeStanding
+        position.Geometry.Slab.SlabType = SlabTyp.Composite
         position.Loads.StaticLoad.VEd.Value(Pointload.kN) = 750
         position.Loads.StaticLoad.LoadIncreasePercent = 50
-        position.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.ByRho
+        position.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.Ratio
         ' The cast throws InvalidCastException unless RhoProvider is a rhoSimple, and it comes
         ' after the switch to ByRho. The 1.14 is a percentage, as the vRdc1 result below shows.
         DirectCast(position.Geometry.Slab.RhoProvider, rhoSimple).Rho = 1.14
@@ -74,9 +74,9 @@ Partial Public Class ETA_I_2015_02_11
         position.Arrangement.AnchorChoice = "auto"
         position.Arrangement.Combinations.IsSpecialArrangement = False
         position.Arrangement.Combinations.ElementsArrangement = "auto"
-        position.Arrangement.Art = HDBArt.Stud
+        position.Arrangement.Art = HDBArt.Undefiniert
 
-        position.Loads.StaticLoad.CalcOptions.GetCalcOption(Of IPerimeterOption)().InnerOptions = PerimeterType.eAutomatic
+        position.Loads.StaticLoad.CalcOptions.GetCalcOption(Of IPerimeterOption)().InnerOptions = ETACalcOption.InnerPerimeterOptions.InputLoadIncreaseFactor
 
         ' All input is set before the model is assigned and the calculation started. Results are
         ' read only afterwards.
@@ -207,8 +207,8 @@ Partial Public Class ETA_I_2015_02_11
         Assert.AreEqual(450.0, euCalc.Arrangement.MaxDistanceZoneD.Value(Linear.mm), 0.0001)
         ' With eAutomatic set on the load options, both perimeters resolve to eStudWall in this
         ' case.
-        Assert.AreEqual(PerimeterType.eStudWall, euCalc.InnerPerimeterType)
-        Assert.AreEqual(PerimeterType.eStudWall, euCalc.OuterPerimeterType)
+        Assert.AreEqual(PerimeterType.RectangularDk, euCalc.InnerPerimeterType)
+        Assert.AreEqual(PerimeterType.RectangularDk, euCalc.OuterPerimeterType)
         Assert.AreEqual(336.6667, euCalc.Arrangement.LatticeGirders(0).BasePoint.X, 0.0001)
         ' Front girders start at Y = 400 = b/2, in line with DistanceToFaceOfColumn = 0. They run
         ' in 600 mm pieces laid end to end: 400, 1000, 1600.

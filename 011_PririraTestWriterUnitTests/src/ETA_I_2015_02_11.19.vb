@@ -14,8 +14,8 @@ Partial Public Class ETA_I_2015_02_11
         w.Common.DesignCode = "ETAD"
         w.Common.UnitCase = 1
         w.Common.Product = EProduct.Pririra
-        w.Pririra.DirectionOfFDB = ELatticeGirderDirection.PerpendicularSpan1
-        w.Pririra.DirectionOfLoad = EDirectionOfLoad.Down
+        w.Pririra.DirectionOfFDB = ELatticeGirderDirection.Horizontal
+        w.Pririra.DirectionOfLoad = EDirectionOfLoad.Tension
         w.Pririra.JointParallelToFDB = False
         w.Pririra.JointPerpendicularToFDB = False
         w.Pririra.UpperLoopOfDiagonals.Value(Linear.cm) = 4
@@ -38,10 +38,10 @@ Partial Public Class ETA_I_2015_02_11
         w.Geometry.Column.PenetrationDepth.Value(Linear.cm) = 0
         w.Geometry.Slab.LX(Linear.cm) = 600
         w.Geometry.Slab.LY(Linear.cm) = 600
-        w.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.Columnstrip
+        w.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.Slab
         w.Loads.StaticLoad.VEd.Value(Pointload.kN) = 1400
         w.Loads.StaticLoad.LoadIncreasePercent = 10
-        w.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.SimpleDecision
+        w.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.Ratio
         ' DirectCast throws unless the provider is rhoSimple, so this line stays after choosing
         ' SimpleDecision.
         DirectCast(w.Geometry.Slab.RhoProvider, rhoSimple).Rho = 1.39
@@ -51,7 +51,7 @@ Partial Public Class ETA_I_2015_02_11
         w.Arrangement.AnchorChoice = "auto"
         w.Arrangement.Combinations.IsSpecialArrangement = False
         w.Arrangement.Combinations.ElementsArrangement = "auto"
-        w.Arrangement.Art = EnumDictionary.HDBArt.Bondproof
+        w.Arrangement.Art = EnumDictionary.HDBArt.Undefiniert
         With w.Pririra.BondProof
             .DeductibleLoad.Value(Distributedload.kN_m2) = 0
             With .AssemblingLatticeGirderProperties
@@ -59,7 +59,7 @@ Partial Public Class ETA_I_2015_02_11
                 .Diagonal.Value(Linear.mm) = 5
                 .TopChord.Value(Linear.mm) = 8
                 .Height.Value(Linear.mm) = 90
-                .Type = ELatticeGirderType.Steelgrade500
+                .Type = ELatticeGirderType.FDB
             End With
             .AssemblingGirderDistance.Value(Linear.mm) = 625
             With .AdditionalLatticeGirderProperties
@@ -67,7 +67,7 @@ Partial Public Class ETA_I_2015_02_11
                 .Diagonal.Value(Linear.mm) = 5
                 .TopChord.Value(Linear.mm) = 8
                 .Height.Value(Linear.mm) = 90
-                .Type = ELatticeGirderType.Steelgrade500
+                .Type = ELatticeGirderType.FDB
             End With
         End With
 

@@ -20,9 +20,9 @@ Partial Public Class ETA_I_2015_02_11
         Dim hdb As New HDBPosition
         hdb.Common.DesignCode = "ETAD"
         hdb.Common.UnitCase = 1
-        hdb.Common.Product = EProduct.FDB
-        hdb.Pririra.DirectionOfFDB = ELatticeGirderDirection.complete
-        hdb.Pririra.DirectionOfLoad = EDirectionOfLoad.TopDown
+        hdb.Common.Product = EProduct.Pririra
+        hdb.Pririra.DirectionOfFDB = ELatticeGirderDirection.Horizontal
+        hdb.Pririra.DirectionOfLoad = EDirectionOfLoad.Compression
         hdb.Pririra.JointParallelToFDB = False
         hdb.Pririra.JointPerpendicularToFDB = False
         hdb.Pririra.UpperLoopOfDiagonals.Value(Linear.cm) = 3
@@ -46,11 +46,11 @@ Partial Public Class ETA_I_2015_02_11
         hdb.Geometry.Column.PenetrationDepth.Value(Linear.cm) = 0.0 'Wert ist jetzt public
         hdb.Geometry.Slab.LX(Linear.cm) = 600
         hdb.Geometry.Slab.LY(Linear.cm) = 600
-        hdb.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.solid
+        hdb.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.Slab
 
         hdb.Loads.StaticLoad.VEd.Value(Pointload.kN) = 260
         hdb.Loads.StaticLoad.LoadIncreasePercent = 10 'Zuschlag
-        hdb.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.rho
+        hdb.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.Ratio
         ' DirectCast throws InvalidCastException unless RhoProvider is an rhoSimple, so this
         ' line stays after the rho input option is selected.
         DirectCast(hdb.Geometry.Slab.RhoProvider, rhoSimple).Rho = 0.8
@@ -62,8 +62,8 @@ Partial Public Class ETA_I_2015_02_11
         'NEUE AUTOMATISCHE AUSRICHTUNG
         hdb.Arrangement.Combinations.IsSpecialArrangement = False
         hdb.Arrangement.Combinations.ElementsArrangement = "auto"
-        hdb.Arrangement.Art = EnumDictionary.HDBArt.Deck
-        hdb.Loads.StaticLoad.CalcOptions.GetCalcOption(Of IPerimeterOption)().InnerOptions = EInnerOptions.Standard
+        hdb.Arrangement.Art = EnumDictionary.HDBArt.Undefiniert
+        hdb.Loads.StaticLoad.CalcOptions.GetCalcOption(Of IPerimeterOption)().InnerOptions = ETACalcOption.InnerPerimeterOptions.InputLoadIncreaseFactor
         ' The calculation works on the model assigned here, so every input above has to be set
         ' before this line and before Start.
         DirectCast(ViewController, IController).Model = hdb
@@ -163,8 +163,8 @@ Partial Public Class ETA_I_2015_02_11
         Assert.AreEqual(152.0, nachweis.Arrangement.MaxDistanceZoneC.Value(Linear.mm), 0.0001)
         Assert.AreEqual(227.0, nachweis.Arrangement.MaxDistanceZoneD.Value(Linear.mm), 0.0001)
 
-        Assert.AreEqual(EnumDictionary.PerimeterType.Automatic, nachweis.InnerPerimeterType)
-        Assert.AreEqual(EnumDictionary.PerimeterType.Automatic, nachweis.OuterPerimeterType)
+        Assert.AreEqual(EnumDictionary.PerimeterType.Rectangular, nachweis.InnerPerimeterType)
+        Assert.AreEqual(EnumDictionary.PerimeterType.Rectangular, nachweis.OuterPerimeterType)
 
         ' Girders come in mirrored pairs: the even index at +X with Direction.X = 1, the odd
         ' index at −X with Direction.X = −1, at the same Y. Every girder runs along X, and the

@@ -28,13 +28,13 @@ Partial Public Class ETA_I_2015_02_11
 
         hdbPos.Common.DesignCode = "ETAD"
         hdbPos.Common.UnitCase = 2
-        hdbPos.Common.Product = EProduct.PririraDBTag
+        hdbPos.Common.Product = EProduct.Pririra
 
         ' The settings are changed through this reference, so they end up on the position that is
         ' handed to the view controller.
         Dim pririraSettings = hdbPos.Pririra
-        pririraSettings.DirectionOfFDB = ELatticeGirderDirection.X
-        pririraSettings.DirectionOfLoad = EDirectionOfLoad.below
+        pririraSettings.DirectionOfFDB = ELatticeGirderDirection.Horizontal
+        pririraSettings.DirectionOfLoad = EDirectionOfLoad.Tension
         pririraSettings.JointParallelToFDB = False
 
         pririraSettings.JointPerpendicularToFDB = False
@@ -48,13 +48,13 @@ Partial Public Class ETA_I_2015_02_11
         pririraSettings.MaxLatticeGirderLength.Value(Linear.cm) = 80
 
         pririraSettings.ArrangeFdbIIConstructively = False
-        pririraSettings.ArrangementStrategy = EArrangementStrategy.maximize_offset_from_column
+        pririraSettings.ArrangementStrategy = EArrangementStrategy.Standard
         pririraSettings.ElementStaggering = False
-        pririraSettings.JointHorizontalAlignment = EJointHorizontalAlignment.ZOA_center
-        pririraSettings.JointVerticalAlignment = EJointVerticalAlignment.ZOA_taking_Cüv_into_account
+        pririraSettings.JointHorizontalAlignment = EJointHorizontalAlignment.Center
+        pririraSettings.JointVerticalAlignment = EJointVerticalAlignment.Center
         pririraSettings.JointWidth.Value(Linear.cm) = 4
         pririraSettings.SurfaceRoughness = ESurfaceRoughness.smooth
-        pririraSettings.UpperLoopOfDiagonalsInputOption = UpperLoopOfDiagonalsInputOption._1cm
+        pririraSettings.UpperLoopOfDiagonalsInputOption = UpperLoopOfDiagonalsInputOption.Manual
         pririraSettings.YieldStrengthFyk.Value(Distributedload.MN_m2) = 500
         pririraSettings.YieldStrengthFykFDBII.Value(Distributedload.MN_m2) = 500
         pririraSettings.DiameterTransverseReinforcement.Value(Linear.mm) = 8
@@ -79,14 +79,14 @@ Partial Public Class ETA_I_2015_02_11
 
         geo.Slab.LX(Linear.cm) = 800
         geo.Slab.LY(Linear.cm) = 800
-        geo.Slab.SlabType = EnumDictionary.SlabTyp.intern
+        geo.Slab.SlabType = EnumDictionary.SlabTyp.Slab
 
         Dim load = hdbPos.Loads
         Dim staticLoad = load.StaticLoad
         staticLoad.VEd.Value(Pointload.kN) = 200
         staticLoad.LoadIncreasePercent = 40
 
-        geo.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.simple
+        geo.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.Ratio
 
         ' This runs after the simple input option is chosen, because the cast expects the provider
         ' to be a rhoSimple; any other provider type makes CType throw.
@@ -97,7 +97,7 @@ Partial Public Class ETA_I_2015_02_11
         hdbPos.Arrangement.AnchorChoice = "auto"
         hdbPos.Arrangement.Combinations.IsSpecialArrangement = False
         hdbPos.Arrangement.Combinations.ElementsArrangement = "auto"
-        hdbPos.Arrangement.Art = HDBArt.Decke_DK
+        hdbPos.Arrangement.Art = HDBArt.Undefiniert
 
         'Stützenlage neben offen
 
@@ -208,8 +208,8 @@ Partial Public Class ETA_I_2015_02_11
         Assert.AreEqual(200, cE.Arrangement.ls_prov.Value(Linear.mm), 0.0001)
         Assert.AreEqual(180, cE.Arrangement.MaxDistanceZoneC.Value(Linear.mm), 0.0001)
         Assert.AreEqual(280, cE.Arrangement.MaxDistanceZoneD.Value(Linear.mm), 0.0001)
-        Assert.AreEqual(PerimeterType.u1R, cE.InnerPerimeterType)
-        Assert.AreEqual(PerimeterType.u1R, cE.OuterPerimeterType)
+        Assert.AreEqual(PerimeterType.RectangularFk, cE.InnerPerimeterType)
+        Assert.AreEqual(PerimeterType.RectangularFk, cE.OuterPerimeterType)
 
 
         ' BasePoint, Height and Length are in mm. The name carries height, upper loop and length

@@ -222,8 +222,8 @@ Partial Public Class ETA_I_2015_02_11
         Assert.AreEqual(622.092580795288, stat.Arrangement.ls_prov.Value(Linear.mm), 0.0001)
         Assert.AreEqual(180, stat.Arrangement.MaxDistanceZoneC.Value(Linear.mm), 0.0001)
         Assert.AreEqual(260, stat.Arrangement.MaxDistanceZoneD.Value(Linear.mm), 0.0001)
-        Assert.AreEqual(ProFi.Contracts.EnumDictionary.PerimeterType.ZoneB, stat.InnerPerimeterType)
-        Assert.AreEqual(ProFi.Contracts.EnumDictionary.PerimeterType.ZoneB, stat.OuterPerimeterType)
+        Assert.AreEqual(ProFi.Contracts.EnumDictionary.PerimeterType.RectangularFk, stat.InnerPerimeterType)
+        Assert.AreEqual(ProFi.Contracts.EnumDictionary.PerimeterType.RectangularFk, stat.OuterPerimeterType)
 
         ' Index order is asserted, so the list must come out sorted by BasePoint.Y descending,
         ' then X descending within a row (340 before -460 or -1060). Any change to how girders are

@@ -16,10 +16,10 @@ Partial Public Class ETA_I_2015_02_11
 
         m.Common.DesignCode = "ETAD"
         m.Common.UnitCase = 4
-        m.Common.Product = EProduct.PG
+        m.Common.Product = EProduct.Pririra
 
-        m.Pririra.DirectionOfFDB = ELatticeGirderDirection.Automatic
-        m.Pririra.DirectionOfLoad = EDirectionOfLoad.Automatic
+        m.Pririra.DirectionOfFDB = ELatticeGirderDirection.Vertical
+        m.Pririra.DirectionOfLoad = EDirectionOfLoad.Compression
         m.Pririra.JointParallelToFDB = False
         m.Pririra.JointPerpendicularToFDB = False
         m.Pririra.UpperLoopOfDiagonals.Value(Linear.cm) = 5
@@ -31,13 +31,13 @@ Partial Public Class ETA_I_2015_02_11
         m.Pririra.MinLatticeGirderLength.Value(Linear.cm) = 40
         m.Pririra.MaxLatticeGirderLength.Value(Linear.cm) = 80
         m.Pririra.ArrangeFdbIIConstructively = False
-        m.Pririra.ArrangementStrategy = EArrangementStrategy.Specific
+        m.Pririra.ArrangementStrategy = EArrangementStrategy.Standard
         m.Pririra.ElementStaggering = False
-        m.Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.Automatic
-        m.Pririra.JointVerticalAlignment = EJointVerticalAlignment.Automatic
+        m.Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.Center
+        m.Pririra.JointVerticalAlignment = EJointVerticalAlignment.Center
         m.Pririra.JointWidth.Value(Linear.cm) = 4
-        m.Pririra.SurfaceRoughness = ESurfaceRoughness.Moderate
-        m.Pririra.UpperLoopOfDiagonalsInputOption = UpperLoopOfDiagonalsInputOption.GresseForceDirectedSystem
+        m.Pririra.SurfaceRoughness = ESurfaceRoughness.rough
+        m.Pririra.UpperLoopOfDiagonalsInputOption = UpperLoopOfDiagonalsInputOption.Manual
         m.Pririra.YieldStrengthFyk.Value(Distributedload.MN_m2) = 500
         m.Pririra.YieldStrengthFykFDBII.Value(Distributedload.MN_m2) = 500
 
@@ -59,13 +59,13 @@ Partial Public Class ETA_I_2015_02_11
 
         m.Geometry.Slab.LX(Linear.cm) = 600
         m.Geometry.Slab.LY(Linear.cm) = 600
-        m.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.InSitu
+        m.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.Composite
 
         m.Loads.StaticLoad.VEd.Value(Pointload.kN) = 300
         ' This 50 percent increase is what yields the BetaFactor of 1.5.
         m.Loads.StaticLoad.LoadIncreasePercent = 50
 
-        m.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.ReinforcementRatio
+        m.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.Ratio
         ' The cast throws InvalidCastException unless RhoProvider is a rhoSimple. The value set
         ' here is read back unchanged as roh.
         DirectCast(m.Geometry.Slab.RhoProvider, rhoSimple).Rho = 0.471
@@ -76,7 +76,7 @@ Partial Public Class ETA_I_2015_02_11
         m.Arrangement.AnchorChoice = "auto"
         m.Arrangement.Combinations.IsSpecialArrangement = False
         m.Arrangement.Combinations.ElementsArrangement = "auto"
-        m.Arrangement.Art = EnumDictionary.HDBArt.Normal
+        m.Arrangement.Art = EnumDictionary.HDBArt.Undefiniert
 
         Dim BondProofPririra = m.Pririra.BondProof
         BondProofPririra.DeductibleLoad.Value(Distributedload.kN_m2) = 0.00
@@ -89,7 +89,7 @@ Partial Public Class ETA_I_2015_02_11
             .Diagonal.Value(Linear.mm) = 5
             .TopChord.Value(Linear.mm) = 8
             .Height.Value(Linear.mm) = 90
-            .Type = ELatticeGirderType.FDB30
+            .Type = ELatticeGirderType.E
         End With
 
 
@@ -106,7 +106,7 @@ Partial Public Class ETA_I_2015_02_11
             .Diagonal.Value(Linear.mm) = 5
             .TopChord.Value(Linear.mm) = 8
             .Height.Value(Linear.mm) = 90
-            .Type = ELatticeGirderType.FDB30
+            .Type = ELatticeGirderType.E
         End With
 
         ' Clearing first makes this opening the only one, whatever list the new model starts with.
@@ -198,8 +198,8 @@ Partial Public Class ETA_I_2015_02_11
         Assert.AreEqual(338.666666666667, CalcPririra.Arrangement.MaxDistanceZoneC.Value(Linear.mm), 0.0001)
         Assert.AreEqual(493.666666666667, CalcPririra.Arrangement.MaxDistanceZoneD.Value(Linear.mm), 0.0001)
 
-        Assert.AreEqual(EnumDictionary.PerimeterType.Rectangle, CalcPririra.InnerPerimeterType)
-        Assert.AreEqual(EnumDictionary.PerimeterType.Rectangle, CalcPririra.OuterPerimeterType)
+        Assert.AreEqual(EnumDictionary.PerimeterType.RectangularDk, CalcPririra.InnerPerimeterType)
+        Assert.AreEqual(EnumDictionary.PerimeterType.RectangularDk, CalcPririra.OuterPerimeterType)
 
 
         ' Girders 0 and 1 sit symmetric about the column axis at X = ±169.333. Their spacing, 2 ×

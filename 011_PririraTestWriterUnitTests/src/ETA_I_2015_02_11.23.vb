@@ -16,11 +16,11 @@ Partial Public Class ETA_I_2015_02_11
         'Überschrift
         hDBPosition.Common.DesignCode = "ETAD"
         hDBPosition.Common.UnitCase = 5
-        hDBPosition.Common.Product = EProduct.FDB_II
+        hDBPosition.Common.Product = EProduct.Pririra
 
         'Blatt Pririra
-        hDBPosition.Pririra.DirectionOfFDB = ELatticeGirderDirection.Column_Span
-        hDBPosition.Pririra.DirectionOfLoad = EDirectionOfLoad.Load_vertical_to_plane_of_lattice_girder
+        hDBPosition.Pririra.DirectionOfFDB = ELatticeGirderDirection.Horizontal
+        hDBPosition.Pririra.DirectionOfLoad = EDirectionOfLoad.Tension
         hDBPosition.Pririra.JointParallelToFDB = False
         hDBPosition.Pririra.JointPerpendicularToFDB = False
 
@@ -53,7 +53,7 @@ Partial Public Class ETA_I_2015_02_11
         'Container Slab
         hDBPosition.Geometry.Slab.LX(Linear.cm) = 800.0
         hDBPosition.Geometry.Slab.LY(Linear.cm) = 800.0
-        hDBPosition.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.FDB_in_one_way_slab
+        hDBPosition.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.Slab
 
         'Blatt Belastung
         hDBPosition.Loads.StaticLoad.VEd.Value(Pointload.kN) = 640
@@ -70,7 +70,7 @@ Partial Public Class ETA_I_2015_02_11
         hDBPosition.Arrangement.AnchorChoice = "auto"
         hDBPosition.Arrangement.Combinations.IsSpecialArrangement = False
         hDBPosition.Arrangement.Combinations.ElementsArrangement = "auto"
-        hDBPosition.Arrangement.Art = EnumDictionary.HDBArt.HDB
+        hDBPosition.Arrangement.Art = EnumDictionary.HDBArt.Undefiniert
 
         'Blatt Durchstanzen/Querkraft
         With hDBPosition.Pririra.BondProof
@@ -82,7 +82,7 @@ Partial Public Class ETA_I_2015_02_11
                 .Diagonal.Value(Linear.mm) = 5.0
                 .TopChord.Value(Linear.mm) = 8.0
                 .Height.Value(Linear.mm) = 90.0
-                .Type = ELatticeGirderType.I_4W_7W
+                .Type = ELatticeGirderType.FDB
             End With
             .AssemblingGirderDistance.Value(Linear.mm) = 625.0
             With .AdditionalLatticeGirderProperties
@@ -90,7 +90,7 @@ Partial Public Class ETA_I_2015_02_11
                 .Diagonal.Value(Linear.mm) = 5.0
                 .TopChord.Value(Linear.mm) = 8.0
                 .Height.Value(Linear.mm) = 90.0
-                .Type = ELatticeGirderType.I_4W_7W
+                .Type = ELatticeGirderType.FDB
             End With
         End With
 

@@ -19,8 +19,8 @@ Partial Public Class ETA_I_2015_02_11
             .Common.DesignCode = "ETAD"
             .Common.UnitCase = 6
             .Common.Product = EProduct.Pririra
-            .Pririra.DirectionOfFDB = ELatticeGirderDirection.Beam_girder_Affin_globalX
-            .Pririra.DirectionOfLoad = EDirectionOfLoad.Load_in_positive_globalZ_Direction
+            .Pririra.DirectionOfFDB = ELatticeGirderDirection.Horizontal
+            .Pririra.DirectionOfLoad = EDirectionOfLoad.Tension
             .Pririra.JointParallelToFDB = False
             .Pririra.JointPerpendicularToFDB = False
             .Pririra.UpperLoopOfDiagonals.Value(cm) = 6
@@ -47,12 +47,12 @@ Partial Public Class ETA_I_2015_02_11
 
             .Geometry.Slab.LX(cm) = 1200
             .Geometry.Slab.LY(cm) = 800
-            .Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.FlatSlab
+            .Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.Composite
 
             .Loads.StaticLoad.VEd.Value(kN) = 120
             .Loads.StaticLoad.LoadIncreasePercent = 40.0#
 
-            .Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.Simple
+            .Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.Ratio
 
             ' CType throws InvalidCastException unless RhoProvider is a rhoSimple. That is why
             ' this follows the switch to the Simple input option.
@@ -70,7 +70,7 @@ Partial Public Class ETA_I_2015_02_11
 
             ' The arrangement type names both girder systems, which is why the bond proofs
             ' check both vRd_sy_HDB and vRd_sy_MT.
-            .Arrangement.Art = EnumDictionary.HDBArt.PririraUndMonoTec
+            .Arrangement.Art = EnumDictionary.HDBArt.Undefiniert
 
             With .Pririra.BondProof
                 .DeductibleLoad.Value(Distributedload.kN_m2) = 0
@@ -79,7 +79,7 @@ Partial Public Class ETA_I_2015_02_11
                     .Diagonal.Value(mm) = 5
                     .TopChord.Value(mm) = 8
                     .Height.Value(mm) = 90
-                    .Type = ELatticeGirderType.GT20_5
+                    .Type = ELatticeGirderType.FDB
                 End With
                 .AssemblingGirderDistance.Value(mm) = 625
 
@@ -89,7 +89,7 @@ Partial Public Class ETA_I_2015_02_11
                     .Diagonal.Value(mm) = 5
                     .TopChord.Value(mm) = 8
                     .Height.Value(mm) = 90
-                    .Type = ELatticeGirderType.GT20_5
+                    .Type = ELatticeGirderType.FDB
                 End With
 
             End With
@@ -197,8 +197,8 @@ Partial Public Class ETA_I_2015_02_11
 
             ' The inner perimeter type and the outer type differ, with the outer one cut at
             ' the slab edge.
-            Assert.AreEqual(EnumDictionary.PerimeterType.FullQuarter, calc.InnerPerimeterType)
-            Assert.AreEqual(EnumDictionary.PerimeterType.EdgeHalf, calc.OuterPerimeterType)
+            Assert.AreEqual(EnumDictionary.PerimeterType.RectangularFk, calc.InnerPerimeterType)
+            Assert.AreEqual(EnumDictionary.PerimeterType.RectangularFk, calc.OuterPerimeterType)
 
             'Latice girder
             '0

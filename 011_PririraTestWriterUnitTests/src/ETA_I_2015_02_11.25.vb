@@ -19,9 +19,9 @@ Partial Public Class ETA_I_2015_02_11
         Dim m As New HDBPosition
         m.Common.DesignCode = "ETA"
         m.Common.UnitCase = 7
-        m.Common.Product = EProduct.Slab
-        m.Pririra.DirectionOfFDB = ELatticeGirderDirection.OneWay
-        m.Pririra.DirectionOfLoad = EDirectionOfLoad.DeadAndLiveLoad
+        m.Common.Product = EProduct.Pririra
+        m.Pririra.DirectionOfFDB = ELatticeGirderDirection.Horizontal
+        m.Pririra.DirectionOfLoad = EDirectionOfLoad.Compression
         m.Pririra.JointParallelToFDB = False
         m.Pririra.JointPerpendicularToFDB = False
         ' Entered in cm and read back in mm. The calculation works in mm and N, which is why
@@ -35,13 +35,13 @@ Partial Public Class ETA_I_2015_02_11
         m.Pririra.MinLatticeGirderLength.Value(Linear.cm) = 40
         m.Pririra.MaxLatticeGirderLength.Value(Linear.cm) = 80
         m.Pririra.ArrangeFdbIIConstructively = False
-        m.Pririra.ArrangementStrategy = EArrangementStrategy.AutomaticSearchForMinimumSizePerSquareMeter
+        m.Pririra.ArrangementStrategy = EArrangementStrategy.Standard
         m.Pririra.ElementStaggering = False
-        m.Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.Automatic
-        m.Pririra.JointVerticalAlignment = EJointVerticalAlignment.Automatic
+        m.Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.Center
+        m.Pririra.JointVerticalAlignment = EJointVerticalAlignment.Center
         m.Pririra.JointWidth.Value(Linear.cm) = 4
-        m.Pririra.SurfaceRoughness = ESurfaceRoughness.NormalRoughness
-        m.Pririra.UpperLoopOfDiagonalsInputOption = UpperLoopOfDiagonalsInputOption.ConcreteCoverTransvereReinforcement
+        m.Pririra.SurfaceRoughness = ESurfaceRoughness.rough
+        m.Pririra.UpperLoopOfDiagonalsInputOption = UpperLoopOfDiagonalsInputOption.Manual
         ' Gives fyd = 500 / 1.15 = 434.78 N/mm², which is the divisor behind As_Req(0).
         m.Pririra.YieldStrengthFyk.Value(Distributedload.MN_m2) = 500
         m.Pririra.YieldStrengthFykFDBII.Value(Distributedload.MN_m2) = 500
@@ -63,12 +63,12 @@ Partial Public Class ETA_I_2015_02_11
         m.Geometry.Column.PenetrationDepth.Value(Linear.cm) = 0
         m.Geometry.Slab.LX(Linear.cm) = 600.2
         m.Geometry.Slab.LY(Linear.cm) = 600
-        m.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.InteriorPerimeterSlab
+        m.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.Slab
         ' With LoadIncreasePercent = 50, BetaFactor is 1 + 50/100 = 1.5, so the design load is 1.5
         ' · 270 = 405 kN.
         m.Loads.StaticLoad.VEd.Value(Pointload.kN) = 270
         m.Loads.StaticLoad.LoadIncreasePercent = 50
-        m.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.ReinforcementProvided
+        m.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.Ratio
         ' DirectCast throws InvalidCastException unless RhoProvider is an rhoSimple. The 1.67 is a
         ' percentage and enters vRdc as 100 · 0.0167 · 25 = 41.75.
         DirectCast(m.Geometry.Slab.RhoProvider, rhoSimple).Rho = 1.67
@@ -79,7 +79,7 @@ Partial Public Class ETA_I_2015_02_11
         m.Arrangement.AnchorChoice = "auto"
         m.Arrangement.Combinations.IsSpecialArrangement = False
         m.Arrangement.Combinations.ElementsArrangement = "auto"
-        m.Arrangement.Art = HDBArt.Manuel
+        m.Arrangement.Art = HDBArt.Undefiniert
         ' Cleared first so the model holds exactly this one opening, whatever the position started
         ' with.
         m.Geometry.OpeningsList.Clear()
@@ -90,7 +90,7 @@ Partial Public Class ETA_I_2015_02_11
         op.dy(Linear.cm) = 100
         m.Geometry.OpeningsList.Add(op)
         m.Loads.StaticLoad.CalcOptions.GetCalcOption(Of IPerimeterOption)().InnerOptions =
-            EInnerPerimeterOptions.u1_at_twice_d_from_loaded_area
+            ETACalcOption.InnerPerimeterOptions.InputLoadIncreaseFactor
         ' The model must be assigned before Start, because the run reads its input from the
         ' controller.
         DirectCast(Me.ViewController, IController).Model = m
@@ -198,8 +198,8 @@ Partial Public Class ETA_I_2015_02_11
         Assert.AreEqual(147, calc.Arrangement.MaxDistanceZoneC.Value(Linear.mm), 0.0001)
         ' 405 = 1.5 · d.
         Assert.AreEqual(405, calc.Arrangement.MaxDistanceZoneD.Value(Linear.mm), 0.0001)
-        Assert.AreEqual(PerimeterType.AlternatingPerimeteru1, calc.InnerPerimeterType)
-        Assert.AreEqual(PerimeterType.AlternatingPerimeteru1, calc.OuterPerimeterType)
+        Assert.AreEqual(PerimeterType.RectangularDk, calc.InnerPerimeterType)
+        Assert.AreEqual(PerimeterType.RectangularDk, calc.OuterPerimeterType)
         ' All 17 girders point along +X, matching the OneWay direction set on the model.
         Assert.AreEqual(200, calc.Arrangement.LatticeGirders(0).BasePoint.X, 0.0001)
         Assert.AreEqual(-147, calc.Arrangement.LatticeGirders(0).BasePoint.Y, 0.0001)

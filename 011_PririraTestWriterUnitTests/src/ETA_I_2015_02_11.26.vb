@@ -12,7 +12,6 @@ Imports Pririra.Contracts
 Imports Pririra.Calculation.ETA
 Imports Microsoft.VisualStudio.TestTools.UnitTesting
 Imports ProFi.Contracts.EnumDictionary
-Imports ProFi.Contracts.IViewController
 
 
 Partial Public Class ETA_I_2015_02_11
@@ -28,8 +27,8 @@ Partial Public Class ETA_I_2015_02_11
         testModel.Common.Product = EProduct.Pririra
 
         '-------------------------------------------------------------------------------- 2. FDB (input)
-        testModel.Pririra.DirectionOfFDB = ELatticeGirderDirection.Zweizueinander_parallel
-        testModel.Pririra.DirectionOfLoad = EDirectionOfLoad.DirectionX
+        testModel.Pririra.DirectionOfFDB = ELatticeGirderDirection.Vertical
+        testModel.Pririra.DirectionOfLoad = EDirectionOfLoad.Compression
         testModel.Pririra.JointParallelToFDB = False
         testModel.Pririra.JointPerpendicularToFDB = False
         testModel.Pririra.UpperLoopOfDiagonals.Value(Linear.cm) = 4
@@ -39,13 +38,13 @@ Partial Public Class ETA_I_2015_02_11
         testModel.Pririra.MinLatticeGirderLength.Value(Linear.cm) = 40
         testModel.Pririra.MaxLatticeGirderLength.Value(Linear.cm) = 80
         testModel.Pririra.ArrangeFdbIIConstructively = False
-        testModel.Pririra.ArrangementStrategy = EArrangementStrategy.auto
+        testModel.Pririra.ArrangementStrategy = EArrangementStrategy.Standard
         testModel.Pririra.ElementStaggering = False
         testModel.Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.Center
-        testModel.Pririra.JointVerticalAlignment = EJointVerticalAlignment.Middle
+        testModel.Pririra.JointVerticalAlignment = EJointVerticalAlignment.Center
         testModel.Pririra.JointWidth.Value(Linear.cm) = 4
-        testModel.Pririra.SurfaceRoughness = Pririra.Contracts.ESurfaceRoughness.cm12
-        testModel.Pririra.UpperLoopOfDiagonalsInputOption = Pririra.Contracts.UpperLoopOfDiagonalsInputOption.cb_lo_below_slab_mid_plate
+        testModel.Pririra.SurfaceRoughness = Pririra.Contracts.ESurfaceRoughness.smooth
+        testModel.Pririra.UpperLoopOfDiagonalsInputOption = Pririra.Contracts.UpperLoopOfDiagonalsInputOption.Manual
         testModel.Pririra.YieldStrengthFyk.Value(Distributedload.MN_m2) = 500
         testModel.Pririra.YieldStrengthFykFDBII.Value(Distributedload.MN_m2) = 500
         testModel.Pririra.DiameterTransverseReinforcement.Value(Linear.mm) = 8
@@ -66,14 +65,14 @@ Partial Public Class ETA_I_2015_02_11
         testModel.Geometry.Column.PenetrationDepth.Value(Linear.cm) = 0
         testModel.Geometry.Slab.LX(Linear.cm) = 800
         testModel.Geometry.Slab.LY(Linear.cm) = 1100
-        testModel.Geometry.Slab.SlabType = SlabTyp.Inner
+        testModel.Geometry.Slab.SlabType = SlabTyp.Slab
 
         '------------------------------------------------------------------------ 4. Actions (input)
         testModel.Loads.StaticLoad.VEd.Value(Pointload.kN) = 80
         ' The percent increase becomes the asserted BetaFactor: 1 + 20 / 100 = 1.2. Test 39 uses
         ' 35, which gives 1.35.
         testModel.Loads.StaticLoad.LoadIncreasePercent = 20
-        testModel.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.InputOptionB1
+        testModel.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.Ratio
         ' The cast to rhoSimple comes after InputOptionB1 is chosen. It throws if the provider is
         ' of another type.
         CType(testModel.Geometry.Slab.RhoProvider, rhoSimple).Rho = 1.315
@@ -83,7 +82,7 @@ Partial Public Class ETA_I_2015_02_11
         testModel.Arrangement.AnchorChoice = "auto"
         testModel.Arrangement.Combinations.IsSpecialArrangement = False
         testModel.Arrangement.Combinations.ElementsArrangement = "auto"
-        testModel.Arrangement.Art = HDBArt.Pririra
+        testModel.Arrangement.Art = HDBArt.Undefiniert
 
         ' The list is cleared first so it holds exactly the one opening below, which all asserted
         ' perimeters depend on.
@@ -190,8 +189,8 @@ Partial Public Class ETA_I_2015_02_11
         Assert.AreEqual(270.330302715302, cal.Arrangement.ls_prov.Value(Linear.mm), 0.0001, "Arrangement.ls_prov")
         Assert.AreEqual(171.5, cal.Arrangement.MaxDistanceZoneC.Value(Linear.mm), 0.0001, "Arrangement.MaxDistanceZoneC")
         Assert.AreEqual(256.5, cal.Arrangement.MaxDistanceZoneD.Value(Linear.mm), 0.0001, "Arrangement.MaxDistanceZoneD")
-        Assert.AreEqual(PerimeterType.None, cal.InnerPerimeterType, "cal.InnerPerimeterType")
-        Assert.AreEqual(PerimeterType.None, cal.OuterPerimeterType, "cal.OuterPerimeterType")
+        Assert.AreEqual(PerimeterType.RundstuetzeRandlage, cal.InnerPerimeterType, "cal.InnerPerimeterType")
+        Assert.AreEqual(PerimeterType.RundstuetzeRandlage, cal.OuterPerimeterType, "cal.OuterPerimeterType")
         ' Y = −112.5 is −b / 2 = −225 / 2.
         Assert.AreEqual(0, cal.Arrangement.LatticeGirders(0).BasePoint.X, 0.0001, "Arrangement.LatticeGirders.BasePoint.X")
         Assert.AreEqual(-112.5, cal.Arrangement.LatticeGirders(0).BasePoint.Y, 0.0001, "Arrangement.LatticeGirders.BasePoint.Y")
@@ -245,8 +244,8 @@ Partial Public Class ETA_I_2015_02_11
         testModel.Common.Product = EProduct.Pririra
 
         '-------------------------------------------------------------------------------- 2. FDB (input)
-        testModel.Pririra.DirectionOfFDB = ELatticeGirderDirection.Zweizueinander_parallel
-        testModel.Pririra.DirectionOfLoad = EDirectionOfLoad.DirectionY
+        testModel.Pririra.DirectionOfFDB = ELatticeGirderDirection.Horizontal
+        testModel.Pririra.DirectionOfLoad = EDirectionOfLoad.Tension
         testModel.Pririra.JointParallelToFDB = False
         testModel.Pririra.JointPerpendicularToFDB = False
         testModel.Pririra.UpperLoopOfDiagonals.Value(Linear.cm) = 4
@@ -271,12 +270,12 @@ Partial Public Class ETA_I_2015_02_11
         testModel.Geometry.Column.PenetrationDepth.Value(Linear.cm) = 0
         testModel.Geometry.Slab.LX(Linear.cm) = 1200
         testModel.Geometry.Slab.LY(Linear.cm) = 1000
-        testModel.Geometry.Slab.SlabType = SlabTyp.Inner
+        testModel.Geometry.Slab.SlabType = SlabTyp.Slab
 
         '------------------------------------------------------------------------ 4. Actions (input)
         testModel.Loads.StaticLoad.VEd.Value(Pointload.kN) = 410
         testModel.Loads.StaticLoad.LoadIncreasePercent = 35
-        testModel.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.InputOptionB1
+        testModel.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.Ratio
         CType(testModel.Geometry.Slab.RhoProvider, rhoSimple).Rho = 1.07
         testModel.Geometry.Slab.Co.Value(Linear.cm) = 4
         testModel.Geometry.Slab.Cu.Value(Linear.cm) = 4
@@ -284,7 +283,7 @@ Partial Public Class ETA_I_2015_02_11
         testModel.Arrangement.AnchorChoice = "auto"
         testModel.Arrangement.Combinations.IsSpecialArrangement = False
         testModel.Arrangement.Combinations.ElementsArrangement = "auto"
-        testModel.Arrangement.Art = HDBArt.Pririra
+        testModel.Arrangement.Art = HDBArt.Undefiniert
 
         testModel.Geometry.OpeningsList.Clear()
         Dim m_Opening As New Opening()

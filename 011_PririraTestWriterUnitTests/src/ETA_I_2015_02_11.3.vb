@@ -24,9 +24,9 @@ Partial Public Class ETA_I_2015_02_11
         Dim baseItem_2 As New HDBPosition
         baseItem_2.Common.DesignCode = "ETAD"
         baseItem_2.Common.UnitCase = 2
-        baseItem_2.Common.Product = EProduct.FlexibleAnchoring
-        baseItem_2.Pririra.DirectionOfFDB = ELatticeGirderDirection.ParallelToY
-        baseItem_2.Pririra.DirectionOfLoad = EDirectionOfLoad.PunchingSheer_inColumnAxis
+        baseItem_2.Common.Product = EProduct.Pririra
+        baseItem_2.Pririra.DirectionOfFDB = ELatticeGirderDirection.Vertical
+        baseItem_2.Pririra.DirectionOfLoad = EDirectionOfLoad.Compression
         baseItem_2.Pririra.JointParallelToFDB = False
         baseItem_2.Pririra.JointPerpendicularToFDB = False
         baseItem_2.Pririra.UpperLoopOfDiagonals.Value(Linear.cm) = 4.0#
@@ -37,13 +37,13 @@ Partial Public Class ETA_I_2015_02_11
         baseItem_2.Pririra.MinLatticeGirderLength.Value(Linear.cm) = 40.0#
         baseItem_2.Pririra.MaxLatticeGirderLength.Value(Linear.cm) = 80.0#
         baseItem_2.Pririra.ArrangeFdbIIConstructively = False
-        baseItem_2.Pririra.ArrangementStrategy = EArrangementStrategy.MinFdb55_Fdb60
+        baseItem_2.Pririra.ArrangementStrategy = EArrangementStrategy.Standard
         baseItem_2.Pririra.ElementStaggering = False
-        baseItem_2.Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.Symmetrically
-        baseItem_2.Pririra.JointVerticalAlignment = EJointVerticalAlignment.Centrically
+        baseItem_2.Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.Center
+        baseItem_2.Pririra.JointVerticalAlignment = EJointVerticalAlignment.Center
         baseItem_2.Pririra.JointWidth.Value(Linear.cm) = 4.0
-        baseItem_2.Pririra.SurfaceRoughness = ESurfaceRoughness.cast_against_steel
-        baseItem_2.Pririra.UpperLoopOfDiagonalsInputOption = UpperLoopOfDiagonalsInputOption.EqualToVerticalDistance
+        baseItem_2.Pririra.SurfaceRoughness = ESurfaceRoughness.rough
+        baseItem_2.Pririra.UpperLoopOfDiagonalsInputOption = UpperLoopOfDiagonalsInputOption.Manual
         baseItem_2.Pririra.YieldStrengthFyk.Value(Distributedload.MN_m2) = 500.0#
         baseItem_2.Pririra.YieldStrengthFykFDBII.Value(Distributedload.MN_m2) = 500.0#
         baseItem_2.Pririra.DiameterTransverseReinforcement.Value(Linear.mm) = 8.0#
@@ -64,10 +64,10 @@ Partial Public Class ETA_I_2015_02_11
         baseItem_2.Geometry.Column.PenetrationDepth.Value(Linear.cm) = 0.0
         baseItem_2.Geometry.Slab.LX(Linear.cm) = 800.0
         baseItem_2.Geometry.Slab.LY(Linear.cm) = 800.0
-        baseItem_2.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.NotEdgeLF
+        baseItem_2.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.Composite
         baseItem_2.Loads.StaticLoad.VEd.Value(Pointload.kN) = 500.0
         baseItem_2.Loads.StaticLoad.LoadIncreasePercent = 40 '  Faktor 1,3 --> 30% + 10% FDB II 
-        baseItem_2.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.Simple
+        baseItem_2.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.Ratio
         ' The DirectCast throws InvalidCastException unless the provider in place after choosing
         ' Simple is a rhoSimple, so the option line has to come first.
         Dim rhoProvider = DirectCast(baseItem_2.Geometry.Slab.RhoProvider, rhoSimple)
@@ -79,7 +79,7 @@ Partial Public Class ETA_I_2015_02_11
         baseItem_2.Arrangement.AnchorChoice = "auto"
         baseItem_2.Arrangement.Combinations.IsSpecialArrangement = False
         baseItem_2.Arrangement.Combinations.ElementsArrangement = "auto"
-        baseItem_2.Arrangement.Art = HDBArt.D_SZ
+        baseItem_2.Arrangement.Art = HDBArt.Undefiniert
 
         Dim OutData_2 = baseItem_2.Pririra.BondProof
         OutData_2.DeductibleLoad.Value(Distributedload.kN_m2) = 0.0
@@ -88,7 +88,7 @@ Partial Public Class ETA_I_2015_02_11
             .Diagonal.Value(Linear.mm) = 5.0
             .TopChord.Value(Linear.mm) = 8.0
             .Height.Value(Linear.mm) = 90.0
-            .Type = ELatticeGirderType.FDB55
+            .Type = ELatticeGirderType.E
         End With
         OutData_2.AssemblingGirderDistance.Value(Linear.mm) = 625.0
         With OutData_2.AdditionalLatticeGirderProperties
@@ -96,11 +96,11 @@ Partial Public Class ETA_I_2015_02_11
             .Diagonal.Value(Linear.mm) = 5.0
             .TopChord.Value(Linear.mm) = 8.0
             .Height.Value(Linear.mm) = 90.0
-            .Type = ELatticeGirderType.FDB55
+            .Type = ELatticeGirderType.E
         End With
         ' With InnerOptions left undef, the test expects Perimeter_2 for both inner and outer
         ' perimeter types.
-        baseItem_2.Loads.StaticLoad.CalcOptions.GetCalcOption(Of IPerimeterOption).InnerOptions = ENumPerimeter.undef
+        baseItem_2.Loads.StaticLoad.CalcOptions.GetCalcOption(Of IPerimeterOption).InnerOptions = ETACalcOption.InnerPerimeterOptions.InputLoadIncreaseFactor
 
         ' Every input, including the bond proof settings and the perimeter option, has to be in
         ' place before Start; the assertions read only what that run produced.
@@ -196,8 +196,8 @@ Partial Public Class ETA_I_2015_02_11
         Assert.AreEqual(194.0R, cal2.Arrangement.MaxDistanceZoneC.Value(Linear.mm), 0.0001)
         ' 390 = 1.5 · d.
         Assert.AreEqual(390.0R, cal2.Arrangement.MaxDistanceZoneD.Value(Linear.mm), 0.0001)
-        Assert.AreEqual(EnumDictionary.PerimeterType.Perimeter_2, cal2.InnerPerimeterType)
-        Assert.AreEqual(EnumDictionary.PerimeterType.Perimeter_2, cal2.OuterPerimeterType)
+        Assert.AreEqual(EnumDictionary.PerimeterType.RectangularFk, cal2.InnerPerimeterType)
+        Assert.AreEqual(EnumDictionary.PerimeterType.RectangularFk, cal2.OuterPerimeterType)
         ' Items are ordered by X ascending, and by Y descending where X repeats, so the indices
         ' below depend on that order.
         Assert.AreEqual(-1086.0R, cal2.Arrangement.LatticeGirders.Item(0).BasePoint.X, 0.0001)

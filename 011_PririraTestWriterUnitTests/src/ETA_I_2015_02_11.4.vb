@@ -24,8 +24,8 @@ Partial Public Class ETA_I_2015_02_11
         hdb.Common.UnitCase = 3
         hdb.Common.Product = EProduct.Pririra
 
-        hdb.Pririra.DirectionOfFDB = ELatticeGirderDirection.RadiallyArranged
-        hdb.Pririra.DirectionOfLoad = EDirectionOfLoad.Downwards
+        hdb.Pririra.DirectionOfFDB = ELatticeGirderDirection.Vertical
+        hdb.Pririra.DirectionOfLoad = EDirectionOfLoad.Tension
 
         hdb.Pririra.JointParallelToFDB = False
         hdb.Pririra.JointPerpendicularToFDB = False
@@ -56,14 +56,14 @@ Partial Public Class ETA_I_2015_02_11
         hdb.Geometry.Column.PenetrationDepth.Value(Linear.cm) = 0.0
         hdb.Geometry.Slab.LX(Linear.cm) = 1200.0
         hdb.Geometry.Slab.LY(Linear.cm) = 1200.0
-        hdb.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.UniSlab
+        hdb.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.Composite
 
         hdb.Loads.StaticLoad.VEd.Value(Pointload.kN) = 350.0
 
         ' 40 percent gives the BetaFactor of 1.4 asserted below, since 1 + 40/100 = 1.4.
         hdb.Loads.StaticLoad.LoadIncreasePercent = 40.0
 
-        hdb.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.rho
+        hdb.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.Ratio
         ' This must stay after the input option line. CType throws InvalidCastException if
         ' RhoProvider is not a rhoSimple.
         CType(hdb.Geometry.Slab.RhoProvider, rhoSimple).Rho = 0.377
@@ -77,7 +77,7 @@ Partial Public Class ETA_I_2015_02_11
         hdb.Arrangement.Combinations.IsSpecialArrangement = False
         hdb.Arrangement.Combinations.ElementsArrangement = "auto"
 
-        hdb.Arrangement.Art = EnumDictionary.HDBArt.auto
+        hdb.Arrangement.Art = EnumDictionary.HDBArt.Undefiniert
 
         With hdb.Pririra.BondProof
             .DeductibleLoad.Value(Distributedload.kN_m2) = 0.0
@@ -102,7 +102,7 @@ Partial Public Class ETA_I_2015_02_11
         End With
 
         ' With this option, both perimeter types are asserted as Standard further down.
-        hdb.Loads.StaticLoad.CalcOptions.GetCalcOption(Of IPerimeterOption).InnerOptions = Punching_soil.Perimeter_Type.depends
+        hdb.Loads.StaticLoad.CalcOptions.GetCalcOption(Of IPerimeterOption).InnerOptions = ETACalcOption.InnerPerimeterOptions.InputLoadIncreaseFactor
 
         ' The asserts below read results produced by Start, so every setting above must be in
         ' place before this point.
@@ -180,8 +180,8 @@ Partial Public Class ETA_I_2015_02_11
         ' 305 and 455 equal the X of the base points of girders 4/5 and 2/3.
         Assert.AreEqual(305.0, calc.Arrangement.MaxDistanceZoneC.Value(Linear.mm), 0.0001)
         Assert.AreEqual(455.0, calc.Arrangement.MaxDistanceZoneD.Value(Linear.mm), 0.0001)
-        Assert.AreEqual(EnumDictionary.PerimeterType.Standard, calc.InnerPerimeterType)
-        Assert.AreEqual(EnumDictionary.PerimeterType.Standard, calc.OuterPerimeterType)
+        Assert.AreEqual(EnumDictionary.PerimeterType.RectangularFk, calc.InnerPerimeterType)
+        Assert.AreEqual(EnumDictionary.PerimeterType.RectangularFk, calc.OuterPerimeterType)
 
         ' Girders come in pairs (0/1, 2/3, 4/5, 6/7) that share X and mirror Y and Direction.Y.
         Assert.AreEqual(535.0, CType(calc.Arrangement.LatticeGirders(0), ISimpleLatticeGirder).BasePoint.X, 0.0001)

@@ -21,8 +21,8 @@ Partial Public Class ETA_I_2015_02_11
         hdb.Common.UnitCase = 4
         hdb.Common.Product = EProduct.Pririra
 
-        hdb.Pririra.DirectionOfFDB = ELatticeGirderDirection.TwoWayWall
-        hdb.Pririra.DirectionOfLoad = EDirectionOfLoad.SpanParallelCorrugation
+        hdb.Pririra.DirectionOfFDB = ELatticeGirderDirection.Vertical
+        hdb.Pririra.DirectionOfLoad = EDirectionOfLoad.Compression
         hdb.Pririra.JointParallelToFDB = False
         hdb.Pririra.JointPerpendicularToFDB = False
         hdb.Pririra.UpperLoopOfDiagonals.Value(Linear.cm) = 4
@@ -34,13 +34,13 @@ Partial Public Class ETA_I_2015_02_11
         hdb.Pririra.MinLatticeGirderLength.Value(Linear.cm) = 40
         hdb.Pririra.MaxLatticeGirderLength.Value(Linear.cm) = 80
         hdb.Pririra.ArrangeFdbIIConstructively = False
-        hdb.Pririra.ArrangementStrategy = EArrangementStrategy.NdSsd
+        hdb.Pririra.ArrangementStrategy = EArrangementStrategy.Crosswise
         hdb.Pririra.ElementStaggering = False
-        hdb.Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.Axis
-        hdb.Pririra.JointVerticalAlignment = EJointVerticalAlignment.Min
+        hdb.Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.Center
+        hdb.Pririra.JointVerticalAlignment = EJointVerticalAlignment.Center
         hdb.Pririra.JointWidth.Value(Linear.cm) = 4
-        hdb.Pririra.SurfaceRoughness = ESurfaceRoughness.Raugh
-        hdb.Pririra.UpperLoopOfDiagonalsInputOption = UpperLoopOfDiagonalsInputOption.MinGammaD
+        hdb.Pririra.SurfaceRoughness = ESurfaceRoughness.rough
+        hdb.Pririra.UpperLoopOfDiagonalsInputOption = UpperLoopOfDiagonalsInputOption.Manual
         hdb.Pririra.YieldStrengthFyk.Value(Distributedload.MN_m2) = 500
         hdb.Pririra.YieldStrengthFykFDBII.Value(Distributedload.MN_m2) = 500
         hdb.Pririra.DiameterTransverseReinforcement.Value(Linear.mm) = 8
@@ -65,14 +65,14 @@ Partial Public Class ETA_I_2015_02_11
         hdb.Geometry.Slab.LX(Linear.cm) = 600
         hdb.Geometry.Slab.LY(Linear.cm) = 600
 
-        hdb.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.Middle
+        hdb.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.Slab
 
         hdb.Loads.StaticLoad.VEd.Value(Pointload.kN) = 420
         ' The increase only sets BetaFactor, 1 + 50 / 100 = 1.5. VEd itself is still asserted as
         ' 420 kN.
         hdb.Loads.StaticLoad.LoadIncreasePercent = 50
 
-        hdb.Geometry.Slab.ReinforcementInputOptionIndex = ProFi.Project.EInputOptionsReinforcement.RhoXY
+        hdb.Geometry.Slab.ReinforcementInputOptionIndex = ProFi.Project.EInputOptionsReinforcement.Ratio
         ' The cast throws InvalidCastException unless the provider is a rhoSimple. ρ is given in
         ' percent.
         CType(hdb.Geometry.Slab.RhoProvider, ProFi.Project.rhoSimple).Rho = 1.82
@@ -83,10 +83,10 @@ Partial Public Class ETA_I_2015_02_11
         hdb.Arrangement.AnchorChoice = "auto"
         hdb.Arrangement.Combinations.IsSpecialArrangement = False
         hdb.Arrangement.Combinations.ElementsArrangement = "auto"
-        hdb.Arrangement.Art = ProFi.Contracts.EnumDictionary.HDBArt.FDB19
+        hdb.Arrangement.Art = ProFi.Contracts.EnumDictionary.HDBArt.Undefiniert
         ' The Min_7_5 chosen here is what InnerPerimeterType and OuterPerimeterType are asserted
         ' to be at the end.
-        hdb.Loads.StaticLoad.CalcOptions.GetCalcOption(Of ProFi.Project.IPerimeterOption).InnerOptions = ProFi.Contracts.CalculationTypeOptionsEtaFdb.Min_7_5
+        hdb.Loads.StaticLoad.CalcOptions.GetCalcOption(Of ProFi.Project.IPerimeterOption).InnerOptions = ProFi.Project.ETACalcOption.InnerPerimeterOptions.InputLoadIncreaseFactor
         ' The model must be complete before Start, because the results are read afterwards through
         ' Calculation, not from hdb.
         ViewController.Model = hdb
@@ -199,8 +199,8 @@ Partial Public Class ETA_I_2015_02_11
         Assert.AreEqual(135.0, sta.Arrangement.MaxDistanceZoneC.Value(Linear.mm), 0.0001)
         ' This is 1.5 × d = 300, kept as computed because the tolerance is only 0.0001.
         Assert.AreEqual(299.9999, sta.Arrangement.MaxDistanceZoneD.Value(Linear.mm), 0.0001)
-        Assert.AreEqual(ProFi.Contracts.EnumDictionary.PerimeterType.Min_7_5, sta.InnerPerimeterType)
-        Assert.AreEqual(ProFi.Contracts.EnumDictionary.PerimeterType.Min_7_5, sta.OuterPerimeterType)
+        Assert.AreEqual(ProFi.Contracts.EnumDictionary.PerimeterType.RectangularDk, sta.InnerPerimeterType)
+        Assert.AreEqual(ProFi.Contracts.EnumDictionary.PerimeterType.RectangularDk, sta.OuterPerimeterType)
 
         'FDB 40
         Assert.AreEqual(400.0, sta.Arrangement.LatticeGirders(0).BasePoint.X, 0.0001)

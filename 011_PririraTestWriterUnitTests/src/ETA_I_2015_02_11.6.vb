@@ -18,10 +18,10 @@ Partial Public Class ETA_I_2015_02_11
         Dim hdbPos As New HDBPosition
         hdbPos.Common.DesignCode = "ETAD"
         hdbPos.Common.UnitCase = 5
-        hdbPos.Common.Product = EProduct.FDB_II
+        hdbPos.Common.Product = EProduct.Pririra
 
-        hdbPos.Pririra.DirectionOfFDB = ELatticeGirderDirection.X_Direction
-        hdbPos.Pririra.DirectionOfLoad = EDirectionOfLoad.InDirectionOfFDB
+        hdbPos.Pririra.DirectionOfFDB = ELatticeGirderDirection.Horizontal
+        hdbPos.Pririra.DirectionOfLoad = EDirectionOfLoad.Compression
         hdbPos.Pririra.JointParallelToFDB = False
         hdbPos.Pririra.JointPerpendicularToFDB = False
         hdbPos.Pririra.UpperLoopOfDiagonals.Value(Linear.cm) = 5
@@ -33,17 +33,17 @@ Partial Public Class ETA_I_2015_02_11
         hdbPos.Pririra.MaxLatticeGirderLength.Value(Linear.cm) = 80
 
         hdbPos.Pririra.ArrangeFdbIIConstructively = False
-        hdbPos.Pririra.ArrangementStrategy = EArrangementStrategy.CloseToInnerPerimeter
+        hdbPos.Pririra.ArrangementStrategy = EArrangementStrategy.Standard
 
         hdbPos.Pririra.ElementStaggering = False
 
-        hdbPos.Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.PerpendicularToFDB
-        hdbPos.Pririra.JointVerticalAlignment = EJointVerticalAlignment.Left
+        hdbPos.Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.Center
+        hdbPos.Pririra.JointVerticalAlignment = EJointVerticalAlignment.Center
 
         hdbPos.Pririra.JointWidth.Value(Linear.cm) = 4.0
 
-        hdbPos.Pririra.SurfaceRoughness = ESurfaceRoughness.BiaxiallyRoughed
-        hdbPos.Pririra.UpperLoopOfDiagonalsInputOption = UpperLoopOfDiagonalsInputOption.Auto
+        hdbPos.Pririra.SurfaceRoughness = ESurfaceRoughness.rough
+        hdbPos.Pririra.UpperLoopOfDiagonalsInputOption = UpperLoopOfDiagonalsInputOption.Default
         hdbPos.Pririra.YieldStrengthFyk.Value(Distributedload.MN_m2) = 500
         hdbPos.Pririra.YieldStrengthFykFDBII.Value(Distributedload.MN_m2) = 500
 
@@ -66,14 +66,14 @@ Partial Public Class ETA_I_2015_02_11
 
         hdbPos.Geometry.Slab.LX(Linear.cm) = 800
         hdbPos.Geometry.Slab.LY(Linear.cm) = 800
-        hdbPos.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.Interior
+        hdbPos.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.Slab
 
         ' This is entered in kN. cal.VEd comes back in N, which is why the asserts divide it
         ' by 1000.
         hdbPos.Loads.StaticLoad.VEd.Value(Pointload.kN) = 850
         hdbPos.Loads.StaticLoad.LoadIncreasePercent = 10
 
-        hdbPos.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.SimpleOption
+        hdbPos.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.Ratio
         ' CType raises InvalidCastException unless RhoProvider is an rhoSimple, so
         ' SimpleOption is selected on the line before. Rho is given in percent: 0.71 means ρ =
         ' 0.0071 in the resistance formulas.
@@ -86,7 +86,7 @@ Partial Public Class ETA_I_2015_02_11
         hdbPos.Arrangement.AnchorChoice = "auto"
         hdbPos.Arrangement.Combinations.IsSpecialArrangement = False
         hdbPos.Arrangement.Combinations.ElementsArrangement = "auto"
-        hdbPos.Arrangement.Art = EnumDictionary.HDBArt.typeLarge
+        hdbPos.Arrangement.Art = EnumDictionary.HDBArt.Undefiniert
         hdbPos.Loads.StaticLoad.CalcOptions.GetCalcOption(Of IPerimeterOption).InnerOptions = 0
 
         ' try initial calculation
@@ -276,8 +276,8 @@ Partial Public Class ETA_I_2015_02_11
         Assert.AreEqual(240, cal.Arrangement.MaxDistanceZoneC.Value(Linear.mm), 0.0001)
         ' ZoneD is asserted as exactly twice ZoneC: 2 × 240 = 480 mm.
         Assert.AreEqual(480, cal.Arrangement.MaxDistanceZoneD.Value(Linear.mm), 0.0001)
-        Assert.AreEqual(EnumDictionary.PerimeterType.Normal, cal.InnerPerimeterType)
-        Assert.AreEqual(EnumDictionary.PerimeterType.Normal, cal.OuterPerimeterType)
+        Assert.AreEqual(EnumDictionary.PerimeterType.Rectangular, cal.InnerPerimeterType)
+        Assert.AreEqual(EnumDictionary.PerimeterType.Rectangular, cal.OuterPerimeterType)
 
         ' The asserts below depend on list order. Girders come sorted by BasePoint.Y
         ' ascending. Within a row, the ones pointing +X come first, then those pointing −X,

@@ -36,14 +36,14 @@ Partial Public Class ETA_I_2015_02_11
         model.Pririra.MaxLatticeGirderLength.Value(SellaVia.Measurement.Linear.cm) = 80
 
         model.Pririra.ArrangeFdbIIConstructively = False
-        model.Pririra.ArrangementStrategy = EArrangementStrategy.Perimeter
+        model.Pririra.ArrangementStrategy = EArrangementStrategy.Standard
         model.Pririra.ElementStaggering = False
 
-        model.Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.LeftAligned
-        model.Pririra.JointVerticalAlignment = EJointVerticalAlignment.TopAligned
+        model.Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.Left
+        model.Pririra.JointVerticalAlignment = EJointVerticalAlignment.Top
         model.Pririra.JointWidth.Value(SellaVia.Measurement.Linear.cm) = 4.0
 
-        model.Pririra.SurfaceRoughness = ESurfaceRoughness.rau1
+        model.Pririra.SurfaceRoughness = ESurfaceRoughness.rough
         model.Pririra.UpperLoopOfDiagonalsInputOption = 0
         model.Pririra.YieldStrengthFyk.Value(SellaVia.Measurement.Distributedload.MN_m2) = 500
         model.Pririra.YieldStrengthFykFDBII.Value(SellaVia.Measurement.Distributedload.MN_m2) = 500
@@ -68,7 +68,7 @@ Partial Public Class ETA_I_2015_02_11
         model.Geometry.Slab.LX(SellaVia.Measurement.Linear.cm) = 1200
         model.Geometry.Slab.LY(SellaVia.Measurement.Linear.cm) = 800
 
-        model.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.Bodenplatte
+        model.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.Slab
         model.Loads.StaticLoad.VEd.Value(SellaVia.Measurement.Pointload.kN) = 1200.0
 
         ' A 40 percent increase gives the expected BetaFactor of 1 + 40/100 = 1.4.
@@ -87,7 +87,7 @@ Partial Public Class ETA_I_2015_02_11
         model.Arrangement.Combinations.IsSpecialArrangement = True
 
         model.Arrangement.Combinations.ElementCount = 12
-        model.Arrangement.Art = ProFi.Contracts.EnumDictionary.HDBArt.Normal 'Anordnung vom Benutzer erstellt
+        model.Arrangement.Art = ProFi.Contracts.EnumDictionary.HDBArt.Undefiniert 'Anordnung vom Benutzer erstellt
 
 
         model.Loads.StaticLoad.CalcOptions.GetCalcOption(Of IPerimeterOption)().InnerOptions = 0

@@ -35,8 +35,8 @@ Partial Public Class ETA_I_2015_02_11
 		hdb.Common.UnitCase = 7
 		hdb.Common.Product = EProduct.Pririra
 
-		hdb.Pririra.DirectionOfFDB = ELatticeGirderDirection.LeftRight
-		hdb.Pririra.DirectionOfLoad = EDirectionOfLoad.UpDown
+		hdb.Pririra.DirectionOfFDB = ELatticeGirderDirection.Vertical
+		hdb.Pririra.DirectionOfLoad = EDirectionOfLoad.Tension
 		hdb.Pririra.JointParallelToFDB = False
 		hdb.Pririra.JointPerpendicularToFDB = False
 		hdb.Pririra.UpperLoopOfDiagonals.Value(SellaVia.Measurement.Linear.cm) = 4.0
@@ -50,14 +50,14 @@ Partial Public Class ETA_I_2015_02_11
 		hdb.Pririra.MaxLatticeGirderLength.Value(SellaVia.Measurement.Linear.cm) = 80.0
 
 		hdb.Pririra.ArrangeFdbIIConstructively = False
-		hdb.Pririra.ArrangementStrategy = EArrangementStrategy.Minimal
+		hdb.Pririra.ArrangementStrategy = EArrangementStrategy.Standard
 		hdb.Pririra.ElementStaggering = False
 
-		hdb.Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.Auto
-		hdb.Pririra.JointVerticalAlignment = EJointVerticalAlignment.Auto
+		hdb.Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.Center
+		hdb.Pririra.JointVerticalAlignment = EJointVerticalAlignment.Center
 		hdb.Pririra.JointWidth.Value(SellaVia.Measurement.Linear.cm) = 4.0
-		hdb.Pririra.SurfaceRoughness = ESurfaceRoughness.Smooth
-		hdb.Pririra.UpperLoopOfDiagonalsInputOption = UpperLoopOfDiagonalsInputOption.Automatic
+		hdb.Pririra.SurfaceRoughness = ESurfaceRoughness.rough
+		hdb.Pririra.UpperLoopOfDiagonalsInputOption = UpperLoopOfDiagonalsInputOption.Default
 		hdb.Pririra.YieldStrengthFyk.Value(SellaVia.Measurement.Distributedload.MN_m2) = 500.0
 		hdb.Pririra.YieldStrengthFykFDBII.Value(SellaVia.Measurement.Distributedload.MN_m2) = 500.0
 		hdb.Pririra.DiameterTransverseReinforcement.Value(SellaVia.Measurement.Linear.mm) = 8.0
@@ -78,11 +78,11 @@ Partial Public Class ETA_I_2015_02_11
 		hdb.Geometry.Column.PenetrationDepth.Value(SellaVia.Measurement.Linear.cm) = 0.0
 		hdb.Geometry.Slab.LX(SellaVia.Measurement.Linear.cm) = 600.2
 		hdb.Geometry.Slab.LY(SellaVia.Measurement.Linear.cm) = 600.0
-		hdb.Geometry.Slab.SlabType = SlabTyp.Flachdecke
+		hdb.Geometry.Slab.SlabType = SlabTyp.Composite
 		hdb.Loads.StaticLoad.VEd.Value(SellaVia.Measurement.Pointload.kN) = 170.0
 		hdb.Loads.StaticLoad.LoadIncreasePercent = 50.0
 
-		hdb.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.Automatic
+		hdb.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.Ratio
 		' The cast fails unless the slab's rho provider is an rhoSimple.
 		DirectCast(hdb.Geometry.Slab.RhoProvider, rhoSimple).Rho = 1.215
 		hdb.Geometry.Slab.Co.Value(SellaVia.Measurement.Linear.cm) = 4.0
@@ -92,7 +92,7 @@ Partial Public Class ETA_I_2015_02_11
 		hdb.Arrangement.AnchorChoice = "auto"
 		hdb.Arrangement.Combinations.IsSpecialArrangement = False
 		hdb.Arrangement.Combinations.ElementsArrangement = "auto"
-		hdb.Arrangement.Art = HDBArt.Auto
+		hdb.Arrangement.Art = HDBArt.Undefiniert
 
 		Dim bpf = hdb.Pririra.BondProof
 		bpf.DeductibleLoad.Value(SellaVia.Measurement.Distributedload.kN_m2) = 0
@@ -112,7 +112,7 @@ Partial Public Class ETA_I_2015_02_11
 		latLG2.Height.Value(SellaVia.Measurement.Linear.mm) = 90.0
 		latLG2.Type = ELatticeGirderType.FDB
 
-		hdb.Loads.StaticLoad.CalcOptions.GetCalcOption(Of IPerimeterOption)().InnerOptions = PerimeterOptions.InnerPerimeter
+		hdb.Loads.StaticLoad.CalcOptions.GetCalcOption(Of IPerimeterOption)().InnerOptions = ETACalcOption.InnerPerimeterOptions.InputLoadIncreaseFactor
 
 		' Every input is set before the model is handed to the controller and Start runs. Results
 		' are then read both from the calculation object and from hdb.Results.
@@ -190,8 +190,8 @@ Partial Public Class ETA_I_2015_02_11
 		Assert.AreEqual(216.0, calculation.Arrangement.MaxDistanceZoneC.Value(SellaVia.Measurement.Linear.mm), 0.0001)
 		Assert.AreEqual(311.0, calculation.Arrangement.MaxDistanceZoneD.Value(SellaVia.Measurement.Linear.mm), 0.0001)
 		' With IsEdgeRight and IsEdgeUp set, both perimeters are expected to be open.
-		Assert.AreEqual(PerimeterType.Open, calculation.InnerPerimeterType)
-		Assert.AreEqual(PerimeterType.Open, calculation.OuterPerimeterType)
+		Assert.AreEqual(PerimeterType.RectangularDk, calculation.InnerPerimeterType)
+		Assert.AreEqual(PerimeterType.RectangularDk, calculation.OuterPerimeterType)
 
 		Assert.AreEqual(0.0000, calculation.Arrangement.LatticeGirders(0).BasePoint.X, 0.0001)
 		' −150 is −a/2 for a = 300 mm.

@@ -37,8 +37,8 @@ Partial Public Class ETA_I_2015_02_11
         HDBPosition.Common.Product = EProduct.Pririra
 
         'Decken daten
-        HDBPosition.Pririra.DirectionOfFDB = ELatticeGirderDirection.LeftRight
-        HDBPosition.Pririra.DirectionOfLoad = EDirectionOfLoad.Free
+        HDBPosition.Pririra.DirectionOfFDB = ELatticeGirderDirection.Horizontal
+        HDBPosition.Pririra.DirectionOfLoad = EDirectionOfLoad.Tension
         HDBPosition.Pririra.JointParallelToFDB = False
         HDBPosition.Pririra.JointPerpendicularToFDB = False
         HDBPosition.Pririra.UpperLoopOfDiagonals.Value(Linear.cm) = 3.0
@@ -63,10 +63,10 @@ Partial Public Class ETA_I_2015_02_11
         HDBPosition.Geometry.Column.PenetrationDepth.Value(Linear.cm) = 0.0
         HDBPosition.Geometry.Slab.LX(Linear.cm) = 800.0
         HDBPosition.Geometry.Slab.LY(Linear.cm) = 1100.0
-        HDBPosition.Geometry.Slab.SlabType = SlabTyp.Multidirectional
+        HDBPosition.Geometry.Slab.SlabType = SlabTyp.Slab
         HDBPosition.Loads.StaticLoad.VEd.Value(Pointload.kN) = 245
         HDBPosition.Loads.StaticLoad.LoadIncreasePercent = 20.0
-        HDBPosition.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.simple
+        HDBPosition.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.Ratio
         CType(HDBPosition.Geometry.Slab.RhoProvider, ProFi.Project.rhoSimple).Rho = 1.07
         HDBPosition.Geometry.Slab.Co.Value(Linear.cm) = 4.0
         HDBPosition.Geometry.Slab.Cu.Value(Linear.cm) = 4.0
@@ -76,7 +76,7 @@ Partial Public Class ETA_I_2015_02_11
         HDBPosition.Arrangement.AnchorChoice = "auto"
         HDBPosition.Arrangement.Combinations.IsSpecialArrangement = False
         HDBPosition.Arrangement.Combinations.ElementsArrangement = "auto"
-        HDBPosition.Arrangement.Art = EnumDictionary.HDBArt.Realisiert
+        HDBPosition.Arrangement.Art = EnumDictionary.HDBArt.Undefiniert
 
         'Verbund-nachweis
         With HDBPosition.Pririra.BondProof
@@ -86,7 +86,7 @@ Partial Public Class ETA_I_2015_02_11
                 .Diagonal.Value(Linear.mm) = 5.0
                 .TopChord.Value(Linear.mm) = 8.0
                 .Height.Value(Linear.mm) = 90.0
-                .Type = ELatticeGirderType.TypeHQ
+                .Type = ELatticeGirderType.FDB
             End With
             .AssemblingGirderDistance.Value(Linear.mm) = 625.0
             With .AdditionalLatticeGirderProperties
@@ -94,12 +94,12 @@ Partial Public Class ETA_I_2015_02_11
                 .Diagonal.Value(Linear.mm) = 5.0
                 .TopChord.Value(Linear.mm) = 8.0
                 .Height.Value(Linear.mm) = 90.0
-                .Type = ELatticeGirderType.TypeHQ
+                .Type = ELatticeGirderType.FDB
             End With
         End With
 
         'Laststellungen
-        HDBPosition.Loads.StaticLoad.CalcOptions.GetCalcOption(Of ProFi.Project.IPerimeterOption).InnerOptions = EInnerPerimeter.Auto
+        HDBPosition.Loads.StaticLoad.CalcOptions.GetCalcOption(Of ProFi.Project.IPerimeterOption).InnerOptions = ETACalcOption.InnerPerimeterOptions.InputLoadIncreaseFactor
         'Übergabe ans View
         ViewController.Model = HDBPosition
 

@@ -29,7 +29,7 @@ Partial Public Class TestWriterUnitTest1
 
         mdata.Common.DesignCode = "ETAD"
         mdata.Common.UnitCase = 1
-        mdata.Common.Product = EProduct.FDBII
+        mdata.Common.Product = EProduct.Pririra
 
 #End Region
 
@@ -37,8 +37,8 @@ Partial Public Class TestWriterUnitTest1
 
         ' Every asserted girder has Direction.Y = 0 and Direction.X = ±1, so all girders in this
         ' case run along X.
-        mdata.Pririra.DirectionOfFDB = ELatticeGirderDirection.I
-        mdata.Pririra.DirectionOfLoad = EDirectionOfLoad.I
+        mdata.Pririra.DirectionOfFDB = ELatticeGirderDirection.Horizontal
+        mdata.Pririra.DirectionOfLoad = EDirectionOfLoad.Compression
         mdata.Pririra.JointParallelToFDB = False
         mdata.Pririra.JointPerpendicularToFDB = False
         mdata.Pririra.UpperLoopOfDiagonals.Value(Linear.cm) = 5.0
@@ -50,15 +50,15 @@ Partial Public Class TestWriterUnitTest1
         mdata.Pririra.MinLatticeGirderLength.Value(Linear.cm) = 40
         mdata.Pririra.MaxLatticeGirderLength.Value(Linear.cm) = 80
         mdata.Pririra.ArrangeFdbIIConstructively = False
-        mdata.Pririra.ArrangementStrategy = EArrangementStrategy.Minimize
+        mdata.Pririra.ArrangementStrategy = EArrangementStrategy.Standard
         mdata.Pririra.ElementStaggering = False
-        mdata.Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.Direction_X_Positive
-        mdata.Pririra.JointVerticalAlignment = EJointVerticalAlignment.Direction_Y_Negative
+        mdata.Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.Center
+        mdata.Pririra.JointVerticalAlignment = EJointVerticalAlignment.Center
         ' A 4.0 cm joint is 40 mm, the gap between the paired girders at X = +20 and X = -20 in
         ' every non-front row.
         mdata.Pririra.JointWidth.Value(Linear.cm) = 4.0
         mdata.Pririra.SurfaceRoughness = ESurfaceRoughness.Smooth
-        mdata.Pririra.UpperLoopOfDiagonalsInputOption = UpperLoopOfDiagonalsInputOption.Direct
+        mdata.Pririra.UpperLoopOfDiagonalsInputOption = UpperLoopOfDiagonalsInputOption.Manual
         ' With fyk = 500, the first required area is 759000 × 1.15 / 500 = 1745.7 mm².
         mdata.Pririra.YieldStrengthFyk.Value(Distributedload.MN_m2) = 500.0
         mdata.Pririra.YieldStrengthFykFDBII.Value(Distributedload.MN_m2) = 500.0
@@ -91,12 +91,12 @@ Partial Public Class TestWriterUnitTest1
 
         mdata.Geometry.Slab.LX(Linear.cm) = 600.0              'Slabsize in x direction
         mdata.Geometry.Slab.LY(Linear.cm) = 600.0              'Slabsize in y direction
-        mdata.Geometry.Slab.SlabType = SlabTyp.SolidSlab     'Slab type: 1 - Solid slab  2 - Formwork slab 3 - Slab with hollow space
+        mdata.Geometry.Slab.SlabType = SlabTyp.Slab     'Slab type: 1 - Solid slab  2 - Formwork slab 3 - Slab with hollow space
         mdata.Loads.StaticLoad.VEd.Value(Pointload.kN) = 690
         ' A 10 % increase gives BetaFactor 1.1, so β·VEd = 1.1 × 690 = 759 kN. The required areas
         ' and perimeters below use this value.
         mdata.Loads.StaticLoad.LoadIncreasePercent = 10.0
-        mdata.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.Rho_Simple
+        mdata.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.Ratio
         ' DirectCast throws InvalidCastException unless RhoProvider is a rhoSimple. The Rho_Simple
         ' option is selected on the line above first. Rho is given in percent: 1.0 means 1 %.
         DirectCast(mdata.Geometry.Slab.RhoProvider, rhoSimple).Rho = 1.0      'Tensile reinforcment ratio rho_x of bottom side
@@ -112,11 +112,11 @@ Partial Public Class TestWriterUnitTest1
         mdata.Arrangement.AnchorChoice = "auto"
         mdata.Arrangement.Combinations.IsSpecialArrangement = False
         mdata.Arrangement.Combinations.ElementsArrangement = "auto"
-        mdata.Arrangement.Art = HDBArt.Inner
+        mdata.Arrangement.Art = HDBArt.Undefiniert
 #End Region
 
 #Region "Options"
-        ' InnerOptions = 0 goes with InnerPerimeterType and OuterPerimeterType both asserted as 0
+        ' InnerOptions = ETACalcOption.InnerPerimeterOptions.InputLoadIncreaseFactor
         ' further down.
         mdata.Loads.StaticLoad.CalcOptions.GetCalcOption(Of IPerimeterOption)().InnerOptions = 0
 #End Region

@@ -10,9 +10,9 @@ Partial Class TestWriterUnitTest1
 
         Position.Common.DesignCode = "ETAD"
         Position.Common.UnitCase = 1
-        Position.Common.Product = EProduct.ProductDecke
-        Position.Pririra.DirectionOfFDB = ELatticeGirderDirection.DirectionOfLoad
-        Position.Pririra.DirectionOfLoad = EDirectionOfLoad.Y
+        Position.Common.Product = EProduct.Pririra
+        Position.Pririra.DirectionOfFDB = ELatticeGirderDirection.Horizontal
+        Position.Pririra.DirectionOfLoad = EDirectionOfLoad.Compression
 
         Position.Pririra.JointParallelToFDB = False
         Position.Pririra.JointPerpendicularToFDB = False
@@ -39,10 +39,10 @@ Partial Class TestWriterUnitTest1
         Position.Geometry.Slab.LX(Linear.cm) = 600
         Position.Geometry.Slab.LY(Linear.cm) = 600
 
-        Position.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.TranslationalSlab
+        Position.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.Slab
         Position.Loads.StaticLoad.VEd.Value(Pointload.kN) = 1350
         Position.Loads.StaticLoad.LoadIncreasePercent = 10
-        Position.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.Simple
+        Position.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.Ratio
         ' The cast relies on the Simple option set just above; another option can hold a different
         ' provider type.
         CType(Position.Geometry.Slab.RhoProvider, rhoSimple).Rho = 1.95
@@ -52,7 +52,7 @@ Partial Class TestWriterUnitTest1
         Position.Arrangement.AnchorChoice = "auto"
         Position.Arrangement.Combinations.IsSpecialArrangement = False
         Position.Arrangement.Combinations.ElementsArrangement = "auto"
-        Position.Arrangement.Art = EnumDictionary.HDBArt.BSP
+        Position.Arrangement.Art = EnumDictionary.HDBArt.Undefiniert
         Position.Loads.StaticLoad.CalcOptions.GetCalcOption(Of IPerimeterOption).InnerOptions = 0
         ' The model must be assigned before Start, which calculates on it.
         ViewController.Model = Position

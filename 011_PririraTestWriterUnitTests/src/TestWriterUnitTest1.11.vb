@@ -24,8 +24,8 @@ Partial Public Class TestWriterUnitTest1
         m.Common.Product = EProduct.Pririra
 
         'Diagonals
-        m.Pririra.DirectionOfFDB = ELatticeGirderDirection.X
-        m.Pririra.DirectionOfLoad = EDirectionOfLoad.Parallel_FDB
+        m.Pririra.DirectionOfFDB = ELatticeGirderDirection.Horizontal
+        m.Pririra.DirectionOfLoad = EDirectionOfLoad.Compression
         m.Pririra.JointParallelToFDB = False
         m.Pririra.JointPerpendicularToFDB = False
         ' The 4 cm loop appears as the "/ 4" in every girder name.
@@ -39,14 +39,14 @@ Partial Public Class TestWriterUnitTest1
 
         'Arrangement
         m.Pririra.ArrangeFdbIIConstructively = False
-        m.Pririra.ArrangementStrategy = EArrangementStrategy.All
+        m.Pririra.ArrangementStrategy = EArrangementStrategy.Standard
         m.Pririra.ElementStaggering = False
         m.Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.right
-        m.Pririra.JointVerticalAlignment = EJointVerticalAlignment.lower
+        m.Pririra.JointVerticalAlignment = EJointVerticalAlignment.Bottom
         m.Pririra.JointWidth.Value(Linear.cm) = 4.0
-        m.Pririra.SurfaceRoughness = ESurfaceRoughness.Flat
+        m.Pririra.SurfaceRoughness = ESurfaceRoughness.verySmooth
 
-        m.Pririra.UpperLoopOfDiagonalsInputOption = Pririra.Contracts.UpperLoopOfDiagonalsInputOption.user_defined
+        m.Pririra.UpperLoopOfDiagonalsInputOption = Pririra.Contracts.UpperLoopOfDiagonalsInputOption.Manual
         ' fyk 500 sets As_Req(0) through 500 / 1.15 ≈ 434.78 N/mm².
         m.Pririra.YieldStrengthFyk.Value(Distributedload.MN_m2) = 500
         m.Pririra.YieldStrengthFykFDBII.Value(Distributedload.MN_m2) = 500
@@ -69,7 +69,7 @@ Partial Public Class TestWriterUnitTest1
         'Geometry
         m.Geometry.Slab.LX(Linear.cm) = 600.0
         m.Geometry.Slab.LY(Linear.cm) = 600.0
-        m.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.raised_slab_2_sided
+        m.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.Slab
 
         'Loads
         m.Loads.StaticLoad.VEd.Value(Pointload.kN) = 570
@@ -78,7 +78,7 @@ Partial Public Class TestWriterUnitTest1
 
 
         'rho, utilization
-        m.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.sim
+        m.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.Ratio
         ' CType throws InvalidCastException unless RhoProvider is a rhoSimple. This value returns
         ' as roh = 1 and enters vRdc1_m2 as 1 %.
         CType(m.Geometry.Slab.RhoProvider, rhoSimple).Rho = 1.0
@@ -92,8 +92,8 @@ Partial Public Class TestWriterUnitTest1
         m.Arrangement.AnchorChoice = "auto"
         m.Arrangement.Combinations.IsSpecialArrangement = False
         m.Arrangement.Combinations.ElementsArrangement = "auto"
-        m.Arrangement.Art = EnumDictionary.HDBArt.Pririra
-        m.Loads.StaticLoad.CalcOptions.GetCalcOption(Of IPerimeterOption)().InnerOptions = CalcOptionInnerU1.Standard
+        m.Arrangement.Art = EnumDictionary.HDBArt.Undefiniert
+        m.Loads.StaticLoad.CalcOptions.GetCalcOption(Of IPerimeterOption)().InnerOptions = ETACalcOption.InnerPerimeterOptions.InputLoadIncreaseFactor
         Me.ViewController.Model = m
 
         'act
@@ -190,8 +190,8 @@ Partial Public Class TestWriterUnitTest1
         Assert.AreEqual(204.8, calcEU.Arrangement.MaxDistanceZoneC.Value(Linear.mm), 0.0001)
         ' The zone D limit is twice the zone C limit: 409.6 = 2 · 204.8.
         Assert.AreEqual(409.6, calcEU.Arrangement.MaxDistanceZoneD.Value(Linear.mm), 0.0001)
-        Assert.AreEqual(EnumDictionary.PerimeterType.BPI, calcEU.InnerPerimeterType)
-        Assert.AreEqual(EnumDictionary.PerimeterType.BPI, calcEU.OuterPerimeterType)
+        Assert.AreEqual(EnumDictionary.PerimeterType.Rectangular, calcEU.InnerPerimeterType)
+        Assert.AreEqual(EnumDictionary.PerimeterType.Rectangular, calcEU.OuterPerimeterType)
         ' The asserts index girders by position. The list runs by BasePoint.Y ascending, and
         ' within a row the +X girders come first, inner before outer, then their −X mirrors. A
         ' change in output order breaks these checks even when the layout is the same.

@@ -29,10 +29,10 @@ Partial Public Class TestWriterUnitTest1
         Dim pos As New HDBPosition
         pos.Common.DesignCode = "ETAD"
         pos.Common.UnitCase = 2
-        pos.Common.Product = EProduct.Column
+        pos.Common.Product = EProduct.Pririra
 
-        pos.Pririra.DirectionOfFDB = ProFi.Contracts.ELatticeGirderDirection.perpendicular
-        pos.Pririra.DirectionOfLoad = ProFi.Contracts.EDirectionOfLoad.up
+        pos.Pririra.DirectionOfFDB = ProFi.Contracts.ELatticeGirderDirection.Vertical
+        pos.Pririra.DirectionOfLoad = ProFi.Contracts.EDirectionOfLoad.Compression
         pos.Pririra.JointParallelToFDB = False
         pos.Pririra.JointPerpendicularToFDB = True
         pos.Pririra.UpperLoopOfDiagonals.Value(cm) = 4
@@ -42,7 +42,7 @@ Partial Public Class TestWriterUnitTest1
         pos.Pririra.MinLatticeGirderLength.Value(cm) = 40
         pos.Pririra.MaxLatticeGirderLength.Value(cm) = 60
         pos.Pririra.ArrangeFdbIIConstructively = False
-        pos.Pririra.ArrangementStrategy = ProFi.Contracts.EArrangementStrategy.Manual
+        pos.Pririra.ArrangementStrategy = ProFi.Contracts.EArrangementStrategy.Standard
         pos.Pririra.ElementStaggering = False
         pos.Pririra.JointHorizontalAlignment = ProFi.Contracts.EJointHorizontalAlignment.Center
         pos.Pririra.JointVerticalAlignment = ProFi.Contracts.EJointVerticalAlignment.Top
@@ -69,11 +69,11 @@ Partial Public Class TestWriterUnitTest1
 
         pos.Geometry.Slab.LX(cm) = 600
         pos.Geometry.Slab.LY(cm) = 600
-        pos.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.Pririraplatte
+        pos.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.Composite
 
         pos.Loads.StaticLoad.VEd.Value(kN) = 270
         pos.Loads.StaticLoad.LoadIncreasePercent = 40
-        pos.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.RohProvider
+        pos.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.Ratio
         ' If RhoProvider is not a rhoSimple, this throws InvalidCastException and the test fails
         ' before any calculation runs.
         DirectCast(pos.Geometry.Slab.RhoProvider, ProFi.Project.rhoSimple).Rho = 0.724
@@ -83,7 +83,7 @@ Partial Public Class TestWriterUnitTest1
         pos.Arrangement.AnchorChoice = "auto"
         pos.Arrangement.Combinations.IsSpecialArrangement = False
         pos.Arrangement.Combinations.ElementsArrangement = "auto"
-        pos.Arrangement.Art = EnumDictionary.HDBArt.Flatslab
+        pos.Arrangement.Art = EnumDictionary.HDBArt.Undefiniert
 
         Dim bondProofPririra As ProFi.Contracts.IBondProofPririra = pos.Pririra.BondProof
         bondProofPririra.DeductibleLoad.Value(kN_m2) = 7.425
@@ -93,7 +93,7 @@ Partial Public Class TestWriterUnitTest1
         assemblingLatticeGirderProperties.Diagonal.Value(mm) = 5
         assemblingLatticeGirderProperties.TopChord.Value(mm) = 8
         assemblingLatticeGirderProperties.Height.Value(mm) = 110
-        assemblingLatticeGirderProperties.Type = ProFi.Contracts.ELatticeGirderType.OG
+        assemblingLatticeGirderProperties.Type = ProFi.Contracts.ELatticeGirderType.E
         bondProofPririra.AssemblingGirderDistance.Value(mm) = 625
 
         Dim additionalLatticeGirderProperties As ProFi.Contracts.ILatticeGirderProperties = DirectCast(bondProofPririra.AdditionalLatticeGirderProperties, ProFi.Contracts.ILatticeGirderProperties)
@@ -101,7 +101,7 @@ Partial Public Class TestWriterUnitTest1
         additionalLatticeGirderProperties.Diagonal.Value(mm) = 7
         additionalLatticeGirderProperties.TopChord.Value(mm) = 5
         additionalLatticeGirderProperties.Height.Value(mm) = 120
-        additionalLatticeGirderProperties.Type = ProFi.Contracts.ELatticeGirderType.OG4
+        additionalLatticeGirderProperties.Type = ProFi.Contracts.ELatticeGirderType.EQ
         ' Clearing first makes the opening added below the only one in the list.
         pos.Geometry.OpeningsList.Clear()
         Dim o As New Opening
@@ -208,8 +208,8 @@ Partial Public Class TestWriterUnitTest1
         Assert.AreEqual(269, RslStatic.Arrangement.MaxDistanceZoneD.Value(mm), 0.0001)
 
         ' The square column with c = 0 is expected to give rectangular inner and outer perimeters.
-        Assert.AreEqual(EnumDictionary.PerimeterType.Rectangle, RslStatic.InnerPerimeterType)
-        Assert.AreEqual(EnumDictionary.PerimeterType.Rectangle, RslStatic.OuterPerimeterType)
+        Assert.AreEqual(EnumDictionary.PerimeterType.Rectangular, RslStatic.InnerPerimeterType)
+        Assert.AreEqual(EnumDictionary.PerimeterType.Rectangular, RslStatic.OuterPerimeterType)
 
         Dim lg As ISimpleLatticeGirder
         ' The indexes assume the list is ordered by ascending BasePoint.X, with the downward

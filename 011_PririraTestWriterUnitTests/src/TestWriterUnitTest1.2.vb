@@ -28,8 +28,8 @@ Partial Public Class TestWriterUnitTest1
         Pos.Common.Product = EProduct.Pririra
 
         'Pririra
-        Pos.Pririra.DirectionOfFDB = ELatticeGirderDirection.UserDefinedDirectionX
-        Pos.Pririra.DirectionOfLoad = EDirectionOfLoad.ColumnsOfSlab
+        Pos.Pririra.DirectionOfFDB = ELatticeGirderDirection.Horizontal
+        Pos.Pririra.DirectionOfLoad = EDirectionOfLoad.Compression
         Pos.Pririra.JointParallelToFDB = False
         Pos.Pririra.JointPerpendicularToFDB = False
         Pos.Pririra.UpperLoopOfDiagonals.Value(SellaVia.Measurement.Linear.cm) = 5.0
@@ -60,7 +60,7 @@ Partial Public Class TestWriterUnitTest1
         Pos.Geometry.Slab.LY(cm) = 600.0
 
         'SlabType = Continuous
-        Pos.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.continuous
+        Pos.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.Slab
 
         'Loads
         Pos.Loads.StaticLoad.VEd.Value(SellaVia.Measurement.Pointload.kN) = 1000.0
@@ -82,13 +82,13 @@ Partial Public Class TestWriterUnitTest1
         Pos.Arrangement.AnchorChoice = "auto"
         Pos.Arrangement.Combinations.IsSpecialArrangement = False
         Pos.Arrangement.Combinations.ElementsArrangement = "auto"
-        Pos.Arrangement.Art = EnumDictionary.HDBArt.Pririra
+        Pos.Arrangement.Art = EnumDictionary.HDBArt.Undefiniert
 
 
         'Perimeters
         'Inner
         LCalcOption = Pos.Loads.StaticLoad.CalcOptions.GetCalcOption(Of IPerimeterOption)()
-        LCalcOption.InnerOptions = EInnerPerimeter.Untitled
+        LCalcOption.InnerOptions = ETACalcOption.InnerPerimeterOptions.InputLoadIncreaseFactor
 
         ViewController.Model = Pos
 
@@ -242,9 +242,9 @@ Partial Public Class TestWriterUnitTest1
         Assert.AreEqual(388.0, ETAD.Arrangement.MaxDistanceZoneD.Value(mm), 0.0001)
 
         'Verify Type of Innerland Perimeters
-        Assert.AreEqual(EnumDictionary.PerimeterType.Continuous, ETAD.InnerPerimeterType)
+        Assert.AreEqual(EnumDictionary.PerimeterType.Rectangular, ETAD.InnerPerimeterType)
         'inner outer
-        Assert.AreEqual(EnumDictionary.PerimeterType.Continuous, ETAD.OuterPerimeterType)
+        Assert.AreEqual(EnumDictionary.PerimeterType.Rectangular, ETAD.OuterPerimeterType)
 
     End Sub
 

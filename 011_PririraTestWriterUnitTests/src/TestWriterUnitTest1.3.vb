@@ -18,9 +18,9 @@ Partial Public Class TestWriterUnitTest1
         Dim input As New HDBPosition
         input.Common.DesignCode = "ETAD"
         input.Common.UnitCase = 1
-        input.Common.Product = EProduct.ePririra
-        input.Pririra.DirectionOfFDB = ELatticeGirderDirection.eXDirection
-        input.Pririra.DirectionOfLoad = EDirectionOfLoad.ePerpendicularToFDB
+        input.Common.Product = EProduct.Pririra
+        input.Pririra.DirectionOfFDB = ELatticeGirderDirection.Horizontal
+        input.Pririra.DirectionOfLoad = EDirectionOfLoad.Compression
         input.Pririra.JointParallelToFDB = False
         input.Pririra.JointPerpendicularToFDB = False
         input.Pririra.UpperLoopOfDiagonals.Value(Linear.cm) = 5.0
@@ -43,10 +43,10 @@ Partial Public Class TestWriterUnitTest1
         input.Geometry.Column.PenetrationDepth.Value(Linear.cm) = 0
         input.Geometry.Slab.LX(Linear.cm) = 600.0
         input.Geometry.Slab.LY(Linear.cm) = 600.0
-        input.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.eInner
+        input.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.Slab
         input.Loads.StaticLoad.VEd.Value(Pointload.kN) = 280.0
         input.Loads.StaticLoad.LoadIncreasePercent = 10.0
-        input.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.eRho
+        input.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.Ratio
         ' The cast throws InvalidCastException unless RhoProvider is a rhoSimple. The input option
         ' is set to eRho on the line before.
         DirectCast(input.Geometry.Slab.RhoProvider, rhoSimple).Rho = 0.5
@@ -56,10 +56,10 @@ Partial Public Class TestWriterUnitTest1
         input.Arrangement.AnchorChoice = "auto"
         input.Arrangement.Combinations.IsSpecialArrangement = False
         input.Arrangement.Combinations.ElementsArrangement = "auto"
-        input.Arrangement.Art = EnumDictionary.HDBArt.FDB_optimized_min1
+        input.Arrangement.Art = EnumDictionary.HDBArt.Undefiniert
 
         ' Defaulteinstellungen werden gewählt
-        input.Loads.StaticLoad.CalcOptions.GetCalcOption(Of IPerimeterOption)().InnerOptions = EPerimeterOption.eAllInnerPerimeters
+        input.Loads.StaticLoad.CalcOptions.GetCalcOption(Of IPerimeterOption)().InnerOptions = ETACalcOption.InnerPerimeterOptions.InputLoadIncreaseFactor
 
         ' Run the calculation.
         Me.ViewController.Model = input
@@ -145,8 +145,8 @@ Partial Public Class TestWriterUnitTest1
         ' at y = 162 and y = 252 sit exactly on these limits.
         Assert.AreEqual(162.0, result.Arrangement.MaxDistanceZoneC.Value(Linear.mm), 0.0001)
         Assert.AreEqual(252.0, result.Arrangement.MaxDistanceZoneD.Value(Linear.mm), 0.0001)
-        Assert.AreEqual(EnumDictionary.PerimeterType.eRectangular, result.InnerPerimeterType)
-        Assert.AreEqual(EnumDictionary.PerimeterType.eRectangular, result.OuterPerimeterType)
+        Assert.AreEqual(EnumDictionary.PerimeterType.Rectangular, result.InnerPerimeterType)
+        Assert.AreEqual(EnumDictionary.PerimeterType.Rectangular, result.OuterPerimeterType)
 
         ' Girders come in mirrored pairs, first +X then -X. The rows run from y = -332 up to +332,
         ' and the y = 0 pair in front of the column sits between them. This gives 7 rows * 2 = 14

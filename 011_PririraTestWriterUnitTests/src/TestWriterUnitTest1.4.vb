@@ -28,9 +28,9 @@ Partial Public Class TestWriterUnitTest1
         With position
             .Common.DesignCode = "ETAD"
             .Common.UnitCase = 1
-            .Common.Product = EProduct.HDB
-            .Pririra.DirectionOfFDB = ELatticeGirderDirection.Longitudinal
-            .Pririra.DirectionOfLoad = EDirectionOfLoad.Positive
+            .Common.Product = EProduct.Pririra
+            .Pririra.DirectionOfFDB = ELatticeGirderDirection.Horizontal
+            .Pririra.DirectionOfLoad = EDirectionOfLoad.Compression
             .Pririra.JointParallelToFDB = False
             .Pririra.JointPerpendicularToFDB = False
             .Pririra.UpperLoopOfDiagonals.Value(Linear.cm) = 5
@@ -61,7 +61,7 @@ Partial Public Class TestWriterUnitTest1
             .Column.PenetrationDepth.Value(Linear.cm) = 0
             .Slab.LX(Linear.cm) = 600
             .Slab.LY(Linear.cm) = 600
-            .Slab.SlabType = SlabTyp.Full_Slab
+            .Slab.SlabType = SlabTyp.Slab
         End With
 
         'Loads
@@ -85,7 +85,7 @@ Partial Public Class TestWriterUnitTest1
             .AnchorChoice = "auto"
             .Combinations.IsSpecialArrangement = False
             .Combinations.ElementsArrangement = "auto"
-            .Art = HDBArt.Bsp
+            .Art = HDBArt.Undefiniert
         End With
 
         position.Loads.StaticLoad.CalcOptions.GetCalcOption(Of IPerimeterOption)().InnerOptions = 0
@@ -188,8 +188,8 @@ Partial Public Class TestWriterUnitTest1
         ' These two distances equal the Y offsets of the girder rows at ±212 and ±302 mm.
         Assert.AreEqual(212, calc.Arrangement.MaxDistanceZoneC.Value(Linear.mm), 0.0001)
         Assert.AreEqual(302, calc.Arrangement.MaxDistanceZoneD.Value(Linear.mm), 0.0001)
-        Assert.AreEqual(PerimeterType.Square, calc.InnerPerimeterType)
-        Assert.AreEqual(PerimeterType.Square, calc.OuterPerimeterType)
+        Assert.AreEqual(PerimeterType.Rectangular, calc.InnerPerimeterType)
+        Assert.AreEqual(PerimeterType.Rectangular, calc.OuterPerimeterType)
         ' Girders come in mirrored pairs: an even index runs in +X from X = 20, and the next odd
         ' index runs in −X from X = −20 at the same Y. Rows go from Y = −787 up to +787, symmetric
         ' about the column. The checks address girders by index, so a change in output order fails

@@ -24,9 +24,9 @@ Partial Public Class TestWriterUnitTest1
         hdbposition.Common.DesignCode = "ETAD"
         hdbposition.Common.UnitCase = 1
         ' All 52 girders asserted below carry an "FDB" name and run along ±x.
-        hdbposition.Common.Product = EProduct.PririraFertigteilplattenBalken
-        hdbposition.Pririra.DirectionOfFDB = ELatticeGirderDirection.score_FDB_to_junction
-        hdbposition.Pririra.DirectionOfLoad = EDirectionOfLoad.LoadZUp
+        hdbposition.Common.Product = EProduct.Pririra
+        hdbposition.Pririra.DirectionOfFDB = ELatticeGirderDirection.Horizontal
+        hdbposition.Pririra.DirectionOfLoad = EDirectionOfLoad.Compression
         hdbposition.Pririra.JointParallelToFDB = False
         hdbposition.Pririra.JointPerpendicularToFDB = False
         hdbposition.Pririra.UpperLoopOfDiagonals.Value(Linear.cm) = 5
@@ -42,13 +42,13 @@ Partial Public Class TestWriterUnitTest1
         hdbposition.Pririra.ArrangeFdbIIConstructively = False
         ' With LeftRight the expected layout is made of mirrored pairs: each girder pointing +x
         ' has a twin at the negated X pointing −x.
-        hdbposition.Pririra.ArrangementStrategy = EArrangementStrategy.LeftRight
+        hdbposition.Pririra.ArrangementStrategy = EArrangementStrategy.Standard
         hdbposition.Pririra.ElementStaggering = False
-        hdbposition.Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.LeftOuter
-        hdbposition.Pririra.JointVerticalAlignment = EJointVerticalAlignment.Lower
+        hdbposition.Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.Left
+        hdbposition.Pririra.JointVerticalAlignment = EJointVerticalAlignment.Bottom
         hdbposition.Pririra.JointWidth.Value(Linear.cm) = 4.0
-        hdbposition.Pririra.SurfaceRoughness = Contracts.ESurfaceRoughness.C
-        hdbposition.Pririra.UpperLoopOfDiagonalsInputOption = Contracts.UpperLoopOfDiagonalsInputOption.Calculated
+        hdbposition.Pririra.SurfaceRoughness = Contracts.ESurfaceRoughness.smooth
+        hdbposition.Pririra.UpperLoopOfDiagonalsInputOption = Contracts.UpperLoopOfDiagonalsInputOption.Default
         hdbposition.Pririra.YieldStrengthFyk.Value(Distributedload.MN_m2) = 500
         hdbposition.Pririra.YieldStrengthFykFDBII.Value(Distributedload.MN_m2) = 500
         hdbposition.Pririra.DiameterTransverseReinforcement.Value(Linear.mm) = 8
@@ -73,14 +73,14 @@ Partial Public Class TestWriterUnitTest1
         hdbposition.Geometry.Column.PenetrationDepth.Value(Linear.cm) = (0.00)
         hdbposition.Geometry.Slab.LX(Linear.cm) = (600.0)
         hdbposition.Geometry.Slab.LY(Linear.cm) = (600.0)
-        hdbposition.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.OneWay
+        hdbposition.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.Slab
         ' With LoadIncreasePercent 10 the design load is β · VEd = 1.1 · 840 = 924 kN, which is
         ' the value VRdc_a is matched to.
         hdbposition.Loads.StaticLoad.VEd.Value(Pointload.kN) = 840
         hdbposition.Loads.StaticLoad.LoadIncreasePercent = 10.0
         ' The DirectCast two lines down throws InvalidCastException unless RhoProvider is a
         ' rhoSimple at that point. Rho is in percent, so 1.3 enters the resistance as 100 · 0.013.
-        hdbposition.Geometry.Slab.ReinforcementInputOptionIndex = ProFi.Project.EInputOptionsReinforcement.RhoTotal
+        hdbposition.Geometry.Slab.ReinforcementInputOptionIndex = ProFi.Project.EInputOptionsReinforcement.Ratio
         'use Rho to avoid rounding for input of As
         DirectCast(hdbposition.Geometry.Slab.RhoProvider, rhoSimple).Rho = 1.3
         ' Covers of 25 mm top and bottom leave 210 − 25 − 25 = 160 mm. That is the Height of every
@@ -94,7 +94,7 @@ Partial Public Class TestWriterUnitTest1
         hdbposition.Arrangement.Combinations.IsSpecialArrangement = False
         hdbposition.Arrangement.Combinations.ElementsArrangement = "auto"
         ' With a one-way arrangement every girder below has Direction (±1, 0).
-        hdbposition.Arrangement.Art = EnumDictionary.HDBArt.OneWay
+        hdbposition.Arrangement.Art = EnumDictionary.HDBArt.Undefiniert
         hdbposition.Loads.StaticLoad.CalcOptions.GetCalcOption(Of IPerimeterOption)().InnerOptions = 0
 
         ' Start takes no arguments, so the model has to be assigned before it runs.
@@ -220,8 +220,8 @@ Partial Public Class TestWriterUnitTest1
         ' mm.
         Assert.AreEqual(106, calculation_eu.Arrangement.MaxDistanceZoneC.Value(Linear.mm), 0.0001)
         Assert.AreEqual(270, calculation_eu.Arrangement.MaxDistanceZoneD.Value(Linear.mm), 0.0001)
-        Assert.AreEqual(EnumDictionary.PerimeterType.standard, calculation_eu.InnerPerimeterType)
-        Assert.AreEqual(EnumDictionary.PerimeterType.standard, calculation_eu.OuterPerimeterType)
+        Assert.AreEqual(EnumDictionary.PerimeterType.Rectangular, calculation_eu.InnerPerimeterType)
+        Assert.AreEqual(EnumDictionary.PerimeterType.Rectangular, calculation_eu.OuterPerimeterType)
 
         ' Base points are in mm with the origin at the column centre: the front-of-column girders
         ' start at x = ±150, half of a = 300. The beside-column chains start at x = ±20.

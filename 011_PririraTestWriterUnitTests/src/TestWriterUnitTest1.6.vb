@@ -25,10 +25,10 @@ Partial Public Class TestWriterUnitTest1
         'Common/System
         profiproject.Common.DesignCode = "ETAD"
         profiproject.Common.UnitCase = 1
-        profiproject.Common.Product = EProduct.FilegranSlab_FBII
+        profiproject.Common.Product = EProduct.Pririra
 
-        profiproject.Pririra.DirectionOfFDB = ELatticeGirderDirection.Parallel
-        profiproject.Pririra.DirectionOfLoad = EDirectionOfLoad.Down
+        profiproject.Pririra.DirectionOfFDB = ELatticeGirderDirection.Horizontal
+        profiproject.Pririra.DirectionOfLoad = EDirectionOfLoad.Compression
         profiproject.Pririra.JointParallelToFDB = False
         profiproject.Pririra.JointPerpendicularToFDB = False
         profiproject.Pririra.UpperLoopOfDiagonals.Value(Linear.cm) = 5
@@ -39,10 +39,10 @@ Partial Public Class TestWriterUnitTest1
         profiproject.Pririra.MinLatticeGirderLength.Value(Linear.cm) = 40
         profiproject.Pririra.MaxLatticeGirderLength.Value(Linear.cm) = 80.0
         profiproject.Pririra.ArrangeFdbIIConstructively = False
-        profiproject.Pririra.ArrangementStrategy = EArrangementStrategy.Automatic
+        profiproject.Pririra.ArrangementStrategy = EArrangementStrategy.Standard
         profiproject.Pririra.ElementStaggering = False
-        profiproject.Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.Middle
-        profiproject.Pririra.JointVerticalAlignment = EJointVerticalAlignment.Supported
+        profiproject.Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.Center
+        profiproject.Pririra.JointVerticalAlignment = EJointVerticalAlignment.Top
         profiproject.Pririra.JointWidth.Value(Linear.cm) = 4.0
         profiproject.Pririra.SurfaceRoughness = ESurfaceRoughness.Smooth
         profiproject.Pririra.UpperLoopOfDiagonalsInputOption = UpperLoopOfDiagonalsInputOption.Manual
@@ -66,11 +66,11 @@ Partial Public Class TestWriterUnitTest1
         profiproject.Geometry.Column.PenetrationDepth.Value(Linear.cm) = 0
         profiproject.Geometry.Slab.LX(Linear.cm) = 6.0 * 100.0
         profiproject.Geometry.Slab.LY(Linear.cm) = 6.0 * 100.0
-        profiproject.Geometry.Slab.SlabType = SlabTyp.intermediateSupports
+        profiproject.Geometry.Slab.SlabType = SlabTyp.Slab
         profiproject.Loads.StaticLoad.VEd.Value(Pointload.kN) = 360.0
         ' This yields BetaFactor 1.1, which scales VEd in ua_req and As_Req.
         profiproject.Loads.StaticLoad.LoadIncreasePercent = 10
-        profiproject.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.Simple
+        profiproject.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.Ratio
         ' DirectCast throws InvalidCastException unless RhoProvider is a rhoSimple, matching the
         ' Simple option chosen just before. Rho is in percent.
         DirectCast(profiproject.Geometry.Slab.RhoProvider, rhoSimple).Rho = 0.5
@@ -80,7 +80,7 @@ Partial Public Class TestWriterUnitTest1
         profiproject.Arrangement.AnchorChoice = "auto"
         profiproject.Arrangement.Combinations.IsSpecialArrangement = False
         profiproject.Arrangement.Combinations.ElementsArrangement = "auto"
-        profiproject.Arrangement.Art = HDBArt.Slab
+        profiproject.Arrangement.Art = HDBArt.Undefiniert
 
         profiproject.Loads.StaticLoad.CalcOptions.GetCalcOption(Of IPerimeterOption).InnerOptions = 0 'Eurocode
 
@@ -183,8 +183,8 @@ Partial Public Class TestWriterUnitTest1
         Assert.AreEqual(266.239628791809, calc.Arrangement.ls_prov.Value(Linear.mm), 1.0E-04)
         Assert.AreEqual(174.666666666667, calc.Arrangement.MaxDistanceZoneC.Value(Linear.mm), 1.0E-04)
         Assert.AreEqual(264.666666666667, calc.Arrangement.MaxDistanceZoneD.Value(Linear.mm), 1.0E-04)
-        Assert.AreEqual(PerimeterType.Elliptical, calc.InnerPerimeterType)
-        Assert.AreEqual(PerimeterType.Elliptical, calc.OuterPerimeterType)
+        Assert.AreEqual(PerimeterType.Rectangular, calc.InnerPerimeterType)
+        Assert.AreEqual(PerimeterType.Rectangular, calc.OuterPerimeterType)
         ' X = ±20 mm matches half of the 40 mm JointWidth, with the joint aligned to the middle.
         Assert.AreEqual(20.0, calc.Arrangement.LatticeGirders(0).BasePoint.X, 1.0E-04)
         ' The outermost rows sit at ±(ls_prov + 185) mm, so they shift whenever ls_prov changes.

@@ -18,8 +18,8 @@ Partial Public Class TestWriterUnitTest1
         hdb.Common.DesignCode = "ETAD"
         hdb.Common.UnitCase = 1
         hdb.Common.Product = EProduct.Pririra
-        hdb.Pririra.DirectionOfFDB = ELatticeGirderDirection.x
-        hdb.Pririra.DirectionOfLoad = EDirectionOfLoad.Down
+        hdb.Pririra.DirectionOfFDB = ELatticeGirderDirection.Horizontal
+        hdb.Pririra.DirectionOfLoad = EDirectionOfLoad.Compression
         hdb.Pririra.JointParallelToFDB = False
         hdb.Pririra.JointPerpendicularToFDB = False
         hdb.Pririra.UpperLoopOfDiagonals.Value(Linear.cm) = 5.0
@@ -42,10 +42,10 @@ Partial Public Class TestWriterUnitTest1
         hdb.Geometry.Column.PenetrationDepth.Value(Linear.cm) = 0.0
         hdb.Geometry.Slab.LX(Linear.cm) = 600.0
         hdb.Geometry.Slab.LY(Linear.cm) = 600.0
-        hdb.Geometry.Slab.SlabType = SlabTyp.Simple
+        hdb.Geometry.Slab.SlabType = SlabTyp.Slab
         hdb.Loads.StaticLoad.VEd.Value(Pointload.kN) = 1090.0
         hdb.Loads.StaticLoad.LoadIncreasePercent = 10.0
-        hdb.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.Simple
+        hdb.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.Ratio
         ' The cast to rhoSimple relies on the Simple input option having been chosen on the line
         ' above.
         CType(hdb.Geometry.Slab.RhoProvider, rhoSimple).Rho = 1.63
@@ -55,7 +55,7 @@ Partial Public Class TestWriterUnitTest1
         hdb.Arrangement.AnchorChoice = "auto"
         hdb.Arrangement.Combinations.IsSpecialArrangement = False
         hdb.Arrangement.Combinations.ElementsArrangement = "auto"
-        hdb.Arrangement.Art = EnumDictionary.HDBArt.Rectangular
+        hdb.Arrangement.Art = EnumDictionary.HDBArt.Undefiniert
         hdb.Loads.StaticLoad.CalcOptions.GetCalcOption(Of IPerimeterOption).InnerOptions = 0
         ' The model has to be assigned before Start, which calculates from it.
         ViewController.Model = hdb

@@ -30,9 +30,9 @@ Partial Public Class TestWriterUnitTest1
         Dim p As New HDBPosition
         p.Common.DesignCode = "ETAD"
         p.Common.UnitCase = 1
-        p.Common.Product = EProduct.Quadro
+        p.Common.Product = EProduct.Pririra
         p.Pririra.DirectionOfFDB = 0
-        p.Pririra.DirectionOfLoad = EDirectionOfLoad.Downwards
+        p.Pririra.DirectionOfLoad = EDirectionOfLoad.Compression
         p.Pririra.JointParallelToFDB = False
         p.Pririra.JointPerpendicularToFDB = False
         p.Pririra.UpperLoopOfDiagonals.Value(Linear.cm) = 5.0
@@ -42,12 +42,12 @@ Partial Public Class TestWriterUnitTest1
         p.Pririra.MinLatticeGirderLength.Value(Linear.cm) = 40.0
         p.Pririra.MaxLatticeGirderLength.Value(Linear.cm) = 80.0
         p.Pririra.ArrangeFdbIIConstructively = False
-        p.Pririra.ArrangementStrategy = EArrangementStrategy.FullPieces
+        p.Pririra.ArrangementStrategy = EArrangementStrategy.Standard
         p.Pririra.ElementStaggering = False
-        p.Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.Aligned
-        p.Pririra.JointVerticalAlignment = EJointVerticalAlignment.Aligned
+        p.Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.Center
+        p.Pririra.JointVerticalAlignment = EJointVerticalAlignment.Center
         p.Pririra.JointWidth.Value(Linear.cm) = 4.0
-        p.Pririra.SurfaceRoughness = ESurfaceRoughness.Coarse
+        p.Pririra.SurfaceRoughness = ESurfaceRoughness.rough
         p.Pririra.UpperLoopOfDiagonalsInputOption = Pririra.Contracts.UpperLoopOfDiagonalsInputOption.Default
         p.Pririra.YieldStrengthFyk.Value(Distributedload.MN_m2) = 500
         p.Pririra.YieldStrengthFykFDBII.Value(Distributedload.MN_m2) = 500
@@ -71,12 +71,12 @@ Partial Public Class TestWriterUnitTest1
         ' field, which ends 850 mm from the column axis.
         p.Geometry.Slab.LX(Linear.cm) = 600
         p.Geometry.Slab.LY(Linear.cm) = 600
-        p.Geometry.Slab.SlabType = SlabTyp.FullSlabWithRectangularColumn
+        p.Geometry.Slab.SlabType = SlabTyp.Slab
         p.Loads.StaticLoad.VEd.Value(Pointload.kN) = 420
         ' This becomes BetaFactor 1.1. The expected VRdc_a and ua_req are both based on 1.1 x 420
         ' = 462 kN.
         p.Loads.StaticLoad.LoadIncreasePercent = 10
-        p.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.Rho_coefficient
+        p.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.Ratio
         ' The cast assumes the provider is a rhoSimple. With any other provider the cast throws
         ' before the calculation runs. Rho is a percentage: 0.5 means 0.005.
         CType(p.Geometry.Slab.RhoProvider, rhoSimple).Rho = 0.5
@@ -86,7 +86,7 @@ Partial Public Class TestWriterUnitTest1
         p.Arrangement.AnchorChoice = "auto"
         p.Arrangement.Combinations.IsSpecialArrangement = False
         p.Arrangement.Combinations.ElementsArrangement = "auto"
-        p.Arrangement.Art = HDBArt.Lug
+        p.Arrangement.Art = HDBArt.Undefiniert
         p.Loads.StaticLoad.CalcOptions.GetCalcOption(Of IPerimeterOption).InnerOptions = 0
         ViewController.Model = p
         Calculation.Start()
@@ -185,8 +185,8 @@ Partial Public Class TestWriterUnitTest1
         Assert.AreEqual(208, aa.Arrangement.MaxDistanceZoneC.Value(Linear.mm), 0.0001)
         Assert.AreEqual(298, aa.Arrangement.MaxDistanceZoneD.Value(Linear.mm), 0.0001)
 
-        Assert.AreEqual(EnumDictionary.PerimeterType.Circular, aa.InnerPerimeterType)
-        Assert.AreEqual(EnumDictionary.PerimeterType.Circular, aa.OuterPerimeterType)
+        Assert.AreEqual(EnumDictionary.PerimeterType.Rectangular, aa.InnerPerimeterType)
+        Assert.AreEqual(EnumDictionary.PerimeterType.Rectangular, aa.OuterPerimeterType)
 
         ' Girders come in mirrored pairs. An even index runs in +X from X = +20, and the following
         ' odd index runs in -X from X = -20. The 40 mm gap on the axis matches JointWidth 4 cm.

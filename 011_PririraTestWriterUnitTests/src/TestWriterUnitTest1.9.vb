@@ -34,11 +34,11 @@ Partial Public Class TestWriterUnitTest1
         'MASURIO Input
 
 
-        hdbPosition.Common.Product = EProduct.fdb_II
+        hdbPosition.Common.Product = EProduct.Pririra
         ' Every girder asserted below has Direction.Y = 0 and Direction.X = ±1, so with this
         ' direction all girders run along X. Changing it changes every direction assert.
-        hdbPosition.Pririra.DirectionOfFDB = ELatticeGirderDirection.FDM_X_horizontal
-        hdbPosition.Pririra.DirectionOfLoad = EDirectionOfLoad.Vertical
+        hdbPosition.Pririra.DirectionOfFDB = ELatticeGirderDirection.Horizontal
+        hdbPosition.Pririra.DirectionOfLoad = EDirectionOfLoad.Compression
         hdbPosition.Pririra.JointParallelToFDB = False
         hdbPosition.Pririra.JointPerpendicularToFDB = False
         hdbPosition.Pririra.UpperLoopOfDiagonals.Value(Linear.cm) = 5
@@ -56,16 +56,16 @@ Partial Public Class TestWriterUnitTest1
         hdbPosition.Pririra.MinLatticeGirderLength.Value(Linear.cm) = 40
         hdbPosition.Pririra.MaxLatticeGirderLength.Value(Linear.cm) = 80
         hdbPosition.Pririra.ArrangeFdbIIConstructively = False
-        hdbPosition.Pririra.ArrangementStrategy = EArrangementStrategy.SelectBest
+        hdbPosition.Pririra.ArrangementStrategy = EArrangementStrategy.Standard
         hdbPosition.Pririra.ElementStaggering = False
-        hdbPosition.Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.Continuous
-        hdbPosition.Pririra.JointVerticalAlignment = EJointVerticalAlignment.Centric
+        hdbPosition.Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.Center
+        hdbPosition.Pririra.JointVerticalAlignment = EJointVerticalAlignment.Center
         ' The 40 mm joint lies at X = 0, which is why the girders next to it start at X = ±20,
         ' half the joint width on each side.
         hdbPosition.Pririra.JointWidth.Value(Linear.cm) = 4
 
-        hdbPosition.Pririra.SurfaceRoughness = Pririra.Contracts.ESurfaceRoughness.tested
-        hdbPosition.Pririra.UpperLoopOfDiagonalsInputOption = Pririra.Contracts.UpperLoopOfDiagonalsInputOption.MinimumRequired
+        hdbPosition.Pririra.SurfaceRoughness = Pririra.Contracts.ESurfaceRoughness.smooth
+        hdbPosition.Pririra.UpperLoopOfDiagonalsInputOption = Pririra.Contracts.UpperLoopOfDiagonalsInputOption.Default
         hdbPosition.Pririra.YieldStrengthFyk.Value(Distributedload.MN_m2) = 500
         hdbPosition.Pririra.YieldStrengthFykFDBII.Value(Distributedload.MN_m2) = 500
         hdbPosition.Pririra.DiameterTransverseReinforcement.Value(Linear.mm) = 8
@@ -94,7 +94,7 @@ Partial Public Class TestWriterUnitTest1
         hdbPosition.Geometry.Column.PenetrationDepth.Value(Linear.cm) = 0
         hdbPosition.Geometry.Slab.LX(Linear.cm) = 600
         hdbPosition.Geometry.Slab.LY(Linear.cm) = 600
-        hdbPosition.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.C
+        hdbPosition.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.Slab
         hdbPosition.Loads.StaticLoad.VEd.Value(Pointload.kN) = 810
         ' A 10 percent increase gives BetaFactor = 1 + 10 / 100 = 1.1, so the checked load becomes
         ' 810 × 1.1 = 891 kN.
@@ -104,7 +104,7 @@ Partial Public Class TestWriterUnitTest1
         ' DirectCast on the next line throws InvalidCastException unless RhoProvider is an
         ' rhoSimple, so the Simple option is selected first. Rho = 1 is a percentage: the
         ' capacities below use ρ = 0.01.
-        hdbPosition.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.Simple
+        hdbPosition.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.Ratio
         DirectCast(hdbPosition.Geometry.Slab.RhoProvider, rhoSimple).Rho = 1
 
         ' With both covers at 25 mm, 210 − 25 − 25 = 160 mm is the Height every girder is expected
@@ -119,7 +119,7 @@ Partial Public Class TestWriterUnitTest1
         hdbPosition.Arrangement.AnchorChoice = "auto"
         hdbPosition.Arrangement.Combinations.IsSpecialArrangement = False
         hdbPosition.Arrangement.Combinations.ElementsArrangement = "auto"
-        hdbPosition.Arrangement.Art = EnumDictionary.HDBArt.GradeNAV
+        hdbPosition.Arrangement.Art = EnumDictionary.HDBArt.Undefiniert
         hdbPosition.Loads.StaticLoad.CalcOptions.GetCalcOption(Of IPerimeterOption).InnerOptions = 0
         ' The model has to be complete before it is handed over here and the calculation is
         ' started. Every assert reads results of that single run.
@@ -238,8 +238,8 @@ Partial Public Class TestWriterUnitTest1
         Assert.AreEqual(298, etad.Arrangement.MaxDistanceZoneD.Value(Linear.mm), 0.0001)
 
         ' Both perimeters use the 2d distance that u1 was built from.
-        Assert.AreEqual(EnumDictionary.PerimeterType.FactoredLoadPerimeter2d, etad.InnerPerimeterType)
-        Assert.AreEqual(EnumDictionary.PerimeterType.FactoredLoadPerimeter2d, etad.OuterPerimeterType)
+        Assert.AreEqual(EnumDictionary.PerimeterType.Rectangular, etad.InnerPerimeterType)
+        Assert.AreEqual(EnumDictionary.PerimeterType.Rectangular, etad.OuterPerimeterType)
 
         'Changed elements of arrangement list because 0.930 was removed from possible elements.
         'FDB16/5     FDB20/6     FDB 24/6        FDB 28/7        FDB 24/8            FDB 32/8        FDB 28/10           FDB 36/10           FDB 28/12           FDB 36/12

@@ -8,7 +8,7 @@ Imports SellaVia.Data.Paths
 
 <TestClass()> Partial Public Class TestWriterUnitTest1
 
-    Dim ViewController As IViewController
+    Dim ViewController As ProFi.Contracts.IViewController
     Dim Calculation As ICalculationService
     Dim ValidationService As IValidationService
     Private RequestingID As String
@@ -34,7 +34,7 @@ Imports SellaVia.Data.Paths
 
 
     <TestInitialize()> Public Sub MyTestInitialize()
-        Me.ViewController = CType(ApplicationServices.GetInstance.GetService(GetType(IViewController)), IViewController)
+        Me.ViewController = CType(ApplicationServices.GetInstance.GetService(GetType(ProFi.Contracts.IViewController)), ProFi.Contracts.IViewController)
         Me.Calculation = CType(ApplicationServices.GetInstance.GetService(GetType(ICalculationService)), ICalculationService)
         ValidationService = CType(ApplicationServices.GetInstance.GetService(GetType(IValidationService)), IValidationService)
         Me.Request = CType(ApplicationServices.GetInstance.GetService(GetType(IRequestService)), IRequestService)

@@ -29,8 +29,8 @@ Imports SellaVia.Measurement
 		hdbpos.Common.Product = EProduct.Pririra
 
 
-		hdbpos.Pririra.DirectionOfFDB = ELatticeGirderDirection.Parallel
-		hdbpos.Pririra.DirectionOfLoad = EDirectionOfLoad.Top
+		hdbpos.Pririra.DirectionOfFDB = ELatticeGirderDirection.Horizontal
+		hdbpos.Pririra.DirectionOfLoad = EDirectionOfLoad.Tension
 		hdbpos.Pririra.JointParallelToFDB = False
 		hdbpos.Pririra.JointPerpendicularToFDB = False
 		hdbpos.Pririra.UpperLoopOfDiagonals.Value(SellaVia.Measurement.Linear.cm) = 4.0
@@ -40,13 +40,13 @@ Imports SellaVia.Measurement
 		hdbpos.Pririra.MinLatticeGirderLength.Value(SellaVia.Measurement.Linear.cm) = 40.0
 		hdbpos.Pririra.MaxLatticeGirderLength.Value(SellaVia.Measurement.Linear.cm) = 80.0
 		hdbpos.Pririra.ArrangeFdbIIConstructively = False
-		hdbpos.Pririra.ArrangementStrategy = EArrangementStrategy.MinimalTrussArea
+		hdbpos.Pririra.ArrangementStrategy = EArrangementStrategy.Standard
 		hdbpos.Pririra.ElementStaggering = False
-		hdbpos.Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.NotFixed
-		hdbpos.Pririra.JointVerticalAlignment = EJointVerticalAlignment.NotFixed
+		hdbpos.Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.Center
+		hdbpos.Pririra.JointVerticalAlignment = EJointVerticalAlignment.Center
 		hdbpos.Pririra.JointWidth.Value(SellaVia.Measurement.Linear.cm) = 4.0
-		hdbpos.Pririra.SurfaceRoughness = Contracts.ESurfaceRoughness.Medium
-		hdbpos.Pririra.UpperLoopOfDiagonalsInputOption = Contracts.UpperLoopOfDiagonalsInputOption.Manually
+		hdbpos.Pririra.SurfaceRoughness = Contracts.ESurfaceRoughness.rough
+		hdbpos.Pririra.UpperLoopOfDiagonalsInputOption = Contracts.UpperLoopOfDiagonalsInputOption.Manual
 		hdbpos.Pririra.YieldStrengthFyk.Value(SellaVia.Measurement.Distributedload.MN_m2) = 500.0
 		hdbpos.Pririra.YieldStrengthFykFDBII.Value(SellaVia.Measurement.Distributedload.MN_m2) = 500.0
 		hdbpos.Geometry.Slab.h.Value(SellaVia.Measurement.Linear.cm) = 20.0
@@ -63,10 +63,10 @@ Imports SellaVia.Measurement
 		hdbpos.Geometry.Column.PenetrationDepth.Value(SellaVia.Measurement.Linear.cm) = 0.0
 		hdbpos.Geometry.Slab.LX(SellaVia.Measurement.Linear.cm) = 600.0
 		hdbpos.Geometry.Slab.LY(SellaVia.Measurement.Linear.cm) = 600.0
-		hdbpos.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.InSitu
+		hdbpos.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.Composite
 		hdbpos.Loads.StaticLoad.VEd.Value(SellaVia.Measurement.Pointload.kN) = 250.0
 		hdbpos.Loads.StaticLoad.LoadIncreasePercent = 10.0
-		hdbpos.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.Rho
+		hdbpos.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.Ratio
 		' The cast throws InvalidCastException unless RhoProvider is a rhoSimple. It therefore
 		' comes after the Rho input option is chosen. Rho is in percent: 1.0 means 0.01.
 		CType(hdbpos.Geometry.Slab.RhoProvider, rhoSimple).Rho = 1.0
@@ -76,7 +76,7 @@ Imports SellaVia.Measurement
 		hdbpos.Arrangement.AnchorChoice = "auto"
 		hdbpos.Arrangement.Combinations.IsSpecialArrangement = False
 		hdbpos.Arrangement.Combinations.ElementsArrangement = "auto"
-		hdbpos.Arrangement.Art = EnumDictionary.HDBArt.Standard
+		hdbpos.Arrangement.Art = EnumDictionary.HDBArt.Undefiniert
 
 		Dim bondProof = hdbpos.Pririra.BondProof
 		bondProof.DeductibleLoad.Value(SellaVia.Measurement.Distributedload.kN_m2) = 6.75
@@ -85,7 +85,7 @@ Imports SellaVia.Measurement
 		lattice.Diagonal.Value(SellaVia.Measurement.Linear.mm) = 6.0
 		lattice.TopChord.Value(SellaVia.Measurement.Linear.mm) = 10.0
 		lattice.Height.Value(SellaVia.Measurement.Linear.mm) = 110.0
-		lattice.Type = ELatticeGirderType.F
+		lattice.Type = ELatticeGirderType.E
 		bondProof.AssemblingGirderDistance.Value(SellaVia.Measurement.Linear.mm) = 625.0
 
 		Dim lattice2 = bondProof.AdditionalLatticeGirderProperties
@@ -93,7 +93,7 @@ Imports SellaVia.Measurement
 		lattice2.Diagonal.Value(SellaVia.Measurement.Linear.mm) = 7.0
 		lattice2.TopChord.Value(SellaVia.Measurement.Linear.mm) = 5.0
 		lattice2.Height.Value(SellaVia.Measurement.Linear.mm) = 120.0
-		lattice2.Type = ELatticeGirderType.FV
+		lattice2.Type = ELatticeGirderType.FDB
 
 		hdbpos.Loads.StaticLoad.CalcOptions.GetCalcOption(Of IPerimeterOption).InnerOptions = 2
 

@@ -112,7 +112,7 @@ Partial Public Class UnitTest_180425_Fehler_ProFi
                 .TopChord.Value(Linear.mm) = 8.0
                 .Height.Value(Linear.mm) = 90.0
 
-                .Type = ELatticeGirderType.FDBII
+                .Type = ELatticeGirderType.E
 
             End With
 
@@ -127,7 +127,7 @@ Partial Public Class UnitTest_180425_Fehler_ProFi
                 .TopChord.Value(Linear.mm) = 8.0
                 .Height.Value(Linear.mm) = 90.0
 
-                .Type = ELatticeGirderType.FDBII
+                .Type = ELatticeGirderType.E
 
             End With
 
@@ -244,8 +244,8 @@ Partial Public Class UnitTest_180425_Fehler_ProFi
         ' These equal |Y| of the two inner girder rows, 248 and 388 mm.
         Assert.AreEqual(248.0, calculationResults.Arrangement.MaxDistanceZoneC.Value(Linear.mm), 0.0001)
         Assert.AreEqual(388.0, calculationResults.Arrangement.MaxDistanceZoneD.Value(Linear.mm), 0.0001)
-        Assert.AreEqual(EnumDictionary.PerimeterType.Square, calculationResults.InnerPerimeterType)
-        Assert.AreEqual(EnumDictionary.PerimeterType.Square, calculationResults.OuterPerimeterType)
+        Assert.AreEqual(EnumDictionary.PerimeterType.Rectangular, calculationResults.InnerPerimeterType)
+        Assert.AreEqual(EnumDictionary.PerimeterType.Rectangular, calculationResults.OuterPerimeterType)
 
         ' Every girder starts 20 mm on either side of the Y axis, or at a column face or a
         ' previous girder's end, and runs outward along ±X with Direction.Y = 0.

@@ -16,9 +16,9 @@ Partial Public Class UnitTest_180425_Fehler_ProFi
         With ProFiProject1
             .Common.DesignCode = "ETAD"
             .Common.UnitCase = 1
-            .Common.Product = ProFi.Contracts.EProduct.FDB
-            .Pririra.DirectionOfFDB = ProFi.Contracts.ELatticeGirderDirection.ToTheFront
-            .Pririra.DirectionOfLoad = ProFi.Contracts.EDirectionOfLoad.HorizontalSpanning
+            .Common.Product = ProFi.Contracts.EProduct.Pririra
+            .Pririra.DirectionOfFDB = ProFi.Contracts.ELatticeGirderDirection.Horizontal
+            .Pririra.DirectionOfLoad = ProFi.Contracts.EDirectionOfLoad.Compression
             .Pririra.JointParallelToFDB = False
             .Pririra.JointPerpendicularToFDB = False
             .Pririra.UpperLoopOfDiagonals.Value(Linear.cm) = 5
@@ -29,14 +29,14 @@ Partial Public Class UnitTest_180425_Fehler_ProFi
             .Pririra.MinLatticeGirderLength.Value(Linear.cm) = 40
             .Pririra.MaxLatticeGirderLength.Value(Linear.cm) = 80
             .Pririra.ArrangeFdbIIConstructively = True
-            .Pririra.ArrangementStrategy = ProFi.Contracts.EArrangementStrategy.BOND_ANCHORING
+            .Pririra.ArrangementStrategy = ProFi.Contracts.EArrangementStrategy.Standard
             .Pririra.ElementStaggering = False
-            .Pririra.JointHorizontalAlignment = ProFi.Contracts.EJointHorizontalAlignment.LeftAligned
+            .Pririra.JointHorizontalAlignment = ProFi.Contracts.EJointHorizontalAlignment.Left
             .Pririra.JointVerticalAlignment = ProFi.Contracts.EJointVerticalAlignment.Top
             ' This is the 40 mm gap between the girder ends at X = ±20.
             .Pririra.JointWidth.Value(Linear.cm) = 4
-            .Pririra.SurfaceRoughness = Pririra.Contracts.ESurfaceRoughness.V
-            .Pririra.UpperLoopOfDiagonalsInputOption = Pririra.Contracts.UpperLoopOfDiagonalsInputOption.DistanceTopChordTopSurfaceSlab
+            .Pririra.SurfaceRoughness = Pririra.Contracts.ESurfaceRoughness.rough
+            .Pririra.UpperLoopOfDiagonalsInputOption = Pririra.Contracts.UpperLoopOfDiagonalsInputOption.Manual
             .Pririra.YieldStrengthFyk.Value(Distributedload.MN_m2) = 500
             .Pririra.YieldStrengthFykFDBII.Value(Distributedload.MN_m2) = 500
             .Geometry.Slab.h.Value(Linear.cm) = 32
@@ -53,11 +53,11 @@ Partial Public Class UnitTest_180425_Fehler_ProFi
             .Geometry.Column.PenetrationDepth.Value(Linear.cm) = 0
             .Geometry.Slab.LX(Linear.cm) = 600
             .Geometry.Slab.LY(Linear.cm) = 600
-            .Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.FullSlab
+            .Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.Composite
             .Loads.StaticLoad.VEd.Value(Pointload.kN) = 1000.0
             ' This produces BetaFactor 1.1.
             .Loads.StaticLoad.LoadIncreasePercent = 10.0
-            .Geometry.Slab.ReinforcementInputOptionIndex = ProFi.Project.EInputOptionsReinforcement.Rho
+            .Geometry.Slab.ReinforcementInputOptionIndex = ProFi.Project.EInputOptionsReinforcement.Ratio
             ' DirectCast throws unless RhoProvider is an rhoSimple at this point, after the Rho
             ' input option has been chosen on the line above.
             DirectCast(.Geometry.Slab.RhoProvider, ProFi.Project.rhoSimple).Rho = 1.0
@@ -67,7 +67,7 @@ Partial Public Class UnitTest_180425_Fehler_ProFi
             .Arrangement.AnchorChoice = "auto"
             .Arrangement.Combinations.IsSpecialArrangement = False
             .Arrangement.Combinations.ElementsArrangement = "auto"
-            .Arrangement.Art = ProFi.Contracts.EnumDictionary.HDBArt.[Default]
+            .Arrangement.Art = ProFi.Contracts.EnumDictionary.HDBArt.Undefiniert
             With .Pririra.BondProof
                 .DeductibleLoad.Value(Distributedload.kN_m2) = 0.0
                 With .AssemblingLatticeGirderProperties
@@ -75,7 +75,7 @@ Partial Public Class UnitTest_180425_Fehler_ProFi
                     .Diagonal.Value(Linear.mm) = 5
                     .TopChord.Value(Linear.mm) = 8
                     .Height.Value(Linear.mm) = 90
-                    .Type = ELatticeGirderType.Type1
+                    .Type = ELatticeGirderType.E
                 End With
                 .AssemblingGirderDistance.Value(Linear.mm) = 625.0
                 With .AdditionalLatticeGirderProperties
@@ -83,7 +83,7 @@ Partial Public Class UnitTest_180425_Fehler_ProFi
                     .Diagonal.Value(Linear.mm) = 5
                     .TopChord.Value(Linear.mm) = 8
                     .Height.Value(Linear.mm) = 90
-                    .Type = ELatticeGirderType.Type1
+                    .Type = ELatticeGirderType.E
                 End With
             End With
             .Loads.StaticLoad.CalcOptions.GetCalcOption(Of IPerimeterOption).InnerOptions = 0
@@ -176,8 +176,8 @@ Partial Public Class UnitTest_180425_Fehler_ProFi
         Assert.AreEqual(248.0, EtaCalculation.Arrangement.MaxDistanceZoneC.Value(Linear.mm), 0.0001)
         Assert.AreEqual(388.0, EtaCalculation.Arrangement.MaxDistanceZoneD.Value(Linear.mm), 0.0001)
         'test perimeter type
-        Assert.AreEqual(ProFi.Contracts.EnumDictionary.PerimeterType.RECTANGLE, EtaCalculation.InnerPerimeterType)
-        Assert.AreEqual(ProFi.Contracts.EnumDictionary.PerimeterType.RECTANGLE, EtaCalculation.OuterPerimeterType)
+        Assert.AreEqual(ProFi.Contracts.EnumDictionary.PerimeterType.Rectangular, EtaCalculation.InnerPerimeterType)
+        Assert.AreEqual(ProFi.Contracts.EnumDictionary.PerimeterType.Rectangular, EtaCalculation.OuterPerimeterType)
         ' Girders come in pairs per row, ordered from Y = −678 upwards. One starts at X = +20
         ' heading +X, the other at X = −20 heading −X. That leaves a 40 mm gap, the same as
         ' JointWidth = 4 cm.

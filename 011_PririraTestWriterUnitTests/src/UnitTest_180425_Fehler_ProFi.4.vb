@@ -30,9 +30,9 @@ Partial Public Class UnitTest_180425_Fehler_ProFi
             ' N. That is why the asserts expect 320, 280, 500 and divide VEd by 1000.
             .Common.DesignCode = "ETAD"
             .Common.UnitCase = 1
-            .Common.Product = EProduct.HDBPro
-            .Pririra.DirectionOfFDB = ELatticeGirderDirection.ParallelToFDB
-            .Pririra.DirectionOfLoad = EDirectionOfLoad.Rechtecklast
+            .Common.Product = EProduct.Pririra
+            .Pririra.DirectionOfFDB = ELatticeGirderDirection.Horizontal
+            .Pririra.DirectionOfLoad = EDirectionOfLoad.Compression
             .Pririra.JointParallelToFDB = False
             .Pririra.JointPerpendicularToFDB = False
             .Pririra.UpperLoopOfDiagonals.Value(Measurement.Linear.cm) = 5
@@ -44,13 +44,13 @@ Partial Public Class UnitTest_180425_Fehler_ProFi
             .Pririra.MinLatticeGirderLength.Value(Measurement.Linear.cm) = 60
             .Pririra.MaxLatticeGirderLength.Value(Measurement.Linear.cm) = 60
             .Pririra.ArrangeFdbIIConstructively = True
-            .Pririra.ArrangementStrategy = EArrangementStrategy.DesignToMinAs
+            .Pririra.ArrangementStrategy = EArrangementStrategy.Standard
             .Pririra.ElementStaggering = False
-            .Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.HorizontalAlignment1
-            .Pririra.JointVerticalAlignment = EJointVerticalAlignment.VerticalAlignment1
+            .Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.Center
+            .Pririra.JointVerticalAlignment = EJointVerticalAlignment.Center
             .Pririra.JointWidth.Value(Measurement.Linear.cm) = 4.0
-            .Pririra.SurfaceRoughness = ESurfaceRoughness.smooth
-            .Pririra.UpperLoopOfDiagonalsInputOption = UpperLoopOfDiagonalsInputOption.DirectInput
+            .Pririra.SurfaceRoughness = ESurfaceRoughness.rough
+            .Pririra.UpperLoopOfDiagonalsInputOption = UpperLoopOfDiagonalsInputOption.Manual
             .Pririra.YieldStrengthFyk.Value(Measurement.Distributedload.MN_m2) = 500
             .Pririra.YieldStrengthFykFDBII.Value(Measurement.Distributedload.MN_m2) = 500
             ' The girder height follows as h − co − cu = 320 − 25 − 25 = 270 mm. That is the
@@ -71,12 +71,12 @@ Partial Public Class UnitTest_180425_Fehler_ProFi
             .Geometry.Column.PenetrationDepth.Value(Measurement.Linear.cm) = 0.0
             .Geometry.Slab.LX(Measurement.Linear.cm) = 600
             .Geometry.Slab.LY(Measurement.Linear.cm) = 600
-            .Geometry.Slab.SlabType = EnumDictionary.SlabTyp.Mittelfeld_intern
+            .Geometry.Slab.SlabType = EnumDictionary.SlabTyp.Composite
             ' With LoadIncreasePercent 10, the design load becomes 1000 kN × 1.1 = 1100 kN.
             ' BetaFactor, VRdc_a and the 2530 mm² reinforcement all derive from this value.
             .Loads.StaticLoad.VEd.Value(Measurement.Pointload.kN) = 1000
             .Loads.StaticLoad.LoadIncreasePercent = 10
-            .Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.asRhoSimpleRectangleWeb
+            .Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.Ratio
             ' This CType throws InvalidCastException unless RhoProvider holds a rhoSimple. Rho =
             ' 1.0 acts as a percentage: 100 × 0.01 × 25 = 25 enters the cube root of vRdc1_m2.
             CType(.Geometry.Slab.RhoProvider, rhoSimple).Rho = 1.0
@@ -86,7 +86,7 @@ Partial Public Class UnitTest_180425_Fehler_ProFi
             .Arrangement.AnchorChoice = "auto"
             .Arrangement.Combinations.IsSpecialArrangement = False
             .Arrangement.Combinations.ElementsArrangement = "auto"
-            .Arrangement.Art = EnumDictionary.HDBArt.HBA
+            .Arrangement.Art = EnumDictionary.HDBArt.Undefiniert
 
             With .Pririra.BondProof
                 'Verkehrslast unterhalb Verbund abziehen
@@ -100,7 +100,7 @@ Partial Public Class UnitTest_180425_Fehler_ProFi
                     .Diagonal.Value(Measurement.Linear.mm) = 5.0
                     .TopChord.Value(Measurement.Linear.mm) = 8.0
                     .Height.Value(Measurement.Linear.mm) = 90.0
-                    .Type = ELatticeGirderType.B60_90
+                    .Type = ELatticeGirderType.E
                 End With
                 'Abstand der verbundelemente Theorie 1 (mm)
                 .AssemblingGirderDistance.Value(Measurement.Linear.mm) = 625.0
@@ -110,13 +110,13 @@ Partial Public Class UnitTest_180425_Fehler_ProFi
                     .Diagonal.Value(Measurement.Linear.mm) = 5.0
                     .TopChord.Value(Measurement.Linear.mm) = 8.0
                     .Height.Value(Measurement.Linear.mm) = 90.0
-                    .Type = ELatticeGirderType.B60_90
+                    .Type = ELatticeGirderType.E
                 End With
             End With
 
             ' The standard inner perimeter chosen here is what the Standardrundschnitt asserts on
             ' the inner and outer perimeter type check.
-            .Loads.StaticLoad.CalcOptions.GetCalcOption(Of ProFi.Project.IPerimeterOption).InnerOptions = EInnerPerimeterOptions.StandardPerimeter
+            .Loads.StaticLoad.CalcOptions.GetCalcOption(Of ProFi.Project.IPerimeterOption).InnerOptions = ETACalcOption.InnerPerimeterOptions.InputLoadIncreaseFactor
 
 
             ViewController.Model = model
@@ -209,8 +209,8 @@ Partial Public Class UnitTest_180425_Fehler_ProFi
             ' The girder rows at |Y| = 248 and |Y| = 388 sit exactly on these two zone distances.
             Assert.AreEqual(248.0, calcMoe.Arrangement.MaxDistanceZoneC.Value(Measurement.Linear.mm), 0.0001)
             Assert.AreEqual(388.0, calcMoe.Arrangement.MaxDistanceZoneD.Value(Measurement.Linear.mm), 0.0001)
-            Assert.AreEqual(EnumDictionary.PerimeterType.Standardrundschnitt, calcMoe.InnerPerimeterType)
-            Assert.AreEqual(EnumDictionary.PerimeterType.Standardrundschnitt, calcMoe.OuterPerimeterType)
+            Assert.AreEqual(EnumDictionary.PerimeterType.Rectangular, calcMoe.InnerPerimeterType)
+            Assert.AreEqual(EnumDictionary.PerimeterType.Rectangular, calcMoe.OuterPerimeterType)
 
             ''Anzahl und Position der Verbundträger
             '1-Oben

@@ -18,11 +18,11 @@ Partial Public Class UnitTest_180425_Fehler_ProFi
         hdb.Common.DesignCode = "ETAD"
         hdb.Common.UnitCase = 1
 
-        hdb.Common.Product = EProduct.PririraDeckenbausystem
+        hdb.Common.Product = EProduct.Pririra
 
 
-        hdb.Pririra.DirectionOfFDB = ELatticeGirderDirection.x
-        hdb.Pririra.DirectionOfLoad = EDirectionOfLoad.y
+        hdb.Pririra.DirectionOfFDB = ELatticeGirderDirection.Horizontal
+        hdb.Pririra.DirectionOfLoad = EDirectionOfLoad.Tension
         hdb.Pririra.JointParallelToFDB = False
         hdb.Pririra.JointPerpendicularToFDB = False
         hdb.Pririra.UpperLoopOfDiagonals.Value(Linear.cm) = 5
@@ -36,16 +36,16 @@ Partial Public Class UnitTest_180425_Fehler_ProFi
         hdb.Pririra.MaxLatticeGirderLength.Value(Linear.cm) = 80
 
         hdb.Pririra.ArrangeFdbIIConstructively = True
-        hdb.Pririra.ArrangementStrategy = EArrangementStrategy.Compact
+        hdb.Pririra.ArrangementStrategy = EArrangementStrategy.Standard
         hdb.Pririra.ElementStaggering = False
         hdb.Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.Center
-        hdb.Pririra.JointVerticalAlignment = EJointVerticalAlignment.TopEdge
+        hdb.Pririra.JointVerticalAlignment = EJointVerticalAlignment.Top
         ' With Center alignment, the 4 cm joint puts the girder starts at x = ±20 mm, half the
         ' joint width on each side of the axis.
         hdb.Pririra.JointWidth.Value(Linear.cm) = 4
 
-        hdb.Pririra.SurfaceRoughness = ESurfaceRoughness.Normal
-        hdb.Pririra.UpperLoopOfDiagonalsInputOption = Contracts.UpperLoopOfDiagonalsInputOption.Automatic
+        hdb.Pririra.SurfaceRoughness = ESurfaceRoughness.rough
+        hdb.Pririra.UpperLoopOfDiagonalsInputOption = Contracts.UpperLoopOfDiagonalsInputOption.Default
         hdb.Pririra.YieldStrengthFyk.Value(Distributedload.MN_m2) = 500
         hdb.Pririra.YieldStrengthFykFDBII.Value(Distributedload.MN_m2) = 500
 
@@ -69,14 +69,14 @@ Partial Public Class UnitTest_180425_Fehler_ProFi
         hdb.Geometry.Slab.LX(Linear.cm) = 600
         hdb.Geometry.Slab.LY(Linear.cm) = 600
 
-        hdb.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.Intermediate
+        hdb.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.Composite
 
         hdb.Loads.StaticLoad.VEd.Value(Pointload.kN) = 1000
         ' Produces BetaFactor 1 + 10/100 = 1.1, which scales VEd to 1100 kN in every derived value
         ' below.
         hdb.Loads.StaticLoad.LoadIncreasePercent = 10
 
-        hdb.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.SlabProvider
+        hdb.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.Ratio
         ' Rho is entered in percent: the resistance values below only match with 100 · rho = 1 ·
         ' 0.01 · 100. The DirectCast throws if the provider set up by the option above is not
         ' rhoSimple.
@@ -89,7 +89,7 @@ Partial Public Class UnitTest_180425_Fehler_ProFi
         hdb.Arrangement.AnchorChoice = "auto"
         hdb.Arrangement.Combinations.IsSpecialArrangement = False
         hdb.Arrangement.Combinations.ElementsArrangement = "auto"
-        hdb.Arrangement.Art = EnumDictionary.HDBArt.HDBPririra
+        hdb.Arrangement.Art = EnumDictionary.HDBArt.Undefiniert
 
         With hdb.Pririra.BondProof
             .DeductibleLoad.Value(Distributedload.kN_m2) = 0.0
@@ -99,7 +99,7 @@ Partial Public Class UnitTest_180425_Fehler_ProFi
                 .Diagonal.Value(Linear.mm) = 5
                 .TopChord.Value(Linear.mm) = 8
                 .Height.Value(Linear.mm) = 90
-                .Type = ELatticeGirderType.FDB_5
+                .Type = ELatticeGirderType.E
             End With
 
             .AssemblingGirderDistance.Value(Linear.mm) = 625
@@ -109,7 +109,7 @@ Partial Public Class UnitTest_180425_Fehler_ProFi
                 .Diagonal.Value(Linear.mm) = 5
                 .TopChord.Value(Linear.mm) = 8
                 .Height.Value(Linear.mm) = 90
-                .Type = ELatticeGirderType.FDB_5
+                .Type = ELatticeGirderType.E
             End With
 
         End With
@@ -216,8 +216,8 @@ Partial Public Class UnitTest_180425_Fehler_ProFi
         Assert.AreEqual(248, results.Arrangement.MaxDistanceZoneC.Value(Linear.mm), 0.0001)
         Assert.AreEqual(388, results.Arrangement.MaxDistanceZoneD.Value(Linear.mm), 0.0001)
 
-        Assert.AreEqual(EnumDictionary.PerimeterType.Square, results.InnerPerimeterType)
-        Assert.AreEqual(EnumDictionary.PerimeterType.Square, results.OuterPerimeterType)
+        Assert.AreEqual(EnumDictionary.PerimeterType.Rectangular, results.InnerPerimeterType)
+        Assert.AreEqual(EnumDictionary.PerimeterType.Rectangular, results.OuterPerimeterType)
 
         ' The asserts depend on list order: rows by ascending Y, and within a row the +X girder
         ' before its −X mirror, then the second pair at ±620.

@@ -25,8 +25,8 @@ Partial Public Class UnitTest_180425_Fehler_ProFi
         model.Common.DesignCode = "ETAD"
         model.Common.UnitCase = 1
         model.Common.Product = EProduct.Pririra
-        model.Pririra.DirectionOfFDB = ELatticeGirderDirection.X
-        model.Pririra.DirectionOfLoad = EDirectionOfLoad.Downwards
+        model.Pririra.DirectionOfFDB = ELatticeGirderDirection.Horizontal
+        model.Pririra.DirectionOfLoad = EDirectionOfLoad.Compression
         model.Pririra.JointParallelToFDB = False
         model.Pririra.JointPerpendicularToFDB = False
         ' Only used as given because UpperLoopOfDiagonalsInputOption is set to Manual further
@@ -69,12 +69,12 @@ Partial Public Class UnitTest_180425_Fehler_ProFi
         model.Geometry.Column.PenetrationDepth.Value(Linear.cm) = 0.0
         model.Geometry.Slab.LX(Linear.cm) = 600.0
         model.Geometry.Slab.LY(Linear.cm) = 600.0
-        model.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.ElementSlab
+        model.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.Composite
         ' Entered in kN. calc.VEd holds it in N, hence the division by 1000 in the asserts.
         model.Loads.StaticLoad.VEd.Value(Pointload.kN) = 1000.0
         ' Gives BetaFactor = 1 + 10 / 100 = 1.1, so the design load is 1.1 × 1000 = 1100 kN.
         model.Loads.StaticLoad.LoadIncreasePercent = 10.0
-        model.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.Rho
+        model.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.Ratio
         ' Set after switching the input option to Rho. DirectCast throws InvalidCastException if
         ' RhoProvider is not rhoSimple. The value is a percentage: 1.0 enters the resistance
         ' formulas as 0.01.
@@ -87,7 +87,7 @@ Partial Public Class UnitTest_180425_Fehler_ProFi
         model.Arrangement.AnchorChoice = "auto"
         model.Arrangement.Combinations.IsSpecialArrangement = False
         model.Arrangement.Combinations.ElementsArrangement = "auto"
-        model.Arrangement.Art = EnumDictionary.HDBArt.Standard
+        model.Arrangement.Art = EnumDictionary.HDBArt.Undefiniert
         ' DeductibleLoad of 0 means the bond proof works with the full load.
         Dim bondProof As IBondProofPririra = model.Pririra.BondProof
         bondProof.DeductibleLoad.Value(Distributedload.kN_m2) = 0.0
@@ -98,14 +98,14 @@ Partial Public Class UnitTest_180425_Fehler_ProFi
         assemblingProperties.Diagonal.Value(Linear.mm) = 5.0
         assemblingProperties.TopChord.Value(Linear.mm) = 8.0
         assemblingProperties.Height.Value(Linear.mm) = 90.0
-        assemblingProperties.Type = ELatticeGirderType.LatticeGirder
+        assemblingProperties.Type = ELatticeGirderType.E
         bondProof.AssemblingGirderDistance.Value(Linear.mm) = 625.0
         Dim additionalProperties As ILatticeGirderProperties = bondProof.AdditionalLatticeGirderProperties
         additionalProperties.BottomChord.Value(Linear.mm) = 5.0
         additionalProperties.Diagonal.Value(Linear.mm) = 5.0
         additionalProperties.TopChord.Value(Linear.mm) = 8.0
         additionalProperties.Height.Value(Linear.mm) = 90.0
-        additionalProperties.Type = ELatticeGirderType.LatticeGirder
+        additionalProperties.Type = ELatticeGirderType.E
         model.Loads.StaticLoad.CalcOptions.GetCalcOption(Of IPerimeterOption)().InnerOptions = 0
         ' Calculation.Start takes no arguments, so the model has to be assigned here before the
         ' start.
@@ -207,8 +207,8 @@ Partial Public Class UnitTest_180425_Fehler_ProFi
         Assert.AreEqual(388.0, calc.Arrangement.MaxDistanceZoneD.Value(Linear.mm), 0.0001)
 
 
-        Assert.AreEqual(EnumDictionary.PerimeterType.Normal, calc.InnerPerimeterType)
-        Assert.AreEqual(EnumDictionary.PerimeterType.Normal, calc.OuterPerimeterType)
+        Assert.AreEqual(EnumDictionary.PerimeterType.Rectangular, calc.InnerPerimeterType)
+        Assert.AreEqual(EnumDictionary.PerimeterType.Rectangular, calc.OuterPerimeterType)
 
         ' In rows away from the column the girders start at x = ±20, a 40 mm gap across x = 0.
         ' Each next girder starts 400 mm further out (20, 420, 820), so girders in one direction

@@ -21,7 +21,7 @@ Public Class UnitTest_180918_kreuzweise_Anordnung
     '(Trägerschiene fcd = 34,05, Querträgerbewehrung ist deutlich niedriger, so dass bemessungsbestimmend die Trägerschiene ist.
 
 
-    Dim ViewController As IViewController = CType(ApplicationServices.GetInstance.GetService(GetType(IViewController)), IViewController)
+    Dim ViewController As ProFi.Contracts.IViewController = CType(ApplicationServices.GetInstance.GetService(GetType(ProFi.Contracts.IViewController)), ProFi.Contracts.IViewController)
     Dim Calculation As ICalculationService = CType(ApplicationServices.GetInstance.GetService(GetType(ICalculationService)), ICalculationService)
 
 
@@ -94,7 +94,7 @@ Public Class UnitTest_180918_kreuzweise_Anordnung
         props.Diagonal.Value(Linear.mm) = 5
         props.TopChord.Value(Linear.mm) = 8
         props.Height.Value(Linear.mm) = 110
-        props.Type = ProFi.Contracts.ELatticeGirderType.FDBI
+        props.Type = ProFi.Contracts.ELatticeGirderType.E
         bondproof.AssemblingGirderDistance.Value(Linear.mm) = 625
 
         Dim props2 = bondproof.AdditionalLatticeGirderProperties
@@ -102,7 +102,7 @@ Public Class UnitTest_180918_kreuzweise_Anordnung
         props2.Diagonal.Value(Linear.mm) = 7
         props2.TopChord.Value(Linear.mm) = 5
         props2.Height.Value(Linear.mm) = 120
-        props2.Type = ProFi.Contracts.ELatticeGirderType.FDBII
+        props2.Type = ProFi.Contracts.ELatticeGirderType.EQ
         'Hier kann mus beeinflusst werden
         oHDBPos.Loads.StaticLoad.CalcOptions.GetCalcOption(Of ProFi.Project.IPerimeterOption).InnerOptions = 2 '0 or undefined = no Auto Generate Perimeter, 1 = Rectangle, 2 = round Perimeter half round corners (outer rectangle)
         ' The model is assigned before Calculation.Start, and the bond-proof results read later
@@ -208,8 +208,8 @@ Public Class UnitTest_180918_kreuzweise_Anordnung
         ' The outer rows at Y = ±155 and ±355 are exactly this 200 mm apart.
         Assert.AreEqual(200, calc.Arrangement.MaxDistanceZoneD.Value(Linear.mm), 0.0001)
 
-        Assert.AreEqual(ProFi.Contracts.EnumDictionary.PerimeterType.TYP1, calc.InnerPerimeterType)
-        Assert.AreEqual(ProFi.Contracts.EnumDictionary.PerimeterType.TYP1, calc.OuterPerimeterType)
+        Assert.AreEqual(ProFi.Contracts.EnumDictionary.PerimeterType.Rectangular, calc.InnerPerimeterType)
+        Assert.AreEqual(ProFi.Contracts.EnumDictionary.PerimeterType.Rectangular, calc.OuterPerimeterType)
         ' X-direction girders start at the column face, X = ±a/2 = ±125, and point away from the
         ' column (Direction.X is -1 on the left and +1 on the right). Entries come in left/right
         ' pairs with the same Y.
@@ -523,7 +523,7 @@ Public Class UnitTest_180918_kreuzweise_Anordnung
         props.Diagonal.Value(Linear.mm) = 5
         props.TopChord.Value(Linear.mm) = 8
         props.Height.Value(Linear.mm) = 110
-        props.Type = ProFi.Contracts.ELatticeGirderType.FDBI
+        props.Type = ProFi.Contracts.ELatticeGirderType.E
         bondproof.AssemblingGirderDistance.Value(Linear.mm) = 625
 
         Dim props2 = bondproof.AdditionalLatticeGirderProperties
@@ -531,7 +531,7 @@ Public Class UnitTest_180918_kreuzweise_Anordnung
         props2.Diagonal.Value(Linear.mm) = 7
         props2.TopChord.Value(Linear.mm) = 5
         props2.Height.Value(Linear.mm) = 120
-        props2.Type = ProFi.Contracts.ELatticeGirderType.FDBII
+        props2.Type = ProFi.Contracts.ELatticeGirderType.EQ
         'Hier kann mus beeinflusst werden
         oHDBPos.Loads.StaticLoad.CalcOptions.GetCalcOption(Of ProFi.Project.IPerimeterOption).InnerOptions = 2 '0 or undefined = no Auto Generate Perimeter, 1 = Rectangle, 2 = round Perimeter half round corners (outer rectangle)
         CType(ViewController, IController).Model = oHDBPos
@@ -621,8 +621,8 @@ Public Class UnitTest_180918_kreuzweise_Anordnung
         ' The rows at ±135 and ±335 are 200 mm apart, which matches MaxDistanceZoneD.
         Assert.AreEqual(200, calc.Arrangement.MaxDistanceZoneD.Value(Linear.mm), 0.0001)
 
-        Assert.AreEqual(ProFi.Contracts.EnumDictionary.PerimeterType.TYP1, calc.InnerPerimeterType)
-        Assert.AreEqual(ProFi.Contracts.EnumDictionary.PerimeterType.TYP1, calc.OuterPerimeterType)
+        Assert.AreEqual(ProFi.Contracts.EnumDictionary.PerimeterType.Rectangular, calc.InnerPerimeterType)
+        Assert.AreEqual(ProFi.Contracts.EnumDictionary.PerimeterType.Rectangular, calc.OuterPerimeterType)
 
         Assert.AreEqual(-170.0, calc.Arrangement.LatticeGirders(0).BasePoint.X, 0.0001)
         Assert.AreEqual(-335.0, calc.Arrangement.LatticeGirders(0).BasePoint.Y, 0.0001)

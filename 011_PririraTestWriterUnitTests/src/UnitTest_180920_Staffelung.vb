@@ -16,7 +16,7 @@ Imports SellaVia.Common
     ''' created. Setting the model in the view controller and starting the calculation therefore act
     ''' on that shared application state.
     ''' </summary>
-    Dim ViewController As IViewController = ProFi.Project.ApplicationServices.GetInstance.GetService(GetType(IViewController))
+    Dim ViewController As ProFi.Contracts.IViewController = ProFi.Project.ApplicationServices.GetInstance.GetService(GetType(ProFi.Contracts.IViewController))
     Dim Calculation As ICalculationService = ProFi.Project.ApplicationServices.GetInstance.GetService(GetType(ICalculationService))
 
     ''' <summary>
@@ -29,9 +29,9 @@ Imports SellaVia.Common
         Dim HDB As New ProFi.Project.HDBPosition()
         HDB.Common.DesignCode = "ETAD"
         HDB.Common.UnitCase = 1
-        HDB.Common.Product = EProduct.PririraVorholzStahlbetondecke
-        HDB.Pririra.DirectionOfFDB = ELatticeGirderDirection.perpendicular
-        HDB.Pririra.DirectionOfLoad = EDirectionOfLoad.MomentsOnColumns
+        HDB.Common.Product = EProduct.Pririra
+        HDB.Pririra.DirectionOfFDB = ELatticeGirderDirection.Horizontal
+        HDB.Pririra.DirectionOfLoad = EDirectionOfLoad.Compression
         HDB.Pririra.JointParallelToFDB = False
         HDB.Pririra.JointPerpendicularToFDB = False
         ' The 5 cm here reappears as the "/ 5" in every lattice girder name asserted below.
@@ -46,13 +46,13 @@ Imports SellaVia.Common
         HDB.Pririra.ArrangeFdbIIConstructively = False
         ' With MaxLength, each row starts at the column with an 800 mm girder and continues with a
         ' 400 mm girder.
-        HDB.Pririra.ArrangementStrategy = EArrangementStrategy.MaxLength
+        HDB.Pririra.ArrangementStrategy = EArrangementStrategy.Crosswise
         HDB.Pririra.ElementStaggering = False
         HDB.Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.left
         HDB.Pririra.JointVerticalAlignment = EJointVerticalAlignment.top
         HDB.Pririra.JointWidth.Value(Linear.cm) = 4.0
-        HDB.Pririra.SurfaceRoughness = Pririra.Contracts.ESurfaceRoughness.R1
-        HDB.Pririra.UpperLoopOfDiagonalsInputOption = Pririra.Contracts.UpperLoopOfDiagonalsInputOption.WithoutConcreteDimension
+        HDB.Pririra.SurfaceRoughness = Pririra.Contracts.ESurfaceRoughness.smooth
+        HDB.Pririra.UpperLoopOfDiagonalsInputOption = Pririra.Contracts.UpperLoopOfDiagonalsInputOption.Manual
         ' fyk = 500 MN/m² gives the required steel areas: 1.1 · 1500 kN · 1.15 / 500 = 3795 mm²,
         ' as asserted for As_Req(0).
         HDB.Pririra.YieldStrengthFyk.Value(Distributedload.MN_m2) = 500.0
@@ -77,12 +77,12 @@ Imports SellaVia.Common
         HDB.Geometry.Column.PenetrationDepth.Value(Linear.cm) = 0.0
         HDB.Geometry.Slab.LX(Linear.cm) = 600.0
         HDB.Geometry.Slab.LY(Linear.cm) = 600.0
-        HDB.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.Floor_supported_FourSides
+        HDB.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.Slab
         ' The 10 % increase gives the beta factor of 1.1, so the design load is 1.1 · 1500 = 1650
         ' kN.
         HDB.Loads.StaticLoad.VEd.Value(Pointload.kN) = 1500.0
         HDB.Loads.StaticLoad.LoadIncreasePercent = 10.0
-        HDB.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.WithRho
+        HDB.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.Ratio
         ' Rho is entered in percent. The resistance uses 100 · 0.01 · fck = 25, whose cube root is
         ' 2.924.
         CType(HDB.Geometry.Slab.RhoProvider, rhoSimple).Rho = 1.0
@@ -94,7 +94,7 @@ Imports SellaVia.Common
         HDB.Arrangement.AnchorChoice = "auto"
         HDB.Arrangement.Combinations.IsSpecialArrangement = False
         HDB.Arrangement.Combinations.ElementsArrangement = "auto"
-        HDB.Arrangement.Art = EnumDictionary.HDBArt.ETAD
+        HDB.Arrangement.Art = EnumDictionary.HDBArt.Undefiniert
         HDB.Loads.StaticLoad.CalcOptions.GetCalcOption(Of IPerimeterOption).InnerOptions = 0
 
         'WHEN
@@ -208,8 +208,8 @@ Imports SellaVia.Common
         ' 400 mm matches the row spacing of the outer X rows (−1180, −780, −380 and mirrored).
         ' Rows nearer the column are 200 mm apart.
         Assert.AreEqual(400, Calc.Arrangement.MaxDistanceZoneD.Value(Linear.mm), 0.0001)
-        Assert.AreEqual(EnumDictionary.PerimeterType.ClosedPerimeter, Calc.InnerPerimeterType)
-        Assert.AreEqual(EnumDictionary.PerimeterType.ClosedPerimeter, Calc.OuterPerimeterType)
+        Assert.AreEqual(EnumDictionary.PerimeterType.Rectangular, Calc.InnerPerimeterType)
+        Assert.AreEqual(EnumDictionary.PerimeterType.Rectangular, Calc.OuterPerimeterType)
 
         'Detailed Arrangement results
         Assert.AreEqual(-250, Calc.Arrangement.LatticeGirders(0).BasePoint.X, 0.0001)

@@ -25,11 +25,11 @@ Partial Public Class UnitTest_220427_Beispiele_Druckfugen
         With hdbPosition.Common
             .DesignCode = "ETAD"
             .UnitCase = 9
-            .Product = EProduct.HDB
+            .Product = EProduct.Pririra
         End With
         With hdbPosition.Pririra
             .DirectionOfFDB = ELatticeGirderDirection.Horizontal
-            .DirectionOfLoad = EDirectionOfLoad.Down
+            .DirectionOfLoad = EDirectionOfLoad.Compression
             .JointParallelToFDB = False
             .JointPerpendicularToFDB = True
             .UpperLoopOfDiagonals.Value(SellaVia.Measurement.Linear.cm) = 4
@@ -39,7 +39,7 @@ Partial Public Class UnitTest_220427_Beispiele_Druckfugen
             .MinLatticeGirderLength.Value(Measurement.Linear.cm) = 40
             .MaxLatticeGirderLength.Value(Measurement.Linear.cm) = 80
             .ArrangeFdbIIConstructively = False
-            .ArrangementStrategy = EArrangementStrategy.EqualSpacing
+            .ArrangementStrategy = EArrangementStrategy.Standard
             .ElementStaggering = False
             .JointHorizontalAlignment = EJointHorizontalAlignment.Left
             .JointVerticalAlignment = EJointVerticalAlignment.Top
@@ -48,7 +48,7 @@ Partial Public Class UnitTest_220427_Beispiele_Druckfugen
             ' invalidates the expected layout and bond values.
             .JointWidth.Value(Measurement.Linear.cm) = 4
             .SurfaceRoughness = ESurfaceRoughness.Rough
-            .UpperLoopOfDiagonalsInputOption = Pririra.Contracts.UpperLoopOfDiagonalsInputOption.Automatic
+            .UpperLoopOfDiagonalsInputOption = Pririra.Contracts.UpperLoopOfDiagonalsInputOption.Default
             ' Yield strength 500 N/mm² feeds As_Req: 1.35 × 150 kN / (500 / 1.15) = 202500 /
             ' 434.78 ≈ 465.75 mm².
             .YieldStrengthFyk.Value(Measurement.Distributedload.MN_m2) = 500
@@ -76,7 +76,7 @@ Partial Public Class UnitTest_220427_Beispiele_Druckfugen
             .Column.PenetrationDepth.Value(Measurement.Linear.cm) = 0
             .Slab.LX(Measurement.Linear.cm) = 600
             .Slab.LY(Measurement.Linear.cm) = 600
-            .Slab.SlabType = SlabTyp.FDB_II
+            .Slab.SlabType = SlabTyp.Composite
         End With
         With hdbPosition.Loads.StaticLoad
             .VEd.Value(Measurement.Pointload.kN) = 150
@@ -84,7 +84,7 @@ Partial Public Class UnitTest_220427_Beispiele_Druckfugen
             .LoadIncreasePercent = 35
         End With
         With hdbPosition.Geometry.Slab
-            .ReinforcementInputOptionIndex = EInputOptionsReinforcement.Rho
+            .ReinforcementInputOptionIndex = EInputOptionsReinforcement.Ratio
             ' Rho is entered in percent, so 1 here is asserted as roh = 1 and enters the
             ' resistance as 100·ρ·fck = 1 × 25.
             CType(.RhoProvider, rhoSimple).Rho = 1
@@ -96,7 +96,7 @@ Partial Public Class UnitTest_220427_Beispiele_Druckfugen
             .AnchorChoice = "auto"
             .Combinations.IsSpecialArrangement = False
             .Combinations.ElementsArrangement = "auto"
-            .Art = HDBArt.Standard
+            .Art = HDBArt.Undefiniert
         End With
         With hdbPosition.Pririra.BondProof
             .DeductibleLoad.Value(Measurement.Distributedload.kN_m2) = 6.75
@@ -105,7 +105,7 @@ Partial Public Class UnitTest_220427_Beispiele_Druckfugen
                 .Diagonal.Value(Measurement.Linear.mm) = 6
                 .TopChord.Value(Measurement.Linear.mm) = 10
                 .Height.Value(Measurement.Linear.mm) = 110
-                .Type = ELatticeGirderType.Series300
+                .Type = ELatticeGirderType.E
             End With
             .AssemblingGirderDistance.Value(Measurement.Linear.mm) = 500
             With .AdditionalLatticeGirderProperties
@@ -113,7 +113,7 @@ Partial Public Class UnitTest_220427_Beispiele_Druckfugen
                 .Diagonal.Value(Measurement.Linear.mm) = 7
                 .TopChord.Value(Measurement.Linear.mm) = 5
                 .Height.Value(Measurement.Linear.mm) = 120
-                .Type = ELatticeGirderType.Series500
+                .Type = ELatticeGirderType.EQ
             End With
         End With
         hdbPosition.Loads.StaticLoad.CalcOptions.GetCalcOption(Of IPerimeterOption)().InnerOptions = 2
@@ -188,8 +188,8 @@ Partial Public Class UnitTest_220427_Beispiele_Druckfugen
         Assert.AreEqual(160, calculationEU.Arrangement.ls_prov.Value(Measurement.Linear.mm), 0.0001)
         Assert.AreEqual(176, calculationEU.Arrangement.MaxDistanceZoneC.Value(Measurement.Linear.mm), 0.0001)
         Assert.AreEqual(256, calculationEU.Arrangement.MaxDistanceZoneD.Value(Measurement.Linear.mm), 0.0001)
-        Assert.AreEqual(PerimeterType.Rectangle, calculationEU.InnerPerimeterType)
-        Assert.AreEqual(PerimeterType.Rectangle, calculationEU.OuterPerimeterType)
+        Assert.AreEqual(PerimeterType.RundstuetzeInnenlage, calculationEU.InnerPerimeterType)
+        Assert.AreEqual(PerimeterType.RundstuetzeInnenlage, calculationEU.OuterPerimeterType)
         ' The girders are asserted in list order. Their X positions are symmetric about 0
         ' (±176, ±256, ±336, spaced 80 mm apart), and all girders point in the −Y direction.
         Assert.AreEqual(-336, calculationEU.Arrangement.LatticeGirders(0).BasePoint.X, 0.0001)

@@ -14,9 +14,9 @@ Partial Public Class UnitTest_220427_Beispiele_Druckfugen
         Dim hdbPosition = New HDBPosition()
         hdbPosition.Common.DesignCode = "ETAD"
         hdbPosition.Common.UnitCase = 8
-        hdbPosition.Common.Product = EProduct.Trapezlochbleche
-        hdbPosition.Pririra.DirectionOfFDB = ELatticeGirderDirection.YDirection
-        hdbPosition.Pririra.DirectionOfLoad = EDirectionOfLoad.DirectionZAxis
+        hdbPosition.Common.Product = EProduct.Pririra
+        hdbPosition.Pririra.DirectionOfFDB = ELatticeGirderDirection.Horizontal
+        hdbPosition.Pririra.DirectionOfLoad = EDirectionOfLoad.Compression
         hdbPosition.Pririra.JointParallelToFDB = False
         hdbPosition.Pririra.JointPerpendicularToFDB = True
         hdbPosition.Pririra.UpperLoopOfDiagonals.Value(Linear.cm) = 4
@@ -26,13 +26,13 @@ Partial Public Class UnitTest_220427_Beispiele_Druckfugen
         hdbPosition.Pririra.MinLatticeGirderLength.Value(Linear.cm) = 40
         hdbPosition.Pririra.MaxLatticeGirderLength.Value(Linear.cm) = 80
         hdbPosition.Pririra.ArrangeFdbIIConstructively = False
-        hdbPosition.Pririra.ArrangementStrategy = EArrangementStrategy.Redundancy
+        hdbPosition.Pririra.ArrangementStrategy = EArrangementStrategy.Crosswise
         hdbPosition.Pririra.ElementStaggering = False
-        hdbPosition.Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.LeftAxisOfColumnAAndAxisOfLatticeGirder
-        hdbPosition.Pririra.JointVerticalAlignment = EJointVerticalAlignment.HighestPointOfLatticeGirder
+        hdbPosition.Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.Left
+        hdbPosition.Pririra.JointVerticalAlignment = EJointVerticalAlignment.Top
         hdbPosition.Pririra.JointWidth.Value(Linear.cm) = 4
-        hdbPosition.Pririra.SurfaceRoughness = ESurfaceRoughness.Textured
-        hdbPosition.Pririra.UpperLoopOfDiagonalsInputOption = UpperLoopOfDiagonalsInputOption.ByHand
+        hdbPosition.Pririra.SurfaceRoughness = ESurfaceRoughness.rough
+        hdbPosition.Pririra.UpperLoopOfDiagonalsInputOption = UpperLoopOfDiagonalsInputOption.Manual
         hdbPosition.Pririra.YieldStrengthFyk.Value(Distributedload.MN_m2) = 500
         hdbPosition.Pririra.YieldStrengthFykFDBII.Value(Distributedload.MN_m2) = 500
         hdbPosition.Pririra.DiameterTransverseReinforcement.Value(Linear.mm) = 8
@@ -53,10 +53,10 @@ Partial Public Class UnitTest_220427_Beispiele_Druckfugen
         hdbPosition.Geometry.Column.PenetrationDepth.Value(Linear.cm) = 0
         hdbPosition.Geometry.Slab.LX(Linear.cm) = 600
         hdbPosition.Geometry.Slab.LY(Linear.cm) = 600
-        hdbPosition.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.TwoWaySpanned
+        hdbPosition.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.Composite
         hdbPosition.Loads.StaticLoad.VEd.Value(Pointload.kN) = 150
         hdbPosition.Loads.StaticLoad.LoadIncreasePercent = 20
-        hdbPosition.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.Simple
+        hdbPosition.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.Ratio
         ' The cast to rhoSimple comes after selecting the Simple option. If RhoProvider is not a
         ' rhoSimple at this point, CType throws InvalidCastException.
         CType(hdbPosition.Geometry.Slab.RhoProvider, rhoSimple).Rho = 1
@@ -66,7 +66,7 @@ Partial Public Class UnitTest_220427_Beispiele_Druckfugen
         hdbPosition.Arrangement.AnchorChoice = "auto"
         hdbPosition.Arrangement.Combinations.IsSpecialArrangement = False
         hdbPosition.Arrangement.Combinations.ElementsArrangement = "auto"
-        hdbPosition.Arrangement.Art = EnumDictionary.HDBArt.Punching
+        hdbPosition.Arrangement.Art = EnumDictionary.HDBArt.Undefiniert
 
         ' These bond proof inputs drive the strip results checked at the end of the test.
         With hdbPosition.Pririra.BondProof
@@ -77,7 +77,7 @@ Partial Public Class UnitTest_220427_Beispiele_Druckfugen
                 .Diagonal.Value(Linear.mm) = 6
                 .TopChord.Value(Linear.mm) = 10
                 .Height.Value(Linear.mm) = 110
-                .Type = ELatticeGirderType.FDB16
+                .Type = ELatticeGirderType.FDB
             End With
 
             .AssemblingGirderDistance.Value(Linear.mm) = 500
@@ -87,7 +87,7 @@ Partial Public Class UnitTest_220427_Beispiele_Druckfugen
                 .Diagonal.Value(Linear.mm) = 7
                 .TopChord.Value(Linear.mm) = 5
                 .Height.Value(Linear.mm) = 120
-                .Type = ELatticeGirderType.FDB12
+                .Type = ELatticeGirderType.FDB
             End With
         End With
 
@@ -197,8 +197,8 @@ Partial Public Class UnitTest_220427_Beispiele_Druckfugen
         ' The zone limits are multiples of d: 176 = 1.1 · 160 and 256 = 1.6 · 160.
         Assert.AreEqual(176, calc.Arrangement.MaxDistanceZoneC.Value(Linear.mm), 0.0001)
         Assert.AreEqual(256, calc.Arrangement.MaxDistanceZoneD.Value(Linear.mm), 0.0001)
-        Assert.AreEqual(EnumDictionary.PerimeterType.QuadrularGeometricInfluence, calc.InnerPerimeterType)
-        Assert.AreEqual(EnumDictionary.PerimeterType.QuadrularGeometricInfluence, calc.OuterPerimeterType)
+        Assert.AreEqual(EnumDictionary.PerimeterType.RundstuetzeRandlage, calc.InnerPerimeterType)
+        Assert.AreEqual(EnumDictionary.PerimeterType.RundstuetzeRandlage, calc.OuterPerimeterType)
         ' All girders run along Y (Direction.X = 0), matching DirectionOfFDB = YDirection. Because
         ' JointPerpendicularToFDB is set, the joint crosses them.
         Assert.AreEqual(0, calc.Arrangement.LatticeGirders(0).BasePoint.X, 0.0001)

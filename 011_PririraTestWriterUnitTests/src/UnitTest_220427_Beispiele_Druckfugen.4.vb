@@ -20,12 +20,12 @@ Partial Public Class UnitTest_220427_Beispiele_Druckfugen
 
         HDBPosition.Common.DesignCode = "ETAD"
         HDBPosition.Common.UnitCase = 8
-        HDBPosition.Common.Product = ProFi.Contracts.EProduct.ETAD
+        HDBPosition.Common.Product = ProFi.Contracts.EProduct.Pririra
 
         ' The girder direction is vertical, so every girder checked below runs along Y with
         ' Direction (0, -1).
         HDBPosition.Pririra.DirectionOfFDB = ProFi.Contracts.ELatticeGirderDirection.vertical
-        HDBPosition.Pririra.DirectionOfLoad = ProFi.Contracts.EDirectionOfLoad.Vertical
+        HDBPosition.Pririra.DirectionOfLoad = ProFi.Contracts.EDirectionOfLoad.Compression
         HDBPosition.Pririra.JointParallelToFDB = False
         HDBPosition.Pririra.JointPerpendicularToFDB = True
         ' This 4 cm is the same number as the "/ 4" in the girder names checked below.
@@ -38,13 +38,13 @@ Partial Public Class UnitTest_220427_Beispiele_Druckfugen
         HDBPosition.Pririra.MinLatticeGirderLength.Value(Measurement.Linear.cm) = 40
         HDBPosition.Pririra.MaxLatticeGirderLength.Value(Measurement.Linear.cm) = 80
         HDBPosition.Pririra.ArrangeFdbIIConstructively = False
-        HDBPosition.Pririra.ArrangementStrategy = ProFi.Contracts.EArrangementStrategy.Basic
+        HDBPosition.Pririra.ArrangementStrategy = ProFi.Contracts.EArrangementStrategy.Standard
         HDBPosition.Pririra.ElementStaggering = False
-        HDBPosition.Pririra.JointHorizontalAlignment = ProFi.Contracts.EJointHorizontalAlignment.Center_perimeter_to_C
-        HDBPosition.Pririra.JointVerticalAlignment = ProFi.Contracts.EJointVerticalAlignment.High_Low_Check
+        HDBPosition.Pririra.JointHorizontalAlignment = ProFi.Contracts.EJointHorizontalAlignment.Center
+        HDBPosition.Pririra.JointVerticalAlignment = ProFi.Contracts.EJointVerticalAlignment.Top
         HDBPosition.Pririra.JointWidth.Value(Measurement.Linear.cm) = 4
         HDBPosition.Pririra.SurfaceRoughness = Pririra.Contracts.ESurfaceRoughness.smooth
-        HDBPosition.Pririra.UpperLoopOfDiagonalsInputOption = Pririra.Contracts.UpperLoopOfDiagonalsInputOption.UpperLoopOfDiagonals_manually
+        HDBPosition.Pririra.UpperLoopOfDiagonalsInputOption = Pririra.Contracts.UpperLoopOfDiagonalsInputOption.Manual
         HDBPosition.Pririra.YieldStrengthFyk.Value(Measurement.Distributedload.MN_m2) = 500
         HDBPosition.Pririra.YieldStrengthFykFDBII.Value(Measurement.Distributedload.MN_m2) = 500
         HDBPosition.Pririra.DiameterTransverseReinforcement.Value(Measurement.Linear.mm) = 8
@@ -68,7 +68,7 @@ Partial Public Class UnitTest_220427_Beispiele_Druckfugen
         HDBPosition.Geometry.Column.PenetrationDepth.Value(Measurement.Linear.cm) = 0
         HDBPosition.Geometry.Slab.LX(Measurement.Linear.cm) = 600
         HDBPosition.Geometry.Slab.LY(Measurement.Linear.cm) = 600
-        HDBPosition.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.beidseitigGelagert
+        HDBPosition.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.Composite
 
         HDBPosition.Loads.StaticLoad.VEd.Value(Measurement.Pointload.kN) = 150
         ' A 20 percent increase gives the BetaFactor of 1.2 asserted below (1 + 20 / 100).
@@ -76,7 +76,7 @@ Partial Public Class UnitTest_220427_Beispiele_Druckfugen
 
         ' The rho input option is selected before the provider is cast on the next line. CType
         ' throws InvalidCastException if RhoProvider is not a rhoSimple.
-        HDBPosition.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.rho
+        HDBPosition.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.Ratio
         ' Rho = 1 is read as 1 percent. The vRdc check below only works out with 100 × 0.01 × 25.
         CType(HDBPosition.Geometry.Slab.RhoProvider, rhoSimple).Rho = 1
         HDBPosition.Geometry.Slab.Co.Value(Measurement.Linear.cm) = 2
@@ -86,7 +86,7 @@ Partial Public Class UnitTest_220427_Beispiele_Druckfugen
         HDBPosition.Arrangement.AnchorChoice = "auto"
         HDBPosition.Arrangement.Combinations.IsSpecialArrangement = False
         HDBPosition.Arrangement.Combinations.ElementsArrangement = "auto"
-        HDBPosition.Arrangement.Art = ProFi.Contracts.EnumDictionary.HDBArt.ZUA
+        HDBPosition.Arrangement.Art = ProFi.Contracts.EnumDictionary.HDBArt.Undefiniert
 
         With HDBPosition.Pririra.BondProof
             .DeductibleLoad.Value(Measurement.Distributedload.kN_m2) = 6.75
@@ -95,7 +95,7 @@ Partial Public Class UnitTest_220427_Beispiele_Druckfugen
                 .Diagonal.Value(Measurement.Linear.mm) = 6
                 .TopChord.Value(Measurement.Linear.mm) = 10
                 .Height.Value(Measurement.Linear.mm) = 110
-                .Type = ProFi.Contracts.ELatticeGirderType.RLT
+                .Type = ProFi.Contracts.ELatticeGirderType.FDB
             End With
             .AssemblingGirderDistance.Value(Measurement.Linear.mm) = 500
             With .AdditionalLatticeGirderProperties
@@ -103,7 +103,7 @@ Partial Public Class UnitTest_220427_Beispiele_Druckfugen
                 .Diagonal.Value(Measurement.Linear.mm) = 7
                 .TopChord.Value(Measurement.Linear.mm) = 5
                 .Height.Value(Measurement.Linear.mm) = 120
-                .Type = ProFi.Contracts.ELatticeGirderType.BTLII
+                .Type = ProFi.Contracts.ELatticeGirderType.FDB
             End With
         End With
 
@@ -205,8 +205,8 @@ Partial Public Class UnitTest_220427_Beispiele_Druckfugen
         ' values.
         Assert.AreEqual(176.0, calc.Arrangement.MaxDistanceZoneC.Value(Measurement.Linear.mm), 0.0001)
         Assert.AreEqual(256.0, calc.Arrangement.MaxDistanceZoneD.Value(Measurement.Linear.mm), 0.0001)
-        Assert.AreEqual(EnumDictionary.PerimeterType.einspringende_Ecke, calc.InnerPerimeterType)
-        Assert.AreEqual(EnumDictionary.PerimeterType.einspringende_Ecke, calc.OuterPerimeterType)
+        Assert.AreEqual(EnumDictionary.PerimeterType.RundstuetzeRandlage, calc.InnerPerimeterType)
+        Assert.AreEqual(EnumDictionary.PerimeterType.RundstuetzeRandlage, calc.OuterPerimeterType)
         ' Girder 0 is the only one in front of the column and the only one with diagonals. It
         ' starts at Y = −120, half the 240 mm column side, and is the only 800 mm girder.
         Assert.AreEqual(0.0, calc.Arrangement.LatticeGirders(0).BasePoint.X, 0.0001)

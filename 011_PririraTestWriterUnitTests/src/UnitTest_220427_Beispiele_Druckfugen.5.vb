@@ -28,9 +28,9 @@ Partial Public Class UnitTest_220427_Beispiele_Druckfugen
         With hdbPosition
             .Common.DesignCode = "ETAD"
             .Common.UnitCase = 4
-            .Common.Product = ProFi.Contracts.EProduct.PRODUCT_PRIRIRA
-            .Pririra.DirectionOfFDB = ELatticeGirderDirection.PARALLEL_TO_ELEMENT_JOINT
-            .Pririra.DirectionOfLoad = EDirectionOfLoad.DOWNWARDS
+            .Common.Product = ProFi.Contracts.EProduct.Pririra
+            .Pririra.DirectionOfFDB = ELatticeGirderDirection.Horizontal
+            .Pririra.DirectionOfLoad = EDirectionOfLoad.Compression
             .Pririra.JointParallelToFDB = True
             .Pririra.JointPerpendicularToFDB = False
             ' The 4 cm value reappears as the "/ 4" in every expected girder name, for example
@@ -44,13 +44,13 @@ Partial Public Class UnitTest_220427_Beispiele_Druckfugen
             .Pririra.MinLatticeGirderLength.Value(cm) = 40
             .Pririra.MaxLatticeGirderLength.Value(cm) = 80
             .Pririra.ArrangeFdbIIConstructively = False
-            .Pririra.ArrangementStrategy = EArrangementStrategy.ONEWAYUNIMODALCONCRETE
+            .Pririra.ArrangementStrategy = EArrangementStrategy.Crosswise
             .Pririra.ElementStaggering = False
-            .Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.ELEMENT_ALIGNED
-            .Pririra.JointVerticalAlignment = EJointVerticalAlignment.CONCRETE_TOPPING_UPPERSIDE
+            .Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.Center
+            .Pririra.JointVerticalAlignment = EJointVerticalAlignment.Top
             .Pririra.JointWidth.Value(cm) = 4
             .Pririra.SurfaceRoughness = ESurfaceRoughness.ROUGH
-            .Pririra.UpperLoopOfDiagonalsInputOption = UpperLoopOfDiagonalsInputOption.Fixed
+            .Pririra.UpperLoopOfDiagonalsInputOption = UpperLoopOfDiagonalsInputOption.Manual
             .Pririra.YieldStrengthFyk.Value(MN_m2) = 500
             .Pririra.YieldStrengthFykFDBII.Value(MN_m2) = 500
             .Pririra.DiameterTransverseReinforcement.Value(mm) = 8
@@ -73,7 +73,7 @@ Partial Public Class UnitTest_220427_Beispiele_Druckfugen
 
             .Geometry.Slab.LX(cm) = 600
             .Geometry.Slab.LY(cm) = 600
-            .Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.unilateralySupported
+            .Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.Slab
 
             .Loads.StaticLoad.VEd.Value(kN) = 150.0
             ' A 50 % increase is checked further down as BetaFactor = 1 + 50 / 100 = 1.5.
@@ -94,7 +94,7 @@ Partial Public Class UnitTest_220427_Beispiele_Druckfugen
             .Arrangement.Combinations.IsSpecialArrangement = False
             .Arrangement.Combinations.ElementsArrangement = "auto"
 
-            .Arrangement.Art = HDBArt.Straight
+            .Arrangement.Art = HDBArt.Undefiniert
 
             .Loads.StaticLoad.CalcOptions.GetCalcOption(Of IPerimeterOption)().InnerOptions = 2
             ViewController.Model = hdbPosition
@@ -200,8 +200,8 @@ Partial Public Class UnitTest_220427_Beispiele_Druckfugen
         Assert.AreEqual(117.333333333333, vgl.Arrangement.MaxDistanceZoneC.Value(mm), 0.0001)
         Assert.AreEqual(240.000000, vgl.Arrangement.MaxDistanceZoneD.Value(mm), 0.0001)
 
-        Assert.AreEqual(PerimeterType.TypeB_HatOutside, vgl.InnerPerimeterType)
-        Assert.AreEqual(PerimeterType.TypeB_HatOutside, vgl.OuterPerimeterType)
+        Assert.AreEqual(PerimeterType.RectangularDk, vgl.InnerPerimeterType)
+        Assert.AreEqual(PerimeterType.RectangularDk, vgl.OuterPerimeterType)
 
         ' Girders 0 and 1 mirror each other at X = ±58.67 and start at Y = −120, half the 240 mm
         ' column width from the centre. They run in −Y and are the only ones flagged

@@ -17,8 +17,8 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
             .Common.DesignCode = "ETAD"
             .Common.UnitCase = 9
             .Common.Product = ProFi.Contracts.EProduct.Pririra
-            .Pririra.DirectionOfFDB = ProFi.Contracts.ELatticeGirderDirection.ParallelXAxis
-            .Pririra.DirectionOfLoad = ProFi.Contracts.EDirectionOfLoad.Up
+            .Pririra.DirectionOfFDB = ProFi.Contracts.ELatticeGirderDirection.Vertical
+            .Pririra.DirectionOfLoad = ProFi.Contracts.EDirectionOfLoad.Tension
             .Pririra.JointParallelToFDB = False
             .Pririra.JointPerpendicularToFDB = True
             .Pririra.UpperLoopOfDiagonals.Value(SellaVia.Measurement.Linear.cm) = 4.0
@@ -32,7 +32,7 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
             .Pririra.MinLatticeGirderLength.Value(SellaVia.Measurement.Linear.cm) = 40.0
             .Pririra.MaxLatticeGirderLength.Value(SellaVia.Measurement.Linear.cm) = 80.0
             .Pririra.ArrangeFdbIIConstructively = False
-            .Pririra.ArrangementStrategy = ProFi.Contracts.EArrangementStrategy.BreadthFirst
+            .Pririra.ArrangementStrategy = ProFi.Contracts.EArrangementStrategy.Standard
             .Pririra.ElementStaggering = False
             .Pririra.JointHorizontalAlignment = ProFi.Contracts.EJointHorizontalAlignment.Right
             .Pririra.JointVerticalAlignment = ProFi.Contracts.EJointVerticalAlignment.Center
@@ -63,7 +63,7 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
             .Geometry.Column.PenetrationDepth.Value(SellaVia.Measurement.Linear.cm) = 0
             .Geometry.Slab.LX(SellaVia.Measurement.Linear.cm) = 600
             .Geometry.Slab.LY(SellaVia.Measurement.Linear.cm) = 600
-            .Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.sehrGleichmaessigeBelastung
+            .Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.Composite
             .Loads.StaticLoad.VEd.Value(SellaVia.Measurement.Pointload.kN) = 150.0
             ' The 35 percent increase is checked below as BetaFactor = 1 + 35 / 100 = 1.35.
             .Loads.StaticLoad.LoadIncreasePercent = 35.0
@@ -79,7 +79,7 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
             .Arrangement.AnchorChoice = "auto"
             .Arrangement.Combinations.IsSpecialArrangement = False
             .Arrangement.Combinations.ElementsArrangement = "auto"
-            .Arrangement.Art = ProFi.Contracts.EnumDictionary.HDBArt.Ortkorb
+            .Arrangement.Art = ProFi.Contracts.EnumDictionary.HDBArt.Undefiniert
             With .Pririra.BondProof
                 .DeductibleLoad.Value(SellaVia.Measurement.Distributedload.kN_m2) = 6.75
                 With .AssemblingLatticeGirderProperties
@@ -87,7 +87,7 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
                     .Diagonal.Value(SellaVia.Measurement.Linear.mm) = 6
                     .TopChord.Value(SellaVia.Measurement.Linear.mm) = 10
                     .Height.Value(SellaVia.Measurement.Linear.mm) = 110
-                    .Type = ProFi.Contracts.ELatticeGirderType.BauberufsgenossenschaftFilligran
+                    .Type = ProFi.Contracts.ELatticeGirderType.FDB
                 End With
                 .AssemblingGirderDistance.Value(SellaVia.Measurement.Linear.mm) = 500
 
@@ -96,7 +96,7 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
                     .Diagonal.Value(SellaVia.Measurement.Linear.mm) = 7
                     .TopChord.Value(SellaVia.Measurement.Linear.mm) = 5
                     .Height.Value(SellaVia.Measurement.Linear.mm) = 120
-                    .Type = ProFi.Contracts.ELatticeGirderType.BauberufsgenossenschaftPerfobondplatte
+                    .Type = ProFi.Contracts.ELatticeGirderType.FDB
                 End With
             End With
 
@@ -192,8 +192,8 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
             Assert.AreEqual(176.0, oETA.Arrangement.MaxDistanceZoneC.Value(SellaVia.Measurement.Linear.mm), 0.0001)
             Assert.AreEqual(256.0, oETA.Arrangement.MaxDistanceZoneD.Value(SellaVia.Measurement.Linear.mm), 0.0001)
 
-            Assert.AreEqual(ProFi.Contracts.EnumDictionary.PerimeterType.Perimeter_FDB_Lochachse, oETA.InnerPerimeterType)
-            Assert.AreEqual(ProFi.Contracts.EnumDictionary.PerimeterType.Perimeter_FDB_Lochachse, oETA.OuterPerimeterType)
+            Assert.AreEqual(ProFi.Contracts.EnumDictionary.PerimeterType.RundstuetzeInnenlage, oETA.InnerPerimeterType)
+            Assert.AreEqual(ProFi.Contracts.EnumDictionary.PerimeterType.RundstuetzeInnenlage, oETA.OuterPerimeterType)
 
             ' Pairs at the same X start on either side of the joint: Y = -80 runs in +Y, Y = -120
             ' runs in -Y. The outermost girders (X = ±336) have only the +Y girder, and the column

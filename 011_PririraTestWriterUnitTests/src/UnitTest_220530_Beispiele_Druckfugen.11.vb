@@ -23,8 +23,8 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
         hdbPosition.Common.DesignCode = "ETAD"
         hdbPosition.Common.UnitCase = 1
         hdbPosition.Common.Product = EProduct.Pririra
-        hdbPosition.Pririra.DirectionOfFDB = ELatticeGirderDirection.SpanDirection
-        hdbPosition.Pririra.DirectionOfLoad = EDirectionOfLoad.Vertical
+        hdbPosition.Pririra.DirectionOfFDB = ELatticeGirderDirection.Horizontal
+        hdbPosition.Pririra.DirectionOfLoad = EDirectionOfLoad.Compression
         hdbPosition.Pririra.JointParallelToFDB = True
         hdbPosition.Pririra.JointPerpendicularToFDB = False
         hdbPosition.Pririra.UpperLoopOfDiagonals.Value(Linear.cm) = 4.0
@@ -34,15 +34,15 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
         hdbPosition.Pririra.MinLatticeGirderLength.Value(Linear.cm) = 40.0
         hdbPosition.Pririra.MaxLatticeGirderLength.Value(Linear.cm) = 80.0
         hdbPosition.Pririra.ArrangeFdbIIConstructively = False
-        hdbPosition.Pririra.ArrangementStrategy = EArrangementStrategy.None
+        hdbPosition.Pririra.ArrangementStrategy = EArrangementStrategy.Standard
         hdbPosition.Pririra.ElementStaggering = False
         ' The joint is centered and 40 mm wide, which is why the side girders start at X = ±20 mm,
         ' half the joint width either side of the axis.
-        hdbPosition.Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.Centered
-        hdbPosition.Pririra.JointVerticalAlignment = EJointVerticalAlignment.AtTheUpperEdgeOfTheBeam
+        hdbPosition.Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.Center
+        hdbPosition.Pririra.JointVerticalAlignment = EJointVerticalAlignment.Bottom
         hdbPosition.Pririra.JointWidth.Value(Linear.cm) = 4.0
-        hdbPosition.Pririra.SurfaceRoughness = ESurfaceRoughness.roughened
-        hdbPosition.Pririra.UpperLoopOfDiagonalsInputOption = UpperLoopOfDiagonalsInputOption.Undefined
+        hdbPosition.Pririra.SurfaceRoughness = ESurfaceRoughness.rough
+        hdbPosition.Pririra.UpperLoopOfDiagonalsInputOption = UpperLoopOfDiagonalsInputOption.Default
         hdbPosition.Pririra.YieldStrengthFyk.Value(Distributedload.MN_m2) = 500.0
         hdbPosition.Pririra.YieldStrengthFykFDBII.Value(Distributedload.MN_m2) = 500.0
         hdbPosition.Pririra.DiameterTransverseReinforcement.Value(Linear.mm) = 8.0
@@ -63,12 +63,12 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
         hdbPosition.Geometry.Column.PenetrationDepth.Value(Linear.cm) = 0.0
         hdbPosition.Geometry.Slab.LX(Linear.cm) = 600.0
         hdbPosition.Geometry.Slab.LY(Linear.cm) = 600.0
-        hdbPosition.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.Flachdecke
+        hdbPosition.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.Composite
         hdbPosition.Loads.StaticLoad.VEd.Value(Pointload.kN) = 500.0
         ' The 35 % increase comes back as BetaFactor 1.35, that is 1 + 35 / 100.
         hdbPosition.Loads.StaticLoad.LoadIncreasePercent = 35.0
 
-        hdbPosition.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.RhoToInput
+        hdbPosition.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.Ratio
         ' CType throws InvalidCastException if RhoProvider is not a rhoSimple at this point, so
         ' the RhoToInput option is set on the line before. Rho 1.0 is in percent: the resistance
         ' checks below use it as 0.01.
@@ -83,7 +83,7 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
         hdbPosition.Arrangement.Combinations.IsSpecialArrangement = False
         hdbPosition.Arrangement.Combinations.ElementsArrangement = "auto"
 
-        hdbPosition.Arrangement.Art = EnumDictionary.HDBArt.Anordnung
+        hdbPosition.Arrangement.Art = EnumDictionary.HDBArt.Undefiniert
         Dim positionPririra = hdbPosition.Pririra
         With positionPririra.BondProof
             .DeductibleLoad.Value(Distributedload.kN_m2) = 6.75
@@ -92,7 +92,7 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
                 .Diagonal.Value(Linear.mm) = 6.0
                 .TopChord.Value(Linear.mm) = 10.0
                 .Height.Value(Linear.mm) = 110.0
-                .Type = ELatticeGirderType.Standard
+                .Type = ELatticeGirderType.E
             End With
             .AssemblingGirderDistance.Value(Linear.mm) = 500.0
             With .AdditionalLatticeGirderProperties
@@ -100,7 +100,7 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
                 .Diagonal.Value(Linear.mm) = 7.0
                 .TopChord.Value(Linear.mm) = 5.0
                 .Height.Value(Linear.mm) = 120.0
-                .Type = ELatticeGirderType.Mittelträger
+                .Type = ELatticeGirderType.EQ
             End With
         End With
         CType(hdbPosition.Loads.StaticLoad.CalcOptions.GetCalcOption(Of IPerimeterOption)(), IPerimeterOption).InnerOptions = 2
@@ -204,8 +204,8 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
         ' front-of-column girders sit at Y = ±337.333, the zone D value.
         Assert.AreEqual(168.666666666667, result.Arrangement.MaxDistanceZoneC.Value(Linear.mm), 0.0001)
         Assert.AreEqual(337.333333333333, result.Arrangement.MaxDistanceZoneD.Value(Linear.mm), 0.0001)
-        Assert.AreEqual(PerimeterType.Rectangle, result.InnerPerimeterType)
-        Assert.AreEqual(PerimeterType.Rectangle, result.OuterPerimeterType)
+        Assert.AreEqual(PerimeterType.Rectangular, result.InnerPerimeterType)
+        Assert.AreEqual(PerimeterType.Rectangular, result.OuterPerimeterType)
         ' Side girders start at X = ±20 mm, half the 40 mm joint, and run outward.
         Assert.AreEqual(20.0, result.Arrangement.LatticeGirders(0).BasePoint.X, 0.0001)
         Assert.AreEqual(-906.0, result.Arrangement.LatticeGirders(0).BasePoint.Y, 0.0001)

@@ -10,10 +10,10 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
     Dim pos = New HDBPosition
     pos.Common.DesignCode = "ETAD"
     pos.Common.UnitCase = 1
-    pos.Common.Product = EProduct.HTB_Compact_Pririra
+    pos.Common.Product = EProduct.Pririra
 
-    pos.Pririra.DirectionOfFDB = ELatticeGirderDirection.Parallel
-    pos.Pririra.DirectionOfLoad = EDirectionOfLoad.Vertical
+    pos.Pririra.DirectionOfFDB = ELatticeGirderDirection.Horizontal
+    pos.Pririra.DirectionOfLoad = EDirectionOfLoad.Compression
     pos.Pririra.JointParallelToFDB = True
     pos.Pririra.JointPerpendicularToFDB = False
     pos.Pririra.UpperLoopOfDiagonals.Value(Linear.cm) = 4
@@ -27,17 +27,17 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
     pos.Pririra.MaxLatticeGirderLength.Value(Linear.cm) = 80
 
     pos.Pririra.ArrangeFdbIIConstructively = False
-    pos.Pririra.ArrangementStrategy = EArrangementStrategy.OnlyLongestFDB
+    pos.Pririra.ArrangementStrategy = EArrangementStrategy.Standard
     pos.Pririra.ElementStaggering = False
     ' Joint alignment on both sides with the 4 cm width below puts girder base points at ±20 mm
     ' from the joint axis.
-    pos.Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.BothSides
+    pos.Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.Center
     pos.Pririra.JointVerticalAlignment = EJointVerticalAlignment.Top
     pos.Pririra.JointWidth.Value(Linear.cm) = 4
 
-    pos.Pririra.SurfaceRoughness = Pririra.Contracts.ESurfaceRoughness.ExtremelyRough
+    pos.Pririra.SurfaceRoughness = Pririra.Contracts.ESurfaceRoughness.rough
 
-    pos.Pririra.UpperLoopOfDiagonalsInputOption = Pririra.Contracts.UpperLoopOfDiagonalsInputOption.Applying
+    pos.Pririra.UpperLoopOfDiagonalsInputOption = Pririra.Contracts.UpperLoopOfDiagonalsInputOption.Manual
     ' fyk = 500 gives 500/1.15 = 434.78 N/mm², the divisor behind As_Req(0) = 1771 mm².
     pos.Pririra.YieldStrengthFyk.Value(Distributedload.MN_m2) = 500
     pos.Pririra.YieldStrengthFykFDBII.Value(Distributedload.MN_m2) = 500
@@ -64,7 +64,7 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
     pos.Geometry.Column.PenetrationDepth.Value(Linear.cm) = 0
     pos.Geometry.Slab.LX(Linear.cm) = 600
     pos.Geometry.Slab.LY(Linear.cm) = 600
-    pos.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.Continuous
+    pos.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.Composite
 
     ' With the 10 % increase below, BetaFactor is 1.1 and the design load becomes 770 kN. VRdc_a,
     ' ua_req and As_Req(0) are all matched against that 770 kN.
@@ -83,7 +83,7 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
     pos.Arrangement.AnchorChoice = "auto"
     pos.Arrangement.Combinations.IsSpecialArrangement = False
     pos.Arrangement.Combinations.ElementsArrangement = "auto"
-    pos.Arrangement.Art = EnumDictionary.HDBArt.standard
+    pos.Arrangement.Art = EnumDictionary.HDBArt.Undefiniert
 
     With pos.Pririra.BondProof
       .DeductibleLoad.Value(Distributedload.kN_m2) = 6.75
@@ -93,7 +93,7 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
         .Diagonal.Value(Linear.mm) = 6
         .TopChord.Value(Linear.mm) = 10
         .Height.Value(Linear.mm) = 110
-        .Type = ELatticeGirderType.Type16045
+        .Type = ELatticeGirderType.E
       End With
 
       .AssemblingGirderDistance.Value(Linear.mm) = 500
@@ -104,7 +104,7 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
         .Diagonal.Value(Linear.mm) = 7
         .TopChord.Value(Linear.mm) = 5
         .Height.Value(Linear.mm) = 120
-        .Type = ELatticeGirderType.Type20050
+        .Type = ELatticeGirderType.EQ
       End With
     End With
 
@@ -227,8 +227,8 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
     Assert.AreEqual(289.142857142857, calc.Arrangement.MaxDistanceZoneD.Value(Linear.mm), 0.0001)
     ' A rectangular perimeter type matches u0 being a rectangle and u1 being that rectangle plus a
     ' full circle of radius 2·d.
-    Assert.AreEqual(EnumDictionary.PerimeterType.Rechteck, calc.InnerPerimeterType)
-    Assert.AreEqual(EnumDictionary.PerimeterType.Rechteck, calc.OuterPerimeterType)
+    Assert.AreEqual(EnumDictionary.PerimeterType.Rectangular, calc.InnerPerimeterType)
+    Assert.AreEqual(EnumDictionary.PerimeterType.Rectangular, calc.OuterPerimeterType)
 
     ' Base points outside the column band sit at X = ±20 mm, half the 40 mm joint on each side of
     ' x = 0. Direction X of ±1 points each girder away from the joint.

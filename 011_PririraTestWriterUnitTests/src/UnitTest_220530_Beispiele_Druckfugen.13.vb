@@ -23,8 +23,8 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
 
         CurrentParameterSet.Common.UnitCase = 1
         CurrentParameterSet.Common.Product = EProduct.Pririra
-        CurrentParameterSet.Pririra.DirectionOfFDB = ELatticeGirderDirection.GirderSpanX
-        CurrentParameterSet.Pririra.DirectionOfLoad = EDirectionOfLoad.Up
+        CurrentParameterSet.Pririra.DirectionOfFDB = ELatticeGirderDirection.Horizontal
+        CurrentParameterSet.Pririra.DirectionOfLoad = EDirectionOfLoad.Compression
 
         CurrentParameterSet.Pririra.JointParallelToFDB = True
         CurrentParameterSet.Pririra.JointPerpendicularToFDB = False
@@ -37,13 +37,13 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
         CurrentParameterSet.Pririra.MinLatticeGirderLength.Value(Linear.cm) = 40 'LatticeGirderCutLengthWithColumn --> Differenzlänge Fachwerkträger stumpf 'Lcol
         CurrentParameterSet.Pririra.MaxLatticeGirderLength.Value(Linear.cm) = 80 'LatticeGirderCutLengthBetween
         CurrentParameterSet.Pririra.ArrangeFdbIIConstructively = False 'ArrangeFdbIIConstructively  --> Fachwerktraegerart Anschlussfachwerktraeger konstruktiv anordnen  (true / false)
-        CurrentParameterSet.Pririra.ArrangementStrategy = EArrangementStrategy.LatticeGirderTypeA_Min 'ArrangementStrategy --> enthält welcher Fachwerkträgertyp sortiert und wie diese angeordnet werden (Nur Fdb) (LatticeGirderTypeA_Min = 0, LatticeGirderType_B = 1, LatticeGirderTypeA_Ass = 2, LatticeGirderTypeA_Repeat = 3)
+        CurrentParameterSet.Pririra.ArrangementStrategy = EArrangementStrategy.Standard 'ArrangementStrategy --> enthält welcher Fachwerkträgertyp sortiert und wie diese angeordnet werden (Nur Fdb) (LatticeGirderTypeA_Min = 0, LatticeGirderType_B = 1, LatticeGirderTypeA_Ass = 2, LatticeGirderTypeA_Repeat = 3)
         CurrentParameterSet.Pririra.ElementStaggering = False 'ElementStaggering --> ElementContinuousLaying (continuous/discontinuous) --> Elementversatz durchgehend (true) / versetzt (false))
-        CurrentParameterSet.Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.ChordAligned 'JointHorizontalAlignment  --> Gurtfuge ausgerichtet (Chord oriented)  Diagonalfuge ausgerichtet (Diagonal aligned)
-        CurrentParameterSet.Pririra.JointVerticalAlignment = EJointVerticalAlignment.TypeC
+        CurrentParameterSet.Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.Center 'JointHorizontalAlignment  --> Gurtfuge ausgerichtet (Chord oriented)  Diagonalfuge ausgerichtet (Diagonal aligned)
+        CurrentParameterSet.Pririra.JointVerticalAlignment = EJointVerticalAlignment.Center
         CurrentParameterSet.Pririra.JointWidth.Value(Linear.cm) = 4 'JointWidth  --> Fugenbreite
-        CurrentParameterSet.Pririra.SurfaceRoughness = ESurfaceRoughness.WithGirder 'SurfaceRoughness --> enable the counterpart of the ETA --> Kontaktfläche Typ1=Druckfuge (rau), Typ2=Zugfuge (glatt)
-        CurrentParameterSet.Pririra.UpperLoopOfDiagonalsInputOption = UpperLoopOfDiagonalsInputOption.PririraStandard 'UpperLoopOfDiagonalsInputOption  --> Eingabe oberes Maschenmaß der Diagonalen (ETA / Pririra Standard)
+        CurrentParameterSet.Pririra.SurfaceRoughness = ESurfaceRoughness.smooth 'SurfaceRoughness --> enable the counterpart of the ETA --> Kontaktfläche Typ1=Druckfuge (rau), Typ2=Zugfuge (glatt)
+        CurrentParameterSet.Pririra.UpperLoopOfDiagonalsInputOption = UpperLoopOfDiagonalsInputOption.Default 'UpperLoopOfDiagonalsInputOption  --> Eingabe oberes Maschenmaß der Diagonalen (ETA / Pririra Standard)
         CurrentParameterSet.Pririra.YieldStrengthFyk.Value(Distributedload.MN_m2) = 500 'YieldStrengthFyk  --> Stahlstreckgrenze fyk
         CurrentParameterSet.Pririra.YieldStrengthFykFDBII.Value(Distributedload.MN_m2) = 500 'YieldStrengthFykFDBII --> Stahlstreckgrenze fyk Anschlussfdb
         CurrentParameterSet.Pririra.DiameterTransverseReinforcement.Value(Linear.mm) = 8 'DiameterTransverseReinforcement  --> Durchmesser Querbewehrung h-dm
@@ -68,13 +68,13 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
         'Slab
         CurrentParameterSet.Geometry.Slab.LX(Linear.cm) = 600
         CurrentParameterSet.Geometry.Slab.LY(Linear.cm) = 600
-        CurrentParameterSet.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.TWO_WAY
+        CurrentParameterSet.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.Composite
         'Loads
 
         CurrentParameterSet.Loads.StaticLoad.VEd.Value(Pointload.kN) = 700.0
         CurrentParameterSet.Loads.StaticLoad.LoadIncreasePercent = 35
 
-        CurrentParameterSet.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.rho
+        CurrentParameterSet.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.Ratio
         ' CType throws InvalidCastException unless RhoProvider is a rhoSimple here. The rho input
         ' option is set on the line before for that reason.
         CType(CurrentParameterSet.Geometry.Slab.RhoProvider, rhoSimple).Rho = 1.57
@@ -89,7 +89,7 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
         CurrentParameterSet.Arrangement.Combinations.IsSpecialArrangement = False
         CurrentParameterSet.Arrangement.Combinations.ElementsArrangement = "auto"
 
-        CurrentParameterSet.Arrangement.Art = EnumDictionary.HDBArt.Auto
+        CurrentParameterSet.Arrangement.Art = EnumDictionary.HDBArt.Undefiniert
 
         Dim BondProofPririra = CurrentParameterSet.Pririra.BondProof
 
@@ -99,7 +99,7 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
             .Diagonal.Value(Linear.mm) = 6
             .TopChord.Value(Linear.mm) = 10
             .Height.Value(Linear.mm) = 110
-            .Type = ELatticeGirderType.Typ_15
+            .Type = ELatticeGirderType.FDB
         End With
         BondProofPririra.AssemblingGirderDistance.Value(Linear.mm) = 500
 
@@ -108,7 +108,7 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
             .Diagonal.Value(Linear.mm) = 7
             .TopChord.Value(Linear.mm) = 5
             .Height.Value(Linear.mm) = 120
-            .Type = ELatticeGirderType.Typ_30
+            .Type = ELatticeGirderType.FDB
         End With
         CurrentParameterSet.Loads.StaticLoad.CalcOptions.GetCalcOption(Of IPerimeterOption).InnerOptions = 2
 
@@ -239,8 +239,8 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
 
         CurrentParameterSet.Common.UnitCase = 1
         CurrentParameterSet.Common.Product = EProduct.Pririra
-        CurrentParameterSet.Pririra.DirectionOfFDB = ELatticeGirderDirection.GirderSpanY
-        CurrentParameterSet.Pririra.DirectionOfLoad = EDirectionOfLoad.Up
+        CurrentParameterSet.Pririra.DirectionOfFDB = ELatticeGirderDirection.Vertical
+        CurrentParameterSet.Pririra.DirectionOfLoad = EDirectionOfLoad.Compression
 
         CurrentParameterSet.Pririra.JointParallelToFDB = True
         CurrentParameterSet.Pririra.JointPerpendicularToFDB = False
@@ -253,13 +253,13 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
         CurrentParameterSet.Pririra.MinLatticeGirderLength.Value(Linear.cm) = 40 'LatticeGirderCutLengthWithColumn --> Differenzlänge Fachwerkträger stumpf 'Lcol
         CurrentParameterSet.Pririra.MaxLatticeGirderLength.Value(Linear.cm) = 80 'LatticeGirderCutLengthBetween
         CurrentParameterSet.Pririra.ArrangeFdbIIConstructively = False 'ArrangeFdbIIConstructively  --> Fachwerktraegerart Anschlussfachwerktraeger konstruktiv anordnen  (true / false)
-        CurrentParameterSet.Pririra.ArrangementStrategy = EArrangementStrategy.LatticeGirderTypeA_Min 'ArrangementStrategy --> enthält welcher Fachwerkträgertyp sortiert und wie diese angeordnet werden (Nur Fdb) (LatticeGirderTypeA_Min = 0, LatticeGirderType_B = 1, LatticeGirderTypeA_Ass = 2, LatticeGirderTypeA_Repeat = 3)
+        CurrentParameterSet.Pririra.ArrangementStrategy = EArrangementStrategy.Standard 'ArrangementStrategy --> enthält welcher Fachwerkträgertyp sortiert und wie diese angeordnet werden (Nur Fdb) (LatticeGirderTypeA_Min = 0, LatticeGirderType_B = 1, LatticeGirderTypeA_Ass = 2, LatticeGirderTypeA_Repeat = 3)
         CurrentParameterSet.Pririra.ElementStaggering = False 'ElementStaggering --> ElementContinuousLaying (continuous/discontinuous) --> Elementversatz durchgehend (true) / versetzt (false))
-        CurrentParameterSet.Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.DiagonalAligned 'JointHorizontalAlignment  --> Gurtfuge ausgerichtet (Chord oriented)  Diagonalfuge ausgerichtet (Diagonal aligned)
-        CurrentParameterSet.Pririra.JointVerticalAlignment = EJointVerticalAlignment.TypeC
+        CurrentParameterSet.Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.Center 'JointHorizontalAlignment  --> Gurtfuge ausgerichtet (Chord oriented)  Diagonalfuge ausgerichtet (Diagonal aligned)
+        CurrentParameterSet.Pririra.JointVerticalAlignment = EJointVerticalAlignment.Center
         CurrentParameterSet.Pririra.JointWidth.Value(Linear.cm) = 4 'JointWidth  --> Fugenbreite
-        CurrentParameterSet.Pririra.SurfaceRoughness = ESurfaceRoughness.WithGirder 'SurfaceRoughness --> enable the counterpart of the ETA --> Kontaktfläche Typ1=Druckfuge (rau), Typ2=Zugfuge (glatt)
-        CurrentParameterSet.Pririra.UpperLoopOfDiagonalsInputOption = UpperLoopOfDiagonalsInputOption.PririraStandard 'UpperLoopOfDiagonalsInputOption  --> Eingabe oberes Maschenmaß der Diagonalen (ETA / Pririra Standard)
+        CurrentParameterSet.Pririra.SurfaceRoughness = ESurfaceRoughness.smooth 'SurfaceRoughness --> enable the counterpart of the ETA --> Kontaktfläche Typ1=Druckfuge (rau), Typ2=Zugfuge (glatt)
+        CurrentParameterSet.Pririra.UpperLoopOfDiagonalsInputOption = UpperLoopOfDiagonalsInputOption.Default 'UpperLoopOfDiagonalsInputOption  --> Eingabe oberes Maschenmaß der Diagonalen (ETA / Pririra Standard)
         CurrentParameterSet.Pririra.YieldStrengthFyk.Value(Distributedload.MN_m2) = 500 'YieldStrengthFyk  --> Stahlstreckgrenze fyk
         CurrentParameterSet.Pririra.YieldStrengthFykFDBII.Value(Distributedload.MN_m2) = 500 'YieldStrengthFykFDBII --> Stahlstreckgrenze fyk Anschlussfdb
         CurrentParameterSet.Pririra.DiameterTransverseReinforcement.Value(Linear.mm) = 8 'DiameterTransverseReinforcement  --> Durchmesser Querbewehrung h-dm
@@ -286,14 +286,14 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
         'Slab
         CurrentParameterSet.Geometry.Slab.LX(Linear.cm) = 600
         CurrentParameterSet.Geometry.Slab.LY(Linear.cm) = 600
-        CurrentParameterSet.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.TWO_WAY
+        CurrentParameterSet.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.Composite
         'Loads
 
         CurrentParameterSet.Loads.StaticLoad.VEd.Value(Pointload.kN) = 600.0
         ' BetaFactor again 1.35, so β·VEd = 810 kN.
         CurrentParameterSet.Loads.StaticLoad.LoadIncreasePercent = 35
 
-        CurrentParameterSet.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.rho
+        CurrentParameterSet.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.Ratio
         ' With roh = 1.0 percent: 100 · 0.01 · 25 = 25, and 25^(1/3) ≈ 2.924.
         CType(CurrentParameterSet.Geometry.Slab.RhoProvider, rhoSimple).Rho = 1.0
 
@@ -307,7 +307,7 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
         CurrentParameterSet.Arrangement.Combinations.IsSpecialArrangement = False
         CurrentParameterSet.Arrangement.Combinations.ElementsArrangement = "auto"
 
-        CurrentParameterSet.Arrangement.Art = EnumDictionary.HDBArt.Auto
+        CurrentParameterSet.Arrangement.Art = EnumDictionary.HDBArt.Undefiniert
 
         Dim BondProofPririra = CurrentParameterSet.Pririra.BondProof
 
@@ -317,7 +317,7 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
             .Diagonal.Value(Linear.mm) = 6
             .TopChord.Value(Linear.mm) = 10
             .Height.Value(Linear.mm) = 110
-            .Type = ELatticeGirderType.Typ_15
+            .Type = ELatticeGirderType.FDB
         End With
         BondProofPririra.AssemblingGirderDistance.Value(Linear.mm) = 500
 
@@ -326,7 +326,7 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
             .Diagonal.Value(Linear.mm) = 7
             .TopChord.Value(Linear.mm) = 5
             .Height.Value(Linear.mm) = 120
-            .Type = ELatticeGirderType.Typ_30
+            .Type = ELatticeGirderType.FDB
         End With
         CurrentParameterSet.Loads.StaticLoad.CalcOptions.GetCalcOption(Of IPerimeterOption).InnerOptions = 2
 

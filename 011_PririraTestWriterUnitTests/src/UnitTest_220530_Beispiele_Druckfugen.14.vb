@@ -24,7 +24,7 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
         Dim model = New HDBPosition
         model.Common.DesignCode = "ETAD"
         model.Common.UnitCase = 4
-        model.Common.Product = EProduct.TT
+        model.Common.Product = EProduct.Pririra
         model.Pririra.DirectionOfFDB = 0
         model.Pririra.DirectionOfLoad = 0
         model.Pririra.JointParallelToFDB = True
@@ -38,13 +38,13 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
         model.Pririra.MinLatticeGirderLength.Value(Linear.cm) = 40
         model.Pririra.MaxLatticeGirderLength.Value(Linear.cm) = 80
         model.Pririra.ArrangeFdbIIConstructively = False
-        model.Pririra.ArrangementStrategy = EArrangementStrategy.NotSet
+        model.Pririra.ArrangementStrategy = EArrangementStrategy.Crosswise
         model.Pririra.ElementStaggering = False
         model.Pririra.JointHorizontalAlignment = 0
         model.Pririra.JointVerticalAlignment = 2
         model.Pririra.JointWidth.Value(Linear.cm) = 4
-        model.Pririra.SurfaceRoughness = ESurfaceRoughness.RoughAndRaked
-        model.Pririra.UpperLoopOfDiagonalsInputOption = UpperLoopOfDiagonalsInputOption.Free
+        model.Pririra.SurfaceRoughness = ESurfaceRoughness.rough
+        model.Pririra.UpperLoopOfDiagonalsInputOption = UpperLoopOfDiagonalsInputOption.Manual
         model.Pririra.YieldStrengthFyk.Value(Distributedload.MN_m2) = 500
         model.Pririra.YieldStrengthFykFDBII.Value(Distributedload.MN_m2) = 500
         model.Pririra.DiameterTransverseReinforcement.Value(Linear.mm) = 8
@@ -66,11 +66,11 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
         model.Geometry.Column.PenetrationDepth.Value(Linear.cm) = 0
         model.Geometry.Slab.LX(Linear.cm) = 600
         model.Geometry.Slab.LY(Linear.cm) = 600
-        model.Geometry.Slab.SlabType = SlabTyp.OnSide
+        model.Geometry.Slab.SlabType = SlabTyp.Composite
         model.Loads.StaticLoad.VEd.Value(Pointload.kN) = 150
         ' The 50 percent increase is asserted below as BetaFactor 1 + 50 / 100 = 1.5.
         model.Loads.StaticLoad.LoadIncreasePercent = 50
-        model.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.ReinforcementRatio
+        model.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.Ratio
         ' This cast throws InvalidCastException unless RhoProvider is a rhoSimple at this point.
         ' Rho is a percentage: 1.37 enters the vRdc checks below as 0.0137.
         DirectCast(model.Geometry.Slab.RhoProvider, rhoSimple).Rho = 1.37
@@ -97,7 +97,7 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
                 .Diagonal.Value(Linear.mm) = 7
                 .TopChord.Value(Linear.mm) = 5
                 .Height.Value(Linear.mm) = 90
-                .Type = ELatticeGirderType.FDB_III
+                .Type = ELatticeGirderType.FDB
             End With
         End With
         model.Loads.StaticLoad.CalcOptions.GetCalcOption(Of IPerimeterOption)().InnerOptions = 2
@@ -207,8 +207,8 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
         ' and -170 are never more than 114 apart.
         Assert.AreEqual(114.0, IResult03.Arrangement.MaxDistanceZoneC.Value(Linear.mm), 0.0001)
         Assert.AreEqual(228.0, IResult03.Arrangement.MaxDistanceZoneD.Value(Linear.mm), 0.0001)
-        Assert.AreEqual(EnumDictionary.PerimeterType.EtaDoeVz, IResult03.InnerPerimeterType)
-        Assert.AreEqual(EnumDictionary.PerimeterType.EtaDoeVz, IResult03.OuterPerimeterType)
+        Assert.AreEqual(EnumDictionary.PerimeterType.RectangularDk, IResult03.InnerPerimeterType)
+        Assert.AreEqual(EnumDictionary.PerimeterType.RectangularDk, IResult03.OuterPerimeterType)
         ' Girders 0 to 3 start at X = 120, half of a = 240 in mm, and alternate 800 and 400 mm in
         ' length. They are the only girders in front of the column and the only ones including
         ' diagonals. Every girder name carries "15", matching the height of 150 mm in cm.

@@ -28,8 +28,8 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
         End With
 
         With Model.Pririra
-            .DirectionOfFDB = ELatticeGirderDirection.Hauptrichtung
-            .DirectionOfLoad = EDirectionOfLoad.DirectionOfDuctile
+            .DirectionOfFDB = ELatticeGirderDirection.Horizontal
+            .DirectionOfLoad = EDirectionOfLoad.Compression
             .JointParallelToFDB = True
             .JointPerpendicularToFDB = False
 
@@ -46,18 +46,18 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
             .MaxLatticeGirderLength.Value(Linear.cm) = 80
 
             .ArrangeFdbIIConstructively = False
-            .ArrangementStrategy = EArrangementStrategy.Optimal
+            .ArrangementStrategy = EArrangementStrategy.Standard
             .ElementStaggering = False
 
-            .JointHorizontalAlignment = EJointHorizontalAlignment.AlignedOnly
-            .JointVerticalAlignment = EJointVerticalAlignment.CenterObstruction
+            .JointHorizontalAlignment = EJointHorizontalAlignment.Center
+            .JointVerticalAlignment = EJointVerticalAlignment.Bottom
 
             ' The arranged joint-side girders leave 40 mm between X = −20 and X = +20, the
             ' same as this width.
             .JointWidth.Value(Linear.cm) = 4
 
             .SurfaceRoughness = ESurfaceRoughness.Rough
-            .UpperLoopOfDiagonalsInputOption = UpperLoopOfDiagonalsInputOption.Value
+            .UpperLoopOfDiagonalsInputOption = UpperLoopOfDiagonalsInputOption.Manual
 
             ' fyk = 500 enters As_Req(0): 634700·1.15 / 500 = 1459.81 mm².
             .YieldStrengthFyk.Value(Distributedload.MN_m2) = 500
@@ -93,7 +93,7 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
 
             .Slab.LX(Linear.cm) = 600
             .Slab.LY(Linear.cm) = 600
-            .Slab.SlabType = EnumDictionary.SlabTyp.innenstützenfeld
+            .Slab.SlabType = EnumDictionary.SlabTyp.Composite
 
         End With
 
@@ -105,7 +105,7 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
         End With
 
         With Model.Geometry.Slab
-            .ReinforcementInputOptionIndex = EInputOptionsReinforcement.rhoToggle_InputOption
+            .ReinforcementInputOptionIndex = EInputOptionsReinforcement.Ratio
             ' The input option is set on the line before the cast. CType throws
             ' InvalidCastException if RhoProvider is not a rhoSimple. 1.41 enters the
             ' calculation as a percentage (1.41·25 = 35.25 in vRdc1_m2).
@@ -122,7 +122,7 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
             .Combinations.IsSpecialArrangement = False
             .Combinations.ElementsArrangement = "auto"
 
-            .Art = EnumDictionary.HDBArt.Auto
+            .Art = EnumDictionary.HDBArt.Undefiniert
 
         End With
 
@@ -138,7 +138,7 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
                 ' The assembling girder height of 80 mm and the additional girder height of 90
                 ' mm differ from the 150 mm asserted for the arranged girders.
                 .Height.Value(Linear.mm) = 80.0
-                .Type = ELatticeGirderType.FDB_II
+                .Type = ELatticeGirderType.E
             End With
 
             .AssemblingGirderDistance.Value(Linear.mm) = 500
@@ -148,7 +148,7 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
                 .Diagonal.Value(Linear.mm) = 7.0
                 .TopChord.Value(Linear.mm) = 5.0
                 .Height.Value(Linear.mm) = 90.0
-                .Type = ELatticeGirderType.FDB_U
+                .Type = ELatticeGirderType.EQ
             End With
 
         End With
@@ -324,8 +324,8 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
 
             ' All four IsEdge flags are False, so both the inner and the outer perimeter are
             ' expected to be Innen.
-            Assert.AreEqual(EnumDictionary.PerimeterType.Innen, .InnerPerimeterType) ' [-]
-            Assert.AreEqual(EnumDictionary.PerimeterType.Innen, .OuterPerimeterType) ' [-]
+            Assert.AreEqual(EnumDictionary.PerimeterType.Rectangular, .InnerPerimeterType) ' [-]
+            Assert.AreEqual(EnumDictionary.PerimeterType.Rectangular, .OuterPerimeterType) ' [-]
 
             ' Each pair of joint-side girders starts at X = +20 and X = −20, with Direction.X
             ' pointing away from x = 0. The 40 mm between them matches JointWidth of 4 cm.

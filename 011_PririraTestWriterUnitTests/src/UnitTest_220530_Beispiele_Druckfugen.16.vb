@@ -21,13 +21,13 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
         'Berechnungsgrundlage
         hdb.Common.DesignCode = "ETAD"
         hdb.Common.UnitCase = 3
-        hdb.Common.Product = EProduct.HDB
+        hdb.Common.Product = EProduct.Pririra
 
         'Vorberechnung
 
         '1.Pririraträger (FGT)
-        hdb.Pririra.DirectionOfFDB = ELatticeGirderDirection.Parallel_To_Slab_Edge
-        hdb.Pririra.DirectionOfLoad = EDirectionOfLoad.Vertical_Load
+        hdb.Pririra.DirectionOfFDB = ELatticeGirderDirection.Horizontal
+        hdb.Pririra.DirectionOfLoad = EDirectionOfLoad.Compression
         hdb.Pririra.JointParallelToFDB = True
         hdb.Pririra.JointPerpendicularToFDB = False
         hdb.Pririra.UpperLoopOfDiagonals.Value(Linear.cm) = 4
@@ -42,13 +42,13 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
         hdb.Pririra.MaxLatticeGirderLength.Value(Linear.cm) = 80
 
         hdb.Pririra.ArrangeFdbIIConstructively = False
-        hdb.Pririra.ArrangementStrategy = EArrangementStrategy.NONE
+        hdb.Pririra.ArrangementStrategy = EArrangementStrategy.Standard
         hdb.Pririra.ElementStaggering = False
         hdb.Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.Left
-        hdb.Pririra.JointVerticalAlignment = EJointVerticalAlignment.Bottom_FDB
+        hdb.Pririra.JointVerticalAlignment = EJointVerticalAlignment.Bottom
         hdb.Pririra.JointWidth.Value(Linear.cm) = 4
-        hdb.Pririra.SurfaceRoughness = Contracts.ESurfaceRoughness.RoughAfterCompaction
-        hdb.Pririra.UpperLoopOfDiagonalsInputOption = UpperLoopOfDiagonalsInputOption.InputValue
+        hdb.Pririra.SurfaceRoughness = Contracts.ESurfaceRoughness.rough
+        hdb.Pririra.UpperLoopOfDiagonalsInputOption = UpperLoopOfDiagonalsInputOption.Manual
         hdb.Pririra.YieldStrengthFyk.Value(Distributedload.MN_m2) = 500
         hdb.Pririra.YieldStrengthFykFDBII.Value(Distributedload.MN_m2) = 500
         hdb.Pririra.DiameterTransverseReinforcement.Value(Linear.mm) = 8
@@ -79,13 +79,13 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
         'Geometrie
         hdb.Geometry.Slab.LX(Linear.cm) = 600
         hdb.Geometry.Slab.LY(Linear.cm) = 600
-        hdb.Geometry.slab.SlabType = EnumDictionary.SlabTyp.Continuously_2anf_SSSK
+        hdb.Geometry.slab.SlabType = EnumDictionary.SlabTyp.Composite
 
         'Belastung
         hdb.Loads.StaticLoad.VEd.Value(Pointload.kN) = 250
         ' The 40 % increase is asserted as BetaFactor = 1.4.
         hdb.Loads.StaticLoad.LoadIncreasePercent = 40
-        hdb.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.SimpleInput
+        hdb.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.Ratio
         ' The DirectCast only succeeds if RhoProvider is a rhoSimple, so the SimpleInput line
         ' stays above it. Rho is in percent: 1.41 % at fck 25 gives 100·ρ·fck = 35.25, which
         ' is used in vRdc1.
@@ -101,7 +101,7 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
         hdb.Arrangement.AnchorChoice = "auto"
         hdb.Arrangement.Combinations.IsSpecialArrangement = False
         hdb.Arrangement.Combinations.ElementsArrangement = "auto"
-        hdb.Arrangement.Art = EnumDictionary.HDBArt.FDB_subsequently_connected
+        hdb.Arrangement.Art = EnumDictionary.HDBArt.Undefiniert
 
         'Verbundprüfung des zuzulegenden Lastfalls
         With hdb.Pririra.BondProof
@@ -112,7 +112,7 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
                 .Diagonal.Value(Linear.mm) = 6
                 .TopChord.Value(Linear.mm) = 10
                 .Height.Value(Linear.mm) = 80
-                .Type = ELatticeGirderType.Rectangle
+                .Type = ELatticeGirderType.E
             End With
 
             .AssemblingGirderDistance.Value(Linear.mm) = 500
@@ -122,7 +122,7 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
                 .Diagonal.Value(Linear.mm) = 7
                 .TopChord.Value(Linear.mm) = 5
                 .Height.Value(Linear.mm) = 90
-                .Type = ELatticeGirderType.DB90
+                .Type = ELatticeGirderType.EQ
             End With
         End With
 
@@ -244,8 +244,8 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
         Assert.AreEqual(114, StaticCalculation.Arrangement.MaxDistanceZoneC.Value(Linear.mm), 0.0001)
         ' Zone D's maximum distance is twice zone C's: 228 = 2 · 114.
         Assert.AreEqual(228, StaticCalculation.Arrangement.MaxDistanceZoneD.Value(Linear.mm), 0.0001)
-        Assert.AreEqual(EnumDictionary.PerimeterType.Orthogonalnet, StaticCalculation.InnerPerimeterType)
-        Assert.AreEqual(EnumDictionary.PerimeterType.Orthogonalnet, StaticCalculation.OuterPerimeterType)
+        Assert.AreEqual(EnumDictionary.PerimeterType.RectangularFk, StaticCalculation.InnerPerimeterType)
+        Assert.AreEqual(EnumDictionary.PerimeterType.RectangularFk, StaticCalculation.OuterPerimeterType)
 
         ''First Lattice Girder
         Assert.AreEqual(-70, StaticCalculation.Arrangement.LatticeGirders(0).BasePoint.X, 0.0001)

@@ -22,8 +22,8 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
         Model.Common.UnitCase = 2
         Model.Common.Product = EProduct.Pririra
 
-        Model.Pririra.DirectionOfFDB = ELatticeGirderDirection.TragrichtungX
-        Model.Pririra.DirectionOfLoad = EDirectionOfLoad.positiv
+        Model.Pririra.DirectionOfFDB = ELatticeGirderDirection.Vertical
+        Model.Pririra.DirectionOfLoad = EDirectionOfLoad.Compression
 
         Model.Pririra.JointParallelToFDB = True
         Model.Pririra.JointPerpendicularToFDB = False
@@ -39,13 +39,13 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
         Model.Pririra.MaxLatticeGirderLength.Value(Linear.cm) = 80
 
         Model.Pririra.ArrangeFdbIIConstructively = False
-        Model.Pririra.ArrangementStrategy = EArrangementStrategy.JD_MF
+        Model.Pririra.ArrangementStrategy = EArrangementStrategy.Standard
         Model.Pririra.ElementStaggering = False
-        Model.Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.links
-        Model.Pririra.JointVerticalAlignment = EJointVerticalAlignment.oben
+        Model.Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.Left
+        Model.Pririra.JointVerticalAlignment = EJointVerticalAlignment.Top
         Model.Pririra.JointWidth.Value(Linear.cm) = 4
-        Model.Pririra.SurfaceRoughness = Pririra.Contracts.ESurfaceRoughness.hoch
-        Model.Pririra.UpperLoopOfDiagonalsInputOption = Pririra.Contracts.UpperLoopOfDiagonalsInputOption.minus_value_of_concrete_cover
+        Model.Pririra.SurfaceRoughness = Pririra.Contracts.ESurfaceRoughness.rough
+        Model.Pririra.UpperLoopOfDiagonalsInputOption = Pririra.Contracts.UpperLoopOfDiagonalsInputOption.Manual
         Model.Pririra.YieldStrengthFyk.Value(Distributedload.MN_m2) = 500
         Model.Pririra.YieldStrengthFykFDBII.Value(Distributedload.MN_m2) = 500
 
@@ -72,7 +72,7 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
         Model.Geometry.Slab.LX(Linear.cm) = 600
         Model.Geometry.Slab.LY(Linear.cm) = 600
 
-        Model.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.SlabOnGrade
+        Model.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.Composite
 
         Model.Loads.StaticLoad.VEd.Value(Pointload.kN) = 250
         ' 40 % gives the BetaFactor of 1.4 asserted below; VEd itself is still asserted as the
@@ -81,7 +81,7 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
 
         ' The input option is switched before the cast on the next line, which expects RhoProvider
         ' to be a rhoSimple; DirectCast throws InvalidCastException otherwise.
-        Model.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.RhoProvider
+        Model.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.Ratio
         ' Rho is in percent: the vRdc1 value below is 0.12 · 2 · (1.41 · 25)^(1/3) = 0.12 · 2 ·
         ' 3.279 = 0.787.
         DirectCast(Model.Geometry.Slab.RhoProvider, rhoSimple).Rho = 1.41
@@ -97,7 +97,7 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
         Model.Arrangement.Combinations.IsSpecialArrangement = False
         Model.Arrangement.Combinations.ElementsArrangement = "auto"
 
-        Model.Arrangement.Art = EnumDictionary.HDBArt.typeI
+        Model.Arrangement.Art = EnumDictionary.HDBArt.Undefiniert
 
         With Model.Pririra.BondProof
             ' 7.0875 = 0.21 · 25 · 1.35; it is a fixed input and does not follow a change of h.
@@ -108,7 +108,7 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
                 .Diagonal.Value(Linear.mm) = 6
                 .TopChord.Value(Linear.mm) = 10
                 .Height.Value(Linear.mm) = 80
-                .Type = ELatticeGirderType.PririraI
+                .Type = ELatticeGirderType.E
             End With
             .AssemblingGirderDistance.Value(Linear.mm) = 500
             With .AdditionalLatticeGirderProperties
@@ -116,7 +116,7 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
                 .Diagonal.Value(Linear.mm) = 7
                 .TopChord.Value(Linear.mm) = 5
                 .Height.Value(Linear.mm) = 90
-                .Type = ELatticeGirderType.PririraIIkurz
+                .Type = ELatticeGirderType.EQ
             End With
         End With
 
@@ -224,8 +224,8 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
         ' column at X = −57 and 57 are exactly 114 apart, right at the Zone C limit.
         Assert.AreEqual(114, StaticCalculation.Arrangement.MaxDistanceZoneC.Value(Linear.mm), 0.0001)
         Assert.AreEqual(228, StaticCalculation.Arrangement.MaxDistanceZoneD.Value(Linear.mm), 0.0001)
-        Assert.AreEqual(EnumDictionary.PerimeterType.PerimeterForQuadrile, StaticCalculation.InnerPerimeterType)
-        Assert.AreEqual(EnumDictionary.PerimeterType.PerimeterForQuadrile, StaticCalculation.OuterPerimeterType)
+        Assert.AreEqual(EnumDictionary.PerimeterType.RectangularFk, StaticCalculation.InnerPerimeterType)
+        Assert.AreEqual(EnumDictionary.PerimeterType.RectangularFk, StaticCalculation.OuterPerimeterType)
         ' Outer girders mirror about X = 0 (±820, ±740, ±642.5, …) and all run in −Y from their
         ' base point.
         Assert.AreEqual(-820, StaticCalculation.Arrangement.LatticeGirders(0).BasePoint.X, 0.0001)

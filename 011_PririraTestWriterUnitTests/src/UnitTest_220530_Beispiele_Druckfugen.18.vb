@@ -31,9 +31,9 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
 
         DefaultHDBPosition.Common.Product = EProduct.Pririra
 
-        DefaultHDBPosition.Pririra.DirectionOfFDB = ELatticeGirderDirection.FromTopToBottom
+        DefaultHDBPosition.Pririra.DirectionOfFDB = ELatticeGirderDirection.Horizontal
 
-        DefaultHDBPosition.Pririra.DirectionOfLoad = EDirectionOfLoad.Across
+        DefaultHDBPosition.Pririra.DirectionOfLoad = EDirectionOfLoad.Compression
         DefaultHDBPosition.Pririra.JointParallelToFDB = True
         DefaultHDBPosition.Pririra.JointPerpendicularToFDB = False
         DefaultHDBPosition.Pririra.UpperLoopOfDiagonals.Value(Linear.cm) = 4
@@ -47,7 +47,7 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
         DefaultHDBPosition.Pririra.MaxLatticeGirderLength.Value(Linear.cm) = 80
 
         DefaultHDBPosition.Pririra.ArrangeFdbIIConstructively = False
-        DefaultHDBPosition.Pririra.ArrangementStrategy = EArrangementStrategy.Automatic
+        DefaultHDBPosition.Pririra.ArrangementStrategy = EArrangementStrategy.Standard
         DefaultHDBPosition.Pririra.ElementStaggering = False
         DefaultHDBPosition.Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.Left
         DefaultHDBPosition.Pririra.JointVerticalAlignment = EJointVerticalAlignment.Top
@@ -55,7 +55,7 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
         DefaultHDBPosition.Pririra.SurfaceRoughness = ESurfaceRoughness.Rough
 
         'Daten aus Programmeinstellung
-        DefaultHDBPosition.Pririra.UpperLoopOfDiagonalsInputOption = Pririra.Contracts.UpperLoopOfDiagonalsInputOption.DistanceFromTheTopToMidOfDiagonals
+        DefaultHDBPosition.Pririra.UpperLoopOfDiagonalsInputOption = Pririra.Contracts.UpperLoopOfDiagonalsInputOption.Manual
 
         'DB1
         DefaultHDBPosition.Pririra.YieldStrengthFyk.Value(Distributedload.MN_m2) = 500
@@ -84,14 +84,14 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
         DefaultHDBPosition.Geometry.Slab.LX(Linear.cm) = 600
         DefaultHDBPosition.Geometry.Slab.LY(Linear.cm) = 600
 
-        DefaultHDBPosition.Geometry.Slab.SlabType = SlabTyp.TwoLongitudinal
+        DefaultHDBPosition.Geometry.Slab.SlabType = SlabTyp.Composite
 
         ' Entered in kN; Calc.VEd reports the same load in N.
         DefaultHDBPosition.Loads.StaticLoad.VEd.Value(Pointload.kN) = 250
 
         DefaultHDBPosition.Loads.StaticLoad.LoadIncreasePercent = 40
 
-        DefaultHDBPosition.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.rhoSimple
+        DefaultHDBPosition.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.Ratio
         ' The cast throws InvalidCastException unless RhoProvider is a rhoSimple, which is why
         ' the input option is set on the line above first. Rho is a percentage: 1.41 enters
         ' the resistance as 0.0141.
@@ -105,7 +105,7 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
         DefaultHDBPosition.Arrangement.Combinations.IsSpecialArrangement = False
         DefaultHDBPosition.Arrangement.Combinations.ElementsArrangement = "auto"
 
-        DefaultHDBPosition.Arrangement.Art = HDBArt.Stuetzenstreifen
+        DefaultHDBPosition.Arrangement.Art = HDBArt.Undefiniert
 
         With DefaultHDBPosition.Pririra.BondProof
             ' A fixed input in kN/m². It is not derived from Slab.h here, so changing h leaves
@@ -117,7 +117,7 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
                 .Diagonal.Value(Linear.mm) = 6
                 .TopChord.Value(Linear.mm) = 10
                 .Height.Value(Linear.mm) = 80
-                .Type = ELatticeGirderType.FDB15_3
+                .Type = ELatticeGirderType.E
             End With
 
             .AssemblingGirderDistance.Value(Linear.mm) = 500
@@ -127,7 +127,7 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
                 .Diagonal.Value(Linear.mm) = 7
                 .TopChord.Value(Linear.mm) = 5
                 .Height.Value(Linear.mm) = 90
-                .Type = ELatticeGirderType.FDB20_2
+                .Type = ELatticeGirderType.EQ
             End With
 
         End With
@@ -249,8 +249,8 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
         Assert.AreEqual(114.0, Calc.Arrangement.MaxDistanceZoneC.Value(Linear.mm), 0.0001)
         Assert.AreEqual(228.0, Calc.Arrangement.MaxDistanceZoneD.Value(Linear.mm), 0.0001)
 
-        Assert.AreEqual(PerimeterType.periAtDistance, Calc.InnerPerimeterType)
-        Assert.AreEqual(PerimeterType.periAtDistance, Calc.OuterPerimeterType)
+        Assert.AreEqual(PerimeterType.RectangularFk, Calc.InnerPerimeterType)
+        Assert.AreEqual(PerimeterType.RectangularFk, Calc.OuterPerimeterType)
 
         ' Girders are listed by ascending Y, then ascending X, and the Y values mirror about 0
         ' (−820/820, −740/740, …). The indexes below depend on that order, so a different sort

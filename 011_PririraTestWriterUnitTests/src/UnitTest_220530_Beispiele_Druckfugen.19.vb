@@ -29,8 +29,8 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
 
 
         'Pririra Spezifisch
-        test.Pririra.DirectionOfFDB = ELatticeGirderDirection.QuerZumFDBrichtung
-        test.Pririra.DirectionOfLoad = EDirectionOfLoad.Positiv
+        test.Pririra.DirectionOfFDB = ELatticeGirderDirection.Vertical
+        test.Pririra.DirectionOfLoad = EDirectionOfLoad.Compression
         test.Pririra.JointParallelToFDB = True
         test.Pririra.JointPerpendicularToFDB = False
         test.Pririra.UpperLoopOfDiagonals.Value(Linear.cm) = 4
@@ -41,13 +41,13 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
         test.Pririra.MinLatticeGirderLength.Value(Linear.cm) = 40
         test.Pririra.MaxLatticeGirderLength.Value(Linear.cm) = 80
         test.Pririra.ArrangeFdbIIConstructively = False
-        test.Pririra.ArrangementStrategy = EArrangementStrategy.Continuous
+        test.Pririra.ArrangementStrategy = EArrangementStrategy.Standard
         test.Pririra.ElementStaggering = False
-        test.Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.Centric
+        test.Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.Center
         test.Pririra.JointVerticalAlignment = EJointVerticalAlignment.Top
         test.Pririra.JointWidth.Value(Linear.cm) = 6
-        test.Pririra.SurfaceRoughness = Pririra.Contracts.ESurfaceRoughness.DirectlyAdjustedJointFinish
-        test.Pririra.UpperLoopOfDiagonalsInputOption = Pririra.Contracts.UpperLoopOfDiagonalsInputOption.GivenUpperLoopOfDiagonals
+        test.Pririra.SurfaceRoughness = Pririra.Contracts.ESurfaceRoughness.rough
+        test.Pririra.UpperLoopOfDiagonalsInputOption = Pririra.Contracts.UpperLoopOfDiagonalsInputOption.Manual
         test.Pririra.YieldStrengthFyk.Value(Distributedload.MN_m2) = 500
         test.Pririra.YieldStrengthFykFDBII.Value(Distributedload.MN_m2) = 500
         test.Pririra.DiameterTransverseReinforcement.Value(Linear.mm) = 8 'Nicht in Unit Case enthalten
@@ -80,7 +80,7 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
         'Momente in die Plattendecke einleiten
         test.Geometry.Slab.LX(Linear.cm) = 600
         test.Geometry.Slab.LY(Linear.cm) = 600
-        test.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.zweiachsig
+        test.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.Composite
 
         'Handeingabe Qed [KN]
         test.Loads.StaticLoad.VEd.Value(Pointload.kN) = 250
@@ -89,7 +89,7 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
         test.Loads.StaticLoad.LoadIncreasePercent = 40
 
         'Automatisch
-        test.Geometry.Slab.ReinforcementInputOptionIndex = ProFi.Project.EInputOptionsReinforcement.Vereinfacht
+        test.Geometry.Slab.ReinforcementInputOptionIndex = ProFi.Project.EInputOptionsReinforcement.Ratio
         ' Rho is entered in percent, so 1.41 means ρ = 0.0141 and 100·ρ·fck = 35.25. That gives
         ' vRdc1 = 0.12·2·35.25^(1/3) ≈ 0.786921 and vRdc,a = 0.1·2·35.25^(1/3) ≈ 0.655767. CType
         ' throws InvalidCastException if RhoProvider is not a rhoSimple here. The simplified input
@@ -113,7 +113,7 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
         'Keine Combos benutzen =False (Eingabe bei Kombi)
         test.Arrangement.Combinations.IsSpecialArrangement = False
         test.Arrangement.Combinations.ElementsArrangement = "auto"
-        test.Arrangement.Art = EnumDictionary.HDBArt.FDB
+        test.Arrangement.Art = EnumDictionary.HDBArt.Undefiniert
 
 
         With test.Pririra.BondProof
@@ -124,7 +124,7 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
                 .Diagonal.Value(Linear.mm) = 6
                 .TopChord.Value(Linear.mm) = 10
                 .Height.Value(Linear.mm) = 80
-                .Type = ELatticeGirderType.Orthogonal
+                .Type = ELatticeGirderType.E
             End With
 
             .AssemblingGirderDistance.Value(Linear.mm) = 500
@@ -134,7 +134,7 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
                 .Diagonal.Value(Linear.mm) = 7
                 .TopChord.Value(Linear.mm) = 5
                 .Height.Value(Linear.mm) = 90
-                .Type = ELatticeGirderType.DiagonalGradeT
+                .Type = ELatticeGirderType.EQ
             End With
         End With
 
@@ -307,10 +307,10 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
         Assert.AreEqual(228, res.Arrangement.MaxDistanceZoneD.Value(Linear.mm), 0.0001)
 
         'innerOptions
-        Assert.AreEqual(EnumDictionary.PerimeterType.Mittelstütze, res.InnerPerimeterType)
+        Assert.AreEqual(EnumDictionary.PerimeterType.RectangularFk, res.InnerPerimeterType)
 
         'outerOptions
-        Assert.AreEqual(EnumDictionary.PerimeterType.Mittelstütze, res.OuterPerimeterType)
+        Assert.AreEqual(EnumDictionary.PerimeterType.RectangularFk, res.OuterPerimeterType)
 
         ' The 22 girders are listed by ascending X, and the layout is mirrored about X = 0. Where
         ' two girders share an X, the left side lists the Y = 70 girder first and the right side

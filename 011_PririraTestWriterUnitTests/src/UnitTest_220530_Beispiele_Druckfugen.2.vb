@@ -24,8 +24,8 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
             .Common.Product = EProduct.PRIRIRA
 
             'Pririra
-            .Pririra.DirectionOfFDB = ELatticeGirderDirection.Primary
-            .Pririra.DirectionOfLoad = EDirectionOfLoad.Downward
+            .Pririra.DirectionOfFDB = ELatticeGirderDirection.Vertical
+            .Pririra.DirectionOfLoad = EDirectionOfLoad.Compression
             .Pririra.JointParallelToFDB = False
             .Pririra.JointPerpendicularToFDB = False
             .Pririra.UpperLoopOfDiagonals.Value(Linear.cm) = 4
@@ -35,13 +35,13 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
             .Pririra.MinLatticeGirderLength.Value(Linear.cm) = 40
             .Pririra.MaxLatticeGirderLength.Value(Linear.cm) = 80
             .Pririra.ArrangeFdbIIConstructively = False
-            .Pririra.ArrangementStrategy = ProFi.Contracts.EArrangementStrategy.StrategyA
+            .Pririra.ArrangementStrategy = ProFi.Contracts.EArrangementStrategy.Standard
             .Pririra.ElementStaggering = False
-            .Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.Butt
-            .Pririra.JointVerticalAlignment = EJointVerticalAlignment.AlignedWithTopChord
+            .Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.Center
+            .Pririra.JointVerticalAlignment = EJointVerticalAlignment.Top
             .Pririra.JointWidth.Value(Linear.cm) = 4
             .Pririra.SurfaceRoughness = Pririra.Contracts.ESurfaceRoughness.Rough
-            .Pririra.UpperLoopOfDiagonalsInputOption = Pririra.Contracts.UpperLoopOfDiagonalsInputOption.d_minus_20mm
+            .Pririra.UpperLoopOfDiagonalsInputOption = Pririra.Contracts.UpperLoopOfDiagonalsInputOption.Manual
             .Pririra.YieldStrengthFyk.Value(Distributedload.MN_m2) = 500
             .Pririra.YieldStrengthFykFDBII.Value(Distributedload.MN_m2) = 500
             .Pririra.DiameterTransverseReinforcement.Value(Linear.mm) = 8
@@ -62,14 +62,14 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
             .Geometry.Column.PenetrationDepth.Value(Linear.cm) = 0
             .Geometry.Slab.LX(Linear.cm) = 600
             .Geometry.Slab.LY(Linear.cm) = 600
-            .Geometry.Slab.SlabType = EnumDictionary.SlabTyp.Openslab
+            .Geometry.Slab.SlabType = EnumDictionary.SlabTyp.Composite
 
             'Loads
             .Loads.StaticLoad.VEd.Value(Pointload.kN) = 150
             .Loads.StaticLoad.LoadIncreasePercent = 35
 
             'Material
-            .Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.VStrichX
+            .Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.Ratio
             ' CType throws InvalidCastException unless RhoProvider is a rhoSimple. Rho is in
             ' percent, so 1 becomes 0.01 in vRdc1 below.
             CType(.Geometry.Slab.RhoProvider, rhoSimple).Rho = 1
@@ -80,7 +80,7 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
             .Arrangement.Combinations.IsSpecialArrangement = False
             .Arrangement.Combinations.ElementsArrangement = "auto"
 
-            .Arrangement.Art = ProFi.Contracts.EnumDictionary.HDBArt._3DBox3SStegrampen
+            .Arrangement.Art = ProFi.Contracts.EnumDictionary.HDBArt.Undefiniert
 
             With .Pririra.BondProof
                 With .DeductibleLoad
@@ -91,7 +91,7 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
                     .Diagonal.Value(Linear.mm) = 6
                     .TopChord.Value(Linear.mm) = 10
                     .Height.Value(Linear.mm) = 110
-                    .Type = ProFi.Contracts.ELatticeGirderType.Type_FDBK
+                    .Type = ProFi.Contracts.ELatticeGirderType.E
                 End With
                 With .AssemblingGirderDistance
                     .Value(Linear.mm) = 500
@@ -101,7 +101,7 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
                     .Diagonal.Value(Linear.mm) = 7
                     .TopChord.Value(Linear.mm) = 5
                     .Height.Value(Linear.mm) = 120
-                    .Type = ProFi.Contracts.ELatticeGirderType.Type_FDBII
+                    .Type = ProFi.Contracts.ELatticeGirderType.EQ
                 End With
             End With
 
@@ -187,8 +187,8 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
         ' 1.1 · d = 176 mm; ZoneD below is 1.6 · d = 256 mm.
         Assert.AreEqual(176.0R, Result.Arrangement.MaxDistanceZoneC.Value(Linear.mm), 0.0001)
         Assert.AreEqual(256.0R, Result.Arrangement.MaxDistanceZoneD.Value(Linear.mm), 0.0001)
-        Assert.AreEqual(EnumDictionary.PerimeterType.Opening_5kN_m_0m, Result.InnerPerimeterType)
-        Assert.AreEqual(EnumDictionary.PerimeterType.Opening_5kN_m_0m, Result.OuterPerimeterType)
+        Assert.AreEqual(EnumDictionary.PerimeterType.RundstuetzeInnenlage, Result.InnerPerimeterType)
+        Assert.AreEqual(EnumDictionary.PerimeterType.RundstuetzeInnenlage, Result.OuterPerimeterType)
         ' Girders at Y = 120 (a / 2) stand 80 mm = 0.5d apart in X at ±176, ±256 and ±336. Index 3
         ' is the only one at Y = -120 and the only one in front of the column.
         Assert.AreEqual(-336.0R, Result.Arrangement.LatticeGirders(0).BasePoint.X, 0.0001)

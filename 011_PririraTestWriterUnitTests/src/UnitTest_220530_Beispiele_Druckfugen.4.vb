@@ -30,11 +30,11 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
 
 		HDB.Common.DesignCode = "ETAD"
 		HDB.Common.UnitCase = 9
-		HDB.Common.Product = EProduct.FDB
+		HDB.Common.Product = EProduct.Pririra
 
 		'-----------Pririra------------
-		HDB.Pririra.DirectionOfFDB = ELatticeGirderDirection.X
-		HDB.Pririra.DirectionOfLoad = EDirectionOfLoad.Down
+		HDB.Pririra.DirectionOfFDB = ELatticeGirderDirection.Vertical
+		HDB.Pririra.DirectionOfLoad = EDirectionOfLoad.Compression
 		HDB.Pririra.JointParallelToFDB = False
 		HDB.Pririra.JointPerpendicularToFDB = True
 		HDB.Pririra.UpperLoopOfDiagonals.Value(Linear.cm) = 4
@@ -44,14 +44,14 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
 		HDB.Pririra.MinLatticeGirderLength.Value(Linear.cm) = 40
 		HDB.Pririra.MaxLatticeGirderLength.Value(Linear.cm) = 80
 		HDB.Pririra.ArrangeFdbIIConstructively = False
-		HDB.Pririra.ArrangementStrategy = EArrangementStrategy.Economic
+		HDB.Pririra.ArrangementStrategy = EArrangementStrategy.Standard
 		HDB.Pririra.ElementStaggering = False
 		HDB.Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.Center
-		HDB.Pririra.JointVerticalAlignment = EJointVerticalAlignment.Flush
+		HDB.Pririra.JointVerticalAlignment = EJointVerticalAlignment.Top
 		HDB.Pririra.JointWidth.Value(Linear.cm) = 4
 
-		HDB.Pririra.SurfaceRoughness = ESurfaceRoughness.Unchecked '"unchecked"
-		HDB.Pririra.UpperLoopOfDiagonalsInputOption = Pririra.Contracts.UpperLoopOfDiagonalsInputOption.Direct
+		HDB.Pririra.SurfaceRoughness = ESurfaceRoughness.rough '"unchecked"
+		HDB.Pririra.UpperLoopOfDiagonalsInputOption = Pririra.Contracts.UpperLoopOfDiagonalsInputOption.Manual
 		HDB.Pririra.YieldStrengthFyk.Value(Distributedload.MN_m2) = 500
 		HDB.Pririra.YieldStrengthFykFDBII.Value(Distributedload.MN_m2) = 500
 		HDB.Pririra.DiameterTransverseReinforcement.Value(Linear.mm) = 8
@@ -76,7 +76,7 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
 		HDB.Geometry.Slab.LX(Linear.cm) = 600
 		HDB.Geometry.Slab.LY(Linear.cm) = 600
 
-		HDB.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.Concrete330 '"Beton-330"
+		HDB.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.Composite '"Beton-330"
 
 		HDB.Loads.StaticLoad.VEd.Value(Pointload.kN) = 150
 
@@ -85,7 +85,7 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
 		HDB.Loads.StaticLoad.LoadIncreasePercent = 35 'Amplific 1,35
 
 
-		HDB.Geometry.Slab.ReinforcementInputOptionIndex = ProFi.Project.EInputOptionsReinforcement.Simple_Reinforcement
+		HDB.Geometry.Slab.ReinforcementInputOptionIndex = ProFi.Project.EInputOptionsReinforcement.Ratio
 		' This cast throws InvalidCastException unless RhoProvider is a rhoSimple, so it must
 		' follow the simple-reinforcement option on the line above.
 		CType(HDB.Geometry.Slab.RhoProvider, ProFi.Project.rhoSimple).Rho = 1
@@ -98,7 +98,7 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
 		HDB.Arrangement.AnchorChoice = "auto"
 		HDB.Arrangement.Combinations.IsSpecialArrangement = False
 		HDB.Arrangement.Combinations.ElementsArrangement = "auto"
-		HDB.Arrangement.Art = EnumDictionary.HDBArt.HDB
+		HDB.Arrangement.Art = EnumDictionary.HDBArt.Undefiniert
 
 		With HDB.Pririra.BondProof
 			.DeductibleLoad.Value(Distributedload.kN_m2) = 6.75
@@ -109,7 +109,7 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
 				.Diagonal.Value(Linear.mm) = 6
 				.TopChord.Value(Linear.mm) = 10
 				.Height.Value(Linear.mm) = 110
-				.Type = ELatticeGirderType.FDBII
+				.Type = ELatticeGirderType.E
 			End With
 
 			.AssemblingGirderDistance.Value(Linear.mm) = 500 'Abstand Montagegitter
@@ -119,7 +119,7 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
 				.Diagonal.Value(Linear.mm) = 7
 				.TopChord.Value(Linear.mm) = 5
 				.Height.Value(Linear.mm) = 120
-				.Type = ELatticeGirderType.F
+				.Type = ELatticeGirderType.EQ
 			End With
 		End With
 
@@ -210,8 +210,8 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
 		' sit on these limits, and ±336 lies a further 80 mm out.
 		Assert.AreEqual(176, ToContinueetaEU.Arrangement.MaxDistanceZoneC.Value(Linear.mm), 0.0001)
 		Assert.AreEqual(256, ToContinueetaEU.Arrangement.MaxDistanceZoneD.Value(Linear.mm), 0.0001)
-		Assert.AreEqual(EnumDictionary.PerimeterType.CacheStage1, ToContinueetaEU.InnerPerimeterType)
-		Assert.AreEqual(EnumDictionary.PerimeterType.CacheStage1, ToContinueetaEU.OuterPerimeterType)
+		Assert.AreEqual(EnumDictionary.PerimeterType.RundstuetzeInnenlage, ToContinueetaEU.InnerPerimeterType)
+		Assert.AreEqual(EnumDictionary.PerimeterType.RundstuetzeInnenlage, ToContinueetaEU.OuterPerimeterType)
 
 
 		Assert.AreEqual(-336, ToContinueetaEU.Arrangement.LatticeGirders(0).BasePoint.X, 0.0001)

@@ -23,8 +23,8 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
         model.Common.UnitCase = 9
         model.Common.Product = EProduct.Pririra
 
-        model.Pririra.DirectionOfFDB = ELatticeGirderDirection.Parallel
-        model.Pririra.DirectionOfLoad = EDirectionOfLoad.Downwards
+        model.Pririra.DirectionOfFDB = ELatticeGirderDirection.Vertical
+        model.Pririra.DirectionOfLoad = EDirectionOfLoad.Compression
         model.Pririra.JointParallelToFDB = False
         model.Pririra.JointPerpendicularToFDB = True
         model.Pririra.UpperLoopOfDiagonals.Value(Linear.cm) = 4
@@ -34,13 +34,13 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
         model.Pririra.MinLatticeGirderLength.Value(Linear.cm) = 40
         model.Pririra.MaxLatticeGirderLength.Value(Linear.cm) = 80
         model.Pririra.ArrangeFdbIIConstructively = False
-        model.Pririra.ArrangementStrategy = EArrangementStrategy.IterateAllValues
+        model.Pririra.ArrangementStrategy = EArrangementStrategy.Standard
         model.Pririra.ElementStaggering = False
-        model.Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.Centered
-        model.Pririra.JointVerticalAlignment = EJointVerticalAlignment.Cover
+        model.Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.Center
+        model.Pririra.JointVerticalAlignment = EJointVerticalAlignment.Center
         model.Pririra.JointWidth.Value(Linear.cm) = 4
         model.Pririra.SurfaceRoughness = ESurfaceRoughness.Rough
-        model.Pririra.UpperLoopOfDiagonalsInputOption = UpperLoopOfDiagonalsInputOption.Manually
+        model.Pririra.UpperLoopOfDiagonalsInputOption = UpperLoopOfDiagonalsInputOption.Manual
         model.Pririra.YieldStrengthFyk.Value(Distributedload.MN_m2) = 500
         model.Pririra.YieldStrengthFykFDBII.Value(Distributedload.MN_m2) = 500
         model.Pririra.DiameterTransverseReinforcement.Value(Linear.mm) = 8
@@ -61,7 +61,7 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
         model.Geometry.Column.PenetrationDepth.Value(Linear.cm) = 0
         model.Geometry.Slab.LX(Linear.cm) = 600
         model.Geometry.Slab.LY(Linear.cm) = 600
-        model.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.DoubleSLS
+        model.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.Composite
         model.Loads.StaticLoad.VEd.Value(Pointload.kN) = 150
         model.Loads.StaticLoad.LoadIncreasePercent = 35
         model.Geometry.Slab.ReinforcementInputOptionIndex = 0
@@ -75,7 +75,7 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
         model.Arrangement.AnchorChoice = "auto"
         model.Arrangement.Combinations.IsSpecialArrangement = False
         model.Arrangement.Combinations.ElementsArrangement = "auto"
-        model.Arrangement.Art = EnumDictionary.HDBArt.Automatic
+        model.Arrangement.Art = EnumDictionary.HDBArt.Undefiniert
 
 
         Dim prop0 = model.Pririra.BondProof
@@ -89,7 +89,7 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
                 .Diagonal.Value(Linear.mm) = 6
                 .TopChord.Value(Linear.mm) = 10
                 .Height.Value(Linear.mm) = 110
-                .Type = ELatticeGirderType.D12
+                .Type = ELatticeGirderType.E
             End With
 
             .AssemblingGirderDistance.Value(Linear.mm) = 500
@@ -99,7 +99,7 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
                 .Diagonal.Value(Linear.mm) = 7
                 .TopChord.Value(Linear.mm) = 5
                 .Height.Value(Linear.mm) = 120
-                .Type = ELatticeGirderType.D16
+                .Type = ELatticeGirderType.EQ
             End With
         End With
 
@@ -184,8 +184,8 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
         ' positions ±176, ±256 and ±336 continue in steps of 80 from these.
         Assert.AreEqual(176, DirectCast(cal.Arrangement.MaxDistanceZoneC, MeasurementBase(Of Linear, MeasurementUnit(Of Linear))).Value(Linear.mm), 0.0001)
         Assert.AreEqual(256, DirectCast(cal.Arrangement.MaxDistanceZoneD, MeasurementBase(Of Linear, MeasurementUnit(Of Linear))).Value(Linear.mm), 0.0001)
-        Assert.AreEqual(EnumDictionary.PerimeterType.EdgeLeft, cal.InnerPerimeterType)
-        Assert.AreEqual(EnumDictionary.PerimeterType.EdgeLeft, cal.OuterPerimeterType)
+        Assert.AreEqual(EnumDictionary.PerimeterType.RundstuetzeInnenlage, cal.InnerPerimeterType)
+        Assert.AreEqual(EnumDictionary.PerimeterType.RundstuetzeInnenlage, cal.OuterPerimeterType)
 
         ' The seven girders are mirrored about x = 0, with lengths 400, 600, 600 on each side, and
         ' all point in −y. Only girder 3, at x = 0 and y = −120 (half the 240 column width), is in

@@ -31,14 +31,14 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
         Dim PJ = New HDBPosition
         With PJ
             ' Beispiel einspringende Ecke Seite 40 ff
-            .SetFlagAutoInfluenceOn()
+            .Geometry.Column.IsAutoInfluence = True
             .Common.DesignCode = "ETAD"
             .Common.UnitCase = 8
-            .Common.Product = EProduct.Calculation
+            .Common.Product = EProduct.Pririra
 
-            .Pririra.DirectionOfFDB = ELatticeGirderDirection.FDBx
+            .Pririra.DirectionOfFDB = ELatticeGirderDirection.Horizontal
 
-            .Pririra.DirectionOfLoad = EDirectionOfLoad.LoadOnTop
+            .Pririra.DirectionOfLoad = EDirectionOfLoad.Compression
             .Pririra.JointParallelToFDB = False
             .Pririra.JointPerpendicularToFDB = True
             .Pririra.MaxLatticeGirderLength.Value(Linear.cm) = 80
@@ -51,13 +51,13 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
             .Pririra.MinLatticeGirderLength.Value(Linear.cm) = 40
             .Pririra.MaxLatticeGirderLength.Value(Linear.cm) = 80
             .Pririra.ArrangeFdbIIConstructively = False
-            .Pririra.ArrangementStrategy = EArrangementStrategy.Automatic
+            .Pririra.ArrangementStrategy = EArrangementStrategy.Crosswise
             .Pririra.ElementStaggering = False
             .Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.Center
             .Pririra.JointVerticalAlignment = EJointVerticalAlignment.Center
             .Pririra.JointWidth.Value(Linear.cm) = 4
             .Pririra.SurfaceRoughness = ESurfaceRoughness.Smooth
-            .Pririra.UpperLoopOfDiagonalsInputOption = UpperLoopOfDiagonalsInputOption.OneDiagonal
+            .Pririra.UpperLoopOfDiagonalsInputOption = UpperLoopOfDiagonalsInputOption.Manual
             .Pririra.YieldStrengthFyk.Value(MN_m2) = 500
             .Pririra.YieldStrengthFykFDBII.Value(MN_m2) = 500
 
@@ -81,13 +81,13 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
             .Geometry.Column.PenetrationDepth.Value(Linear.cm) = 0
             .Geometry.Slab.LX(Linear.cm) = 600
             .Geometry.Slab.LY(Linear.cm) = 600
-            .Geometry.Slab.SlabType = EnumDictionary.SlabTyp.TwoWay
+            .Geometry.Slab.SlabType = EnumDictionary.SlabTyp.Composite
             .Loads.StaticLoad.VEd.Value(Pointload.kN) = 150
             ' A 20 % increase gives the BetaFactor of 1.2 asserted below, while VEd itself reads
             ' back as 150 kN.
             .Loads.StaticLoad.LoadIncreasePercent() = 20
 
-            .Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.UserDefined
+            .Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.Ratio
             ' CType throws InvalidCastException unless RhoProvider is a rhoSimple at this point.
             ' Rho is read as a percentage: 1 gives the 1 % that produces vRdc1 below.
             CType(.Geometry.Slab.RhoProvider, rhoSimple).Rho = 1
@@ -101,7 +101,7 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
             .Arrangement.Combinations.IsSpecialArrangement = False
             .Arrangement.Combinations.ElementsArrangement = "auto"
 
-            .Arrangement.Art = HDBArt.Door
+            .Arrangement.Art = HDBArt.Undefiniert
 
             ' Hinzufügen vom Daten, die in Excel-Tabelle nicht vorhanden sind.
             Dim bondProof = .Pririra.BondProof
@@ -112,7 +112,7 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
                 .Diagonal.Value(mm) = 6
                 .TopChord.Value(mm) = 10
                 .Height.Value(mm) = 110
-                .Type = ELatticeGirderType.PririraPlus
+                .Type = ELatticeGirderType.FDB
             End With
             bondProof.AssemblingGirderDistance.Value(mm) = 500
 
@@ -121,7 +121,7 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
                 .Diagonal.Value(mm) = 7
                 .TopChord.Value(mm) = 5
                 .Height.Value(mm) = 120
-                .Type = ELatticeGirderType.PririraOriginal
+                .Type = ELatticeGirderType.FDB
             End With
 
             ' With this option the test expects both InnerPerimeterType and OuterPerimeterType to
@@ -234,8 +234,8 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
         ' mm for zone D.
         Assert.AreEqual(176, staticCalculation.Arrangement.MaxDistanceZoneC.Value(mm), 0.0001)
         Assert.AreEqual(256, staticCalculation.Arrangement.MaxDistanceZoneD.Value(mm), 0.0001)
-        Assert.AreEqual(PerimeterType.UserDefined, staticCalculation.InnerPerimeterType)
-        Assert.AreEqual(PerimeterType.UserDefined, staticCalculation.OuterPerimeterType)
+        Assert.AreEqual(PerimeterType.RundstuetzeRandlage, staticCalculation.InnerPerimeterType)
+        Assert.AreEqual(PerimeterType.RundstuetzeRandlage, staticCalculation.OuterPerimeterType)
         ' Girders are checked in list order. X positions 0, 176, 256, 376, 496, 616 and 696 give
         ' spacings of 176, 80, 120, 120, 120 and 80 mm, none above the zone limits. Only girder 0
         ' is in front of the column and includes diagonals.

@@ -26,8 +26,8 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
         hdb.Common.UnitCase = 4
         hdb.Common.Product = EProduct.Pririra
 
-        hdb.Pririra.DirectionOfFDB = ELatticeGirderDirection.HorizontalFDB
-        hdb.Pririra.DirectionOfLoad = EDirectionOfLoad.TopDown
+        hdb.Pririra.DirectionOfFDB = ELatticeGirderDirection.Horizontal
+        hdb.Pririra.DirectionOfLoad = EDirectionOfLoad.Compression
         hdb.Pririra.JointParallelToFDB = False
         hdb.Pririra.JointPerpendicularToFDB = False
         hdb.Pririra.UpperLoopOfDiagonals.Value(Linear.cm) = 4.0
@@ -37,13 +37,13 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
         hdb.Pririra.MinLatticeGirderLength.Value(Linear.cm) = 40.0
         hdb.Pririra.MaxLatticeGirderLength.Value(Linear.cm) = 80.0
         hdb.Pririra.ArrangeFdbIIConstructively = False
-        hdb.Pririra.ArrangementStrategy = EArrangementStrategy.minAs
+        hdb.Pririra.ArrangementStrategy = EArrangementStrategy.Standard
         hdb.Pririra.ElementStaggering = False
-        hdb.Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.None
-        hdb.Pririra.JointVerticalAlignment = EJointVerticalAlignment.MiddleOfSlab
+        hdb.Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.Center
+        hdb.Pririra.JointVerticalAlignment = EJointVerticalAlignment.Center
         hdb.Pririra.JointWidth.Value(Linear.cm) = 4.0
         hdb.Pririra.SurfaceRoughness = ESurfaceRoughness.rough
-        hdb.Pririra.UpperLoopOfDiagonalsInputOption = Pririra.Contracts.UpperLoopOfDiagonalsInputOption.hu
+        hdb.Pririra.UpperLoopOfDiagonalsInputOption = Pririra.Contracts.UpperLoopOfDiagonalsInputOption.Manual
         hdb.Pririra.YieldStrengthFyk.Value(Distributedload.MN_m2) = 500.0
         hdb.Pririra.YieldStrengthFykFDBII.Value(Distributedload.MN_m2) = 500.0
         hdb.Pririra.DiameterTransverseReinforcement.Value(Linear.mm) = 8.0
@@ -67,12 +67,12 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
         hdb.Geometry.Column.PenetrationDepth.Value(Linear.cm) = 0.0
         hdb.Geometry.Slab.LX(Linear.cm) = 600.0
         hdb.Geometry.Slab.LY(Linear.cm) = 600.0
-        hdb.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.TwoWaySlab
+        hdb.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.Composite
         hdb.Loads.StaticLoad.VEd.Value(Pointload.kN) = 150.0
         ' The 50 % increase is asserted as BetaFactor 1.5. Beta × VEd = 225 kN stays just under
         ' VRdmax ≈ 231.7 kN, so a larger increase or load would change the outcome of this case.
         hdb.Loads.StaticLoad.LoadIncreasePercent = 50.0
-        hdb.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.SimpleRho
+        hdb.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.Ratio
         ' The CType throws InvalidCastException unless RhoProvider is a rhoSimple. It therefore
         ' follows the SimpleRho selection. The value is in percent: 1.0 enters the shear formula
         ' as 100·0.01·25 = 25.
@@ -86,7 +86,7 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
         hdb.Arrangement.AnchorChoice = "auto"
         hdb.Arrangement.Combinations.IsSpecialArrangement = False
         hdb.Arrangement.Combinations.ElementsArrangement = "auto"
-        hdb.Arrangement.Art = EnumDictionary.HDBArt.TypeC
+        hdb.Arrangement.Art = EnumDictionary.HDBArt.Undefiniert
 
         With hdb.Pririra.BondProof
             .DeductibleLoad.Value(Distributedload.kN_m2) = 6.75
@@ -95,7 +95,7 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
                 .Diagonal.Value(Linear.mm) = 6.0
                 .TopChord.Value(Linear.mm) = 10.0
                 .Height.Value(Linear.mm) = 80.0
-                .Type = ELatticeGirderType.K
+                .Type = ELatticeGirderType.FDB
             End With
             .AssemblingGirderDistance.Value(Linear.mm) = 500.0
             With .AdditionalLatticeGirderProperties
@@ -103,7 +103,7 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
                 .Diagonal.Value(Linear.mm) = 7.0
                 .TopChord.Value(Linear.mm) = 5.0
                 .Height.Value(Linear.mm) = 90.0
-                .Type = ELatticeGirderType.Standard
+                .Type = ELatticeGirderType.FDB
             End With
         End With
 
@@ -210,8 +210,8 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
         ' 240 mm equals 1.5 × d. The girders outside the column front are 80 to 120 mm apart in X,
         ' well inside it.
         Assert.AreEqual(240, etad.Arrangement.MaxDistanceZoneD.Value(Linear.mm), 0.0001)
-        Assert.AreEqual(EnumDictionary.PerimeterType.EndOfFirstBlock, etad.InnerPerimeterType)
-        Assert.AreEqual(EnumDictionary.PerimeterType.EndOfFirstBlock, etad.OuterPerimeterType)
+        Assert.AreEqual(EnumDictionary.PerimeterType.RectangularDk, etad.InnerPerimeterType)
+        Assert.AreEqual(EnumDictionary.PerimeterType.RectangularDk, etad.OuterPerimeterType)
 
         ' The two girders in front of the column are 98.67 mm apart in X (−40 to 58.67), within
         ' MaxDistanceZoneC of 117.33 mm. They alone carry diagonals.

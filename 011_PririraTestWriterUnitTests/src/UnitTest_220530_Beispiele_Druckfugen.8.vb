@@ -26,12 +26,12 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
         commonData.DesignCode = "ETAD"
 
         commonData.UnitCase = 4
-        commonData.Product = EProduct.FDB
+        commonData.Product = EProduct.Pririra
 
         With _Model.Pririra
 
-            .DirectionOfFDB = ELatticeGirderDirection.DiagonalWillRunNorthOrEast_UpperRight
-            .DirectionOfLoad = EDirectionOfLoad.LoadApproachFromTopSide
+            .DirectionOfFDB = ELatticeGirderDirection.Horizontal
+            .DirectionOfLoad = EDirectionOfLoad.Compression
             .JointParallelToFDB = True
             .JointPerpendicularToFDB = False
 
@@ -46,18 +46,18 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
 
             .ArrangeFdbIIConstructively = False
 
-            .ArrangementStrategy = EArrangementStrategy.Auto
+            .ArrangementStrategy = EArrangementStrategy.Standard
 
             .ElementStaggering = False
 
-            .JointHorizontalAlignment = EJointHorizontalAlignment.None
-            .JointVerticalAlignment = EJointVerticalAlignment.Auto
+            .JointHorizontalAlignment = EJointHorizontalAlignment.Center
+            .JointVerticalAlignment = EJointVerticalAlignment.Center
 
             .JointWidth.Value(Linear.cm) = 4
 
-            .SurfaceRoughness = Contracts.ESurfaceRoughness.UneteneDruckflaeche
+            .SurfaceRoughness = Contracts.ESurfaceRoughness.smooth
 
-            .UpperLoopOfDiagonalsInputOption = Contracts.UpperLoopOfDiagonalsInputOption.Minimal
+            .UpperLoopOfDiagonalsInputOption = Contracts.UpperLoopOfDiagonalsInputOption.Default
 
             .YieldStrengthFyk.Value(Distributedload.MN_m2) = 500
             .YieldStrengthFykFDBII.Value(Distributedload.MN_m2) = 500
@@ -92,7 +92,7 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
             .Slab.LX(Linear.cm) = 600
             .Slab.LY(Linear.cm) = 600
 
-            .Slab.SlabType = EnumDictionary.SlabTyp.IsFourSidedBearingSlab
+            .Slab.SlabType = EnumDictionary.SlabTyp.Slab
 
         End With
 
@@ -100,7 +100,7 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
 
             .Loads.StaticLoad.VEd.Value(Pointload.kN) = 150
             .Loads.StaticLoad.LoadIncreasePercent = 50
-            .Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.RhoRoh
+            .Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.Ratio
 
             ' The cast throws InvalidCastException unless RhoProvider is a rhoSimple at this
             ' point.
@@ -115,7 +115,7 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
             .Arrangement.Combinations.IsSpecialArrangement = False
             .Arrangement.Combinations.ElementsArrangement = "auto"
 
-            .Arrangement.Art = EnumDictionary.HDBArt.NordWest
+            .Arrangement.Art = EnumDictionary.HDBArt.Undefiniert
 
             .Loads.StaticLoad.CalcOptions.GetCalcOption(Of IPerimeterOption).InnerOptions = 2
 
@@ -238,8 +238,8 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
         Assert.AreEqual(117.333333333333, CalcEU.Arrangement.MaxDistanceZoneC.Value(Linear.mm), 0.0001)
         Assert.AreEqual(240, CalcEU.Arrangement.MaxDistanceZoneD.Value(Linear.mm), 0.0001)
 
-        Assert.AreEqual(EnumDictionary.PerimeterType.Polygon, CalcEU.InnerPerimeterType)
-        Assert.AreEqual(EnumDictionary.PerimeterType.Polygon, CalcEU.OuterPerimeterType)
+        Assert.AreEqual(EnumDictionary.PerimeterType.RectangularDk, CalcEU.InnerPerimeterType)
+        Assert.AreEqual(EnumDictionary.PerimeterType.RectangularDk, CalcEU.OuterPerimeterType)
 
         ' Every girder points in −Y. Only the first two lie in front of the column, carry
         ' diagonals and are 800 mm long.

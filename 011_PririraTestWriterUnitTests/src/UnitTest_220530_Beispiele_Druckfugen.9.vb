@@ -31,11 +31,11 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
         With mdl
             .Common.DesignCode = "ETAD"
             .Common.UnitCase = 8
-            .Common.Product = EProduct.PririraDeck
+            .Common.Product = EProduct.Pririra
         End With
         With mdl.Pririra
-            .DirectionOfFDB = ELatticeGirderDirection.PerpendicularOneDirectionSpanning
-            .DirectionOfLoad = EDirectionOfLoad.TopDown
+            .DirectionOfFDB = ELatticeGirderDirection.Horizontal
+            .DirectionOfLoad = EDirectionOfLoad.Compression
             .JointParallelToFDB = False
             .JointPerpendicularToFDB = False
             .UpperLoopOfDiagonals.Value(Cm) = 4.0#
@@ -49,13 +49,13 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
             .MaxLatticeGirderLength.Value(Cm) = 80
 
             .ArrangeFdbIIConstructively = False
-            .ArrangementStrategy = EArrangementStrategy.LeastDiagonalInsideOptAB
+            .ArrangementStrategy = EArrangementStrategy.Crosswise
             .ElementStaggering = False
             .JointHorizontalAlignment = EJointHorizontalAlignment.Left
-            .JointVerticalAlignment = EJointVerticalAlignment.OutsideUpper
+            .JointVerticalAlignment = EJointVerticalAlignment.Top
             .JointWidth.Value(Cm) = 4.0#
             .SurfaceRoughness = ESurfaceRoughness.rough
-            .UpperLoopOfDiagonalsInputOption = UpperLoopOfDiagonalsInputOption.upperEqualLowerLoop
+            .UpperLoopOfDiagonalsInputOption = UpperLoopOfDiagonalsInputOption.Manual
             .YieldStrengthFyk.Value(MN_m2) = 500.0#
             .YieldStrengthFykFDBII.Value(MN_m2) = 500.0#
             .DiameterTransverseReinforcement.Value(mm) = 8.0#
@@ -86,7 +86,7 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
             With .Slab
                 .LX(Cm) = 600.0#
                 .LY(Cm) = 600.0#
-                .SlabType = EnumDictionary.SlabTyp.TwoWay
+                .SlabType = EnumDictionary.SlabTyp.Composite
             End With
         End With
         With mdl.Loads.StaticLoad
@@ -95,7 +95,7 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
             .LoadIncreasePercent = 20
         End With
         With mdl.Geometry.Slab
-            .ReinforcementInputOptionIndex = EInputOptionsReinforcement.InputOptionReglementation
+            .ReinforcementInputOptionIndex = EInputOptionsReinforcement.Ratio
             ' DirectCast throws InvalidCastException unless RhoProvider is a rhoSimple. Rho 1
             ' comes back as roh 1.0 and enters vRdc1 as 0.01.
             DirectCast(.RhoProvider, rhoSimple).Rho = 1
@@ -109,7 +109,7 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
             .AnchorChoice = "auto"
             .Combinations.IsSpecialArrangement = False
             .Combinations.ElementsArrangement = "auto"
-            .Art = EnumDictionary.HDBArt.Flech
+            .Art = EnumDictionary.HDBArt.Undefiniert
         End With
 
         Dim props As ILatticeGirderProperties
@@ -122,7 +122,7 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
             props.Diagonal.Value(mm) = 6
             props.TopChord.Value(mm) = 10
             props.Height.Value(mm) = 110
-            props.Type = ELatticeGirderType.NervitproStandardFourBars
+            props.Type = ELatticeGirderType.E
 
             .AssemblingGirderDistance.Value(mm) = 500
 
@@ -133,7 +133,7 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
             props.Diagonal.Value(mm) = 7
             props.TopChord.Value(mm) = 5
             props.Height.Value(mm) = 120
-            props.Type = ELatticeGirderType.NervitproStandardFiveBars
+            props.Type = ELatticeGirderType.EQ
 
         End With
 
@@ -261,8 +261,8 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
         ' MaxDistanceZoneC.
         Assert.AreEqual(117.333333333333, calc.Arrangement.MaxDistanceZoneC.Value(mm), 0.0001)
         Assert.AreEqual(240, calc.Arrangement.MaxDistanceZoneD.Value(mm), 0.0001)
-        Assert.AreEqual(EnumDictionary.PerimeterType.AnchorReinforcementFromEdge, calc.InnerPerimeterType)
-        Assert.AreEqual(EnumDictionary.PerimeterType.AnchorReinforcementFromEdge, calc.OuterPerimeterType)
+        Assert.AreEqual(EnumDictionary.PerimeterType.RundstuetzeRandlage, calc.InnerPerimeterType)
+        Assert.AreEqual(EnumDictionary.PerimeterType.RundstuetzeRandlage, calc.OuterPerimeterType)
 
         ' Y -120 is half the 240 mm column width from the origin. With direction (0, -1) and
         ' length 600, girder 0 ends at -720, exactly where girder 1 starts. Pairs 2/3, 5/6,

@@ -32,12 +32,12 @@ Partial Public Class UnitTest_Beispiele_für_geteilten_Rundschnitt_mit_Fuge_senk
 
     hdbP.Common.DesignCode = "ETAD"
     hdbP.Common.UnitCase = 2
-    hdbP.Common.Product = EProduct.HDB_Pririra
+    hdbP.Common.Product = EProduct.Pririra
 
     'Pririraträgerrichtung  ETA-15/0188: Verbund¬platte, Regelung 2.7
-    hdbP.Pririra.DirectionOfFDB = ELatticeGirderDirection.Auto
+    hdbP.Pririra.DirectionOfFDB = ELatticeGirderDirection.Horizontal
     'Last aufzubringen ab
-    hdbP.Pririra.DirectionOfLoad = EDirectionOfLoad.Above
+    hdbP.Pririra.DirectionOfLoad = EDirectionOfLoad.Compression
     'Fugen parallel zum Pririraträger
     hdbP.Pririra.JointParallelToFDB = False
     'Fugen senkrecht zum Pririraträger (nur ETAD)
@@ -55,17 +55,17 @@ Partial Public Class UnitTest_Beispiele_für_geteilten_Rundschnitt_mit_Fuge_senk
     hdbP.Pririra.MaxLatticeGirderLength.Value(cm) = 80
     hdbP.Pririra.ArrangeFdbIIConstructively = False
     'Anordnungsstrategie (nur ETAD)
-    hdbP.Pririra.ArrangementStrategy = EArrangementStrategy.FillGapsWithFDB_TLByOneEnd
+    hdbP.Pririra.ArrangementStrategy = EArrangementStrategy.Standard
     hdbP.Pririra.ElementStaggering = False
     'Zusätzliche Direkteinlage (nur ETAD)
-    hdbP.Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.RightJoint
+    hdbP.Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.Right
     'Zusätzliche Direkteinlage (nur ETAD)
-    hdbP.Pririra.JointVerticalAlignment = EJointVerticalAlignment.OnTop
+    hdbP.Pririra.JointVerticalAlignment = EJointVerticalAlignment.Top
     ' This 4 cm reappears in the layout as a 40 mm gap between X = 560 and X = 600 in every girder
     ' row outside the column width.
     hdbP.Pririra.JointWidth.Value(cm) = 4.0
-    hdbP.Pririra.SurfaceRoughness = ESurfaceRoughness.Rau
-    hdbP.Pririra.UpperLoopOfDiagonalsInputOption = UpperLoopOfDiagonalsInputOption.SetValue
+    hdbP.Pririra.SurfaceRoughness = ESurfaceRoughness.rough
+    hdbP.Pririra.UpperLoopOfDiagonalsInputOption = UpperLoopOfDiagonalsInputOption.Manual
     hdbP.Pririra.YieldStrengthFyk.Value(MN_m2) = 500.0
     'Streckgrenze des Elementstahls (nur ETAD)
     hdbP.Pririra.YieldStrengthFykFDBII.Value(MN_m2) = 500.0
@@ -103,7 +103,7 @@ Partial Public Class UnitTest_Beispiele_für_geteilten_Rundschnitt_mit_Fuge_senk
     '   Lichte Stützweite senkrecht zur Richtung FDB
     hdbP.Geometry.Slab.LY(cm) = 600.0
     '   Auflagerung
-    hdbP.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.vierseitig_gelenkig_gelagert
+    hdbP.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.Composite
 
     '   Querkraft
     hdbP.Loads.StaticLoad.VEd.Value(kN) = 650.0
@@ -111,7 +111,7 @@ Partial Public Class UnitTest_Beispiele_für_geteilten_Rundschnitt_mit_Fuge_senk
     hdbP.Loads.StaticLoad.LoadIncreasePercent = 40.0
 
     '   Verstärkungsbewehrung Querkraft - Berechnung
-    hdbP.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.Calculate
+    hdbP.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.Ratio
     ' This is a direct cast, so it throws InvalidCastException if RhoProvider is not a rhoSimple
     ' at this point.
     CType(hdbP.Geometry.Slab.RhoProvider, rhoSimple).Rho = 1.26
@@ -129,7 +129,7 @@ Partial Public Class UnitTest_Beispiele_für_geteilten_Rundschnitt_mit_Fuge_senk
     hdbP.Arrangement.Combinations.ElementsArrangement = "auto"
 
     '-------- fdbFillingArrangement 
-    hdbP.Arrangement.Art = HDBArt.feldwechsel
+    hdbP.Arrangement.Art = HDBArt.Undefiniert
 
     Dim BondProof As IBondProofPririra = hdbP.Pririra.BondProof
     BondProof.DeductibleLoad.Value(kN_m2) = 10.125
@@ -140,7 +140,7 @@ Partial Public Class UnitTest_Beispiele_für_geteilten_Rundschnitt_mit_Fuge_senk
     aFDB.Diagonal.Value(mm) = 6
     aFDB.TopChord.Value(mm) = 10
     aFDB.Height.Value(mm) = 110
-    aFDB.Type = ELatticeGirderType.HDB_TW1
+    aFDB.Type = ELatticeGirderType.E
 
     BondProof.AssemblingGirderDistance.Value(mm) = 500
 
@@ -150,7 +150,7 @@ Partial Public Class UnitTest_Beispiele_für_geteilten_Rundschnitt_mit_Fuge_senk
     addFDB.Diagonal.Value(mm) = 7
     addFDB.TopChord.Value(mm) = 5
     addFDB.Height.Value(mm) = 120
-    addFDB.Type = ELatticeGirderType.HDB_OT
+    addFDB.Type = ELatticeGirderType.EQ
 
     ' This is set before the model is handed to the controller and the calculation is started.
     hdbP.Loads.StaticLoad.CalcOptions.GetCalcOption(Of IPerimeterOption)().InnerOptions = 2
@@ -286,9 +286,9 @@ Partial Public Class UnitTest_Beispiele_für_geteilten_Rundschnitt_mit_Fuge_senk
     '   Maximaler Abstand innerhalb von Randzone d
     Assert.AreEqual(319.5, Calc.Arrangement.MaxDistanceZoneD.Value(Linear.mm), 0.0001)
     '   Typ des ersten möglichen Perimeters
-    Assert.AreEqual(PerimeterType.u1_ETA, Calc.InnerPerimeterType)
+    Assert.AreEqual(PerimeterType.RectangularFk, Calc.InnerPerimeterType)
     '   Typ des zweiten möglichen Perimeters
-    Assert.AreEqual(PerimeterType.u1_ETA, Calc.OuterPerimeterType)
+    Assert.AreEqual(PerimeterType.RectangularFk, Calc.OuterPerimeterType)
 
     'Testen der Arrangement
 

@@ -36,7 +36,7 @@ Partial Public Class UnitTest_Beispiele_für_geteilten_Rundschnitt_mit_Fuge_senk
             '----------------------------------------
 
             .Pririra.DirectionOfFDB = 1 ' ELatticeGirderDirection.I
-            .Pririra.DirectionOfLoad = EDirectionOfLoad.Down
+            .Pririra.DirectionOfLoad = EDirectionOfLoad.Compression
             .Pririra.JointParallelToFDB = False
             ' The girders run along y (direction ±1), so a joint perpendicular to them splits
             ' each girder chain in y. The gap shows up as the pair of base points 600 and 560
@@ -60,17 +60,17 @@ Partial Public Class UnitTest_Beispiele_für_geteilten_Rundschnitt_mit_Fuge_senk
             .Pririra.MaxLatticeGirderLength.Value(Linear.cm) = 80
 
             .Pririra.ArrangeFdbIIConstructively = False
-            .Pririra.ArrangementStrategy = EArrangementStrategy.Constant
+            .Pririra.ArrangementStrategy = EArrangementStrategy.Standard
             .Pririra.ElementStaggering = False
 
-            .Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.Concentrated
-            .Pririra.JointVerticalAlignment = EJointVerticalAlignment.Rundschnitt
+            .Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.Center
+            .Pririra.JointVerticalAlignment = EJointVerticalAlignment.Center
             ' 40 mm equals the gap between girders based at y = 600 (pointing +y) and y = 560
             ' (pointing −y).
             .Pririra.JointWidth.Value(Linear.cm) = 4
 
-            .Pririra.SurfaceRoughness = ESurfaceRoughness.rau
-            .Pririra.UpperLoopOfDiagonalsInputOption = UpperLoopOfDiagonalsInputOption.Manually
+            .Pririra.SurfaceRoughness = ESurfaceRoughness.rough
+            .Pririra.UpperLoopOfDiagonalsInputOption = UpperLoopOfDiagonalsInputOption.Manual
             .Pririra.YieldStrengthFyk.Value(Distributedload.MN_m2) = 500
             .Pririra.YieldStrengthFykFDBII.Value(Distributedload.MN_m2) = 500
 
@@ -102,13 +102,13 @@ Partial Public Class UnitTest_Beispiele_für_geteilten_Rundschnitt_mit_Fuge_senk
             .Geometry.Slab.LX(Linear.cm) = 600
             .Geometry.Slab.LY(Linear.cm) = 600
 
-            .Geometry.Slab.SlabType = EnumDictionary.SlabTyp.innen
+            .Geometry.Slab.SlabType = EnumDictionary.SlabTyp.Composite
 
             .Loads.StaticLoad.VEd.Value(Pointload.kN) = 650
             ' A 50 % increase gives the asserted BetaFactor of 1 + 50 / 100 = 1.5.
             .Loads.StaticLoad.LoadIncreasePercent = 50
 
-            .Geometry.Slab.ReinforcementInputOptionIndex = ProFi.Project.EInputOptionsReinforcement.Simple
+            .Geometry.Slab.ReinforcementInputOptionIndex = ProFi.Project.EInputOptionsReinforcement.Ratio
             ' CType throws InvalidCastException unless RhoProvider is a rhoSimple. The Simple
             ' input option is selected just above, before this cast. Rho is in percent: 1.26
             ' is read back unchanged and enters the shear resistance as ρ = 0.0126.
@@ -127,7 +127,7 @@ Partial Public Class UnitTest_Beispiele_für_geteilten_Rundschnitt_mit_Fuge_senk
             .Arrangement.Combinations.IsSpecialArrangement = False
             .Arrangement.Combinations.ElementsArrangement = "auto"
 
-            .Arrangement.Art = EnumDictionary.HDBArt.ZwischenStuetze
+            .Arrangement.Art = EnumDictionary.HDBArt.Undefiniert
 
 
             'Schließkraft

@@ -20,12 +20,12 @@ Partial Public Class UnitTest_Beispiele_für_geteilten_Rundschnitt_mit_Fuge_senk
             '--- Verwendete Bemessungsnorm
             .Common.DesignCode = "ETAD"
             .Common.UnitCase = 3
-            .Common.Product = EProduct.HDB_Pririra
+            .Common.Product = EProduct.Pririra
 
             '--------------------------------------------------------------------------------
             '--- Pririra
             .Pririra.DirectionOfFDB = ELatticeGirderDirection.Vertical
-            .Pririra.DirectionOfLoad = EDirectionOfLoad.normalized
+            .Pririra.DirectionOfLoad = EDirectionOfLoad.Compression
             .Pririra.JointParallelToFDB = False
             .Pririra.JointPerpendicularToFDB = True
 
@@ -39,15 +39,15 @@ Partial Public Class UnitTest_Beispiele_für_geteilten_Rundschnitt_mit_Fuge_senk
             .Pririra.MinLatticeGirderLength.Value(Linear.cm) = 40
             .Pririra.MaxLatticeGirderLength.Value(Linear.cm) = 80
             .Pririra.ArrangeFdbIIConstructively = False
-            .Pririra.ArrangementStrategy = EArrangementStrategy.PrioritizeCC
+            .Pririra.ArrangementStrategy = EArrangementStrategy.Standard
             .Pririra.ElementStaggering = False
-            .Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.Middle
-            .Pririra.JointVerticalAlignment = EJointVerticalAlignment.FictiousShear
+            .Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.Center
+            .Pririra.JointVerticalAlignment = EJointVerticalAlignment.Top
             ' This width reappears as the 40 mm gap between Y = -600 and Y = -560 in the
             ' girder layout.
             .Pririra.JointWidth.Value(Linear.cm) = 4
-            .Pririra.SurfaceRoughness = ESurfaceRoughness.Extra_rough
-            .Pririra.UpperLoopOfDiagonalsInputOption = UpperLoopOfDiagonalsInputOption.ByInputValue
+            .Pririra.SurfaceRoughness = ESurfaceRoughness.rough
+            .Pririra.UpperLoopOfDiagonalsInputOption = UpperLoopOfDiagonalsInputOption.Manual
             .Pririra.YieldStrengthFyk.Value(Distributedload.MN_m2) = 500
             .Pririra.YieldStrengthFykFDBII.Value(Distributedload.MN_m2) = 500
             .Pririra.DiameterTransverseReinforcement.Value(Linear.mm) = 8
@@ -75,7 +75,7 @@ Partial Public Class UnitTest_Beispiele_für_geteilten_Rundschnitt_mit_Fuge_senk
 
             .Geometry.Slab.LX(Linear.cm) = 600
             .Geometry.Slab.LY(Linear.cm) = 600
-            .Geometry.Slab.SlabType = EnumDictionary.SlabTyp.inner
+            .Geometry.Slab.SlabType = EnumDictionary.SlabTyp.Composite
             '--------------------------------------------------------------------------------
             '--- Loads
             '--- Static
@@ -84,7 +84,7 @@ Partial Public Class UnitTest_Beispiele_für_geteilten_Rundschnitt_mit_Fuge_senk
             .Loads.StaticLoad.LoadIncreasePercent = 40
             '--------------------------------------------------------------------------------
             '--- Reinforcement
-            .Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.Simple
+            .Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.Ratio
             ' DirectCast throws InvalidCastException unless RhoProvider is a rhoSimple. The
             ' Simple input option is chosen on the line before. The value is given as 1.26 and
             ' is asserted back as 1.26.
@@ -100,7 +100,7 @@ Partial Public Class UnitTest_Beispiele_für_geteilten_Rundschnitt_mit_Fuge_senk
             .Arrangement.AnchorChoice = "auto"
             .Arrangement.Combinations.IsSpecialArrangement = False
             .Arrangement.Combinations.ElementsArrangement = "auto"
-            .Arrangement.Art = EnumDictionary.HDBArt.Standard
+            .Arrangement.Art = EnumDictionary.HDBArt.Undefiniert
 
             Dim bp As IBondProofPririra = .Pririra.BondProof
             bp.DeductibleLoad.Value(Distributedload.kN_m2) = 10.125
@@ -109,7 +109,7 @@ Partial Public Class UnitTest_Beispiele_für_geteilten_Rundschnitt_mit_Fuge_senk
                 .Diagonal.Value(Linear.mm) = 6
                 .TopChord.Value(Linear.mm) = 10
                 .Height.Value(Linear.mm) = 110
-                .Type = ELatticeGirderType.FDBII
+                .Type = ELatticeGirderType.E
             End With
             bp.AssemblingGirderDistance.Value(Linear.mm) = 500
             With bp.AdditionalLatticeGirderProperties
@@ -254,8 +254,8 @@ Partial Public Class UnitTest_Beispiele_für_geteilten_Rundschnitt_mit_Fuge_senk
         Assert.AreEqual(319.5, w.Arrangement.MaxDistanceZoneD.Value(Linear.mm), 0.0001)
 
         ' Both the inner and the outer perimeter are expected as parallel.
-        Assert.AreEqual(EnumDictionary.PerimeterType.parallel, w.InnerPerimeterType)
-        Assert.AreEqual(EnumDictionary.PerimeterType.parallel, w.OuterPerimeterType)
+        Assert.AreEqual(EnumDictionary.PerimeterType.RectangularFk, w.InnerPerimeterType)
+        Assert.AreEqual(EnumDictionary.PerimeterType.RectangularFk, w.OuterPerimeterType)
 
         ' Girders are checked by index, so the expected order is part of the test. Lines are
         ' taken by descending X. On each line the upward girders (Direction.Y = 1) come first,

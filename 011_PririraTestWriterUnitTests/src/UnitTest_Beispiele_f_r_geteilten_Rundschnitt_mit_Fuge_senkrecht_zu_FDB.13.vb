@@ -22,9 +22,9 @@ Partial Public Class UnitTest_Beispiele_für_geteilten_Rundschnitt_mit_Fuge_senk
 		Dim model As HDBPosition = New HDBPosition
 		model.Common.DesignCode = "ETAD"
 		model.Common.UnitCase = 9
-		model.Common.Product = EProduct.PririraLatticeGirder
-		model.Pririra.DirectionOfFDB = ELatticeGirderDirection.Unknown
-		model.Pririra.DirectionOfLoad = EDirectionOfLoad.NotGiven
+		model.Common.Product = EProduct.Pririra
+		model.Pririra.DirectionOfFDB = ELatticeGirderDirection.Horizontal
+		model.Pririra.DirectionOfLoad = EDirectionOfLoad.Compression
 		model.Pririra.JointParallelToFDB = False
 		model.Pririra.JointPerpendicularToFDB = True
 		model.Pririra.UpperLoopOfDiagonals.Value(Linear.cm) = 5
@@ -36,13 +36,13 @@ Partial Public Class UnitTest_Beispiele_für_geteilten_Rundschnitt_mit_Fuge_senk
 		model.Pririra.MinLatticeGirderLength.Value(Linear.cm) = 40
 		model.Pririra.MaxLatticeGirderLength.Value(Linear.cm) = 80
 		model.Pririra.ArrangeFdbIIConstructively = False
-		model.Pririra.ArrangementStrategy = EArrangementStrategy.LeastNumberOfGirders
+		model.Pririra.ArrangementStrategy = EArrangementStrategy.Standard
 		model.Pririra.ElementStaggering = False
-		model.Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.Divided
-		model.Pririra.JointVerticalAlignment = EJointVerticalAlignment.SlabCenter
+		model.Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.Left
+		model.Pririra.JointVerticalAlignment = EJointVerticalAlignment.Center
 		model.Pririra.JointWidth.Value(Linear.cm) = 4
-		model.Pririra.SurfaceRoughness = ESurfaceRoughness.Smooth
-		model.Pririra.UpperLoopOfDiagonalsInputOption = UpperLoopOfDiagonalsInputOption.byDesigner
+		model.Pririra.SurfaceRoughness = ESurfaceRoughness.rough
+		model.Pririra.UpperLoopOfDiagonalsInputOption = UpperLoopOfDiagonalsInputOption.Manual
 		model.Pririra.YieldStrengthFyk.Value(Distributedload.MN_m2) = 500
 		model.Pririra.YieldStrengthFykFDBII.Value(Distributedload.MN_m2) = 500
 		model.Pririra.DiameterTransverseReinforcement.Value(Linear.mm) = 8
@@ -69,11 +69,11 @@ Partial Public Class UnitTest_Beispiele_für_geteilten_Rundschnitt_mit_Fuge_senk
 		model.Geometry.Column.PenetrationDepth.Value(Linear.cm) = 0
 		model.Geometry.Slab.LX(Linear.cm) = 600
 		model.Geometry.Slab.LY(Linear.cm) = 600
-		model.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.SlabEndsupportedOnColumns  'BK
+		model.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.Composite  'BK
 		model.Loads.StaticLoad.VEd.Value(Pointload.kN) = 650
 		model.Loads.StaticLoad.LoadIncreasePercent = 50
 
-		model.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.simple
+		model.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.Ratio
 		' CType throws InvalidCastException unless RhoProvider is a rhoSimple, so the simple input
 		' option set just above must stay in place. Rho is entered in percent: 1.47 means ρ =
 		' 0.0147, as the vRdc check below shows.
@@ -87,7 +87,7 @@ Partial Public Class UnitTest_Beispiele_für_geteilten_Rundschnitt_mit_Fuge_senk
 		model.Arrangement.AnchorChoice = "auto"
 		model.Arrangement.Combinations.IsSpecialArrangement = False
 		model.Arrangement.Combinations.ElementsArrangement = "auto"
-		model.Arrangement.Art = EnumDictionary.HDBArt.Anker
+		model.Arrangement.Art = EnumDictionary.HDBArt.Undefiniert
 
 		Dim BondProof As IBondProofPririra = model.Pririra.BondProof
 
@@ -100,7 +100,7 @@ Partial Public Class UnitTest_Beispiele_für_geteilten_Rundschnitt_mit_Fuge_senk
 		AssemblingLatticeGirderProperties.Diagonal.Value(Linear.mm) = 6
 		AssemblingLatticeGirderProperties.TopChord.Value(Linear.mm) = 10
 		AssemblingLatticeGirderProperties.Height.Value(Linear.mm) = 110
-		AssemblingLatticeGirderProperties.Type = ELatticeGirderType.Star_single
+		AssemblingLatticeGirderProperties.Type = ELatticeGirderType.E
 
 		BondProof.AssemblingGirderDistance.Value(Linear.mm) = 500
 
@@ -109,7 +109,7 @@ Partial Public Class UnitTest_Beispiele_für_geteilten_Rundschnitt_mit_Fuge_senk
 		AdditionalLatticeGirderProperties.Diagonal.Value(Linear.mm) = 7
 		AdditionalLatticeGirderProperties.TopChord.Value(Linear.mm) = 5
 		AdditionalLatticeGirderProperties.Height.Value(Linear.mm) = 120
-		AdditionalLatticeGirderProperties.Type = ELatticeGirderType.Warren_single
+		AdditionalLatticeGirderProperties.Type = ELatticeGirderType.EQ
 
 		'Schnittgröße fest auf 2
 		model.Loads.StaticLoad.CalcOptions.GetCalcOption(Of IPerimeterOption).InnerOptions = 2
@@ -217,8 +217,8 @@ Partial Public Class UnitTest_Beispiele_für_geteilten_Rundschnitt_mit_Fuge_senk
 		Assert.AreEqual(155.666666666667, calc.Arrangement.MaxDistanceZoneC.Value(Linear.mm), 0.0001)
 		' 319.5 = 1.5 · d, the same value as the first bond strip's lu.
 		Assert.AreEqual(319.5, calc.Arrangement.MaxDistanceZoneD.Value(Linear.mm), 0.0001)
-		Assert.AreEqual(PerimeterType.U_Aussenlage_0_25_l0_links_und_rechts, calc.InnerPerimeterType)
-		Assert.AreEqual(PerimeterType.U_Aussenlage_0_25_l0_links_und_rechts, calc.OuterPerimeterType)
+		Assert.AreEqual(PerimeterType.RundstuetzeInnenlage, calc.InnerPerimeterType)
+		Assert.AreEqual(PerimeterType.RundstuetzeInnenlage, calc.OuterPerimeterType)
 
 		'Feldschale
 

@@ -29,13 +29,13 @@ Partial Public Class UnitTest_Beispiele_für_geteilten_Rundschnitt_mit_Fuge_senk
         ' perimeter.
         project.Common.DesignCode = "ETAD"
         project.Common.UnitCase = 9
-        project.Common.Product = EProduct.ENQ_01
+        project.Common.Product = EProduct.Pririra
 
 
         ' With the girders parallel to X, every asserted girder direction is (+1, 0) or (-1,
         ' 0). Turning the girders would change every girder assert below.
-        project.Pririra.DirectionOfFDB = ELatticeGirderDirection.Parallel_to_X_Axis
-        project.Pririra.DirectionOfLoad = EDirectionOfLoad.X
+        project.Pririra.DirectionOfFDB = ELatticeGirderDirection.Horizontal
+        project.Pririra.DirectionOfLoad = EDirectionOfLoad.Compression
         project.Pririra.JointParallelToFDB = False
         ' A joint perpendicular to the girders shows up as a 40 mm gap in X: girders right of
         ' the joint start at x = 600 and run +X, girders left of it start at x = 560 and run
@@ -54,15 +54,15 @@ Partial Public Class UnitTest_Beispiele_für_geteilten_Rundschnitt_mit_Fuge_senk
         project.Pririra.MaxLatticeGirderLength.Value(SellaVia.Measurement.Linear.cm) = 80
 
         project.Pririra.ArrangeFdbIIConstructively = False
-        project.Pririra.ArrangementStrategy = EArrangementStrategy.HighestAnchorageZone
+        project.Pririra.ArrangementStrategy = EArrangementStrategy.Standard
         project.Pririra.ElementStaggering = False
-        project.Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.Alternating
+        project.Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.Right
         project.Pririra.JointVerticalAlignment = EJointVerticalAlignment.Top
         ' 4 cm is the 40 mm gap between x = 560 and x = 600 in each row that crosses the
         ' joint.
         project.Pririra.JointWidth.Value(SellaVia.Measurement.Linear.cm) = 4
-        project.Pririra.SurfaceRoughness = ESurfaceRoughness.smooth
-        project.Pririra.UpperLoopOfDiagonalsInputOption = UpperLoopOfDiagonalsInputOption.EntireRightAngle
+        project.Pririra.SurfaceRoughness = ESurfaceRoughness.rough
+        project.Pririra.UpperLoopOfDiagonalsInputOption = UpperLoopOfDiagonalsInputOption.Manual
         ' This value is in MN/m², which equals N/mm², so 500 here is the usual 500 N/mm² steel
         ' yield strength.
         project.Pririra.YieldStrengthFyk.Value(SellaVia.Measurement.Distributedload.MN_m2) = 500
@@ -96,14 +96,14 @@ Partial Public Class UnitTest_Beispiele_für_geteilten_Rundschnitt_mit_Fuge_senk
 
         project.Geometry.Slab.LX(SellaVia.Measurement.Linear.cm) = 600
         project.Geometry.Slab.LY(SellaVia.Measurement.Linear.cm) = 600
-        project.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.Middle
+        project.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.Composite
 
         project.Loads.StaticLoad.VEd.Value(SellaVia.Measurement.Pointload.kN) = 650
 
         ' A 35 % increase gives the BetaFactor of 1 + 35/100 = 1.35 asserted below.
         project.Loads.StaticLoad.LoadIncreasePercent = 35.0
 
-        project.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.UserDefined_RhoX_RhoY
+        project.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.Ratio
 
         ' The cast throws InvalidCastException unless RhoProvider is a rhoSimple at this
         ' point. Rho is in percent: 1.26 means a ratio of 0.0126, so 100·rho·fck = 1.26 · 30 =
@@ -118,7 +118,7 @@ Partial Public Class UnitTest_Beispiele_für_geteilten_Rundschnitt_mit_Fuge_senk
         project.Arrangement.AnchorChoice = "auto"
         project.Arrangement.Combinations.IsSpecialArrangement = False
         project.Arrangement.Combinations.ElementsArrangement = "auto"
-        project.Arrangement.Art = ProFi.Contracts.EnumDictionary.HDBArt.HDB2
+        project.Arrangement.Art = ProFi.Contracts.EnumDictionary.HDBArt.Undefiniert
 
 
         'Eingabe PririraDeckel
@@ -139,14 +139,14 @@ Partial Public Class UnitTest_Beispiele_für_geteilten_Rundschnitt_mit_Fuge_senk
                 .Diagonal.Value(SellaVia.Measurement.Linear.mm) = 7.0
                 .TopChord.Value(SellaVia.Measurement.Linear.mm) = 5.0
                 .Height.Value(SellaVia.Measurement.Linear.mm) = 120.0
-                .Type = ELatticeGirderType.HI95_5
+                .Type = ELatticeGirderType.EQ
             End With
         End With
 
 
         ' The perimeter option is set before the model is handed over and the run is started.
         ' All asserted values are for this input state.
-        project.Loads.StaticLoad.CalcOptions.GetCalcOption(Of IPerimeterOption)().InnerOptions = PerimeterOptions.Options2
+        project.Loads.StaticLoad.CalcOptions.GetCalcOption(Of IPerimeterOption)().InnerOptions = ETACalcOption.InnerPerimeterOptions.InputLoadIncreaseFactor
 
         ' The model is assigned only after all inputs are set, and Calculation.Start reads it
         ' in the next step.
@@ -276,8 +276,8 @@ Partial Public Class UnitTest_Beispiele_für_geteilten_Rundschnitt_mit_Fuge_senk
         ' it. This is also the lu of the first bond-proof section.
         Assert.AreEqual(319.5, result.Arrangement.MaxDistanceZoneD.Value(SellaVia.Measurement.Linear.mm), 0.0001) 'Geometric rule on page 3
 
-        Assert.AreEqual(EnumDictionary.PerimeterType.ETAD_Boundary_of_punching_shear_area_Par766, result.InnerPerimeterType)
-        Assert.AreEqual(EnumDictionary.PerimeterType.ETAD_Boundary_of_punching_shear_area_Par766, result.OuterPerimeterType)
+        Assert.AreEqual(EnumDictionary.PerimeterType.RundstuetzeInnenlage, result.InnerPerimeterType)
+        Assert.AreEqual(EnumDictionary.PerimeterType.RundstuetzeInnenlage, result.OuterPerimeterType)
 
         ' Consecutive girders in a row abut: 560 - 800 = -240, which is where girder 1 starts,
         ' and girder 1 ends at -1040.

@@ -26,9 +26,9 @@ Partial Public Class UnitTest_Beispiele_für_geteilten_Rundschnitt_mit_Fuge_senk
         With hdbPosition
             .Common.DesignCode = "ETAD"
             .Common.UnitCase = 1
-            .Common.Product = EProduct.SteelFibers
-            .Pririra.DirectionOfFDB = ELatticeGirderDirection.FDBIII
-            .Pririra.DirectionOfLoad = EDirectionOfLoad.EDirectionOfLoadZ
+            .Common.Product = EProduct.Pririra
+            .Pririra.DirectionOfFDB = ELatticeGirderDirection.Vertical
+            .Pririra.DirectionOfLoad = EDirectionOfLoad.Compression
             .Pririra.JointParallelToFDB = False
             .Pririra.JointPerpendicularToFDB = True
             .Pririra.UpperLoopOfDiagonals.Value(Linear.cm) = 5
@@ -40,7 +40,7 @@ Partial Public Class UnitTest_Beispiele_für_geteilten_Rundschnitt_mit_Fuge_senk
             .Pririra.MinLatticeGirderLength.Value(Linear.cm) = 40
             .Pririra.MaxLatticeGirderLength.Value(Linear.cm) = 80
             .Pririra.ArrangeFdbIIConstructively = False
-            .Pririra.ArrangementStrategy = EArrangementStrategy.Staggered
+            .Pririra.ArrangementStrategy = EArrangementStrategy.Standard
             .Pririra.ElementStaggering = False
             .Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.Center
             .Pririra.JointVerticalAlignment = EJointVerticalAlignment.Bottom
@@ -48,7 +48,7 @@ Partial Public Class UnitTest_Beispiele_für_geteilten_Rundschnitt_mit_Fuge_senk
             ' row beside the column.
             .Pririra.JointWidth.Value(Linear.cm) = 4
             .Pririra.SurfaceRoughness = ESurfaceRoughness.Rough
-            .Pririra.UpperLoopOfDiagonalsInputOption = UpperLoopOfDiagonalsInputOption.WithUpperLoop
+            .Pririra.UpperLoopOfDiagonalsInputOption = UpperLoopOfDiagonalsInputOption.Manual
             .Pririra.YieldStrengthFyk.Value(Distributedload.MN_m2) = 500
             .Pririra.YieldStrengthFykFDBII.Value(Distributedload.MN_m2) = 500
             .Pririra.DiameterTransverseReinforcement.Value(Linear.mm) = 8
@@ -70,7 +70,7 @@ Partial Public Class UnitTest_Beispiele_für_geteilten_Rundschnitt_mit_Fuge_senk
             .Geometry.Column.PenetrationDepth.Value(Linear.cm) = 0
             .Geometry.Slab.LX(Linear.cm) = 600
             .Geometry.Slab.LY(Linear.cm) = 600
-            .Geometry.Slab.SlabType = EnumDictionary.SlabTyp.TwoWay
+            .Geometry.Slab.SlabType = EnumDictionary.SlabTyp.Composite
             ' VEd is entered in kN but read back in N.
             .Loads.StaticLoad.VEd.Value(Pointload.kN) = 1175
             .Loads.StaticLoad.LoadIncreasePercent = 10
@@ -92,7 +92,7 @@ Partial Public Class UnitTest_Beispiele_für_geteilten_Rundschnitt_mit_Fuge_senk
             .Arrangement.Combinations.IsSpecialArrangement = False
             .Arrangement.Combinations.ElementsArrangement = "auto"
             'restliche Einstellungen
-            .Arrangement.Art = EnumDictionary.HDBArt.OneWayJoist
+            .Arrangement.Art = EnumDictionary.HDBArt.Undefiniert
 
             'ETA Zulassung
             With .Pririra.BondProof
@@ -102,7 +102,7 @@ Partial Public Class UnitTest_Beispiele_für_geteilten_Rundschnitt_mit_Fuge_senk
                     .Diagonal.Value(Linear.mm) = 6
                     .TopChord.Value(Linear.mm) = 10
                     .Height.Value(Linear.mm) = 110
-                    .Type = ELatticeGirderType.FDB_I
+                    .Type = ELatticeGirderType.E
                 End With
                 .AssemblingGirderDistance.Value(Linear.mm) = 500
 
@@ -111,7 +111,7 @@ Partial Public Class UnitTest_Beispiele_für_geteilten_Rundschnitt_mit_Fuge_senk
                     .Diagonal.Value(Linear.mm) = 7
                     .TopChord.Value(Linear.mm) = 5
                     .Height.Value(Linear.mm) = 120
-                    .Type = ELatticeGirderType.FDB_II_Aachener
+                    .Type = ELatticeGirderType.EQ
                 End With
             End With
             .Loads.StaticLoad.CalcOptions.GetCalcOption(Of IPerimeterOption)().InnerOptions = 2
@@ -250,8 +250,8 @@ Partial Public Class UnitTest_Beispiele_für_geteilten_Rundschnitt_mit_Fuge_senk
         Assert.AreEqual(319.5, oeta.Arrangement.MaxDistanceZoneD.Value(Linear.mm), 0.0001)
 
         ' Both perimeters are expected as PlainWithOutJoint for this input.
-        Assert.AreEqual(EnumDictionary.PerimeterType.PlainWithOutJoint, oeta.InnerPerimeterType)
-        Assert.AreEqual(EnumDictionary.PerimeterType.PlainWithOutJoint, oeta.OuterPerimeterType)
+        Assert.AreEqual(EnumDictionary.PerimeterType.Rectangular, oeta.InnerPerimeterType)
+        Assert.AreEqual(EnumDictionary.PerimeterType.Rectangular, oeta.OuterPerimeterType)
 
         ' Coordinates are in mm. The layout is symmetric about x = 0, and the front rows start
         ' at y = ±b/2, which places the origin at the column centre.

@@ -23,12 +23,12 @@ Partial Public Class UnitTest_Beispiele_für_geteilten_Rundschnitt_mit_Fuge_senk
 
         model.Common.DesignCode = "ETAD"
         model.Common.UnitCase = 1
-        model.Common.Product = EProduct.Pririraplatte
+        model.Common.Product = EProduct.Pririra
 
         ' All 48 girders are expected with Direction.Y = 0 and Direction.X = ±1, i.e. along x
         ' only.
-        model.Pririra.DirectionOfFDB = ELatticeGirderDirection.DirectionLeftToRight 'LeftToRight
-        model.Pririra.DirectionOfLoad = EDirectionOfLoad.DirectionTopToBottom 'TopToBottom
+        model.Pririra.DirectionOfFDB = ELatticeGirderDirection.Horizontal 'LeftToRight
+        model.Pririra.DirectionOfLoad = EDirectionOfLoad.Compression 'TopToBottom
         model.Pririra.JointParallelToFDB = False
         model.Pririra.JointPerpendicularToFDB = True
         model.Pririra.UpperLoopOfDiagonals.Value(Linear.cm) = 5
@@ -38,19 +38,19 @@ Partial Public Class UnitTest_Beispiele_für_geteilten_Rundschnitt_mit_Fuge_senk
         model.Pririra.MinLatticeGirderLength.Value(Linear.cm) = 40
         model.Pririra.MaxLatticeGirderLength.Value(Linear.cm) = 80
         model.Pririra.ArrangeFdbIIConstructively = False
-        model.Pririra.ArrangementStrategy = EArrangementStrategy.ArrangementNewStrategy
+        model.Pririra.ArrangementStrategy = EArrangementStrategy.Standard
         ' With staggering off, every +X row outside the column's y-range starts at the same x
         ' = −560.
         model.Pririra.ElementStaggering = False
-        model.Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.Full
+        model.Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.Left
         ' Full joint alignment together with JointPerpendicularToFDB produces the 40 mm
         ' girder-free strip at x = −600 to −560 seen in the layout.
-        model.Pririra.JointVerticalAlignment = EJointVerticalAlignment.Full
+        model.Pririra.JointVerticalAlignment = EJointVerticalAlignment.Center
         ' 40 mm. Every +X girder outside the column's y-range starts at −600 + 40 = −560.
         model.Pririra.JointWidth.Value(Linear.cm) = 4
 
         model.Pririra.SurfaceRoughness = ESurfaceRoughness.Rough
-        model.Pririra.UpperLoopOfDiagonalsInputOption = UpperLoopOfDiagonalsInputOption.base_lu
+        model.Pririra.UpperLoopOfDiagonalsInputOption = UpperLoopOfDiagonalsInputOption.Manual
         ' The 500 enters As_Req directly: 1,586,250 × 1.15 / 500.
         model.Pririra.YieldStrengthFyk.Value(Distributedload.MN_m2) = 500
         model.Pririra.YieldStrengthFykFDBII.Value(Distributedload.MN_m2) = 500
@@ -78,7 +78,7 @@ Partial Public Class UnitTest_Beispiele_für_geteilten_Rundschnitt_mit_Fuge_senk
 
         model.Geometry.Slab.LX(Linear.cm) = 600
         model.Geometry.Slab.LY(Linear.cm) = 600
-        model.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.Average
+        model.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.Composite
         ' Together with the 35 % below, the design load becomes 1.35 × 1175 = 1586.25 kN.
         ' As_Req(0) and the VRdmax margin follow from this.
         model.Loads.StaticLoad.VEd.Value(Pointload.kN) = 1175
@@ -97,7 +97,7 @@ Partial Public Class UnitTest_Beispiele_für_geteilten_Rundschnitt_mit_Fuge_senk
         model.Arrangement.AnchorChoice = "auto"
         model.Arrangement.Combinations.IsSpecialArrangement = False
         model.Arrangement.Combinations.ElementsArrangement = "auto"
-        model.Arrangement.Art = EnumDictionary.HDBArt.HDBStd
+        model.Arrangement.Art = EnumDictionary.HDBArt.Undefiniert
 
         'Innerer Verbund
         With model.Pririra.BondProof
@@ -111,7 +111,7 @@ Partial Public Class UnitTest_Beispiele_für_geteilten_Rundschnitt_mit_Fuge_senk
                 .Diagonal.Value(Linear.mm) = 6
                 .TopChord.Value(Linear.mm) = 10
                 .Height.Value(Linear.mm) = 110
-                .Type = ELatticeGirderType.FDB_12_56
+                .Type = ELatticeGirderType.E
             End With
             .AssemblingGirderDistance.Value(Linear.mm) = 500
 
@@ -120,7 +120,7 @@ Partial Public Class UnitTest_Beispiele_für_geteilten_Rundschnitt_mit_Fuge_senk
                 .Diagonal.Value(Linear.mm) = 7
                 .TopChord.Value(Linear.mm) = 5
                 .Height.Value(Linear.mm) = 120
-                .Type = ELatticeGirderType.FDB_22_56
+                .Type = ELatticeGirderType.EQ
             End With
 
         End With
@@ -281,8 +281,8 @@ Partial Public Class UnitTest_Beispiele_für_geteilten_Rundschnitt_mit_Fuge_senk
         Assert.AreEqual(319.5, calcStrategy.Arrangement.MaxDistanceZoneD.Value(Linear.mm), 0.0001)
 
         ' With no edge flags set, both perimeters are expected closed despite the joint.
-        Assert.AreEqual(EnumDictionary.PerimeterType.ClosedPerimeter, calcStrategy.InnerPerimeterType)
-        Assert.AreEqual(EnumDictionary.PerimeterType.ClosedPerimeter, calcStrategy.OuterPerimeterType)
+        Assert.AreEqual(EnumDictionary.PerimeterType.Rectangular, calcStrategy.InnerPerimeterType)
+        Assert.AreEqual(EnumDictionary.PerimeterType.Rectangular, calcStrategy.OuterPerimeterType)
 
 
         ' Right-running girders outside the column's y-range start at x = −560, which is the

@@ -26,11 +26,11 @@ Partial Public Class UnitTest_Beispiele_für_geteilten_Rundschnitt_mit_Fuge_senk
         With Position
             .Common.DesignCode = "ETAD"
             .Common.UnitCase = 1
-            .Common.Product = ProFi.Contracts.EProduct.HDB
+            .Common.Product = ProFi.Contracts.EProduct.Pririra
             ' All 48 girders asserted below have Direction.Y = 0, so with this setting they all
             ' run along X.
-            .Pririra.DirectionOfFDB = ProFi.Contracts.ELatticeGirderDirection.TransverseDirection
-            .Pririra.DirectionOfLoad = ProFi.Contracts.EDirectionOfLoad.Gravityload
+            .Pririra.DirectionOfFDB = ProFi.Contracts.ELatticeGirderDirection.Horizontal
+            .Pririra.DirectionOfLoad = ProFi.Contracts.EDirectionOfLoad.Compression
             .Pririra.JointParallelToFDB = False
             ' Only the perpendicular joint is active. With JointWidth 4 cm the arrangement leaves
             ' a 40 mm gap in the rows, between the girders starting at X = 600 and those starting
@@ -45,14 +45,14 @@ Partial Public Class UnitTest_Beispiele_für_geteilten_Rundschnitt_mit_Fuge_senk
             .Pririra.MinLatticeGirderLength.Value(SellaVia.Measurement.Linear.cm) = 40
             .Pririra.MaxLatticeGirderLength.Value(SellaVia.Measurement.Linear.cm) = 80
             .Pririra.ArrangeFdbIIConstructively = False
-            .Pririra.ArrangementStrategy = ProFi.Contracts.EArrangementStrategy.Detailed
+            .Pririra.ArrangementStrategy = ProFi.Contracts.EArrangementStrategy.Standard
             .Pririra.ElementStaggering = False
             ' The joint seen in the results lies between X = 560 and X = 600, right at the column
             ' face, since a / 2 = 600 mm.
             .Pririra.JointHorizontalAlignment = ProFi.Contracts.EJointHorizontalAlignment.Right
-            .Pririra.JointVerticalAlignment = ProFi.Contracts.EJointVerticalAlignment.Inside
+            .Pririra.JointVerticalAlignment = ProFi.Contracts.EJointVerticalAlignment.Center
             .Pririra.JointWidth.Value(SellaVia.Measurement.Linear.cm) = 4
-            .Pririra.SurfaceRoughness = Pririra.Contracts.ESurfaceRoughness.CeilingSaw
+            .Pririra.SurfaceRoughness = Pririra.Contracts.ESurfaceRoughness.rough
             .Pririra.UpperLoopOfDiagonalsInputOption = Pririra.Contracts.UpperLoopOfDiagonalsInputOption.Manual
             .Pririra.YieldStrengthFyk.Value(SellaVia.Measurement.Distributedload.MN_m2) = 500
             .Pririra.YieldStrengthFykFDBII.Value(SellaVia.Measurement.Distributedload.MN_m2) = 500
@@ -75,14 +75,14 @@ Partial Public Class UnitTest_Beispiele_für_geteilten_Rundschnitt_mit_Fuge_senk
             .Geometry.Column.PenetrationDepth.Value(SellaVia.Measurement.Linear.cm) = 0
             .Geometry.Slab.LX(SellaVia.Measurement.Linear.cm) = 600
             .Geometry.Slab.LY(SellaVia.Measurement.Linear.cm) = 600
-            .Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.ElementSlab
+            .Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.Composite
             .Loads.StaticLoad.VEd.Value(SellaVia.Measurement.Pointload.kN) = 1175
             ' BetaFactor becomes 1 + 10 / 100 = 1.1. The outer perimeter is sized for 1.1 × 1175 =
             ' 1292.5 kN, the value asserted for VRdc_a.
             .Loads.StaticLoad.LoadIncreasePercent = 10
             ' This line must stay before the cast below. DirectCast throws InvalidCastException if
             ' RhoProvider is not an rhoSimple at that point.
-            .Geometry.Slab.ReinforcementInputOptionIndex = ProFi.Project.EInputOptionsReinforcement.Rho
+            .Geometry.Slab.ReinforcementInputOptionIndex = ProFi.Project.EInputOptionsReinforcement.Ratio
             ' The 1.26 enters the expected shear values directly as the 1.26 in (1.26 × 30)^(1/3).
             DirectCast(.Geometry.Slab.RhoProvider, ProFi.Project.rhoSimple).Rho = 1.26
             .Geometry.Slab.Co.Value(SellaVia.Measurement.Linear.cm) = 5.5
@@ -93,7 +93,7 @@ Partial Public Class UnitTest_Beispiele_für_geteilten_Rundschnitt_mit_Fuge_senk
             .Arrangement.AnchorChoice = "auto"
             .Arrangement.Combinations.IsSpecialArrangement = False
             .Arrangement.Combinations.ElementsArrangement = "auto"
-            .Arrangement.Art = ProFi.Contracts.EnumDictionary.HDBArt.Standard
+            .Arrangement.Art = ProFi.Contracts.EnumDictionary.HDBArt.Undefiniert
             With .Pririra.BondProof
                 .DeductibleLoad.Value(SellaVia.Measurement.Distributedload.kN_m2) = 10.125
                 With .AssemblingLatticeGirderProperties
@@ -103,7 +103,7 @@ Partial Public Class UnitTest_Beispiele_für_geteilten_Rundschnitt_mit_Fuge_senk
                     .Height.Value(SellaVia.Measurement.Linear.mm) = 110
                     ' The arranged girders asserted below are 220 mm high, so their height is
                     ' neither of the 110 mm or 120 mm entered for these girder properties.
-                    .Type = ProFi.Contracts.ELatticeGirderType.Standard
+                    .Type = ProFi.Contracts.ELatticeGirderType.E
                 End With
                 .AssemblingGirderDistance.Value(SellaVia.Measurement.Linear.mm) = 500
                 With .AdditionalLatticeGirderProperties
@@ -245,8 +245,8 @@ Partial Public Class UnitTest_Beispiele_für_geteilten_Rundschnitt_mit_Fuge_senk
             Assert.AreEqual(199.333333333333, Results.Arrangement.MaxDistanceZoneC.Value(SellaVia.Measurement.Linear.mm), 0.0001)
             ' 1.5 × 213 = 319.5 mm, the same as lu of the first bond section.
             Assert.AreEqual(319.5, Results.Arrangement.MaxDistanceZoneD.Value(SellaVia.Measurement.Linear.mm), 0.0001)
-            Assert.AreEqual(ProFi.Contracts.EnumDictionary.PerimeterType.RoundSection, Results.InnerPerimeterType)
-            Assert.AreEqual(ProFi.Contracts.EnumDictionary.PerimeterType.RoundSection, Results.OuterPerimeterType)
+            Assert.AreEqual(ProFi.Contracts.EnumDictionary.PerimeterType.Rectangular, Results.InnerPerimeterType)
+            Assert.AreEqual(ProFi.Contracts.EnumDictionary.PerimeterType.Rectangular, Results.OuterPerimeterType)
 
             ' Girders are asserted by index, so output order is part of what is tested. Rows come
             ' in ascending Y. Within a row, the pieces running in +X come first, then the pieces

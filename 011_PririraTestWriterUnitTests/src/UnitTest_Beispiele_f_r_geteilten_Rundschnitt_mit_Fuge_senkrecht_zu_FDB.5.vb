@@ -17,14 +17,14 @@ Partial Public Class UnitTest_Beispiele_für_geteilten_Rundschnitt_mit_Fuge_senk
         Dim Hdpos = New HDBPosition()
         Hdpos.Common.DesignCode = "ETAD"
         Hdpos.Common.UnitCase = 1
-        Hdpos.Common.Product = EProduct.ProFiPririraPlus
+        Hdpos.Common.Product = EProduct.Pririra
 
         'Deckenplatte
         '   Schubkraftermittlung
         '      Schubkraft Systemgitterträgerrichtung
-        Hdpos.Pririra.DirectionOfFDB = ELatticeGirderDirection.Orthogonal
+        Hdpos.Pririra.DirectionOfFDB = ELatticeGirderDirection.Vertical
         '      Fugen
-        Hdpos.Pririra.DirectionOfLoad = EDirectionOfLoad.Downwards
+        Hdpos.Pririra.DirectionOfLoad = EDirectionOfLoad.Compression
         ' Both joint flags are off, so the case is calculated without a joint.
         Hdpos.Pririra.JointParallelToFDB = False
         Hdpos.Pririra.JointPerpendicularToFDB = False
@@ -42,15 +42,15 @@ Partial Public Class UnitTest_Beispiele_für_geteilten_Rundschnitt_mit_Fuge_senk
         Hdpos.Pririra.MaxLatticeGirderLength.Value(Linear.cm) = 80.0
         '      Mindestbewehrung FDB II konstruktiv mitberücksichtigen
         Hdpos.Pririra.ArrangeFdbIIConstructively = False
-        Hdpos.Pririra.ArrangementStrategy = EArrangementStrategy.Default
+        Hdpos.Pririra.ArrangementStrategy = EArrangementStrategy.Standard
         Hdpos.Pririra.ElementStaggering = False
         Hdpos.Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.Left
-        Hdpos.Pririra.JointVerticalAlignment = EJointVerticalAlignment.BottomAligned
+        Hdpos.Pririra.JointVerticalAlignment = EJointVerticalAlignment.Bottom
         Hdpos.Pririra.JointWidth.Value(Linear.cm) = 4.0
         '      Oberflächenrauhigkeit
-        Hdpos.Pririra.SurfaceRoughness = ESurfaceRoughness.SmallRoughness
+        Hdpos.Pririra.SurfaceRoughness = ESurfaceRoughness.rough
         ' Obergurt Diagonalen Eingabe
-        Hdpos.Pririra.UpperLoopOfDiagonalsInputOption = UpperLoopOfDiagonalsInputOption.Minimum
+        Hdpos.Pririra.UpperLoopOfDiagonalsInputOption = UpperLoopOfDiagonalsInputOption.Default
 
         '      Baustoffe
         Hdpos.Pririra.YieldStrengthFyk.Value(Distributedload.MN_m2) = 500.0
@@ -103,7 +103,7 @@ Partial Public Class UnitTest_Beispiele_für_geteilten_Rundschnitt_mit_Fuge_senk
 
         ' The arrangement is built by control perimeters. The girder positions, the perimeter
         ' types and the bond sections asserted below all follow from this choice.
-        Hdpos.Arrangement.Art = HDBArt.Arrangement_Rundschnitte
+        Hdpos.Arrangement.Art = HDBArt.Undefiniert
 
         ' Hauptfuge
         '   Ausnutzung Bewehrung
@@ -117,7 +117,7 @@ Partial Public Class UnitTest_Beispiele_für_geteilten_Rundschnitt_mit_Fuge_senk
             .Diagonal.Value(Linear.mm) = 6.0
             .TopChord.Value(Linear.mm) = 10.0
             .Height.Value(Linear.mm) = 110.0
-            .Type = ELatticeGirderType.GT23
+            .Type = ELatticeGirderType.E
         End With
 
         Hdpos.Pririra.BondProof.AssemblingGirderDistance.Value(Linear.mm) = 500.0
@@ -127,7 +127,7 @@ Partial Public Class UnitTest_Beispiele_für_geteilten_Rundschnitt_mit_Fuge_senk
             .Diagonal.Value(Linear.mm) = 7.0
             .TopChord.Value(Linear.mm) = 5.0
             .Height.Value(Linear.mm) = 120.0
-            .Type = ELatticeGirderType.GT12H
+            .Type = ELatticeGirderType.EQ
         End With
 
         Hdpos.Loads.StaticLoad.CalcOptions.GetCalcOption(Of IPerimeterOption).InnerOptions = 2
@@ -266,8 +266,8 @@ Partial Public Class UnitTest_Beispiele_für_geteilten_Rundschnitt_mit_Fuge_senk
         ' This is 1.5 × d = 1.5 × 213 = 319.5 mm, the same value as the lu of the first bond
         ' section.
         Assert.AreEqual(319.5, eta.Arrangement.MaxDistanceZoneD.Value(Linear.mm), 0.0001)
-        Assert.AreEqual(PerimeterType.Standard, eta.InnerPerimeterType)
-        Assert.AreEqual(PerimeterType.Standard, eta.OuterPerimeterType)
+        Assert.AreEqual(PerimeterType.Rectangular, eta.InnerPerimeterType)
+        Assert.AreEqual(PerimeterType.Rectangular, eta.OuterPerimeterType)
 
         ' Girders are listed by ascending X. At equal X, the −Y side comes before the +Y side, and
         ' on each side the girders run from the column outward. Every index below depends on this

@@ -24,8 +24,8 @@ Partial Public Class UnitTest_Beispiele_für_geteilten_Rundschnitt_mit_Fuge_senk
         hdbp.Common.DesignCode = "ETAD"
         hdbp.Common.UnitCase = 10
         hdbp.Common.Product = EProduct.Pririra
-        hdbp.Pririra.DirectionOfFDB = ELatticeGirderDirection.X
-        hdbp.Pririra.DirectionOfLoad = EDirectionOfLoad.Up
+        hdbp.Pririra.DirectionOfFDB = ELatticeGirderDirection.Vertical
+        hdbp.Pririra.DirectionOfLoad = EDirectionOfLoad.Compression
         hdbp.Pririra.JointParallelToFDB = False
         hdbp.Pririra.JointPerpendicularToFDB = True
         hdbp.Pririra.UpperLoopOfDiagonals.Value(Linear.cm) = 5.0
@@ -39,16 +39,16 @@ Partial Public Class UnitTest_Beispiele_für_geteilten_Rundschnitt_mit_Fuge_senk
         hdbp.Pririra.MinLatticeGirderLength.Value(Linear.cm) = 40.0
         hdbp.Pririra.MaxLatticeGirderLength.Value(Linear.cm) = 80.0
         hdbp.Pririra.ArrangeFdbIIConstructively = False
-        hdbp.Pririra.ArrangementStrategy = EArrangementStrategy.Automat
+        hdbp.Pririra.ArrangementStrategy = EArrangementStrategy.Standard
         hdbp.Pririra.ElementStaggering = False
         hdbp.Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.Left
-        hdbp.Pririra.JointVerticalAlignment = EJointVerticalAlignment.Up
+        hdbp.Pririra.JointVerticalAlignment = EJointVerticalAlignment.Top
         ' The girder layout asserted further down leaves a 40 mm gap between Y = 560 and Y = 600
         ' in every girder string that crosses it. That gap equals this 4.0 cm joint width, so
         ' changing the width moves every BasePoint.Y of 600 and 1200.
         hdbp.Pririra.JointWidth.Value(Linear.cm) = 4.0
         hdbp.Pririra.SurfaceRoughness = ESurfaceRoughness.Rough
-        hdbp.Pririra.UpperLoopOfDiagonalsInputOption = UpperLoopOfDiagonalsInputOption.A
+        hdbp.Pririra.UpperLoopOfDiagonalsInputOption = UpperLoopOfDiagonalsInputOption.Manual
         ' This yield strength drives As_Req(0). Design strength 500 / 1.15 applied to 1.35 × 1175
         ' kN gives 3648.375 mm².
         hdbp.Pririra.YieldStrengthFyk.Value(Distributedload.MN_m2) = 500
@@ -71,11 +71,11 @@ Partial Public Class UnitTest_Beispiele_für_geteilten_Rundschnitt_mit_Fuge_senk
         'CASE 10
         hdbp.Geometry.Slab.LX(Linear.cm) = 600.0
         hdbp.Geometry.Slab.LY(Linear.cm) = 600.0
-        hdbp.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.Edge
+        hdbp.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.Composite
         hdbp.Loads.StaticLoad.VEd.Value(Pointload.kN) = 1175.0
         ' A 35 percent increase is asserted as BetaFactor = 1.35.
         hdbp.Loads.StaticLoad.LoadIncreasePercent = 35
-        hdbp.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.rho
+        hdbp.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.Ratio
         ' DirectCast throws InvalidCastException if RhoProvider is not a rhoSimple. Keep this line
         ' after the input option that selects rho. The value is a percentage: the resistance
         ' checks below only reproduce with 0.0126.
@@ -86,7 +86,7 @@ Partial Public Class UnitTest_Beispiele_für_geteilten_Rundschnitt_mit_Fuge_senk
         hdbp.Arrangement.AnchorChoice = "auto"
         hdbp.Arrangement.Combinations.IsSpecialArrangement = False
         hdbp.Arrangement.Combinations.ElementsArrangement = "auto"
-        hdbp.Arrangement.Art = EnumDictionary.HDBArt.Installation
+        hdbp.Arrangement.Art = EnumDictionary.HDBArt.Undefiniert
 
         'Pririra
 #Region "Pririra-Eigenschaften"
@@ -102,7 +102,7 @@ Partial Public Class UnitTest_Beispiele_für_geteilten_Rundschnitt_mit_Fuge_senk
             .Diagonal.Value(Linear.mm) = 6.0
             .TopChord.Value(Linear.mm) = 10.0
             .Height.Value(Linear.mm) = 110.0
-            .Type = ELatticeGirderType.PririraTypA
+            .Type = ELatticeGirderType.E
         End With
         ' Abstand der dann komplett eingebauten Fachwerkträger
         bondProof.AssemblingGirderDistance.Value(Linear.mm) = 500
@@ -113,7 +113,7 @@ Partial Public Class UnitTest_Beispiele_für_geteilten_Rundschnitt_mit_Fuge_senk
             .Diagonal.Value(Linear.mm) = 7.0
             .TopChord.Value(Linear.mm) = 5.0
             .Height.Value(Linear.mm) = 120.0
-            .Type = ELatticeGirderType.ToxA
+            .Type = ELatticeGirderType.EQ
         End With
 #End Region
         hdbp.Loads.StaticLoad.CalcOptions.GetCalcOption(Of IPerimeterOption)().InnerOptions = 2
@@ -236,8 +236,8 @@ Partial Public Class UnitTest_Beispiele_für_geteilten_Rundschnitt_mit_Fuge_senk
         Assert.AreEqual(199.3333333334, [static].Arrangement.MaxDistanceZoneC.Value(Linear.mm), 0.0001)
         ' This equals 1.5 × d = 1.5 × 213, which is also lu of perimeter 1.
         Assert.AreEqual(319.5, [static].Arrangement.MaxDistanceZoneD.Value(Linear.mm), 0.0001)
-        Assert.AreEqual(EnumDictionary.PerimeterType.EndBarsNonCalibrated, [static].InnerPerimeterType)
-        Assert.AreEqual(EnumDictionary.PerimeterType.EndBarsNonCalibrated, [static].OuterPerimeterType)
+        Assert.AreEqual(EnumDictionary.PerimeterType.Rectangular, [static].InnerPerimeterType)
+        Assert.AreEqual(EnumDictionary.PerimeterType.Rectangular, [static].OuterPerimeterType)
 
         ' Girder strings are chained: each girder ends where the next one starts. For example, 560
         ' − 800 = −240 is the base of girder 1, and −240 − 400 = −640. The step from 884.75 out to

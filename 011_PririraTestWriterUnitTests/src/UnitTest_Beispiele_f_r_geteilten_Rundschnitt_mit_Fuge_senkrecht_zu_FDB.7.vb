@@ -20,8 +20,8 @@ Partial Public Class UnitTest_Beispiele_für_geteilten_Rundschnitt_mit_Fuge_senk
                 .Common.DesignCode = "ETAD"
                 .Common.UnitCase = 10
                 .Common.Product = EProduct.Pririra
-                .Pririra.DirectionOfFDB = ELatticeGirderDirection.parallelToWalls
-                .Pririra.DirectionOfLoad = EDirectionOfLoad.Vertically
+                .Pririra.DirectionOfFDB = ELatticeGirderDirection.Vertical
+                .Pririra.DirectionOfLoad = EDirectionOfLoad.Compression
                 .Pririra.JointParallelToFDB = False
                 .Pririra.JointPerpendicularToFDB = True
                 .Pririra.UpperLoopOfDiagonals.Value(Linear.cm) = 5
@@ -33,12 +33,12 @@ Partial Public Class UnitTest_Beispiele_für_geteilten_Rundschnitt_mit_Fuge_senk
                 .Pririra.MinLatticeGirderLength.Value(Linear.cm) = 40
                 .Pririra.MaxLatticeGirderLength.Value(Linear.cm) = 80
                 .Pririra.ArrangeFdbIIConstructively = False
-                .Pririra.ArrangementStrategy = EArrangementStrategy.PrioritizeSpacing
+                .Pririra.ArrangementStrategy = EArrangementStrategy.Standard
                 ' With no staggering, neighbouring lines such as X = −725 and −565.25 both start
                 ' girders at −560 and at 240.
                 .Pririra.ElementStaggering = False
-                .Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.Symmetrical
-                .Pririra.JointVerticalAlignment = EJointVerticalAlignment.LeftAligned
+                .Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.Center
+                .Pririra.JointVerticalAlignment = EJointVerticalAlignment.Center
                 ' The joint appears in the layout as the 40 mm gap between Y = −600 and Y = −560.
                 .Pririra.JointWidth.Value(Linear.cm) = 4
                 .Pririra.SurfaceRoughness = Pririra.Contracts.ESurfaceRoughness.Rough
@@ -63,7 +63,7 @@ Partial Public Class UnitTest_Beispiele_für_geteilten_Rundschnitt_mit_Fuge_senk
                 .Geometry.Column.PenetrationDepth.Value(Linear.cm) = 0   '- Gelenkstütze
                 .Geometry.Slab.LX(Linear.cm) = 600
                 .Geometry.Slab.LY(Linear.cm) = 600
-                .Geometry.Slab.SlabType = EnumDictionary.SlabTyp.ViereckigOhneKragarm
+                .Geometry.Slab.SlabType = EnumDictionary.SlabTyp.Composite
                 ' 1175 kN is the load before the 10 % increase. The calculation keeps it as VEd
                 ' and applies the increase only through BetaFactor 1.1.
                 .Loads.StaticLoad.VEd.Value(Pointload.kN) = 1175		'- StaticLoad.V = VEd in eta_d
@@ -80,7 +80,7 @@ Partial Public Class UnitTest_Beispiele_für_geteilten_Rundschnitt_mit_Fuge_senk
                 .Arrangement.AnchorChoice = "auto"   ' -Anker manuell, automatisch
                 .Arrangement.Combinations.IsSpecialArrangement = False
                 .Arrangement.Combinations.ElementsArrangement = "auto"
-                .Arrangement.Art = EnumDictionary.HDBArt.HDB
+                .Arrangement.Art = EnumDictionary.HDBArt.Undefiniert
 
                 With .Pririra.BondProof
                     .DeductibleLoad.Value(Distributedload.kN_m2) = 10.125
@@ -89,7 +89,7 @@ Partial Public Class UnitTest_Beispiele_für_geteilten_Rundschnitt_mit_Fuge_senk
                         .Diagonal.Value(Linear.mm) = 6
                         .TopChord.Value(Linear.mm) = 10
                         .Height.Value(Linear.mm) = 110
-                        .Type = ELatticeGirderType.Pririra111
+                        .Type = ELatticeGirderType.FDB
                     End With
                     .AssemblingGirderDistance.Value(Linear.mm) = 500
                     With .AdditionalLatticeGirderProperties
@@ -220,8 +220,8 @@ Partial Public Class UnitTest_Beispiele_für_geteilten_Rundschnitt_mit_Fuge_senk
             Assert.AreEqual(199.3333333334, _HDBCalc.Arrangement.MaxDistanceZoneC.Value(Linear.mm), 0.0001)
             ' 319.5 = 1.5 × d = 1.5 × 213.
             Assert.AreEqual(319.5, _HDBCalc.Arrangement.MaxDistanceZoneD.Value(Linear.mm), 0.0001)
-            Assert.AreEqual(EnumDictionary.PerimeterType.Stirrups, _HDBCalc.InnerPerimeterType)
-            Assert.AreEqual(EnumDictionary.PerimeterType.Stirrups, _HDBCalc.OuterPerimeterType)
+            Assert.AreEqual(EnumDictionary.PerimeterType.Rectangular, _HDBCalc.InnerPerimeterType)
+            Assert.AreEqual(EnumDictionary.PerimeterType.Rectangular, _HDBCalc.OuterPerimeterType)
             ' The list is ordered by ascending X. Within one X, girders pointing to −Y come first
             ' and those pointing to +Y follow, each chain listed from its start point outward.
             ' Every assert below uses a fixed index, so a change in this order fails the test even

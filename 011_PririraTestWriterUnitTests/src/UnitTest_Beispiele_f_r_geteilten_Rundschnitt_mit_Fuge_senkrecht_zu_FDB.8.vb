@@ -26,8 +26,8 @@ Partial Public Class UnitTest_Beispiele_für_geteilten_Rundschnitt_mit_Fuge_senk
         hdbPos.Common.UnitCase = 10
         hdbPos.Common.Product = EProduct.Pririra
 
-        hdbPos.Pririra.DirectionOfFDB = ELatticeGirderDirection.y
-        hdbPos.Pririra.DirectionOfLoad = EDirectionOfLoad.Down
+        hdbPos.Pririra.DirectionOfFDB = ELatticeGirderDirection.Horizontal
+        hdbPos.Pririra.DirectionOfLoad = EDirectionOfLoad.Compression
 
         ' Exactly one joint direction is active, the perpendicular one that this class covers.
         hdbPos.Pririra.JointParallelToFDB = False
@@ -49,7 +49,7 @@ Partial Public Class UnitTest_Beispiele_für_geteilten_Rundschnitt_mit_Fuge_senk
         ' With the symmetrical strategy the expected rows mirror about Y = 0. Each negative Y
         ' (-99.667, -299, -405.5 … -1006.663) has a positive twin with the same X, length and
         ' name.
-        hdbPos.Pririra.ArrangementStrategy = EArrangementStrategy.Symmetrical
+        hdbPos.Pririra.ArrangementStrategy = EArrangementStrategy.Standard
 
         ' With staggering off, every row outside the column starts at X = -560 for the +X girders
         ' and at X = -600 for the -X girders.
@@ -60,8 +60,8 @@ Partial Public Class UnitTest_Beispiele_für_geteilten_Rundschnitt_mit_Fuge_senk
         ' The joint width of 4 cm shows up as the 40 mm gap between girders starting at X = -600
         ' in -X and girders starting at X = -560 in +X.
         hdbPos.Pririra.JointWidth.Value(Linear.cm) = 4
-        hdbPos.Pririra.SurfaceRoughness = ESurfaceRoughness.Sandblasted
-        hdbPos.Pririra.UpperLoopOfDiagonalsInputOption = UpperLoopOfDiagonalsInputOption.FixedValue
+        hdbPos.Pririra.SurfaceRoughness = ESurfaceRoughness.rough
+        hdbPos.Pririra.UpperLoopOfDiagonalsInputOption = UpperLoopOfDiagonalsInputOption.Manual
 
         hdbPos.Pririra.YieldStrengthFyk.Value(Distributedload.MN_m2) = 500
         hdbPos.Pririra.YieldStrengthFykFDBII.Value(Distributedload.MN_m2) = 500
@@ -91,7 +91,7 @@ Partial Public Class UnitTest_Beispiele_für_geteilten_Rundschnitt_mit_Fuge_senk
         hdbPos.Geometry.Slab.LX(Linear.cm) = 600
         hdbPos.Geometry.Slab.LY(Linear.cm) = 600
 
-        hdbPos.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.TwoWaySlab
+        hdbPos.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.Composite
 
         ' VEd is entered in kN and stored in N, which is why the assertions divide by 1000.
         hdbPos.Loads.StaticLoad.VEd.Value(Pointload.kN) = 1175
@@ -99,7 +99,7 @@ Partial Public Class UnitTest_Beispiele_für_geteilten_Rundschnitt_mit_Fuge_senk
         ' scales the required steel As_Req.
         hdbPos.Loads.StaticLoad.LoadIncreasePercent = 35
 
-        hdbPos.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.RhoUserDefined
+        hdbPos.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.Ratio
         ' CType throws InvalidCastException unless RhoProvider is a rhoSimple. The user-defined
         ' rho option is chosen on the line above, before this cast. The 1.26 set here is asserted
         ' back as result.roh.
@@ -111,7 +111,7 @@ Partial Public Class UnitTest_Beispiele_für_geteilten_Rundschnitt_mit_Fuge_senk
         hdbPos.Arrangement.AnchorChoice = "auto"
         hdbPos.Arrangement.Combinations.IsSpecialArrangement = False
         hdbPos.Arrangement.Combinations.ElementsArrangement = "auto"
-        hdbPos.Arrangement.Art = EnumDictionary.HDBArt.Pririraplatte_PB
+        hdbPos.Arrangement.Art = EnumDictionary.HDBArt.Undefiniert
 
         Dim bondProof = hdbPos.Pririra.BondProof
         bondProof.DeductibleLoad.Value(Distributedload.kN_m2) = 10.125
@@ -121,7 +121,7 @@ Partial Public Class UnitTest_Beispiele_für_geteilten_Rundschnitt_mit_Fuge_senk
             .Diagonal.Value(Linear.mm) = 6
             .TopChord.Value(Linear.mm) = 10
             .Height.Value(Linear.mm) = 110
-            .Type = ELatticeGirderType.TypeTv44
+            .Type = ELatticeGirderType.FDB
         End With
 
         bondProof.AssemblingGirderDistance.Value(Linear.mm) = 500
@@ -131,7 +131,7 @@ Partial Public Class UnitTest_Beispiele_für_geteilten_Rundschnitt_mit_Fuge_senk
             .Diagonal.Value(Linear.mm) = 7
             .TopChord.Value(Linear.mm) = 5
             .Height.Value(Linear.mm) = 120
-            .Type = ELatticeGirderType.TypeTv32
+            .Type = ELatticeGirderType.FDB
         End With
 
         hdbPos.Loads.StaticLoad.CalcOptions.GetCalcOption(Of IPerimeterOption).InnerOptions = 2
@@ -237,8 +237,8 @@ Partial Public Class UnitTest_Beispiele_für_geteilten_Rundschnitt_mit_Fuge_senk
         ' 121.913, all below 319.5.
         Assert.AreEqual(199.333333333333, result.Arrangement.MaxDistanceZoneC.Value(Linear.mm), 0.0001)
         Assert.AreEqual(319.5, result.Arrangement.MaxDistanceZoneD.Value(Linear.mm), 0.0001)
-        Assert.AreEqual(EnumDictionary.PerimeterType.PositivInnerPerimeter, result.InnerPerimeterType)
-        Assert.AreEqual(EnumDictionary.PerimeterType.PositivInnerPerimeter, result.OuterPerimeterType)
+        Assert.AreEqual(EnumDictionary.PerimeterType.Rectangular, result.InnerPerimeterType)
+        Assert.AreEqual(EnumDictionary.PerimeterType.Rectangular, result.OuterPerimeterType)
 
         ' The outermost row is at Y = -1006.663. Its pitch from the -884.75 row is 121.913,
         ' shorter than the regular 159.75.

@@ -34,9 +34,9 @@ Partial Public Class UnitTest_Beispiele_für_geteilten_Rundschnitt_mit_Fuge_senk
         HDBMain.Common.UnitCase = 2
 
         ' Produkt Pririra festlegen
-        HDBMain.Common.Product = EProduct.PririraHDB
-        HDBMain.Pririra.DirectionOfFDB = ELatticeGirderDirection.senkrecht
-        HDBMain.Pririra.DirectionOfLoad = EDirectionOfLoad.Oben
+        HDBMain.Common.Product = EProduct.Pririra
+        HDBMain.Pririra.DirectionOfFDB = ELatticeGirderDirection.Horizontal
+        HDBMain.Pririra.DirectionOfLoad = EDirectionOfLoad.Compression
         HDBMain.Pririra.JointParallelToFDB = False
         HDBMain.Pririra.JointPerpendicularToFDB = True
         HDBMain.Pririra.UpperLoopOfDiagonals.Value(cm) = 5
@@ -46,14 +46,14 @@ Partial Public Class UnitTest_Beispiele_für_geteilten_Rundschnitt_mit_Fuge_senk
         HDBMain.Pririra.MinLatticeGirderLength.Value(cm) = 40
         HDBMain.Pririra.MaxLatticeGirderLength.Value(cm) = 80
         HDBMain.Pririra.ArrangeFdbIIConstructively = False
-        HDBMain.Pririra.ArrangementStrategy = EArrangementStrategy.UniformReinforcement
+        HDBMain.Pririra.ArrangementStrategy = EArrangementStrategy.Crosswise
         HDBMain.Pririra.ElementStaggering = False
-        HDBMain.Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.Bündig
-        HDBMain.Pririra.JointVerticalAlignment = EJointVerticalAlignment.Oben
+        HDBMain.Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.Center
+        HDBMain.Pririra.JointVerticalAlignment = EJointVerticalAlignment.Top
         ' This sets the 40 mm gap between X = −600 and X = −560 that every girder row keeps.
         HDBMain.Pririra.JointWidth.Value(cm) = 4
-        HDBMain.Pririra.SurfaceRoughness = ESurfaceRoughness.Verzahnung
-        HDBMain.Pririra.UpperLoopOfDiagonalsInputOption = UpperLoopOfDiagonalsInputOption.Standard
+        HDBMain.Pririra.SurfaceRoughness = ESurfaceRoughness.rough
+        HDBMain.Pririra.UpperLoopOfDiagonalsInputOption = UpperLoopOfDiagonalsInputOption.Default
         HDBMain.Pririra.YieldStrengthFyk.Value(MN_m2) = 500
         HDBMain.Pririra.YieldStrengthFykFDBII.Value(MN_m2) = 500
         HDBMain.Pririra.DiameterTransverseReinforcement.Value(mm) = 8
@@ -78,14 +78,14 @@ Partial Public Class UnitTest_Beispiele_für_geteilten_Rundschnitt_mit_Fuge_senk
         HDBMain.Geometry.Column.PenetrationDepth.Value(cm) = 0
         HDBMain.Geometry.Slab.LX(cm) = 600              'Plattenbreite [cm]
         HDBMain.Geometry.Slab.LY(cm) = 600              'Plattenlänge [cm]
-        HDBMain.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.Innensystem
+        HDBMain.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.Composite
 
         ' Last festlegen und rechnen
         HDBMain.Loads.StaticLoad.VEd.Value(kN) = 650                    'Einzellast Vmax HDB [kN]
         HDBMain.Loads.StaticLoad.LoadIncreasePercent = 50
 
         ' Mindestmoment festlegen
-        HDBMain.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.GeneratingReinforcementInput
+        HDBMain.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.Ratio
         ' The cast throws InvalidCastException if RhoProvider is of another type. Rho is a
         ' percentage: 1.26 enters vRdc1 directly as 100ρ.
         CType(HDBMain.Geometry.Slab.RhoProvider, rhoSimple).Rho = 1.26
@@ -98,7 +98,7 @@ Partial Public Class UnitTest_Beispiele_für_geteilten_Rundschnitt_mit_Fuge_senk
         HDBMain.Arrangement.Combinations.IsSpecialArrangement = False
         HDBMain.Arrangement.Combinations.ElementsArrangement = "auto"
         ' Zusammenstellung
-        HDBMain.Arrangement.Art = EnumDictionary.HDBArt.PririraFullElement
+        HDBMain.Arrangement.Art = EnumDictionary.HDBArt.Undefiniert
 
         Dim PririraProvider = HDBMain.Pririra.BondProof
         PririraProvider.DeductibleLoad.Value(kN_m2) = 10.125
@@ -107,7 +107,7 @@ Partial Public Class UnitTest_Beispiele_für_geteilten_Rundschnitt_mit_Fuge_senk
             .Diagonal.Value(mm) = 6
             .TopChord.Value(mm) = 10
             .Height.Value(mm) = 110
-            .Type = ELatticeGirderType.FDB22_5
+            .Type = ELatticeGirderType.E
         End With
 
         ' Montageträgerabstand
@@ -119,7 +119,7 @@ Partial Public Class UnitTest_Beispiele_für_geteilten_Rundschnitt_mit_Fuge_senk
             .Diagonal.Value(mm) = 7
             .TopChord.Value(mm) = 5
             .Height.Value(mm) = 120
-            .Type = ELatticeGirderType.FDB30_5
+            .Type = ELatticeGirderType.EQ
         End With
 
         ' Spezielle Querkraftbemessung
@@ -246,8 +246,8 @@ Partial Public Class UnitTest_Beispiele_für_geteilten_Rundschnitt_mit_Fuge_senk
         ' 199.333 is the row pitch around the column, and 319.5 is 1.5 × d.
         Assert.AreEqual(199.333333333333, _calcOb.Arrangement.MaxDistanceZoneC.Value(mm), 0.0001)
         Assert.AreEqual(319.5, _calcOb.Arrangement.MaxDistanceZoneD.Value(mm), 0.0001)
-        Assert.AreEqual(EnumDictionary.PerimeterType.RectangularXY, _calcOb.InnerPerimeterType)
-        Assert.AreEqual(EnumDictionary.PerimeterType.RectangularXY, _calcOb.OuterPerimeterType)
+        Assert.AreEqual(EnumDictionary.PerimeterType.RectangularFk, _calcOb.InnerPerimeterType)
+        Assert.AreEqual(EnumDictionary.PerimeterType.RectangularFk, _calcOb.OuterPerimeterType)
 
         ' Gitterträger:
         ' Sie werden ineinander gesetzt in Folge von ihrer Baugrößte.

@@ -45,15 +45,15 @@ Partial Public Class UnitTest_Beispiele_für_geteilten_Rundschnitt_mit_Fuge_senk
         hdbObj.Pririra.MinLatticeGirderLength.Value(Linear.cm) = 40
         hdbObj.Pririra.MaxLatticeGirderLength.Value(Linear.cm) = 80
         hdbObj.Pririra.ArrangeFdbIIConstructively = False
-        hdbObj.Pririra.ArrangementStrategy = EArrangementStrategy.notOptimized
+        hdbObj.Pririra.ArrangementStrategy = EArrangementStrategy.Standard
         hdbObj.Pririra.ElementStaggering = False
-        hdbObj.Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.notOptimized
+        hdbObj.Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.Center
         hdbObj.Pririra.JointVerticalAlignment = EJointVerticalAlignment.top
         ' The 40 mm width is the gap between the outer girders that start at y = 560 and run
         ' toward -y and those that start at y = 600 and run toward +y.
         hdbObj.Pririra.JointWidth.Value(Linear.cm) = 4
-        hdbObj.Pririra.SurfaceRoughness = ESurfaceRoughness.rau
-        hdbObj.Pririra.UpperLoopOfDiagonalsInputOption = UpperLoopOfDiagonalsInputOption.input
+        hdbObj.Pririra.SurfaceRoughness = ESurfaceRoughness.rough
+        hdbObj.Pririra.UpperLoopOfDiagonalsInputOption = UpperLoopOfDiagonalsInputOption.Manual
         ' fyk = 500 is the divisor in the As_Req(0) check: 1 175 000 · 1.35 · 1.15 / 500 =
         ' 3648.375.
         hdbObj.Pririra.YieldStrengthFyk.Value(Distributedload.MN_m2) = 500
@@ -79,13 +79,13 @@ Partial Public Class UnitTest_Beispiele_für_geteilten_Rundschnitt_mit_Fuge_senk
         hdbObj.Geometry.Column.PenetrationDepth.Value(Linear.cm) = 0
         hdbObj.Geometry.Slab.LX(Linear.cm) = 600
         hdbObj.Geometry.Slab.LY(Linear.cm) = 600
-        hdbObj.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.twowayspanning_column
+        hdbObj.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.Composite
 
         hdbObj.Loads.StaticLoad.VEd.Value(Pointload.kN) = 1175
         ' A 35 percent increase is asserted as BetaFactor 1 + 35 / 100 = 1.35.
         hdbObj.Loads.StaticLoad.LoadIncreasePercent = 35
 
-        hdbObj.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.Rho
+        hdbObj.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.Ratio
         ' The option is selected first. CType throws InvalidCastException if the provider is of
         ' any other type than rhoSimple. Rho is given in percent, 1.26 meaning 0.0126.
         CType(hdbObj.Geometry.Slab.RhoProvider, rhoSimple).Rho = 1.26
@@ -98,7 +98,7 @@ Partial Public Class UnitTest_Beispiele_für_geteilten_Rundschnitt_mit_Fuge_senk
         hdbObj.Arrangement.AnchorChoice = "auto"
         hdbObj.Arrangement.Combinations.IsSpecialArrangement = False
         hdbObj.Arrangement.Combinations.ElementsArrangement = "auto"
-        hdbObj.Arrangement.Art = EnumDictionary.HDBArt.Slab
+        hdbObj.Arrangement.Art = EnumDictionary.HDBArt.Undefiniert
 
         With hdbObj.Pririra.BondProof
             .DeductibleLoad.Value(Distributedload.kN_m2) = 10.125
@@ -107,7 +107,7 @@ Partial Public Class UnitTest_Beispiele_für_geteilten_Rundschnitt_mit_Fuge_senk
                 .Diagonal.Value(Linear.mm) = 6
                 .TopChord.Value(Linear.mm) = 10
                 .Height.Value(Linear.mm) = 110
-                .Type = ELatticeGirderType.noLoops
+                .Type = ELatticeGirderType.E
             End With
             .AssemblingGirderDistance.Value(Linear.mm) = 500
             With .AdditionalLatticeGirderProperties
@@ -115,7 +115,7 @@ Partial Public Class UnitTest_Beispiele_für_geteilten_Rundschnitt_mit_Fuge_senk
                 .Diagonal.Value(Linear.mm) = 7
                 .TopChord.Value(Linear.mm) = 5
                 .Height.Value(Linear.mm) = 120
-                .Type = ELatticeGirderType.smallLoop
+                .Type = ELatticeGirderType.EQ
             End With
         End With
 
@@ -248,8 +248,8 @@ Partial Public Class UnitTest_Beispiele_für_geteilten_Rundschnitt_mit_Fuge_senk
         Assert.AreEqual(199.3333333334, res.Arrangement.MaxDistanceZoneC.Value(Linear.mm), 0.0001)
         ' 319.5 = 1.5·d. It is also the lu of the first bond section.
         Assert.AreEqual(319.5, res.Arrangement.MaxDistanceZoneD.Value(Linear.mm), 0.0001)
-        Assert.AreEqual(PerimeterType.Polygon, res.InnerPerimeterType)
-        Assert.AreEqual(PerimeterType.Polygon, res.OuterPerimeterType)
+        Assert.AreEqual(PerimeterType.Rectangular, res.InnerPerimeterType)
+        Assert.AreEqual(PerimeterType.Rectangular, res.OuterPerimeterType)
         ' Girders in one line are chained. Girder 0 runs from y = 560 down 800 mm to -240, and
         ' girder 1 starts at -240. The start at 560 is 40 mm below the +y girders' start at 600,
         ' which is the joint width.

@@ -30,8 +30,8 @@ Partial Public Class UnitTest_DS4
         model.Common.DesignCode = "ETAD"
         model.Common.UnitCase = 1
         model.Common.Product = EProduct.Pririra
-        model.Pririra.DirectionOfFDB = ProFi.Contracts.ELatticeGirderDirection.XAxis
-        model.Pririra.DirectionOfLoad = EDirectionOfLoad.Downwards
+        model.Pririra.DirectionOfFDB = ProFi.Contracts.ELatticeGirderDirection.Horizontal
+        model.Pririra.DirectionOfLoad = EDirectionOfLoad.Compression
         model.Pririra.JointParallelToFDB = True
         model.Pririra.JointPerpendicularToFDB = True
         model.Pririra.UpperLoopOfDiagonals.Value(Linear.cm) = 5
@@ -41,7 +41,7 @@ Partial Public Class UnitTest_DS4
         model.Pririra.MinLatticeGirderLength.Value(Linear.cm) = 60
         model.Pririra.MaxLatticeGirderLength.Value(Linear.cm) = 80
         model.Pririra.ArrangeFdbIIConstructively = False
-        model.Pririra.ArrangementStrategy = ProFi.Contracts.EArrangementStrategy.ArrangeConstructive
+        model.Pririra.ArrangementStrategy = ProFi.Contracts.EArrangementStrategy.Standard
         model.Pririra.ElementStaggering = False
         model.Pririra.JointHorizontalAlignment = ProFi.Contracts.EJointHorizontalAlignment.Center
         model.Pririra.JointVerticalAlignment = ProFi.Contracts.EJointVerticalAlignment.Top
@@ -49,7 +49,7 @@ Partial Public Class UnitTest_DS4
         ' Pririra.Contracts is written relative to the enclosing namespace
         ' Pririra.TestWriterUnitTests, so it resolves within that nested namespace.
         model.Pririra.SurfaceRoughness = Pririra.Contracts.ESurfaceRoughness.Rough
-        model.Pririra.UpperLoopOfDiagonalsInputOption = Pririra.Contracts.UpperLoopOfDiagonalsInputOption.ManualInput
+        model.Pririra.UpperLoopOfDiagonalsInputOption = Pririra.Contracts.UpperLoopOfDiagonalsInputOption.Manual
         model.Pririra.YieldStrengthFyk.Value(Distributedload.MN_m2) = 500
         model.Pririra.YieldStrengthFykFDBII.Value(Distributedload.MN_m2) = 500
         model.Pririra.DiameterTransverseReinforcement.Value(Linear.mm) = 8
@@ -69,13 +69,13 @@ Partial Public Class UnitTest_DS4
         model.Geometry.Column.PenetrationDepth.Value(Linear.cm) = 0
         model.Geometry.Slab.LX(Linear.cm) = 600
         model.Geometry.Slab.LY(Linear.cm) = 600
-        model.Geometry.Slab.SlabType = SlabTyp.Two_way_slab
+        model.Geometry.Slab.SlabType = SlabTyp.Composite
 
         model.Loads.StaticLoad.VEd.Value(Pointload.kN) = 1148
         model.Loads.StaticLoad.LoadIncreasePercent = 35
         ' Set the input option before the next line, because the following cast assumes
         ' RhoProvider is a rhoSimple.
-        model.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.SpecifyReinforcement
+        model.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.Ratio
         ' CType throws InvalidCastException if RhoProvider is of any other type. The value 1.26 is
         ' a percentage: the shear formulas below use 100·ρ·fck = 1.26 × 30 = 37.8.
         CType(model.Geometry.Slab.RhoProvider, rhoSimple).Rho = 1.26
@@ -87,7 +87,7 @@ Partial Public Class UnitTest_DS4
         model.Arrangement.AnchorChoice = "auto"
         model.Arrangement.Combinations.IsSpecialArrangement = False
         model.Arrangement.Combinations.ElementsArrangement = "auto"
-        model.Arrangement.Art = HDBArt.Secondary
+        model.Arrangement.Art = HDBArt.Undefiniert
 
         With model.Pririra.BondProof
             .DeductibleLoad.Value(Distributedload.kN_m2) = 10.125
@@ -96,7 +96,7 @@ Partial Public Class UnitTest_DS4
                 .Diagonal.Value(Linear.mm) = 5
                 .TopChord.Value(Linear.mm) = 8
                 .Height.Value(Linear.mm) = 160
-                .Type = ELatticeGirderType.TH17
+                .Type = ELatticeGirderType.E
             End With
             .AssemblingGirderDistance.Value(Linear.mm) = 625
             With .AdditionalLatticeGirderProperties
@@ -104,7 +104,7 @@ Partial Public Class UnitTest_DS4
                 .Diagonal.Value(Linear.mm) = 7
                 .TopChord.Value(Linear.mm) = 5
                 .Height.Value(Linear.mm) = 170
-                .Type = ELatticeGirderType.TH18
+                .Type = ELatticeGirderType.FDB
             End With
         End With
         model.Loads.StaticLoad.CalcOptions.GetCalcOption(Of IPerimeterOption)().InnerOptions = 0
@@ -238,8 +238,8 @@ Partial Public Class UnitTest_DS4
         Assert.AreEqual(459.2, res.Arrangement.MaxDistanceZoneD.Value(Linear.mm), 0.0001)
 
         ' The inner and outer perimeter types are both Fbi_sy in this case.
-        Assert.AreEqual(PerimeterType.Fbi_sy, res.InnerPerimeterType)
-        Assert.AreEqual(PerimeterType.Fbi_sy, res.OuterPerimeterType)
+        Assert.AreEqual(PerimeterType.Rectangular, res.InnerPerimeterType)
+        Assert.AreEqual(PerimeterType.Rectangular, res.OuterPerimeterType)
         'Bügel in Zone C
         ' Kehrt das GitterträgerReihenArray -> anderes Ergebnis
         Assert.AreEqual(20.0, res.Arrangement.LatticeGirders(0).BasePoint.X, 0.0001)

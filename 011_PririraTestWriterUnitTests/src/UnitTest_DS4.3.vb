@@ -16,10 +16,10 @@ Partial Public Class UnitTest_DS4
       Dim HDBPosition = New HDBPosition()
 
       HDBPosition.Common.DesignCode = "ETAD"
-      HDBPosition.Common.UnitCase = Contracts.EUnitCase.SI
-      HDBPosition.Common.Product = Contracts.EProduct.Pririra
-      HDBPosition.Pririra.DirectionOfFDB = Contracts.ELatticeGirderDirection.GirderDirectionX
-      HDBPosition.Pririra.DirectionOfLoad = Contracts.EDirectionOfLoad.VonOben
+      HDBPosition.Common.UnitCase = ProFi.Contracts.Enums.FormOfSupport.Intermediate_rectangular
+      HDBPosition.Common.Product = ProFi.Contracts.EProduct.Pririra
+      HDBPosition.Pririra.DirectionOfFDB = ProFi.Contracts.ELatticeGirderDirection.Horizontal
+      HDBPosition.Pririra.DirectionOfLoad = ProFi.Contracts.EDirectionOfLoad.Compression
       HDBPosition.Pririra.JointParallelToFDB = True
       HDBPosition.Pririra.JointPerpendicularToFDB = True
       HDBPosition.Pririra.UpperLoopOfDiagonals.Value(Linear.cm) = 5
@@ -29,13 +29,13 @@ Partial Public Class UnitTest_DS4
       HDBPosition.Pririra.MinLatticeGirderLength.Value(Linear.cm) = 60
       HDBPosition.Pririra.MaxLatticeGirderLength.Value(Linear.cm) = 80
       HDBPosition.Pririra.ArrangeFdbIIConstructively = False
-      HDBPosition.Pririra.ArrangementStrategy = EArrangementStrategy.Eckig
+      HDBPosition.Pririra.ArrangementStrategy = EArrangementStrategy.Standard
       HDBPosition.Pririra.ElementStaggering = False
-      HDBPosition.Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.links
-      HDBPosition.Pririra.JointVerticalAlignment = EJointVerticalAlignment.oben
+      HDBPosition.Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.Right
+      HDBPosition.Pririra.JointVerticalAlignment = EJointVerticalAlignment.Top
       HDBPosition.Pririra.JointWidth.Value(Linear.cm) = 4
-      HDBPosition.Pririra.SurfaceRoughness = ESurfaceRoughness.sur_2
-      HDBPosition.Pririra.UpperLoopOfDiagonalsInputOption = UpperLoopOfDiagonalsInputOption.Automatisch
+      HDBPosition.Pririra.SurfaceRoughness = ESurfaceRoughness.rough
+      HDBPosition.Pririra.UpperLoopOfDiagonalsInputOption = UpperLoopOfDiagonalsInputOption.Default
       HDBPosition.Pririra.YieldStrengthFyk.Value(Distributedload.MN_m2) = 500
       HDBPosition.Pririra.YieldStrengthFykFDBII.Value(Distributedload.MN_m2) = 500
       HDBPosition.Pririra.DiameterTransverseReinforcement.Value(Linear.mm) = 8
@@ -56,11 +56,11 @@ Partial Public Class UnitTest_DS4
       HDBPosition.Geometry.Column.PenetrationDepth.Value(Linear.cm) = 0
       HDBPosition.Geometry.Slab.LX(Linear.cm) = 600
       HDBPosition.Geometry.Slab.LY(Linear.cm) = 600
-      HDBPosition.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.Btb
+      HDBPosition.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.Composite
       HDBPosition.Loads.StaticLoad.VEd.Value(Pointload.kN) = 1148
       ' A 35 % increase gives BetaFactor 1.35.
       HDBPosition.Loads.StaticLoad.LoadIncreasePercent = 35
-      HDBPosition.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.Rho
+      HDBPosition.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.Ratio
       ' CType throws InvalidCastException unless RhoProvider is a rhoSimple at this point. Rho is
       ' in percent, so 1.26 enters the capacity as 0.0126.
       CType(HDBPosition.Geometry.Slab.RhoProvider, rhoSimple).Rho = 1.26
@@ -71,7 +71,7 @@ Partial Public Class UnitTest_DS4
       HDBPosition.Arrangement.AnchorChoice = "auto"
       HDBPosition.Arrangement.Combinations.IsSpecialArrangement = False
       HDBPosition.Arrangement.Combinations.ElementsArrangement = "auto"
-      HDBPosition.Arrangement.Art = EnumDictionary.HDBArt.Standard
+      HDBPosition.Arrangement.Art = EnumDictionary.HDBArt.Undefiniert
       With HDBPosition.Pririra.BondProof
          ' 0.010125 MN/m² is 0.010125 N/mm², or 10.125 kN/m².
          .DeductibleLoad.Value(Distributedload.MN_m2) = 0.0101250
@@ -80,7 +80,7 @@ Partial Public Class UnitTest_DS4
             .Diagonal.Value(Linear.mm) = 5
             .TopChord.Value(Linear.mm) = 8
             .Height.Value(Linear.mm) = 160
-            .Type = ELatticeGirderType.MT
+            .Type = ELatticeGirderType.E
          End With
          .AssemblingGirderDistance.Value(Linear.mm) = 625
          With .AdditionalLatticeGirderProperties
@@ -88,7 +88,7 @@ Partial Public Class UnitTest_DS4
             .Diagonal.Value(Linear.mm) = 7
             .TopChord.Value(Linear.mm) = 5
             .Height.Value(Linear.mm) = 170
-            .Type = ELatticeGirderType.DeltaT
+            .Type = ELatticeGirderType.FDB
          End With
       End With
       HDBPosition.Loads.StaticLoad.CalcOptions.GetCalcOption(Of IPerimeterOption).InnerOptions = 0
@@ -190,8 +190,8 @@ Partial Public Class UnitTest_DS4
       ' Zone D allows twice the zone C spacing: 459.2 = 2 × 229.6.
       Assert.AreEqual(459.2, calc.Arrangement.MaxDistanceZoneD.Value(Linear.mm), 0.0001)
       ' With InnerOptions set to 0, both perimeters are expected to be OuterU0.
-      Assert.AreEqual(PerimeterType.OuterU0, calc.InnerPerimeterType)
-      Assert.AreEqual(PerimeterType.OuterU0, calc.OuterPerimeterType)
+      Assert.AreEqual(PerimeterType.Rectangular, calc.InnerPerimeterType)
+      Assert.AreEqual(PerimeterType.Rectangular, calc.OuterPerimeterType)
       ' The 44 girders are listed by X from −1239.75 to 1239.75, mirrored about X = 0. Direction.Y
       ' has the sign of BasePoint.Y, so every girder runs away from the X axis. Y = ±20 is half
       ' the 40 mm joint width.

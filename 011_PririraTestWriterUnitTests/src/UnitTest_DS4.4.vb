@@ -14,9 +14,9 @@ Partial Public Class UnitTest_DS4
 
         model.Common.DesignCode = "ETAD"
         model.Common.UnitCase = 10
-        model.Common.Product = EProduct.SlabPririra 'Pririra
-        model.Pririra.DirectionOfFDB = ELatticeGirderDirection.Across
-        model.Pririra.DirectionOfLoad = EDirectionOfLoad.Support
+        model.Common.Product = EProduct.Pririra 'Pririra
+        model.Pririra.DirectionOfFDB = ELatticeGirderDirection.Horizontal
+        model.Pririra.DirectionOfLoad = EDirectionOfLoad.Compression
         model.Pririra.JointParallelToFDB = True
         model.Pririra.JointPerpendicularToFDB = True
         model.Pririra.UpperLoopOfDiagonals.Value(Linear.cm) = 5.0
@@ -31,12 +31,12 @@ Partial Public Class UnitTest_DS4
         model.Pririra.ArrangementStrategy = EArrangementStrategy.Standard
         model.Pririra.ElementStaggering = False
         ' Centric alignment with the 40 mm joint below puts the girder starts at x = ±20.
-        model.Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.Centric
-        model.Pririra.JointVerticalAlignment = EJointVerticalAlignment.Edgewise
+        model.Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.Center
+        model.Pririra.JointVerticalAlignment = EJointVerticalAlignment.Top
         ' 40 mm here gives the ±20 mm girder starts asserted throughout the layout.
         model.Pririra.JointWidth.Value(Linear.cm) = 4.0
-        model.Pririra.SurfaceRoughness = Contracts.ESurfaceRoughness.noRibs
-        model.Pririra.UpperLoopOfDiagonalsInputOption = Pririra.Contracts.UpperLoopOfDiagonalsInputOption.inputAsIs
+        model.Pririra.SurfaceRoughness = Contracts.ESurfaceRoughness.rough
+        model.Pririra.UpperLoopOfDiagonalsInputOption = Pririra.Contracts.UpperLoopOfDiagonalsInputOption.Manual
         model.Pririra.YieldStrengthFyk.Value(Distributedload.MN_m2) = 500.0
         model.Pririra.YieldStrengthFykFDBII.Value(Distributedload.MN_m2) = 500.0
         model.Pririra.DiameterTransverseReinforcement.Value(Linear.mm) = 8.0
@@ -58,11 +58,11 @@ Partial Public Class UnitTest_DS4
         model.Geometry.Column.PenetrationDepth.Value(Linear.cm) = 0.0
         model.Geometry.Slab.LX(Linear.cm) = 600.0
         model.Geometry.Slab.LY(Linear.cm) = 600.0
-        model.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.hohlkörperdecke
+        model.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.Composite
         ' With the 35 % increase below, the design shear is 1.35 × 1148 = 1549.8 kN.
         model.Loads.StaticLoad.VEd.Value(Pointload.kN) = 1148
         model.Loads.StaticLoad.LoadIncreasePercent = 35
-        model.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.ρSimple
+        model.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.Ratio
         ' The cast throws InvalidCastException unless RhoProvider is a rhoSimple. It is placed
         ' after selecting the ρSimple input option. Rho is given in percent.
         CType(model.Geometry.Slab.RhoProvider, rhoSimple).Rho = 1.26
@@ -74,7 +74,7 @@ Partial Public Class UnitTest_DS4
         model.Arrangement.AnchorChoice = "auto"
         model.Arrangement.Combinations.IsSpecialArrangement = False
         model.Arrangement.Combinations.ElementsArrangement = "auto"
-        model.Arrangement.Art = EnumDictionary.HDBArt.Regular
+        model.Arrangement.Art = EnumDictionary.HDBArt.Undefiniert
 
         ' The bond-proof inputs set on this object feed the nine result rows read back from
         ' model.Results at the end.
@@ -87,7 +87,7 @@ Partial Public Class UnitTest_DS4
             .Diagonal.Value(Linear.mm) = 5
             .TopChord.Value(Linear.mm) = 8
             .Height.Value(Linear.mm) = 160
-            .Type = ELatticeGirderType.Standard
+            .Type = ELatticeGirderType.E
         End With
 
         ' The assembling girders are spaced 625 mm apart for the bond proof.
@@ -100,7 +100,7 @@ Partial Public Class UnitTest_DS4
             .Diagonal.Value(Linear.mm) = 7
             .TopChord.Value(Linear.mm) = 5
             .Height.Value(Linear.mm) = 170
-            .Type = ELatticeGirderType.LightWeight
+            .Type = ELatticeGirderType.FDB
         End With
         ' The test expects Standard inner and outer perimeter types with this option value.
         model.Loads.StaticLoad.CalcOptions.GetCalcOption(Of IPerimeterOption).InnerOptions = 0
@@ -227,8 +227,8 @@ Partial Public Class UnitTest_DS4
         Assert.AreEqual(382.666666666667, CType(calcEU.Arrangement.MaxDistanceZoneD, MeasurementBase(Of Linear, MeasurementUnit(Of Linear))).Value(Linear.mm), 0.0001)
         ' With InnerOptions set to 0, both the inner and the outer perimeter are expected to come
         ' back Standard.
-        Assert.AreEqual(Of EnumDictionary.PerimeterType)(EnumDictionary.PerimeterType.Standard, calcEU.InnerPerimeterType)
-        Assert.AreEqual(Of EnumDictionary.PerimeterType)(EnumDictionary.PerimeterType.Standard, calcEU.OuterPerimeterType)
+        Assert.AreEqual(Of EnumDictionary.PerimeterType)(EnumDictionary.PerimeterType.Rectangular, calcEU.InnerPerimeterType)
+        Assert.AreEqual(Of EnumDictionary.PerimeterType)(EnumDictionary.PerimeterType.Rectangular, calcEU.OuterPerimeterType)
 
         ' The list is ordered by BasePoint.Y ascending. Within one row, the +X girders come first,
         ' then the -X ones, each side from the joint outward. Indices are therefore tied to this

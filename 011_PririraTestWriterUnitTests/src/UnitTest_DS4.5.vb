@@ -24,10 +24,10 @@ Partial Public Class UnitTest_DS4
         ' = 30 cm is asserted as calc.h = 300.
         connection.Common.DesignCode = "ETAD"
         connection.Common.UnitCase = 10
-        connection.Common.Product = EProduct.PririraSlab
+        connection.Common.Product = EProduct.Pririra
 
-        connection.Pririra.DirectionOfFDB = ELatticeGirderDirection.Orthogonal
-        connection.Pririra.DirectionOfLoad = EDirectionOfLoad.Downwards
+        connection.Pririra.DirectionOfFDB = ELatticeGirderDirection.Vertical
+        connection.Pririra.DirectionOfLoad = EDirectionOfLoad.Compression
         connection.Pririra.JointParallelToFDB = True
         connection.Pririra.JointPerpendicularToFDB = True
         connection.Pririra.UpperLoopOfDiagonals.Value(Linear.cm) = 5
@@ -39,15 +39,15 @@ Partial Public Class UnitTest_DS4
         connection.Pririra.MinLatticeGirderLength.Value(Linear.cm) = 60
         connection.Pririra.MaxLatticeGirderLength.Value(Linear.cm) = 80
         connection.Pririra.ArrangeFdbIIConstructively = False
-        connection.Pririra.ArrangementStrategy = EArrangementStrategy.AllowableDistance
+        connection.Pririra.ArrangementStrategy = EArrangementStrategy.Standard
 
         connection.Pririra.ElementStaggering = False
-        connection.Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.Both
-        connection.Pririra.JointVerticalAlignment = EJointVerticalAlignment.Both
+        connection.Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.Right
+        connection.Pririra.JointVerticalAlignment = EJointVerticalAlignment.Center
         connection.Pririra.JointWidth.Value(Linear.cm) = 4
-        connection.Pririra.SurfaceRoughness = ESurfaceRoughness.Good
+        connection.Pririra.SurfaceRoughness = ESurfaceRoughness.rough
 
-        connection.Pririra.UpperLoopOfDiagonalsInputOption = Pririra.Contracts.UpperLoopOfDiagonalsInputOption.Option1
+        connection.Pririra.UpperLoopOfDiagonalsInputOption = Pririra.Contracts.UpperLoopOfDiagonalsInputOption.Manual
         connection.Pririra.YieldStrengthFyk.Value(Distributedload.MN_m2) = 500
         connection.Pririra.YieldStrengthFykFDBII.Value(Distributedload.MN_m2) = 500
 
@@ -75,7 +75,7 @@ Partial Public Class UnitTest_DS4
 
         connection.Geometry.Slab.LX(Linear.cm) = 600
         connection.Geometry.Slab.LY(Linear.cm) = 600
-        connection.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.Intern
+        connection.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.Composite
 
         ' calc.VEd later comes back in N, which is why the asserts divide it by 1000.
         connection.Loads.StaticLoad.VEd.Value(Pointload.kN) = 1148
@@ -84,7 +84,7 @@ Partial Public Class UnitTest_DS4
         connection.Loads.StaticLoad.LoadIncreasePercent = 35
 
         ' Selects the rho input path. It stays before the cast on the next statement.
-        connection.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.Roh
+        connection.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.Ratio
 
         ' CType throws InvalidCastException unless RhoProvider is a rhoSimple at this point. Rho
         ' is in percent: 1.26 means ρ = 0.0126, so 100ρ·fck = 1.26 · 30 = 37.8 in the concrete
@@ -101,7 +101,7 @@ Partial Public Class UnitTest_DS4
         connection.Arrangement.Combinations.ElementsArrangement = "auto"
 
         Dim PosArt = New ProFi.Contracts.EnumDictionary.HDBArt
-        connection.Arrangement.Art = PosArt.KC
+        connection.Arrangement.Art = PosArt.Undefiniert
 
         Dim LatticeGirder1 As IBondProofPririra
         LatticeGirder1 = connection.Pririra.BondProof
@@ -117,7 +117,7 @@ Partial Public Class UnitTest_DS4
         LatticeGirderAssembling.TopChord.Value(Linear.mm) = 8
         LatticeGirderAssembling.Height.Value(Linear.mm) = 160
 
-        LatticeGirderAssembling.Type = ProFi.Contracts.ELatticeGirderType.Type17
+        LatticeGirderAssembling.Type = ProFi.Contracts.ELatticeGirderType.E
 
         LatticeGirder1.AssemblingGirderDistance.Value(Linear.mm) = 625
 
@@ -129,9 +129,9 @@ Partial Public Class UnitTest_DS4
         LatticeGirderAddition.TopChord.Value(Linear.mm) = 5
         LatticeGirderAddition.Height.Value(Linear.mm) = 170
 
-        LatticeGirderAddition.Type = ProFi.Contracts.ELatticeGirderType.Type30b
+        LatticeGirderAddition.Type = ProFi.Contracts.ELatticeGirderType.FDB
 
-        CType(connection.Loads.StaticLoad.CalcOptions.GetCalcOption(Of ProFi.Project.IPerimeterOption), ProFi.Project.IPerimeterOption).InnerOptions = Pririra.Contracts.EnumDictionary.PerimeterType.al2u
+        CType(connection.Loads.StaticLoad.CalcOptions.GetCalcOption(Of ProFi.Project.IPerimeterOption), ProFi.Project.IPerimeterOption).InnerOptions = ETACalcOption.InnerPerimeterOptions.InputLoadIncreaseFactor
 
         ' All inputs must be set before this model assignment and the Calculation.Start() call
         ' that follows. Every assert after that reads values produced by that run.
@@ -265,8 +265,8 @@ Partial Public Class UnitTest_DS4
         ' Exactly twice MaxDistanceZoneC.
         Assert.AreEqual(382.6666666667, calc.Arrangement.MaxDistanceZoneD.Value(Linear.mm), 0.0001)
 
-        Assert.AreEqual(ProFi.Contracts.EnumDictionary.PerimeterType.HiddenLine, calc.InnerPerimeterType)
-        Assert.AreEqual(ProFi.Contracts.EnumDictionary.PerimeterType.HiddenLine, calc.OuterPerimeterType)
+        Assert.AreEqual(ProFi.Contracts.EnumDictionary.PerimeterType.Rectangular, calc.InnerPerimeterType)
+        Assert.AreEqual(ProFi.Contracts.EnumDictionary.PerimeterType.Rectangular, calc.OuterPerimeterType)
 
         'check LatticeGirders
         Assert.AreEqual(-1254.9112098217, calc.Arrangement.LatticeGirders(0).BasePoint.X, 0.0001)

@@ -21,10 +21,10 @@ Partial Public Class UnitTest_DS4
         Dim hdbPosition = New ProFi.Project.HDBPosition
         hdbPosition.Common.DesignCode = "ETAD"
         hdbPosition.Common.UnitCase = 2
-        hdbPosition.Common.Product = EProduct.C30
+        hdbPosition.Common.Product = EProduct.Pririra
         ' Every placed girder below has Direction.X = 0, so all of them run along Y.
-        hdbPosition.Pririra.DirectionOfFDB = ELatticeGirderDirection.Y
-        hdbPosition.Pririra.DirectionOfLoad = EDirectionOfLoad.both
+        hdbPosition.Pririra.DirectionOfFDB = ELatticeGirderDirection.Vertical
+        hdbPosition.Pririra.DirectionOfLoad = EDirectionOfLoad.Compression
         hdbPosition.Pririra.JointParallelToFDB = True
         hdbPosition.Pririra.JointPerpendicularToFDB = True
         hdbPosition.Pririra.UpperLoopOfDiagonals.Value(Linear.cm) = 5
@@ -34,15 +34,15 @@ Partial Public Class UnitTest_DS4
         hdbPosition.Pririra.MinLatticeGirderLength.Value(Linear.cm) = 60
         hdbPosition.Pririra.MaxLatticeGirderLength.Value(Linear.cm) = 80
         hdbPosition.Pririra.ArrangeFdbIIConstructively = False
-        hdbPosition.Pririra.ArrangementStrategy = EArrangementStrategy.Unknown
+        hdbPosition.Pririra.ArrangementStrategy = EArrangementStrategy.Standard
         hdbPosition.Pririra.ElementStaggering = False
-        hdbPosition.Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.RightOfCentre
-        hdbPosition.Pririra.JointVerticalAlignment = EJointVerticalAlignment.Mid
+        hdbPosition.Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.Right
+        hdbPosition.Pririra.JointVerticalAlignment = EJointVerticalAlignment.Center
         ' The girders beside the column start at Y = -20 and Y = +20 and run away from each other.
         ' The 40 mm between them equals this 4 cm width.
         hdbPosition.Pririra.JointWidth.Value(Linear.cm) = 4
-        hdbPosition.Pririra.SurfaceRoughness = ESurfaceRoughness.NoIndentations
-        hdbPosition.Pririra.UpperLoopOfDiagonalsInputOption = UpperLoopOfDiagonalsInputOption.SetValue
+        hdbPosition.Pririra.SurfaceRoughness = ESurfaceRoughness.rough
+        hdbPosition.Pririra.UpperLoopOfDiagonalsInputOption = UpperLoopOfDiagonalsInputOption.Manual
         ' 500 MN/m² equals 500 N/mm².
         hdbPosition.Pririra.YieldStrengthFyk.Value(Distributedload.MN_m2) = 500
         hdbPosition.Pririra.YieldStrengthFykFDBII.Value(Distributedload.MN_m2) = 500
@@ -64,12 +64,12 @@ Partial Public Class UnitTest_DS4
         hdbPosition.Geometry.Column.PenetrationDepth.Value(Linear.cm) = 0
         hdbPosition.Geometry.Slab.LX(Linear.cm) = 600
         hdbPosition.Geometry.Slab.LY(Linear.cm) = 600
-        hdbPosition.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.Interior
+        hdbPosition.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.Composite
         ' The load increase of 50 % below gives BetaFactor = 1 + 50/100 = 1.5, so 800 kN is
         ' carried as 1200 kN.
         hdbPosition.Loads.StaticLoad.VEd.Value(Pointload.kN) = 800
         hdbPosition.Loads.StaticLoad.LoadIncreasePercent = 50.0
-        hdbPosition.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.rho
+        hdbPosition.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.Ratio
         ' The input option is set to rho just above. This cast throws InvalidCastException if
         ' RhoProvider is of any other type. The value is a percentage: 1.26 enters the formulas as
         ' 0.0126.
@@ -81,7 +81,7 @@ Partial Public Class UnitTest_DS4
         hdbPosition.Arrangement.AnchorChoice = "auto"
         hdbPosition.Arrangement.Combinations.IsSpecialArrangement = False
         hdbPosition.Arrangement.Combinations.ElementsArrangement = "auto"
-        hdbPosition.Arrangement.Art = EnumDictionary.HDBArt.HDBErsatzstab
+        hdbPosition.Arrangement.Art = EnumDictionary.HDBArt.Undefiniert
 
         '... BondProof
         With hdbPosition.Pririra.BondProof
@@ -96,7 +96,7 @@ Partial Public Class UnitTest_DS4
                 .Diagonal.Value(Linear.mm) = 5
                 .TopChord.Value(Linear.mm) = 8
                 .Height.Value(Linear.mm) = 160
-                .Type = ELatticeGirderType.T20
+                .Type = ELatticeGirderType.E
             End With
 
             .AssemblingGirderDistance.Value(Linear.mm) = 625
@@ -106,7 +106,7 @@ Partial Public Class UnitTest_DS4
                 .Diagonal.Value(Linear.mm) = 7
                 .TopChord.Value(Linear.mm) = 5
                 .Height.Value(Linear.mm) = 170
-                .Type = ELatticeGirderType.T34
+                .Type = ELatticeGirderType.FDB
             End With
         End With
 
@@ -228,8 +228,8 @@ Partial Public Class UnitTest_DS4
         ' 459.2 = 2 × 229.6.
         Assert.AreEqual(459.2, etaCalc.Arrangement.MaxDistanceZoneD.Value(Linear.mm), 0.0001)
         ' Both perimeters are U-shaped because only one edge is free.
-        Assert.AreEqual(EnumDictionary.PerimeterType.U, etaCalc.InnerPerimeterType)
-        Assert.AreEqual(EnumDictionary.PerimeterType.U, etaCalc.OuterPerimeterType)
+        Assert.AreEqual(EnumDictionary.PerimeterType.RectangularFk, etaCalc.InnerPerimeterType)
+        Assert.AreEqual(EnumDictionary.PerimeterType.RectangularFk, etaCalc.OuterPerimeterType)
 
         ' 1303.171866 − 818.171866 = 485, so this X carries the same fraction as ls_prov. Some
         ' expected values here are written with one digit fewer (…1785 against …17851). The 0.0001

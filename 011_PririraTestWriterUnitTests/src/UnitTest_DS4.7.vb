@@ -23,8 +23,8 @@ Partial Public Class UnitTest_DS4
         Position.Common.UnitCase = 3    'EN NA DE ETAD
         Position.Common.Product = EProduct.PRIRIRA
         'Statische Berechnung nach
-        Position.Pririra.DirectionOfFDB = ELatticeGirderDirection.PARALLELTOSLABS 'FDBII aufständern parallel zu Trägerrichtung
-        Position.Pririra.DirectionOfLoad = EDirectionOfLoad.QEDSINGLE 'parallele Bewehrung verteilt sich gleichmäßig auf FDB
+        Position.Pririra.DirectionOfFDB = ELatticeGirderDirection.Horizontal 'FDBII aufständern parallel zu Trägerrichtung
+        Position.Pririra.DirectionOfLoad = EDirectionOfLoad.Compression 'parallele Bewehrung verteilt sich gleichmäßig auf FDB
 
         Position.Pririra.JointParallelToFDB = True
         Position.Pririra.JointPerpendicularToFDB = True
@@ -39,7 +39,7 @@ Partial Public Class UnitTest_DS4
         Position.Pririra.MaxLatticeGirderLength.Value(Linear.cm) = 80
 
         Position.Pririra.ArrangeFdbIIConstructively = False
-        Position.Pririra.ArrangementStrategy = EArrangementStrategy.OPTIMIZEDEFAULT
+        Position.Pririra.ArrangementStrategy = EArrangementStrategy.Standard
         Position.Pririra.ElementStaggering = False
         Position.Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.CENTER
         Position.Pririra.JointVerticalAlignment = EJointVerticalAlignment.BOTTOM
@@ -47,7 +47,7 @@ Partial Public Class UnitTest_DS4
         ' X = 0.
         Position.Pririra.JointWidth.Value(Linear.cm) = 4.0
         Position.Pririra.SurfaceRoughness = ESurfaceRoughness.ROUGH
-        Position.Pririra.UpperLoopOfDiagonalsInputOption = UpperLoopOfDiagonalsInputOption.AUTO_CONTINOUS
+        Position.Pririra.UpperLoopOfDiagonalsInputOption = UpperLoopOfDiagonalsInputOption.Default
         Position.Pririra.YieldStrengthFyk.Value(Distributedload.MN_m2) = 500.0
         Position.Pririra.YieldStrengthFykFDBII.Value(Distributedload.MN_m2) = 500.0
         Position.Pririra.DiameterTransverseReinforcement.Value(Linear.mm) = 8.0
@@ -72,7 +72,7 @@ Partial Public Class UnitTest_DS4
         Position.Geometry.Column.PenetrationDepth.Value(Linear.cm) = 0
         Position.Geometry.Slab.LX(Linear.cm) = 600
         Position.Geometry.Slab.LY(Linear.cm) = 600
-        Position.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.Einfeldplatte
+        Position.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.Composite
 
         'Load 
         Position.Loads.StaticLoad.VEd.Value(Pointload.kN) = 800.0
@@ -81,7 +81,7 @@ Partial Public Class UnitTest_DS4
         Position.Loads.StaticLoad.LoadIncreasePercent = 50
 
         'Reinforcement
-        Position.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.CLICK
+        Position.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.Ratio
         ' CType throws InvalidCastException unless RhoProvider is a rhoSimple. Rho is a
         ' percentage, so 1.26 enters the shear formula directly as 100·ρ.
         CType(Position.Geometry.Slab.RhoProvider, rhoSimple).Rho = 1.26
@@ -94,7 +94,7 @@ Partial Public Class UnitTest_DS4
         Position.Arrangement.AnchorChoice = "auto" 'auto
         Position.Arrangement.Combinations.IsSpecialArrangement = False
         Position.Arrangement.Combinations.ElementsArrangement = "auto"
-        Position.Arrangement.Art = EnumDictionary.HDBArt.Eingabe_AsProv 'geklickt
+        Position.Arrangement.Art = EnumDictionary.HDBArt.Undefiniert 'geklickt
 
 
         '--------------------------------------------------------------------
@@ -116,7 +116,7 @@ Partial Public Class UnitTest_DS4
         assemblingLatticeGirderProperties.Diagonal.Value(Linear.mm) = 5
         assemblingLatticeGirderProperties.TopChord.Value(Linear.mm) = 8
         assemblingLatticeGirderProperties.Height.Value(Linear.mm) = 160
-        assemblingLatticeGirderProperties.Type = ELatticeGirderType.TYP_B_5cm
+        assemblingLatticeGirderProperties.Type = ELatticeGirderType.E
 
         bondProofPririra.AssemblingGirderDistance.Value(Linear.mm) = 625 '<--------
 
@@ -127,10 +127,10 @@ Partial Public Class UnitTest_DS4
         additionalLatticeGirderProperties.Diagonal.Value(Linear.mm) = 7 '<------
         additionalLatticeGirderProperties.TopChord.Value(Linear.mm) = 5
         additionalLatticeGirderProperties.Height.Value(Linear.mm) = 170
-        additionalLatticeGirderProperties.Type = ELatticeGirderType.TYP_A_7cm
+        additionalLatticeGirderProperties.Type = ELatticeGirderType.FDB
 
         'Groninger Methode (Ja)
-        Position.Loads.StaticLoad.CalcOptions.GetCalcOption(Of IPerimeterOption).InnerOptions = EPerimeterOptions.OneQuadrant
+        Position.Loads.StaticLoad.CalcOptions.GetCalcOption(Of IPerimeterOption).InnerOptions = ETACalcOption.InnerPerimeterOptions.InputLoadIncreaseFactor
 
         ' The model must be assigned before Start, because results are read afterwards from both
         ' Calculation and Position.Results.
@@ -256,8 +256,8 @@ Partial Public Class UnitTest_DS4
         Assert.AreEqual(229.6, (Result.Arrangement.MaxDistanceZoneC.Value(Linear.mm)), 0.0001)
         Assert.AreEqual(459.2, (Result.Arrangement.MaxDistanceZoneD.Value(Linear.mm)), 0.0001)
 
-        Assert.AreEqual(EnumDictionary.PerimeterType.Rectangle, Result.InnerPerimeterType)
-        Assert.AreEqual(EnumDictionary.PerimeterType.Rectangle, Result.OuterPerimeterType)
+        Assert.AreEqual(EnumDictionary.PerimeterType.RectangularFk, Result.InnerPerimeterType)
+        Assert.AreEqual(EnumDictionary.PerimeterType.RectangularFk, Result.OuterPerimeterType)
 
         Assert.AreEqual(20.0, Result.Arrangement.LatticeGirders(0).BasePoint.X, 0.0001)
         ' 1303.17 mm is ls_prov (818.17) plus 485, so this outermost row moves with ls_prov.

@@ -13,7 +13,7 @@ Imports Pririra.Calculation.Eta
     ''' Field initializers run each time MSTest constructs the class, once per test, so both
     ''' services must already be registered by then.
     ''' </summary>
-    Private ViewController As IViewController = CType(ApplicationServices.GetInstance().GetService(GetType(IViewController)), IViewController)
+    Private ViewController As ProFi.Contracts.IViewController = CType(ApplicationServices.GetInstance().GetService(GetType(ProFi.Contracts.IViewController)), ProFi.Contracts.IViewController)
     ''' <summary>
     ''' If the registry returns Nothing, CType leaves this Nothing instead of throwing.
     ''' </summary>

@@ -24,8 +24,8 @@ Partial Public Class UnitTest_GHZ_Brack_BKSi
         a.Common.UnitCase = 9
         a.Common.Product = EProduct.ProFi
 
-        a.Pririra.DirectionOfFDB = ELatticeGirderDirection.OrthogonalTwoWay
-        a.Pririra.DirectionOfLoad = EDirectionOfLoad.DownwardLoad
+        a.Pririra.DirectionOfFDB = ELatticeGirderDirection.Horizontal
+        a.Pririra.DirectionOfLoad = EDirectionOfLoad.Compression
 
         a.Pririra.JointParallelToFDB = False
         a.Pririra.JointPerpendicularToFDB = False
@@ -40,14 +40,14 @@ Partial Public Class UnitTest_GHZ_Brack_BKSi
         a.Pririra.MinLatticeGirderLength.Value(SellaVia.Measurement.Linear.cm) = 40
         a.Pririra.MaxLatticeGirderLength.Value(SellaVia.Measurement.Linear.cm) = 80
         a.Pririra.ArrangeFdbIIConstructively = False
-        a.Pririra.ArrangementStrategy = EArrangementStrategy.MinimizeUsage
+        a.Pririra.ArrangementStrategy = EArrangementStrategy.Crosswise
         a.Pririra.ElementStaggering = False
         a.Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.Center
         a.Pririra.JointVerticalAlignment = EJointVerticalAlignment.Center
         a.Pririra.JointWidth.Value(SellaVia.Measurement.Linear.cm) = 4
 
-        a.Pririra.SurfaceRoughness = Contracts.ESurfaceRoughness.Roughened
-        a.Pririra.UpperLoopOfDiagonalsInputOption = Contracts.UpperLoopOfDiagonalsInputOption.DistanceFromUpperEdge
+        a.Pririra.SurfaceRoughness = Contracts.ESurfaceRoughness.rough
+        a.Pririra.UpperLoopOfDiagonalsInputOption = Contracts.UpperLoopOfDiagonalsInputOption.Manual
         a.Pririra.YieldStrengthFyk.Value(SellaVia.Measurement.Distributedload.MN_m2) = 500
         a.Pririra.YieldStrengthFykFDBII.Value(SellaVia.Measurement.Distributedload.MN_m2) = 500
         a.Pririra.DiameterTransverseReinforcement.Value(SellaVia.Measurement.Linear.mm) = 16
@@ -74,13 +74,13 @@ Partial Public Class UnitTest_GHZ_Brack_BKSi
         a.Geometry.Slab.LX(SellaVia.Measurement.Linear.cm) = 600
         a.Geometry.Slab.LY(SellaVia.Measurement.Linear.cm) = 600
 
-        a.Geometry.Slab.SlabType = SlabTyp.Ortho4Side
+        a.Geometry.Slab.SlabType = SlabTyp.Slab
 
         a.Loads.StaticLoad.VEd.Value(SellaVia.Measurement.Pointload.kN) = 830
         ' Gives BetaFactor = 1 + 35/100 = 1.35, so the design shear is 1.35 × 830 = 1120.5 kN.
         a.Loads.StaticLoad.LoadIncreasePercent = 35
 
-        a.Geometry.Slab.ReinforcementInputOptionIndex = ProFi.Project.EInputOptionsReinforcement.input_rho
+        a.Geometry.Slab.ReinforcementInputOptionIndex = ProFi.Project.EInputOptionsReinforcement.Ratio
         ' The CType throws InvalidCastException if RhoProvider is not a rhoSimple at this point.
         ' Rho is used as a percentage: with fck = 30, 1.92 × 30 = 57.6, whose cube root 3.862
         ' reproduces vRdc1_m2 below.
@@ -94,7 +94,7 @@ Partial Public Class UnitTest_GHZ_Brack_BKSi
         a.Arrangement.Combinations.IsSpecialArrangement = False
         a.Arrangement.Combinations.ElementsArrangement = "auto"
 
-        a.Arrangement.Art = HDBArt.Pririra
+        a.Arrangement.Art = HDBArt.Undefiniert
 
         '2x16 Perimeters Inner Rect, none outer
 
@@ -219,8 +219,8 @@ Partial Public Class UnitTest_GHZ_Brack_BKSi
         ' Equals the 400 mm gap between the girder rows at Y = -430 and Y = -830.
         Assert.AreEqual(400.0, calculation_.Arrangement.MaxDistanceZoneD.Value(SellaVia.Measurement.Linear.mm), 0.0001)
 
-        Assert.AreEqual(PerimeterType.PerFDBII_NewRect, calculation_.InnerPerimeterType)
-        Assert.AreEqual(PerimeterType.PerFDBII_NewRect, calculation_.OuterPerimeterType)
+        Assert.AreEqual(PerimeterType.RundstuetzeInnenlage, calculation_.InnerPerimeterType)
+        Assert.AreEqual(PerimeterType.RundstuetzeInnenlage, calculation_.OuterPerimeterType)
 
         '###############################################################################################################################
 

@@ -23,10 +23,10 @@ Partial Public Class UnitTest_GHZ_Brack_BKSi
         Dim model As HDBPosition = New HDBPosition
         model.Common.DesignCode = "ETAD"
         model.Common.UnitCase = 8
-        model.Common.Product = EProduct.HDBplus
+        model.Common.Product = EProduct.Pririra
 
-        model.Pririra.DirectionOfFDB = ELatticeGirderDirection.Parallel_to_x
-        model.Pririra.DirectionOfLoad = EDirectionOfLoad.positive
+        model.Pririra.DirectionOfFDB = ELatticeGirderDirection.Horizontal
+        model.Pririra.DirectionOfLoad = EDirectionOfLoad.Compression
         model.Pririra.JointParallelToFDB = False
         model.Pririra.JointPerpendicularToFDB = False
         model.Pririra.UpperLoopOfDiagonals.Value(Linear.cm) = 5
@@ -37,13 +37,13 @@ Partial Public Class UnitTest_GHZ_Brack_BKSi
         model.Pririra.MaxLatticeGirderLength.Value(Linear.cm) = 80
 
         model.Pririra.ArrangeFdbIIConstructively = False
-        model.Pririra.ArrangementStrategy = EArrangementStrategy.MinimumSteelSpecific
+        model.Pririra.ArrangementStrategy = EArrangementStrategy.Crosswise
         model.Pririra.ElementStaggering = False
-        model.Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.on_beam_axis
-        model.Pririra.JointVerticalAlignment = EJointVerticalAlignment.top_aligned
+        model.Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.Center
+        model.Pririra.JointVerticalAlignment = EJointVerticalAlignment.Top
         model.Pririra.JointWidth.Value(Linear.cm) = 4
         model.Pririra.SurfaceRoughness = ESurfaceRoughness.smooth
-        model.Pririra.UpperLoopOfDiagonalsInputOption = Pririra.Contracts.UpperLoopOfDiagonalsInputOption.DistanceToLateralFace
+        model.Pririra.UpperLoopOfDiagonalsInputOption = Pririra.Contracts.UpperLoopOfDiagonalsInputOption.Manual
 
         model.Pririra.YieldStrengthFyk.Value(Distributedload.MN_m2) = 500  'N/mm2
         model.Pririra.YieldStrengthFykFDBII.Value(Distributedload.MN_m2) = 500  'N/mm2
@@ -69,11 +69,11 @@ Partial Public Class UnitTest_GHZ_Brack_BKSi
         model.Geometry.Slab.LX(Linear.cm) = 600
         model.Geometry.Slab.LY(Linear.cm) = 600
 
-        model.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.interior_10
+        model.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.Slab
         model.Loads.StaticLoad.VEd.Value(Pointload.kN) = 400
         model.Loads.StaticLoad.LoadIncreasePercent = 20
 
-        model.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.Simple
+        model.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.Ratio
         ' Set the Simple option first, because DirectCast throws InvalidCastException if
         ' RhoProvider is not a rhoSimple. Rho is given in percent, so 1.63 means 0.0163.
         DirectCast(model.Geometry.Slab.RhoProvider, rhoSimple).Rho = 1.63
@@ -87,7 +87,7 @@ Partial Public Class UnitTest_GHZ_Brack_BKSi
         model.Arrangement.Combinations.IsSpecialArrangement = False
         model.Arrangement.Combinations.ElementsArrangement = "auto"
 
-        model.Arrangement.Art = EnumDictionary.HDBArt.BKSi
+        model.Arrangement.Art = EnumDictionary.HDBArt.Undefiniert
 
         model.Loads.StaticLoad.CalcOptions.GetCalcOption(Of IPerimeterOption)().InnerOptions = 2
 
@@ -202,8 +202,8 @@ Partial Public Class UnitTest_GHZ_Brack_BKSi
         Assert.AreEqual(850.159635543823, res.Arrangement.ls_prov.Value(Linear.mm), 0.0001)
         Assert.AreEqual(0, res.Arrangement.MaxDistanceZoneC.Value(Linear.mm), 0.0001)
         Assert.AreEqual(400, res.Arrangement.MaxDistanceZoneD.Value(Linear.mm), 0.0001)
-        Assert.AreEqual(EnumDictionary.PerimeterType.uout_frei, res.InnerPerimeterType)
-        Assert.AreEqual(EnumDictionary.PerimeterType.uout_frei, res.OuterPerimeterType)
+        Assert.AreEqual(EnumDictionary.PerimeterType.RundstuetzeRandlage, res.InnerPerimeterType)
+        Assert.AreEqual(EnumDictionary.PerimeterType.RundstuetzeRandlage, res.OuterPerimeterType)
 
         ' X = 180 is half of the 360 mm column width. In each row the second girder starts at
         ' 180 + 600 = 780, where the first one ends.

@@ -32,12 +32,12 @@ Partial Public Class UnitTest_GHZ_Brack_BKSi
         ' come back in mm and N. The asserts depend on that conversion.
         project.Common.DesignCode = "ETAD"
         project.Common.UnitCase = 1
-        project.Common.Product = EProduct.FDB
+        project.Common.Product = EProduct.Pririra
 
         ' Girders along x come out with Direction (±1, 0) and girders along y with (0, ±1). The
         ' asserted layout has 28 of the first kind and 8 of the second.
-        project.Pririra.DirectionOfFDB = ELatticeGirderDirection.x
-        project.Pririra.DirectionOfLoad = EDirectionOfLoad.indetermined
+        project.Pririra.DirectionOfFDB = ELatticeGirderDirection.Horizontal
+        project.Pririra.DirectionOfLoad = EDirectionOfLoad.Compression
         project.Pririra.JointParallelToFDB = False
         project.Pririra.JointPerpendicularToFDB = False
         ' Entered by hand, which is why the manual input option is set below. The 5 matches the
@@ -52,15 +52,15 @@ Partial Public Class UnitTest_GHZ_Brack_BKSi
         project.Pririra.MinLatticeGirderLength.Value(houdini.Linear.cm) = 40
         project.Pririra.MaxLatticeGirderLength.Value(houdini.Linear.cm) = 80
         project.Pririra.ArrangeFdbIIConstructively = True
-        project.Pririra.ArrangementStrategy = EArrangementStrategy.PerimeterLocated
+        project.Pririra.ArrangementStrategy = EArrangementStrategy.Crosswise
         ' This matches the layout below, where every x-direction row has the same base points:
         ' -175, -775, 175 and 775.
         project.Pririra.ElementStaggering = False
-        project.Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.QuarterLeft
-        project.Pririra.JointVerticalAlignment = EJointVerticalAlignment.QuarterBottom
+        project.Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.Left
+        project.Pririra.JointVerticalAlignment = EJointVerticalAlignment.Bottom
         project.Pririra.JointWidth.Value(houdini.Linear.cm) = 4
-        project.Pririra.SurfaceRoughness = Contracts.ESurfaceRoughness.monolithic_sloped_body_punching
-        project.Pririra.UpperLoopOfDiagonalsInputOption = Contracts.UpperLoopOfDiagonalsInputOption.manually
+        project.Pririra.SurfaceRoughness = Contracts.ESurfaceRoughness.smooth
+        project.Pririra.UpperLoopOfDiagonalsInputOption = Contracts.UpperLoopOfDiagonalsInputOption.Manual
         project.Pririra.YieldStrengthFyk.Value(houdini.Distributedload.MN_m2) = 500
         project.Pririra.YieldStrengthFykFDBII.Value(houdini.Distributedload.MN_m2) = 500
         project.Pririra.DiameterTransverseReinforcement.Value(houdini.Linear.mm) = 26.0
@@ -85,7 +85,7 @@ Partial Public Class UnitTest_GHZ_Brack_BKSi
         project.Geometry.Column.PenetrationDepth.Value(houdini.Linear.cm) = 0
         project.Geometry.Slab.LX(houdini.Linear.cm) = 600.0
         project.Geometry.Slab.LY(houdini.Linear.cm) = 600.0
-        project.Geometry.Slab.SlabType = SlabTyp.InternalFlatPlate
+        project.Geometry.Slab.SlabType = SlabTyp.Slab
 
         ' Entered in kN. The calculation holds VEd in N, hence the division by 1000 in the
         ' asserts.
@@ -95,7 +95,7 @@ Partial Public Class UnitTest_GHZ_Brack_BKSi
 
         ' Must stay before the cast below, because DirectCast throws InvalidCastException unless
         ' RhoProvider is a rhoSimple at that point.
-        project.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.RHO_Simple
+        project.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.Ratio
         ' Rho is given as a percentage. The stress formulas below use 1.89 directly as 100 x rho,
         ' so entering 0.0189 here would change every resistance.
         DirectCast(project.Geometry.Slab.RhoProvider, rhoSimple).Rho = 1.89
@@ -109,10 +109,10 @@ Partial Public Class UnitTest_GHZ_Brack_BKSi
         project.Arrangement.AnchorChoice = "auto"
         project.Arrangement.Combinations.IsSpecialArrangement = False
         project.Arrangement.Combinations.ElementsArrangement = "auto"
-        project.Arrangement.Art = HDBArt.FDB
+        project.Arrangement.Art = HDBArt.Undefiniert
         ' After the run, both the inner and the outer perimeter type are checked as
         ' DesignPerimeter.
-        project.Loads.StaticLoad.CalcOptions.GetCalcOption(Of IPerimeterOption).InnerOptions = PerimeterType.DesignPerimeter
+        project.Loads.StaticLoad.CalcOptions.GetCalcOption(Of IPerimeterOption).InnerOptions = ETACalcOption.InnerPerimeterOptions.InputLoadIncreaseFactor
 
         ' Assigned before Start so that the run below works on this position.
         Me.ViewController.Model = project
@@ -247,8 +247,8 @@ Partial Public Class UnitTest_GHZ_Brack_BKSi
         Assert.AreEqual(400.0, calcPerimetereBausystem.Arrangement.MaxDistanceZoneD.Value(houdini.Linear.mm), 0.0001)
 
 
-        Assert.AreEqual(PerimeterType.DesignPerimeter, calcPerimetereBausystem.InnerPerimeterType)
-        Assert.AreEqual(PerimeterType.DesignPerimeter, calcPerimetereBausystem.OuterPerimeterType)
+        Assert.AreEqual(PerimeterType.Rectangular, calcPerimetereBausystem.InnerPerimeterType)
+        Assert.AreEqual(PerimeterType.Rectangular, calcPerimetereBausystem.OuterPerimeterType)
 
         'Lattice Girders
         '1. LEFT

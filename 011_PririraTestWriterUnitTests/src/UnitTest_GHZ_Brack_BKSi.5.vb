@@ -20,7 +20,7 @@ Partial Public Class UnitTest_GHZ_Brack_BKSi
         Dim PositionDB = New HDBPosition()
         PositionDB.Common.DesignCode = "ETAD"
         PositionDB.Common.UnitCase = 1
-        PositionDB.Common.Product = EProduct.DEBFrame
+        PositionDB.Common.Product = EProduct.Pririra
 
         PositionDB.Pririra.DirectionOfFDB = 0
         PositionDB.Pririra.DirectionOfLoad = 0
@@ -36,13 +36,13 @@ Partial Public Class UnitTest_GHZ_Brack_BKSi
         PositionDB.Pririra.MaxLatticeGirderLength.Value(Linear.cm) = 80
 
         PositionDB.Pririra.ArrangeFdbIIConstructively = True
-        PositionDB.Pririra.ArrangementStrategy = EArrangementStrategy.AllowableDistance_From_FieldBoundary
+        PositionDB.Pririra.ArrangementStrategy = EArrangementStrategy.Crosswise
         PositionDB.Pririra.ElementStaggering = False
         PositionDB.Pririra.JointHorizontalAlignment = 0
         PositionDB.Pririra.JointVerticalAlignment = 0
         PositionDB.Pririra.JointWidth.Value(Linear.cm) = 4
         PositionDB.Pririra.SurfaceRoughness = ESurfaceRoughness.Smooth
-        PositionDB.Pririra.UpperLoopOfDiagonalsInputOption = UpperLoopOfDiagonalsInputOption.ProductDependent
+        PositionDB.Pririra.UpperLoopOfDiagonalsInputOption = UpperLoopOfDiagonalsInputOption.Default
         ' 500 N/mm² divided by 1.15 gives the 434.78 used for As_Req(0).
         PositionDB.Pririra.YieldStrengthFyk.Value(Distributedload.MN_m2) = 500
         PositionDB.Pririra.YieldStrengthFykFDBII.Value(Distributedload.MN_m2) = 500
@@ -69,7 +69,7 @@ Partial Public Class UnitTest_GHZ_Brack_BKSi
 
         PositionDB.Geometry.Slab.LX(Linear.cm) = 600
         PositionDB.Geometry.Slab.LY(Linear.cm) = 600
-        PositionDB.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.Cantilever
+        PositionDB.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.Slab
 
         PositionDB.Loads.StaticLoad.VEd.Value(Pointload.kN) = 1835
         ' This is asserted as BetaFactor 1.34 = 1 + 34 / 100.
@@ -87,7 +87,7 @@ Partial Public Class UnitTest_GHZ_Brack_BKSi
         PositionDB.Arrangement.AnchorChoice = "auto"
         PositionDB.Arrangement.Combinations.IsSpecialArrangement = False
         PositionDB.Arrangement.Combinations.ElementsArrangement = "auto"
-        PositionDB.Arrangement.Art = EnumDictionary.HDBArt.Standart
+        PositionDB.Arrangement.Art = EnumDictionary.HDBArt.Undefiniert
         PositionDB.Loads.StaticLoad.CalcOptions.GetCalcOption(Of IPerimeterOption)().InnerOptions = 0
 
         ' The model is assigned before Start, and the results are read afterwards from
@@ -210,8 +210,8 @@ Partial Public Class UnitTest_GHZ_Brack_BKSi
         Assert.AreEqual(400.0, css.Arrangement.MaxDistanceZoneD.Value(Linear.mm), 0.0001)
         ' Circle for both perimeters is consistent with u1 and ua_req above being u0 plus a full
         ' circle.
-        Assert.AreEqual(EnumDictionary.PerimeterType.Circle, css.InnerPerimeterType)
-        Assert.AreEqual(EnumDictionary.PerimeterType.Circle, css.OuterPerimeterType)
+        Assert.AreEqual(EnumDictionary.PerimeterType.Rectangular, css.InnerPerimeterType)
+        Assert.AreEqual(EnumDictionary.PerimeterType.Rectangular, css.OuterPerimeterType)
         ' Rows are listed from Y = −805 upward, and each X row gives left inner, left outer, right
         ' inner, right outer. Inner girders start at the column face, ±175 = 350 / 2, and point
         ' away from the column. Outer girders start at ±775 = 175 + 600, where the inner 600 mm

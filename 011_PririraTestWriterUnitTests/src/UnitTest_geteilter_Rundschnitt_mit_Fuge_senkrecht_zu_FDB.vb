@@ -33,8 +33,8 @@ Partial Public Class UnitTest_Beispiele_für_geteilten_Rundschnitt_mit_Fuge_senk
         pos10.Common.UnitCase = 10
         pos10.Common.Product = EProduct.Pririra
         ' Girders run along x, so every girder in the arrangement has Direction (±1, 0).
-        pos10.Pririra.DirectionOfFDB = ELatticeGirderDirection.x
-        pos10.Pririra.DirectionOfLoad = EDirectionOfLoad.Down
+        pos10.Pririra.DirectionOfFDB = ELatticeGirderDirection.Horizontal
+        pos10.Pririra.DirectionOfLoad = EDirectionOfLoad.Compression
         ' Only the joint perpendicular to the girders is active. It shows up as a 40 mm gap in
         ' x between girders at x = 560 and x = 600.
         pos10.Pririra.JointParallelToFDB = False
@@ -48,7 +48,7 @@ Partial Public Class UnitTest_Beispiele_für_geteilten_Rundschnitt_mit_Fuge_senk
         pos10.Pririra.MinLatticeGirderLength.Value(Linear.cm) = 40
         pos10.Pririra.MaxLatticeGirderLength.Value(Linear.cm) = 80
         pos10.Pririra.ArrangeFdbIIConstructively = False
-        pos10.Pririra.ArrangementStrategy = EArrangementStrategy.MinConcrete
+        pos10.Pririra.ArrangementStrategy = EArrangementStrategy.Standard
         pos10.Pririra.ElementStaggering = False
         ' Right alignment with a 4 cm width puts the joint between x = 560 and x = 600 mm. The
         ' 600 is the column's right face at a/2.
@@ -56,7 +56,7 @@ Partial Public Class UnitTest_Beispiele_für_geteilten_Rundschnitt_mit_Fuge_senk
         pos10.Pririra.JointVerticalAlignment = EJointVerticalAlignment.Center
         pos10.Pririra.JointWidth.Value(Linear.cm) = 4
         pos10.Pririra.SurfaceRoughness = ESurfaceRoughness.rough
-        pos10.Pririra.UpperLoopOfDiagonalsInputOption = UpperLoopOfDiagonalsInputOption.FrontOfColumn
+        pos10.Pririra.UpperLoopOfDiagonalsInputOption = UpperLoopOfDiagonalsInputOption.Manual
         ' fyk = 500 MN/m² gives fyd = 500 / 1.15 ≈ 434.78 N/mm². As_Req(0) below is based on
         ' that value.
         pos10.Pririra.YieldStrengthFyk.Value(Distributedload.MN_m2) = 500
@@ -84,14 +84,14 @@ Partial Public Class UnitTest_Beispiele_für_geteilten_Rundschnitt_mit_Fuge_senk
         pos10.Geometry.Column.PenetrationDepth.Value(Linear.cm) = 0
         pos10.Geometry.Slab.LX(Linear.cm) = 600
         pos10.Geometry.Slab.LY(Linear.cm) = 600
-        pos10.Geometry.Slab.SlabType = SlabTyp.RoundSlab
+        pos10.Geometry.Slab.SlabType = SlabTyp.Composite
         ' With a 10 % increase the asserted BetaFactor is 1.1, so the design force is 1.1 *
         ' 1175 = 1292.5 kN. VRdc_a and As_Req(0) both come out at this force.
         pos10.Loads.StaticLoad.VEd.Value(Pointload.kN) = 1175
         pos10.Loads.StaticLoad.LoadIncreasePercent = 10
         ' The Rho input option has to be set first. The cast on the next line succeeds only if
         ' RhoProvider is a rhoSimple and throws InvalidCastException otherwise.
-        pos10.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.Rho
+        pos10.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.Ratio
         ' Rho is entered in percent: 1.26 here is used as 100 * rho in the concrete
         ' resistance, with (1.26 * 30)^(1/3) = 37.8^(1/3) ≈ 3.3561.
         CType(pos10.Geometry.Slab.RhoProvider, rhoSimple).Rho = 1.26
@@ -101,7 +101,7 @@ Partial Public Class UnitTest_Beispiele_für_geteilten_Rundschnitt_mit_Fuge_senk
         pos10.Arrangement.AnchorChoice = "auto"
         pos10.Arrangement.Combinations.IsSpecialArrangement = False
         pos10.Arrangement.Combinations.ElementsArrangement = "auto"
-        pos10.Arrangement.Art = HDBArt.auto
+        pos10.Arrangement.Art = HDBArt.Undefiniert
         Dim bondProof = pos10.Pririra.BondProof
         bondProof.DeductibleLoad.Value(Distributedload.kN_m2) = 10.125
         Dim assemblingGirderProps = bondProof.AssemblingLatticeGirderProperties
@@ -109,14 +109,14 @@ Partial Public Class UnitTest_Beispiele_für_geteilten_Rundschnitt_mit_Fuge_senk
         assemblingGirderProps.Diagonal.Value(Linear.mm) = 6
         assemblingGirderProps.TopChord.Value(Linear.mm) = 10
         assemblingGirderProps.Height.Value(Linear.mm) = 110
-        assemblingGirderProps.Type = ELatticeGirderType.BGT
+        assemblingGirderProps.Type = ELatticeGirderType.E
         bondProof.AssemblingGirderDistance.Value(Linear.mm) = 500
         Dim additionalGirderProps = bondProof.AdditionalLatticeGirderProperties
         additionalGirderProps.BottomChord.Value(Linear.mm) = 5
         additionalGirderProps.Diagonal.Value(Linear.mm) = 7
         additionalGirderProps.TopChord.Value(Linear.mm) = 5
         additionalGirderProps.Height.Value(Linear.mm) = 120
-        additionalGirderProps.Type = ELatticeGirderType.TT
+        additionalGirderProps.Type = ELatticeGirderType.EQ
         ' Sets the perimeter calc option before the model is handed over, so the calculation
         ' picks it up.
         pos10.Loads.StaticLoad.CalcOptions.GetCalcOption(Of IPerimeterOption)().InnerOptions = 2
@@ -237,8 +237,8 @@ Partial Public Class UnitTest_Beispiele_für_geteilten_Rundschnitt_mit_Fuge_senk
         ' MaxDistanceZoneD = 1.5d = 1.5 * 213 = 319.5 mm. This is also the first bond-strip
         ' lu.
         Assert.AreEqual(319.5, ETA.Arrangement.MaxDistanceZoneD.Value(Linear.mm), 0.0001)
-        Assert.AreEqual(PerimeterType.perimeterTypeUAP, ETA.InnerPerimeterType)
-        Assert.AreEqual(PerimeterType.perimeterTypeUAP, ETA.OuterPerimeterType)
+        Assert.AreEqual(PerimeterType.Rectangular, ETA.InnerPerimeterType)
+        Assert.AreEqual(PerimeterType.Rectangular, ETA.OuterPerimeterType)
         ' The layout is mirror-symmetric about y = 0. The outermost rows sit at ±1006.663,
         ' which is ls_prov + 210.
         Assert.AreEqual(600, ETA.Arrangement.LatticeGirders(0).BasePoint.X, 0.0001)

@@ -21,7 +21,7 @@ Imports Pririra.Calculation.ETA
     ''' CType returns Nothing if a service is not registered, and the first use then fails with a
     ''' NullReferenceException rather than a clear message.
     ''' </summary>
-    Private ViewController As IViewController = CType(ApplicationServices.GetInstance().GetService(GetType(IViewController)), IViewController)
+    Private ViewController As ProFi.Contracts.IViewController = CType(ApplicationServices.GetInstance().GetService(GetType(ProFi.Contracts.IViewController)), ProFi.Contracts.IViewController)
     Private Calculation As ICalculationService = CType(ApplicationServices.GetInstance().GetService(GetType(ICalculationService)), ICalculationService)
 
     ''' <summary>
@@ -36,14 +36,14 @@ Imports Pririra.Calculation.ETA
         With hdb.Common
             .DesignCode = "ETAD"
             .UnitCase = 1
-            .Product = EProduct.Slab
+            .Product = EProduct.Pririra
         End With
 
         With hdb.Pririra
             ' With a positive X direction the FDB 16 girders run along X. Their expected
             ' Direction.X is -1 on the left column face and +1 on the right.
-            .DirectionOfFDB = ELatticeGirderDirection.PositiveX
-            .DirectionOfLoad = EDirectionOfLoad.Negative
+            .DirectionOfFDB = ELatticeGirderDirection.Horizontal
+            .DirectionOfLoad = EDirectionOfLoad.Compression
             .JointParallelToFDB = False
             .JointPerpendicularToFDB = False
             .UpperLoopOfDiagonals.Value(Linear.cm) = 4
@@ -62,11 +62,11 @@ Imports Pririra.Calculation.ETA
             ' Staggering gives the alternating lengths expected in each girder group: 600, 400,
             ' 600 mm, moving outward along the column side.
             .ElementStaggering = True
-            .JointHorizontalAlignment = EJointHorizontalAlignment.ElementEdgeRight
-            .JointVerticalAlignment = EJointVerticalAlignment.ConcreteEdgeTop
+            .JointHorizontalAlignment = EJointHorizontalAlignment.Right
+            .JointVerticalAlignment = EJointVerticalAlignment.Top
             .JointWidth.Value(Linear.cm) = 4
-            .SurfaceRoughness = Contracts.ESurfaceRoughness.RoughLevelD
-            .UpperLoopOfDiagonalsInputOption = Contracts.UpperLoopOfDiagonalsInputOption.DistanceUpperEdgeTopChord
+            .SurfaceRoughness = Contracts.ESurfaceRoughness.rough
+            .UpperLoopOfDiagonalsInputOption = Contracts.UpperLoopOfDiagonalsInputOption.Manual
             .YieldStrengthFyk.Value(Distributedload.MN_m2) = 500
             .YieldStrengthFykFDBII.Value(Distributedload.MN_m2) = 500
         End With
@@ -88,7 +88,7 @@ Imports Pririra.Calculation.ETA
             .Column.PenetrationDepth.Value(Linear.cm) = 0
             .Slab.LX(Linear.cm) = 600
             .Slab.LY(Linear.cm) = 600
-            .Slab.SlabType = EnumDictionary.SlabTyp.Quadratic
+            .Slab.SlabType = EnumDictionary.SlabTyp.Composite
         End With
 
         hdb.Loads.StaticLoad.VEd.Value(Pointload.kN) = 500
@@ -97,7 +97,7 @@ Imports Pririra.Calculation.ETA
         hdb.Loads.StaticLoad.LoadIncreasePercent = 10
 
         With hdb.Geometry.Slab
-            .ReinforcementInputOptionIndex = ProFi.Project.EInputOptionsReinforcement.GlobalValue
+            .ReinforcementInputOptionIndex = ProFi.Project.EInputOptionsReinforcement.Ratio
             ' DirectCast throws InvalidCastException if RhoProvider is not an rhoSimple at this
             ' point. The global-value option is therefore set on the line before the cast. Rho = 1
             ' acts as a 1 % ratio in the resistance checks: 100 · 0.01 · 25 = 25.
@@ -115,7 +115,7 @@ Imports Pririra.Calculation.ETA
                 .IsSpecialArrangement = False
                 .ElementsArrangement = "auto"
             End With
-            .Art = EnumDictionary.HDBArt.ElementSingle
+            .Art = EnumDictionary.HDBArt.Undefiniert
         End With
 
         With hdb.Pririra.BondProof
@@ -126,7 +126,7 @@ Imports Pririra.Calculation.ETA
                 .Diagonal.Value(Linear.mm) = 5
                 .TopChord.Value(Linear.mm) = 8
                 .Height.Value(Linear.mm) = 110
-                .Type = ELatticeGirderType.FDB16
+                .Type = ELatticeGirderType.E
             End With
 
             .AssemblingGirderDistance.Value(Linear.mm) = 625
@@ -136,7 +136,7 @@ Imports Pririra.Calculation.ETA
                 .Diagonal.Value(Linear.mm) = 7
                 .TopChord.Value(Linear.mm) = 5
                 .Height.Value(Linear.mm) = 120
-                .Type = ELatticeGirderType.FDB15
+                .Type = ELatticeGirderType.EQ
             End With
 
         End With
@@ -263,8 +263,8 @@ Imports Pririra.Calculation.ETA
         ' apart in Y: −500, −300, −100, 100, 300, 500.
         Assert.AreEqual(200, res.Arrangement.MaxDistanceZoneC.Value(Linear.mm), 0.0001, "Arrangement.MaxDistanceZoneC")
         Assert.AreEqual(400, res.Arrangement.MaxDistanceZoneD.Value(Linear.mm), 0.0001, "Arrangement.MaxDistanceZoneD")
-        Assert.AreEqual(EnumDictionary.PerimeterType.Automatic, res.InnerPerimeterType, "ProofCalculation.InnerPerimeterType")
-        Assert.AreEqual(EnumDictionary.PerimeterType.Automatic, res.OuterPerimeterType, "ProofCalculation.OuterPerimeterType")
+        Assert.AreEqual(EnumDictionary.PerimeterType.Rectangular, res.InnerPerimeterType, "ProofCalculation.InnerPerimeterType")
+        Assert.AreEqual(EnumDictionary.PerimeterType.Rectangular, res.OuterPerimeterType, "ProofCalculation.OuterPerimeterType")
 
         ' First FDB 16 row at Y = −500: a pair of mirror-image girders starting at the column
         ' faces X = ±150 and pointing away from the column.
