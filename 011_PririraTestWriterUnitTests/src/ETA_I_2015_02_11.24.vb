@@ -79,7 +79,7 @@ Partial Public Class ETA_I_2015_02_11
                     .Diagonal.Value(mm) = 5
                     .TopChord.Value(mm) = 8
                     .Height.Value(mm) = 90
-                    .Type = ELatticeGirderType.FDB
+                    .Type = ELatticeGirderType.E
                 End With
                 .AssemblingGirderDistance.Value(mm) = 625
 
@@ -89,7 +89,7 @@ Partial Public Class ETA_I_2015_02_11
                     .Diagonal.Value(mm) = 5
                     .TopChord.Value(mm) = 8
                     .Height.Value(mm) = 90
-                    .Type = ELatticeGirderType.FDB
+                    .Type = ELatticeGirderType.E
                 End With
 
             End With

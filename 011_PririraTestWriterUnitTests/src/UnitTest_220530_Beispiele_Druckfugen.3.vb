@@ -106,7 +106,7 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
 					.Diagonal.Value(Linear.mm) = 7.0
 					.TopChord.Value(Linear.mm) = 5.0
 					.Height.Value(Linear.mm) = 120.0
-					.Type = CType(5, ProFi.Contracts.ELatticeGirderType)
+					.Type = ProFi.Contracts.ELatticeGirderType.EQ
 
 				End With
 

@@ -150,7 +150,7 @@ Partial Public Class UnitTest_Beispiele_für_geteilten_Rundschnitt_mit_Fuge_senk
                         .Diagonal.Value(Linear.mm) = CType(7, Double)
                         .TopChord.Value(Linear.mm) = CType(5, Double)
                         .Height.Value(Linear.mm) = CType(120, Double)
-                        .Type = CType(5, ELatticeGirderType)
+                        .Type = ELatticeGirderType.EQ
                     End With
                 End With
             End With

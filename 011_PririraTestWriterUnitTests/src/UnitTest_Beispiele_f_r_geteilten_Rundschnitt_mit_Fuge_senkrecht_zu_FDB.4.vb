@@ -111,7 +111,7 @@ Partial Public Class UnitTest_Beispiele_für_geteilten_Rundschnitt_mit_Fuge_senk
                     .Diagonal.Value(SellaVia.Measurement.Linear.mm) = 7
                     .TopChord.Value(SellaVia.Measurement.Linear.mm) = 5
                     .Height.Value(SellaVia.Measurement.Linear.mm) = 120
-                    .Type = ProFi.Contracts.ELatticeGirderType.FDB
+                    .Type = ProFi.Contracts.ELatticeGirderType.EQ
                 End With
             End With
             .Loads.StaticLoad.CalcOptions.GetCalcOption(Of ProFi.Project.IPerimeterOption)().InnerOptions = 2

@@ -97,7 +97,7 @@ Partial Public Class UnitTest_Beispiele_für_geteilten_Rundschnitt_mit_Fuge_senk
                         .Diagonal.Value(Linear.mm) = 7
                         .TopChord.Value(Linear.mm) = 5
                         .Height.Value(Linear.mm) = 120
-                        .Type = 5
+                        .Type = ELatticeGirderType.EQ
                     End With
                 End With
 

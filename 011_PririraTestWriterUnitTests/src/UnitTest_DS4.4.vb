@@ -100,7 +100,7 @@ Partial Public Class UnitTest_DS4
             .Diagonal.Value(Linear.mm) = 7
             .TopChord.Value(Linear.mm) = 5
             .Height.Value(Linear.mm) = 170
-            .Type = ELatticeGirderType.FDB
+            .Type = ELatticeGirderType.EQ
         End With
         ' The test expects Standard inner and outer perimeter types with this option value.
         model.Loads.StaticLoad.CalcOptions.GetCalcOption(Of IPerimeterOption).InnerOptions = 0

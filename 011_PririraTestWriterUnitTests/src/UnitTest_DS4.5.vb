@@ -129,7 +129,7 @@ Partial Public Class UnitTest_DS4
         LatticeGirderAddition.TopChord.Value(Linear.mm) = 5
         LatticeGirderAddition.Height.Value(Linear.mm) = 170
 
-        LatticeGirderAddition.Type = ProFi.Contracts.ELatticeGirderType.FDB
+        LatticeGirderAddition.Type = ProFi.Contracts.ELatticeGirderType.EQ
 
         CType(connection.Loads.StaticLoad.CalcOptions.GetCalcOption(Of ProFi.Project.IPerimeterOption), ProFi.Project.IPerimeterOption).InnerOptions = ETACalcOption.InnerPerimeterOptions.InputLoadIncreaseFactor
 

@@ -106,7 +106,7 @@ Partial Public Class UnitTest_DS4
                 .Diagonal.Value(Linear.mm) = 7
                 .TopChord.Value(Linear.mm) = 5
                 .Height.Value(Linear.mm) = 170
-                .Type = ELatticeGirderType.FDB
+                .Type = ELatticeGirderType.EQ
             End With
         End With
 

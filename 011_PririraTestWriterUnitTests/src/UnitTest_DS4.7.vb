@@ -127,7 +127,7 @@ Partial Public Class UnitTest_DS4
         additionalLatticeGirderProperties.Diagonal.Value(Linear.mm) = 7 '<------
         additionalLatticeGirderProperties.TopChord.Value(Linear.mm) = 5
         additionalLatticeGirderProperties.Height.Value(Linear.mm) = 170
-        additionalLatticeGirderProperties.Type = ELatticeGirderType.FDB
+        additionalLatticeGirderProperties.Type = ELatticeGirderType.EQ
 
         'Groninger Methode (Ja)
         Position.Loads.StaticLoad.CalcOptions.GetCalcOption(Of IPerimeterOption).InnerOptions = ETACalcOption.InnerPerimeterOptions.InputLoadIncreaseFactor

@@ -2381,7 +2381,7 @@ namespace Pririra.Calculation.ETA
             // than GT24 lose a further 10 mm.
             Func<ILatticeGirderProperties, double> actualHeightOfGirder = girderProperties => 
             {
-                if(girderProperties.Type == ELatticeGirderType.FDB)
+                if(girderProperties.Type == ELatticeGirderType.EQ)
                 {
                     return heightFDB - this.UpperLoopOfDiagonals;
                 }

@@ -206,21 +206,21 @@ namespace Pririra.Calculation.InputAssignment
                         return EPositionOfEdge.Top;
                 case 3: // Randlastfall
                     if (position.Geometry.Column.IsEdgeRight)
-                        return EPositionOfEdge.Left;
-                    else
                         return EPositionOfEdge.Right;
+                    else
+                        return EPositionOfEdge.Left;
                 case 4: // Eckfallfall
                 case 7: // Eckfallfall direkt
                 case 8: // Eckfallfall mit zusammenhängendem Stahl
                     // The values are combined as flags, so a corner with IsEdgeDown and
-                    // IsEdgeRight yields Bottom | Left.
+                    // IsEdgeRight yields Bottom | Right.
                     EPositionOfEdge positionOfEdge = EPositionOfEdge.Top;
                     if (position.Geometry.Column.IsEdgeDown)
                         positionOfEdge = EPositionOfEdge.Bottom;
                     if (position.Geometry.Column.IsEdgeRight)
-                        positionOfEdge = positionOfEdge | EPositionOfEdge.Left;
-                    else
                         positionOfEdge = positionOfEdge | EPositionOfEdge.Right;
+                    else
+                        positionOfEdge = positionOfEdge | EPositionOfEdge.Left;
                     return positionOfEdge;
                 default:
                     // Every other unit case, including 1 and 5, counts as no special edge.
