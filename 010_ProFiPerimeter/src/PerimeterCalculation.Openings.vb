@@ -22,7 +22,8 @@ Partial Public Class PerimeterCalculation
         For i As Integer = 0 To openings.Count - 1
             Dim nP1 As PointD = Nothing
             Dim nP2 As PointD = Nothing
-            Calculation_TangentToRectangleOpening(openings(i), nP1, nP2)
+            ' An opening with practically no dy is a circle of diameter dx, as in the calculation.
+            If openings(i).dy(SellaVia.Measurement.Linear.mm) < 0.01 Then Geo.TangentToCircle(New PointD(0, 0), New PointD(openings(i).xs(SellaVia.Measurement.Linear.mm), openings(i).ys(SellaVia.Measurement.Linear.mm)), openings(i).dx(SellaVia.Measurement.Linear.mm) / 2, nP1, nP2) Else Calculation_TangentToRectangleOpening(openings(i), nP1, nP2)
             If nP1 IsNot Nothing AndAlso nP2 IsNot Nothing Then
                 OpenningCutLines(ls, u, openings(i), nP1, nP2)
                 OpenningCutArcs(ls, u, openings(i), nP1, nP2)

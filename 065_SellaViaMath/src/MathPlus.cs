@@ -71,8 +71,8 @@ namespace SellaVia.Math
 
         static double Apply(double value, int digits, Func<double, double> round)
         {
-            double factor = System.Math.Pow(10, digits);
-            return round(value * factor) / factor;
+            double factor = System.Math.Pow(10, System.Math.Abs(digits));
+            return digits >= 0 ? round(value * factor) / factor : round(value / factor) * factor;
         }
 
         static double Apply(double value, int digits, Func<decimal, decimal> round)
