@@ -200,16 +200,16 @@ Namespace EnumDictionary
 
     ''' <summary>
     ''' Shape of a control perimeter: Fk at a free edge, Dk at a corner, Rundstuetze for round
-    ''' columns.
+    ''' columns. Values are powers of two; the 011 tests write RundstuetzeInnenlage as 32.
     ''' </summary>
     Public Enum PerimeterType
-        Rectangular
-        RectangularFk
-        RectangularDk
-        RectangularFkLeft
-        RectangularFkUp
-        RundstuetzeRandlage
-        RundstuetzeInnenlage
+        Rectangular = 0
+        RectangularFk = 1
+        RectangularDk = 2
+        RectangularFkLeft = 4
+        RectangularFkUp = 8
+        RundstuetzeRandlage = 16
+        RundstuetzeInnenlage = 32
     End Enum
 
     ''' <summary>

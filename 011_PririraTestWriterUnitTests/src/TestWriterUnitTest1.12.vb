@@ -45,7 +45,7 @@ Partial Public Class TestWriterUnitTest1
         pos.Pririra.ArrangementStrategy = ProFi.Contracts.EArrangementStrategy.Standard
         pos.Pririra.ElementStaggering = False
         pos.Pririra.JointHorizontalAlignment = ProFi.Contracts.EJointHorizontalAlignment.Center
-        pos.Pririra.JointVerticalAlignment = ProFi.Contracts.EJointVerticalAlignment.Top
+        pos.Pririra.JointVerticalAlignment = ProFi.Contracts.EJointVerticalAlignment.Bottom
         pos.Pririra.JointWidth.Value(cm) = 4
         pos.Pririra.SurfaceRoughness = ESurfaceRoughness.Rough
         pos.Pririra.UpperLoopOfDiagonalsInputOption = UpperLoopOfDiagonalsInputOption.Manual

@@ -35,7 +35,7 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
             .Pririra.ArrangementStrategy = ProFi.Contracts.EArrangementStrategy.Standard
             .Pririra.ElementStaggering = False
             .Pririra.JointHorizontalAlignment = ProFi.Contracts.EJointHorizontalAlignment.Right
-            .Pririra.JointVerticalAlignment = ProFi.Contracts.EJointVerticalAlignment.Center
+            .Pririra.JointVerticalAlignment = ProFi.Contracts.EJointVerticalAlignment.Bottom
             ' The 40 mm gap between the girder base points at Y = -120 and Y = -80 equals this
             ' joint width.
             .Pririra.JointWidth.Value(SellaVia.Measurement.Linear.cm) = 4.0

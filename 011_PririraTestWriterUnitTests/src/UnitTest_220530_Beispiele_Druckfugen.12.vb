@@ -32,7 +32,7 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
     ' Joint alignment on both sides with the 4 cm width below puts girder base points at ±20 mm
     ' from the joint axis.
     pos.Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.Center
-    pos.Pririra.JointVerticalAlignment = EJointVerticalAlignment.Top
+    pos.Pririra.JointVerticalAlignment = EJointVerticalAlignment.Bottom
     pos.Pririra.JointWidth.Value(Linear.cm) = 4
 
     pos.Pririra.SurfaceRoughness = Pririra.Contracts.ESurfaceRoughness.rough

@@ -64,7 +64,7 @@ Partial Public Class UnitTest_Beispiele_für_geteilten_Rundschnitt_mit_Fuge_senk
             .Pririra.ElementStaggering = False
 
             .Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.Center
-            .Pririra.JointVerticalAlignment = EJointVerticalAlignment.Center
+            .Pririra.JointVerticalAlignment = EJointVerticalAlignment.Top
             ' 40 mm equals the gap between girders based at y = 600 (pointing +y) and y = 560
             ' (pointing −y).
             .Pririra.JointWidth.Value(Linear.cm) = 4

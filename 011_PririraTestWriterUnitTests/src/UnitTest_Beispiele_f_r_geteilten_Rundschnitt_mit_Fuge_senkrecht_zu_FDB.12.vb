@@ -42,7 +42,7 @@ Partial Public Class UnitTest_Beispiele_für_geteilten_Rundschnitt_mit_Fuge_senk
             .Pririra.ArrangementStrategy = EArrangementStrategy.Standard
             .Pririra.ElementStaggering = False
             .Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.Center
-            .Pririra.JointVerticalAlignment = EJointVerticalAlignment.Top
+            .Pririra.JointVerticalAlignment = EJointVerticalAlignment.Bottom
             ' This width reappears as the 40 mm gap between Y = -600 and Y = -560 in the
             ' girder layout.
             .Pririra.JointWidth.Value(Linear.cm) = 4

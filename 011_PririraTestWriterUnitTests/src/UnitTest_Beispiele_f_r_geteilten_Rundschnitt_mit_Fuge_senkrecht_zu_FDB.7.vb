@@ -38,7 +38,7 @@ Partial Public Class UnitTest_Beispiele_für_geteilten_Rundschnitt_mit_Fuge_senk
                 ' girders at −560 and at 240.
                 .Pririra.ElementStaggering = False
                 .Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.Center
-                .Pririra.JointVerticalAlignment = EJointVerticalAlignment.Center
+                .Pririra.JointVerticalAlignment = EJointVerticalAlignment.Bottom
                 ' The joint appears in the layout as the 40 mm gap between Y = −600 and Y = −560.
                 .Pririra.JointWidth.Value(Linear.cm) = 4
                 .Pririra.SurfaceRoughness = Pririra.Contracts.ESurfaceRoughness.Rough

@@ -55,7 +55,7 @@ Partial Public Class UnitTest_Beispiele_für_geteilten_Rundschnitt_mit_Fuge_senk
         ' and at X = -600 for the -X girders.
         hdbPos.Pririra.ElementStaggering = False
 
-        hdbPos.Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.Center
+        hdbPos.Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.Left
         hdbPos.Pririra.JointVerticalAlignment = EJointVerticalAlignment.Center
         ' The joint width of 4 cm shows up as the 40 mm gap between girders starting at X = -600
         ' in -X and girders starting at X = -560 in +X.

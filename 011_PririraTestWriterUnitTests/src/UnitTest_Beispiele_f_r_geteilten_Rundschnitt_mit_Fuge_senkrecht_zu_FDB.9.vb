@@ -46,9 +46,9 @@ Partial Public Class UnitTest_Beispiele_für_geteilten_Rundschnitt_mit_Fuge_senk
         HDBMain.Pririra.MinLatticeGirderLength.Value(cm) = 40
         HDBMain.Pririra.MaxLatticeGirderLength.Value(cm) = 80
         HDBMain.Pririra.ArrangeFdbIIConstructively = False
-        HDBMain.Pririra.ArrangementStrategy = EArrangementStrategy.Crosswise
+        HDBMain.Pririra.ArrangementStrategy = EArrangementStrategy.Standard
         HDBMain.Pririra.ElementStaggering = False
-        HDBMain.Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.Center
+        HDBMain.Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.Left
         HDBMain.Pririra.JointVerticalAlignment = EJointVerticalAlignment.Top
         ' This sets the 40 mm gap between X = −600 and X = −560 that every girder row keeps.
         HDBMain.Pririra.JointWidth.Value(cm) = 4

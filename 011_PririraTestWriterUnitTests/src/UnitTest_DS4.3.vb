@@ -18,7 +18,7 @@ Partial Public Class UnitTest_DS4
       HDBPosition.Common.DesignCode = "ETAD"
       HDBPosition.Common.UnitCase = ProFi.Contracts.Enums.FormOfSupport.Intermediate_rectangular
       HDBPosition.Common.Product = ProFi.Contracts.EProduct.Pririra
-      HDBPosition.Pririra.DirectionOfFDB = ProFi.Contracts.ELatticeGirderDirection.Horizontal
+      HDBPosition.Pririra.DirectionOfFDB = ProFi.Contracts.ELatticeGirderDirection.Vertical
       HDBPosition.Pririra.DirectionOfLoad = ProFi.Contracts.EDirectionOfLoad.Compression
       HDBPosition.Pririra.JointParallelToFDB = True
       HDBPosition.Pririra.JointPerpendicularToFDB = True
@@ -32,7 +32,7 @@ Partial Public Class UnitTest_DS4
       HDBPosition.Pririra.ArrangementStrategy = EArrangementStrategy.Standard
       HDBPosition.Pririra.ElementStaggering = False
       HDBPosition.Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.Right
-      HDBPosition.Pririra.JointVerticalAlignment = EJointVerticalAlignment.Top
+      HDBPosition.Pririra.JointVerticalAlignment = EJointVerticalAlignment.Center
       HDBPosition.Pririra.JointWidth.Value(Linear.cm) = 4
       HDBPosition.Pririra.SurfaceRoughness = ESurfaceRoughness.rough
       HDBPosition.Pririra.UpperLoopOfDiagonalsInputOption = UpperLoopOfDiagonalsInputOption.Default
