@@ -22,7 +22,7 @@ Partial Public Class UnitTest_GHZ_Brack_BKSi
         Dim a As New ProFi.Project.HDBPosition
         a.Common.DesignCode = "ETAD"
         a.Common.UnitCase = 9
-        a.Common.Product = EProduct.ProFi
+        a.Common.Product = EProduct.Pririra
 
         a.Pririra.DirectionOfFDB = ELatticeGirderDirection.Horizontal
         a.Pririra.DirectionOfLoad = EDirectionOfLoad.Compression

@@ -45,8 +45,8 @@ Imports SellaVia.Measurement
         AddHandler Services.GetService(Of IRequestService)().Requesting, answer
         Dim p As New HDBPosition
         p.Common.Product = EProduct.Pririra
-        p.Geometry.Column.a.Value(Linear.mm) = 2000 ' a blade column: the calculation asks for a load increase
         Services.GetService(Of IViewController)().Model = p
+        p.Geometry.Column.a.Value(Linear.mm) = 2000 ' edited into a blade column: the calculation asks for a load increase
         RemoveHandler Services.GetService(Of IRequestService)().Requesting, answer
         Assert.AreEqual("ContinuousPerimeterIsNotPossible", asked)
         Assert.AreEqual(35, p.Loads.StaticLoad.LoadIncreasePercent, 0.001)
