@@ -105,7 +105,7 @@ Partial Public Class ETA_I_2015_02_11
 			assemblingLatticeGirderProperties.Diagonal.Value(Linear.mm) = 5
 			assemblingLatticeGirderProperties.TopChord.Value(Linear.mm) = 8
 			assemblingLatticeGirderProperties.Height.Value(Linear.mm) = 90
-			assemblingLatticeGirderProperties.Type = ELatticeGirderType.FDB
+			assemblingLatticeGirderProperties.Type = ELatticeGirderType.E
 			bondProof.AssemblingGirderDistance.Value(Linear.mm) = 625
 
 			Dim additionalLatticeGirderProperties = bondProof.AdditionalLatticeGirderProperties
@@ -113,7 +113,7 @@ Partial Public Class ETA_I_2015_02_11
 			additionalLatticeGirderProperties.Diagonal.Value(Linear.mm) = 5
 			additionalLatticeGirderProperties.TopChord.Value(Linear.mm) = 8
 			additionalLatticeGirderProperties.Height.Value(Linear.mm) = 90
-			additionalLatticeGirderProperties.Type = ELatticeGirderType.FDB
+			additionalLatticeGirderProperties.Type = ELatticeGirderType.E
 
 			.Loads.StaticLoad.CalcOptions.GetCalcOption(Of IPerimeterOption).InnerOptions = 0
 

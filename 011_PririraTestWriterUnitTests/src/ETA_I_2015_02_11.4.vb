@@ -87,7 +87,7 @@ Partial Public Class ETA_I_2015_02_11
                 .Diagonal.Value(Linear.mm) = 5.0
                 .TopChord.Value(Linear.mm) = 8.0
                 .Height.Value(Linear.mm) = 90.0
-                .Type = ELatticeGirderType.FDB
+                .Type = ELatticeGirderType.E
             End With
 
             .AssemblingGirderDistance.Value(Linear.mm) = 625.0
@@ -97,7 +97,7 @@ Partial Public Class ETA_I_2015_02_11
                 .Diagonal.Value(Linear.mm) = 5.0
                 .TopChord.Value(Linear.mm) = 8.0
                 .Height.Value(Linear.mm) = 90.0
-                .Type = ELatticeGirderType.FDB
+                .Type = ELatticeGirderType.E
             End With
         End With
 

@@ -28,7 +28,7 @@ Partial Public Class UnitTest_220427_Beispiele_Druckfugen
             .Product = EProduct.Pririra
         End With
         With hdbPosition.Pririra
-            .DirectionOfFDB = ELatticeGirderDirection.Horizontal
+            .DirectionOfFDB = ELatticeGirderDirection.Vertical
             .DirectionOfLoad = EDirectionOfLoad.Compression
             .JointParallelToFDB = False
             .JointPerpendicularToFDB = True

@@ -18,7 +18,7 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
             .Common.UnitCase = 9
             .Common.Product = ProFi.Contracts.EProduct.Pririra
             .Pririra.DirectionOfFDB = ProFi.Contracts.ELatticeGirderDirection.Vertical
-            .Pririra.DirectionOfLoad = ProFi.Contracts.EDirectionOfLoad.Tension
+            .Pririra.DirectionOfLoad = ProFi.Contracts.EDirectionOfLoad.Compression
             .Pririra.JointParallelToFDB = False
             .Pririra.JointPerpendicularToFDB = True
             .Pririra.UpperLoopOfDiagonals.Value(SellaVia.Measurement.Linear.cm) = 4.0
@@ -39,7 +39,7 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
             ' The 40 mm gap between the girder base points at Y = -120 and Y = -80 equals this
             ' joint width.
             .Pririra.JointWidth.Value(SellaVia.Measurement.Linear.cm) = 4.0
-            .Pririra.SurfaceRoughness = Pririra.Contracts.ESurfaceRoughness.smooth
+            .Pririra.SurfaceRoughness = Pririra.Contracts.ESurfaceRoughness.rough
             .Pririra.UpperLoopOfDiagonalsInputOption = 0
             ' fyk = 500 gives fyd = 500 / 1.15 = 434.78 N/mm², which the As_Req check below
             ' depends on.
@@ -87,7 +87,7 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
                     .Diagonal.Value(SellaVia.Measurement.Linear.mm) = 6
                     .TopChord.Value(SellaVia.Measurement.Linear.mm) = 10
                     .Height.Value(SellaVia.Measurement.Linear.mm) = 110
-                    .Type = ProFi.Contracts.ELatticeGirderType.FDB
+                    .Type = ProFi.Contracts.ELatticeGirderType.E
                 End With
                 .AssemblingGirderDistance.Value(SellaVia.Measurement.Linear.mm) = 500
 
@@ -96,7 +96,7 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
                     .Diagonal.Value(SellaVia.Measurement.Linear.mm) = 7
                     .TopChord.Value(SellaVia.Measurement.Linear.mm) = 5
                     .Height.Value(SellaVia.Measurement.Linear.mm) = 120
-                    .Type = ProFi.Contracts.ELatticeGirderType.FDB
+                    .Type = ProFi.Contracts.ELatticeGirderType.EQ
                 End With
             End With
 

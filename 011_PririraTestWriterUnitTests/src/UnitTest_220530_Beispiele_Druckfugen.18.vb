@@ -50,7 +50,7 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
         DefaultHDBPosition.Pririra.ArrangementStrategy = EArrangementStrategy.Standard
         DefaultHDBPosition.Pririra.ElementStaggering = False
         DefaultHDBPosition.Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.Left
-        DefaultHDBPosition.Pririra.JointVerticalAlignment = EJointVerticalAlignment.Top
+        DefaultHDBPosition.Pririra.JointVerticalAlignment = EJointVerticalAlignment.Center
         DefaultHDBPosition.Pririra.JointWidth.Value(Linear.cm) = 6
         DefaultHDBPosition.Pririra.SurfaceRoughness = ESurfaceRoughness.Rough
 

@@ -117,8 +117,7 @@ Partial Public Class UnitTest_Beispiele_für_geteilten_Rundschnitt_mit_Fuge_senk
                 .Diagonal.Value(Linear.mm) = 7
                 .TopChord.Value(Linear.mm) = 5
                 .Height.Value(Linear.mm) = 120
-                ' The arranged girders carry this FDB type in their names, "FDB 22 / 5 - …".
-                .Type = ELatticeGirderType.FDB
+                .Type = ELatticeGirderType.EQ
             End With
 
             .Loads.StaticLoad.CalcOptions.GetCalcOption(Of IPerimeterOption).InnerOptions = 2

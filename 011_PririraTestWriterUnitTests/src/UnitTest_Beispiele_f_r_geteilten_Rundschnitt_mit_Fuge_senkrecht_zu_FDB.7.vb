@@ -89,7 +89,7 @@ Partial Public Class UnitTest_Beispiele_für_geteilten_Rundschnitt_mit_Fuge_senk
                         .Diagonal.Value(Linear.mm) = 6
                         .TopChord.Value(Linear.mm) = 10
                         .Height.Value(Linear.mm) = 110
-                        .Type = ELatticeGirderType.FDB
+                        .Type = ELatticeGirderType.E
                     End With
                     .AssemblingGirderDistance.Value(Linear.mm) = 500
                     With .AdditionalLatticeGirderProperties

@@ -121,7 +121,7 @@ Partial Public Class UnitTest_Beispiele_für_geteilten_Rundschnitt_mit_Fuge_senk
             .Diagonal.Value(Linear.mm) = 6
             .TopChord.Value(Linear.mm) = 10
             .Height.Value(Linear.mm) = 110
-            .Type = ELatticeGirderType.FDB
+            .Type = ELatticeGirderType.E
         End With
 
         bondProof.AssemblingGirderDistance.Value(Linear.mm) = 500
@@ -131,7 +131,7 @@ Partial Public Class UnitTest_Beispiele_für_geteilten_Rundschnitt_mit_Fuge_senk
             .Diagonal.Value(Linear.mm) = 7
             .TopChord.Value(Linear.mm) = 5
             .Height.Value(Linear.mm) = 120
-            .Type = ELatticeGirderType.FDB
+            .Type = ELatticeGirderType.EQ
         End With
 
         hdbPos.Loads.StaticLoad.CalcOptions.GetCalcOption(Of IPerimeterOption).InnerOptions = 2

@@ -42,7 +42,7 @@ Partial Public Class UnitTest_DS4
         Position.Pririra.ArrangementStrategy = EArrangementStrategy.Standard
         Position.Pririra.ElementStaggering = False
         Position.Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.CENTER
-        Position.Pririra.JointVerticalAlignment = EJointVerticalAlignment.BOTTOM
+        Position.Pririra.JointVerticalAlignment = EJointVerticalAlignment.Top
         ' The girders asserted below start at X = ±20, half of this 40 mm width on either side of
         ' X = 0.
         Position.Pririra.JointWidth.Value(Linear.cm) = 4.0

@@ -58,7 +58,7 @@ Imports Pririra.Calculation.ETA
             .MinLatticeGirderLength.Value(Linear.cm) = 40
             .MaxLatticeGirderLength.Value(Linear.cm) = 80
             .ArrangeFdbIIConstructively = False
-            .ArrangementStrategy = EArrangementStrategy.Standard
+            .ArrangementStrategy = EArrangementStrategy.Crosswise
             ' Staggering gives the alternating lengths expected in each girder group: 600, 400,
             ' 600 mm, moving outward along the column side.
             .ElementStaggering = True

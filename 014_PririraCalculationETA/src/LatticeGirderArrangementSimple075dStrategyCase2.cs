@@ -142,10 +142,10 @@ namespace Pririra.Calculation.ETA
 
         protected override void BuildArrangements(ILatticeGirderArrangementStrategyModel model)
         {
-            // For left and right edges, the joint offsets are negated for the whole build and
+            // For bottom and right edges, the joint offsets are negated for the whole build and
             // restored at the end. Every girder is later rotated 180 degrees about the origin, and
             // negating first makes the offset land on the intended side after that rotation.
-            if (model.Column.PositionOfEdge == EPositionOfEdge.Left || model.Column.PositionOfEdge == EPositionOfEdge.Right)
+            if (model.Column.PositionOfEdge == EPositionOfEdge.Bottom || model.Column.PositionOfEdge == EPositionOfEdge.Right)
             {
                 offsetX0 = -offsetX0;
                 offsetY0 = -offsetY0;
@@ -172,7 +172,7 @@ namespace Pririra.Calculation.ETA
             // This restores the offsets negated above, so offsetX0 and offsetY0 keep their meaning
             // for any later call. The two flips must stay paired, or each build would flip the
             // sign again.
-            if (model.Column.PositionOfEdge == EPositionOfEdge.Left || model.Column.PositionOfEdge == EPositionOfEdge.Right)
+            if (model.Column.PositionOfEdge == EPositionOfEdge.Bottom || model.Column.PositionOfEdge == EPositionOfEdge.Right)
             {
                 offsetX0 = -offsetX0;
                 offsetY0 = -offsetY0;
@@ -510,9 +510,9 @@ namespace Pririra.Calculation.ETA
                 }
             }
 
-            // Edge columns on the left or right are built as if facing one way and then turned 180
+            // Edge columns on the bottom or right are built as if facing one way and then turned 180
             // degrees about the origin. This runs after every arrangement has been built.
-            if (model.Column.PositionOfEdge == EPositionOfEdge.Left || model.Column.PositionOfEdge == EPositionOfEdge.Right)
+            if (model.Column.PositionOfEdge == EPositionOfEdge.Bottom || model.Column.PositionOfEdge == EPositionOfEdge.Right)
             {
                 var vectorX = new Vector2D();
                 foreach (var arrangement in Arrangements)
@@ -737,7 +737,7 @@ namespace Pririra.Calculation.ETA
                 }
             }
 
-            if (model.Column.PositionOfEdge == EPositionOfEdge.Left || model.Column.PositionOfEdge == EPositionOfEdge.Right)
+            if (model.Column.PositionOfEdge == EPositionOfEdge.Bottom || model.Column.PositionOfEdge == EPositionOfEdge.Right)
             {
                 var vectorX = new Vector2D();
                 foreach (var arrangement in Arrangements)
@@ -978,7 +978,7 @@ namespace Pririra.Calculation.ETA
                 }
             }
 
-            if (model.Column.PositionOfEdge == EPositionOfEdge.Left || model.Column.PositionOfEdge == EPositionOfEdge.Right)
+            if (model.Column.PositionOfEdge == EPositionOfEdge.Bottom || model.Column.PositionOfEdge == EPositionOfEdge.Right)
             {
                 var vectorX = new Vector2D();
                 foreach (var arrangement in Arrangements)

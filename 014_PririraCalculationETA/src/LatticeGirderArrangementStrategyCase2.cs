@@ -141,10 +141,10 @@ namespace Pririra.Calculation.ETA
         }
         protected override void BuildArrangements(ILatticeGirderArrangementStrategyModel model)
         {
-            // For left and right edges, every girder is rotated 180° about the origin after it is
+            // For bottom and right edges, every girder is rotated 180° about the origin after it is
             // built. Negating the offsets first makes the joint offset land on its configured side
             // after that rotation.
-            if (model.Column.PositionOfEdge == EPositionOfEdge.Right || model.Column.PositionOfEdge == EPositionOfEdge.Left)
+            if (model.Column.PositionOfEdge == EPositionOfEdge.Right || model.Column.PositionOfEdge == EPositionOfEdge.Bottom)
             {
                 offsetX0 = -offsetX0;
                 offsetY0 = -offsetY0;
@@ -164,7 +164,7 @@ namespace Pririra.Calculation.ETA
             }
             // Restores the offset sign, so the fields hold the values from SetJointOffset again
             // after the build. A second call to BuildArrangements depends on this.
-            if (model.Column.PositionOfEdge == EPositionOfEdge.Right || model.Column.PositionOfEdge == EPositionOfEdge.Left)
+            if (model.Column.PositionOfEdge == EPositionOfEdge.Right || model.Column.PositionOfEdge == EPositionOfEdge.Bottom)
             {
                 offsetX0 = -offsetX0;
                 offsetY0 = -offsetY0;
@@ -507,9 +507,9 @@ namespace Pririra.Calculation.ETA
 
                 }
             }
-            // Mirrors all arrangements about the origin for left and right edges, so the layout
+            // Mirrors all arrangements about the origin for bottom and right edges, so the layout
             // built for the base orientation faces the actual edge.
-            if (model.Column.PositionOfEdge == EPositionOfEdge.Right || model.Column.PositionOfEdge == EPositionOfEdge.Left)
+            if (model.Column.PositionOfEdge == EPositionOfEdge.Right || model.Column.PositionOfEdge == EPositionOfEdge.Bottom)
             {
                 SellaVia.Math.Vector2D v = new SellaVia.Math.Vector2D();
                 foreach (ILatticeGirderArrangement arrangement in base.Arrangements)
@@ -719,7 +719,7 @@ namespace Pririra.Calculation.ETA
                     }
                 }
             }
-            if (model.Column.PositionOfEdge == EPositionOfEdge.Right || model.Column.PositionOfEdge == EPositionOfEdge.Left)
+            if (model.Column.PositionOfEdge == EPositionOfEdge.Right || model.Column.PositionOfEdge == EPositionOfEdge.Bottom)
             {
                 SellaVia.Math.Vector2D v = new SellaVia.Math.Vector2D();
                 foreach (ILatticeGirderArrangement arrangement in base.Arrangements)
@@ -960,9 +960,9 @@ namespace Pririra.Calculation.ETA
                     #endregion
                 }
             }
-            // Mirrors every arrangement about the origin for left and right edges, the same as in
+            // Mirrors every arrangement about the origin for bottom and right edges, the same as in
             // the other builders.
-            if (model.Column.PositionOfEdge == EPositionOfEdge.Right || model.Column.PositionOfEdge == EPositionOfEdge.Left)
+            if (model.Column.PositionOfEdge == EPositionOfEdge.Right || model.Column.PositionOfEdge == EPositionOfEdge.Bottom)
             {
                 SellaVia.Math.Vector2D v = new SellaVia.Math.Vector2D();
                 foreach (ILatticeGirderArrangement arrangement in base.Arrangements)

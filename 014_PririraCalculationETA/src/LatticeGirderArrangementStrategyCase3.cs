@@ -71,10 +71,10 @@ namespace Pririra.Calculation.ETA
                 {
                     switch (model.LatticeGirder.JointVerticalAlignment)
                     {
-                        case EJointVerticalAlignment.Bottom:
+                        case EJointVerticalAlignment.Top:
                             offsetY0 = (columnDimensionX1 - model.LatticeGirder.JointWidth) / 2;
                             break;
-                        case EJointVerticalAlignment.Top:
+                        case EJointVerticalAlignment.Bottom:
                             offsetY0 = (-columnDimensionX1 + model.LatticeGirder.JointWidth) / 2;
                             break;
                     }
@@ -102,10 +102,10 @@ namespace Pririra.Calculation.ETA
                 {
                     switch (model.LatticeGirder.JointVerticalAlignment)
                     {
-                        case EJointVerticalAlignment.Bottom:
+                        case EJointVerticalAlignment.Top:
                             offsetY0 = (columnDimensionX1 - model.LatticeGirder.JointWidth) / 2;
                             break;
-                        case EJointVerticalAlignment.Top:
+                        case EJointVerticalAlignment.Bottom:
                             offsetY0 = (-columnDimensionX1 + model.LatticeGirder.JointWidth) / 2;
                             break;
                     }
