@@ -21,7 +21,7 @@ Partial Public Class ETA_I_2015_02_11
         hdb.Common.UnitCase = 4
         hdb.Common.Product = EProduct.Pririra
 
-        hdb.Pririra.DirectionOfFDB = ELatticeGirderDirection.Vertical
+        hdb.Pririra.DirectionOfFDB = ELatticeGirderDirection.Horizontal
         hdb.Pririra.DirectionOfLoad = EDirectionOfLoad.Compression
         hdb.Pririra.JointParallelToFDB = False
         hdb.Pririra.JointPerpendicularToFDB = False
@@ -34,7 +34,7 @@ Partial Public Class ETA_I_2015_02_11
         hdb.Pririra.MinLatticeGirderLength.Value(Linear.cm) = 40
         hdb.Pririra.MaxLatticeGirderLength.Value(Linear.cm) = 80
         hdb.Pririra.ArrangeFdbIIConstructively = False
-        hdb.Pririra.ArrangementStrategy = EArrangementStrategy.Crosswise
+        hdb.Pririra.ArrangementStrategy = EArrangementStrategy.Standard
         hdb.Pririra.ElementStaggering = False
         hdb.Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.Center
         hdb.Pririra.JointVerticalAlignment = EJointVerticalAlignment.Center

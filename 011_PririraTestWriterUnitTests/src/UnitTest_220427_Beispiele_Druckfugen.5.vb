@@ -29,7 +29,7 @@ Partial Public Class UnitTest_220427_Beispiele_Druckfugen
             .Common.DesignCode = "ETAD"
             .Common.UnitCase = 4
             .Common.Product = ProFi.Contracts.EProduct.Pririra
-            .Pririra.DirectionOfFDB = ELatticeGirderDirection.Horizontal
+            .Pririra.DirectionOfFDB = ELatticeGirderDirection.Vertical
             .Pririra.DirectionOfLoad = EDirectionOfLoad.Compression
             .Pririra.JointParallelToFDB = True
             .Pririra.JointPerpendicularToFDB = False
@@ -44,7 +44,7 @@ Partial Public Class UnitTest_220427_Beispiele_Druckfugen
             .Pririra.MinLatticeGirderLength.Value(cm) = 40
             .Pririra.MaxLatticeGirderLength.Value(cm) = 80
             .Pririra.ArrangeFdbIIConstructively = False
-            .Pririra.ArrangementStrategy = EArrangementStrategy.Crosswise
+            .Pririra.ArrangementStrategy = EArrangementStrategy.Standard
             .Pririra.ElementStaggering = False
             .Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.Center
             .Pririra.JointVerticalAlignment = EJointVerticalAlignment.Top

@@ -38,7 +38,7 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
         model.Pririra.MinLatticeGirderLength.Value(Linear.cm) = 40
         model.Pririra.MaxLatticeGirderLength.Value(Linear.cm) = 80
         model.Pririra.ArrangeFdbIIConstructively = False
-        model.Pririra.ArrangementStrategy = EArrangementStrategy.Crosswise
+        model.Pririra.ArrangementStrategy = EArrangementStrategy.Standard
         model.Pririra.ElementStaggering = False
         model.Pririra.JointHorizontalAlignment = 0
         model.Pririra.JointVerticalAlignment = 2
@@ -89,7 +89,7 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
                 .Diagonal.Value(Linear.mm) = 6
                 .TopChord.Value(Linear.mm) = 10
                 .Height.Value(Linear.mm) = 80
-                .Type = ELatticeGirderType.FDB
+                .Type = ELatticeGirderType.E
             End With
             .AssemblingGirderDistance.Value(Linear.mm) = 500
             With .AdditionalLatticeGirderProperties
@@ -97,7 +97,7 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
                 .Diagonal.Value(Linear.mm) = 7
                 .TopChord.Value(Linear.mm) = 5
                 .Height.Value(Linear.mm) = 90
-                .Type = ELatticeGirderType.FDB
+                .Type = ELatticeGirderType.EQ
             End With
         End With
         model.Loads.StaticLoad.CalcOptions.GetCalcOption(Of IPerimeterOption)().InnerOptions = 2

@@ -26,7 +26,7 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
         hdb.Common.UnitCase = 4
         hdb.Common.Product = EProduct.Pririra
 
-        hdb.Pririra.DirectionOfFDB = ELatticeGirderDirection.Horizontal
+        hdb.Pririra.DirectionOfFDB = ELatticeGirderDirection.Vertical
         hdb.Pririra.DirectionOfLoad = EDirectionOfLoad.Compression
         hdb.Pririra.JointParallelToFDB = False
         hdb.Pririra.JointPerpendicularToFDB = False
@@ -95,7 +95,7 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
                 .Diagonal.Value(Linear.mm) = 6.0
                 .TopChord.Value(Linear.mm) = 10.0
                 .Height.Value(Linear.mm) = 80.0
-                .Type = ELatticeGirderType.FDB
+                .Type = ELatticeGirderType.E
             End With
             .AssemblingGirderDistance.Value(Linear.mm) = 500.0
             With .AdditionalLatticeGirderProperties
@@ -103,7 +103,7 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
                 .Diagonal.Value(Linear.mm) = 7.0
                 .TopChord.Value(Linear.mm) = 5.0
                 .Height.Value(Linear.mm) = 90.0
-                .Type = ELatticeGirderType.FDB
+                .Type = ELatticeGirderType.EQ
             End With
         End With
 

@@ -30,7 +30,7 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
 
         With _Model.Pririra
 
-            .DirectionOfFDB = ELatticeGirderDirection.Horizontal
+            .DirectionOfFDB = ELatticeGirderDirection.Vertical
             .DirectionOfLoad = EDirectionOfLoad.Compression
             .JointParallelToFDB = True
             .JointPerpendicularToFDB = False

@@ -138,21 +138,21 @@ namespace Pririra.Calculation.ETA
             double offsetX0Local = offsetX0;
             double offsetY0Local = offsetY0;
 
-            // Left and top boundaries are built as the mirror of the right and bottom ones. The
-            // joint offset is negated here so that the mirror transform applied later puts the
-            // joint back on its real side.
-            if (model.Column.PositionOfEdge == (EPositionOfEdge.Top | EPositionOfEdge.Left))
+            // The other corners are built as the mirror of the top-left one. The joint offset is
+            // negated here so that the mirror transform applied later puts the joint back on its
+            // real side.
+            if (model.Column.PositionOfEdge == (EPositionOfEdge.Top | EPositionOfEdge.Right))
             {
                 offsetX0 = -offsetX0;
             }
 
-            if (model.Column.PositionOfEdge == (EPositionOfEdge.Bottom | EPositionOfEdge.Right))
+            if (model.Column.PositionOfEdge == (EPositionOfEdge.Bottom | EPositionOfEdge.Left))
             {
                 offsetY0 = - offsetY0;
             }
 
-            // The top-left corner flips both axes, as a combination of the two single boundaries.
-            if (model.Column.PositionOfEdge == (EPositionOfEdge.Bottom | EPositionOfEdge.Left))
+            // The bottom-right corner flips both axes, as a combination of the two single flips.
+            if (model.Column.PositionOfEdge == (EPositionOfEdge.Bottom | EPositionOfEdge.Right))
             {
                 offsetX0 = -offsetX0;
                 offsetY0 = -offsetY0;
@@ -214,14 +214,14 @@ namespace Pririra.Calculation.ETA
             }
             
             // The B builder has already mirrored for the edge position in its own frame. After the
-            // rotation, left and top boundaries need an extra point reflection so that they land
-            // on the correct side.
-            if (model.Column.PositionOfEdge != (EPositionOfEdge.Top | EPositionOfEdge.Right))
+            // rotation, the top-right and bottom-left corners need an extra point reflection so
+            // that they land on the correct side.
+            if (model.Column.PositionOfEdge != (EPositionOfEdge.Top | EPositionOfEdge.Left))
             {
                 mx = new Matrix();
                 int directionX = 1;
                 int directionY = 1;
-                if (model.Column.PositionOfEdge == (EPositionOfEdge.Top | EPositionOfEdge.Left) || model.Column.PositionOfEdge == (EPositionOfEdge.Bottom | EPositionOfEdge.Right))
+                if (model.Column.PositionOfEdge == (EPositionOfEdge.Top | EPositionOfEdge.Right) || model.Column.PositionOfEdge == (EPositionOfEdge.Bottom | EPositionOfEdge.Left))
                 {
                     directionX = -1;
                     directionY = -1;
@@ -602,9 +602,9 @@ namespace Pririra.Calculation.ETA
                 }
             }
 
-            // The layout is built for one edge orientation. Positions with the top-right or right
-            // boundary flag are mirrored in y or x respectively, and Center is left as built.
-            if (model.Column.PositionOfEdge != (EPositionOfEdge.Top | EPositionOfEdge.Right))
+            // The layout is built for the top-left corner. Positions with the bottom or right
+            // flag are mirrored in y or x respectively, and the top-left corner is left as built.
+            if (model.Column.PositionOfEdge != (EPositionOfEdge.Top | EPositionOfEdge.Left))
             {
                 Matrix mx = new Matrix();
                 int directionX = 1;
@@ -613,7 +613,7 @@ namespace Pririra.Calculation.ETA
                 {
                     directionY = -1;
                 }
-                if (model.Column.PositionOfEdge.HasFlag(EPositionOfEdge.Left))
+                if (model.Column.PositionOfEdge.HasFlag(EPositionOfEdge.Right))
                 {
                     directionX = -1;
                 }
@@ -958,7 +958,7 @@ namespace Pririra.Calculation.ETA
 
             // Mirrors the whole layout for the edge position, using the same flags as the builder
             // without a perpendicular joint.
-            if (model.Column.PositionOfEdge != (EPositionOfEdge.Top | EPositionOfEdge.Right))
+            if (model.Column.PositionOfEdge != (EPositionOfEdge.Top | EPositionOfEdge.Left))
             {
                 Matrix mx = new Matrix();
                 int directionX = 1;
@@ -967,7 +967,7 @@ namespace Pririra.Calculation.ETA
                 {
                     directionY = -1;
                 }
-                if (model.Column.PositionOfEdge.HasFlag(EPositionOfEdge.Left))
+                if (model.Column.PositionOfEdge.HasFlag(EPositionOfEdge.Right))
                 {
                     directionX = -1;
                 }

@@ -125,15 +125,15 @@ namespace Pririra.Calculation.ETA
             // afterwards, so BuildArrangements can be called again without the flips adding up.
             var save_offsetX0 = offsetX0;
             var save_offsetY0 = offsetY0;
-            if (model.Column.PositionOfEdge == (EPositionOfEdge.Top | EPositionOfEdge.Left))
+            if (model.Column.PositionOfEdge == (EPositionOfEdge.Top | EPositionOfEdge.Right))
             {
                 offsetX0 = -offsetX0;
             }
-            if (model.Column.PositionOfEdge == (EPositionOfEdge.Bottom | EPositionOfEdge.Right))
+            if (model.Column.PositionOfEdge == (EPositionOfEdge.Bottom | EPositionOfEdge.Left))
             {
                 offsetY0 = -offsetY0;
             }
-            if (model.Column.PositionOfEdge == (EPositionOfEdge.Bottom | EPositionOfEdge.Left))
+            if (model.Column.PositionOfEdge == (EPositionOfEdge.Bottom | EPositionOfEdge.Right))
             {
                 offsetX0 = -offsetX0;
                 offsetY0 = -offsetY0;
@@ -182,16 +182,16 @@ namespace Pririra.Calculation.ETA
                     (girder as LatticeGirderBase).Transform(rotateScale);
                 }
             }
-            if (model.Column.PositionOfEdge != (EPositionOfEdge.Top | EPositionOfEdge.Right))
+            if (model.Column.PositionOfEdge != (EPositionOfEdge.Top | EPositionOfEdge.Left))
             {
                 rotateScale = new Matrix();
                 int scaleX = 1;
                 int scaleY = 1;
-                // TopLeft and BottomRight are point reflections of the other corners in this
-                // rotated frame, so both axes are flipped together. BottomLeft needs no flip here
+                // TopRight and BottomLeft are point reflections of the other corners in this
+                // rotated frame, so both axes are flipped together. BottomRight needs no flip here
                 // because BuildArrangementsParallelB has already mirrored by its own Bottom and
-                // Left flags.
-                if (model.Column.PositionOfEdge == (EPositionOfEdge.Top | EPositionOfEdge.Left) || model.Column.PositionOfEdge == (EPositionOfEdge.Bottom | EPositionOfEdge.Right))
+                // Right flags.
+                if (model.Column.PositionOfEdge == (EPositionOfEdge.Top | EPositionOfEdge.Right) || model.Column.PositionOfEdge == (EPositionOfEdge.Bottom | EPositionOfEdge.Left))
                 {
                     scaleX = -1;
                     scaleY = -1;
@@ -455,18 +455,18 @@ namespace Pririra.Calculation.ETA
                     }
                 }
             }
-            if (model.Column.PositionOfEdge != (EPositionOfEdge.Top | EPositionOfEdge.Right))
+            if (model.Column.PositionOfEdge != (EPositionOfEdge.Top | EPositionOfEdge.Left))
             {
                 Matrix rotateScale = new Matrix();
                 int scaleX = 1;
                 int scaleY = 1;
-                // These are flag tests, so a compound corner such as BottomLeft flips both axes.
-                // TopRight is the frame everything is built in.
+                // These are flag tests, so a compound corner such as BottomRight flips both axes.
+                // TopLeft (edge C at -x, edge E at +y) is the frame everything is built in.
                 if (model.Column.PositionOfEdge == (model.Column.PositionOfEdge | EPositionOfEdge.Bottom))
                 {
                     scaleY = -1;
                 }
-                if (model.Column.PositionOfEdge == (model.Column.PositionOfEdge | EPositionOfEdge.Left))
+                if (model.Column.PositionOfEdge == (model.Column.PositionOfEdge | EPositionOfEdge.Right))
                 {
                     scaleX = -1;
                 }
@@ -713,7 +713,7 @@ namespace Pririra.Calculation.ETA
                         select n).ToList<ILatticeGirder>();
                 }
             }
-            if (model.Column.PositionOfEdge != (EPositionOfEdge.Top | EPositionOfEdge.Right))
+            if (model.Column.PositionOfEdge != (EPositionOfEdge.Top | EPositionOfEdge.Left))
             {
                 Matrix rotateScale = new Matrix();
                 int scaleX = 1;
@@ -722,7 +722,7 @@ namespace Pririra.Calculation.ETA
                 {
                     scaleY = -1;
                 }
-                if (model.Column.PositionOfEdge == (model.Column.PositionOfEdge | EPositionOfEdge.Left))
+                if (model.Column.PositionOfEdge == (model.Column.PositionOfEdge | EPositionOfEdge.Right))
                 {
                     scaleX = -1;
                 }
