@@ -102,7 +102,7 @@ Partial Public Class ETA_I_2015_02_11
 		latLG1.Diagonal.Value(SellaVia.Measurement.Linear.mm) = 5.0
 		latLG1.TopChord.Value(SellaVia.Measurement.Linear.mm) = 8.0
 		latLG1.Height.Value(SellaVia.Measurement.Linear.mm) = 90.0
-		latLG1.Type = ELatticeGirderType.FDB
+		latLG1.Type = ELatticeGirderType.E
 		bpf.AssemblingGirderDistance.Value(SellaVia.Measurement.Linear.mm) = 625.0
 
 		Dim latLG2 = bpf.AdditionalLatticeGirderProperties
@@ -110,7 +110,7 @@ Partial Public Class ETA_I_2015_02_11
 		latLG2.Diagonal.Value(SellaVia.Measurement.Linear.mm) = 5.0
 		latLG2.TopChord.Value(SellaVia.Measurement.Linear.mm) = 8.0
 		latLG2.Height.Value(SellaVia.Measurement.Linear.mm) = 90.0
-		latLG2.Type = ELatticeGirderType.FDB
+		latLG2.Type = ELatticeGirderType.E
 
 		hdb.Loads.StaticLoad.CalcOptions.GetCalcOption(Of IPerimeterOption)().InnerOptions = ETACalcOption.InnerPerimeterOptions.InputLoadIncreaseFactor
 

@@ -15,7 +15,7 @@ Partial Public Class UnitTest_220427_Beispiele_Druckfugen
         hdbPosition.Common.DesignCode = "ETAD"
         hdbPosition.Common.UnitCase = 8
         hdbPosition.Common.Product = EProduct.Pririra
-        hdbPosition.Pririra.DirectionOfFDB = ELatticeGirderDirection.Horizontal
+        hdbPosition.Pririra.DirectionOfFDB = ELatticeGirderDirection.Vertical
         hdbPosition.Pririra.DirectionOfLoad = EDirectionOfLoad.Compression
         hdbPosition.Pririra.JointParallelToFDB = False
         hdbPosition.Pririra.JointPerpendicularToFDB = True
@@ -26,10 +26,10 @@ Partial Public Class UnitTest_220427_Beispiele_Druckfugen
         hdbPosition.Pririra.MinLatticeGirderLength.Value(Linear.cm) = 40
         hdbPosition.Pririra.MaxLatticeGirderLength.Value(Linear.cm) = 80
         hdbPosition.Pririra.ArrangeFdbIIConstructively = False
-        hdbPosition.Pririra.ArrangementStrategy = EArrangementStrategy.Crosswise
+        hdbPosition.Pririra.ArrangementStrategy = EArrangementStrategy.Standard
         hdbPosition.Pririra.ElementStaggering = False
         hdbPosition.Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.Left
-        hdbPosition.Pririra.JointVerticalAlignment = EJointVerticalAlignment.Top
+        hdbPosition.Pririra.JointVerticalAlignment = EJointVerticalAlignment.Bottom
         hdbPosition.Pririra.JointWidth.Value(Linear.cm) = 4
         hdbPosition.Pririra.SurfaceRoughness = ESurfaceRoughness.rough
         hdbPosition.Pririra.UpperLoopOfDiagonalsInputOption = UpperLoopOfDiagonalsInputOption.Manual
@@ -77,7 +77,7 @@ Partial Public Class UnitTest_220427_Beispiele_Druckfugen
                 .Diagonal.Value(Linear.mm) = 6
                 .TopChord.Value(Linear.mm) = 10
                 .Height.Value(Linear.mm) = 110
-                .Type = ELatticeGirderType.FDB
+                .Type = ELatticeGirderType.E
             End With
 
             .AssemblingGirderDistance.Value(Linear.mm) = 500
@@ -87,7 +87,7 @@ Partial Public Class UnitTest_220427_Beispiele_Druckfugen
                 .Diagonal.Value(Linear.mm) = 7
                 .TopChord.Value(Linear.mm) = 5
                 .Height.Value(Linear.mm) = 120
-                .Type = ELatticeGirderType.FDB
+                .Type = ELatticeGirderType.EQ
             End With
         End With
 

@@ -43,7 +43,7 @@ Partial Public Class UnitTest_220427_Beispiele_Druckfugen
         HDBPosition.Pririra.JointHorizontalAlignment = ProFi.Contracts.EJointHorizontalAlignment.Center
         HDBPosition.Pririra.JointVerticalAlignment = ProFi.Contracts.EJointVerticalAlignment.Top
         HDBPosition.Pririra.JointWidth.Value(Measurement.Linear.cm) = 4
-        HDBPosition.Pririra.SurfaceRoughness = Pririra.Contracts.ESurfaceRoughness.smooth
+        HDBPosition.Pririra.SurfaceRoughness = Pririra.Contracts.ESurfaceRoughness.rough
         HDBPosition.Pririra.UpperLoopOfDiagonalsInputOption = Pririra.Contracts.UpperLoopOfDiagonalsInputOption.Manual
         HDBPosition.Pririra.YieldStrengthFyk.Value(Measurement.Distributedload.MN_m2) = 500
         HDBPosition.Pririra.YieldStrengthFykFDBII.Value(Measurement.Distributedload.MN_m2) = 500
@@ -95,7 +95,7 @@ Partial Public Class UnitTest_220427_Beispiele_Druckfugen
                 .Diagonal.Value(Measurement.Linear.mm) = 6
                 .TopChord.Value(Measurement.Linear.mm) = 10
                 .Height.Value(Measurement.Linear.mm) = 110
-                .Type = ProFi.Contracts.ELatticeGirderType.FDB
+                .Type = ProFi.Contracts.ELatticeGirderType.E
             End With
             .AssemblingGirderDistance.Value(Measurement.Linear.mm) = 500
             With .AdditionalLatticeGirderProperties
@@ -103,7 +103,7 @@ Partial Public Class UnitTest_220427_Beispiele_Druckfugen
                 .Diagonal.Value(Measurement.Linear.mm) = 7
                 .TopChord.Value(Measurement.Linear.mm) = 5
                 .Height.Value(Measurement.Linear.mm) = 120
-                .Type = ProFi.Contracts.ELatticeGirderType.FDB
+                .Type = ProFi.Contracts.ELatticeGirderType.EQ
             End With
         End With
 

@@ -36,7 +36,7 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
             .Common.UnitCase = 8
             .Common.Product = EProduct.Pririra
 
-            .Pririra.DirectionOfFDB = ELatticeGirderDirection.Horizontal
+            .Pririra.DirectionOfFDB = ELatticeGirderDirection.Vertical
 
             .Pririra.DirectionOfLoad = EDirectionOfLoad.Compression
             .Pririra.JointParallelToFDB = False
@@ -51,12 +51,12 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
             .Pririra.MinLatticeGirderLength.Value(Linear.cm) = 40
             .Pririra.MaxLatticeGirderLength.Value(Linear.cm) = 80
             .Pririra.ArrangeFdbIIConstructively = False
-            .Pririra.ArrangementStrategy = EArrangementStrategy.Crosswise
+            .Pririra.ArrangementStrategy = EArrangementStrategy.Standard
             .Pririra.ElementStaggering = False
             .Pririra.JointHorizontalAlignment = EJointHorizontalAlignment.Center
-            .Pririra.JointVerticalAlignment = EJointVerticalAlignment.Center
+            .Pririra.JointVerticalAlignment = EJointVerticalAlignment.Bottom
             .Pririra.JointWidth.Value(Linear.cm) = 4
-            .Pririra.SurfaceRoughness = ESurfaceRoughness.Smooth
+            .Pririra.SurfaceRoughness = ESurfaceRoughness.rough
             .Pririra.UpperLoopOfDiagonalsInputOption = UpperLoopOfDiagonalsInputOption.Manual
             .Pririra.YieldStrengthFyk.Value(MN_m2) = 500
             .Pririra.YieldStrengthFykFDBII.Value(MN_m2) = 500
@@ -112,7 +112,7 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
                 .Diagonal.Value(mm) = 6
                 .TopChord.Value(mm) = 10
                 .Height.Value(mm) = 110
-                .Type = ELatticeGirderType.FDB
+                .Type = ELatticeGirderType.E
             End With
             bondProof.AssemblingGirderDistance.Value(mm) = 500
 
@@ -121,7 +121,7 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
                 .Diagonal.Value(mm) = 7
                 .TopChord.Value(mm) = 5
                 .Height.Value(mm) = 120
-                .Type = ELatticeGirderType.FDB
+                .Type = ELatticeGirderType.EQ
             End With
 
             ' With this option the test expects both InnerPerimeterType and OuterPerimeterType to

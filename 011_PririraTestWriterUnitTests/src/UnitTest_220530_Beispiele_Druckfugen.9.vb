@@ -34,7 +34,7 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
             .Common.Product = EProduct.Pririra
         End With
         With mdl.Pririra
-            .DirectionOfFDB = ELatticeGirderDirection.Horizontal
+            .DirectionOfFDB = ELatticeGirderDirection.Vertical
             .DirectionOfLoad = EDirectionOfLoad.Compression
             .JointParallelToFDB = False
             .JointPerpendicularToFDB = False
@@ -49,7 +49,7 @@ Partial Public Class UnitTest_220530_Beispiele_Druckfugen
             .MaxLatticeGirderLength.Value(Cm) = 80
 
             .ArrangeFdbIIConstructively = False
-            .ArrangementStrategy = EArrangementStrategy.Crosswise
+            .ArrangementStrategy = EArrangementStrategy.Standard
             .ElementStaggering = False
             .JointHorizontalAlignment = EJointHorizontalAlignment.Left
             .JointVerticalAlignment = EJointVerticalAlignment.Top

@@ -19,8 +19,8 @@ namespace SellaVia.Math
             return Apply(value, digits, (Func<double, double>)System.Math.Floor);
         }
 
-        /// <summary>Rounds half away from zero unless mode says otherwise.</summary>
-        public static double Round(double value, int digits = 0, MidpointRounding mode = MidpointRounding.AwayFromZero)
+        /// <summary>Rounds half to even, as Math.Round does, unless mode says otherwise.</summary>
+        public static double Round(double value, int digits = 0, MidpointRounding mode = MidpointRounding.ToEven)
         {
             return Apply(value, digits, v => decimal.Round(v, mode));
         }
