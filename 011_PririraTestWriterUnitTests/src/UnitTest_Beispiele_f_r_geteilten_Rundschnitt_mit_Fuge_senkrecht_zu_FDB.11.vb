@@ -275,8 +275,8 @@ Partial Public Class UnitTest_Beispiele_für_geteilten_Rundschnitt_mit_Fuge_senk
         ' 99.667). 319.5 mm is 1.5·d = 1.5 × 213.
         Assert.AreEqual(199.3333333334, test.Arrangement.MaxDistanceZoneC.Value(Linear.mm), 0.0001)
         Assert.AreEqual(319.5, test.Arrangement.MaxDistanceZoneD.Value(Linear.mm), 0.0001)
-        Assert.AreEqual(EnumDictionary.PerimeterType.Rectangular, test.InnerPerimeterType)
-        Assert.AreEqual(EnumDictionary.PerimeterType.Rectangular, test.OuterPerimeterType)
+        Assert.AreEqual(EnumDictionary.PerimeterType.RectangularFk, test.InnerPerimeterType)
+        Assert.AreEqual(EnumDictionary.PerimeterType.RectangularFk, test.OuterPerimeterType)
 
         ' The expectations rely on list order: descending x, then at each x the +y girders
         ' outward from the column, then the −y girders outward. A layout with the same girders
