@@ -189,6 +189,7 @@ Namespace EnumDictionary
         HDB36
         Regelanordn
         FrictionFreeHDB_v_Less_VRdc
+        SingleHead
     End Enum
 
     Public Enum SlabTyp
@@ -196,6 +197,16 @@ Namespace EnumDictionary
         Composite
         SlabConsole
         SlabDampProof
+        ' Slab positions the validation tells apart (top or bottom slab, joints, half beams, footings).
+        Bottom
+        BottomJoint
+        TopJoint
+        HalfBeamUp
+        HalfBeamDown
+        FootingCompact
+        Type2
+        Type3
+        [Double]
     End Enum
 
     ''' <summary>

@@ -13,5 +13,9 @@ Public Enum EValidationType
     ''' </summary>
     [ERROR]    ' es ist wenigstens ein Fehler aufgetreten -> Validation ist fehlgeschlagen 
     WARNING  ' Warnung wurde ausgegeben, aber Process wird nicht unterbrochen
+    ''' <summary>
+    ''' A hint (a note) that neither fails the validation nor warns.
+    ''' </summary>
+    INFORMATION
 
 End Enum

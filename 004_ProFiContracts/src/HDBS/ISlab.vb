@@ -66,6 +66,12 @@ Namespace HDBS
         ''' <remarks></remarks>
         Property InputOptions As ESlabInputOption   ' SUPPRESSED, siehe ImbCalculation.SuppressedConstants.EingabeArt
 
+
+        ''' <summary>
+        ''' Art der Platte (oben oder unten liegend)
+        ''' </summary>
+        Property SlabType As EnumDictionary.SlabTyp
+
 #End Region
 
 

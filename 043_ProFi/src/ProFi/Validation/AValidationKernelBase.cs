@@ -6,11 +6,12 @@ using System.Data.OleDb;
 using System.Reflection;
 using System.Windows;
 using SellaVia.Common;
-using SellaVia.Extensions;
 using SellaVia.Log;
 using SellaVia.Measurement;
 using ProFi.Contracts;
 using ProFi.Project;
+using SellaVia.DataBase;
+using IViewController = ProFi.Contracts.IViewController;
 
 namespace ProFi.Validation
 {
@@ -277,7 +278,7 @@ namespace ProFi.Validation
             {
                 // A change to either flag can turn errors into warnings or back, so all messages
                 // are rebuilt from scratch and the change is always reported.
-                case nameof(IPlusService.IsActive):
+                case nameof(IPlusService.Enabled):
                 case nameof(IPlusService.IsErrorAsWarning):
                     Messages.Clear();
                     setMessageValueRange();

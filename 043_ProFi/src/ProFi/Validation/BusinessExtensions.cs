@@ -4,6 +4,7 @@ using SellaVia.Measurement;
 using ProFi.Contracts;
 using ProFi.Contracts.HDBS;
 using ProFi.Project;
+using EnumDictionary = ProFi.Contracts.EnumDictionary;
 
 namespace ProFi.Validation
 {
@@ -101,7 +102,7 @@ namespace ProFi.Validation
             // ArgumentException below.
             switch (position.Common.Product)
             {
-                case EProduct.ohneBezug:
+                case EProduct.ProFi:
                     switch (position.Geometry.Slab.SlabType)
                     {
                         // Both half-beam slab types take the down value, and every other slab type
@@ -111,13 +112,13 @@ namespace ProFi.Validation
                         default: return upValue;
                     }
 
-                case EProduct.FilingranDecke:
+                case EProduct.Pririra:
                     // For Pririra slabs the load direction chooses, not the slab type: vertical
                     // gives the up value and horizontal gives the down value.
                     switch (position.Pririra.DirectionOfLoad)
                     {
-                        case EDirectionOfLoad.Vertical: return upValue;
-                        case EDirectionOfLoad.Horizontal: return downValue;
+                        case EDirectionOfLoad.Compression: return upValue;
+                        case EDirectionOfLoad.Tension: return downValue;
                         default: throw new NotImplementedException("FDB.DirectionOfLoad");
                     }
             }

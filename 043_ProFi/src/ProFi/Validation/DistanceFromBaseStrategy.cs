@@ -151,10 +151,10 @@ namespace ProFi.Validation
             // is read as the diameter of a round opening.
             if (opening.get_dy(Linear.mm) > 0.1)
             {
-                polygon.Add(new Vector2D(opening.get_xs(Linear.mm) - opening.get_dx(Linear.mm) / 2, opening.get_ys(Linear.mm) - opening.get_dy(Linear.mm) / 2));
-                polygon.Add(new Vector2D(opening.get_xs(Linear.mm) + opening.get_dx(Linear.mm) / 2, opening.get_ys(Linear.mm) - opening.get_dy(Linear.mm) / 2));
-                polygon.Add(new Vector2D(opening.get_xs(Linear.mm) + opening.get_dx(Linear.mm) / 2, opening.get_ys(Linear.mm) + opening.get_dy(Linear.mm) / 2));
-                polygon.Add(new Vector2D(opening.get_xs(Linear.mm) - opening.get_dx(Linear.mm) / 2, opening.get_ys(Linear.mm) + opening.get_dy(Linear.mm) / 2));
+                polygon.Add(new Vector2D(opening[Linear.mm] - opening.get_dx(Linear.mm) / 2, opening.get_ys(Linear.mm) - opening.get_dy(Linear.mm) / 2));
+                polygon.Add(new Vector2D(opening[Linear.mm] + opening.get_dx(Linear.mm) / 2, opening.get_ys(Linear.mm) - opening.get_dy(Linear.mm) / 2));
+                polygon.Add(new Vector2D(opening[Linear.mm] + opening.get_dx(Linear.mm) / 2, opening.get_ys(Linear.mm) + opening.get_dy(Linear.mm) / 2));
+                polygon.Add(new Vector2D(opening[Linear.mm] - opening.get_dx(Linear.mm) / 2, opening.get_ys(Linear.mm) + opening.get_dy(Linear.mm) / 2));
             }
             else
             {
@@ -166,7 +166,7 @@ namespace ProFi.Validation
                     Vector2D p = new Vector2D(column_D, 0);
                     p.Rotate(i * rotateAngle);
                     // Each vertex is built around the origin, then shifted to the opening centre.
-                    p += new Vector2D(opening.get_xs(Linear.mm), opening.get_ys(Linear.mm));
+                    p += new Vector2D(opening[Linear.mm], opening.get_ys(Linear.mm));
                     polygon.Add(p);
                 }
             }

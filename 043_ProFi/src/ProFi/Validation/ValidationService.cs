@@ -10,6 +10,8 @@ using System.ComponentModel;
 using System.Windows.Threading;
 using System.Linq;
 using System.Windows;
+using IViewController = ProFi.Contracts.IViewController;
+using IDesignCodeService = ProFi.Contracts.IDesignCodeService;
 
 namespace ProFi.Validation
 {
@@ -88,7 +90,7 @@ namespace ProFi.Validation
                 {
                     foreach (var message in Messages)
                     {
-                        if (message != null && message.Type == EValidationType.Error)
+                        if (message != null && message.Type == EValidationType.ERROR)
                             return false;
                     }
                 }
@@ -107,7 +109,7 @@ namespace ProFi.Validation
                 {
                     foreach (var message in Messages)
                     {
-                        if (message != null && message.Type == EValidationType.Warning)
+                        if (message != null && message.Type == EValidationType.WARNING)
                             return true;
                     }
                 }

@@ -40,10 +40,10 @@ namespace ProFi.Validation
                     return (MeasureType)(object)position.Geometry.Slab.Cu.Create(Linear.mm);
 
                 case "Slab.LX":
-                    return (MeasureType)(object)position.Geometry.Slab.LX.Create(Linear.mm);
+                    return (MeasureType)(object)Linear.Create(position.Geometry.Slab[Linear.mm], Linear.mm);
 
                 case "Slab.LY":
-                    return (MeasureType)(object)position.Geometry.Slab.LY.Create(Linear.mm);
+                    return (MeasureType)(object)Linear.Create(position.Geometry.Slab.get_LY(Linear.mm), Linear.mm);
 
                 case "Column.a":
                     return (MeasureType)(object)position.Geometry.Column.a.Create(Linear.mm);
@@ -61,15 +61,15 @@ namespace ProFi.Validation
                     return (MeasureType)(object)position.Geometry.Column.PenetrationDepth.Create(Linear.mm);
 
                 case "StaticLoad.Sigma0":
-                    return (MeasureType)(object)position.Loads.StaticLoad.Sigma0.Create(Distributedload.N_mm2);
+                    return (MeasureType)(object)Distributedload.Create(position.Loads.StaticLoad.get_Sigma0(Distributedload.N_mm2), Distributedload.N_mm2);
 
                 case "StaticLoad.Mx":
-                    return (MeasureType)(object)position.Loads.StaticLoad.Mx.Create(PointMoment.Nmm);
+                    return (MeasureType)(object)PointMoment.Create(position.Loads.StaticLoad.get_Mx(PointMoment.Nmm), PointMoment.Nmm);
 
                 case "StaticLoad.My":
                     // The name uses "My" while the value comes from M_Y; the message lookup uses
                     // the same "StaticLoad.My" key.
-                    return (MeasureType)(object)position.Loads.StaticLoad.M_Y.Create(PointMoment.Nmm);
+                    return (MeasureType)(object)PointMoment.Create(position.Loads.StaticLoad.get_M_Y(PointMoment.Nmm), PointMoment.Nmm);
 
                 case "StaticLoad.LoadIncreasePercent":
                     // Rounded to one decimal before the range check, so 12.34 is compared as 12.3
@@ -83,33 +83,33 @@ namespace ProFi.Validation
 
                 case "BondProof.DeductibleLoad":
                     // This input is compared in kN/m2, unlike the other stresses, which use N/mm2.
-                    return (MeasureType)(object)position.LatticeBeam.DeductibleLoad.Create(Distributedload.kN_m2);
+                    return (MeasureType)(object)Distributedload.Create(position.LatticeBeam[Distributedload.kN_m2], Distributedload.kN_m2);
 
                 case "LatticeGriderServiceability.LatticeGrider.Alfa":
-                    return (MeasureType)(object)position.LatticeBeam.LatticeGriderServiceability.Alfa.Create(Degree.DEG); ;
+                    return (MeasureType)(object)Degree.Create(position.LatticeBeam.LatticeGriderServiceability.get_Alfa(Degree.DEG), Degree.DEG); ;
                 case "LatticeGriderServiceability.LatticeGrider.B":
-                    return (MeasureType)(object)position.LatticeBeam.LatticeGriderServiceability.b.Create(Linear.mm);
+                    return (MeasureType)(object)Linear.Create(position.LatticeBeam.LatticeGriderServiceability.get_B(Linear.mm), Linear.mm);
                 case "LatticeGriderServiceability.LatticeGrider.Ds":
-                    return (MeasureType)(object)position.LatticeBeam.LatticeGriderServiceability.ds.Create(Linear.mm);
+                    return (MeasureType)(object)Linear.Create(position.LatticeBeam.LatticeGriderServiceability.get_ds(Linear.mm), Linear.mm);
                 case "LatticeGriderServiceability.LatticeGrider.fyk":
-                    return (MeasureType)(object)position.LatticeBeam.LatticeGriderServiceability.fyk.Create(Distributedload.N_mm2);
+                    return (MeasureType)(object)Distributedload.Create(position.LatticeBeam.LatticeGriderServiceability.get_fyk(Distributedload.N_mm2), Distributedload.N_mm2);
                 case "LatticeGriderServiceability.LatticeGrider.r":
-                    return (MeasureType)(object)position.LatticeBeam.LatticeGriderServiceability.r.Create(Linear.mm);
+                    return (MeasureType)(object)Linear.Create(position.LatticeBeam.LatticeGriderServiceability.get_r(Linear.mm), Linear.mm);
                 case "LatticeGriderServiceability.LatticeGrider.vRdsy":
-                    return (MeasureType)(object)position.LatticeBeam.LatticeGriderServiceability.vRdsy.Create(Distributedload.N_mm2);
+                    return (MeasureType)(object)Distributedload.Create(position.LatticeBeam.LatticeGriderServiceability.get_vRdsy(Distributedload.N_mm2), Distributedload.N_mm2);
 
                 case "LatticeGriderAgainstShear.LatticeGrider.Alfa":
-                    return (MeasureType)(object)position.LatticeBeam.LatticeGriderAgainstShear.Alfa.Create(Degree.DEG); ;
+                    return (MeasureType)(object)Degree.Create(position.LatticeBeam.LatticeGriderAgainstShear.get_Alfa(Degree.DEG), Degree.DEG); ;
                 case "LatticeGriderAgainstShear.LatticeGrider.B":
-                    return (MeasureType)(object)position.LatticeBeam.LatticeGriderAgainstShear.b.Create(Linear.mm);
+                    return (MeasureType)(object)Linear.Create(position.LatticeBeam.LatticeGriderAgainstShear.get_B(Linear.mm), Linear.mm);
                 case "LatticeGriderAgainstShear.LatticeGrider.Ds":
-                    return (MeasureType)(object)position.LatticeBeam.LatticeGriderAgainstShear.ds.Create(Linear.mm);
+                    return (MeasureType)(object)Linear.Create(position.LatticeBeam.LatticeGriderAgainstShear.get_ds(Linear.mm), Linear.mm);
                 case "LatticeGriderAgainstShear.LatticeGrider.fyk":
-                    return (MeasureType)(object)position.LatticeBeam.LatticeGriderAgainstShear.fyk.Create(Distributedload.N_mm2);
+                    return (MeasureType)(object)Distributedload.Create(position.LatticeBeam.LatticeGriderAgainstShear.get_fyk(Distributedload.N_mm2), Distributedload.N_mm2);
                 case "LatticeGriderAgainstShear.LatticeGrider.r":
-                    return (MeasureType)(object)position.LatticeBeam.LatticeGriderAgainstShear.r.Create(Linear.mm);
+                    return (MeasureType)(object)Linear.Create(position.LatticeBeam.LatticeGriderAgainstShear.get_r(Linear.mm), Linear.mm);
                 case "LatticeGriderAgainstShear.LatticeGrider.vRdsy":
-                    return (MeasureType)(object)position.LatticeBeam.LatticeGriderAgainstShear.vRdsy.Create(Distributedload.N_mm2);
+                    return (MeasureType)(object)Distributedload.Create(position.LatticeBeam.LatticeGriderAgainstShear.get_vRdsy(Distributedload.N_mm2), Distributedload.N_mm2);
 
                 // Rho values exist only when the slab's RhoProvider is a rhoSimple. For any other
                 // provider the default is returned, so the caller has to treat that value as "not

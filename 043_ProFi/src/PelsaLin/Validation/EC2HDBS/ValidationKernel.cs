@@ -1,16 +1,16 @@
 using HDBS.Db;
-using PelsaLin.Contracts;
-using PelsaLin.Contracts.EnumDictionary;
-using PelsaLin.Contracts.HDBS;
-using PelsaLin.Project;
+using ProFi.Contracts;
+using ProFi.Contracts.EnumDictionary;
+using ProFi.Contracts.HDBS;
+using ProFi.Project;
 using System;
 using System.Collections.Generic;
 using System.Linq;
 using SellaVia.Measurement;
 using SellaVia.Math;
-using PelsaLin.Validation.Default;
+using ProFi.Validation.Default;
 
-namespace PelsaLin.Validation.EC2HDBS
+namespace ProFi.Validation.EC2HDBS
 {
     /// <summary>
     /// EC2 HDBS kernel; it adds reinforcement ratio, cot theta and column size checks and replaces
@@ -43,7 +43,7 @@ namespace PelsaLin.Validation.EC2HDBS
             // RhoL is compared in percent: above 2 % is an error.
             if (((IPositionHDBS)Position).Material.RhoL > 2.0)
             {
-                Add(EValidationType.Error, EValidationMessageID.ERR_EC2_ReinforcementRatio, "rhoSimple.Rho",
+                Add(EValidationType.ERROR, EValidationMessageID.ERR_EC2_ReinforcementRatio, "rhoSimple.Rho",
                     string.Empty, Ressource.ValueRangeRessource.IsGreaterThan + " 2%.");
             }
             else
@@ -62,7 +62,7 @@ namespace PelsaLin.Validation.EC2HDBS
                 double data = ((IPositionHDBS)Position).Material.CotTheta;
                 if (data < 1.2)
                 {
-                    Add(EValidationType.Error, EValidationMessageID.ERR_EC2_CotTheta_Range, "HDBS.Material.CotTheta",
+                    Add(EValidationType.ERROR, EValidationMessageID.ERR_EC2_CotTheta_Range, "HDBS.Material.CotTheta",
                         string.Empty, Ressource.ValueRangeRessource.IsLowerThan + " 1.2 (39.8°).");
                 }
                 else
@@ -72,7 +72,7 @@ namespace PelsaLin.Validation.EC2HDBS
                     double dataMax = Math.Atan(1.0 / maxCotTheta) * 180.0 / System.Math.PI;
                     if (data > maxCotTheta)
                     {
-                        Add(EValidationType.Error, EValidationMessageID.ERR_EC2_CotTheta_Range,
+                        Add(EValidationType.ERROR, EValidationMessageID.ERR_EC2_CotTheta_Range,
                             "HDBS.Material.CotTheta",
                             string.Empty,
                             Ressource.ValueRangeRessource.IsGreaterThan + string.Format(" {0:0.#} ({1:0.0}°).",
@@ -97,7 +97,7 @@ namespace PelsaLin.Validation.EC2HDBS
 
             if (!checkResult)
             {
-                Add(EValidationType.Error, EValidationMessageID.ERR_AnchorDiameter, 
+                Add(EValidationType.ERROR, EValidationMessageID.ERR_AnchorDiameter, 
                     "HDBS.AnchorConfig.Da", "HDBS.Slab.H",
                     String.Format(Ressource.DepencyRessource.MaxAnchorDiameterForH0Is1, 
                     ConvertLinear(Math.Round(h, 2)).Value(MeasurementService.MainLinearUnit), 
@@ -116,10 +116,10 @@ namespace PelsaLin.Validation.EC2HDBS
         /// </summary>
         protected override bool checkAnchorDa(out double h, out double maxDa)
         {
-            h = Position.GeometryS.Slab.H.Value(Linear.mm);            
+            h = Position.GeometryS.Slab.H.get_Value(Linear.mm);            
             double da = 0;
             maxDa = 0;
-            if (double.IsNaN(Position.AnchorConfigS.Da.Value(Linear.mm)))
+            if (double.IsNaN(Position.AnchorConfigS.Da.get_Value(Linear.mm)))
             {
                 return true;
             }
@@ -128,7 +128,7 @@ namespace PelsaLin.Validation.EC2HDBS
             double max_da = 4.0 * Math.Sqrt(h / 10);
             // Max throws if no list value fits, which happens when h is below about 39 mm.
             maxDa = anchorDaList.Where(n => n < max_da + 0.001).Max();
-            double AnchorDa = Position.AnchorConfigS.Da.Value(Linear.mm);
+            double AnchorDa = Position.AnchorConfigS.Da.get_Value(Linear.mm);
             return (AnchorDa >= da) && (AnchorDa <= maxDa);
         }
 
@@ -140,7 +140,7 @@ namespace PelsaLin.Validation.EC2HDBS
 
             if (!checkResult1)
             {
-                Add(EValidationType.Error, EValidationMessageID.ERR_AnchorDistance_A1, 
+                Add(EValidationType.ERROR, EValidationMessageID.ERR_AnchorDistance_A1, 
                 "HDBS.AnchorConfig.Sa", "HDBS.Slab.H",
                 String.Format(Ressource.DepencyRessource.TheMaximumAnchorDistanceForSlabHeight0Is1, 
                     slabThickness, 
@@ -159,7 +159,7 @@ namespace PelsaLin.Validation.EC2HDBS
                 bool checkResult2 = checkAnchorMinSa1();
                 if (!checkResult2)
                 {
-                    Add(EValidationType.Error, EValidationMessageID.ERR_AnchorDistance_A1, 
+                    Add(EValidationType.ERROR, EValidationMessageID.ERR_AnchorDistance_A1, 
                     "HDBS.AnchorConfig.Sa", "HDBS.Slab.Da",
                     Ressource.DepencyRessource.TheAnchorDistanceMayNotBeSmallerThan6Da);
                 }
@@ -177,13 +177,13 @@ namespace PelsaLin.Validation.EC2HDBS
             // Spacing is checked only when the plate width option is set; otherwise it passes.
             if ((Position.AnchorConfigS.InputOptions & COptionsAC.WidthAnchorPlate) == COptionsAC.WidthAnchorPlate)
             {
-                double h = Position.GeometryS.Slab.H.Value(Linear.mm);
-                bool hSmaller40 = Position.GeometryS.Slab.H.Value(Linear.mm) <= 400;
+                double h = Position.GeometryS.Slab.H.get_Value(Linear.mm);
+                bool hSmaller40 = Position.GeometryS.Slab.H.get_Value(Linear.mm) <= 400;
                 slabThickness = hSmaller40 ? "h <= 40" : "h > 40";
                 // Up to 400 mm the limit is 0.8 h, above it 0.7 h capped at 300 mm; e.g. h = 500
                 // gives 300.
                 maxSx = hSmaller40 ? 0.8 * h : Math.Min(0.7 * h, 300);
-                return Position.AnchorConfigS.Sa.Value(Linear.mm) <= maxSx;
+                return Position.AnchorConfigS.Sa.get_Value(Linear.mm) <= maxSx;
             }
 
             return true;
@@ -194,10 +194,10 @@ namespace PelsaLin.Validation.EC2HDBS
             if ((Position.AnchorConfigS.InputOptions & COptionsAC.WidthAnchorPlate) == COptionsAC.WidthAnchorPlate)
             {
                 // The minimum is 6 times the diameter, or 60 mm when no diameter is set.
-                double minSa = !double.IsNaN(Position.AnchorConfigS.Da.Value(Linear.mm))
-                    ? 6.0 * Position.AnchorConfigS.Da.Value(Linear.mm)
+                double minSa = !double.IsNaN(Position.AnchorConfigS.Da.get_Value(Linear.mm))
+                    ? 6.0 * Position.AnchorConfigS.Da.get_Value(Linear.mm)
                     : 60;
-                return Position.AnchorConfigS.Sa.Value(Linear.mm) >= minSa;
+                return Position.AnchorConfigS.Sa.get_Value(Linear.mm) >= minSa;
             }
 
             return true;
@@ -211,7 +211,7 @@ namespace PelsaLin.Validation.EC2HDBS
             
             if (!checkResult1)
             {
-                Add(EValidationType.Error, EValidationMessageID.ERR_AnchorDistance_B, 
+                Add(EValidationType.ERROR, EValidationMessageID.ERR_AnchorDistance_B, 
                 "HDBS.AnchorConfig.Sb", "HDBS.Slab.H", 
                 String.Format(Ressource.DepencyRessource.TheMaximumAnchorDistanceForSlabHeight0Is1, 
                     slabThickness, 
@@ -228,7 +228,7 @@ namespace PelsaLin.Validation.EC2HDBS
                 bool checkResult2 = checkAnchorMinSb1();
                 if (!checkResult2)
                 {
-                    Add(EValidationType.Error, EValidationMessageID.ERR_AnchorDistance_B, 
+                    Add(EValidationType.ERROR, EValidationMessageID.ERR_AnchorDistance_B, 
                     "HDBS.AnchorConfig.Sb", "HDBS.Slab.Da",
                     Ressource.DepencyRessource.TheAnchorDistanceMayNotBeSmallerThan6Da);
                 }
@@ -245,12 +245,12 @@ namespace PelsaLin.Validation.EC2HDBS
             slabThickness = "";
             if ((Position.AnchorConfigS.InputOptions & COptionsAC.LengthAnchorPlate) == COptionsAC.LengthAnchorPlate)
             {
-                double h = Position.GeometryS.Slab.H.Value(Linear.mm);
-                bool hSmaller40 = Position.GeometryS.Slab.H.Value(Linear.mm) <= 400;
+                double h = Position.GeometryS.Slab.H.get_Value(Linear.mm);
+                bool hSmaller40 = Position.GeometryS.Slab.H.get_Value(Linear.mm) <= 400;
                 slabThickness = hSmaller40 ? "h <= 40" : "h > 40";
                 // Up to 400 mm the limit is 1.5 h, above it h capped at 800 mm.
                 maxSy = hSmaller40 ? 1.5 * h : Math.Min(h, 800);
-                return Position.AnchorConfigS.Sb.Value(Linear.mm) <= maxSy;
+                return Position.AnchorConfigS.Sb.get_Value(Linear.mm) <= maxSy;
             }
 
             return true;
@@ -260,10 +260,10 @@ namespace PelsaLin.Validation.EC2HDBS
         {
             if ((Position.AnchorConfigS.InputOptions & COptionsAC.LengthAnchorPlate) == COptionsAC.LengthAnchorPlate)
             {
-                double minSb = !double.IsNaN(Position.AnchorConfigS.Da.Value(Linear.mm))
-                    ? 6.0 * Position.AnchorConfigS.Da.Value(Linear.mm)
+                double minSb = !double.IsNaN(Position.AnchorConfigS.Da.get_Value(Linear.mm))
+                    ? 6.0 * Position.AnchorConfigS.Da.get_Value(Linear.mm)
                     : 60;
-                return Position.AnchorConfigS.Sb.Value(Linear.mm) >= minSb;
+                return Position.AnchorConfigS.Sb.get_Value(Linear.mm) >= minSb;
             }
 
             return true;
@@ -272,12 +272,12 @@ namespace PelsaLin.Validation.EC2HDBS
         private void setMessageABgreaterD()
         {
             // Only the smaller column side is tested; the message names that side.
-            bool flag = checkABgreaterD(Position, Math.Min(Position.Geometry.Column.a.Value(MeasurementService.MainLinearUnit), Position.Geometry.Column.b.Value(MeasurementService.MainLinearUnit)));
+            bool flag = checkABgreaterD(Position, Math.Min(Position.Geometry.Column.a.get_Value(MeasurementService.MainLinearUnit), Position.Geometry.Column.b.get_Value(MeasurementService.MainLinearUnit)));
             double factor = getDFactorRound(Position.Common.UnitCase);
-            string name = ((Position.Geometry.Column.a.Value(MeasurementService.MainLinearUnit) > Position.Geometry.Column.b.Value(MeasurementService.MainLinearUnit)) ? "Column.b" : "Column.a");
+            string name = ((Position.Geometry.Column.a.get_Value(MeasurementService.MainLinearUnit) > Position.Geometry.Column.b.get_Value(MeasurementService.MainLinearUnit)) ? "Column.b" : "Column.a");
             if (flag)
             {
-                Add(EValidationType.Error, EValidationMessageID.ERR_ABgreaterD, name, "Slab.dm", Ressource.ValueRangeRessource.IsGreaterThan + " Slab.dm * " + factor.ToString("0.0#"));
+                Add(EValidationType.ERROR, EValidationMessageID.ERR_ABgreaterD, name, "Slab.dm", Ressource.ValueRangeRessource.IsGreaterThan + " Slab.dm * " + factor.ToString("0.0#"));
             }
             else
             {
@@ -288,7 +288,7 @@ namespace PelsaLin.Validation.EC2HDBS
         protected bool checkABgreaterD(HDBPosition position, double ab)
         {
             int unitCase = position.Common.UnitCase;
-            double dm = position.Geometry.Slab.dm.Value(MeasurementService.MainLinearUnit);
+            double dm = position.Geometry.Slab.dm.get_Value(MeasurementService.MainLinearUnit);
             // Only unit case 10 is checked; the side must not exceed the unit-case factor times
             // dm.
             return unitCase == 10 && ab > getDFactorRound(unitCase) * dm;

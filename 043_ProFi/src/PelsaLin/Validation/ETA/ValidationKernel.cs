@@ -1,12 +1,12 @@
 using HDBS.Db;
 using SellaVia.Measurement;
-using PelsaLin.Contracts;
-using PelsaLin.Contracts.EnumDictionary;
-using PelsaLin.Project;
+using ProFi.Contracts;
+using ProFi.Contracts.EnumDictionary;
+using ProFi.Project;
 using System;
 using System.Linq;
 
-namespace PelsaLin.Validation.ETA
+namespace ProFi.Validation.ETA
 {
     /// <summary>
     /// Validation kernel for the ETA design codes; it adds footing slenderness, opening distance
@@ -20,9 +20,9 @@ namespace PelsaLin.Validation.ETA
         /// </summary>
         protected override double getMaxSpreadOfInfluenceDIN(HDBPosition position)
         {
-            double dm = position.Geometry.Slab.dm.Value(MeasurementService.MainLinearUnit);
-            double columna = position.Geometry.Column.a.Value(MeasurementService.MainLinearUnit);
-            double columnb = position.Geometry.Column.b.Value(MeasurementService.MainLinearUnit);
+            double dm = position.Geometry.Slab.dm.get_Value(MeasurementService.MainLinearUnit);
+            double columna = position.Geometry.Column.a.get_Value(MeasurementService.MainLinearUnit);
+            double columnb = position.Geometry.Column.b.get_Value(MeasurementService.MainLinearUnit);
             // ETAA uses the factors 5.6 and 2.8, every other code 6.0 and 3.0; e.g. dm = 200 gives
             // 6.0 * 200 - Min(a, 600).
             double n = position.Common.DesignCode == "ETAA" ? 5.6 : 6.0;
@@ -31,7 +31,7 @@ namespace PelsaLin.Validation.ETA
             // off dm before the factors apply.
             if (position.Common.DesignCode != "ETAD")
             {
-                dm -= position.Geometry.Column.PenetrationDepth.Value(MeasurementService.MainLinearUnit);
+                dm -= position.Geometry.Column.PenetrationDepth.get_Value(MeasurementService.MainLinearUnit);
             }
 
             switch (position.Common.UnitCase)
@@ -65,16 +65,16 @@ namespace PelsaLin.Validation.ETA
         protected override void getMaxSpreadOfInfluenceDINCase4(HDBPosition position, out double maxA,
             out double maxB)
         {
-            double dm = position.Geometry.Slab.dm.Value(MeasurementService.MainLinearUnit);
-            double columna = position.Geometry.Column.a.Value(MeasurementService.MainLinearUnit);
-            double columnb = position.Geometry.Column.b.Value(MeasurementService.MainLinearUnit);
+            double dm = position.Geometry.Slab.dm.get_Value(MeasurementService.MainLinearUnit);
+            double columna = position.Geometry.Column.a.get_Value(MeasurementService.MainLinearUnit);
+            double columnb = position.Geometry.Column.b.get_Value(MeasurementService.MainLinearUnit);
             maxA = double.NaN;
             maxB = double.NaN;
             double n = position.Common.DesignCode == "ETAA" ? 5.6 : 6.0;
             double v = position.Common.DesignCode == "ETAA" ? 2.8 : 3.0;
             if (position.Common.DesignCode != "ETAD")
             {
-                dm -= position.Geometry.Column.PenetrationDepth.Value(MeasurementService.MainLinearUnit);
+                dm -= position.Geometry.Column.PenetrationDepth.get_Value(MeasurementService.MainLinearUnit);
             }
 
             if (position.Common.UnitCase == 4)
@@ -93,7 +93,7 @@ namespace PelsaLin.Validation.ETA
         protected override string getMaxDOnSpreadOfInfluenceText(HDBPosition position,
             EResultSpreadOfInfluence result)
         {
-            if (result == EResultSpreadOfInfluence.None)
+            if (result == EResultSpreadOfInfluence.NoError)
             {
                 return string.Empty;
             }
@@ -179,7 +179,7 @@ namespace PelsaLin.Validation.ETA
                 string dataString1 = string.Concat(data.Select(x => x + ", "));
                 // Removes the trailing ", " the join leaves, e.g. "1, 3, " becomes "1, 3".
                 dataString1 = dataString1.Remove(dataString1.Length - 2);
-                Add(EValidationType.Warning, EValidationMessageID.WAR_OpeningDistanceGreater6d, "Slab.dm",
+                Add(EValidationType.WARNING, EValidationMessageID.WAR_OpeningDistanceGreater6d, "Slab.dm",
                     string.Empty,
                     string.Format(Ressource.ValueRangeRessource.OpeningsNumberOfOpeningsFurtherAwayThan6dCanBeNeglected,
                         dataString1));
@@ -200,7 +200,7 @@ namespace PelsaLin.Validation.ETA
             {
                 return null;
             }
-            double dm = position.Geometry.Slab.dm.Value(Linear.mm);
+            double dm = position.Geometry.Slab.dm.get_Value(Linear.mm);
             var result = new System.Collections.Generic.List<int>();
             var distanceStrategy = new DistanceFromColumnStrategy();
             for (int i = 0; i < position.Geometry.OpeningsList.Count; i++)
@@ -224,7 +224,7 @@ namespace PelsaLin.Validation.ETA
                 // The overhang is half of footing length minus column width; e.g. LX 2000 and a
                 // 400 give 800.
                 double a = (Position.Geometry.Slab.get_SingleFoundationLX(MeasurementService.MainLinearUnit) -
-                    Position.Geometry.Column.a.Value(MeasurementService.MainLinearUnit)) / 2;
+                    Position.Geometry.Column.a.get_Value(MeasurementService.MainLinearUnit)) / 2;
                 // Case 5 subtracts Column.a from both lengths; other unit cases leave the check
                 // without setting the error.
                 switch (Position.Common.UnitCase)
@@ -232,23 +232,23 @@ namespace PelsaLin.Validation.ETA
                     case 1:
                         a = Math.Min(a,
                             (Position.Geometry.Slab.get_SingleFoundationLY(MeasurementService.MainLinearUnit) -
-                            Position.Geometry.Column.b.Value(MeasurementService.MainLinearUnit)) / 2);
+                            Position.Geometry.Column.b.get_Value(MeasurementService.MainLinearUnit)) / 2);
                         break;
 
                     case 5:
                         a = Math.Min(a,
                             (Position.Geometry.Slab.get_SingleFoundationLY(MeasurementService.MainLinearUnit) -
-                            Position.Geometry.Column.a.Value(MeasurementService.MainLinearUnit)) / 2);
+                            Position.Geometry.Column.a.get_Value(MeasurementService.MainLinearUnit)) / 2);
                         break;
 
                     default:
                         return;
                 }
-                double dm = Position.Geometry.Slab.dm.Value(MeasurementService.MainLinearUnit);
+                double dm = Position.Geometry.Slab.dm.get_Value(MeasurementService.MainLinearUnit);
                 // The 1e-6 tolerance keeps a ratio of exactly 1.25 from failing through rounding.
                 if (a / dm < 1.25 - 1e-6)
                 {
-                    Add(EValidationType.Error, EValidationMessageID.ERR_SingleFoundationLambdaLittle1_25, "Slab.dm", "",
+                    Add(EValidationType.ERROR, EValidationMessageID.ERR_SingleFoundationLambdaLittle1_25, "Slab.dm", "",
                         string.Format(Ressource.DepencyRessource.TheFootingIsTooCompactPunchingShearDesignI, 1.25));
                 }
             }
@@ -267,29 +267,29 @@ namespace PelsaLin.Validation.ETA
             {
                 Remove(EValidationMessageID.ERR_SingleFoundationLambdaGreater4_5);
                 double a = (Position.Geometry.Slab.get_SingleFoundationLX(MeasurementService.MainLinearUnit) -
-                    Position.Geometry.Column.a.Value(MeasurementService.MainLinearUnit)) / 2;
+                    Position.Geometry.Column.a.get_Value(MeasurementService.MainLinearUnit)) / 2;
                 switch (Position.Common.UnitCase)
                 {
                     case 1:
                         a = Math.Max(a,
                             (Position.Geometry.Slab.get_SingleFoundationLY(MeasurementService.MainLinearUnit) -
-                            Position.Geometry.Column.b.Value(MeasurementService.MainLinearUnit)) / 2);
+                            Position.Geometry.Column.b.get_Value(MeasurementService.MainLinearUnit)) / 2);
                         break;
 
                     case 5:
                         a = Math.Max(a,
                             (Position.Geometry.Slab.get_SingleFoundationLY(MeasurementService.MainLinearUnit) -
-                            Position.Geometry.Column.a.Value(MeasurementService.MainLinearUnit)) / 2);
+                            Position.Geometry.Column.a.get_Value(MeasurementService.MainLinearUnit)) / 2);
                         break;
 
                     default:
                         return;
                 }
-                double dm = Position.Geometry.Slab.dm.Value(MeasurementService.MainLinearUnit);
+                double dm = Position.Geometry.Slab.dm.get_Value(MeasurementService.MainLinearUnit);
                 // 4.5001 lets values that round to 4.5 pass.
                 if (a / dm > 4.5001)
                 {
-                    Add(EValidationType.Error, EValidationMessageID.ERR_SingleFoundationLambdaGreater4_5, "Slab.dm", "",
+                    Add(EValidationType.ERROR, EValidationMessageID.ERR_SingleFoundationLambdaGreater4_5, "Slab.dm", "",
                         string.Format(Ressource.DepencyRessource.TheShearSlendernessOfTheFootingIsVeryLarge, 4.5));
                 }
             }
@@ -305,9 +305,9 @@ namespace PelsaLin.Validation.ETA
         /// </summary>
         protected override void setMessageDmHa120()
         {
-            if (Position.Geometry.Slab.dm.Value(Linear.mm) - Position.Geometry.Column.PenetrationDepth.Value(Linear.mm) < 0)
+            if (Position.Geometry.Slab.dm.get_Value(Linear.mm) - Position.Geometry.Column.PenetrationDepth.get_Value(Linear.mm) < 0)
             {
-                Add(EValidationType.Error, EValidationMessageID.ERR_DmHa120, "Slab.dm",
+                Add(EValidationType.ERROR, EValidationMessageID.ERR_DmHa120, "Slab.dm",
                     "Column.PenetrationDepth",
                     string.Format("{0} - {1} {2} {3}", "Slab.dm", "Column.PenetrationDepth",
                         Ressource.ValueRangeRessource.IsLowerThan, "0 mm"));
@@ -325,11 +325,11 @@ namespace PelsaLin.Validation.ETA
         {
             // Only for the FDB II product: the height between the two covers must not exceed 300
             // mm, with a small tolerance.
-            if (Position.Common.Product == EProduct.FilegireinderinDBII &&
-                Position.Geometry.Slab.h.Value(Linear.mm) - Position.Geometry.Slab.Co.Value(Linear.mm) -
-                Position.Geometry.Slab.Cu.Value(Linear.mm) > 300.00001)
+            if (Position.Common.Product == EProduct.Pririra &&
+                Position.Geometry.Slab.h.get_Value(Linear.mm) - Position.Geometry.Slab.Co.get_Value(Linear.mm) -
+                Position.Geometry.Slab.Cu.get_Value(Linear.mm) > 300.00001)
             {
-                Add(EValidationType.Error, EValidationMessageID.ERR_FDBII_SlabThicknessIsTooHigh, "Slab.h",
+                Add(EValidationType.ERROR, EValidationMessageID.ERR_FDBII_SlabThicknessIsTooHigh, "Slab.h",
                     "Slab.co",
                     "Die Höhe der FDB II - Gitterträger ist größer als 300 mm!");
             }

@@ -1,13 +1,13 @@
 using System;
 using System.Collections.Generic;
 using HDBS.Db;
-using PelsaLin.Contracts;
-using PelsaLin.Contracts.EnumDictionary;
-using PelsaLin.Contracts.HDBS;
-using PelsaLin.Project;
-using PelsaLin.Validation.Default;
+using ProFi.Contracts;
+using ProFi.Contracts.EnumDictionary;
+using ProFi.Contracts.HDBS;
+using ProFi.Project;
+using ProFi.Validation.Default;
 
-namespace PelsaLin.Validation.ETAAHDBS
+namespace ProFi.Validation.ETAAHDBS
 {
     /// <summary>
     /// ETAA HDBS kernel; it keeps the EC2 HDBS checks but uses its own cot theta range.
@@ -36,7 +36,7 @@ namespace PelsaLin.Validation.ETAAHDBS
                 // The lower limit is cot theta = 1.0, shown as 45.0°.
                 double num2 = Math.Atan(1.0) * 180.0 / Math.PI;
                 Add(
-                    EValidationType.Error,
+                    EValidationType.ERROR,
                     EValidationMessageID.ERR_EC2_CotTheta_Range,
                     "HDBS.Material.CotTheta",
                     string.Empty,
@@ -48,7 +48,7 @@ namespace PelsaLin.Validation.ETAAHDBS
                 // 31.0°.
                 double num3 = Math.Atan(1.0 / num) * 180.0 / Math.PI;
                 Add(
-                    EValidationType.Error,
+                    EValidationType.ERROR,
                     EValidationMessageID.ERR_EC2_CotTheta_Range,
                     "HDBS.Material.CotTheta",
                     string.Empty,

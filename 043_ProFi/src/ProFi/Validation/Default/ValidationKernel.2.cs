@@ -9,6 +9,7 @@ using System.Linq;
 using SellaVia.Common;
 using SellaVia.Data;
 using System;
+using EnumDictionary = ProFi.Contracts.EnumDictionary;
 
 namespace ProFi.Validation.Default
 {
@@ -45,7 +46,7 @@ namespace ProFi.Validation.Default
     {
       if (checkVEdMax(this.Position))
             {
-                this.Add(EValidationType.Error, EValidationMessageID.ERR_VEdMax_positive, "DynamicLoads.VEdMax",
+                this.Add(EValidationType.ERROR, EValidationMessageID.ERR_VEdMax_positive, "DynamicLoads.VEdMax",
                          string.Empty, 
                          "DynamicLoads.VEdMax" + ValueRangeRessource.IsLowerThan + "0.");
             }
@@ -58,7 +59,7 @@ namespace ProFi.Validation.Default
     {
       if (this.checkVEdMaxGreaterVEd(this.Position))
             {
-                this.Add(EValidationType.Error, 
+                this.Add(EValidationType.ERROR, 
                     EValidationMessageID.ERR_VEdMax_Greater_VEd, 
                     "DynamicLoads.VEdMax",
                     "StaticLoad.VEd",
@@ -73,7 +74,7 @@ namespace ProFi.Validation.Default
     {
         if (this.checkVEdMinGreaterVEdMax(this.Position))
             {
-                this.Add(EValidationType.Error, 
+                this.Add(EValidationType.ERROR, 
                          EValidationMessageID.ERR_VEdMin_Greater_VEdMax, 
                          "DynamicLoads.VEdMin", "DynamicLoads.VEdMax", 
                          "DynamicLoads.VEdMin " + ValueRangeRessource.IsGreaterThan 
@@ -88,7 +89,7 @@ namespace ProFi.Validation.Default
     {
       if (this.checkVEdMin(this.Position))
             {
-                this.Add(EValidationType.Error, 
+                this.Add(EValidationType.ERROR, 
                     EValidationMessageID.ERR_VEdMin_positive, 
                     "DynamicLoads.VEdMin",
                     string.Empty,
@@ -106,7 +107,7 @@ namespace ProFi.Validation.Default
       {
                 var message = string.Format("{0} {1}.", ValueRangeRessource.IsLowerThan, "10 cm");
 
-                Add(EValidationType.Error, EValidationMessageID.ERR_FDBII_MinAssemblingGirderDistance,
+                Add(EValidationType.ERROR, EValidationMessageID.ERR_FDBII_MinAssemblingGirderDistance,
           "Pririra.BondProof.AssemblingGirderDistance", string.Empty, message);
       }
       else
@@ -121,7 +122,7 @@ namespace ProFi.Validation.Default
       {
         var message = string.Format("{0} {1}.", ValueRangeRessource.IsGreaterThan, "75 cm");
 
-                Add(EValidationType.Error, EValidationMessageID.ERR_FDBII_MaxAssemblingGirderDistance,
+                Add(EValidationType.ERROR, EValidationMessageID.ERR_FDBII_MaxAssemblingGirderDistance,
                          "Pririra.BondProof.AssemblingGirderDistance", string.Empty, message);
       }
       else
@@ -138,7 +139,7 @@ namespace ProFi.Validation.Default
           "{0} {1}.", ValueRangeRessource.IsLowerOrEqualsThan,
           "0 N");
 
-        Add(EValidationType.Error, EValidationMessageID.ERR_FATIGUE_MinVedFat,
+        Add(EValidationType.ERROR, EValidationMessageID.ERR_FATIGUE_MinVedFat,
             "Pririra.FatigueDesign.Min", string.Empty, message);
       }
       else
@@ -155,7 +156,7 @@ namespace ProFi.Validation.Default
           "{0} {1}.", ValueRangeRessource.IsLowerOrEqualsThan,
           "0 N");
 
-        Add(EValidationType.Error, EValidationMessageID.ERR_FATIGUE_MaxVedFat,
+        Add(EValidationType.ERROR, EValidationMessageID.ERR_FATIGUE_MaxVedFat,
             "Pririra.FatigueDesign.Max", string.Empty, message);
       }
       else
@@ -170,7 +171,7 @@ namespace ProFi.Validation.Default
       {
         var message = ValueRangeRessource.IsGreaterThan;
 
-        Add(EValidationType.Error, EValidationMessageID.ERR_FATIGUE_MinMaxVedFat,
+        Add(EValidationType.ERROR, EValidationMessageID.ERR_FATIGUE_MinMaxVedFat,
             "Pririra.FatigueDesign.Min", "Pririra.FatigueDesign.Max", message);
       }
       else
@@ -185,18 +186,18 @@ namespace ProFi.Validation.Default
 
     protected virtual bool checkVEdMax(HDBPosition position)
     {
-      return position.Loads.DynamicLoad.get_VEdMax(MeasurementService.PointloadUnit) < 0d;
+      return position.Loads.DynamicLoad[MeasurementService.PointloadUnit] < 0d;
     }
     protected virtual bool checkVEdMaxGreaterVEd(HDBPosition position)
     {
-      var vedmax =  position.Loads.DynamicLoad.get_VEdMax(MeasurementService.PointloadUnit);
+      var vedmax =  position.Loads.DynamicLoad[MeasurementService.PointloadUnit];
       var ved = position.Loads.StaticLoad.VEd.get_Value(MeasurementService.PointloadUnit);
 
       return vedmax > ved;
     }
     protected virtual bool checkVEdMinGreaterVEdMax(HDBPosition position)
     {
-      var vedMax = position.Loads.DynamicLoad.get_VEdMax(MeasurementService.PointloadUnit);
+      var vedMax = position.Loads.DynamicLoad[MeasurementService.PointloadUnit];
       var vedMin = position.Loads.DynamicLoad.get_VEdMin(MeasurementService.PointloadUnit);
 
       // double.Epsilon is the smallest positive double, so this is in effect a strict vedMin >
@@ -258,9 +259,9 @@ protected virtual bool checkVEdMin(HDBPosition position)
         // Falls back to the raw symbol when no name service is registered.
         var name = ServiceContainer.GetService<IVarNameService>() == null
                      ? "VEd"
-                     : ServiceContainer.GetService<IVarNameService>().get_Items("StaticLoad.VEd").ToString();
+                     : ServiceContainer.GetService<IVarNameService>()["StaticLoad.VEd"].ToString();
 
-                Add(EValidationType.Error, EValidationMessageID.ERR_VEd_positive,
+                Add(EValidationType.ERROR, EValidationMessageID.ERR_VEd_positive,
           "StaticLoad.VEd", string.Empty,
                     name + " " + ValueRangeRessource.IsLowerThan + " 0");
       }
@@ -276,12 +277,12 @@ protected virtual bool checkVEdMin(HDBPosition position)
       {
         var vEd = ServiceContainer.GetService<IVarNameService>() == null
                     ? "VEd"
-                    : ServiceContainer.GetService<IVarNameService>().get_Items("StaticLoad.VEd").ToString();
+                    : ServiceContainer.GetService<IVarNameService>()["StaticLoad.VEd"].ToString();
         var vEdE = ServiceContainer.GetService<IVarNameService>() == null
                     ? "VEd,E"
-                    : ServiceContainer.GetService<IVarNameService>().get_Items("StaticLoad.PunchingShearforceEarthquake").ToString();
+                    : ServiceContainer.GetService<IVarNameService>()["StaticLoad.PunchingShearforceEarthquake"].ToString();
 
-        Add(EValidationType.Error, EValidationMessageID.ERR_VdE_Greater_Vd, "StaticLoad.VEd", "StaticLoad.PunchingShearforceEarthquake", string.Format("{0} {1} {2}", vEd, ValueRangeRessource.IsLowerThan, vEdE));
+        Add(EValidationType.ERROR, EValidationMessageID.ERR_VdE_Greater_Vd, "StaticLoad.VEd", "StaticLoad.PunchingShearforceEarthquake", string.Format("{0} {1} {2}", vEd, ValueRangeRessource.IsLowerThan, vEdE));
       }
       else
       {
@@ -322,7 +323,7 @@ protected virtual bool checkVEdMin(HDBPosition position)
                 var value = 0.35 * (Position.GetStaticHeightX()).get_Value(MeasurementService.MainLinearUnit);
                 var description = $"{ValueRangeRessource.IsGreaterThan} {0.35} * {"Slab.dm"} ({value} {MeasurementService.MainLinearUnit.Symbol})";
 
-                Add(EValidationType.Error, EValidationMessageID.ERR_FDBII_Dm_DistanceBesideColumn,
+                Add(EValidationType.ERROR, EValidationMessageID.ERR_FDBII_Dm_DistanceBesideColumn,
                     "Pririra.DistanceBesideColumn", "Slab.dm", description);
       }
       else
@@ -338,7 +339,7 @@ protected virtual bool checkVEdMin(HDBPosition position)
                 var value = 0.35 * (Position.GetStaticHeightX()).get_Value(MeasurementService.MainLinearUnit);
                 var description = $"{ValueRangeRessource.IsGreaterThan} {0.35} * {"Slab.dm"} ({value} {MeasurementService.MainLinearUnit.Symbol})";
 
-                Add(EValidationType.Error, EValidationMessageID.ERR_FDBII_Dm_DistanceToFaceOfColumn,
+                Add(EValidationType.ERROR, EValidationMessageID.ERR_FDBII_Dm_DistanceToFaceOfColumn,
                     "Pririra.DistanceToFaceToColumn", "Slab.dm", description);
       }
       else
@@ -358,9 +359,9 @@ protected virtual bool checkVEdMin(HDBPosition position)
                 var property = Position.GetValueBySlabPosition<string>("Slab.co", "Slab.cu");
                 var error = Position.GetValueBySlabPosition<EValidationMessageID>(EValidationMessageID.ERR_DmHC_CO, EValidationMessageID.ERR_DmHC_CU);
                 var removeError = Position.GetValueBySlabPosition<EValidationMessageID>(EValidationMessageID.ERR_DmHC_CU, EValidationMessageID.ERR_DmHC_CO);
-                Add(EValidationType.Error, EValidationMessageID.ERR_DmHC, 
+                Add(EValidationType.ERROR, EValidationMessageID.ERR_DmHC, 
                          "Slab.dm", "Slab.h", ValueRangeRessource.IsGreaterOrEqualsThan + " Slab.h - " + property);
-                Add(EValidationType.Error, error, 
+                Add(EValidationType.ERROR, error, 
                     "Slab.dm", property, ValueRangeRessource.IsGreaterOrEqualsThan + " Slab.h - " + property);
                 Remove(removeError);
             }
@@ -376,7 +377,7 @@ protected virtual bool checkVEdMin(HDBPosition position)
     {
       if (Position.Geometry.Slab.dm.get_Value(Linear.mm) < Position.Geometry.Slab.h.get_Value(Linear.mm) * 0.5)
       {
-        Add(EValidationType.Error, EValidationMessageID.ERR_Dm50PH, 
+        Add(EValidationType.ERROR, EValidationMessageID.ERR_Dm50PH, 
                     "Slab.dm", "Slab.h", ValueRangeRessource.IsLowerThan + " Slab.h / 2");
       }
       else
@@ -388,7 +389,7 @@ protected virtual bool checkVEdMin(HDBPosition position)
             if(this.DmIsSplitted() && Position.Geometry.Slab.DmY.get_Value(Linear.mm) < Position.Geometry.Slab.h.get_Value(Linear.mm) * 0.5)
             
         {
-        Add(EValidationType.Error, EValidationMessageID.ERR_Dm50PH_Y, 
+        Add(EValidationType.ERROR, EValidationMessageID.ERR_Dm50PH_Y, 
                     "Slab.DmY", "Slab.h", ValueRangeRessource.IsLowerThan + " Slab.h / 2");
       }
       else
@@ -418,8 +419,8 @@ protected virtual bool checkVEdMin(HDBPosition position)
     }
     protected virtual bool checkDmMin50PercentHeight(HDBPosition position)
     {
-            var dmName = ServiceContainer.GetService<IVarNameService>().get_Items("Slab.dm");
-            var dmYName = ServiceContainer.GetService<IVarNameService>().get_Items("Slab.DmY");
+            var dmName = ServiceContainer.GetService<IVarNameService>()["Slab.dm"];
+            var dmYName = ServiceContainer.GetService<IVarNameService>()["Slab.DmY"];
             var minH = position.Geometry.Slab.h.get_Value(Linear.mm) * 0.5;
 
             if (DmIsSplitted())
@@ -439,7 +440,7 @@ protected virtual bool checkVEdMin(HDBPosition position)
 
       // The side-distance rule applies only to slabs of at least 18 cm. Raw Value is compared
       // directly, assuming both properties share one stored unit.
-      return position.Geometry.Slab.h.get_Value(Linear.cm) >= 18d && ((IMeasurementProperty)value).Value > 0.35 * ((IMeasurementProperty)staticHeightX).Value;
+      return position.Geometry.Slab.h.get_Value(Linear.cm) >= 18d && value.ValueSI > 0.35 * staticHeightX.ValueSI;
     }
 
     protected virtual bool checkDmFilligranDistanceToFaceOfColumn(HDBPosition position)
@@ -447,7 +448,7 @@ protected virtual bool checkVEdMin(HDBPosition position)
             var staticHeightX = position.GetStaticHeightX();
             var value = position.Pririra.DistanceToFaceOfColumn;
 
-      return ((IMeasurementProperty)value).Value > 0.35 * ((IMeasurementProperty)staticHeightX).Value;
+      return value.ValueSI > 0.35 * staticHeightX.ValueSI;
     }
     
     private void setMessageBgreaterFactorA()
@@ -459,7 +460,7 @@ protected virtual bool checkVEdMin(HDBPosition position)
       var onVar = Position.Geometry.Column.a.get_Value(MeasurementService.MainLinearUnit);
       if(isValid)
       {
-                Add(EValidationType.Error, EValidationMessageID.ERR_BgreaterA, "Column.b", "Column.a", 
+                Add(EValidationType.ERROR, EValidationMessageID.ERR_BgreaterA, "Column.b", "Column.a", 
           ValueRangeRessource.IsGreaterThan + " " 
           + (identifier * onVar).ToString("0.##") + " (" 
           + identifier.ToString("0.0#") + " * Column.a)");
@@ -477,7 +478,7 @@ protected virtual bool checkVEdMin(HDBPosition position)
       var onVar = Position.Geometry.Column.b.get_Value(MeasurementService.MainLinearUnit);
       if (isValid)
       {
-                Add(EValidationType.Error, EValidationMessageID.ERR_AgreaterB, "Column.a", "Column.b", 
+                Add(EValidationType.ERROR, EValidationMessageID.ERR_AgreaterB, "Column.a", "Column.b", 
           ValueRangeRessource.IsGreaterThan + " " 
           + (identifier * onVar).ToString("0.##") + " (" 
           + identifier.ToString("0.0#") + " * Column.b)");
@@ -494,7 +495,7 @@ protected virtual bool checkVEdMin(HDBPosition position)
         var factor = getDFactorRound((int)Position.Common.UnitCase);
       if(isValid)
       {
-        Add(EValidationType.Error, EValidationMessageID.ERR_ABgreaterD, 
+        Add(EValidationType.ERROR, EValidationMessageID.ERR_ABgreaterD, 
                     "Column.a", "Slab.dm", ValueRangeRessource.IsGreaterThan +
                                 " Slab.dm * " + factor.ToString("0.0#"));
       }
@@ -521,7 +522,7 @@ protected virtual bool checkVEdMin(HDBPosition position)
             }
             else
             {
-                            Add(EValidationType.Error, EValidationMessageID.ERR_DgreaterSOI_B, "Column.b", "Slab.dm",
+                            Add(EValidationType.ERROR, EValidationMessageID.ERR_DgreaterSOI_B, "Column.b", "Slab.dm",
                                 getMaxDOnSpreadOfInfluenceText(Position, result).ToString());
             }
             return;
@@ -534,7 +535,7 @@ protected virtual bool checkVEdMin(HDBPosition position)
             }
             else
             {
-              Add(EValidationType.Error, EValidationMessageID.ERR_DgreaterSOI_A, "Column.a", "Slab.dm",
+              Add(EValidationType.ERROR, EValidationMessageID.ERR_DgreaterSOI_A, "Column.a", "Slab.dm",
                   getMaxDOnSpreadOfInfluenceText(Position, result).ToString());
             }
             Remove(EValidationMessageID.ERR_DgreaterSOI_B);
@@ -575,7 +576,7 @@ protected virtual bool checkVEdMin(HDBPosition position)
                 {
                   Remove(EValidationMessageID.ERR_DgreaterSOI_B);
 
-                                    Add(EValidationType.Error, EValidationMessageID.ERR_DgreaterSOI_A, "Column.a", "Slab.dm",
+                                    Add(EValidationType.ERROR, EValidationMessageID.ERR_DgreaterSOI_A, "Column.a", "Slab.dm",
                                         string.Format(correctedMessage, "b", maxA));
                   break;
                 }
@@ -583,18 +584,18 @@ protected virtual bool checkVEdMin(HDBPosition position)
                 {
                   Remove(EValidationMessageID.ERR_DgreaterSOI_A);
 
-                                    Add(EValidationType.Error, EValidationMessageID.ERR_DgreaterSOI_B, "Column.b", "Slab.dm", 
+                                    Add(EValidationType.ERROR, EValidationMessageID.ERR_DgreaterSOI_B, "Column.b", "Slab.dm", 
                                         string.Format(correctedMessage, "a", maxB));
                   break;
                 }
               // Both sides over their limit: both messages are added.
               case (EResultSpreadOfInfluence.Case4A | EResultSpreadOfInfluence.Case4B):
                 {
-                                    Add(EValidationType.Error, EValidationMessageID.ERR_DgreaterSOI_A, "Column.a", 
+                                    Add(EValidationType.ERROR, EValidationMessageID.ERR_DgreaterSOI_A, "Column.a", 
                                         "Slab.dm", string.Format(correctedMessage, "b", maxA));
 
 
-                                    Add(EValidationType.Error, EValidationMessageID.ERR_DgreaterSOI_B, "Column.b", 
+                                    Add(EValidationType.ERROR, EValidationMessageID.ERR_DgreaterSOI_B, "Column.b", 
                                         "Slab.dm", string.Format(correctedMessage, "a", maxB));
                   break;
                 }
@@ -629,7 +630,7 @@ protected virtual bool checkVEdMin(HDBPosition position)
             break;
                             }
 
-                            Add(EValidationType.Error, EValidationMessageID.ERR_DgreaterSOI_A, "Column.a", on, getMaxDOnSpreadOfInfluenceText(Position, result).ToString());
+                            Add(EValidationType.ERROR, EValidationMessageID.ERR_DgreaterSOI_A, "Column.a", on, getMaxDOnSpreadOfInfluenceText(Position, result).ToString());
             }
             Remove(EValidationMessageID.ERR_DgreaterSOI_B);
             return;
@@ -660,7 +661,7 @@ protected virtual bool checkVEdMin(HDBPosition position)
                                     }
                                     break;
                             }
-                            Add(EValidationType.Error, EValidationMessageID.ERR_DgreaterSOI_B, "Column.b", on,
+                            Add(EValidationType.ERROR, EValidationMessageID.ERR_DgreaterSOI_B, "Column.b", on,
                 getMaxDOnSpreadOfInfluenceText(Position, result).ToString());
             }
             return;
@@ -678,10 +679,10 @@ protected virtual bool checkVEdMin(HDBPosition position)
     {
       if (checkComment10521(Position))
       {
-        Add(EValidationType.Error, EValidationMessageID.ERR_Comment10521_A, 
+        Add(EValidationType.ERROR, EValidationMessageID.ERR_Comment10521_A, 
                     "Slab.dm", "Column.a", 
                     string.Format(DepencyRessource.ThePerimeterOfARectangularColumn, "Slab.dm"));
-        Add(EValidationType.Error, EValidationMessageID.ERR_Comment10521_B, 
+        Add(EValidationType.ERROR, EValidationMessageID.ERR_Comment10521_B, 
                     "Slab.dm", "Column.B", 
                     string.Format(DepencyRessource.ThePerimeterOfARectangularColumn, "Slab.dm"));
       }
@@ -697,7 +698,7 @@ protected virtual bool checkVEdMin(HDBPosition position)
       int factor = getSIADmAFactor(Position);
       if(checkSIA262AtoDM(Position))
       {
-        Add(EValidationType.Error, EValidationMessageID.ERR_SIA262_AtoDM, 
+        Add(EValidationType.ERROR, EValidationMessageID.ERR_SIA262_AtoDM, 
                     "Column.a", "Slab.dm", string.Format(DepencyRessource.TheMaximumColumnDimensionShouldNotExceed, factor.ToString(), " x Slab.dm!"));
       }
       else
@@ -711,7 +712,7 @@ protected virtual bool checkVEdMin(HDBPosition position)
       int factor = getSIADmBFactor(Position);
       if (checkSIA262BtoDM(Position))
       {
-        Add(EValidationType.Error, EValidationMessageID.ERR_SIA262_BtoDM, 
+        Add(EValidationType.ERROR, EValidationMessageID.ERR_SIA262_BtoDM, 
                     "Column.b", "Slab.dm", string.Format(DepencyRessource.TheMaximumColumnDimensionShouldNotExceed, factor.ToString(), " x Slab.dm!"));
       }
       else
@@ -724,7 +725,7 @@ protected virtual bool checkVEdMin(HDBPosition position)
     {
       if (checkEdgeDistanceC(Position))
       {
-                Add(EValidationType.Warning, EValidationMessageID.HNT_EdgeDistanceC, "Column.c", "Slab.dm", DepencyRessource.TheEdgeDistance + " Column.c " + DepencyRessource.IsLargerThan + " " + getEdgeDistanceFactor().ToString() + " x Slab.dm.");
+                Add(EValidationType.WARNING, EValidationMessageID.HNT_EdgeDistanceC, "Column.c", "Slab.dm", DepencyRessource.TheEdgeDistance + " Column.c " + DepencyRessource.IsLargerThan + " " + getEdgeDistanceFactor().ToString() + " x Slab.dm.");
       }
       else
       {
@@ -736,7 +737,7 @@ protected virtual bool checkVEdMin(HDBPosition position)
     {
       if(checkEdgeDistanceE(Position))
       {
-                Add(EValidationType.Warning, EValidationMessageID.HNT_EdgeDistanceE, "Column.e", "Slab.dm", DepencyRessource.TheEdgeDistance + " Column.e " + DepencyRessource.IsLargerThan + " " + getEdgeDistanceFactor().ToString() + " x Slab.dm.");
+                Add(EValidationType.WARNING, EValidationMessageID.HNT_EdgeDistanceE, "Column.e", "Slab.dm", DepencyRessource.TheEdgeDistance + " Column.e " + DepencyRessource.IsLargerThan + " " + getEdgeDistanceFactor().ToString() + " x Slab.dm.");
       }
       else
       {
@@ -765,7 +766,7 @@ protected virtual bool checkVEdMin(HDBPosition position)
 
             if (isCollide)
             {
-                Add(EValidationType.Warning, EValidationMessageID.ERR_OpeningInsideColumn, "Column.a", string.Empty
+                Add(EValidationType.WARNING, EValidationMessageID.ERR_OpeningInsideColumn, "Column.a", string.Empty
         , valueIndices);
             }
             else
@@ -793,7 +794,7 @@ protected virtual bool checkVEdMin(HDBPosition position)
             valueIndices += @")";
       if (isCollide)
       {
-                Add(EValidationType.Error, EValidationMessageID.ERR_CenterOfColumnWithinOpening, "Column.a", string.Empty, valueIndices);
+                Add(EValidationType.ERROR, EValidationMessageID.ERR_CenterOfColumnWithinOpening, "Column.a", string.Empty, valueIndices);
       }
       else
       {
@@ -819,7 +820,7 @@ protected virtual bool checkVEdMin(HDBPosition position)
 
       if (isCollide)
       {
-                Add(EValidationType.Error, EValidationMessageID.ERR_FDBII_EdgeDistanceParallelGap, edgeDistancePropertyname, string.Empty, message);
+                Add(EValidationType.ERROR, EValidationMessageID.ERR_FDBII_EdgeDistanceParallelGap, edgeDistancePropertyname, string.Empty, message);
       }
     }
     
@@ -1189,7 +1190,7 @@ protected virtual bool checkVEdMin(HDBPosition position)
         // A dy near zero marks a round opening of diameter dx.
         if(openings[i].get_dy(Linear.mm) < 1e-3)//Round Holes
         {
-          var distance = System.Math.Sqrt(System.Math.Pow((openings[i].get_xs(Linear.mm) - colCenter.X), 2d) + System.Math.Pow
+          var distance = System.Math.Sqrt(System.Math.Pow((openings[i][Linear.mm] - colCenter.X), 2d) + System.Math.Pow
             ((openings[i].get_ys(Linear.mm) - colCenter.Y), 2d));
           if (distance <= openings[i].get_dx(Linear.mm) / 2d)
           {
@@ -1203,7 +1204,7 @@ protected virtual bool checkVEdMin(HDBPosition position)
           var widthOpening = 2d;
           var dx = openings[i].get_dx(Linear.mm) + widthOpening;
           var dy = openings[i].get_dy(Linear.mm) + widthOpening;
-          var colRect = new RectangleF((float)(openings[i].get_xs(Linear.mm) - dx / 2d), 
+          var colRect = new RectangleF((float)(openings[i][Linear.mm] - dx / 2d), 
                              (float)(openings[i].get_ys(Linear.mm) - dy / 2d), (float)dx, (float)dy);
 
           if (colRect.Contains(0,0))//Opening form rect
@@ -1370,7 +1371,7 @@ protected virtual bool checkVEdMin(HDBPosition position)
                 var isInside = false;
                 var oPoints = new List<PointD>();
                 var opening = openings[i];
-                var ctr = new PointD(opening.get_xs(MeasurementService.MainLinearUnit), 
+                var ctr = new PointD(opening[MeasurementService.MainLinearUnit], 
                          opening.get_ys(MeasurementService.MainLinearUnit));
 
                 // First tests the opening centre; only if outside is a full outline intersection
@@ -1420,26 +1421,26 @@ protected virtual bool checkVEdMin(HDBPosition position)
       {
         case 2:
         case 6:
-          checkFDBIIJoint = position.Common.Product == EProduct.HDBII && position.Pririra.JointPerpendicularToFDB
-                            && position.Pririra.DirectionOfFDB == ELatticeGirderDirection.RightAngles &&
+          checkFDBIIJoint = position.Common.Product == EProduct.Pririra && position.Pririra.JointPerpendicularToFDB
+                            && position.Pririra.DirectionOfFDB == ELatticeGirderDirection.Vertical &&
                             position.Geometry.Column.e.get_Value(Linear.mm) < jointDistance;
           edgeDistancePropertyname = "Column.e";
           break;
         case 3:
-          checkFDBIIJoint = position.Common.Product == EProduct.HDBII
+          checkFDBIIJoint = position.Common.Product == EProduct.Pririra
                             && position.Pririra.JointPerpendicularToFDB
-                            && position.Pririra.DirectionOfFDB == ELatticeGirderDirection.Longitudinal
+                            && position.Pririra.DirectionOfFDB == ELatticeGirderDirection.Horizontal
                             && position.Geometry.Column.c.get_Value(Linear.mm) < jointDistance;
           edgeDistancePropertyname = "Column.c";
           break;
         case 4:
         case 7:
-          checkFDBIIJoint = position.Common.Product == EProduct.HDBII && position.Pririra.JointPerpendicularToFDB &&
-                            (position.Pririra.DirectionOfFDB == ELatticeGirderDirection.Longitudinal &&
+          checkFDBIIJoint = position.Common.Product == EProduct.Pririra && position.Pririra.JointPerpendicularToFDB &&
+                            (position.Pririra.DirectionOfFDB == ELatticeGirderDirection.Horizontal &&
                              position.Geometry.Column.c.get_Value(Linear.mm) < jointDistance
-                             || position.Pririra.DirectionOfFDB == ELatticeGirderDirection.RightAngles &&
+                             || position.Pririra.DirectionOfFDB == ELatticeGirderDirection.Vertical &&
                              position.Geometry.Column.e.get_Value(Linear.mm) < jointDistance);
-          edgeDistancePropertyname = position.Pririra.DirectionOfFDB == ELatticeGirderDirection.Longitudinal ? "Column.c" : "Column.e";
+          edgeDistancePropertyname = position.Pririra.DirectionOfFDB == ELatticeGirderDirection.Horizontal ? "Column.c" : "Column.e";
           break;
         default:
           break;

@@ -11,6 +11,7 @@ using FentaVan.Extensions;
 using SellaVia.Common;
 using SellaVia.Data;
 using SellaVia.Log;
+using EnumDictionary = ProFi.Contracts.EnumDictionary;
 
 namespace ProFi.Validation.Default
 {
@@ -183,7 +184,7 @@ namespace ProFi.Validation.Default
                 }
                 else
                 {
-                    Add(EValidationType.Error, id, propertyName, string.Empty, message);
+                    Add(EValidationType.ERROR, id, propertyName, string.Empty, message);
                 }
             }
         }

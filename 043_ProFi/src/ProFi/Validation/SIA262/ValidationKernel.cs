@@ -6,8 +6,6 @@ using SellaVia.Measurement;
 using ProFi.Contracts;
 using ProFi.Project;
 using ProFi.Validation.Ressource;
-using ProFi.Validation.Default.Entities;
-using ProFi.Validation.EN1992_1_1;
 using HDBArt = ProFi.Contracts.EnumDictionary.HDBArt;
 using SlabTyp = ProFi.Contracts.EnumDictionary.SlabTyp;
 
@@ -99,8 +97,8 @@ namespace ProFi.Validation.SIA262
         protected override bool checkAgreaterFactorB(HDBPosition position)
         {
             var art = position.Common.UnitCase;
-            var a = position.Geometry.Column.a.Value(MeasurementService.MainLinearUnit);
-            var b = position.Geometry.Column.b.Value(MeasurementService.MainLinearUnit);
+            var a = position.Geometry.Column.a.get_Value(MeasurementService.MainLinearUnit);
+            var b = position.Geometry.Column.b.get_Value(MeasurementService.MainLinearUnit);
             // Nothing is reported when no perimeter calculation exists, for blade columns, or for
             // unit cases 5 to 7.
             if (PerimeterService.PerimeterCalculation != null && !PerimeterService.PerimeterCalculation.aIsBladeColumn)
@@ -119,9 +117,9 @@ namespace ProFi.Validation.SIA262
             {
                 case 8:
                     {
-                        var aMM = Position.Geometry.Column.a.Value(Linear.mm);
-                        var bMM = Position.Geometry.Column.b.Value(Linear.mm);
-                        var valMax = Math.Max(Position.Geometry.Slab.dm.Value(Linear.mm), Position.Geometry.Slab.DmY.Value(Linear.mm));
+                        var aMM = Position.Geometry.Column.a.get_Value(Linear.mm);
+                        var bMM = Position.Geometry.Column.b.get_Value(Linear.mm);
+                        var valMax = Math.Max(Position.Geometry.Slab.dm.get_Value(Linear.mm), Position.Geometry.Slab.DmY.get_Value(Linear.mm));
                         // The tolerance makes 2·b ≤ 1.5·max(dm, DmY) count as true even with small
                         // rounding. Example: dm 250, DmY 240 gives 375; b 180 gives 360, so true;
                         // b 190 gives 380, so false.
@@ -146,8 +144,8 @@ namespace ProFi.Validation.SIA262
                             case "SIA 262 03":
                             case "SIA 262:2013":
                             case "SIA 262:2013 03":
-                                if (Position.Geometry.Slab.dm.Value(MeasurementService.MainLinearUnit) <
-                                    Position.Geometry.Slab.DmY.Value(MeasurementService.MainLinearUnit))
+                                if (Position.Geometry.Slab.dm.get_Value(MeasurementService.MainLinearUnit) <
+                                    Position.Geometry.Slab.DmY.get_Value(MeasurementService.MainLinearUnit))
                                     measva = "Slab.DmY";
                                 break;
                         }
@@ -157,16 +155,16 @@ namespace ProFi.Validation.SIA262
                         // even though checkResult reports an error.
                         Remove(EValidationMessageID.ERR_DgreaterSOI_A);
                         if (isValueBetween)
-                            Add(EValidationType.Error, EValidationMessageID.ERR_DgreaterSOI_A, "Column.a", measva, getMaxDOnSpreadOfInfluenceText(Position, checkResult).ToString());
+                            Add(EValidationType.ERROR, EValidationMessageID.ERR_DgreaterSOI_A, "Column.a", measva, getMaxDOnSpreadOfInfluenceText(Position, checkResult).ToString());
                         // Unit case 8 never shows the B variant, so it is always cleared.
                         Remove(EValidationMessageID.ERR_DgreaterSOI_B);
                         break;
                     }
                 case 9:
                     {
-                        var aMM = Position.Geometry.Column.a.Value(Linear.mm);
-                        var bMM = Position.Geometry.Column.b.Value(Linear.mm);
-                        var valMax = Math.Max(Position.Geometry.Slab.dm.Value(Linear.mm), Position.Geometry.Slab.DmY.Value(Linear.mm));
+                        var aMM = Position.Geometry.Column.a.get_Value(Linear.mm);
+                        var bMM = Position.Geometry.Column.b.get_Value(Linear.mm);
+                        var valMax = Math.Max(Position.Geometry.Slab.dm.get_Value(Linear.mm), Position.Geometry.Slab.DmY.get_Value(Linear.mm));
                         // This mirrors case 8 with the axes swapped. Column a is tested against
                         // 1.5·max(dm, DmY), and ERR_BgreaterA is cleared.
                         var isValueBetween = 1.5 * valMax - 2 * aMM > -0.00001;
@@ -188,8 +186,8 @@ namespace ProFi.Validation.SIA262
                             case "SIA 262 03":
                             case "SIA 262:2013":
                             case "SIA 262:2013 03":
-                                if (Position.Geometry.Slab.dm.Value(MeasurementService.MainLinearUnit) <
-                                    Position.Geometry.Slab.DmY.Value(MeasurementService.MainLinearUnit))
+                                if (Position.Geometry.Slab.dm.get_Value(MeasurementService.MainLinearUnit) <
+                                    Position.Geometry.Slab.DmY.get_Value(MeasurementService.MainLinearUnit))
                                     measva = "Slab.DmY";
                                 break;
                         }
@@ -198,7 +196,7 @@ namespace ProFi.Validation.SIA262
                         // isValueBetween is false, it stays cleared.
                         Remove(EValidationMessageID.ERR_DgreaterSOI_B);
                         if (isValueBetween)
-                            Add(EValidationType.Error, EValidationMessageID.ERR_DgreaterSOI_B, "Column.b", measva, getMaxDOnSpreadOfInfluenceText(Position, checkResult).ToString());
+                            Add(EValidationType.ERROR, EValidationMessageID.ERR_DgreaterSOI_B, "Column.b", measva, getMaxDOnSpreadOfInfluenceText(Position, checkResult).ToString());
                         break;
                     }
                 default:
@@ -216,10 +214,10 @@ namespace ProFi.Validation.SIA262
             var check = checkSIA262hacPilz(Position);
             if (check)
             {
-                Position.Geometry.Slab.dm.Value(MeasurementService.MainLinearUnit);
-                Position.Geometry.Slab.DmY.Value(MeasurementService.MainLinearUnit);
+                Position.Geometry.Slab.dm.get_Value(MeasurementService.MainLinearUnit);
+                Position.Geometry.Slab.DmY.get_Value(MeasurementService.MainLinearUnit);
                 Remove(EValidationMessageID.ERR_SIA262_hacPilz);
-                Add(EValidationType.Error, EValidationMessageID.ERR_SIA262_hacPilz, "Column.PenetrationDepth", "SteelShearHead.c", string.Format(DepencyRessource.TheColumnPenetrationDepthMustNotBeGreaterT));
+                Add(EValidationType.ERROR, EValidationMessageID.ERR_SIA262_hacPilz, "Column.PenetrationDepth", "SteelShearHead.c", string.Format(DepencyRessource.TheColumnPenetrationDepthMustNotBeGreaterT));
             }
             else
             {
@@ -240,9 +238,9 @@ namespace ProFi.Validation.SIA262
                 case "SIA 262:2013":
                 case "SIA 262:2013 03":
                     // This check applies only to double-head arrangements.
-                    if (Position.Arrangement.Art != HDBArt.DoubleHead) return false;
-                    var c = position.StealShearHead.c(Linear.mm);
-                    var hac = position.Geometry.Column.PenetrationDepth.Value(Linear.mm);
+                    if (Position.Arrangement.Art != HDBArt.DK) return false;
+                    var c = position.StealShearHead.get_c(Linear.mm);
+                    var hac = position.Geometry.Column.PenetrationDepth.get_Value(Linear.mm);
                     // The error fires only when hac exceeds c by more than 0.0001 mm. Example: c
                     // 30, hac 30.00005 passes; hac 30.001 fails.
                     return c - hac < -0.0001;
@@ -258,17 +256,17 @@ namespace ProFi.Validation.SIA262
             var check = checkSIA262hacRISS(Position);
             if (check)
             {
-                Position.Geometry.Slab.Cu.Value(Linear.mm);
+                Position.Geometry.Slab.Cu.get_Value(Linear.mm);
                 var measure = "Slab.cu";
                 if (Position.Geometry.Slab.SlabType == SlabTyp.Bottom ||
                     Position.Geometry.Slab.SlabType == SlabTyp.Double)
                 {
-                    Position.Geometry.Slab.Co.Value(Linear.mm);
+                    Position.Geometry.Slab.Co.get_Value(Linear.mm);
                     measure = "Slab.co";
                 }
 
                 Remove(EValidationMessageID.ERR_SIA262_hacRISS); 
-                Add(EValidationType.Error, EValidationMessageID.ERR_SIA262_hacRISS, "Column.PenetrationDepth", measure, string.Format(ValueRangeRessource.TheColumnPenetrationDepthMustNotBeGreaterT));
+                Add(EValidationType.ERROR, EValidationMessageID.ERR_SIA262_hacRISS, "Column.PenetrationDepth", measure, string.Format(ValueRangeRessource.TheColumnPenetrationDepthMustNotBeGreaterT));
             }
             else
             {
@@ -290,15 +288,15 @@ namespace ProFi.Validation.SIA262
                 case "SIA 262:2013 03":
                     // This check applies only to single-head arrangements.
                     if (Position.Arrangement.Art != HDBArt.SingleHead) return false;
-                    var cu = Position.Geometry.Slab.Cu.Value(Linear.mm);
+                    var cu = Position.Geometry.Slab.Cu.get_Value(Linear.mm);
                     // Bottom and double slabs use the cover co instead of cu. The message in
                     // setMessageSIA262hacRISS names the same property.
                     if (Position.Geometry.Slab.SlabType == SlabTyp.Bottom ||
                         Position.Geometry.Slab.SlabType == SlabTyp.Double)
                     {
-                        cu = Position.Geometry.Slab.Co.Value(Linear.mm);
+                        cu = Position.Geometry.Slab.Co.get_Value(Linear.mm);
                     }
-                    var hac = position.Geometry.Column.PenetrationDepth.Value(Linear.mm);
+                    var hac = position.Geometry.Column.PenetrationDepth.get_Value(Linear.mm);
                     // The same 0.0001 mm tolerance applies. Example: cu 35, hac 40 fails.
                     return cu - hac < -0.0001;
             }
@@ -311,15 +309,15 @@ namespace ProFi.Validation.SIA262
         protected virtual void setMessageABgreaterD()
         {
             // Only the smaller column dimension is compared with the factored dm.
-            var result = checkABgreaterD(Position, Math.Min(Position.Geometry.Column.a.Value(MeasurementService.MainLinearUnit), Position.Geometry.Column.b.Value(MeasurementService.MainLinearUnit)));
+            var result = checkABgreaterD(Position, Math.Min(Position.Geometry.Column.a.get_Value(MeasurementService.MainLinearUnit), Position.Geometry.Column.b.get_Value(MeasurementService.MainLinearUnit)));
             var factor = getDFactorRound(Position.Common.UnitCase);
             // When a and b are equal, the message names Column.a.
-            var propA = Position.Geometry.Column.a.Value(MeasurementService.MainLinearUnit) >
-                        Position.Geometry.Column.b.Value(MeasurementService.MainLinearUnit)
+            var propA = Position.Geometry.Column.a.get_Value(MeasurementService.MainLinearUnit) >
+                        Position.Geometry.Column.b.get_Value(MeasurementService.MainLinearUnit)
                 ? "Column.b"
                 : "Column.a"; //Die kleinere Abmessung wird geprüft (a oder b)
             if (result)
-                Add(EValidationType.Error, EValidationMessageID.ERR_ABgreaterD, propA, "Slab.dm", $"{ValueRangeRessource.IsGreaterThan} Slab.dm * {factor:0.0#}");
+                Add(EValidationType.ERROR, EValidationMessageID.ERR_ABgreaterD, propA, "Slab.dm", $"{ValueRangeRessource.IsGreaterThan} Slab.dm * {factor:0.0#}");
             else
                 Remove(EValidationMessageID.ERR_ABgreaterD);
         }
@@ -332,7 +330,7 @@ namespace ProFi.Validation.SIA262
         protected bool checkABgreaterD(HDBPosition position, double ab)
         {
             var art = position.Common.UnitCase;
-            var dm = position.Geometry.Slab.dm.Value(MeasurementService.MainLinearUnit);
+            var dm = position.Geometry.Slab.dm.get_Value(MeasurementService.MainLinearUnit);
             // This can only fail for unit case 10. All other cases always return false.
             return art == 10 && (ab > getDFactorRound(art) * dm);
         }
@@ -370,7 +368,7 @@ namespace ProFi.Validation.SIA262
         {
             if (checkSIA262keDynamicLT_05(Position))
             {
-                Add(EValidationType.Warning, EValidationMessageID.WAR_SIA262_keDyn, "DynamicLoads.dynLoadIncreasePercent", "", Position.Loads.DynamicLoad.dynLoadIncreasePercent.ToString("0.0##") + " " + ValueRangeRessource.IsLowerThan + " " + 0.5.ToString("0.0") + ".");
+                Add(EValidationType.WARNING, EValidationMessageID.WAR_SIA262_keDyn, "DynamicLoads.dynLoadIncreasePercent", "", Position.Loads.DynamicLoad.dynLoadIncreasePercent.ToString("0.0##") + " " + ValueRangeRessource.IsLowerThan + " " + 0.5.ToString("0.0") + ".");
             }
             else
             {
@@ -379,7 +377,7 @@ namespace ProFi.Validation.SIA262
 
             if (checkSIA262keDynamicGT_1(Position))
             {
-                Add(EValidationType.Error, EValidationMessageID.ERR_SIA262_keDyn, "DynamicLoads.dynLoadIncreasePercent", "", Position.Loads.DynamicLoad.dynLoadIncreasePercent.ToString("0.0##") + " " + ValueRangeRessource.IsGreaterThan + " " + 1.0.ToString("0.0") + ".");
+                Add(EValidationType.ERROR, EValidationMessageID.ERR_SIA262_keDyn, "DynamicLoads.dynLoadIncreasePercent", "", Position.Loads.DynamicLoad.dynLoadIncreasePercent.ToString("0.0##") + " " + ValueRangeRessource.IsGreaterThan + " " + 1.0.ToString("0.0") + ".");
             }
             else
             {
@@ -436,19 +434,19 @@ namespace ProFi.Validation.SIA262
                 // Top slabs are checked against h − co, other slabs against h − cu. The CO and CU
                 // variants are then kept exclusive.
                 var typeTOP = IsTop(Position.Geometry.Slab.SlabType);
-                var resultX = checkDintHC(Position, si02262.TotalCollapseOption.DintX.Value(MeasurementService.MainLinearUnit));
+                var resultX = checkDintHC(Position, si02262.TotalCollapseOption.DintX.get_Value(MeasurementService.MainLinearUnit));
                 if (resultX)
                 {
                     if (typeTOP)
                     {
-                        Add(EValidationType.Error, EValidationMessageID.ERR_SIA262_2013_DintX_HC, "Slab.MaterialOptions.DintX", "Slab.h", $"{ValueRangeRessource.IsGreaterThan} Slab.h - Slab.co");
-                        Add(EValidationType.Error, EValidationMessageID.ERR_SIA262_2013_DintX_CO, "Slab.MaterialOptions.DintX", "Slab.co", $"{ValueRangeRessource.IsGreaterThan} Slab.h - Slab.co");
+                        Add(EValidationType.ERROR, EValidationMessageID.ERR_SIA262_2013_DintX_HC, "Slab.MaterialOptions.DintX", "Slab.h", $"{ValueRangeRessource.IsGreaterThan} Slab.h - Slab.co");
+                        Add(EValidationType.ERROR, EValidationMessageID.ERR_SIA262_2013_DintX_CO, "Slab.MaterialOptions.DintX", "Slab.co", $"{ValueRangeRessource.IsGreaterThan} Slab.h - Slab.co");
                         Remove(EValidationMessageID.ERR_SIA262_2013_DintX_CU);
                     }
                     else
                     {
-                        Add(EValidationType.Error, EValidationMessageID.ERR_SIA262_2013_DintX_HC, "Slab.MaterialOptions.DintX", "Slab.h", $"{ValueRangeRessource.IsGreaterThan} Slab.h - Slab.cu");
-                        Add(EValidationType.Error, EValidationMessageID.ERR_SIA262_2013_DintX_CU, "Slab.MaterialOptions.DintX", "Slab.cu", $"{ValueRangeRessource.IsGreaterThan} Slab.h - Slab.cu");
+                        Add(EValidationType.ERROR, EValidationMessageID.ERR_SIA262_2013_DintX_HC, "Slab.MaterialOptions.DintX", "Slab.h", $"{ValueRangeRessource.IsGreaterThan} Slab.h - Slab.cu");
+                        Add(EValidationType.ERROR, EValidationMessageID.ERR_SIA262_2013_DintX_CU, "Slab.MaterialOptions.DintX", "Slab.cu", $"{ValueRangeRessource.IsGreaterThan} Slab.h - Slab.cu");
                         Remove(EValidationMessageID.ERR_SIA262_2013_DintX_CO);
                     }
                 }
@@ -459,19 +457,19 @@ namespace ProFi.Validation.SIA262
                     Remove(EValidationMessageID.ERR_SIA262_2013_DintX_HC);
                 }
 
-                var resultY = checkDintHC(Position, si02262.TotalCollapseOption.DintY.Value(MeasurementService.MainLinearUnit));
+                var resultY = checkDintHC(Position, si02262.TotalCollapseOption.DintY.get_Value(MeasurementService.MainLinearUnit));
                 if (resultY)
                 {
                     if (typeTOP)
                     {
-                        Add(EValidationType.Error, EValidationMessageID.ERR_SIA262_2013_DintY_HC, "Slab.MaterialOptions.DintY", "Slab.h", $"{ValueRangeRessource.IsGreaterThan} Slab.h - Slab.co");
-                        Add(EValidationType.Error, EValidationMessageID.ERR_SIA262_2013_DintY_CO, "Slab.MaterialOptions.DintY", "Slab.co", $"{ValueRangeRessource.IsGreaterThan} Slab.h - Slab.co");
+                        Add(EValidationType.ERROR, EValidationMessageID.ERR_SIA262_2013_DintY_HC, "Slab.MaterialOptions.DintY", "Slab.h", $"{ValueRangeRessource.IsGreaterThan} Slab.h - Slab.co");
+                        Add(EValidationType.ERROR, EValidationMessageID.ERR_SIA262_2013_DintY_CO, "Slab.MaterialOptions.DintY", "Slab.co", $"{ValueRangeRessource.IsGreaterThan} Slab.h - Slab.co");
                         Remove(EValidationMessageID.ERR_SIA262_2013_DintY_CU);
                     }
                     else
                     {
-                        Add(EValidationType.Error, EValidationMessageID.ERR_SIA262_2013_DintY_HC, "Slab.MaterialOptions.DintY", "Slab.h", $"{ValueRangeRessource.IsGreaterThan} Slab.h - Slab.cu");
-                        Add(EValidationType.Error, EValidationMessageID.ERR_SIA262_2013_DintY_CU, "Slab.MaterialOptions.DintY", "Slab.cu", $"{ValueRangeRessource.IsGreaterThan} Slab.h - Slab.cu");
+                        Add(EValidationType.ERROR, EValidationMessageID.ERR_SIA262_2013_DintY_HC, "Slab.MaterialOptions.DintY", "Slab.h", $"{ValueRangeRessource.IsGreaterThan} Slab.h - Slab.cu");
+                        Add(EValidationType.ERROR, EValidationMessageID.ERR_SIA262_2013_DintY_CU, "Slab.MaterialOptions.DintY", "Slab.cu", $"{ValueRangeRessource.IsGreaterThan} Slab.h - Slab.cu");
                         Remove(EValidationMessageID.ERR_SIA262_2013_DintY_CO);
                     }
                 }
@@ -505,10 +503,10 @@ namespace ProFi.Validation.SIA262
             Remove(EValidationMessageID.ERR_SIA262_2013_SintY);
             if (si02262 != null)
             {
-                var type = EValidationType.Error;
+                var type = EValidationType.ERROR;
                 // Double-head arrangements only report a warning under the same message ID.
-                if (Position.Arrangement.Art == HDBArt.DoubleHead) type = EValidationType.Warning; //Doppelkopf weist nur Warning aus
-                var resultX = checkSintXA(Position, si02262.TotalCollapseOption.SintX.Value(MeasurementService.MainLinearUnit));
+                if (Position.Arrangement.Art == HDBArt.DK) type = EValidationType.WARNING; //Doppelkopf weist nur Warning aus
+                var resultX = checkSintXA(Position, si02262.TotalCollapseOption.SintX.get_Value(MeasurementService.MainLinearUnit));
                 if (resultX)
                 {
                     // Unit case 9 names Column.b in the message for SintX. All other cases name
@@ -519,7 +517,7 @@ namespace ProFi.Validation.SIA262
                         Add(type, EValidationMessageID.ERR_SIA262_2013_SintX, "Slab.MaterialOptions.SintX", "Column.a", $"{ValueRangeRessource.IsGreaterThan} Column.a");
                 }
 
-                var resultY = checkSintYB(Position, si02262.TotalCollapseOption.SintY.Value(MeasurementService.MainLinearUnit));
+                var resultY = checkSintYB(Position, si02262.TotalCollapseOption.SintY.get_Value(MeasurementService.MainLinearUnit));
                 if (resultY)
                 {
                     // For unit cases 8 and 9, the SintY message names Column.a.
@@ -539,8 +537,8 @@ namespace ProFi.Validation.SIA262
         /// <returns></returns>
         protected virtual bool checkDintHC(HDBPosition position, double dInt)
         {
-            var dm = position.Geometry.Slab.h.Value(MeasurementService.MainLinearUnit);
-            var c0 = IsTop(position.Geometry.Slab.SlabType) ? position.GetCo().Value(MeasurementService.MainLinearUnit) : position.GetCu().Value(MeasurementService.MainLinearUnit);
+            var dm = position.Geometry.Slab.h.get_Value(MeasurementService.MainLinearUnit);
+            var c0 = IsTop(position.Geometry.Slab.SlabType) ? position.GetCo().get_Value(MeasurementService.MainLinearUnit) : position.GetCu().get_Value(MeasurementService.MainLinearUnit);
             // Equality already fails. Example: h 300, co 40 gives 260, so a dInt of 260 is
             // reported.
             return dInt >= (dm - c0);
@@ -553,7 +551,7 @@ namespace ProFi.Validation.SIA262
         /// <param name="sInt"></param>
         protected virtual bool checkSintXA(HDBPosition position, double sInt)
         {
-            var column = position.Geometry.Column.a.Value(MeasurementService.MainLinearUnit);
+            var column = position.Geometry.Column.a.get_Value(MeasurementService.MainLinearUnit);
             return sInt > column;
         }
 
@@ -564,12 +562,12 @@ namespace ProFi.Validation.SIA262
         /// <param name="sInt"></param>
         protected virtual bool checkSintYB(HDBPosition position, double sInt)
         {
-            var column = position.Geometry.Column.b.Value(MeasurementService.MainLinearUnit);
+            var column = position.Geometry.Column.b.get_Value(MeasurementService.MainLinearUnit);
             var art = position.Common.UnitCase;
             // Unit cases 5 to 8 compare SintY with column a instead of b.
             if (art >= 5 && art <= 8)
             {
-                column = position.Geometry.Column.a.Value(MeasurementService.MainLinearUnit);
+                column = position.Geometry.Column.a.get_Value(MeasurementService.MainLinearUnit);
             }
 
             return sInt > column;
@@ -588,8 +586,8 @@ namespace ProFi.Validation.SIA262
                 var co = Position.GetValueBySlabPosition("Slab.co", "Slab.cu");
                 var eValidationMessageIDCO = Position.GetValueBySlabPosition(EValidationMessageID.ERR_DmYHC_CO, EValidationMessageID.ERR_DmYHC_CU);
                 var eValidationMessageIDCU = Position.GetValueBySlabPosition(EValidationMessageID.ERR_DmYHC_CU, EValidationMessageID.ERR_DmYHC_CO);
-                Add(EValidationType.Error, EValidationMessageID.ERR_DmYHC,"Slab.DmY", "Slab.h", ValueRangeRessource.IsGreaterThan + " Slab.h - " + co);
-                Add(EValidationType.Error, eValidationMessageIDCO, "Slab.DmY", co, ValueRangeRessource.IsGreaterThan + " Slab.h - " + co);
+                Add(EValidationType.ERROR, EValidationMessageID.ERR_DmYHC,"Slab.DmY", "Slab.h", ValueRangeRessource.IsGreaterThan + " Slab.h - " + co);
+                Add(EValidationType.ERROR, eValidationMessageIDCO, "Slab.DmY", co, ValueRangeRessource.IsGreaterThan + " Slab.h - " + co);
                 Remove(eValidationMessageIDCU);
             }
             else
@@ -608,8 +606,8 @@ namespace ProFi.Validation.SIA262
             var check = checkSIA262cPilz(Position);
             if (check)
             {
-                var dm = Position.Geometry.Slab.dm.Value(MeasurementService.MainLinearUnit);
-                var dmY = Position.Geometry.Slab.DmY.Value(MeasurementService.MainLinearUnit);
+                var dm = Position.Geometry.Slab.dm.get_Value(MeasurementService.MainLinearUnit);
+                var dmY = Position.Geometry.Slab.DmY.get_Value(MeasurementService.MainLinearUnit);
                 Remove(EValidationMessageID.ERR_SIA262_cPilz);
                 // With the plus service enabled and the limit set to be ignored, the same ID is
                 // reported as a warning instead of an error.
@@ -619,11 +617,11 @@ namespace ProFi.Validation.SIA262
                 {
                     // The message names whichever of dm and DmY is larger. On a tie it names
                     // Slab.dm.
-                    Add(EValidationType.Warning, EValidationMessageID.ERR_SIA262_cPilz, "SteelShearHead.c", dm >= dmY ? "Slab.dm" : "Slab.DmY", string.Format(DepencyRessource.TheConcreteCoverOfTheEuropilzMayNotBeGreaterThan16Dm));
+                    Add(EValidationType.WARNING, EValidationMessageID.ERR_SIA262_cPilz, "SteelShearHead.c", dm >= dmY ? "Slab.dm" : "Slab.DmY", string.Format(DepencyRessource.TheConcreteCoverOfTheEuropilzMayNotBeGreaterThan16Dm));
                 }
                 else
                 {
-                    Add(EValidationType.Error, EValidationMessageID.ERR_SIA262_cPilz, "SteelShearHead.c", dm >= dmY ? "Slab.dm" : "Slab.DmY", string.Format(DepencyRessource.TheConcreteCoverOfTheEuropilzMayNotBeGreaterThan16Dm));
+                    Add(EValidationType.ERROR, EValidationMessageID.ERR_SIA262_cPilz, "SteelShearHead.c", dm >= dmY ? "Slab.dm" : "Slab.DmY", string.Format(DepencyRessource.TheConcreteCoverOfTheEuropilzMayNotBeGreaterThan16Dm));
                 }
 
             }
@@ -640,14 +638,14 @@ namespace ProFi.Validation.SIA262
         {
             // The remaining depth must be at least 120 mm. Example: dm 260, penetration depth 150
             // leaves 110, so the error is raised.
-            if (Position.Geometry.Slab.dm.Value(Linear.mm) - Position.Geometry.Column.PenetrationDepth.Value(Linear.mm) < 120.00)
-                Add(EValidationType.Error, EValidationMessageID.ERR_DmHa120, "Slab.dm", "Column.PenetrationDepth", $"{"Slab.dm"} - {"Column.PenetrationDepth"} {ValueRangeRessource.IsLowerThan} {"120 mm"}");
+            if (Position.Geometry.Slab.dm.get_Value(Linear.mm) - Position.Geometry.Column.PenetrationDepth.get_Value(Linear.mm) < 120.00)
+                Add(EValidationType.ERROR, EValidationMessageID.ERR_DmHa120, "Slab.dm", "Column.PenetrationDepth", $"{"Slab.dm"} - {"Column.PenetrationDepth"} {ValueRangeRessource.IsLowerThan} {"120 mm"}");
             else
                 Remove(EValidationMessageID.ERR_DmHa120);
 
             // DmY is checked only when dm is split. Otherwise the Y message is always cleared.
-            if (DmIsSplitted() && Position.Geometry.Slab.DmY.Value(Linear.mm) - Position.Geometry.Column.PenetrationDepth.Value(Linear.mm) < 120.00)
-                Add(EValidationType.Error, EValidationMessageID.ERR_DmHa120_Y, "Slab.DmY", "Column.PenetrationDepth", $"{"Slab.DmY"} - {"Column.PenetrationDepth"} {ValueRangeRessource.IsLowerThan} {"120 mm"}");
+            if (DmIsSplitted() && Position.Geometry.Slab.DmY.get_Value(Linear.mm) - Position.Geometry.Column.PenetrationDepth.get_Value(Linear.mm) < 120.00)
+                Add(EValidationType.ERROR, EValidationMessageID.ERR_DmHa120_Y, "Slab.DmY", "Column.PenetrationDepth", $"{"Slab.DmY"} - {"Column.PenetrationDepth"} {ValueRangeRessource.IsLowerThan} {"120 mm"}");
             else
                 Remove(EValidationMessageID.ERR_DmHa120_Y);
         }
@@ -664,10 +662,10 @@ namespace ProFi.Validation.SIA262
                 case "SIA 262 03":
                 case "SIA 262:2013":
                 case "SIA 262:2013 03":
-                    if (Position.Arrangement.Art != HDBArt.DoubleHead) return false;
-                    var c = position.StealShearHead.c(MeasurementService.MainLinearUnit);
-                    var dm = position.Geometry.Slab.dm.Value(MeasurementService.MainLinearUnit);
-                    var dmY = position.Geometry.Slab.DmY.Value(MeasurementService.MainLinearUnit);
+                    if (Position.Arrangement.Art != HDBArt.DK) return false;
+                    var c = position.StealShearHead.get_c(MeasurementService.MainLinearUnit);
+                    var dm = position.Geometry.Slab.dm.get_Value(MeasurementService.MainLinearUnit);
+                    var dmY = position.Geometry.Slab.DmY.get_Value(MeasurementService.MainLinearUnit);
                     // The cover may not exceed one sixth of the larger depth. Example: dm 240, DmY
                     // 210 gives 40, so c 41 fails and c 40 passes.
                     return c > 1.0 / 6.0 * Math.Max(dm, dmY);
@@ -681,9 +679,9 @@ namespace ProFi.Validation.SIA262
         /// <param name="position"></param>
         protected virtual bool checkDmYHC(HDBPosition position)
         {
-            var dmY = position.Geometry.Slab.DmY.Value(MeasurementService.MainLinearUnit);
-            var h = position.Geometry.Slab.h.Value(MeasurementService.MainLinearUnit);
-            var unit = position.GetValueBySlabPosition(position.GetCo(), position.GetCu()).Value(MeasurementService.MainLinearUnit);
+            var dmY = position.Geometry.Slab.DmY.get_Value(MeasurementService.MainLinearUnit);
+            var h = position.Geometry.Slab.h.get_Value(MeasurementService.MainLinearUnit);
+            var unit = position.GetValueBySlabPosition(position.GetCo(), position.GetCu()).get_Value(MeasurementService.MainLinearUnit);
             // Equality already fails. Example: h 280, cover 30 gives 250, so DmY 250 is reported.
             return dmY >= h - unit;
         }
@@ -702,7 +700,7 @@ namespace ProFi.Validation.SIA262
         {
             if (checkSIA262keLT_05(Position))
             {
-                Add(EValidationType.Warning, EValidationMessageID.WAR_SIA262_ke, "StaticLoad.LoadIncreasePercent", "", Position.Loads.StaticLoad.LoadIncreasePercent.ToString("0.0##") + " " + ValueRangeRessource.IsLowerThan + " " + 0.5.ToString("0.0") + ".");
+                Add(EValidationType.WARNING, EValidationMessageID.WAR_SIA262_ke, "StaticLoad.LoadIncreasePercent", "", Position.Loads.StaticLoad.LoadIncreasePercent.ToString("0.0##") + " " + ValueRangeRessource.IsLowerThan + " " + 0.5.ToString("0.0") + ".");
             }
             else
             {
@@ -711,7 +709,7 @@ namespace ProFi.Validation.SIA262
 
             if (checkSIA262keGT_1(Position))
             {
-                Add(EValidationType.Error, EValidationMessageID.ERR_SIA262_ke, "StaticLoad.LoadIncreasePercent", "", Position.Loads.StaticLoad.LoadIncreasePercent.ToString("0.0##") + " " + ValueRangeRessource.IsGreaterThan + " " + 1.0.ToString("0.0") + ".");
+                Add(EValidationType.ERROR, EValidationMessageID.ERR_SIA262_ke, "StaticLoad.LoadIncreasePercent", "", Position.Loads.StaticLoad.LoadIncreasePercent.ToString("0.0##") + " " + ValueRangeRessource.IsGreaterThan + " " + 1.0.ToString("0.0") + ".");
             }
             else
             {

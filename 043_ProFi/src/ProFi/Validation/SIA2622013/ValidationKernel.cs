@@ -2,7 +2,6 @@ using System;
 using System.Collections.Generic;
 using ProFi.Project;
 using SellaVia.Measurement;
-using ProFi.Contracts.SIA013_2020;
 using ProFi.Contracts;
 
 namespace ProFi.Validation.SIA2622013
@@ -96,7 +95,7 @@ namespace ProFi.Validation.SIA2622013
             // warning is attached to.
             if (checkSIA262DV(Position, out whatnow))
             {
-                Add(EValidationType.Warning, EValidationMessageID.WAR_SIA262_2013_DV, whatnow, "Slab.dm",
+                Add(EValidationType.WARNING, EValidationMessageID.WAR_SIA262_2013_DV, whatnow, "Slab.dm",
                     ProFi.Validation.Ressource.ValueRangeRessource.ValueGreater16DvVRdWillBeReduced);
                 
             }
@@ -112,7 +111,7 @@ namespace ProFi.Validation.SIA2622013
             if (checkSIA2013SpanRatio(Position))
             {
                 
-                Add(EValidationType.Error, EValidationMessageID.ERR_SIA262_2013_LxLyRatio, "Slab.LX", "Slab.LY",
+                Add(EValidationType.ERROR, EValidationMessageID.ERR_SIA262_2013_LxLyRatio, "Slab.LX", "Slab.LY",
                     string.Format(ProFi.Validation.Ressource.DepencyRessource.SIA2013_SPANRATIO_ERROR_FORMAT, 0.5, 2)); 
             }
             else
@@ -134,7 +133,7 @@ namespace ProFi.Validation.SIA2622013
                 if (1.5 * dv - 2 * b > -0.00001)
                     Remove(EValidationMessageID.ERR_AgreaterB);
 
-                if(X == ValidationKernel.EResultSpreadOfInfluence.None)
+                if(X == ValidationKernel.EResultSpreadOfInfluence.NoError)
                     Remove(EValidationMessageID.ERR_DgreaterSOI_A);
                 else
                 {
@@ -155,7 +154,7 @@ namespace ProFi.Validation.SIA2622013
                     // keeps a value exactly at the limit from failing.
                     if(1.5 * dv + 0.00001 < a)
                     {
-                        Add(EValidationType.Error, EValidationMessageID.ERR_DgreaterSOI_A,
+                        Add(EValidationType.ERROR, EValidationMessageID.ERR_DgreaterSOI_A,
                             "Column.a", prop, getMaxDOnSpreadOfInfluenceText(Position, X).ToString());
                     }
                 }
@@ -175,7 +174,7 @@ namespace ProFi.Validation.SIA2622013
                 // At unit case 9 only the B-side message applies, so any A-side message is
                 // removed.
                 Remove(EValidationMessageID.ERR_DgreaterSOI_A);
-                if (X == ValidationKernel.EResultSpreadOfInfluence.None)
+                if (X == ValidationKernel.EResultSpreadOfInfluence.NoError)
                     Remove(EValidationMessageID.ERR_DgreaterSOI_B);
                 else
                 {
@@ -192,7 +191,7 @@ namespace ProFi.Validation.SIA2622013
                     // Same 1.5·dv limit as for unit case 8, but checked against b.
                     if (1.5 * dv + 0.00001 < b)
                     {
-                        Add(EValidationType.Error, EValidationMessageID.ERR_DgreaterSOI_B,
+                        Add(EValidationType.ERROR, EValidationMessageID.ERR_DgreaterSOI_B,
                             "Column.a", prop, getMaxDOnSpreadOfInfluenceText(Position, X).ToString());
                     }
                 }
@@ -213,7 +212,7 @@ namespace ProFi.Validation.SIA2622013
             
                 if (check)
                 {
-                    Add(EValidationType.Error, EValidationMessageID.ERR_ABgreaterDV, prop, "Slab.dm",
+                    Add(EValidationType.ERROR, EValidationMessageID.ERR_ABgreaterDV, prop, "Slab.dm",
                     ProFi.Validation.Ressource.ValueRangeRessource.IsGreaterThan + " dv * " + factor.ToString("0.0#"));
                 }
                 else
@@ -261,7 +260,7 @@ namespace ProFi.Validation.SIA2622013
 
                 // At unit case 4 the limit is a fixed 3·dv instead of the factor table.
                 if (a > 3 * dv)
-                    Add(EValidationType.Error, EValidationMessageID.ERR_SIA262_AtoDM,
+                    Add(EValidationType.ERROR, EValidationMessageID.ERR_SIA262_AtoDM,
                         "Column.a", string.Empty,
                         string.Format(ProFi.Validation.Ressource.DepencyRessource.TheMaximumColumnDimensionShouldNotExceed,
                         3.ToString(), " x dv"));
@@ -280,7 +279,7 @@ namespace ProFi.Validation.SIA2622013
                 var dv = getDV();
 
                 if (b > 3 * dv)
-                    Add(EValidationType.Error, EValidationMessageID.ERR_SIA262_BtoDM,
+                    Add(EValidationType.ERROR, EValidationMessageID.ERR_SIA262_BtoDM,
                         "Column.b", string.Empty,
                         string.Format(ProFi.Validation.Ressource.DepencyRessource.TheMaximumColumnDimensionShouldNotExceed,
                         3.ToString(), " x dv"));
@@ -448,7 +447,7 @@ namespace ProFi.Validation.SIA2622013
                 if (position.Geometry.Slab.SlabType == ProFi.Contracts.EnumDictionary.SlabTyp.Type3)
                     return false;
                 
-                double lx = position.Geometry.Slab.get_LX(Linear.mm);
+                double lx = position.Geometry.Slab[Linear.mm];
                 double ly = position.Geometry.Slab.get_LY(Linear.mm);
 
                 double ratio = lx / ly;
@@ -477,10 +476,10 @@ namespace ProFi.Validation.SIA2622013
             {
                 switch (type)
                 {
-                    case EValidationType.Note:
+                    case EValidationType.INFORMATION:
                         x = string.Format(ProFi.Validation.Ressource.ValueRangeRessource.MaximalAnchorDiameterSIA2013NoteFormat, d.get_Value(Linear.mm));
                         break;
-                    case EValidationType.Error:
+                    case EValidationType.ERROR:
                         x = string.Format(ProFi.Validation.Ressource.ValueRangeRessource.MaximalAnchorDiameterSIA2013ErrorFormat, d.get_Value(Linear.mm));
                         break;
                 }
@@ -527,7 +526,7 @@ namespace ProFi.Validation.SIA2622013
         protected bool checkMaxAnchorDiameter(HDBPosition position, out EValidationType validationType, out Linear max)
         {
             max = this.getMaxAnchorDiameter(position);
-            validationType = EValidationType.Note;
+            validationType = EValidationType.INFORMATION;
             if (max == null)
                 return false;
 
@@ -540,7 +539,7 @@ namespace ProFi.Validation.SIA2622013
                 double Ls = 0.0;
                 if (Double.TryParse(position.Arrangement.AnchorChoice, out Ls))
                 {
-                    validationType = EValidationType.Error;
+                    validationType = EValidationType.ERROR;
                     return Ls > max.get_Value(Linear.mm);
                 }
             }
@@ -619,10 +618,10 @@ namespace ProFi.Validation.SIA2622013
                 if((c / d) < 1.25 - 0.000001)
                 {
                     if (Position.Geometry.Slab.get_SingleFoundationLX(MeasurementService.MainLinearUnit) - Position.Geometry.Column.a.get_Value(MeasurementService.MainLinearUnit) <= Position.Geometry.Slab.get_SingleFoundationLY(MeasurementService.MainLinearUnit) - Position.Geometry.Column.b.get_Value(MeasurementService.MainLinearUnit))
-                        Add(EValidationType.Error, EValidationMessageID.ERR_SingleFoundationLambdaLittle1_25, "Slab.LX", "", 
+                        Add(EValidationType.ERROR, EValidationMessageID.ERR_SingleFoundationLambdaLittle1_25, "Slab.LX", "", 
                             string.Format(Validation.Ressource.DepencyRessource.TheFootingIsTooCompactPunchingShearDesignI, 1.25));
                     else
-                        Add(EValidationType.Error, EValidationMessageID.ERR_SingleFoundationLambdaLittle1_25, "Slab.LY", "",
+                        Add(EValidationType.ERROR, EValidationMessageID.ERR_SingleFoundationLambdaLittle1_25, "Slab.LY", "",
                             string.Format(Validation.Ressource.DepencyRessource.TheFootingIsTooCompactPunchingShearDesignI, 1.25));
 
                 }
@@ -661,10 +660,10 @@ namespace ProFi.Validation.SIA2622013
                 if ((c / d) > 4.5 + 0.0001)
                 {
                     if (Position.Geometry.Slab.get_SingleFoundationLX(MeasurementService.MainLinearUnit) - Position.Geometry.Column.a.get_Value(MeasurementService.MainLinearUnit) > Position.Geometry.Slab.get_SingleFoundationLY(MeasurementService.MainLinearUnit) - Position.Geometry.Column.b.get_Value(MeasurementService.MainLinearUnit))
-                        Add(EValidationType.Error, EValidationMessageID.ERR_SingleFoundationLambdaGreater4_5, "Slab.LX", "", 
+                        Add(EValidationType.ERROR, EValidationMessageID.ERR_SingleFoundationLambdaGreater4_5, "Slab.LX", "", 
                             string.Format(Validation.Ressource.DepencyRessource.TheShearSlendernessOfTheFootingIsVeryLarge, 4.5));
                     else
-                        Add(EValidationType.Error, EValidationMessageID.ERR_SingleFoundationLambdaGreater4_5, "Slab.LY", "", 
+                        Add(EValidationType.ERROR, EValidationMessageID.ERR_SingleFoundationLambdaGreater4_5, "Slab.LY", "", 
                             string.Format(Validation.Ressource.DepencyRessource.TheShearSlendernessOfTheFootingIsVeryLarge, 4.5));
 
                 }

@@ -29,7 +29,7 @@ namespace ProFi.Validation.SIA262HDBS
             var flag = checkAnchorSa1();
             if (!flag)
             {
-                this.Add(EValidationType.Error, EValidationMessageID.ERR_AnchorDistance_A1, "HDBS.AnchorConfig.Sa", "HDBS.Slab.D", String.Format(DepencyRessource.TheAnchorDistanceMayNotBeGreaterThanDmdivTanAlpha));
+                this.Add(EValidationType.ERROR, EValidationMessageID.ERR_AnchorDistance_A1, "HDBS.AnchorConfig.Sa", "HDBS.Slab.D", String.Format(DepencyRessource.TheAnchorDistanceMayNotBeGreaterThanDmdivTanAlpha));
             }
             else
                 this.Remove(EValidationMessageID.ERR_AnchorDistance_A1);
@@ -41,7 +41,7 @@ namespace ProFi.Validation.SIA262HDBS
 
                 flag = checkAnchorSa2();
                 if (!flag)
-                    this.Add(EValidationType.Error, EValidationMessageID.ERR_AnchorDistance_A2, "HDBS.AnchorConfig.Sa", "HDBS.AnchorConfig.Da", String.Format(DepencyRessource.TheAnchorDistanceMayNotBeGreaterThan25dA));
+                    this.Add(EValidationType.ERROR, EValidationMessageID.ERR_AnchorDistance_A2, "HDBS.AnchorConfig.Sa", "HDBS.AnchorConfig.Da", String.Format(DepencyRessource.TheAnchorDistanceMayNotBeGreaterThan25dA));
                 else
                     this.Remove(EValidationMessageID.ERR_AnchorDistance_A2);
             }
@@ -57,14 +57,14 @@ namespace ProFi.Validation.SIA262HDBS
                 // maxDa and sx are in mm and are converted to the display unit for the message.
                 flag = checkAnchorSaWarning(out double maxDa, out double sx);
                 if (!flag)
-                    this.Add(EValidationType.Warning, EValidationMessageID.WAR_AnchorDistance_A, "HDBS.AnchorConfig.Sa", "HDBS.AnchorConfig.Da", String.Format(DepencyRessource.AnchorDiameterLessThanDAreNotValidForAnchorDistanceSa, ConvertLinear(maxDa).Value(MeasurementService.MainLinearUnit), ConvertLinear(sx).Value(MeasurementService.MainLinearUnit), MeasurementService.MainLinearUnit.Symbol));
+                    this.Add(EValidationType.WARNING, EValidationMessageID.WAR_AnchorDistance_A, "HDBS.AnchorConfig.Sa", "HDBS.AnchorConfig.Da", String.Format(DepencyRessource.AnchorDiameterLessThanDAreNotValidForAnchorDistanceSa, ConvertLinear(maxDa).Value(MeasurementService.MainLinearUnit), ConvertLinear(sx).Value(MeasurementService.MainLinearUnit), MeasurementService.MainLinearUnit.Symbol));
                 else
                     this.Remove(EValidationMessageID.WAR_AnchorDistance_A);
 
                 // The out variable sx is reused, so the message shows the Sa read by this check.
                 flag = checkAnchorMinSaWarning(out double minDa, out sx);
                 if (!flag)
-                    this.Add(EValidationType.Warning, EValidationMessageID.WAR_AnchorDistance_AMin, "HDBS.AnchorConfig.Sa", "HDBS.AnchorConfig.Da", String.Format(DepencyRessource.AnchorDiameterLessThanDAreNotValidForAnchorDistanceSa, ConvertLinear(minDa).Value(MeasurementService.MainLinearUnit), ConvertLinear(sx).Value(MeasurementService.MainLinearUnit), MeasurementService.MainLinearUnit.Symbol));
+                    this.Add(EValidationType.WARNING, EValidationMessageID.WAR_AnchorDistance_AMin, "HDBS.AnchorConfig.Sa", "HDBS.AnchorConfig.Da", String.Format(DepencyRessource.AnchorDiameterLessThanDAreNotValidForAnchorDistanceSa, ConvertLinear(minDa).Value(MeasurementService.MainLinearUnit), ConvertLinear(sx).Value(MeasurementService.MainLinearUnit), MeasurementService.MainLinearUnit.Symbol));
                 else
                     this.Remove(EValidationMessageID.WAR_AnchorDistance_AMin);
             }
@@ -86,12 +86,12 @@ namespace ProFi.Validation.SIA262HDBS
         {
             // InputOptions == (InputOptions | flag) holds exactly when the flag bit is already
             // set, so it tests for the Sa bit among combined options.
-            if (Position.AnchorConfigS.InputOptions == (Position.AnchorConfigS.InputOptions | EAnchorDistanceInputOptions.Sa))
+            if (Position.AnchorConfigS.InputOptions == (Position.AnchorConfigS.InputOptions | EAnchorInputOption.InputA))
             {
                 var min = 0d;
-                var max = Position.GeometryS.Slab.D.Value(Linear.mm) / Math.Tan(Position.MaterialS.Alpha.Value(Degree.RAD));
+                var max = Position.GeometryS.Slab.D.get_Value(Linear.mm) / Math.Tan(Position.MaterialS.Alpha.get_Value(Degree.RAD));
 
-                var value = Position.AnchorConfigS.Sa.Value(Linear.mm);
+                var value = Position.AnchorConfigS.Sa.get_Value(Linear.mm);
                 return value >= min && value <= max;
             }
             else
@@ -104,16 +104,16 @@ namespace ProFi.Validation.SIA262HDBS
         /// </summary>
         protected virtual bool checkAnchorSa2()
         {
-            if (Position.AnchorConfigS.InputOptions == (Position.AnchorConfigS.InputOptions | EAnchorDistanceInputOptions.Sa))
+            if (Position.AnchorConfigS.InputOptions == (Position.AnchorConfigS.InputOptions | EAnchorInputOption.InputA))
             {
                 // The range is tested when a diameter is entered, or when Sa exceeds 625 mm (25 ×
                 // 25 mm). With a blank Da the bounds are NaN, so both comparisons are false and an
                 // Sa above 625 mm fails.
-                if (!double.IsNaN(Position.AnchorConfigS.Da.Value(Linear.mm)) || Position.AnchorConfigS.Sa.Value(Linear.mm) > 625.0001)
+                if (!double.IsNaN(Position.AnchorConfigS.Da.get_Value(Linear.mm)) || Position.AnchorConfigS.Sa.get_Value(Linear.mm) > 625.0001)
                 {
-                    var min = 6.0 * Position.AnchorConfigS.Da.Value(Linear.mm);
-                    var max = 25.0 * Position.AnchorConfigS.Da.Value(Linear.mm);
-                    var value = Position.AnchorConfigS.Sa.Value(Linear.mm);
+                    var min = 6.0 * Position.AnchorConfigS.Da.get_Value(Linear.mm);
+                    var max = 25.0 * Position.AnchorConfigS.Da.get_Value(Linear.mm);
+                    var value = Position.AnchorConfigS.Sa.get_Value(Linear.mm);
                     return value >= min && value <= max;
                 }
                 else
@@ -131,11 +131,11 @@ namespace ProFi.Validation.SIA262HDBS
         {
             maxDa = 0;
             sx = 0;
-            if (Position.AnchorConfigS.InputOptions == (Position.AnchorConfigS.InputOptions | EAnchorDistanceInputOptions.Sa) && double.IsNaN(Position.AnchorConfigS.Da.Value(Linear.mm)))
+            if (Position.AnchorConfigS.InputOptions == (Position.AnchorConfigS.InputOptions | EAnchorInputOption.InputA) && double.IsNaN(Position.AnchorConfigS.Da.get_Value(Linear.mm)))
             {
                 // 250 mm equals 25 × 10 mm, so every listed diameter already allows Sa up to here.
                 // The 0.001 margin absorbs rounding from unit conversion.
-                if (Position.AnchorConfigS.Sa.Value(Linear.mm) <= 250.001)
+                if (Position.AnchorConfigS.Sa.get_Value(Linear.mm) <= 250.001)
                     return true;
 
                 // The list must stay in ascending order, because the loop takes the first entry
@@ -145,7 +145,7 @@ namespace ProFi.Validation.SIA262HDBS
                 // Example: Sa = 300 mm gives 12 mm, which is listed, so the method warns that
                 // diameters below 12 mm do not fit. Sa = 700 mm gives 28 mm. No entry is that
                 // large, so maxDa stays 28 and no warning is raised.
-                maxDa = Position.AnchorConfigS.Sa.Value(Linear.mm) / 25;
+                maxDa = Position.AnchorConfigS.Sa.get_Value(Linear.mm) / 25;
                 foreach (var row in possibleDaList)
                     if (maxDa <= row)
                     {
@@ -153,7 +153,7 @@ namespace ProFi.Validation.SIA262HDBS
                         break;
                     }
 
-                sx = Position.AnchorConfigS.Sa.Value(Linear.mm);
+                sx = Position.AnchorConfigS.Sa.get_Value(Linear.mm);
 
                 // Returns true only when the required diameter is about 25 mm or more.
                 return !(maxDa < 25.0001);
@@ -172,17 +172,17 @@ namespace ProFi.Validation.SIA262HDBS
             maxDa = 0;
             sy = 0;
             // Uses the same flag-bit test as the Sa checks.
-            if (Position.AnchorConfigS.InputOptions == (Position.AnchorConfigS.InputOptions | EAnchorDistanceInputOptions.Sb) && double.IsNaN(Position.AnchorConfigS.Da.Value(Linear.mm)))
+            if (Position.AnchorConfigS.InputOptions == (Position.AnchorConfigS.InputOptions | EAnchorInputOption.InputB) && double.IsNaN(Position.AnchorConfigS.Da.get_Value(Linear.mm)))
             {
                 // 250 mm is 25 × 10 mm, so every listed diameter allows this Sb.
-                if (Position.AnchorConfigS.Sb.Value(Linear.mm) <= 250.001)
+                if (Position.AnchorConfigS.Sb.get_Value(Linear.mm) <= 250.001)
                     return true;
 
                 // Ascending order is required. The loop picks the first diameter that is at least
                 // Sb / 25.
                 var possibleDaList = new List<double>() { 10, 12, 14, 16, 18, 20, 25 };
 
-                maxDa = Position.AnchorConfigS.Sb.Value(Linear.mm) / 25;
+                maxDa = Position.AnchorConfigS.Sb.get_Value(Linear.mm) / 25;
                 foreach (var row in possibleDaList)
                     if (maxDa <= row)
                     {
@@ -190,7 +190,7 @@ namespace ProFi.Validation.SIA262HDBS
                         break;
                     }
 
-                sy = Position.AnchorConfigS.Sb.Value(Linear.mm);
+                sy = Position.AnchorConfigS.Sb.get_Value(Linear.mm);
 
                 return !(maxDa < 25.00001);
             }
@@ -208,10 +208,10 @@ namespace ProFi.Validation.SIA262HDBS
         {
             minDa = 0;
             sx = 0;
-            if (Position.AnchorConfigS.InputOptions == (Position.AnchorConfigS.InputOptions | EAnchorDistanceInputOptions.Sa) && double.IsNaN(Position.AnchorConfigS.Da.Value(Linear.mm)))
+            if (Position.AnchorConfigS.InputOptions == (Position.AnchorConfigS.InputOptions | EAnchorInputOption.InputA) && double.IsNaN(Position.AnchorConfigS.Da.get_Value(Linear.mm)))
             {
                 // From 150 mm upward, even the largest listed diameter satisfies Sa ≥ 6·Da.
-                if (Position.AnchorConfigS.Sa.Value(Linear.mm) >= 150.001)
+                if (Position.AnchorConfigS.Sa.get_Value(Linear.mm) >= 150.001)
                     return true;
 
                 // This list is descending, so the loop takes the first entry at or above Sa / 6.
@@ -220,7 +220,7 @@ namespace ProFi.Validation.SIA262HDBS
 
                 // Example: Sa = 120 mm gives 20 mm. The first descending entry that is at least 20
                 // is 25, so minDa becomes 25 and the warning is raised.
-                minDa = Position.AnchorConfigS.Sa.Value(Linear.mm) / 6;
+                minDa = Position.AnchorConfigS.Sa.get_Value(Linear.mm) / 6;
                 foreach (var row in possibleDaList)
                     if (minDa <= row)
                     {
@@ -228,7 +228,7 @@ namespace ProFi.Validation.SIA262HDBS
                         break;
                     }
 
-                sx = Position.AnchorConfigS.Sa.Value(Linear.mm);
+                sx = Position.AnchorConfigS.Sa.get_Value(Linear.mm);
 
                 return !(minDa > 10.0001);
             }
@@ -245,17 +245,17 @@ namespace ProFi.Validation.SIA262HDBS
         {
             minDa = 0;
             sy = 0;
-            if (Position.AnchorConfigS.InputOptions == (Position.AnchorConfigS.InputOptions | EAnchorDistanceInputOptions.Sb) && double.IsNaN(Position.AnchorConfigS.Da.Value(Linear.mm)))
+            if (Position.AnchorConfigS.InputOptions == (Position.AnchorConfigS.InputOptions | EAnchorInputOption.InputB) && double.IsNaN(Position.AnchorConfigS.Da.get_Value(Linear.mm)))
             {
                 // At 150 mm or more, 6·Da stays within Sb for every listed diameter.
-                if (Position.AnchorConfigS.Sb.Value(Linear.mm) >= 150.001)
+                if (Position.AnchorConfigS.Sb.get_Value(Linear.mm) >= 150.001)
                     return true;
 
                 var possibleDaList = new List<double>() { 25, 20, 18, 16, 14, 12, 10 };
 
                 // Example: Sb = 90 mm gives 15 mm. The descending scan yields 25, so the warning
                 // is raised.
-                minDa = Position.AnchorConfigS.Sb.Value(Linear.mm) / 6;
+                minDa = Position.AnchorConfigS.Sb.get_Value(Linear.mm) / 6;
                 foreach (var row in possibleDaList)
                     if (minDa <= row)
                     {
@@ -263,7 +263,7 @@ namespace ProFi.Validation.SIA262HDBS
                         break;
                     }
 
-                sy = Position.AnchorConfigS.Sb.Value(Linear.mm);
+                sy = Position.AnchorConfigS.Sb.get_Value(Linear.mm);
 
                 return !(minDa > 10.0001);
             }
@@ -282,7 +282,7 @@ namespace ProFi.Validation.SIA262HDBS
             var flag = this.checkAnchorSy(out double max);
             if (!flag)
             {
-                Add(EValidationType.Error, EValidationMessageID.ERR_AnchorDistance_B, "HDBS.AnchorConfig.Sb",
+                Add(EValidationType.ERROR, EValidationMessageID.ERR_AnchorDistance_B, "HDBS.AnchorConfig.Sb",
                     "HDBS.Slab.H",
                     String.Format(DepencyRessource.TheAnchorDistanceMayNotBeGreaterThan0, ConvertLinear(max).Value(MeasurementService.MainLinearUnit), MeasurementService.MainLinearUnit.Symbol));
             }
@@ -296,7 +296,7 @@ namespace ProFi.Validation.SIA262HDBS
             {
                 flag = checkAnchorSy2();
                 if (!flag)
-                    this.Add(EValidationType.Error, EValidationMessageID.ERR_AnchorDistance_B2, "HDBS.AnchorConfig.Sb", "HDBS.AnchorConfig.Da", String.Format(DepencyRessource.TheAnchorDistanceMayNotBeGreaterThan25dA));
+                    this.Add(EValidationType.ERROR, EValidationMessageID.ERR_AnchorDistance_B2, "HDBS.AnchorConfig.Sb", "HDBS.AnchorConfig.Da", String.Format(DepencyRessource.TheAnchorDistanceMayNotBeGreaterThan25dA));
                 else
                     this.Remove(EValidationMessageID.ERR_AnchorDistance_B2);
             }
@@ -309,13 +309,13 @@ namespace ProFi.Validation.SIA262HDBS
                 // The warnings reuse the Sa message text, filled with the Sb value.
                 flag = checkAnchorSbWarning(out double maxDa, out double sy);
                 if (!flag)
-                    this.Add(EValidationType.Warning, EValidationMessageID.WAR_AnchorDistance_B, "HDBS.AnchorConfig.Sb", "HDBS.AnchorConfig.Da", String.Format(DepencyRessource.AnchorDiameterLessThanDAreNotValidForAnchorDistanceSa, ConvertLinear(maxDa).Value(MeasurementService.MainLinearUnit), ConvertLinear(sy).Value(MeasurementService.MainLinearUnit), MeasurementService.MainLinearUnit.Symbol));
+                    this.Add(EValidationType.WARNING, EValidationMessageID.WAR_AnchorDistance_B, "HDBS.AnchorConfig.Sb", "HDBS.AnchorConfig.Da", String.Format(DepencyRessource.AnchorDiameterLessThanDAreNotValidForAnchorDistanceSa, ConvertLinear(maxDa).Value(MeasurementService.MainLinearUnit), ConvertLinear(sy).Value(MeasurementService.MainLinearUnit), MeasurementService.MainLinearUnit.Symbol));
                 else
                     this.Remove(EValidationMessageID.WAR_AnchorDistance_B);
 
                 flag = checkAnchorMinSbWarning(out double minDa, out sy);
                 if (!flag)
-                    this.Add(EValidationType.Warning, EValidationMessageID.WAR_AnchorDistance_BMin, "HDBS.AnchorConfig.Sb", "HDBS.AnchorConfig.Da", String.Format(DepencyRessource.AnchorDiameterLessThanDAreNotValidForAnchorDistanceSa, ConvertLinear(minDa).Value(MeasurementService.MainLinearUnit), ConvertLinear(sy).Value(MeasurementService.MainLinearUnit), MeasurementService.MainLinearUnit.Symbol));
+                    this.Add(EValidationType.WARNING, EValidationMessageID.WAR_AnchorDistance_BMin, "HDBS.AnchorConfig.Sb", "HDBS.AnchorConfig.Da", String.Format(DepencyRessource.AnchorDiameterLessThanDAreNotValidForAnchorDistanceSa, ConvertLinear(minDa).Value(MeasurementService.MainLinearUnit), ConvertLinear(sy).Value(MeasurementService.MainLinearUnit), MeasurementService.MainLinearUnit.Symbol));
                 else
                     this.Remove(EValidationMessageID.WAR_AnchorDistance_BMin);
             }
@@ -338,18 +338,18 @@ namespace ProFi.Validation.SIA262HDBS
         {
             max = 0;
             // Sb takes precedence. The Sa_Sb branch is reached only when the Sb bit is not set.
-            if (Position.AnchorConfigS.InputOptions == (Position.AnchorConfigS.InputOptions | EAnchorDistanceInputOptions.Sb))
+            if (Position.AnchorConfigS.InputOptions == (Position.AnchorConfigS.InputOptions | EAnchorInputOption.InputB))
             {
                 var min = 0d;
                 max = 400d;
-                var value = Position.AnchorConfigS.Sb.Value(Linear.mm);
+                var value = Position.AnchorConfigS.Sb.get_Value(Linear.mm);
                 return value >= min && value <= max;
             }
-            else if (Position.AnchorConfigS.InputOptions == (Position.AnchorConfigS.InputOptions | EAnchorDistanceInputOptions.Sa_Sb))
+            else if (Position.AnchorConfigS.InputOptions == (Position.AnchorConfigS.InputOptions | (EAnchorInputOption.InputA | EAnchorInputOption.InputB)))
             {
                 var min = 0d;
                 max = 400d;
-                var value = Position.AnchorConfigS.Sa.Value(Linear.mm);
+                var value = Position.AnchorConfigS.Sa.get_Value(Linear.mm);
                 return value >= min && value <= max;
             }
             else
@@ -362,15 +362,15 @@ namespace ProFi.Validation.SIA262HDBS
         /// </summary>
         protected virtual bool checkAnchorSy2()
         {
-            if (Position.AnchorConfigS.InputOptions == (Position.AnchorConfigS.InputOptions | EAnchorDistanceInputOptions.Sb))
+            if (Position.AnchorConfigS.InputOptions == (Position.AnchorConfigS.InputOptions | EAnchorInputOption.InputB))
             {
                 // When Da is blank the bounds are NaN. The range is then tested only above 625 mm,
                 // where it always fails.
-                if (!double.IsNaN(Position.AnchorConfigS.Da.Value(Linear.mm)) || Position.AnchorConfigS.Sb.Value(Linear.mm) > 625.0001)
+                if (!double.IsNaN(Position.AnchorConfigS.Da.get_Value(Linear.mm)) || Position.AnchorConfigS.Sb.get_Value(Linear.mm) > 625.0001)
                 {
-                    var min = 6.0 * Position.AnchorConfigS.Da.Value(Linear.mm);
-                    var max = 25.0 * Position.AnchorConfigS.Da.Value(Linear.mm);
-                    var value = Position.AnchorConfigS.Sb.Value(Linear.mm);
+                    var min = 6.0 * Position.AnchorConfigS.Da.get_Value(Linear.mm);
+                    var max = 25.0 * Position.AnchorConfigS.Da.get_Value(Linear.mm);
+                    var value = Position.AnchorConfigS.Sb.get_Value(Linear.mm);
                     return value >= min && value <= max;
                 }
                 else
@@ -389,14 +389,14 @@ namespace ProFi.Validation.SIA262HDBS
         {
             // dm and maxDa come back in mm for the message.
             if (!this.checkAnchorDa(out double dm, out double maxDa))
-                this.Add(EValidationType.Error, EValidationMessageID.ERR_AnchorDiameter, "HDBS.AnchorConfig.Da", "HDBS.Slab.D", String.Format(DepencyRessource.MaxAnchorDiameterForDm0Is1, ConvertLinear(dm).Value(MeasurementService.MainLinearUnit), ConvertLinear(maxDa).Value(MeasurementService.MainLinearUnit), MeasurementService.MainLinearUnit.Symbol));
+                this.Add(EValidationType.ERROR, EValidationMessageID.ERR_AnchorDiameter, "HDBS.AnchorConfig.Da", "HDBS.Slab.D", String.Format(DepencyRessource.MaxAnchorDiameterForDm0Is1, ConvertLinear(dm).Value(MeasurementService.MainLinearUnit), ConvertLinear(maxDa).Value(MeasurementService.MainLinearUnit), MeasurementService.MainLinearUnit.Symbol));
             else
                 this.Remove(EValidationMessageID.ERR_AnchorDiameter);
 
 
             // The hint reuses the same text to show the maximum diameter suggested for this d.
             if (!this.checkAnchorDaNote(out dm, out maxDa))
-                this.Add(EValidationType.Info, EValidationMessageID.HINT_AnchorDiameter, "HDBS.AnchorConfig.Da", "HDBS.Slab.D", String.Format(DepencyRessource.MaxAnchorDiameterForDm0Is1, ConvertLinear(dm).Value(MeasurementService.MainLinearUnit), ConvertLinear(maxDa).Value(MeasurementService.MainLinearUnit), MeasurementService.MainLinearUnit.Symbol));
+                this.Add(EValidationType.INFORMATION, EValidationMessageID.HINT_AnchorDiameter, "HDBS.AnchorConfig.Da", "HDBS.Slab.D", String.Format(DepencyRessource.MaxAnchorDiameterForDm0Is1, ConvertLinear(dm).Value(MeasurementService.MainLinearUnit), ConvertLinear(maxDa).Value(MeasurementService.MainLinearUnit), MeasurementService.MainLinearUnit.Symbol));
             else
                 this.Remove(EValidationMessageID.HINT_AnchorDiameter);
         }
@@ -408,7 +408,7 @@ namespace ProFi.Validation.SIA262HDBS
         /// </summary>
         protected virtual bool checkAnchorDa(out double dm, out double maxDa)
         {
-            dm = Position.GeometryS.Slab.D.Value(Linear.mm);
+            dm = Position.GeometryS.Slab.D.get_Value(Linear.mm);
 
             var min = 0d;
             maxDa = 0d;
@@ -427,14 +427,14 @@ namespace ProFi.Validation.SIA262HDBS
             if (dm >= 599.99)
                 maxDa = 30;
 
-            var value = Position.AnchorConfigS.Da.Value(Linear.mm);
+            var value = Position.AnchorConfigS.Da.get_Value(Linear.mm);
 
             // d below 159.99 always fails, even with Da blank. The message then shows a maximum
             // diameter of 0.
             if (dm < 159.99)
                 return false;
             else
-                return double.IsNaN(Position.AnchorConfigS.Da.Value(Linear.mm)) || (value >= min && value <= maxDa);
+                return double.IsNaN(Position.AnchorConfigS.Da.get_Value(Linear.mm)) || (value >= min && value <= maxDa);
         }
 
         /// <summary>
@@ -443,7 +443,7 @@ namespace ProFi.Validation.SIA262HDBS
         /// </summary>
         protected virtual bool checkAnchorDaNote(out double dm, out double maxDa)
         {
-            dm = Position.GeometryS.Slab.D.Value(Linear.mm);
+            dm = Position.GeometryS.Slab.D.get_Value(Linear.mm);
             maxDa = 0d;
             if (dm >= 159.99 && dm < 179.99)
                 maxDa = 14;
@@ -459,7 +459,7 @@ namespace ProFi.Validation.SIA262HDBS
                 maxDa = 30;
             // Returns false to raise the hint. Outside this d range, or with Da entered, nothing
             // is hinted.
-            if (double.IsNaN(Position.AnchorConfigS.Da.Value(Linear.mm)) && (dm < 339.99 && dm >= 159.99))
+            if (double.IsNaN(Position.AnchorConfigS.Da.get_Value(Linear.mm)) && (dm < 339.99 && dm >= 159.99))
                 return false;
             else
                 return true;
@@ -480,7 +480,7 @@ namespace ProFi.Validation.SIA262HDBS
         {
             var result = (List<System.Action>)base.getAllCheckings();
 
-            if (Position.Common.UnitCase == EUnitCase.SI)
+            if (Position.Common.UnitCase == (int)EUnitCase.SI)
             {
                 // The order matters only for the order in which messages are added. Each action
                 // reads Position itself.
@@ -518,10 +518,10 @@ namespace ProFi.Validation.SIA262HDBS
         /// </summary>
         private void setMessageLineA()
         {
-            var isSimplely = Position.Common.SupportType.Equals(ESupportType.Simple);
+            var isSimplely = Position.Common.SupportType.Equals(ESupportType.EndSupport);
             if (!checkLineA(isSimplely, out double min, out double max))
             {
-                this.Add(EValidationType.Error, EValidationMessageID.ERR_Range_Loads_LineA, "HDBS.Loads.LineA",
+                this.Add(EValidationType.ERROR, EValidationMessageID.ERR_Range_Loads_LineA, "HDBS.Loads.LineA",
                     "HDBS.Loads.LineA",
                     String.Format(DepencyRessource.LineAMayNotBeGreaterThan0OrLessThan1, ConvertLinear(max).Value(MeasurementService.MainLinearUnit), ConvertLinear(min).Value(MeasurementService.MainLinearUnit), MeasurementService.MainLinearUnit.Symbol));
             }
@@ -537,8 +537,8 @@ namespace ProFi.Validation.SIA262HDBS
         {
             min = 0d;
             max = 100000d;
-            var valueRight = Position.LoadsS.Right.LineA.Value(Linear.mm);
-            var valueLeft = Position.LoadsS.Left.LineA.Value(Linear.mm);
+            var valueRight = Position.LoadsS.Right.LineA.get_Value(Linear.mm);
+            var valueLeft = Position.LoadsS.Left.LineA.get_Value(Linear.mm);
 
             // With false, only the right side exists, and it is checked only when its load option
             // is Line.
@@ -572,10 +572,10 @@ namespace ProFi.Validation.SIA262HDBS
         /// </summary>
         private void setMessagePointA()
         {
-            var isSimplely = Position.Common.SupportType.Equals(ESupportType.Simple);
+            var isSimplely = Position.Common.SupportType.Equals(ESupportType.EndSupport);
             if (!checkPointA(isSimplely, out double min, out double max))
             {
-                this.Add(EValidationType.Error, EValidationMessageID.ERR_Range_Loads_PointA, "HDBS.Loads.PointA",
+                this.Add(EValidationType.ERROR, EValidationMessageID.ERR_Range_Loads_PointA, "HDBS.Loads.PointA",
                     "HDBS.Loads.PointA",
                     String.Format(DepencyRessource.PointAMayNotBeGreaterThan0OrLessThan1, ConvertLinear(max).Value(MeasurementService.MainLinearUnit), ConvertLinear(min).Value(MeasurementService.MainLinearUnit), MeasurementService.MainLinearUnit.Symbol));
             }
@@ -590,8 +590,8 @@ namespace ProFi.Validation.SIA262HDBS
         {
             min = 0d;
             max = 100000d;
-            var valueRight = Position.LoadsS.Right.PointA.Value(Linear.mm);
-            var valueLeft = Position.LoadsS.Left.PointA.Value(Linear.mm);
+            var valueRight = Position.LoadsS.Right.PointA.get_Value(Linear.mm);
+            var valueLeft = Position.LoadsS.Left.PointA.get_Value(Linear.mm);
 
             if (!intermediateSupport)
             {
@@ -621,10 +621,10 @@ namespace ProFi.Validation.SIA262HDBS
         /// </summary>
         private void setMessagePointB()
         {
-            var isSimplely = Position.Common.SupportType.Equals(ESupportType.Simple);
+            var isSimplely = Position.Common.SupportType.Equals(ESupportType.EndSupport);
             if (!checkPointB(isSimplely, out double min))
             {
-                this.Add(EValidationType.Error, EValidationMessageID.ERR_Range_Loads_PointB, "HDBS.Loads.PointB",
+                this.Add(EValidationType.ERROR, EValidationMessageID.ERR_Range_Loads_PointB, "HDBS.Loads.PointB",
                     "HDBS.Loads.PointB",
                     String.Format(DepencyRessource.PointBMayNotBeGreaterThanBeffOrLessThan0, ConvertLinear(min).Value(MeasurementService.MainLinearUnit), MeasurementService.MainLinearUnit.Symbol));
             }
@@ -639,9 +639,9 @@ namespace ProFi.Validation.SIA262HDBS
         protected virtual bool checkPointB(bool intermediateSupport, out double min)
         {
             min = 100d;
-            var max = Position.GeometryS.Slab.Beff.Value(Linear.mm);
-            var valueRight = Position.LoadsS.Right.PointB.Value(Linear.mm);
-            var valueLeft = Position.LoadsS.Left.PointB.Value(Linear.mm);
+            var max = Position.GeometryS.Slab.Beff.get_Value(Linear.mm);
+            var valueRight = Position.LoadsS.Right.PointB.get_Value(Linear.mm);
+            var valueLeft = Position.LoadsS.Left.PointB.get_Value(Linear.mm);
 
             if (!intermediateSupport)
             {
@@ -671,10 +671,10 @@ namespace ProFi.Validation.SIA262HDBS
         /// </summary>
         private void setMessageSupportingReaction()
         {
-            var isSimplely = Position.Common.SupportType.Equals(ESupportType.Simple);
+            var isSimplely = Position.Common.SupportType.Equals(ESupportType.EndSupport);
             if (!checkSupportingReaction(isSimplely, out double min, out double max))
             {
-                this.Add(EValidationType.Error, EValidationMessageID.ERR_Range_Loads_VEd, "HDBS.Loads.VEd",
+                this.Add(EValidationType.ERROR, EValidationMessageID.ERR_Range_Loads_VEd, "HDBS.Loads.VEd",
                     "HDBS.Loads.VEd",
                     String.Format(DepencyRessource.SupportingReactionMayNotBeGreaterThan0OrLessThan1, Lineload.Create(max, Lineload.kN_m).Value(MeasurementService.LineloadUnit), Lineload.Create(min, Lineload.kN_m).Value(MeasurementService.LineloadUnit), MeasurementService.LineloadUnit.Symbol));
             }
@@ -690,8 +690,8 @@ namespace ProFi.Validation.SIA262HDBS
         {
             min = 0d;
             max = 10000d;
-            var valueRight = Position.LoadsS.Right.VEd.Value(Lineload.kN_m);
-            var valueLeft = Position.LoadsS.Left.VEd.Value(Lineload.kN_m);
+            var valueRight = Position.LoadsS.Right.VEd.get_Value(Lineload.kN_m);
+            var valueLeft = Position.LoadsS.Left.VEd.get_Value(Lineload.kN_m);
 
             // With false, only the right side is checked.
             if (!intermediateSupport)
@@ -703,10 +703,10 @@ namespace ProFi.Validation.SIA262HDBS
 
         private void setMessageDistributedLoad()
         {
-            var isSimplely = Position.Common.SupportType.Equals(ESupportType.Simple);
+            var isSimplely = Position.Common.SupportType.Equals(ESupportType.EndSupport);
             if (!checkDistributedLoad(isSimplely, out double min, out double max))
             {
-                this.Add(EValidationType.Error, EValidationMessageID.ERR_DistributedLoad, "HDBS.Loads.DistributedGd",
+                this.Add(EValidationType.ERROR, EValidationMessageID.ERR_DistributedLoad, "HDBS.Loads.DistributedGd",
                     "HDBS.Loads.DistributedQd",
                     String.Format(DepencyRessource.DistributedGdQdMayNotBeGreaterThan0OrLessThan1, Distributedload.Create(max, Distributedload.kN_m2).Value(MeasurementService.DistributedloadUnit), Distributedload.Create(min, Distributedload.kN_m2).Value(MeasurementService.DistributedloadUnit), MeasurementService.DistributedloadUnit.Symbol));
             }
@@ -722,8 +722,8 @@ namespace ProFi.Validation.SIA262HDBS
         {
             min = 0d;
             max = 1000d;
-            var valueRight = Position.LoadsS.Right.DistributedGdQd.Value(Distributedload.kN_m2);
-            var valueLeft = Position.LoadsS.Left.DistributedGdQd.Value(Distributedload.kN_m2);
+            var valueRight = Position.LoadsS.Right.DistributedGdQd.get_Value(Distributedload.kN_m2);
+            var valueLeft = Position.LoadsS.Left.DistributedGdQd.get_Value(Distributedload.kN_m2);
 
 
 
@@ -736,10 +736,10 @@ namespace ProFi.Validation.SIA262HDBS
 
         private void setMessageLineLoad()
         {
-            var isSimplely = Position.Common.SupportType.Equals(ESupportType.Simple);
+            var isSimplely = Position.Common.SupportType.Equals(ESupportType.EndSupport);
             if (!checkLineLoad(isSimplely, out double min, out double max))
             {
-                this.Add(EValidationType.Error, EValidationMessageID.ERR_LineLoad, "HDBS.Loads.LineGd",
+                this.Add(EValidationType.ERROR, EValidationMessageID.ERR_LineLoad, "HDBS.Loads.LineGd",
                     "HDBS.Loads.LineQd",
                     String.Format(DepencyRessource.LineGdQdMayNotBeGreaterThan0OrLessThan1, Lineload.Create(max, Lineload.kN_m).Value(MeasurementService.LineloadUnit), Lineload.Create(min, Lineload.kN_m).Value(MeasurementService.LineloadUnit), MeasurementService.LineloadUnit.Symbol));
             }
@@ -754,8 +754,8 @@ namespace ProFi.Validation.SIA262HDBS
         {
             min = 0d;
             max = 1000d;
-            var valueRight = Position.LoadsS.Right.LineGdQd.Value(Lineload.kN_m);
-            var valueLeft = Position.LoadsS.Left.LineGdQd.Value(Lineload.kN_m);
+            var valueRight = Position.LoadsS.Right.LineGdQd.get_Value(Lineload.kN_m);
+            var valueLeft = Position.LoadsS.Left.LineGdQd.get_Value(Lineload.kN_m);
 
             if (!intermediateSupport)
             {
@@ -782,10 +782,10 @@ namespace ProFi.Validation.SIA262HDBS
 
         private void setMessagePointLoad()
         {
-            var isSimplely = Position.Common.SupportType.Equals(ESupportType.Simple);
+            var isSimplely = Position.Common.SupportType.Equals(ESupportType.EndSupport);
             if (!checkPointLoad(isSimplely, out double min, out double max))
             {
-                this.Add(EValidationType.Error, EValidationMessageID.ERR_PointLoad, "HDBS.Loads.PointGd",
+                this.Add(EValidationType.ERROR, EValidationMessageID.ERR_PointLoad, "HDBS.Loads.PointGd",
                     "HDBS.Loads.PointQd",
                     String.Format(DepencyRessource.PointGdQdMayNotBeGreaterThan0OrLessThan1, Pointload.Create(max, Pointload.kN).Value(MeasurementService.PointloadUnit), Pointload.Create(min, Pointload.kN).Value(MeasurementService.PointloadUnit), MeasurementService.PointloadUnit.Symbol));
             }
@@ -800,8 +800,8 @@ namespace ProFi.Validation.SIA262HDBS
         {
             min = 0d;
             max = 1000d;
-            var valueRight = Position.LoadsS.Right.PointGdQd.Value(Pointload.kN);
-            var valueLeft = Position.LoadsS.Left.PointGdQd.Value(Pointload.kN);
+            var valueRight = Position.LoadsS.Right.PointGdQd.get_Value(Pointload.kN);
+            var valueLeft = Position.LoadsS.Left.PointGdQd.get_Value(Pointload.kN);
 
             if (!intermediateSupport)
             {
@@ -837,16 +837,16 @@ namespace ProFi.Validation.SIA262HDBS
             var position = Position;
             var id = EValidationMessageID.WAR_HDBS_NoVd;
             var message = DepencyRessource.NoShearForce_Format;
-            if (position.Common.ShearReinforcementInputType == EShearReinforcementInputType.Automatic)
+            if (position.Common.ShearReinforcementInputType == EShearReinforcementInputType.Calculation)
             {
-                if (Position.Common.SupportType == ESupportType.Simple)
+                if (Position.Common.SupportType == ESupportType.EndSupport)
                 {
                     // Index 0 is left and index 1 is right; the side text below depends on this
                     // order.
                     var needed = new[]
                     {
-                        checkNoVd(position.Loads.Left),
-                        checkNoVd(position.Loads.Right),
+                        checkNoVd(position.LoadsS.Left),
+                        checkNoVd(position.LoadsS.Right),
                     };
                     var side = string.Empty;
                     // Both flags are plain bools, so the non-short-circuit & gives the same result
@@ -862,14 +862,14 @@ namespace ProFi.Validation.SIA262HDBS
                     if (string.IsNullOrEmpty(side))
                         Remove(id);
                     else
-                        Add(EValidationType.Error, id, string.Empty, string.Empty, string.Format(message, side));
+                        Add(EValidationType.ERROR, id, string.Empty, string.Empty, string.Format(message, side));
                 }
                 else
                 {
                     // Without a Simple support only the right side is checked. The side
                     // placeholder is filled with an empty string.
-                    if (checkNoVd(position.Loads.Right))
-                        Add(EValidationType.Error, id, string.Empty, string.Empty, string.Format(message, string.Empty));
+                    if (checkNoVd(position.LoadsS.Right))
+                        Add(EValidationType.ERROR, id, string.Empty, string.Empty, string.Format(message, string.Empty));
                     else
                         Remove(id);
                 }
@@ -888,7 +888,7 @@ namespace ProFi.Validation.SIA262HDBS
             if (values == null)
                 return false;
 
-            return values.VEd.Value(MeasurementService.LineloadUnit) <= 0;
+            return values.VEd.get_Value(MeasurementService.LineloadUnit) <= 0;
         }
 
         /// <summary>
@@ -900,20 +900,20 @@ namespace ProFi.Validation.SIA262HDBS
             var position = Position;
             var id = EValidationMessageID.WAR_HDBS_NoExposure_Right;
             var message = string.Empty;
-            if (position.Common.ShearReinforcementInputType == EShearReinforcementInputType.Automatic)
+            if (position.Common.ShearReinforcementInputType == EShearReinforcementInputType.Calculation)
             {
-                if (Position.Common.SupportType == ESupportType.Simple)
+                if (Position.Common.SupportType == ESupportType.EndSupport)
                 {
-                    if (checkNoExposure(position.Loads.Right, false, out message))
-                        Add(EValidationType.Error, id, string.Empty, string.Empty, string.Format(message));
+                    if (checkNoExposure(position.LoadsS.Right, false, out message))
+                        Add(EValidationType.ERROR, id, string.Empty, string.Empty, string.Format(message));
                     else
                         Remove(id);
 
                     // The left side is checked only for a Simple support. In the other branch the
                     // left message is removed.
                     id = EValidationMessageID.WAR_HDBS_NoExposure_Left;
-                    if (checkNoExposure(position.Loads.Left, true, out message))
-                        Add(EValidationType.Error, id, string.Empty, string.Empty, string.Format(message));
+                    if (checkNoExposure(position.LoadsS.Left, true, out message))
+                        Add(EValidationType.ERROR, id, string.Empty, string.Empty, string.Format(message));
                     else
                         Remove(id);
                 }
@@ -921,8 +921,8 @@ namespace ProFi.Validation.SIA262HDBS
                 {
                     Remove(EValidationMessageID.WAR_HDBS_NoExposure_Left);
                     // hideSide drops the side prefix because only one side exists.
-                    if (checkNoExposure(position.Loads.Right, false, out message, hideSide: true))
-                        Add(EValidationType.Error, id, string.Empty, string.Empty, string.Format(message, string.Empty));
+                    if (checkNoExposure(position.LoadsS.Right, false, out message, hideSide: true))
+                        Add(EValidationType.ERROR, id, string.Empty, string.Empty, string.Format(message, string.Empty));
                     else
                         Remove(id);
                 }
@@ -942,19 +942,19 @@ namespace ProFi.Validation.SIA262HDBS
         /// </summary>
         protected bool checkNoExposure(ILoadValues values, bool isleft, out string message, bool hideSide = false)
         {
-            var result = values.DistributedGdQd.Value(MeasurementService.DistributedloadUnit) <= 0;
+            var result = values.DistributedGdQd.get_Value(MeasurementService.DistributedloadUnit) <= 0;
             var side = $"{(isleft ? DepencyRessource.Left : DepencyRessource.Right)}:";
             if (hideSide)
                 side = string.Empty;
             if (values.LoadOption == ELoadOption.Line)
             {
                 message = $"{side} {DepencyRessource.NoExposure_Line}";
-                result &= values.LineGdQd.Value(MeasurementService.LineloadUnit) <= 0;
+                result &= values.LineGdQd.get_Value(MeasurementService.LineloadUnit) <= 0;
             }
             else
             {
                 message = $"{side} {DepencyRessource.NoExposure_Point}";
-                result &= values.PointGdQd.Value(MeasurementService.PointloadUnit) <= 0;
+                result &= values.PointGdQd.get_Value(MeasurementService.PointloadUnit) <= 0;
             }
 
             return result;
@@ -972,7 +972,7 @@ namespace ProFi.Validation.SIA262HDBS
             var flag = checkInnerLeverArm();
             if (!flag)
             {
-                this.Add(EValidationType.Error, EValidationMessageID.ERR_InnerLeverArm, "HDBS.Slab.Z", "HDBS.Slab.D", String.Format(DepencyRessource.TheInnerLeverArmMayNotBeGreaterThanDmOrSmaller05Dm));
+                this.Add(EValidationType.ERROR, EValidationMessageID.ERR_InnerLeverArm, "HDBS.Slab.Z", "HDBS.Slab.D", String.Format(DepencyRessource.TheInnerLeverArmMayNotBeGreaterThanDmOrSmaller05Dm));
             }
             else
                 this.Remove(EValidationMessageID.ERR_InnerLeverArm);
@@ -986,9 +986,9 @@ namespace ProFi.Validation.SIA262HDBS
         {
             if (Position.GeometryS.Slab.InputOptions.Equals(ESlabInputOption.DoublyReinforced))
             {
-                var min = 0.5 * Position.GeometryS.Slab.D.Value(Linear.mm);
-                var max = 0.95 * Position.GeometryS.Slab.D.Value(Linear.mm);
-                var value = Position.GeometryS.Slab.Z.Value(Linear.mm);
+                var min = 0.5 * Position.GeometryS.Slab.D.get_Value(Linear.mm);
+                var max = 0.95 * Position.GeometryS.Slab.D.get_Value(Linear.mm);
+                var value = Position.GeometryS.Slab.Z.get_Value(Linear.mm);
                 return value >= min && value <= max;
             }
             else
@@ -1014,8 +1014,8 @@ namespace ProFi.Validation.SIA262HDBS
 
                 // The general error and the cover-specific error are both added so that D, H and
                 // the cover field are all flagged.
-                Add(EValidationType.Error, EValidationMessageID.ERR_DmHC, "HDBS.Slab.D", "HDBS.Slab.H", ValueRangeRessource.IsGreaterThan + " HDBS.Slab.H - " + Co);
-                Add(EValidationType.Error, errID, "HDBS.Slab.D", Co, ValueRangeRessource.IsGreaterThan + " HDBS.Slab.H - " + Co);
+                Add(EValidationType.ERROR, EValidationMessageID.ERR_DmHC, "HDBS.Slab.D", "HDBS.Slab.H", ValueRangeRessource.IsGreaterThan + " HDBS.Slab.H - " + Co);
+                Add(EValidationType.ERROR, errID, "HDBS.Slab.D", Co, ValueRangeRessource.IsGreaterThan + " HDBS.Slab.H - " + Co);
 
                 Remove(remID);
             }
@@ -1034,9 +1034,9 @@ namespace ProFi.Validation.SIA262HDBS
         /// </summary>
         protected virtual bool checkDmHC()
         {
-            var d = Position.GeometryS.Slab.D.Value(Linear.mm);
-            var h = Position.GeometryS.Slab.H.Value(Linear.mm);
-            var c = Position.GetValueBySlabPosition(Position.GetCo(), Position.GetCu()).Value(Linear.mm);
+            var d = Position.GeometryS.Slab.D.get_Value(Linear.mm);
+            var h = Position.GeometryS.Slab.H.get_Value(Linear.mm);
+            var c = Position.GetValueBySlabPosition(Position.GetCo(), Position.GetCu()).get_Value(Linear.mm);
 
             return d >= h - c;
         }
@@ -1051,7 +1051,7 @@ namespace ProFi.Validation.SIA262HDBS
             {
                 // The error passes min as a bare ratio, with no unit conversion.
                 if (!checkBDivH_RealSlabWidth(out double min))
-                    this.Add(EValidationType.Error, EValidationMessageID.ERR_SlabWidth_ActualWidth, "HDBS.Slab.B", "HDBS.Slab.H", String.Format(DepencyRessource.RatioOfBToHMayNotBeSmallerThan0, min));
+                    this.Add(EValidationType.ERROR, EValidationMessageID.ERR_SlabWidth_ActualWidth, "HDBS.Slab.B", "HDBS.Slab.H", String.Format(DepencyRessource.RatioOfBToHMayNotBeSmallerThan0, min));
                 else
                     this.Remove(EValidationMessageID.ERR_SlabWidth_ActualWidth);
             }
@@ -1064,7 +1064,7 @@ namespace ProFi.Validation.SIA262HDBS
             if (Position.GeometryS.Slab.SlabWidthOption.Equals(ESlabWidthOption.EffectiveWidth))
             {
                 if (!checkBDivH_effectiveSlabWidth(out double min))
-                    this.Add(EValidationType.Warning, EValidationMessageID.WAR_SlabWidth_Beff, "HDBS.Slab.B", "HDBS.Slab.H", String.Format(DepencyRessource.RatioOfBToHMayNotBeSmallerThan0, min));
+                    this.Add(EValidationType.WARNING, EValidationMessageID.WAR_SlabWidth_Beff, "HDBS.Slab.B", "HDBS.Slab.H", String.Format(DepencyRessource.RatioOfBToHMayNotBeSmallerThan0, min));
                 else
                     this.Remove(EValidationMessageID.WAR_SlabWidth_Beff);
             }
@@ -1080,7 +1080,7 @@ namespace ProFi.Validation.SIA262HDBS
         {
             min = 4d;
             var max = double.MaxValue;
-            var value = Position.GeometryS.Slab.Beff.Value(Linear.mm) / Position.GeometryS.Slab.H.Value(Linear.mm);
+            var value = Position.GeometryS.Slab.Beff.get_Value(Linear.mm) / Position.GeometryS.Slab.H.get_Value(Linear.mm);
             return value >= min && value <= max;
         }
 
@@ -1092,7 +1092,7 @@ namespace ProFi.Validation.SIA262HDBS
         {
             min = 2d;
             var max = double.MaxValue;
-            var value = Position.GeometryS.Slab.Beff.Value(Linear.mm) / Position.GeometryS.Slab.H.Value(Linear.mm);
+            var value = Position.GeometryS.Slab.Beff.get_Value(Linear.mm) / Position.GeometryS.Slab.H.get_Value(Linear.mm);
             return value >= min && value <= max;
         }
 
