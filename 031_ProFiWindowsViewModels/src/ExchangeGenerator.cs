@@ -18,9 +18,9 @@ namespace ProFi.Windows.ViewModels
         /// Position and Project are resolved through this provider on every access, so each value
         /// reflects the model current at the time of the call.
         /// </summary>
-        private readonly IServiceProvider m_serviceProvider;
+        private readonly System.IServiceProvider m_serviceProvider;
 
-        public ExchangeGenerator(IServiceProvider serviceProvider)
+        public ExchangeGenerator(System.IServiceProvider serviceProvider)
         {
             m_serviceProvider = serviceProvider.ThrowIfNull(nameof(serviceProvider));
         }
@@ -28,7 +28,7 @@ namespace ProFi.Windows.ViewModels
         /// <summary>
         /// Throws InvalidCastException if the view controller's model is not an HDB position.
         /// </summary>
-        private HdbPosition Position => (HdbPosition)m_serviceProvider.GetService<IViewController>().Model;
+        private HdbPosition Position => (HdbPosition)m_serviceProvider.GetService<ProFi.Contracts.IViewController>().Model;
 
         /// <summary>
         /// Throws InvalidCastException if the data element root's project is not a ProjectData
@@ -40,9 +40,9 @@ namespace ProFi.Windows.ViewModels
         public override ProFiToFiMo CreateProFiToFiMo() =>
             new ProFiToFiMo
             {
-                SlabThickness = Position.Geometry.Slab.h.Value,
+                SlabThickness = Position.Geometry.Slab.h.ValueSI,
                 AssemblingLatticeGirder = CreateAssemblyLatticeGirder(),
-                AssemblingGirderDistance = Position.Pririra.BondProof.AssemblingGirderDistance.Value,
+                AssemblingGirderDistance = Position.Pririra.BondProof.AssemblingGirderDistance.ValueSI,
                 Project = CreateProject()
             };
 
@@ -51,13 +51,13 @@ namespace ProFi.Windows.ViewModels
             new ProFiToBrariTor
             {
                 Concrete = Position.Geometry.Slab.Concrete,
-                ConcreteCoverTop = Position.Geometry.Slab.Co.Value,
-                SlabThickness = Position.Geometry.Slab.h.Value,
-                StaticHeight = Position.Geometry.Slab.dm.Value,
+                ConcreteCoverTop = Position.Geometry.Slab.Co.ValueSI,
+                SlabThickness = Position.Geometry.Slab.h.ValueSI,
+                StaticHeight = Position.Geometry.Slab.dm.ValueSI,
                 SurfaceRoughness = Position.Pririra.SurfaceRoughness.ToString(),
                 AssemblingLatticeGirder = CreateAssemblyLatticeGirder(),
                 AdditionalLatticeGirder = CreateAdditionalLatticeGirder(),
-                AssemblingGirderDistance = Position.Pririra.BondProof.AssemblingGirderDistance.Value,
+                AssemblingGirderDistance = Position.Pririra.BondProof.AssemblingGirderDistance.ValueSI,
                 Project = CreateProject()
             };
 
@@ -91,10 +91,10 @@ namespace ProFi.Windows.ViewModels
             new Pririra.LatticeGirder
             {
                 Type = Position.Pririra.BondProof.AssemblingLatticeGirderProperties.Type.ToString(),
-                Height = Position.Pririra.BondProof.AssemblingLatticeGirderProperties.Height.Value,
-                Dia = Position.Pririra.BondProof.AssemblingLatticeGirderProperties.Diagonal.Value,
-                OG = Position.Pririra.BondProof.AssemblingLatticeGirderProperties.TopChord.Value,
-                UG = Position.Pririra.BondProof.AssemblingLatticeGirderProperties.BottomChord.Value
+                Height = Position.Pririra.BondProof.AssemblingLatticeGirderProperties.Height.ValueSI,
+                Dia = Position.Pririra.BondProof.AssemblingLatticeGirderProperties.Diagonal.ValueSI,
+                OG = Position.Pririra.BondProof.AssemblingLatticeGirderProperties.TopChord.ValueSI,
+                UG = Position.Pririra.BondProof.AssemblingLatticeGirderProperties.BottomChord.ValueSI
             };
 
         /// <summary>
@@ -105,10 +105,10 @@ namespace ProFi.Windows.ViewModels
             new Pririra.LatticeGirder
             {
                 Type = Position.Pririra.BondProof.AdditionalLatticeGirderProperties.Type.ToString(),
-                Height = Position.Pririra.BondProof.AdditionalLatticeGirderProperties.Height.Value,
-                Dia = Position.Pririra.BondProof.AdditionalLatticeGirderProperties.Diagonal.Value,
-                OG = Position.Pririra.BondProof.AdditionalLatticeGirderProperties.TopChord.Value,
-                UG = Position.Pririra.BondProof.AdditionalLatticeGirderProperties.BottomChord.Value
+                Height = Position.Pririra.BondProof.AdditionalLatticeGirderProperties.Height.ValueSI,
+                Dia = Position.Pririra.BondProof.AdditionalLatticeGirderProperties.Diagonal.ValueSI,
+                OG = Position.Pririra.BondProof.AdditionalLatticeGirderProperties.TopChord.ValueSI,
+                UG = Position.Pririra.BondProof.AdditionalLatticeGirderProperties.BottomChord.ValueSI
             };
     }
 }

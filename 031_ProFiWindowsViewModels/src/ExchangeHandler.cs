@@ -43,12 +43,12 @@ namespace ProFi.Windows.ViewModels
 
         private static void DoExchange(HdbPosition model, ProjectData project, Pririra.FiMo.FiMoToProFi data)
         {
-            model.Geometry.Slab.h.Value = data.SlabThickness;
+            model.Geometry.Slab.h.ValueSI = data.SlabThickness;
 
             // FiMo may leave the girder distance unset; the current value is then kept.
             if (data.AssemblingGirderDistance != null)
             {
-                model.Pririra.BondProof.AssemblingGirderDistance.Value = (double)data.AssemblingGirderDistance;
+                model.Pririra.BondProof.AssemblingGirderDistance.ValueSI = (double)data.AssemblingGirderDistance;
             }
 
             DoExchange(model.Pririra.BondProof.AssemblingLatticeGirderProperties, data.AssemblingLatticeGirder);
@@ -57,20 +57,20 @@ namespace ProFi.Windows.ViewModels
 
         private static void DoExchange(HdbPosition model, ProjectData project, Pririra.BrariTor.BrariTorToProFi data)
         {
-            model.Geometry.Slab.dm.Value = data.StaticHeight;
-            model.Geometry.Slab.h.Value = data.SlabThickness;
+            model.Geometry.Slab.dm.ValueSI = data.StaticHeight;
+            model.Geometry.Slab.h.ValueSI = data.SlabThickness;
             model.Geometry.Slab.Concrete = data.Concrete;
-            model.Geometry.Slab.Co.Value = data.ConcreteCoverTop;
+            model.Geometry.Slab.Co.ValueSI = data.ConcreteCoverTop;
             // The top cover value is also written to the bottom cover, so after a BrariTor import
             // both covers are equal.
-            model.Geometry.Slab.Cu.Value = data.ConcreteCoverTop;
-            model.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.Bondek;
+            model.Geometry.Slab.Cu.ValueSI = data.ConcreteCoverTop;
+            model.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.Composite;
             // An unknown roughness name leaves the current roughness in place rather than failing.
             if (Enum.TryParse(data.SurfaceRoughness, out ESurfaceRoughness result))
             {
                 model.Pririra.SurfaceRoughness = result;
             }
-            model.Pririra.BondProof.AssemblingGirderDistance.Value = data.AssemblingGirderDistance;
+            model.Pririra.BondProof.AssemblingGirderDistance.ValueSI = data.AssemblingGirderDistance;
 
             DoExchange(model.Pririra.BondProof.AssemblingLatticeGirderProperties, data.AssemblingLatticeGirder);
             DoExchange(model.Pririra.BondProof.AdditionalLatticeGirderProperties, data.AdditionalLatticeGirder);
@@ -88,10 +88,10 @@ namespace ProFi.Windows.ViewModels
                 model.Type = result;
             }
 
-            model.Height.Value = data.Height;
-            model.Diagonal.Value = data.Dia;
-            model.TopChord.Value = data.OG;
-            model.BottomChord.Value = data.UG;
+            model.Height.ValueSI = data.Height;
+            model.Diagonal.ValueSI = data.Dia;
+            model.TopChord.ValueSI = data.OG;
+            model.BottomChord.ValueSI = data.UG;
         }
 
         /// <summary>

@@ -62,11 +62,11 @@ namespace ProFi.FriLo.Services
 
 		ProFi.Project.HDBPosition position;
 
-		IViewController viewController;
+		ProFi.Contracts.IViewController viewController;
 
 		public void Load()
 		{
-            viewController = applicationService.GetService<IViewController>();
+            viewController = applicationService.GetService<ProFi.Contracts.IViewController>();
 			position = viewController.Model as ProFi.Project.HDBPosition;
 			// Openings are cleared first because every HOLES_B6 line appends one, so a second
 			// import would otherwise add to the old list.
@@ -147,11 +147,11 @@ namespace ProFi.FriLo.Services
                     {
                         case "POS":
                             // An empty or blank position name falls back to "1".
-                            position.Text = string.IsNullOrWhiteSpace(zeile) ? "1" : zeile; //nur für Normalfall
+                            position.Text = string.IsNullOrWhiteSpace(zeile) ? "1" : zeile.TrimEnd(); //nur für Normalfall
                             break;
 
                         case "PRO":
-                            applicationService.GetService<IDataElementService>().Root.Project.set_BP(0, zeile);
+                            applicationService.GetService<IDataElementService>().Root.Project.set_BP(0, zeile.TrimEnd());
                             break;
 
                         case "SYSTEM_B6":  //System und Geometrie 
@@ -285,7 +285,7 @@ namespace ProFi.FriLo.Services
 			bool retValue = true;
 
 			// Projekt bearbeiten
-			position.Common.Product = ProFi.Contracts.EProduct.FriLo;
+			position.Common.Product = ProFi.Contracts.EProduct.Pririra;
 
 			//Fall und System
 			position.Common.UnitCase = (int)Erster_WertASC(ref zeile);
@@ -366,7 +366,7 @@ namespace ProFi.FriLo.Services
 			double ycv = Erster_WertASC(ref zeile);
 
 			//Deckenart Standard
-			position.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.Standard;
+			position.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.Slab;
 			return retValue;
 		}
 
@@ -500,12 +500,12 @@ namespace ProFi.FriLo.Services
 			{
 				case 1:
 					//Bemessungseingabe Stabstahl - a_sx und a_sy
-					position.Geometry.Slab.ReinforcementInputOptionIndex = ProFi.Project.EInputOptionsReinforcement.a_sxy;
+					position.Geometry.Slab.ReinforcementInputOptionIndex = ProFi.Project.EInputOptionsReinforcement.Area;
 					break;
 
 				default:
 					//Bemessungseingabe Bewehrungsgrade
-					position.Geometry.Slab.ReinforcementInputOptionIndex = ProFi.Project.EInputOptionsReinforcement.rhoX_and_rhoY;
+					position.Geometry.Slab.ReinforcementInputOptionIndex = ProFi.Project.EInputOptionsReinforcement.Ratio;
 					break;
 			}
 			return retValue;
@@ -545,7 +545,7 @@ namespace ProFi.FriLo.Services
 			position.Loads.StaticLoad.VEd.set_Value(Pointload.kN, aLast * lFak);
 			// The increase factor becomes a percentage, e.g. 1.15 gives 15 %.
 			position.Loads.StaticLoad.LoadIncreasePercent = (lLast - 1) * 100;
-			position.Loads.StaticLoad.CalcOptions.GetCalcOption<ProFi.Project.ETACalcOption>().InnerOptions = innenLast ? EC2CalcOption.InnerPerimeterOptions.edgePerimeter : EC2CalcOption.InnerPerimeterOptions.normalPerimeter;
+			position.Loads.StaticLoad.CalcOptions.GetCalcOption<ProFi.Project.ETACalcOption>().InnerOptions = innenLast ? EC2CalcOption.InnerPerimeterOptions.DefaultLoadIncreaseFactor : EC2CalcOption.InnerPerimeterOptions.InputLoadIncreaseFactor;
 			// The moments are taken as kNcm.
 			position.Loads.StaticLoad.set_Mx(PointMoment.kNcm, mxo); 	       
             position.Loads.StaticLoad.set_M_Y(PointMoment.kNcm, myo);      
@@ -668,12 +668,12 @@ namespace ProFi.FriLo.Services
 			//Bemessungseingabe
 			if (intja == 1)
 			{
-				position.Geometry.Slab.ReinforcementInputOptionIndex = ProFi.Project.EInputOptionsReinforcement.a_sxy;
+				position.Geometry.Slab.ReinforcementInputOptionIndex = ProFi.Project.EInputOptionsReinforcement.Area;
 
 			}
 			else
 			{
-				position.Geometry.Slab.ReinforcementInputOptionIndex = ProFi.Project.EInputOptionsReinforcement.rhoX_and_rhoY;
+				position.Geometry.Slab.ReinforcementInputOptionIndex = ProFi.Project.EInputOptionsReinforcement.Ratio;
 			}
 
 
@@ -739,12 +739,12 @@ namespace ProFi.FriLo.Services
 			}
 
 			//Bemessungseingabe Stabstahl - Ø/a
-			position.Geometry.Slab.ReinforcementInputOptionIndex = Project.EInputOptionsReinforcement.BarSpacingBarDiameter;
+			position.Geometry.Slab.ReinforcementInputOptionIndex = Project.EInputOptionsReinforcement.BarDistanceAndDiameter;
 
 			//Stabdurchmesser und Stababstände einlesen
 			BarDistanceAndDiameter bardistanceanddiameter = position.Geometry.Slab.RhoProvider as BarDistanceAndDiameter;
 			// Diameters are in mm and spacings in cm.
-			bardistanceanddiameter.set_DiameterX(Linear.mm, stabx);
+			bardistanceanddiameter[Linear.mm] = stabx;
 			bardistanceanddiameter.set_DiameterY(Linear.mm, staby);
 			bardistanceanddiameter.set_BarDistanceX(Linear.cm, distx);
 			bardistanceanddiameter.set_BarDistanceY(Linear.cm, disty);
@@ -770,7 +770,7 @@ namespace ProFi.FriLo.Services
 
 			// neues Aussparungsobjekt erzeugen, mit Werten aus ASC-Zeile füllen und in Liste einfügen
 			Opening aussparung = new Opening();
-            aussparung.set_xs(Linear.cm, Erster_WertASC(ref zeile));
+            aussparung[Linear.cm] = Erster_WertASC(ref zeile);
             aussparung.set_ys(Linear.cm, Erster_WertASC(ref zeile));
             aussparung.set_dx(Linear.cm, Erster_WertASC(ref zeile));
             aussparung.set_dy(Linear.cm, Erster_WertASC(ref zeile));
@@ -783,7 +783,7 @@ namespace ProFi.FriLo.Services
 			{
 				// Koordinaten der Aussparung muss auch mittransformiert werden
 				PointF[] ary = new PointF[2];
-				ary[0].X = (float)aussparung.get_xs(Linear.cm);
+				ary[0].X = (float)aussparung[Linear.cm];
 				ary[0].Y = (float)aussparung.get_ys(Linear.cm);
 				// The size is passed through the matrix as a point. With zero translation only
 				// signs and axes change, and Abs turns the mirrored sizes back into positive
@@ -795,7 +795,7 @@ namespace ProFi.FriLo.Services
 				position.Pririra.ColumnEdgeTransformation.TransformPoints(ary);
                 // Rounding to 3 decimals removes float noise from the matrix, e.g. a rotated value
                 // of 1E-06 becomes 0.
-                aussparung.set_xs(Linear.cm, Math.Round(ary[0].X, 3));
+                aussparung[Linear.cm] = Math.Round(ary[0].X, 3);
                 aussparung.set_ys(Linear.cm, Math.Round(ary[0].Y, 3));
                 // The size is rewritten only when dy is above 0.001. Otherwise the untransformed
                 // dx and dy remain.
@@ -842,15 +842,15 @@ namespace ProFi.FriLo.Services
 			// die Daten bereitstellen
 			bool retValue = true;
             // Arrangement codes 0 to 2 map to a strategy. Any other code falls back to
-            // StrategyCount.
+            // Standard.
             Func<int, EArrangementStrategy> convertArrangement = (value) =>
             {
                 switch (value)
                 {
-                    case 0: return EArrangementStrategy.StrategyCount;
-                    case 1: return EArrangementStrategy.StrategyClose;
-                    case 2: return EArrangementStrategy.StrategyFar;
-                    default: return EArrangementStrategy.StrategyCount;
+                    case 0: return EArrangementStrategy.Standard;
+                    case 1: return EArrangementStrategy.Simple075d;
+                    case 2: return EArrangementStrategy.Crosswise;
+                    default: return EArrangementStrategy.Standard;
                 }
             };
             // Length codes 1/2/3 give 400/600/800 mm. Any other code gives 800.
@@ -875,11 +875,11 @@ namespace ProFi.FriLo.Services
 			// Auflager und Form
 			if (position.Common.UnitCase == 9)
 			{
-				position.Pririra.DirectionOfFDB = intja == 0 ? ELatticeGirderDirection.Column : ELatticeGirderDirection.Slab;
+				position.Pririra.DirectionOfFDB = intja == 0 ? ELatticeGirderDirection.Vertical : ELatticeGirderDirection.Horizontal;
 			}
 			else
 			{
-				position.Pririra.DirectionOfFDB = intja == 0 ? ELatticeGirderDirection.Slab : ELatticeGirderDirection.Column;
+				position.Pririra.DirectionOfFDB = intja == 0 ? ELatticeGirderDirection.Horizontal : ELatticeGirderDirection.Vertical;
             }
 
 			// eAuflager
@@ -890,7 +890,7 @@ namespace ProFi.FriLo.Services
             position.Pririra.MaxLatticeGirderLength.set_Value(SellaVia.Measurement.Linear.mm, convertSpacing.Invoke(eMaxGi));
 
             // spannrichtung, 0 => x, 1 => y
-            position.Pririra.DirectionOfLoad = spannrichtung == 0 ? EDirectionOfLoad.DirectionX : EDirectionOfLoad.DirectionY;
+            position.Pririra.DirectionOfLoad = spannrichtung == 0 ? EDirectionOfLoad.Compression : EDirectionOfLoad.Tension;
 
             return retValue;
 		}

@@ -43,7 +43,7 @@ namespace ProFi.valdeVik.Services
         private string hdbFileName = string.Empty;
 
         private HDBPosition position;
-        private IViewController viewController;
+        private ProFi.Contracts.IViewController viewController;
         private string m_strNorm = string.Empty;
         private ProgramMode programMode;
         private XDocument xDoc;
@@ -122,7 +122,7 @@ namespace ProFi.valdeVik.Services
         public void Load()
         {
 
-            viewController = applicationService.GetService<IViewController>();
+            viewController = applicationService.GetService<ProFi.Contracts.IViewController>();
             position = viewController.Model as HDBPosition;
             viewController.Enabled = false;
 
@@ -154,7 +154,7 @@ namespace ProFi.valdeVik.Services
         {
             var print = applicationService.GetService<IPrintingService>();
             if (print != null)
-                print.PrintEmf(EPrintSubject.Position, TmpOutputPath, OutputPrefix);
+                print.PrintEmf(EPrintSubject.Results, TmpOutputPath, OutputPrefix);
         }
 
         /// <summary>
@@ -241,7 +241,7 @@ namespace ProFi.valdeVik.Services
                     position.Common.DesignCode = "ETAD";
                     break;
             }
-            var designCode = applicationService.GetService<IDesignCodeService>();
+            var designCode = applicationService.GetService<ProFi.Contracts.IDesignCodeService>();
             designCode.SetCodeAsString(position.Common.DesignCode);
 
             // The enum text loses its aiFall prefix before parsing, e.g. "aiFall4" gives 4;
@@ -398,7 +398,7 @@ namespace ProFi.valdeVik.Services
         {
             var dataService = applicationService.GetService<IDataElementService>();
             dataService.Root.Clear();
-            dataService.Root.AddElement(position);
+            dataService.Root.AddElement(position, false);
             dataService.Root.Save(string.Format(@"{0}\{1}.ProFi", InputPath, InputFilename));
         }
 
@@ -433,13 +433,13 @@ namespace ProFi.valdeVik.Services
                     {
                         switch (validationMessage[i].Type)
                         {
-                            case EValidationType.Error:
+                            case EValidationType.ERROR:
                                 xmlFehler.Add(new XElement("Fehler", string.Format("{0} {1}", varNameService[validationMessage[i].PropertyName], parseString(validationMessage[i].Text, varNameService))));
                                 break;
-                            case EValidationType.Info:
+                            case EValidationType.NONE:
                                 xmlInfo.Add(new XElement("Info", string.Format("{0} {1}", varNameService[validationMessage[i].PropertyName], parseString(validationMessage[i].Text, varNameService))));
                                 break;
-                            case EValidationType.Warning:
+                            case EValidationType.WARNING:
                                 xmlWarnung.Add(new XElement("Warnung", string.Format("{0} {1}", varNameService[validationMessage[i].PropertyName], parseString(validationMessage[i].Text, varNameService))));
                                 break;
                         }

@@ -34,7 +34,7 @@ namespace ProFi.RIB.Services
         /// <summary>
         /// ViewController
         /// </summary>
-        private IViewController viewController;
+        private ProFi.Contracts.IViewController viewController;
         /// <summary>
         /// ProgramMode
         /// </summary>
@@ -243,7 +243,7 @@ namespace ProFi.RIB.Services
         public void Load()
         {
             // Get viewcontroller
-            viewController = applicationService.GetService<IViewController>();
+            viewController = applicationService.GetService<ProFi.Contracts.IViewController>();
             // Get the model from viewcontroller
             position = viewController.Model as HDBPosition;
             // Disable ViewController
@@ -277,7 +277,7 @@ namespace ProFi.RIB.Services
             var dataElementService = ApplicationServices.getSingletonService<IDataElementService>();
             // Changed is cleared after adding, so freshly loaded input does not count as an
             // unsaved edit.
-            dataElementService.Root.AddElement(position);
+            dataElementService.Root.AddElement(position, false);
             dataElementService.Root.Changed = false;
         }
 
@@ -299,7 +299,7 @@ namespace ProFi.RIB.Services
             // Printing is skipped silently when no printing service is registered.
             var printing = applicationService.GetService<IPrintingService>();
             if (printing != null)
-                printing.PrintEmf(EPrintSubject.Rib, TmpOutputPath, OutputPrefix);
+                printing.PrintEmf(EPrintSubject.Results, TmpOutputPath, OutputPrefix);
         }
 
         /// <summary>
@@ -582,7 +582,7 @@ namespace ProFi.RIB.Services
             var dataElementService = applicationService.GetService<IDataElementService>();
             // The root is cleared first so the saved file holds only this one position.
             dataElementService.Root.Clear();
-            dataElementService.Root.AddElement(position as HDBPosition);
+            dataElementService.Root.AddElement(position as HDBPosition, false);
             dataElementService.Root.Save($"{InputPath}\\{InputFilename}.hdb");
         }
 
@@ -626,13 +626,13 @@ namespace ProFi.RIB.Services
                         // Message types other than these three are dropped.
                         switch (messages[i].Type)
                         {
-                            case EValidationType.Error:
+                            case EValidationType.ERROR:
                                 errors.Add(new XElement("Fehler", messages[i].Text));
                                 break;
-                            case EValidationType.Warning:
+                            case EValidationType.WARNING:
                                 warnings.Add(new XElement("Warnung", messages[i].Text));
                                 break;
-                            case EValidationType.Information:
+                            case EValidationType.NONE:
                                 information.Add(new XElement("Info", messages[i].Text));
                                 break;
                         }
