@@ -87,10 +87,12 @@ namespace Pririra.Results
 
             BetaRed = kernel.BetaRed;
 
-            CircularRingWidths = kernel.CircularRingWidths;
-            AsReq = kernel.AsReq;
+            // The kernel clears and refills its lists for the next position it calculates, so
+            // the results keep copies of their own.
+            CircularRingWidths = new List<double>(kernel.CircularRingWidths);
+            AsReq = new List<double>(kernel.AsReq);
 
-            GirdersCount = kernel.GirdersCount;
+            GirdersCount = new Dictionary<string, int>(kernel.GirdersCount);
 
             this.BoundProofIsSuccess = kernel.BoundProofIsSuccess;
             this.BoundProofList = kernel.BoundProofList;

@@ -112,7 +112,13 @@ Imports FentaVan.Extensions
         m_model = value
         If Not m_model Is Nothing Then
           AddHandler m_model.PropertyChanged, AddressOf ModelPropertyChanged
+          ' The new model's data is written back into the views, as Refresh does: the views
+          ' ask no questions about a position they are only shown.
+          Dim wasWritingBack = m_isDataWritingBack
+          m_isDataWritingBack = True
           firePropertyChanged(Me, New PropertyChangedEventArgs("IModel"))
+          m_isDataWritingBack = wasWritingBack
+          firePropertyChanged(Me, New PropertyChangedEventArgs("IsDataWritingBack"))
         End If
       End If
 

@@ -60,4 +60,24 @@ Imports SellaVia.Measurement
         Next
     End Sub
 
+    <TestMethod()> Public Sub EachPositionKeepsItsOwnResults()
+        Dim services = ApplicationServices.Instance
+        Dim results As New List(Of IETAResults)
+        For Each vEd In {600.0, 900.0}
+            Dim position As New HDBPosition()
+            position.Common.DesignCode = "ETAD"
+            position.Common.Product = EProduct.Pririra
+            position.Geometry.Slab.h.Value(Linear.cm) = 24
+            position.Geometry.Slab.dm.Value(Linear.cm) = 20
+            position.Geometry.Column.a.Value(Linear.cm) = 40
+            position.Geometry.Column.b.Value(Linear.cm) = 40
+            position.Loads.StaticLoad.VEd.Value(Pointload.kN) = vEd
+            services.GetService(Of IViewController)().Model = position
+            services.GetService(Of ICalculationService)().Start()
+            results.Add(CType(position.Results, IETAMultipleResults).StaticResults)
+        Next
+        Assert.IsTrue(results(0).AsReq.Count > 0)
+        Assert.IsTrue(results(0).AsReq(0) < results(1).AsReq(0), String.Join(" ", results(0).AsReq) & " / " & String.Join(" ", results(1).AsReq))
+    End Sub
+
 End Class

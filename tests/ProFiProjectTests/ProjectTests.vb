@@ -51,7 +51,7 @@ Imports SellaVia.Measurement
     End Sub
 
     <TestMethod> Public Sub OldHdbFileOpensConverted()
-        File.WriteAllText(FileName & ".hdb", "<DOCUMENT><HEADER><Version HDB=""8.1""/><Building_Project BP1="""" BP2="""" BP3=""""/><Address A1="""" A2=""""/><Project_Number PN=""""/></HEADER>" &
+        File.WriteAllText(FileName & ".hdb", "<DOCUMENT><HEADER><Version HDB=""8.1""/><Building_Project BP1=""Hall 4"" BP2=""Slab 2"" BP3=""Axis C""/><Address A1="""" A2=""""/><Project_Number PN=""""/></HEADER>" &
             "<HDB_CALCULATION><POSITION Label=""P7"" Basis=""6"" Case=""Fall2"" Note="""" Count=""1""/><SLAB><Edge e=""----""/><Thickness d0=""25""/><Effective_height hm=""21""/>" &
             "<Reinforcement_ratio mue=""1"" mue_y=""1"" mue_erf=""0"" as_x=""5"" as_y=""5""/><Reinforcement Value=""0""/><Cover co=""2"" cu=""2""/><Span_lengths lx=""6"" ly=""6""/><Concrete Bk=""C 30/37""/>" &
             "<K1K2 k=""0""/><Art Value=""0""/><syma s=""0""/><Steel AlfaS=""1.3""/><AngleF9 alfa=""0""/><Membrane_effect m=""False""/><Soil_pressure Sigma0=""0""/></SLAB>" &
@@ -72,6 +72,7 @@ Imports SellaVia.Measurement
         Assert.AreEqual(250, q.Geometry.Slab.h.Value(Linear.mm), 0.001)
         Assert.AreEqual(400, q.Geometry.Column.a.Value(Linear.mm), 0.001)
         Assert.AreEqual(500000, q.Loads.StaticLoad.VEd.Value(Pointload.N), 0.001)
+        Assert.AreEqual("Hall 4|Slab 2|Axis C", String.Join("|", Root.Project.BP(0), Root.Project.BP(1), Root.Project.BP(2)))
     End Sub
 
     <TestMethod> Public Sub FileThatIsNoXmlIsRefused()

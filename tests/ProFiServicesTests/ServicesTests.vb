@@ -51,4 +51,24 @@ Imports SellaVia.Measurement
         Assert.AreEqual("ContinuousPerimeterIsNotPossible", asked)
         Assert.AreEqual(35, p.Loads.StaticLoad.LoadIncreasePercent, 0.001)
     End Sub
+
+    <TestMethod> Public Sub SwitchToABladeColumnAsksNothingAndChangesNoPosition()
+        Dim asked As New List(Of String)
+        Dim handler As IRequesting.RequestingEventHandler = Sub(s, e) asked.Add(e.Request.ID)
+        AddHandler Services.GetService(Of IRequestService)().Requesting, handler
+        Dim a = NewPosition("ETAA", 1)
+        a.Common.Product = EProduct.Pririra
+        a.Loads.StaticLoad.LoadIncreasePercent = 15
+        Services.GetService(Of ICalculationService)().Start()
+        Dim b As New HDBPosition ' shown as it was entered: a blade column with its own load increase
+        b.Common.Product = EProduct.Pririra
+        b.Common.DesignCode = "ETA"
+        b.Geometry.Column.a.Value(Linear.mm) = 0
+        b.Loads.StaticLoad.LoadIncreasePercent = 10
+        Services.GetService(Of IViewController)().Model = b
+        RemoveHandler Services.GetService(Of IRequestService)().Requesting, handler
+        CollectionAssert.DoesNotContain(asked, "ContinuousPerimeterIsNotPossible")
+        Assert.AreEqual(15, a.Loads.StaticLoad.LoadIncreasePercent, 0.001)
+        Assert.AreEqual(10, b.Loads.StaticLoad.LoadIncreasePercent, 0.001)
+    End Sub
 End Class
