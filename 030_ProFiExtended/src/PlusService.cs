@@ -2,6 +2,7 @@ using System;
 using System.Configuration;
 using SellaVia.Common;
 using ProFi.Contracts;
+using ProFi.Options;
 using System.ComponentModel;
 using System.Security.Principal;
 
@@ -41,7 +42,7 @@ namespace ProFi.Extended
                 {
                     enabled = value;
 
-                    firePropertyChanged(nameof(IsActive));
+                    firePropertyChanged(nameof(Enabled));
                 }
             }
         }

@@ -10,7 +10,7 @@ namespace ProFi.Reinforcement
 	[Service]
 	public class ReinforcementService : IReinforcementService, ProFi.Contracts.IService, SellaVia.Common.IService, System.IDisposable, SellaVia.Common.IView
 	{
-		private IViewController _ViewController = default;
+		private ProFi.Contracts.IViewController _ViewController = default;
 		private IRho _RohProvider;
 		private RhoCalculationBase	_RhoCalculation;
 
@@ -89,7 +89,7 @@ namespace ProFi.Reinforcement
 		{
 			// If no view controller is found, the service is never attached and receives no model
 			// changes.
-			this._ViewController = sender.GetService<IViewController>();
+			this._ViewController = sender.GetService<ProFi.Contracts.IViewController>();
 
 			if (this._ViewController is not null)
 			{

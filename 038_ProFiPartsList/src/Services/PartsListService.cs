@@ -72,7 +72,7 @@ namespace ProFi.PartsList.Services
             if(wizard.ShowDialog() == true)
             {
                 // Any result other than ExcelExport goes to the print preview.
-                if(((wizard.DataContext as ViewModel.PartsListWizardViewModel).Result == global::EWizardResult.ExcelExport))
+                if(((wizard.DataContext as ViewModel.PartsListWizardViewModel).Result == EWizardResult.ExcelExport))
                 {
                     var exportService = applicationService.GetService<IExportService>();
                     if (exportService != null)
@@ -101,7 +101,7 @@ namespace ProFi.PartsList.Services
                 {
                     var printService = applicationService.GetService<IPrintingService>();
 
-                    printService.PreView(EPrintSubject.List);
+                    printService.PreView(EPrintSubject.STCList);
 
                 }
             }

@@ -1,5 +1,6 @@
 using SellaVia.Common;
 using ProFi.Contracts;
+using ProFi.Extended;
 using ProFi.PartsList.Interfaces;
 using ProFi.PartsList.Pages;
 using ProFi.PartsList.PartsList;
@@ -125,7 +126,7 @@ namespace ProFi.PartsList.ViewModel
             }
         }
 
-        public ICommand ExcelExportCommand { get; protected set; }
+        public System.Windows.Input.ICommand ExcelExportCommand { get; protected set; }
 
         public EWizardResult Result { get; protected set; }
 

@@ -2,6 +2,7 @@ using SellaVia.Data;
 using SellaVia.Measurement;
 using ProFi.Contracts;
 using ProFi.PartsList.Interfaces;
+using ProFi.PartsList.Services;
 using ProFi.PartsList.ViewModel;
 using ProFi.Project;
 using System;
@@ -77,7 +78,7 @@ namespace ProFi.PartsList.ViewModel
             {
                 // Synthetic root labelled "Positions" with no data element; SelectAll and
                 // SelectNone act on it, so it must exist before they are called.
-                posNode = new TreeViewItemViewModel(this,null,null, PartsList.Ressources.TreeViewRessource.Positions, 0, 0, true);
+                posNode = new TreeViewItemViewModel(this,null,null, ProFi.PartsList.Ressources.TreeViewRessource.Positions, 0, 0, true);
                
                 oldCollection.Add(posNode);
                 foreach(StructureElement child in data.RootComponent.List)
@@ -85,6 +86,7 @@ namespace ProFi.PartsList.ViewModel
             }            
 
             items = oldCollection;
+            SetPositions();
         }
 
         private TreeViewItemViewModel AddDataTreeNode(TreeViewItemViewModel parentNode, StructureElement newElement)
@@ -134,8 +136,29 @@ namespace ProFi.PartsList.ViewModel
                 SetChildItemsStates(item);
                 SetParentItemsStates(item);
                 isUnLock = true;
+                SetPositions();
             }
 
+        }
+
+        /// <summary>
+        /// The checked positions of the tree, in tree order, are the positions of the parts list.
+        /// </summary>
+        private void SetPositions()
+        {
+            var listService = ApplicationServices.GetInstance().GetService(typeof(IPartsListManager)) as PartsListService;
+            if (listService == null || posNode == null)
+                return;
+            listService.Positions.Clear();
+            AddCheckedPositions(posNode, listService.Positions);
+        }
+
+        private void AddCheckedPositions(TreeViewItemViewModel node, List<IPosition> positions)
+        {
+            if (node.IsChecked == true && node.Element is IPosition)
+                positions.Add((IPosition)node.Element);
+            foreach (TreeViewItemViewModel child in node.Items)
+                AddCheckedPositions(child, positions);
         }
         /// <summary>
         /// A parent becomes null (indeterminate) as soon as any sibling differs from this item,
