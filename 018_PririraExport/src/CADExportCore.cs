@@ -30,7 +30,7 @@ namespace Pririra.Export
         [Export("CADExportContract")]
         public void CADExport(string fileName)
         {
-            IViewController iViewController = ApplicationServices.getSingletonService<IViewController>();
+            ProFi.Contracts.IViewController iViewController = ApplicationServices.getSingletonService<ProFi.Contracts.IViewController>();
             // With no open model nothing is written and the culture is left unchanged.
             if (iViewController == null || iViewController.Model == null) return;
             this.position = iViewController.Model as HDBPosition;
@@ -62,7 +62,7 @@ namespace Pririra.Export
             {
                 // Cover is read in millimetres and written divided by ten with at most one
                 // decimal, e.g. 25 mm becomes "2.5" and 30 mm becomes "3".
-                sb.AppendLine((this.position.Geometry.Slab.Cu[Linear.mm] / 10.0).ToString("0.#"));
+                sb.AppendLine((this.position.Geometry.Slab.Cu.get_Value(Linear.mm) / 10.0).ToString("0.#"));
             }
 
             // The file is built fully in memory first and only then created, and any existing file

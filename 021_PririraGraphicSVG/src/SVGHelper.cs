@@ -303,12 +303,12 @@ namespace Pririra.GraphicSVG
         /// <param name="no">der wievielte SVG es ist.</param>
         protected virtual void SaveArrangement(XDocument doc, int no)
         {
-            // Takes the part after the last backslash and before the final letters-only extension.
+            // Takes the part after the last path separator and before the final letters-only extension.
             // Example: "...\case7.xml" gives "case7", and the file is saved as "case7 -
             // Arrangement 3.html" in the same directory. FileName must be set before any drawing
             // is made, and an existing file with that name is overwritten.
-            string name = Regex.Match(FileName, @"[^\\]*(?=[.][a-zA-Z]+$)").Value;
-            doc.Save(string.Format(@"{0}\{1} - Arrangement {2}.html", new FileInfo(FileName).Directory, name, no));
+            string name = Regex.Match(FileName, @"[^\\/]*(?=[.][a-zA-Z]+$)").Value;
+            doc.Save(Path.Combine(new FileInfo(FileName).DirectoryName, string.Format("{0} - Arrangement {1}.html", name, no)));
         }
 
         /// <summary>
@@ -524,8 +524,8 @@ namespace Pririra.GraphicSVG
         {
             // Same naming rule as SaveArrangement, with "Section" in the name. Arrangement and
             // section drawings with the same number therefore do not overwrite each other.
-            string name = Regex.Match(FileName, @"[^\\]*(?=[.][a-zA-Z]+$)").Value;
-            doc.Save(string.Format(@"{0}\{1} - Section {2}.html", new FileInfo(FileName).Directory, name, no));
+            string name = Regex.Match(FileName, @"[^\\/]*(?=[.][a-zA-Z]+$)").Value;
+            doc.Save(Path.Combine(new FileInfo(FileName).DirectoryName, string.Format("{0} - Section {1}.html", name, no)));
         }
 
         /// <summary>

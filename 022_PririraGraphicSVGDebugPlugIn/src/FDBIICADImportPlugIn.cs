@@ -19,13 +19,21 @@ namespace Pririra.GraphicSVG.Debug.PlugIn
             objDlg.Filter = "CAD (*.cad)|*.cad";
             if (objDlg.ShowDialog().Value == true)
             {
-                bool csvWasCreated = SVGCADImport.Create(objDlg.FileName);
-                // The folder is opened only when the conversion reports success; a false result
-                // ends silently.
-                if (csvWasCreated)
-                {
-                    Process.Start(new FileInfo(objDlg.FileName).DirectoryName);
-                }
+                Import(objDlg.FileName);
+            }
+        }
+
+        /// <summary>
+        /// The part after the dialog: runs from the file name the dialog returned.
+        /// </summary>
+        internal void Import(string fileName)
+        {
+            bool csvWasCreated = SVGCADImport.Create(fileName);
+            // The folder is opened only when the conversion reports success; a false result
+            // ends silently.
+            if (csvWasCreated)
+            {
+                Process.Start(new FileInfo(fileName).DirectoryName);
             }
         }
 

@@ -20,34 +20,42 @@ namespace Pririra.GraphicSVG.Debug.PlugIn
             objDlg.Filter = "html (*.html)|*.html";
             if (objDlg.ShowDialog().Value == true)
             {
-                ProFi.Contracts.ICalculationService calcService = applicationServices.GetService(typeof(ProFi.Contracts.ICalculationService)) as ProFi.Contracts.ICalculationService;
-                if (calcService != null)
+                Export(applicationServices, objDlg.FileName);
+            }
+        }
+
+        /// <summary>
+        /// The part after the dialog: runs from the file name the dialog returned.
+        /// </summary>
+        internal void Export(IApplicationServices applicationServices, string fileName)
+        {
+            ProFi.Contracts.ICalculationService calcService = applicationServices.GetService(typeof(ProFi.Contracts.ICalculationService)) as ProFi.Contracts.ICalculationService;
+            if (calcService != null)
+            {
+                CalculationEU calc = calcService.PririraCalculationStrategy as CalculationEU;
+
+                if (calc == null && calcService.PririraCalculationStrategy is IDesignCodeMultipleCalculation)
                 {
-                    CalculationEU calc = calcService.PririraCalculationStrategy as CalculationEU;
+                    calc = (calcService.PririraCalculationStrategy as IDesignCodeMultipleCalculation).StaticCalculation as CalculationEU;
+                }
 
-                    if (calc == null && calcService.PririraCalculationStrategy is IDesignCodeMultipleCalculation)
+                // The cast assumes the arrangement is a LatticeGirderArrangement; any other
+                // type gives null here and the BondProof access throws rather than skipping.
+                if (calc != null && calc.StrategyModel != null && calc.Arrangement != null && (calc.Arrangement as LatticeGirderArrangement).BondProof.AsProv != null)
+                {
+                    SVGHelper.FileName = fileName;
+
+                    // The loop count comes from AsProv, yet the sections and As values come
+                    // from separate per-ring lists, so those lists must hold at least as many
+                    // entries as AsProv or indexing throws.
+                    for (int i=0; i< (calc.Arrangement as LatticeGirderArrangement).BondProof.AsProv.Count; i++)
                     {
-                        calc = (calcService.PririraCalculationStrategy as IDesignCodeMultipleCalculation).StaticCalculation as CalculationEU;
+                        IReinforcementCalculation reinforcCalc = (calc.Arrangement as LatticeGirderArrangement).BondProof.ReinforcementCalculation;
+                        // Drawings are numbered from 1 while the ring lists are indexed from
+                        // 0, so index 0 becomes drawing 1.
+                        SVGHelper.CreateSVG(calc.StrategyModel, calc.Arrangement, calc.StrategyModel.ls_req, i+1, reinforcCalc.SectionsForEachCircularRing[i], reinforcCalc.AsValuesForEachCircularRing[i]);
                     }
-
-                    // The cast assumes the arrangement is a LatticeGirderArrangement; any other
-                    // type gives null here and the BondProof access throws rather than skipping.
-                    if (calc != null && calc.StrategyModel != null && calc.Arrangement != null && (calc.Arrangement as LatticeGirderArrangement).BondProof.AsProv != null)
-                    {
-                        SVGHelper.FileName = objDlg.FileName;
-
-                        // The loop count comes from AsProv, yet the sections and As values come
-                        // from separate per-ring lists, so those lists must hold at least as many
-                        // entries as AsProv or indexing throws.
-                        for (int i=0; i< (calc.Arrangement as LatticeGirderArrangement).BondProof.AsProv.Count; i++)
-                        {
-                            IReinforcementCalculation reinforcCalc = (calc.Arrangement as LatticeGirderArrangement).BondProof.ReinforcementCalculation;
-                            // Drawings are numbered from 1 while the ring lists are indexed from
-                            // 0, so index 0 becomes drawing 1.
-                            SVGHelper.CreateSVG(calc.StrategyModel, calc.Arrangement, calc.StrategyModel.ls_req, i+1, reinforcCalc.SectionsForEachCircularRing[i], reinforcCalc.AsValuesForEachCircularRing[i]);
-                        }
-                        Process.Start(new FileInfo(objDlg.FileName).DirectoryName);
-                    }
+                    Process.Start(new FileInfo(fileName).DirectoryName);
                 }
             }
         }

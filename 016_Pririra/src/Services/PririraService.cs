@@ -14,9 +14,7 @@ namespace Pririra.Services {
             // the export plug-in is checked.
             DirectoryInfo info = new FileInfo(new System.Uri(typeof(PririraService).Assembly.CodeBase).LocalPath).Directory;
             if (File.Exists(Path.Combine(info.FullName, "Pririra.Export.dll"))) {
-                // The catalog scans ".", the current working directory, not the folder checked
-                // above; if the two differ, the plug-in may be found here but not imported.
-                AttributedModelServices.ComposeParts(new CompositionContainer(new DirectoryCatalog(".", "Pririra.Export.dll")), this);
+                AttributedModelServices.ComposeParts(new CompositionContainer(new DirectoryCatalog(info.FullName, "Pririra.Export.dll")), this);
             }
         }
 
