@@ -25,12 +25,12 @@ Public Interface IOptionCalculation
 End Interface
 
 ''' <summary>
-''' Defaults for new lattice-girder positions; lengths in mm.
+''' Defaults for new lattice-girder positions; lengths in mm, the maximum girder length in whole mm.
 ''' </summary>
 Public Interface IOptionsPririra
     ReadOnly Property DistanceBesideColumn As IOption(Of Double)
     ReadOnly Property DistanceToFaceOfColumn As IOption(Of Double)
-    ReadOnly Property MaxLatticeGirderLength As IOption(Of Double)
+    ReadOnly Property MaxLatticeGirderLength As IOption(Of Integer)
     ReadOnly Property IsGradingOfGirdersAllowed As IOption(Of Boolean)
     ReadOnly Property ConcreteCoverZeroForCADExport As IOption(Of Boolean)
 End Interface

@@ -18,7 +18,7 @@ namespace ProFi.Options
 	{
 		public IOption<double> DistanceBesideColumn { get; internal set; }
 		public IOption<double> DistanceToFaceOfColumn { get; internal set; }
-		public IOption<double> MaxLatticeGirderLength { get; internal set; }
+		public IOption<int> MaxLatticeGirderLength { get; internal set; }
 		public IOption<bool> IsGradingOfGirdersAllowed { get; internal set; }
 		public IOption<bool> ConcreteCoverZeroForCADExport { get; internal set; }
 	}

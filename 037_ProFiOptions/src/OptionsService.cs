@@ -40,7 +40,7 @@ namespace ProFi.Options
 			{
 				DistanceBesideColumn = Create<double>(OptionKeys.DistanceBesideColumn),
 				DistanceToFaceOfColumn = Create<double>(OptionKeys.DistanceToFaceOfColumn),
-				MaxLatticeGirderLength = Create<double>(OptionKeys.MaxLatticeGirderLength),
+				MaxLatticeGirderLength = Create<int>(OptionKeys.MaxLatticeGirderLength),
 				IsGradingOfGirdersAllowed = Create<bool>(OptionKeys.IsGradingOfGirdersAllowed),
 				ConcreteCoverZeroForCADExport = Create<bool>(OptionKeys.ConcreteCoverZeroForCADExport),
 			};

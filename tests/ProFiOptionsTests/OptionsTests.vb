@@ -19,19 +19,19 @@ Imports SellaVia.Measurement
 
     <TestMethod> Public Sub OptionsOfTheSectionAndTheirChangesReachTheirReaders()
         Dim options = Services.GetService(Of IOptionsService)()
-        Assert.AreEqual(800.0, options.OptionsPririra.MaxLatticeGirderLength.Value)
+        Assert.AreEqual(800, options.OptionsPririra.MaxLatticeGirderLength.Value)
         Assert.IsTrue(options.OptionsPririra.IsGradingOfGirdersAllowed.Value)
         Assert.IsFalse(options.OptionsPririra.ConcreteCoverZeroForCADExport.Value)
         Assert.AreEqual(ECreatePositionsWith.Default, options.CreatePositions.Value)
         Assert.AreEqual(800.0, New HDBPosition().Pririra.MaxLatticeGirderLength.Value(Linear.mm), 0.001)
         Dim changed As String = Nothing
         AddHandler options.PropertyChanged, Sub(s, e) changed = e.PropertyName
-        options.SetValue(options.OptionsPririra.MaxLatticeGirderLength, 1200.0)
+        options.SetValue(options.OptionsPririra.MaxLatticeGirderLength, 1200)
         Try
             Assert.AreEqual("MaxLatticeGirderLength", changed)
             Assert.AreEqual(120.0, New HDBPosition().Pririra.MaxLatticeGirderLength.Value(Linear.cm), 0.001)
         Finally
-            options.SetValue(options.OptionsPririra.MaxLatticeGirderLength, 800.0)
+            options.SetValue(options.OptionsPririra.MaxLatticeGirderLength, 800)
         End Try
     End Sub
 
