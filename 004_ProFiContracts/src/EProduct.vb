@@ -239,6 +239,7 @@ Namespace EnumDictionary
         EasyLine
         FireProofing
         FireProofingP1
+        Console
     End Enum
 
     Public Enum ProgramStartType
