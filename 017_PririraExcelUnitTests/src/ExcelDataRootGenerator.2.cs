@@ -10,6 +10,8 @@ using SellaVia.Measurement;
 using Linear = SellaVia.Measurement.Linear;
 using PointLoad = SellaVia.Measurement.Pointload;
 using PointMoment = SellaVia.Measurement.PointMoment;
+// Every workbook has the same column layout; the root generator reads it by the names of ETA_EU.
+using EColumnIndex = Pririra.ExcelUnitTests.ETA_EU.EColumnIndex;
 
 namespace Pririra.ExcelUnitTests
 {
@@ -71,7 +73,7 @@ namespace Pririra.ExcelUnitTests
             hdbPosition.Common.UnitCase = System.Convert.ToInt32(row[2]);
 
 
-            hdbPosition.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.Slab;
+            hdbPosition.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.Slab;
             hdbPosition.Common.Product = EProduct.FDB2;
             hdbPosition.Pririra.DirectionOfFDB = ELatticeGirderDirection.alongX;
             // Column 10 equal to "Stiel" means a linear load; any other text means a surface load.
@@ -100,24 +102,24 @@ namespace Pririra.ExcelUnitTests
 
             if ((string)row[3] == "Einzelfundament")
             {
-                hdbPosition.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.SingleFoundation;
+                hdbPosition.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.SingleFoundation;
                 hdbPosition.Geometry.Slab.set_SingleFoundationLX(Linear.mm, toDouble(row, EColumnIndex.l_x));
                 hdbPosition.Geometry.Slab.set_SingleFoundationLY(Linear.mm, toDouble(row, EColumnIndex.l_y));
                 // Ground pressure = V_Ed * 1000 / (lx * ly in m); for example, 1.2 MN on 2 m x 1.5
                 // m gives 400 kN/m2. The value is set again from the sig_0 column further down for
                 // every slab type.
                 hdbPosition.Loads.StaticLoad.set_Sigma0(SellaVia.Measurement.Distributedload.kN_m2, toDouble(row, EColumnIndex.V_Ed) * 1000 / (hdbPosition.Geometry.Slab.get_SingleFoundationLX(Linear.m) * hdbPosition.Geometry.Slab.get_SingleFoundationLY(Linear.m)));
-                hdbPosition.Arrangement.Art = EnumDictionary.HDBArt.Downstands;
+                hdbPosition.Arrangement.Art = ProFi.Contracts.EnumDictionary.HDBArt.Downstands;
             }
             else if ((string)row[3] == "Bodenplatte")
             {
-                hdbPosition.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.BasePlate;
+                hdbPosition.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.BasePlate;
                 hdbPosition.Loads.StaticLoad.set_Sigma0(SellaVia.Measurement.Distributedload.kN_m2, toDouble(row, EColumnIndex.sig_0));
-                hdbPosition.Arrangement.Art = EnumDictionary.HDBArt.Downstands;
+                hdbPosition.Arrangement.Art = ProFi.Contracts.EnumDictionary.HDBArt.Downstands;
             }
             else if((string)row[3] == "Elementdecke")
             {
-                hdbPosition.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.ElementSlab;
+                hdbPosition.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.ElementSlab;
                 hdbPosition.Pririra.VerificationOfShear = true;
                 // Only the exact text "glatt" gives a smooth surface; anything else, including an
                 // empty cell, gives rough.
@@ -210,7 +212,7 @@ namespace Pririra.ExcelUnitTests
             }
 
 
-            if (hdbPosition.Geometry.Slab.SlabType == EnumDictionary.SlabTyp.SingleFoundation)
+            if (hdbPosition.Geometry.Slab.SlabType == ProFi.Contracts.EnumDictionary.SlabTyp.SingleFoundation)
             {
                 // For single foundations, sigma0 is computed automatically only when the sig_0
                 // cell is below 0.001, which includes empty cells.
@@ -221,7 +223,7 @@ namespace Pririra.ExcelUnitTests
             hdbPosition.Loads.StaticLoad.IsLoadDin4149 = row[9].ToString().Contains("ja");
 
             hdbPosition.Loads.StaticLoad.PunchingShearforceEarthquake.set_Value(PointLoad.MN, toDouble(row, EColumnIndex.V_Ed_Erdbeben));
-            hdbPosition.Loads.StaticLoad.set_Sigma0Earthquake(SellaVia.Measurement.Distributedload.kN_m2, toDouble(row, EColumnIndex.sig_0_Erdbeben));
+            hdbPosition.Loads.StaticLoad[SellaVia.Measurement.Distributedload.kN_m2] = toDouble(row, EColumnIndex.sig_0_Erdbeben);
 
             hdbPosition.Geometry.OpeningsList.Clear();
             double dx = toDouble(row, EColumnIndex.d_x);
@@ -233,7 +235,7 @@ namespace Pririra.ExcelUnitTests
             if (dx + dy > 1)
             {
                 Opening newOpening = new Opening();
-                newOpening.set_xs(Linear.cm, toDouble(row, EColumnIndex.x_s));
+                newOpening[Linear.cm] = toDouble(row, EColumnIndex.x_s);
                 newOpening.set_ys(Linear.cm, toDouble(row, EColumnIndex.y_s));
                 newOpening.set_dx(Linear.cm, dx);
                 newOpening.set_dy(Linear.cm, dy);

@@ -98,7 +98,7 @@ namespace Pririra.ExcelUnitTests.ETA_A
         [TestInitialize()]
         public void MyTestInitialize()
         {
-            ViewController = ApplicationServices.GetInstance().GetService<IViewController>();
+            ViewController = ApplicationServices.GetInstance().GetService<ProFi.Contracts.IViewController>();
             CalculationService = ApplicationServices.GetInstance().GetService<ICalculationService>();
             Request = (IRequestService)ApplicationServices.GetInstance().GetService(typeof(IRequestService));
             ViewController.Refresh();
@@ -221,7 +221,7 @@ namespace Pririra.ExcelUnitTests.ETA_A
 
             if (!noCalculations.Contains(nr))
             {
-                ViewController.Model = position;
+                ViewController.Model = (SellaVia.Common.IModel)position;
 
                 CalculationService.Start();
 

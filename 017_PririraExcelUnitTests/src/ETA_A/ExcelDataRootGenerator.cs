@@ -79,15 +79,15 @@ namespace Pririra.ExcelUnitTests.ETA_A
             // These casts to string throw if a cell is empty or holds a number. The unit case must
             // convert to an integer.
             position.Name = (string)row[(int)EColumnIndex.number]; position.Common.DesignCode = designCode; position.Common.UnitCase = System.Convert.ToInt32(row[(int)EColumnIndex.unit_case]);
-            position.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.INSITUSLAB; position.Common.Product = EProduct.Pririra;
+            position.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.INSITUSLAB; position.Common.Product = EProduct.Pririra;
             // The load direction comes from fixed column 10, which is not taken from EColumnIndex.
             position.Pririra.DirectionOfFDB = ELatticeGirderDirection.X; position.Pririra.DirectionOfLoad = (string)row[10] == "Stiel" ? EDirectionOfLoad.Column : EDirectionOfLoad.Slab;
-            position.Pririra.DistanceBesideColumn.Value = Linear.mm.convertToBase(39);
-            position.Pririra.DistanceToFaceOfColumn.Value = Linear.mm.convertToBase(0);
-            position.Pririra.MaxLatticeGirderLength.Value = Linear.mm.convertToBase(800);
+            position.Pririra.DistanceBesideColumn.set_Value(Linear.mm, 39);
+            position.Pririra.DistanceToFaceOfColumn.set_Value(Linear.mm, 0);
+            position.Pririra.MaxLatticeGirderLength.set_Value(Linear.mm, 800);
             position.Pririra.JointParallelToFDB = false;
             position.Pririra.JointPerpendicularToFDB = false;
-            position.Pririra.UpperLoopOfDiagonals.Value = Linear.mm.convertToBase(50);
+            position.Pririra.UpperLoopOfDiagonals.set_Value(Linear.mm, 50);
             position.Pririra.VerificationOfShear = false;
             position.Pririra.ParallelAligned = (string)row[(int)EColumnIndex.parallel_isAligned] == "ja";
             switch ((string)row[(int)EColumnIndex.parallel])
@@ -100,41 +100,41 @@ namespace Pririra.ExcelUnitTests.ETA_A
             // SlabType
             if ((string)row[(int)EColumnIndex.slab_type] == "Einzelfundament")
             {
-                position.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.SINGLEFOUNDATION;
-                position.Geometry.Slab.SingleFoundationLX.Value = Linear.mm.convertToBase(this.toDouble(row, EColumnIndex.l_x));
-                position.Geometry.Slab.SingleFoundationLY.Value = Linear.mm.convertToBase(this.toDouble(row, EColumnIndex.l_y));
+                position.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.SINGLEFOUNDATION;
+                position.Geometry.Slab.set_SingleFoundationLX(Linear.mm, this.toDouble(row, EColumnIndex.l_x));
+                position.Geometry.Slab.set_SingleFoundationLY(Linear.mm, this.toDouble(row, EColumnIndex.l_y));
                 // For single foundations the soil pressure is V_Ed spread over the footing. For
                 // example, 1 MN ·1000 over 2 m × 2 m gives 250 kN/m², assuming base units of
                 // metres. Line 402 later sets Sigma0 again from sig_0.
-                position.Loads.StaticLoad.set_Sigma0(Distributedload.kN_m2, this.toDouble(row, EColumnIndex.V_Ed) * 1000 / (position.Geometry.Slab.SingleFoundationLX.Value * position.Geometry.Slab.SingleFoundationLY.Value));
+                position.Loads.StaticLoad.set_Sigma0(Distributedload.kN_m2, this.toDouble(row, EColumnIndex.V_Ed) * 1000 / (position.Geometry.Slab.get_SingleFoundationLX(Linear.m) * position.Geometry.Slab.get_SingleFoundationLY(Linear.m)));
 
-                position.Arrangement.Art = EnumDictionary.HDBArt.STRENGTH;
+                position.Arrangement.Art = ProFi.Contracts.EnumDictionary.HDBArt.STRENGTH;
             }
             else if ((string)row[(int)EColumnIndex.slab_type] == "Bodenplatte")
             {
-                position.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.GROUNDSLAB;
+                position.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.GROUNDSLAB;
                 position.Loads.StaticLoad.set_Sigma0(Distributedload.kN_m2, this.toDouble(row, EColumnIndex.sig_0));
 
-                position.Arrangement.Art = EnumDictionary.HDBArt.STRENGTH;
+                position.Arrangement.Art = ProFi.Contracts.EnumDictionary.HDBArt.STRENGTH;
             }
             else if ((string)row[(int)EColumnIndex.slab_type] == "Elementdecke")
             {
-                position.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.ELEMENTSLAB;
+                position.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.ELEMENTSLAB;
                 position.Pririra.VerificationOfShear = true;
                 position.Pririra.SurfaceRoughness = row[(int)EColumnIndex.rough_smooth].ToString() == "glatt" ? Pririra.Contracts.ESurfaceRoughness.Smooth : Pririra.Contracts.ESurfaceRoughness.Rough;
 
-                position.Pririra.BondProof.DeductibleLoad.Value = Distributedload.kN_m2.convertToBase(this.toDouble(row, EColumnIndex.g_d_Plus_q_d));
+                position.Pririra.BondProof.DeductibleLoad.set_Value(Distributedload.kN_m2, this.toDouble(row, EColumnIndex.g_d_Plus_q_d));
 
                 // Enum.Parse throws if the cell text is not an exact ELatticeGirderType name.
                 position.Pririra.BondProof.AssemblingLatticeGirderProperties.Type = (ELatticeGirderType)Enum.Parse(typeof(ELatticeGirderType), row[(int)EColumnIndex.Mt_typ].ToString());
                 // The heights are given in cm, while the diagonals and spacing are in mm.
-                position.Pririra.BondProof.AssemblingLatticeGirderProperties.Height.Value = Linear.cm.convertToBase(this.toDouble(row, EColumnIndex.h_MT));
-                position.Pririra.BondProof.AssemblingLatticeGirderProperties.Diagonal.Value = Linear.mm.convertToBase(this.toDouble(row, EColumnIndex.MT_d_s));
-                position.Pririra.BondProof.AssemblingGirderDistance.Value = Linear.mm.convertToBase(this.toDouble(row, EColumnIndex.MT_r));
+                position.Pririra.BondProof.AssemblingLatticeGirderProperties.Height.set_Value(Linear.cm, this.toDouble(row, EColumnIndex.h_MT));
+                position.Pririra.BondProof.AssemblingLatticeGirderProperties.Diagonal.set_Value(Linear.mm, this.toDouble(row, EColumnIndex.MT_d_s));
+                position.Pririra.BondProof.AssemblingGirderDistance.set_Value(Linear.mm, this.toDouble(row, EColumnIndex.MT_r));
 
                 position.Pririra.BondProof.AdditionalLatticeGirderProperties.Type = (ELatticeGirderType)Enum.Parse(typeof(ELatticeGirderType), row[(int)EColumnIndex.Zt_typ].ToString());
-                position.Pririra.BondProof.AdditionalLatticeGirderProperties.Height.Value = Linear.cm.convertToBase(this.toDouble(row, EColumnIndex.h_ZT));
-                position.Pririra.BondProof.AdditionalLatticeGirderProperties.Diagonal.Value = Linear.mm.convertToBase(this.toDouble(row, EColumnIndex.ZT_d_s));
+                position.Pririra.BondProof.AdditionalLatticeGirderProperties.Height.set_Value(Linear.cm, this.toDouble(row, EColumnIndex.h_ZT));
+                position.Pririra.BondProof.AdditionalLatticeGirderProperties.Diagonal.set_Value(Linear.mm, this.toDouble(row, EColumnIndex.ZT_d_s));
             }
 
             // Values
@@ -151,9 +151,9 @@ namespace Pririra.ExcelUnitTests.ETA_A
                 (position.Geometry.Slab.RhoProvider as rhoSimple).Rho = Math.Min(this.toDouble(row, EColumnIndex.rho_l) * 100, Math.Min(Math.Round(0.5 * fcd / 500 * 1.15 * 1000, 2) / 10, 2.00));
                 (position.Geometry.Slab.RhoProvider as rhoSimple).RhoY = Math.Min(this.toDouble(row, EColumnIndex.rho_l) * 100, Math.Min(Math.Round(0.5 * fcd / 500 * 1.15 * 1000, 2) / 10, 2.00));
             }
-            position.Geometry.Slab.h.Value = Linear.mm.convertToBase(this.toDouble(row, EColumnIndex.h));
-            position.Geometry.Slab.dm.Value = Linear.mm.convertToBase(this.toDouble(row, EColumnIndex.d_m));
-            position.Geometry.Column.PenetrationDepth.Value = Linear.mm.convertToBase(this.toDouble(row, EColumnIndex.h_a));
+            position.Geometry.Slab.h.set_Value(Linear.mm, this.toDouble(row, EColumnIndex.h));
+            position.Geometry.Slab.dm.set_Value(Linear.mm, this.toDouble(row, EColumnIndex.d_m));
+            position.Geometry.Column.PenetrationDepth.set_Value(Linear.mm, this.toDouble(row, EColumnIndex.h_a));
 
             switch (position.Common.UnitCase)
             {
@@ -162,31 +162,31 @@ namespace Pririra.ExcelUnitTests.ETA_A
                 case 5:// Innen
                 case 6:
                 case 7:
-                    position.Geometry.Column.a.Value = Linear.mm.convertToBase(this.toDouble(row, EColumnIndex.a));
-                    position.Geometry.Column.b.Value = Linear.mm.convertToBase(this.toDouble(row, EColumnIndex.a));
+                    position.Geometry.Column.a.set_Value(Linear.mm, this.toDouble(row, EColumnIndex.a));
+                    position.Geometry.Column.b.set_Value(Linear.mm, this.toDouble(row, EColumnIndex.a));
                     break;
                 case 8: // Rand
-                    position.Geometry.Column.a.Value = Linear.mm.convertToBase(this.toDouble(row, EColumnIndex.b));
-                    position.Geometry.Column.b.Value = Linear.mm.convertToBase(this.toDouble(row, EColumnIndex.b));
+                    position.Geometry.Column.a.set_Value(Linear.mm, this.toDouble(row, EColumnIndex.b));
+                    position.Geometry.Column.b.set_Value(Linear.mm, this.toDouble(row, EColumnIndex.b));
                     position.Geometry.Column.IsAutoInfluence = true;
                     break;
                 case 9: // Ecke
-                    position.Geometry.Column.a.Value = Linear.mm.convertToBase(this.toDouble(row, EColumnIndex.b));
-                    position.Geometry.Column.b.Value = Linear.mm.convertToBase(this.toDouble(row, EColumnIndex.a));
+                    position.Geometry.Column.a.set_Value(Linear.mm, this.toDouble(row, EColumnIndex.b));
+                    position.Geometry.Column.b.set_Value(Linear.mm, this.toDouble(row, EColumnIndex.a));
                     position.Geometry.Column.IsAutoInfluence = true;
                     break;
                 default:
-                    position.Geometry.Column.a.Value = Linear.mm.convertToBase(this.toDouble(row, EColumnIndex.a));
-                    position.Geometry.Column.b.Value = Linear.mm.convertToBase(this.toDouble(row, EColumnIndex.b));
+                    position.Geometry.Column.a.set_Value(Linear.mm, this.toDouble(row, EColumnIndex.a));
+                    position.Geometry.Column.b.set_Value(Linear.mm, this.toDouble(row, EColumnIndex.b));
                     break;
             }
 
-            position.Geometry.Column.c.Value = Linear.mm.convertToBase(this.toDouble(row, EColumnIndex.a_r));
-            position.Geometry.Column.e.Value = Linear.mm.convertToBase(this.toDouble(row, EColumnIndex.b_r));
-            position.Geometry.Slab.Co.Value = Linear.mm.convertToBase(this.toDouble(row, EColumnIndex.c_nom_o));
-            position.Geometry.Slab.Cu.Value = Linear.mm.convertToBase(this.toDouble(row, EColumnIndex.c_nom_u));
+            position.Geometry.Column.c.set_Value(Linear.mm, this.toDouble(row, EColumnIndex.a_r));
+            position.Geometry.Column.e.set_Value(Linear.mm, this.toDouble(row, EColumnIndex.b_r));
+            position.Geometry.Slab.Co.set_Value(Linear.mm, this.toDouble(row, EColumnIndex.c_nom_o));
+            position.Geometry.Slab.Cu.set_Value(Linear.mm, this.toDouble(row, EColumnIndex.c_nom_u));
 
-            position.Loads.StaticLoad.VEd.Value = Pointload.MN.convertToBase(this.toDouble(row, EColumnIndex.V_Ed));
+            position.Loads.StaticLoad.VEd.set_Value(Pointload.MN, this.toDouble(row, EColumnIndex.V_Ed));
             position.Loads.StaticLoad.set_Sigma0(Distributedload.kN_m2, this.toDouble(row, EColumnIndex.sig_0));
             position.Loads.StaticLoad.set_Mx(PointMoment.MNm, this.toDouble(row, EColumnIndex.M_Ed_x));
             position.Loads.StaticLoad.set_M_Y(PointMoment.MNm, this.toDouble(row, EColumnIndex.M_Ed_y));
@@ -199,7 +199,7 @@ namespace Pririra.ExcelUnitTests.ETA_A
             option.InnerOptions = (int)EPerimeterMethodInterior.Normal;
             if (row[(int)EColumnIndex.Perimeter_place].ToString().Contains("PSV")) option.InnerOptions = (int)EPerimeterMethodInterior.PSV;
 
-            if (position.Geometry.Slab.SlabType == EnumDictionary.SlabTyp.SINGLEFOUNDATION)
+            if (position.Geometry.Slab.SlabType == ProFi.Contracts.EnumDictionary.SlabTyp.SINGLEFOUNDATION)
             {
                 // A given sig_0 switches off the automatic soil pressure for single foundations; 0
                 // or empty keeps it automatic.
@@ -210,8 +210,8 @@ namespace Pririra.ExcelUnitTests.ETA_A
             position.Loads.StaticLoad.IsLoadDin4149 = row[(int)EColumnIndex.Standard_DIN_1045_1].ToString().Contains("ja");
 
             // Erdbeben
-            position.Loads.StaticLoad.PunchingShearforceEarthquake.Value = Pointload.MN.convertToBase(this.toDouble(row, EColumnIndex.V_Ed_Erdbeben));
-            position.Loads.StaticLoad.set_Sigma0Earthquake(Distributedload.kN_m2, this.toDouble(row, EColumnIndex.sig_0_Erdbeben));
+            position.Loads.StaticLoad.PunchingShearforceEarthquake.set_Value(Pointload.MN, this.toDouble(row, EColumnIndex.V_Ed_Erdbeben));
+            position.Loads.StaticLoad[Distributedload.kN_m2] = this.toDouble(row, EColumnIndex.sig_0_Erdbeben);
 
             // Openings
             position.Geometry.OpeningsList.Clear();
@@ -221,10 +221,10 @@ namespace Pririra.ExcelUnitTests.ETA_A
             if ((dx + dy) > 1)
             {
                 var opening = new Opening();
-                opening.xs = Linear.cm.convertToBase(this.toDouble(row, EColumnIndex.x_s));
-                opening.ys = Linear.cm.convertToBase(this.toDouble(row, EColumnIndex.y_s));
-                opening.dx = Linear.cm.convertToBase(dx);
-                opening.dy = Linear.cm.convertToBase(dy);
+                opening[Linear.cm] = this.toDouble(row, EColumnIndex.x_s);
+                opening.set_ys(Linear.cm, this.toDouble(row, EColumnIndex.y_s));
+                opening.set_dx(Linear.cm, dx);
+                opening.set_dy(Linear.cm, dy);
                 position.Geometry.OpeningsList.Add(opening);
             }
 
@@ -237,8 +237,8 @@ namespace Pririra.ExcelUnitTests.ETA_A
 
                 position.Pririra.FatigueDesign.NumberOfLoadCycles = (int)this.toDouble(row, EColumnIndex.Lastwechselzahl);
 
-                position.Pririra.FatigueDesign.Min.Value = Pointload.MN.convertToBase(this.toDouble(row, EColumnIndex.min_Ved));
-                position.Pririra.FatigueDesign.Max.Value = Pointload.MN.convertToBase(this.toDouble(row, EColumnIndex.max_Ved));
+                position.Pririra.FatigueDesign.Min.set_Value(Pointload.MN, this.toDouble(row, EColumnIndex.min_Ved));
+                position.Pririra.FatigueDesign.Max.set_Value(Pointload.MN, this.toDouble(row, EColumnIndex.max_Ved));
             }
             else position.Pririra.IsFatigueDesign = false;
 

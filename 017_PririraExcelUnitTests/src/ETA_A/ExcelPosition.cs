@@ -1,6 +1,6 @@
 using SellaVia.Math;
 using SellaVia.Measurement;
-using PelsaLin.Contracts;
+using ProFi.Contracts;
 using System;
 using System.Collections.Generic;
 using System.Data;

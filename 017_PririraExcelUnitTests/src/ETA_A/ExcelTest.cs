@@ -9,14 +9,11 @@ using System.Windows.Forms;
 using ExcelDataReader;
 using Pririra.Calculation.Contracts;
 using Pririra.Calculation.ETA;
-using Pririra.Calculation.Strategy;
 using Pririra.Contracts;
 using SellaVia.Common;
 using SellaVia.Data;
 using ProFi.Contracts;
 using ProFi.Project;
-using Pririra.Zulassungstests.FdbII;
-using Pririra.Zulassungstests.FdbII.ETA.EU.A.FDBII_Excel_Vergleich.Excel_CSV_Files;
 
 using global::System.Globalization;
 using global::System.Collections.Generic;
@@ -24,7 +21,6 @@ using global::System.IO;
 
 using global::Microsoft.VisualStudio.TestTools.UnitTesting;
 using SellaVia.Measurement;
-using ProFi.Manager;
 using ExcelDataReader;
 using System.Reflection.Emit;
 
@@ -63,7 +59,7 @@ namespace Pririra.ExcelUnitTests.ETA_A
         /// <summary>
         /// Gets or sets the view controller.
         /// </summary>
-        public IViewController ViewController { get; set; }
+        public ProFi.Contracts.IViewController ViewController { get; set; }
 
         /// <summary>
         /// Gets or sets the calculation service.
@@ -197,7 +193,7 @@ namespace Pririra.ExcelUnitTests.ETA_A
         [TestInitialize]
         public void MyTestInitialize()
         {
-            this.ViewController = ApplicationServices.GetInstance().GetService<IViewController>();
+            this.ViewController = ApplicationServices.GetInstance().GetService<ProFi.Contracts.IViewController>();
             this.CalculationService = ApplicationServices.GetInstance().GetService<ICalculationService>();
             this.Request = (IRequestService)ApplicationServices.GetInstance().GetService(typeof(IRequestService));
 

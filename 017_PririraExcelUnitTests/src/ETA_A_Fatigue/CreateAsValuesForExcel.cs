@@ -96,7 +96,7 @@ namespace Pririra.ExcelUnitTests.ETA_A_Fatigue
         {
             // Services are fetched again for each test because class cleanup destroys the service
             // instance.
-            ViewController = ApplicationServices.GetInstance().GetService<IViewController>();
+            ViewController = ApplicationServices.GetInstance().GetService<ProFi.Contracts.IViewController>();
             CalculationService = ApplicationServices.GetInstance().GetService<ICalculationService>();
             Request = (IRequestService)ApplicationServices.GetInstance().GetService(typeof(IRequestService));
 
@@ -232,7 +232,7 @@ namespace Pririra.ExcelUnitTests.ETA_A_Fatigue
             CalculationEU dynamicCalculation = null;
             if (!noCalculations.Contains(nr))
             {
-                ViewController.Model = position;
+                ViewController.Model = (SellaVia.Common.IModel)position;
 
 
                 CalculationService.Start();

@@ -1,5 +1,4 @@
 using Pririra.Calculation.ETA;
-using Pririra.Contracts.Calculation;
 using SellaVia.Math;
 using SellaVia.Measurement;
 using ProFi.Contracts;

@@ -99,7 +99,7 @@ namespace Pririra.ExcelUnitTests.ETA_A_Fatigue
         /// <value>
         /// The view controller.
         /// </value>
-        public IViewController ViewController
+        public ProFi.Contracts.IViewController ViewController
         {
             get;
             set;
@@ -241,7 +241,7 @@ namespace Pririra.ExcelUnitTests.ETA_A_Fatigue
         [TestInitialize]
         public void MyTestInitialize()
         {
-            this.ViewController = ApplicationServices.GetInstance().GetService<IViewController>();
+            this.ViewController = ApplicationServices.GetInstance().GetService<ProFi.Contracts.IViewController>();
             this.CalculationService = ApplicationServices.GetInstance().GetService<ICalculationService>();
             this.Request = (IRequestService)ApplicationServices.GetInstance().GetService(typeof(IRequestService));
             this.ViewController.Refresh();
@@ -486,7 +486,7 @@ namespace Pririra.ExcelUnitTests.ETA_A_Fatigue
         private void Compare(IBasePosition position, ExcelPosition excelPosition)
         {
             /*IL031 Die Position an den Viewcontroller übergeben und die Berechnung starten*/
-            this.ViewController.Model = position;
+            this.ViewController.Model = (SellaVia.Common.IModel)position;
             // The calculation must run after the model is assigned, because the strategy read
             // below holds the results of that run.
             this.CalculationService.Start();
@@ -890,7 +890,7 @@ namespace Pririra.ExcelUnitTests.ETA_A_Fatigue
                 {
                     // Every ring value is asserted separately with an absolute tolerance of 0.01,
                     // so one deviation does not hide the others in the same ring.
-                    Assert.AreEqual(excel[i].z.mm, hdb[i].z.mm, 0.01, string.Format("{0}.{1}[{2}. Ring].z", fqpn, propertyName, (i + 1)));
+                    Assert.AreEqual(excel[i].z.get_Value(Linear.mm), hdb[i].z.get_Value(Linear.mm), 0.01, string.Format("{0}.{1}[{2}. Ring].z", fqpn, propertyName, (i + 1)));
                 }
                 catch (Exception e)
                 {
@@ -899,7 +899,7 @@ namespace Pririra.ExcelUnitTests.ETA_A_Fatigue
 
                 try
                 {
-                    Assert.AreEqual(excel[i].vRd_c.MPa, hdb[i].vRd_c.MPa, 0.01, string.Format("{0}.{1}[{2}. Ring].vRd,c", fqpn, propertyName, (i + 1)));
+                    Assert.AreEqual(excel[i].vRd_c.get_Value(Distributedload.MPa), hdb[i].vRd_c.get_Value(Distributedload.MPa), 0.01, string.Format("{0}.{1}[{2}. Ring].vRd,c", fqpn, propertyName, (i + 1)));
                 }
                 catch (Exception e)
                 {
@@ -908,7 +908,7 @@ namespace Pririra.ExcelUnitTests.ETA_A_Fatigue
 
                 try
                 {
-                    Assert.AreEqual(excel[i].vRd_sy_MT.MPa, hdb[i].vRd_sy_MT.MPa, 0.01, string.Format("{0}.{1}[{2}. Ring].v_Rd,sy,MT", fqpn, propertyName, (i + 1)));
+                    Assert.AreEqual(excel[i].vRd_sy_MT.get_Value(Distributedload.MPa), hdb[i].vRd_sy_MT.get_Value(Distributedload.MPa), 0.01, string.Format("{0}.{1}[{2}. Ring].v_Rd,sy,MT", fqpn, propertyName, (i + 1)));
                 }
                 catch (Exception e)
                 {
@@ -917,7 +917,7 @@ namespace Pririra.ExcelUnitTests.ETA_A_Fatigue
 
                 try
                 {
-                    Assert.AreEqual(excel[i].lu.mm, hdb[i].lu.mm, 0.01, string.Format("{0}.{1}[{2}. Ring].lu", fqpn, propertyName, (i + 1)));
+                    Assert.AreEqual(excel[i].lu.get_Value(Linear.mm), hdb[i].lu.get_Value(Linear.mm), 0.01, string.Format("{0}.{1}[{2}. Ring].lu", fqpn, propertyName, (i + 1)));
                 }
                 catch (Exception e)
                 {
@@ -926,7 +926,7 @@ namespace Pririra.ExcelUnitTests.ETA_A_Fatigue
 
                 try
                 {
-                    Assert.AreEqual(excel[i].u.mm, hdb[i].u.mm, 0.01, string.Format("{0}.{1}[{2}. Ring].u", fqpn, propertyName, (i + 1)));
+                    Assert.AreEqual(excel[i].u.get_Value(Linear.mm), hdb[i].u.get_Value(Linear.mm), 0.01, string.Format("{0}.{1}[{2}. Ring].u", fqpn, propertyName, (i + 1)));
                 }
                 catch (Exception e)
                 {
@@ -935,7 +935,7 @@ namespace Pririra.ExcelUnitTests.ETA_A_Fatigue
 
                 try
                 {
-                    Assert.AreEqual(excel[i].Au.mm2, hdb[i].Au.mm2, 0.01, string.Format("{0}.{1}[{2}. Ring].Au", fqpn, propertyName, (i + 1)));
+                    Assert.AreEqual(excel[i].Au.get_Value(Surface.mm2), hdb[i].Au.get_Value(Surface.mm2), 0.01, string.Format("{0}.{1}[{2}. Ring].Au", fqpn, propertyName, (i + 1)));
                 }
                 catch (Exception e)
                 {
@@ -944,7 +944,7 @@ namespace Pririra.ExcelUnitTests.ETA_A_Fatigue
 
                 try
                 {
-                    Assert.AreEqual(excel[i].ved.MPa, hdb[i].ved.MPa, 0.01, string.Format("{0}.{1}[{2}. Ring].v_Ed", fqpn, propertyName, (i + 1)));
+                    Assert.AreEqual(excel[i].ved.get_Value(Distributedload.MPa), hdb[i].ved.get_Value(Distributedload.MPa), 0.01, string.Format("{0}.{1}[{2}. Ring].v_Ed", fqpn, propertyName, (i + 1)));
                 }
                 catch (Exception e)
                 {
@@ -955,7 +955,7 @@ namespace Pririra.ExcelUnitTests.ETA_A_Fatigue
                 {
                     // The fatigue values require both entries to be fatigue types. Otherwise the
                     // as-cast yields null and the resulting exception is logged like a deviation.
-                    Assert.AreEqual((excel[i] as ExcelBondProofValues_FatigueDesign).beta_x_Vedfat_Div_uz_Div_VRdimax.MPa, (hdb[i] as IBondProofValues_FatigueDesign).beta_x_Vedfat_Div_uz_Div_VRdimax.MPa, 0.01, string.Format("{0}.{1}[{2}. Ring].BetaRed*max ved*gammaFat / VRd,max", fqpn, propertyName, (i + 1)));
+                    Assert.AreEqual((excel[i] as ExcelBondProofValues_FatigueDesign).beta_x_Vedfat_Div_uz_Div_VRdimax.get_Value(Distributedload.MPa), (hdb[i] as IBondProofValues_FatigueDesign).beta_x_Vedfat_Div_uz_Div_VRdimax.get_Value(Distributedload.MPa), 0.01, string.Format("{0}.{1}[{2}. Ring].BetaRed*max ved*gammaFat / VRd,max", fqpn, propertyName, (i + 1)));
                 }
                 catch (Exception e)
                 {
@@ -964,7 +964,7 @@ namespace Pririra.ExcelUnitTests.ETA_A_Fatigue
 
                 try
                 {
-                    Assert.AreEqual((excel[i] as ExcelBondProofValues_FatigueDesign).k_Add_045_x_beta_x_minVedfat_Div_uz_Div_VRdimax.MPa, (hdb[i] as IBondProofValues_FatigueDesign).k_Add_045_x_beta_x_minVedfat_Div_uz_Div_VRdimax.MPa, 0.01, string.Format("{0}.{1}[{2}. Ring].BetaRed*max ved*gammaFat / VRd,max", fqpn, propertyName, (i + 1)));
+                    Assert.AreEqual((excel[i] as ExcelBondProofValues_FatigueDesign).k_Add_045_x_beta_x_minVedfat_Div_uz_Div_VRdimax.get_Value(Distributedload.MPa), (hdb[i] as IBondProofValues_FatigueDesign).k_Add_045_x_beta_x_minVedfat_Div_uz_Div_VRdimax.get_Value(Distributedload.MPa), 0.01, string.Format("{0}.{1}[{2}. Ring].BetaRed*max ved*gammaFat / VRd,max", fqpn, propertyName, (i + 1)));
                 }
                 catch (Exception e)
                 {
@@ -982,7 +982,7 @@ namespace Pririra.ExcelUnitTests.ETA_A_Fatigue
 
                 try
                 {
-                    Assert.AreEqual(excel[i].vRd_sy_HDB.MPa, hdb[i].vRd_sy_HDB.MPa, 0.01, string.Format("{0}.{1}[{2}. Ring].v_Rd,sy,FDBII", fqpn, propertyName, (i + 1)));
+                    Assert.AreEqual(excel[i].vRd_sy_HDB.get_Value(Distributedload.MPa), hdb[i].vRd_sy_HDB.get_Value(Distributedload.MPa), 0.01, string.Format("{0}.{1}[{2}. Ring].v_Rd,sy,FDBII", fqpn, propertyName, (i + 1)));
                 }
                 catch (Exception e)
                 {
@@ -991,7 +991,7 @@ namespace Pririra.ExcelUnitTests.ETA_A_Fatigue
 
                 try
                 {
-                    Assert.AreEqual(excel[i].req_vRd_sy_ZT.MPa, hdb[i].req_vRd_sy_ZT.MPa, 0.01, string.Format("{0}.{1}[{2}. Ring].v_Rd,sy,ZT", fqpn, propertyName, (i + 1)));
+                    Assert.AreEqual(excel[i].req_vRd_sy_ZT.get_Value(Distributedload.MPa), hdb[i].req_vRd_sy_ZT.get_Value(Distributedload.MPa), 0.01, string.Format("{0}.{1}[{2}. Ring].v_Rd,sy,ZT", fqpn, propertyName, (i + 1)));
                 }
                 catch (Exception e)
                 {
@@ -1000,7 +1000,7 @@ namespace Pririra.ExcelUnitTests.ETA_A_Fatigue
 
                 try
                 {
-                    Assert.AreEqual(excel[i].req_Distance_ZT.mm, hdb[i].req_Distance_ZT.mm, 0.01, string.Format("{0}.{1}[{2}. Ring].s_GT", fqpn, propertyName, (i + 1)));
+                    Assert.AreEqual(excel[i].req_Distance_ZT.get_Value(Linear.mm), hdb[i].req_Distance_ZT.get_Value(Linear.mm), 0.01, string.Format("{0}.{1}[{2}. Ring].s_GT", fqpn, propertyName, (i + 1)));
                 }
                 catch (Exception e)
                 {

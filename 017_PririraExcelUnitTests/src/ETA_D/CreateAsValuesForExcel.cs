@@ -71,7 +71,7 @@ namespace Pririra.ExcelUnitTests.ETA_D
         [TestInitialize]
         public void MyTestInitialize()
         {
-            ViewController = ApplicationServices.GetInstance().GetService<IViewController>();
+            ViewController = ApplicationServices.GetInstance().GetService<ProFi.Contracts.IViewController>();
             CalculationService = ApplicationServices.GetInstance().GetService<ICalculationService>();
             Request = (IRequestService)ApplicationServices.GetInstance().GetService(typeof(IRequestService));
             ViewController.Refresh();
@@ -171,7 +171,7 @@ namespace Pririra.ExcelUnitTests.ETA_D
             // zeros.
             if (!noCalculations.Contains(nr))
             {
-                ViewController.Model = position;
+                ViewController.Model = (SellaVia.Common.IModel)position;
                 CalculationService.Start();
                 // Falls back to the static calculation of a multiple design code strategy when the
                 // strategy itself is not a CalculationEU.

@@ -89,12 +89,12 @@ namespace Pririra.ExcelUnitTests.ETA_D
             position.Pririra.DirectionOfLoad = (string)row[(int)EColumnIndex.Beanspruchung] == "Stiel"
                                                      ? EDirectionOfLoad.X
                                                      : EDirectionOfLoad.Y;
-            position.Pririra.DistanceBesideColumn.Value = 39.Millimeter();
-            position.Pririra.DistanceToFaceOfColumn.Value = 0.Millimeter();
-            position.Pririra.MaxLatticeGirderLength.Value = 800.Millimeter();
+            position.Pririra.DistanceBesideColumn.set_Value(Linear.mm, 39);
+            position.Pririra.DistanceToFaceOfColumn.set_Value(Linear.mm, 0);
+            position.Pririra.MaxLatticeGirderLength.set_Value(Linear.mm, 800);
             position.Pririra.JointParallelToFDB = false;
             position.Pririra.JointPerpendicularToFDB = false;
-            position.Pririra.UpperLoopOfDiagonals.Value = 50.Millimeter();
+            position.Pririra.UpperLoopOfDiagonals.set_Value(Linear.mm, 50);
             position.Pririra.VerificationOfShear = false;
 
             // Only the exact text "ja" counts as parallel laid.
@@ -120,17 +120,17 @@ namespace Pririra.ExcelUnitTests.ETA_D
             if ((string)row[(int)EColumnIndex.Gassoconepos] == "Einzelfundament")
             {
                 position.Geometry.Slab.SlabType = SlabTyp.SingleFoundation;
-                position.Geometry.Slab.SingleFoundationLX.Value = toDouble(row, EColumnIndex.l_x).Millimeter();
-                position.Geometry.Slab.SingleFoundationLY.Value = toDouble(row, EColumnIndex.l_y).Millimeter();
+                position.Geometry.Slab.set_SingleFoundationLX(Linear.mm, toDouble(row, EColumnIndex.l_x));
+                position.Geometry.Slab.set_SingleFoundationLY(Linear.mm, toDouble(row, EColumnIndex.l_y));
                 // Converts V_Ed to a soil pressure over the foundation area; 0.5 MN on 2 m by 2 m
                 // gives 500 / 4 = 125 kN/m².
-                position.Loads.StaticLoad.Sigma0.Value = (toDouble(row, EColumnIndex.V_Ed) * 1000 / (position.Geometry.Slab.SingleFoundationLX.Meter * position.Geometry.Slab.SingleFoundationLY.Meter)).KiloNewtonPerSquareMeter();
+                position.Loads.StaticLoad.set_Sigma0(Distributedload.kN_m2, (toDouble(row, EColumnIndex.V_Ed) * 1000 / (position.Geometry.Slab.get_SingleFoundationLX(Linear.m) * position.Geometry.Slab.get_SingleFoundationLY(Linear.m))));
                 position.Arrangement.Art = HDBArt.DirRandusToRand;
             }
             else if ((string)row[(int)EColumnIndex.Gassoconepos] == "Bodenplatte")
             {
                 position.Geometry.Slab.SlabType = SlabTyp.BaseSlab;
-                position.Loads.StaticLoad.Sigma0.Value = toDouble(row, EColumnIndex.sig_0).KiloNewtonPerSquareMeter();
+                position.Loads.StaticLoad.set_Sigma0(Distributedload.kN_m2, toDouble(row, EColumnIndex.sig_0));
                 position.Arrangement.Art = HDBArt.DirRandusToRand;
 
             }
@@ -141,24 +141,24 @@ namespace Pririra.ExcelUnitTests.ETA_D
                 position.Pririra.SurfaceRoughness = row[(int)EColumnIndex.Pririra_FDB_inside].ToString() == "glatt"
                                                          ? ESurfaceRoughness.Smooth
                                                          : ESurfaceRoughness.Profiled;
-                position.Pririra.BondProof.DeductibleLoad.Value = toDouble(row, EColumnIndex.g_d_Plus_q_d).KiloNewtonPerSquareMeter();
+                position.Pririra.BondProof.DeductibleLoad.set_Value(Distributedload.kN_m2, toDouble(row, EColumnIndex.g_d_Plus_q_d));
                 var latticeGirderType = row[(int)EColumnIndex.MT_Typ].ToString();
                 // Any type name containing "FDB" maps to FDBII; other names must match an
                 // ELatticeGirderType member exactly or Enum.Parse throws.
                 if (latticeGirderType.Contains("FDB"))
                     latticeGirderType = "FDBII";
                 position.Pririra.BondProof.AssemblingLatticeGirderProperties.Type = (ELatticeGirderType)Enum.Parse(typeof(ELatticeGirderType), latticeGirderType);
-                position.Pririra.BondProof.AssemblingLatticeGirderProperties.Height.Value = toDouble(row, EColumnIndex.h_MT).Centimeter();
-                position.Pririra.BondProof.AssemblingLatticeGirderProperties.Diagonal.Value = toDouble(row, EColumnIndex.MT_d_s).Millimeter();
-                position.Pririra.BondProof.AssemblingGirderDistance.Value = toDouble(row, EColumnIndex.MT_r).Millimeter();            
+                position.Pririra.BondProof.AssemblingLatticeGirderProperties.Height.set_Value(Linear.cm, toDouble(row, EColumnIndex.h_MT));
+                position.Pririra.BondProof.AssemblingLatticeGirderProperties.Diagonal.set_Value(Linear.mm, toDouble(row, EColumnIndex.MT_d_s));
+                position.Pririra.BondProof.AssemblingGirderDistance.set_Value(Linear.mm, toDouble(row, EColumnIndex.MT_r));            
 
                 var latticeGirderType2 = row[(int)EColumnIndex.ZT_Typ_2].ToString();
                 if (latticeGirderType2.Contains("FDB"))
                     latticeGirderType2 = "FDBII";
 
                 position.Pririra.BondProof.AdditionalLatticeGirderProperties.Type = (ELatticeGirderType)Enum.Parse(typeof(ELatticeGirderType), latticeGirderType2);
-                position.Pririra.BondProof.AdditionalLatticeGirderProperties.Height.Value = toDouble(row, EColumnIndex.h_ZT).Centimeter();
-                position.Pririra.BondProof.AdditionalLatticeGirderProperties.Diagonal.Value = toDouble(row, EColumnIndex.ZT_d_s).Millimeter();
+                position.Pririra.BondProof.AdditionalLatticeGirderProperties.Height.set_Value(Linear.cm, toDouble(row, EColumnIndex.h_ZT));
+                position.Pririra.BondProof.AdditionalLatticeGirderProperties.Diagonal.set_Value(Linear.mm, toDouble(row, EColumnIndex.ZT_d_s));
             }
 
             // Spaces are removed from the concrete name so a value like "C 30/37" matches
@@ -177,9 +177,9 @@ namespace Pririra.ExcelUnitTests.ETA_D
                 rhoProvider.RhoY = Math.Min(toDouble(row, EColumnIndex.rho_l) * 100, Math.Min(Math.Round(0.5 * fcd / (500 / 1.15) * 100, 2), 2));
             }
 
-            position.Geometry.Slab.h.Value = toDouble(row, EColumnIndex.h).Millimeter();
-            position.Geometry.Slab.dm.Value = toDouble(row, EColumnIndex.d_m).Millimeter();
-            position.Geometry.Column.PenetrationDepth.Value = toDouble(row, EColumnIndex.h_a).Millimeter();
+            position.Geometry.Slab.h.set_Value(Linear.mm, toDouble(row, EColumnIndex.h));
+            position.Geometry.Slab.dm.set_Value(Linear.mm, toDouble(row, EColumnIndex.d_m));
+            position.Geometry.Column.PenetrationDepth.set_Value(Linear.mm, toDouble(row, EColumnIndex.h_a));
 
             // Unit cases 5 to 7 use a for both sides, 8 uses b for both, 9 swaps b and a; 8 and 9
             // also turn on automatic influence.
@@ -188,36 +188,36 @@ namespace Pririra.ExcelUnitTests.ETA_D
                 case 5:
                 case 6:
                 case 7:
-                    position.Geometry.Column.a.Value = toDouble(row, EColumnIndex.a).Millimeter();
-                    position.Geometry.Column.b.Value = toDouble(row, EColumnIndex.a).Millimeter();
+                    position.Geometry.Column.a.set_Value(Linear.mm, toDouble(row, EColumnIndex.a));
+                    position.Geometry.Column.b.set_Value(Linear.mm, toDouble(row, EColumnIndex.a));
                     break;
                 case 8:
-                    position.Geometry.Column.a.Value = toDouble(row, EColumnIndex.b).Millimeter();
-                    position.Geometry.Column.b.Value = toDouble(row, EColumnIndex.b).Millimeter();
+                    position.Geometry.Column.a.set_Value(Linear.mm, toDouble(row, EColumnIndex.b));
+                    position.Geometry.Column.b.set_Value(Linear.mm, toDouble(row, EColumnIndex.b));
                     position.Geometry.Column.IsAutoInfluence = true;
                     break;
                 case 9:
-                    position.Geometry.Column.a.Value = toDouble(row, EColumnIndex.b).Millimeter();
-                    position.Geometry.Column.b.Value = toDouble(row, EColumnIndex.a).Millimeter();
+                    position.Geometry.Column.a.set_Value(Linear.mm, toDouble(row, EColumnIndex.b));
+                    position.Geometry.Column.b.set_Value(Linear.mm, toDouble(row, EColumnIndex.a));
                     position.Geometry.Column.IsAutoInfluence = true;
                     break;
                 default:
-                    position.Geometry.Column.a.Value = toDouble(row, EColumnIndex.a).Millimeter();
-                    position.Geometry.Column.b.Value = toDouble(row, EColumnIndex.b).Millimeter();
+                    position.Geometry.Column.a.set_Value(Linear.mm, toDouble(row, EColumnIndex.a));
+                    position.Geometry.Column.b.set_Value(Linear.mm, toDouble(row, EColumnIndex.b));
                     break;
             }
-            position.Geometry.Column.c.Value = toDouble(row, EColumnIndex.a_r).Millimeter();
-            position.Geometry.Column.e.Value = toDouble(row, EColumnIndex.b_r).Millimeter();
-            position.Geometry.Slab.Co.Value = toDouble(row, EColumnIndex.c_nom_o).Millimeter();
-            position.Geometry.Slab.Cu.Value = toDouble(row, EColumnIndex.c_nom_u).Millimeter();
+            position.Geometry.Column.c.set_Value(Linear.mm, toDouble(row, EColumnIndex.a_r));
+            position.Geometry.Column.e.set_Value(Linear.mm, toDouble(row, EColumnIndex.b_r));
+            position.Geometry.Slab.Co.set_Value(Linear.mm, toDouble(row, EColumnIndex.c_nom_o));
+            position.Geometry.Slab.Cu.set_Value(Linear.mm, toDouble(row, EColumnIndex.c_nom_u));
 
-            position.Loads.StaticLoad.VEd.Value = toDouble(row, EColumnIndex.V_Ed).Meganewton();
+            position.Loads.StaticLoad.VEd.set_Value(Pointload.MN, toDouble(row, EColumnIndex.V_Ed));
             // This overwrites the Sigma0 set above for single foundations and base slabs; for
             // single foundations, line 420 then turns the automatic value on only when sig_0 is
             // zero.
-            position.Loads.StaticLoad.Sigma0.Value = toDouble(row, EColumnIndex.sig_0).KiloNewtonPerSquareMeter();
-            position.Loads.StaticLoad.Mx.Value = toDouble(row, EColumnIndex.M_Ed_x).MeganewtonMeter();
-            position.Loads.StaticLoad.MY.Value = toDouble(row, EColumnIndex.M_Ed_y).MeganewtonMeter();
+            position.Loads.StaticLoad.set_Sigma0(Distributedload.kN_m2, toDouble(row, EColumnIndex.sig_0));
+            position.Loads.StaticLoad.set_Mx(PointMoment.MNm, toDouble(row, EColumnIndex.M_Ed_x));
+            position.Loads.StaticLoad.set_M_Y(PointMoment.MNm, toDouble(row, EColumnIndex.M_Ed_y));
             // Converts the factor beta to a percentage increase, so beta = 1.15 gives 15.
             position.Loads.StaticLoad.LoadIncreasePercent = (toDouble(row, EColumnIndex.beta) - 1) * 100;
             position.Loads.DynamicLoad.dynLoadIncreasePercent = (toDouble(row, EColumnIndex.beta) - 1) * 100;
@@ -238,8 +238,8 @@ namespace Pririra.ExcelUnitTests.ETA_D
             ((ETAOption)position.Options.Current).IsSoilPressureIterative = row[7].ToString().Contains("iterativ");
 
             position.Loads.StaticLoad.IsLoadDin4149 = row[(int)EColumnIndex.EN_1998_1].ToString().Contains("ja");
-            position.Loads.StaticLoad.PunchingShearforceEarthquake.Value = toDouble(row, EColumnIndex.V_Ed_Erdbeben).Meganewton();
-            position.Loads.StaticLoad.Sigma0Earthquake.Value = toDouble(row, EColumnIndex.sig_0_Erdbeben).KiloNewtonPerSquareMeter();
+            position.Loads.StaticLoad.PunchingShearforceEarthquake.set_Value(Pointload.MN, toDouble(row, EColumnIndex.V_Ed_Erdbeben));
+            position.Loads.StaticLoad[Distributedload.kN_m2] = toDouble(row, EColumnIndex.sig_0_Erdbeben);
 
 
             
@@ -253,10 +253,10 @@ namespace Pririra.ExcelUnitTests.ETA_D
             if( d_x + d_y > 1 )
                 {
                 var opening = new Opening();
-                opening.XS.Value = toDouble(row, EColumnIndex.x_s).Centimeter();
-                opening.YS.Value = toDouble(row, EColumnIndex.y_s).Centimeter();
-                opening.DX.Value = d_x.Centimeter();
-                opening.DY.Value = d_y.Centimeter();
+                opening[Linear.cm] = toDouble(row, EColumnIndex.x_s);
+                opening.set_ys(Linear.cm, toDouble(row, EColumnIndex.y_s));
+                opening.set_dx(Linear.cm, d_x);
+                opening.set_dy(Linear.cm, d_y);
                 position.Geometry.OpeningsList.Add(opening);
             }
 
@@ -267,8 +267,8 @@ namespace Pririra.ExcelUnitTests.ETA_D
                 position.Pririra.IsFatigueDesign = true;
                 position.Pririra.FatigueDesign.DesignCase = (int)toDouble(row, EColumnIndex.Method) == 1 ? EFatigueLoadingCase.Case1 : EFatigueLoadingCase.Case2;
                 position.Pririra.FatigueDesign.NumberOfLoadCycles = (int)toDouble(row, EColumnIndex.Lastwechselzahl);
-                position.Pririra.FatigueDesign.Min.Value = toDouble(row, EColumnIndex.min_Ved).Meganewton();
-                position.Pririra.FatigueDesign.Max.Value = toDouble(row, EColumnIndex.max_Ved).Meganewton();
+                position.Pririra.FatigueDesign.Min.set_Value(Pointload.MN, toDouble(row, EColumnIndex.min_Ved));
+                position.Pririra.FatigueDesign.Max.set_Value(Pointload.MN, toDouble(row, EColumnIndex.max_Ved));
             }
             else
             {

@@ -68,7 +68,7 @@ namespace Pririra.ExcelUnitTests.ETA_D {
             }
         }
 
-        public IViewController ViewController { get; set; }
+        public ProFi.Contracts.IViewController ViewController { get; set; }
         public ICalculationService CalculationService { get; set; }
         public IRequestService Request { get; set; }
         public IOptionsService OptionsService { get; set; }
@@ -135,7 +135,7 @@ namespace Pririra.ExcelUnitTests.ETA_D {
         [TestInitialize()]
         public void MyTestInitialize() {
 
-            ViewController = ApplicationServices.GetInstance().GetService<IViewController>();
+            ViewController = ApplicationServices.GetInstance().GetService<ProFi.Contracts.IViewController>();
             CalculationService = ApplicationServices.GetInstance().GetService<ICalculationService>();
             Request = (IRequestService)ApplicationServices.GetInstance().GetService(typeof(IRequestService));
 

@@ -236,7 +236,7 @@ namespace Pririra.ExcelUnitTests.ETA_D_Earthquake
 
             // jetzt die Einstellungen:
             forReturn.Loads.StaticLoad.PunchingShearforceEarthquake.set_Value(Pointload.MN, toDouble(row, EColumnIndex.V_Ed_Erdbeben));
-            forReturn.Loads.StaticLoad.set_Sigma0Earthquake(Distributedload.kN_m2, toDouble(row, EColumnIndex.sig_0_Erdbeben));
+            forReturn.Loads.StaticLoad[Distributedload.kN_m2] = toDouble(row, EColumnIndex.sig_0_Erdbeben);
 
             forReturn.Geometry.OpeningsList.Clear();
             var d_x = toDouble(row, EColumnIndex.d_x);
@@ -246,7 +246,7 @@ namespace Pririra.ExcelUnitTests.ETA_D_Earthquake
             if (d_x + d_y > 1)
             {
                 var opening = new Opening();
-                opening.set_xs(Linear.cm, toDouble(row, EColumnIndex.x_s));
+                opening[Linear.cm] = toDouble(row, EColumnIndex.x_s);
                 opening.set_ys(Linear.cm, toDouble(row, EColumnIndex.y_s));
                 opening.set_dx(Linear.cm, d_x);
                 opening.set_dy(Linear.cm, d_y);

@@ -46,7 +46,7 @@ namespace Pririra.ExcelUnitTests.ETA_D_Earthquake {
             get { return m_testContextInstance; }
             set { m_testContextInstance = value; }
         }
-        public IViewController ViewController { get; set; }
+        public ProFi.Contracts.IViewController ViewController { get; set; }
 
         public ICalculationService CalculationService { get; set; }
 
@@ -171,7 +171,7 @@ namespace Pririra.ExcelUnitTests.ETA_D_Earthquake {
 
         [TestInitialize]
         public void MyTestInitialize() {
-            ViewController = ApplicationServices.GetInstance().GetService<IViewController>();
+            ViewController = ApplicationServices.GetInstance().GetService<ProFi.Contracts.IViewController>();
             CalculationService = ApplicationServices.GetInstance().GetService<ICalculationService>();
             Request = (IRequestService)ApplicationServices.GetInstance().GetService(typeof(IRequestService));
             ViewController.Refresh();
@@ -299,7 +299,7 @@ namespace Pririra.ExcelUnitTests.ETA_D_Earthquake {
         /// </summary>
         void Compare(IBasePosition position, ExcelPosition excelPosition) {
             // Berechne die Probe mit der aktuellen FDB II zum Vergleich
-            ViewController.Model = position;
+            ViewController.Model = (SellaVia.Common.IModel)position;
             CalculationService.Start();
             CalculationEU calculationEU = CalculationService.PririraCalculationStrategy as CalculationEU;
             if (calculationEU==null) {

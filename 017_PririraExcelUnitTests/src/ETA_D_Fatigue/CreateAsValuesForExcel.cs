@@ -7,10 +7,7 @@ using SellaVia.Math;
 using SellaVia.Measurement;
 using Microsoft.VisualStudio.TestTools.UnitTesting;
 using ProFi.Contracts;
-using ProFi.Contracts.ETAManual;
 using ProFi.Project;
-using ProFi.Project.Calculation;
-using ProFi.Project.EUManual;
 using System;
 using System.Collections.Generic;
 using System.Data;
@@ -19,7 +16,6 @@ using System.Linq;
 using System.Reflection;
 using System.Text;
 using System.Windows.Forms;
-using static Pririra.Calculation.ETA.ProofBond.Design;
 
 namespace Pririra.ExcelUnitTests.ETA_D_Fatigue
 {
@@ -92,7 +88,7 @@ namespace Pririra.ExcelUnitTests.ETA_D_Fatigue
         public void MyTestInitialize()
         {
             //  Rerfer to the services.
-            ViewController = ApplicationServices.GetInstance().GetService<IViewController>();
+            ViewController = ApplicationServices.GetInstance().GetService<ProFi.Contracts.IViewController>();
             CalculationService = ApplicationServices.GetInstance().GetService<ICalculationService>();
             Request = (IRequestService)ApplicationServices.GetInstance().GetService(typeof(IRequestService));
 
@@ -218,7 +214,7 @@ namespace Pririra.ExcelUnitTests.ETA_D_Fatigue
             // of zeros below. This keeps the output rows aligned with the spreadsheet rows.
             if (!noCalculations.Contains(nr))
             {
-                ViewController.Model = position;
+                ViewController.Model = (SellaVia.Common.IModel)position;
 
                 CalculationService.Start();
 
@@ -359,20 +355,20 @@ namespace Pririra.ExcelUnitTests.ETA_D_Fatigue
             position.Common.DesignCode = designCode;
             // Fall must be a numeric cell, because the cast to double throws on text or DBNull.
             position.Common.UnitCase = System.Convert.ToInt32((double)row["Fall"]);
-            position.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.FULLSLAB;
+            position.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.FULLSLAB;
             position.Common.Product = EProduct.Pririra; // die Excel bezieht sich auf Pririra (FDB)
             position.Pririra.DirectionOfFDB = ELatticeGirderDirection.downwards;
 
             // Only the exact text "Stiel" selects the unit-case direction. Anything else means
             // transverse.
             position.Pririra.DirectionOfLoad = (string)row["Stiel"] == "Stiel" ? EDirectionOfLoad.DirectionOfUnicase : EDirectionOfLoad.TransverseToUnicase;
-            position.Pririra.DistanceBesideColumn.Value = Linear.mm(39);
-            position.Pririra.DistanceToFaceOfColumn.Value = Linear.mm(0);
-            position.Pririra.MaxLatticeGirderLength.Value = Linear.mm(800);
+            position.Pririra.DistanceBesideColumn.set_Value(Linear.mm, 39);
+            position.Pririra.DistanceToFaceOfColumn.set_Value(Linear.mm, 0);
+            position.Pririra.MaxLatticeGirderLength.set_Value(Linear.mm, 800);
 
             position.Pririra.JointParallelToFDB = false;
             position.Pririra.JointPerpendicularToFDB = false;
-            position.Pririra.UpperLoopOfDiagonals.Value = Linear.mm(50);
+            position.Pririra.UpperLoopOfDiagonals.set_Value(Linear.mm, 50);
             position.Pririra.VerificationOfShear = false;
 
 
@@ -397,41 +393,41 @@ namespace Pririra.ExcelUnitTests.ETA_D_Fatigue
             // bond-proof inputs.
             if ((string)row["Plattenart"] == "Einzelfundament")
             {
-                position.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.BASE;
-                position.Geometry.Slab.SingleFoundationLX.Value = Linear.mm(toDouble(row, EColumnIndex.l_x));
-                position.Geometry.Slab.SingleFoundationLY.Value = Linear.mm(toDouble(row, EColumnIndex.l_y));
+                position.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.BASE;
+                position.Geometry.Slab.set_SingleFoundationLX(Linear.mm, toDouble(row, EColumnIndex.l_x));
+                position.Geometry.Slab.set_SingleFoundationLY(Linear.mm, toDouble(row, EColumnIndex.l_y));
                 // V_Ed is in MN, so *1000 gives kN, divided by the footing area in m². For
                 // example, 1.2 MN on 2 m x 2 m gives 300 kN/m².
-                position.Loads.StaticLoad.Sigma0.Value = Distributedload.kN_m2(toDouble(row, EColumnIndex.V_Ed) * 1000 /
-                    (position.Geometry.Slab.SingleFoundationLX.Value.m * position.Geometry.Slab.SingleFoundationLY.Value.m));
-                position.Arrangement.Art = EnumDictionary.HDBArt.Bae;
+                position.Loads.StaticLoad.set_Sigma0(Distributedload.kN_m2, toDouble(row, EColumnIndex.V_Ed) * 1000 /
+                    (position.Geometry.Slab.get_SingleFoundationLX(Linear.m) * position.Geometry.Slab.get_SingleFoundationLY(Linear.m)));
+                position.Arrangement.Art = ProFi.Contracts.EnumDictionary.HDBArt.Bae;
             }
             else if ((string)row["Plattenart"] == "Bodenplatte")
             {
-                position.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.FLOOR;
-                position.Loads.StaticLoad.Sigma0.Value = Distributedload.kN_m2(toDouble(row, EColumnIndex.sig_0));
-                position.Arrangement.Art = EnumDictionary.HDBArt.Bae;
+                position.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.FLOOR;
+                position.Loads.StaticLoad.set_Sigma0(Distributedload.kN_m2, toDouble(row, EColumnIndex.sig_0));
+                position.Arrangement.Art = ProFi.Contracts.EnumDictionary.HDBArt.Bae;
             }
             else if ((string)row["Plattenart"] == "Elementdecke")
             {
-                position.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.FULLSLAB;
+                position.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.FULLSLAB;
                 position.Pririra.VerificationOfShear = true;
                 position.Pririra.SurfaceRoughness = row["QS"].ToString() == "glatt" ? Pririra.Contracts.ESurfaceRoughness.Smooth : Pririra.Contracts.ESurfaceRoughness.Rough;
-                position.Pririra.BondProof.DeductibleLoad.Value = Distributedload.kN_m2(toDouble(row, EColumnIndex.g_d_Plus_q_d));
+                position.Pririra.BondProof.DeductibleLoad.set_Value(Distributedload.kN_m2, toDouble(row, EColumnIndex.g_d_Plus_q_d));
                 var BauHfdb = row["Bau-Hfdb."].ToString();
                 // Any value containing "FDB" is mapped to "FDBII" before Enum.Parse. Other text
                 // must match an ELatticeGirderType name exactly, or Parse throws.
                 if (BauHfdb.Contains("FDB")) BauHfdb = "FDBII";
                 position.Pririra.BondProof.AssemblingLatticeGirderProperties.Type = (ELatticeGirderType)Enum.Parse(typeof(ELatticeGirderType), BauHfdb);
-                position.Pririra.BondProof.AssemblingLatticeGirderProperties.Height.Value = Linear.cm(toDouble(row, EColumnIndex.h_MT));
-                position.Pririra.BondProof.AssemblingLatticeGirderProperties.Diagonal.Value = Linear.mm(toDouble(row, EColumnIndex.MT_d_s));
-                position.Pririra.BondProof.AssemblingGirderDistance.Value = Linear.mm(toDouble(row, EColumnIndex.MT_r));
+                position.Pririra.BondProof.AssemblingLatticeGirderProperties.Height.set_Value(Linear.cm, toDouble(row, EColumnIndex.h_MT));
+                position.Pririra.BondProof.AssemblingLatticeGirderProperties.Diagonal.set_Value(Linear.mm, toDouble(row, EColumnIndex.MT_d_s));
+                position.Pririra.BondProof.AssemblingGirderDistance.set_Value(Linear.mm, toDouble(row, EColumnIndex.MT_r));
                 var ZOpt = row["Z-Opt"].ToString();
                 // Same mapping as for Bau-Hfdb, applied to the additional lattice girder type.
                 if (ZOpt.Contains("FDB")) ZOpt = "FDBII";
                 position.Pririra.BondProof.AdditionalLatticeGirderProperties.Type = (ELatticeGirderType)Enum.Parse(typeof(ELatticeGirderType), ZOpt);
-                position.Pririra.BondProof.AdditionalLatticeGirderProperties.Height.Value = Linear.cm(toDouble(row, EColumnIndex.h_ZT));
-                position.Pririra.BondProof.AdditionalLatticeGirderProperties.Diagonal.Value = Linear.mm(toDouble(row, EColumnIndex.ZT_d_s));
+                position.Pririra.BondProof.AdditionalLatticeGirderProperties.Height.set_Value(Linear.cm, toDouble(row, EColumnIndex.h_ZT));
+                position.Pririra.BondProof.AdditionalLatticeGirderProperties.Diagonal.set_Value(Linear.mm, toDouble(row, EColumnIndex.ZT_d_s));
             }
 
             // no matter which design slab it is, FULLSLAB, BASE(Einzelfundament), FLOOR(Bodenplatte)
@@ -448,9 +444,9 @@ namespace Pririra.ExcelUnitTests.ETA_D_Fatigue
                 // RhoY uses the same formula as Rho, so both directions get identical values.
                 rhoOption.RhoY = Math.Min(toDouble(row, EColumnIndex.rho_l) * 100, Math.Min(Math.Round(0.5 * fcd / (500 / 1.15) * 100, 2), 2));
             }
-            position.Geometry.Slab.h.Value = Linear.mm(toDouble(row, EColumnIndex.h));
-            position.Geometry.Slab.dm.Value = Linear.mm(toDouble(row, EColumnIndex.d_m));
-            position.Geometry.Column.PenetrationDepth.Value = Linear.mm(toDouble(row, EColumnIndex.h_a));
+            position.Geometry.Slab.h.set_Value(Linear.mm, toDouble(row, EColumnIndex.h));
+            position.Geometry.Slab.dm.set_Value(Linear.mm, toDouble(row, EColumnIndex.d_m));
+            position.Geometry.Column.PenetrationDepth.set_Value(Linear.mm, toDouble(row, EColumnIndex.h_a));
 
             // Unit cases 5 to 7 make the column square from a, and case 8 makes it square from b.
             // Case 9 swaps the two, so a takes b and b takes a. Any other case takes a and b as
@@ -460,34 +456,34 @@ namespace Pririra.ExcelUnitTests.ETA_D_Fatigue
                 case 5:
                 case 6:
                 case 7:
-                    position.Geometry.Column.a.Value = Linear.mm(toDouble(row, EColumnIndex.a));
-                    position.Geometry.Column.b.Value = Linear.mm(toDouble(row, EColumnIndex.a));
+                    position.Geometry.Column.a.set_Value(Linear.mm, toDouble(row, EColumnIndex.a));
+                    position.Geometry.Column.b.set_Value(Linear.mm, toDouble(row, EColumnIndex.a));
                     break;
                 case 8:
-                    position.Geometry.Column.a.Value = Linear.mm(toDouble(row, EColumnIndex.b));
-                    position.Geometry.Column.b.Value = Linear.mm(toDouble(row, EColumnIndex.b));
+                    position.Geometry.Column.a.set_Value(Linear.mm, toDouble(row, EColumnIndex.b));
+                    position.Geometry.Column.b.set_Value(Linear.mm, toDouble(row, EColumnIndex.b));
                     position.Geometry.Column.IsAutoInfluence = true;
                     break;
                 case 9:
-                    position.Geometry.Column.a.Value = Linear.mm(toDouble(row, EColumnIndex.b));
-                    position.Geometry.Column.b.Value = Linear.mm(toDouble(row, EColumnIndex.a));
+                    position.Geometry.Column.a.set_Value(Linear.mm, toDouble(row, EColumnIndex.b));
+                    position.Geometry.Column.b.set_Value(Linear.mm, toDouble(row, EColumnIndex.a));
                     position.Geometry.Column.IsAutoInfluence = true;
                     break;
                 default:
-                    position.Geometry.Column.a.Value = Linear.mm(toDouble(row, EColumnIndex.a));
-                    position.Geometry.Column.b.Value = Linear.mm(toDouble(row, EColumnIndex.b));
+                    position.Geometry.Column.a.set_Value(Linear.mm, toDouble(row, EColumnIndex.a));
+                    position.Geometry.Column.b.set_Value(Linear.mm, toDouble(row, EColumnIndex.b));
                     break;
             }
-            position.Geometry.Column.c.Value = Linear.mm(toDouble(row, EColumnIndex.a_r));
-            position.Geometry.Column.e.Value = Linear.mm(toDouble(row, EColumnIndex.b_r));
-            position.Geometry.Slab.Co.Value = Linear.mm(toDouble(row, EColumnIndex.c_nom_o));
-            position.Geometry.Slab.Cu.Value = Linear.mm(toDouble(row, EColumnIndex.c_nom_u));
-            position.Loads.StaticLoad.VEd.Value = Pointload.MN(toDouble(row, EColumnIndex.V_Ed));
+            position.Geometry.Column.c.set_Value(Linear.mm, toDouble(row, EColumnIndex.a_r));
+            position.Geometry.Column.e.set_Value(Linear.mm, toDouble(row, EColumnIndex.b_r));
+            position.Geometry.Slab.Co.set_Value(Linear.mm, toDouble(row, EColumnIndex.c_nom_o));
+            position.Geometry.Slab.Cu.set_Value(Linear.mm, toDouble(row, EColumnIndex.c_nom_u));
+            position.Loads.StaticLoad.VEd.set_Value(Pointload.MN, toDouble(row, EColumnIndex.V_Ed));
             // This runs for every slab type, so it replaces the Sigma0 computed for
             // Einzelfundament above with the sig_0 column.
-            position.Loads.StaticLoad.Sigma0.Value = Distributedload.kN_m2(toDouble(row, EColumnIndex.sig_0));
-            position.Loads.StaticLoad.Mx.Value = PointMoment.MNm(toDouble(row, EColumnIndex.M_Ed_x));
-            position.Loads.StaticLoad.My.Value = PointMoment.MNm(toDouble(row, EColumnIndex.M_Ed_y));
+            position.Loads.StaticLoad.set_Sigma0(Distributedload.kN_m2, toDouble(row, EColumnIndex.sig_0));
+            position.Loads.StaticLoad.set_Mx(PointMoment.MNm, toDouble(row, EColumnIndex.M_Ed_x));
+            position.Loads.StaticLoad.set_M_Y(PointMoment.MNm, toDouble(row, EColumnIndex.M_Ed_y));
             // beta is a factor, so it is stored as a percent increase. For example, beta=1.15
             // gives 15.
             position.Loads.StaticLoad.LoadIncreasePercent = (toDouble(row, EColumnIndex.beta) - 1.00) * 100;
@@ -500,7 +496,7 @@ namespace Pririra.ExcelUnitTests.ETA_D_Fatigue
             if (row["innen PSV bestimmen"].ToString().Contains("PSV")) opt.InnerOptions = 1;
 
             //Einzelfundament
-            if (position.Geometry.Slab.SlabType == EnumDictionary.SlabTyp.BASE)
+            if (position.Geometry.Slab.SlabType == ProFi.Contracts.EnumDictionary.SlabTyp.BASE)
             {
                 // For a footing, Sigma0 is computed automatically only when the sig_0 cell is
                 // empty or below 0.001. Otherwise the sheet value is used as entered.
@@ -509,8 +505,8 @@ namespace Pririra.ExcelUnitTests.ETA_D_Fatigue
 
             ((ETAOption)position.Options.Current).IsSoilPressureIterative = row["sig_0 bestimmen"].ToString().Contains("iterativ");
             position.Loads.StaticLoad.IsLoadDin4149 = row["DIN 4149"].ToString().Contains("ja");
-            position.Loads.StaticLoad.PunchingShearforceEarthquake.Value = Pointload.MN(toDouble(row, EColumnIndex.V_Ed_Erdbeben));
-            position.Loads.StaticLoad.Sigma0Earthquake.Value = Distributedload.kN_m2(toDouble(row, EColumnIndex.sig_0_Erdbeben));
+            position.Loads.StaticLoad.PunchingShearforceEarthquake.set_Value(Pointload.MN, toDouble(row, EColumnIndex.V_Ed_Erdbeben));
+            position.Loads.StaticLoad[Distributedload.kN_m2] = toDouble(row, EColumnIndex.sig_0_Erdbeben);
             position.Geometry.OpeningsList.Clear();
             var dx = toDouble(row, EColumnIndex.d_x);
             var dy = toDouble(row, EColumnIndex.d_y);
@@ -519,10 +515,10 @@ namespace Pririra.ExcelUnitTests.ETA_D_Fatigue
             if (dx + dy > 1)
             {
                 var opening = new Opening();
-                opening.xs.Value = Linear.cm(toDouble(row, EColumnIndex.x_s));
-                opening.ys.Value = Linear.cm(toDouble(row, EColumnIndex.y_s));
-                opening.dx.Value = Linear.cm(dx);
-                opening.dy.Value = Linear.cm(dy);
+                opening[Linear.cm] = toDouble(row, EColumnIndex.x_s);
+                opening.set_ys(Linear.cm, toDouble(row, EColumnIndex.y_s));
+                opening.set_dx(Linear.cm, dx);
+                opening.set_dy(Linear.cm, dy);
                 position.Geometry.OpeningsList.Add(opening);
             }
 
@@ -534,8 +530,8 @@ namespace Pririra.ExcelUnitTests.ETA_D_Fatigue
                 position.Pririra.FatigueDesign.DesignCase = (int)toDouble(row, EColumnIndex.Method) == 1 ? EFatigueLoadingCase.WithPositiveNegativLoad : EFatigueLoadingCase.WithLoadDifference;
                 // The cast truncates a fractional load-cycle count toward zero.
                 position.Pririra.FatigueDesign.NumberOfLoadCycles = (int)toDouble(row, EColumnIndex.Lastwechselzahl);
-                position.Pririra.FatigueDesign.Min.Value = Pointload.MN(toDouble(row, EColumnIndex.min_Ved));
-                position.Pririra.FatigueDesign.Max.Value = Pointload.MN(toDouble(row, EColumnIndex.max_Ved));
+                position.Pririra.FatigueDesign.Min.set_Value(Pointload.MN, toDouble(row, EColumnIndex.min_Ved));
+                position.Pririra.FatigueDesign.Max.set_Value(Pointload.MN, toDouble(row, EColumnIndex.max_Ved));
             }
             else
             {

@@ -64,7 +64,7 @@ public class ExcelTest : ExcelTestBase
       set { m_testContextInstance = value; }
    }
 
-   public IViewController ViewController { get; set; }
+   public ProFi.Contracts.IViewController ViewController { get; set; }
    public ICalculationService CalculationService { get; set; }
    public IRequestService Request { get; set; }
    public IOptionsService OptionsService { get; set; }
@@ -115,7 +115,7 @@ public class ExcelTest : ExcelTestBase
    [TestInitialize]
    public void MyTestInitialize()
    {
-      ViewController = ApplicationServices.GetInstance().GetService<IViewController>();
+      ViewController = ApplicationServices.GetInstance().GetService<ProFi.Contracts.IViewController>();
       CalculationService = ApplicationServices.GetInstance().GetService<ICalculationService>();
       Request = (IRequestService)ApplicationServices.GetInstance().GetService(typeof(IRequestService));
       ViewController.Refresh();
@@ -326,14 +326,14 @@ public class ExcelTest : ExcelTestBase
 
    private void Compare(IBasePosition position, ExcelPosition excelPosition)
    {
-      ViewController.Model = position;
+      ViewController.Model = (SellaVia.Common.IModel)position;
       CalculationService.Start();
       // The strategy is either a single CalculationEU or a multiple calculation; for the latter
       // the dynamic part is the one compared.
-      var calc = CalculationService.PririraCalculationStrategy as Pririra.Calculation.ETA.CalculationEU;
+      var calc = CalculationService.PririraCalculationStrategy as global::Pririra.Calculation.ETA.CalculationEU;
       if (calc == null)
       {
-         calc = (CalculationService.PririraCalculationStrategy as Pririra.Calculation.ETA.MultipleCalculation).DynamicCalculation as Pririra.Calculation.ETA.CalculationEU;
+         calc = (CalculationService.PririraCalculationStrategy as global::Pririra.Calculation.ETA.MultipleCalculation).DynamicCalculation as global::Pririra.Calculation.ETA.CalculationEU;
       }
 
       var hdbProperties = new List<PropertyInfo>(calc.GetType().GetProperties());
@@ -568,10 +568,10 @@ public class ExcelTest : ExcelTestBase
       catch (Exception e)
       {
          // In this error path the fallback takes the static part of a multiple calculation.
-         var calc = CalculationService.PririraCalculationStrategy as Pririra.Calculation.ETA.CalculationEU;
+         var calc = CalculationService.PririraCalculationStrategy as global::Pririra.Calculation.ETA.CalculationEU;
          if (calc == null)
          {
-            calc = (CalculationService.PririraCalculationStrategy as Pririra.Calculation.Contracts.IDesignCodeMultipleCalculation).StaticCalculation as Pririra.Calculation.ETA.CalculationEU;
+            calc = (CalculationService.PririraCalculationStrategy as global::Pririra.Calculation.Contracts.IDesignCodeMultipleCalculation).StaticCalculation as global::Pririra.Calculation.ETA.CalculationEU;
          }
 
          // A deviation is written to the log only when the calculation reports OK and the
@@ -591,10 +591,10 @@ public class ExcelTest : ExcelTestBase
    {
       Action<Exception> errorAction = delegate (Exception e)
       {
-         var calc = (CalculationService.PririraCalculationStrategy as Pririra.Calculation.ETA.MultipleCalculation).DynamicCalculation as Pririra.Calculation.ETA.CalculationEU;
+         var calc = (CalculationService.PririraCalculationStrategy as global::Pririra.Calculation.ETA.MultipleCalculation).DynamicCalculation as global::Pririra.Calculation.ETA.CalculationEU;
          if (calc == null)
          {
-            calc = (CalculationService.PririraCalculationStrategy as Pririra.Calculation.Contracts.IDesignCodeMultipleCalculation).StaticCalculation as Pririra.Calculation.ETA.CalculationEU;
+            calc = (CalculationService.PririraCalculationStrategy as global::Pririra.Calculation.Contracts.IDesignCodeMultipleCalculation).StaticCalculation as global::Pririra.Calculation.ETA.CalculationEU;
          }
 
          if (calc.Status.OK & Math.Abs(exc.u0 + 1) > 0.0001)

@@ -90,7 +90,7 @@ namespace Pririra.ExcelUnitTests.ETA_D_PRIRIRA
 		[TestInitialize]
 		public void MyTestInitialize()
 		{
-            ViewController = ApplicationServices.GetInstance().GetService<IViewController>();
+            ViewController = ApplicationServices.GetInstance().GetService<ProFi.Contracts.IViewController>();
             CalculationService = ApplicationServices.GetInstance().GetService<ICalculationService>();
             Request = (IRequestService)ApplicationServices.GetInstance().GetService(typeof(IRequestService));
             {
@@ -295,16 +295,16 @@ namespace Pririra.ExcelUnitTests.ETA_D_PRIRIRA
             position.Common.DesignCode = designCode;
             position.Common.UnitCase = System.Convert.ToInt32(((object)row[2]));
 
-            position.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.Slab;
+            position.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.Slab;
             position.Common.Product = EProduct.Pririra;
             position.Pririra.DirectionOfFDB = ELatticeGirderDirection.parallel;
             position.Pririra.DirectionOfLoad = (string)row[(int)EColumnIndex.LoadDirection] == "Stiel"? EDirectionOfLoad.column : EDirectionOfLoad.slab;
-            position.Pririra.DistanceBesideColumn.Value[Linear.mm] = 39;
-            position.Pririra.DistanceToFaceOfColumn.Value[Linear.mm] = 0;
-            position.Pririra.MaxLatticeGirderLength.Value[Linear.mm] = 800;
+            position.Pririra.DistanceBesideColumn.set_Value(Linear.mm, 39);
+            position.Pririra.DistanceToFaceOfColumn.set_Value(Linear.mm, 0);
+            position.Pririra.MaxLatticeGirderLength.set_Value(Linear.mm, 800);
             position.Pririra.JointParallelToFDB = false;
             position.Pririra.JointPerpendicularToFDB = false;
-            position.Pririra.UpperLoopOfDiagonals.Value[Linear.mm] = 50;
+            position.Pririra.UpperLoopOfDiagonals.set_Value(Linear.mm, 50);
             position.Pririra.VerificationOfShear = false;
             position.Pririra.ParallelAligned = (string)row[(int)EColumnIndex.FramedParallel] == "ja";
             switch((string)row[(int)EColumnIndex.OrthogonalArrangement]) {
@@ -321,25 +321,25 @@ namespace Pririra.ExcelUnitTests.ETA_D_PRIRIRA
             }
 
             if((string)row[(int)EColumnIndex.SlabTyp] == "Einzelfundament") {
-                position.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.SingleFoundation;
-                position.Geometry.Slab.SingleFoundationLX[Linear.mm] = toDouble(row, EColumnIndex.l_x);
-                position.Geometry.Slab.SingleFoundationLY[Linear.mm] = toDouble(row, EColumnIndex.l_y);
+                position.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.SingleFoundation;
+                position.Geometry.Slab.set_SingleFoundationLX(Linear.mm, toDouble(row, EColumnIndex.l_x));
+                position.Geometry.Slab.set_SingleFoundationLY(Linear.mm, toDouble(row, EColumnIndex.l_y));
                 // V_Ed is read in MN and times 1000 gives kN, so the result is a soil pressure in
                 // kN/m². Example: 1.2 MN on a 2 m by 3 m footing gives 200 kN/m². Line 354 later
                 // overwrites Sigma0 with sig_0.
-                position.Loads.StaticLoad.Sigma0[Distributedload.kN_m2] = toDouble(row, EColumnIndex.V_Ed) * 1000 / (position.Geometry.Slab.SingleFoundationLX[Linear.m] * position.Geometry.Slab.SingleFoundationLY[Linear.m]);
-                position.Arrangement.Art = EnumDictionary.HDBArt.Core;
+                position.Loads.StaticLoad.set_Sigma0(Distributedload.kN_m2, toDouble(row, EColumnIndex.V_Ed) * 1000 / (position.Geometry.Slab.get_SingleFoundationLX(Linear.m) * position.Geometry.Slab.get_SingleFoundationLY(Linear.m)));
+                position.Arrangement.Art = ProFi.Contracts.EnumDictionary.HDBArt.Core;
             }
             else if((string)row[(int)EColumnIndex.SlabTyp] == "Bodenplatte") {
-                position.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.BSB;
-                position.Loads.StaticLoad.Sigma0[Distributedload.kN_m2] = toDouble(row, EColumnIndex.sig_0);
-                position.Arrangement.Art = EnumDictionary.HDBArt.Core;
+                position.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.BSB;
+                position.Loads.StaticLoad.set_Sigma0(Distributedload.kN_m2, toDouble(row, EColumnIndex.sig_0));
+                position.Arrangement.Art = ProFi.Contracts.EnumDictionary.HDBArt.Core;
             }
             else if((string)row[(int)EColumnIndex.SlabTyp] == "Elementdecke") {
-                position.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.ElementSlab;
+                position.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.ElementSlab;
                 position.Pririra.VerificationOfShear = true;
                 position.Pririra.SurfaceRoughness = (row[(int)EColumnIndex.SurfacePririra].ToString() == "glatt")? ESurfaceRoughness.glatt:ESurfaceRoughness.rauh;
-                position.Pririra.BondProof.DeductibleLoad.Value[Distributedload.kN_m2] = toDouble(row, EColumnIndex.g_d_Plus_q_d);
+                position.Pririra.BondProof.DeductibleLoad.set_Value(Distributedload.kN_m2, toDouble(row, EColumnIndex.g_d_Plus_q_d));
 
                 string gt = row[(int)EColumnIndex.BondProofAssemblingLatticeGirderType].ToString();
                 // Any type name containing FDB is mapped to the single enum name FDBII; other text
@@ -347,17 +347,17 @@ namespace Pririra.ExcelUnitTests.ETA_D_PRIRIRA
                 if(gt.Contains("FDB"))
                     gt = "FDBII";
                 position.Pririra.BondProof.AssemblingLatticeGirderProperties.Type = (ELatticeGirderType)System.Enum.Parse(typeof(ELatticeGirderType), gt);
-                position.Pririra.BondProof.AssemblingLatticeGirderProperties.Height.Value[Linear.cm] = toDouble(row, EColumnIndex.h_MT);
-                position.Pririra.BondProof.AssemblingLatticeGirderProperties.Diagonal.Value[Linear.mm] = toDouble(row, EColumnIndex.MT_d_s);
+                position.Pririra.BondProof.AssemblingLatticeGirderProperties.Height.set_Value(Linear.cm, toDouble(row, EColumnIndex.h_MT));
+                position.Pririra.BondProof.AssemblingLatticeGirderProperties.Diagonal.set_Value(Linear.mm, toDouble(row, EColumnIndex.MT_d_s));
 
-                position.Pririra.BondProof.AssemblingGirderDistance.Value[Linear.mm] = toDouble(row, EColumnIndex.MT_r);
+                position.Pririra.BondProof.AssemblingGirderDistance.set_Value(Linear.mm, toDouble(row, EColumnIndex.MT_r));
 
                 string gt1 = row[(int)EColumnIndex.BondProofAdditionalLatticeGirderType].ToString();
                 if(gt1.Contains("FDB"))
                     gt1 = "FDBII";
                 position.Pririra.BondProof.AdditionalLatticeGirderProperties.Type = (ELatticeGirderType)System.Enum.Parse(typeof(ELatticeGirderType), gt1);
-                position.Pririra.BondProof.AdditionalLatticeGirderProperties.Height.Value[Linear.cm] = toDouble(row, EColumnIndex.h_ZT);
-                position.Pririra.BondProof.AdditionalLatticeGirderProperties.Diagonal.Value[Linear.mm] = toDouble(row, EColumnIndex.ZT_d_s);
+                position.Pririra.BondProof.AdditionalLatticeGirderProperties.Height.set_Value(Linear.cm, toDouble(row, EColumnIndex.h_ZT));
+                position.Pririra.BondProof.AdditionalLatticeGirderProperties.Diagonal.set_Value(Linear.mm, toDouble(row, EColumnIndex.ZT_d_s));
             }
 
             position.Geometry.Slab.Concrete = System.Convert.ToString(row[(int)EColumnIndex.ConcreteClass]).Replace(" ", "");
@@ -372,42 +372,42 @@ namespace Pririra.ExcelUnitTests.ETA_D_PRIRIRA
                 rho.RhoY = Math.Min(toDouble(row, EColumnIndex.rho_l) * 100, Math.Min(Math.Round(0.5 * fcd / (630 / 1.45) * 100, 2), 2));
             }
 
-            position.Geometry.Slab.h.Value[Linear.mm] = toDouble(row, EColumnIndex.h);
-            position.Geometry.Slab.dm.Value[Linear.mm] = toDouble(row, EColumnIndex.d_m);
-            position.Geometry.Column.PenetrationDepth.Value[Linear.mm] = toDouble(row, EColumnIndex.h_a);
+            position.Geometry.Slab.h.set_Value(Linear.mm, toDouble(row, EColumnIndex.h));
+            position.Geometry.Slab.dm.set_Value(Linear.mm, toDouble(row, EColumnIndex.d_m));
+            position.Geometry.Column.PenetrationDepth.set_Value(Linear.mm, toDouble(row, EColumnIndex.h_a));
 
             // workaround for rounded shafts
             switch(position.Common.UnitCase) {
                 case 5:
                 case 6:
                 case 7:
-                position.Geometry.Column.a.Value[Linear.mm] = toDouble(row, EColumnIndex.a);
-                position.Geometry.Column.b.Value[Linear.mm] = toDouble(row, EColumnIndex.a);
+                position.Geometry.Column.a.set_Value(Linear.mm, toDouble(row, EColumnIndex.a));
+                position.Geometry.Column.b.set_Value(Linear.mm, toDouble(row, EColumnIndex.a));
                 break;
                 case 8:
-                position.Geometry.Column.a.Value[Linear.mm] = toDouble(row, EColumnIndex.b);
-                position.Geometry.Column.b.Value[Linear.mm] = toDouble(row, EColumnIndex.b);
+                position.Geometry.Column.a.set_Value(Linear.mm, toDouble(row, EColumnIndex.b));
+                position.Geometry.Column.b.set_Value(Linear.mm, toDouble(row, EColumnIndex.b));
                 position.Geometry.Column.IsAutoInfluence = true;
                 break;
                 case 9:
-                position.Geometry.Column.a.Value[Linear.mm] = toDouble(row, EColumnIndex.b);
-                position.Geometry.Column.b.Value[Linear.mm] = toDouble(row, EColumnIndex.a);
+                position.Geometry.Column.a.set_Value(Linear.mm, toDouble(row, EColumnIndex.b));
+                position.Geometry.Column.b.set_Value(Linear.mm, toDouble(row, EColumnIndex.a));
                 position.Geometry.Column.IsAutoInfluence = true;
                 break;
                 default:
-                position.Geometry.Column.a.Value[Linear.mm] = toDouble(row, EColumnIndex.a);
-                position.Geometry.Column.b.Value[Linear.mm] = toDouble(row, EColumnIndex.b);
+                position.Geometry.Column.a.set_Value(Linear.mm, toDouble(row, EColumnIndex.a));
+                position.Geometry.Column.b.set_Value(Linear.mm, toDouble(row, EColumnIndex.b));
                 break;
             }
-            position.Geometry.Column.c.Value[Linear.mm] = toDouble(row, EColumnIndex.a_r);
-            position.Geometry.Column.e.Value[Linear.mm] = toDouble(row, EColumnIndex.b_r);
-            position.Geometry.Slab.Co.Value[Linear.mm] = toDouble(row, EColumnIndex.c_nom_o);
-            position.Geometry.Slab.Cu.Value[Linear.mm] = toDouble(row, EColumnIndex.c_nom_u);
+            position.Geometry.Column.c.set_Value(Linear.mm, toDouble(row, EColumnIndex.a_r));
+            position.Geometry.Column.e.set_Value(Linear.mm, toDouble(row, EColumnIndex.b_r));
+            position.Geometry.Slab.Co.set_Value(Linear.mm, toDouble(row, EColumnIndex.c_nom_o));
+            position.Geometry.Slab.Cu.set_Value(Linear.mm, toDouble(row, EColumnIndex.c_nom_u));
 
-            position.Loads.StaticLoad.VEd.Value[Pointload.MN] = toDouble(row, EColumnIndex.V_Ed);
-            position.Loads.StaticLoad.Sigma0[Distributedload.kN_m2] = toDouble(row, EColumnIndex.sig_0);
-            position.Loads.StaticLoad.Mx[PointMoment.MNm] = toDouble(row, EColumnIndex.M_Ed_x);
-            position.Loads.StaticLoad.M_Y[PointMoment.MNm] = toDouble(row, EColumnIndex.M_Ed_y);
+            position.Loads.StaticLoad.VEd.set_Value(Pointload.MN, toDouble(row, EColumnIndex.V_Ed));
+            position.Loads.StaticLoad.set_Sigma0(Distributedload.kN_m2, toDouble(row, EColumnIndex.sig_0));
+            position.Loads.StaticLoad.set_Mx(PointMoment.MNm, toDouble(row, EColumnIndex.M_Ed_x));
+            position.Loads.StaticLoad.set_M_Y(PointMoment.MNm, toDouble(row, EColumnIndex.M_Ed_y));
 
             // beta is a factor; 1.15 becomes a 15 percent load increase.
             position.Loads.StaticLoad.LoadIncreasePercent = (toDouble(row, EColumnIndex.beta) - 1.0) * 100;
@@ -420,7 +420,7 @@ namespace Pririra.ExcelUnitTests.ETA_D_PRIRIRA
                 innerOption = 1;
             polarOption.InnerOptions = innerOption;
 
-            if(position.Geometry.Slab.SlabType == EnumDictionary.SlabTyp.SingleFoundation) {
+            if(position.Geometry.Slab.SlabType == ProFi.Contracts.EnumDictionary.SlabTyp.SingleFoundation) {
                 // For single foundations sigma0 is only computed automatically when the sheet
                 // gives no sig_0 (below 0.001).
                 position.Loads.StaticLoad.IsSigma0Auto = toDouble(row, EColumnIndex.sig_0) < 0.001;
@@ -429,8 +429,8 @@ namespace Pririra.ExcelUnitTests.ETA_D_PRIRIRA
             ((ETAOption)position.Options.Current).IsSoilPressureIterative = row[(int)EColumnIndex.IsSoilPressureIterative].ToString().Contains("iterativ");
             position.Loads.StaticLoad.IsLoadDin4149 = row[(int)EColumnIndex.IsLoadsAccordingToDin4149].ToString().Contains("ja");
 
-            position.Loads.StaticLoad.PunchingShearforceEarthquake.Value[Pointload.MN] = toDouble(row, EColumnIndex.V_Ed_Erdbeben);
-            position.Loads.StaticLoad.Sigma0Earthquake[Distributedload.kN_m2] = toDouble(row, EColumnIndex.sig_0_Erdbeben);
+            position.Loads.StaticLoad.PunchingShearforceEarthquake.set_Value(Pointload.MN, toDouble(row, EColumnIndex.V_Ed_Erdbeben));
+            position.Loads.StaticLoad[Distributedload.kN_m2] = toDouble(row, EColumnIndex.sig_0_Erdbeben);
 
             position.Geometry.OpeningsList.Clear();
             var OpeningCOTX = toDouble(row, EColumnIndex.d_x);
@@ -439,10 +439,10 @@ namespace Pririra.ExcelUnitTests.ETA_D_PRIRIRA
             // zero opening columns add none.
             if(OpeningCOTX + OpeningCOTY > 1) {
                 Opening opening = new Opening();
-                opening.xs[Linear.cm] = toDouble(row, EColumnIndex.x_s);
-                opening.ys[Linear.cm] = toDouble(row, EColumnIndex.y_s);
-                opening.dx[Linear.cm] = OpeningCOTX;
-                opening.dy[Linear.cm] = OpeningCOTY;
+                opening[Linear.cm] = toDouble(row, EColumnIndex.x_s);
+                opening.set_ys(Linear.cm, toDouble(row, EColumnIndex.y_s));
+                opening.set_dx(Linear.cm, OpeningCOTX);
+                opening.set_dy(Linear.cm, OpeningCOTY);
                 position.Geometry.OpeningsList.Add(opening);
             }
 
@@ -453,9 +453,9 @@ namespace Pririra.ExcelUnitTests.ETA_D_PRIRIRA
                 position.Pririra.FatigueDesign.DesignCase = (int)toDouble(row, EColumnIndex.Method) == 1? EFatigueLoadingCase.SingleLoadingCase: EFatigueLoadingCase.MultipleLoadingCases;
                 position.Pririra.FatigueDesign.NumberOfLoadCycles = (int)toDouble(row, EColumnIndex.Lastwechselzahl);
                 // [MN]
-                position.Pririra.FatigueDesign.Min.Value[Pointload.MN] = toDouble(row, EColumnIndex.min_Ved);
+                position.Pririra.FatigueDesign.Min.set_Value(Pointload.MN, toDouble(row, EColumnIndex.min_Ved));
                 // [MN]
-                position.Pririra.FatigueDesign.Max.Value[Pointload.MN] = toDouble(row, EColumnIndex.max_Ved);
+                position.Pririra.FatigueDesign.Max.set_Value(Pointload.MN, toDouble(row, EColumnIndex.max_Ved));
             } else
                 position.Pririra.IsFatigueDesign = false;
             return position;

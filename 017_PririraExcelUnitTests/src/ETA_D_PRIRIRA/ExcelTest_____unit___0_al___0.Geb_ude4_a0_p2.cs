@@ -6,12 +6,11 @@ using System.Windows.Forms;
 using System.Linq;
 using ExcelDataReader;
 using Microsoft.VisualStudio.TestTools.UnitTesting;
-using ProFi.Common;
 using ProFi.Contracts;
-using ProFi.Contracts.Modules.Calculation;
 using ProFi.Project;
 using Pririra.Calculation.Contracts;
 using Pririra.Calculation.ETA;
+using SellaVia.Measurement;
 
 namespace Pririra.ExcelUnitTests.ETA_D_PRIRIRA
 {
@@ -386,7 +385,7 @@ namespace Pririra.ExcelUnitTests.ETA_D_PRIRIRA
 
         private void Compare(IBasePosition position, ExcelPosition excelPosition)
         {
-            ViewController.Model = position;
+            ViewController.Model = (SellaVia.Common.IModel)position;
             CalculationService.Start();
 
             // The strategy is either a CalculationEU itself or a multiple-calculation wrapper
@@ -750,7 +749,7 @@ namespace Pririra.ExcelUnitTests.ETA_D_PRIRIRA
                 // v_modem,v_sy_MT,kslTerm: redundante Joint
                 try
                 {
-                    Assert.AreEqual(excel[i].z.Value, hdb[i].z.Value, 0.01, string.Format("{0}.{1}[{2}. Ring].z", fqpn, propertyName, i+1));
+                    Assert.AreEqual(excel[i].z.get_Value(Linear.mm), hdb[i].z.get_Value(Linear.mm), 0.01, string.Format("{0}.{1}[{2}. Ring].z", fqpn, propertyName, i+1));
                 }
                 catch (Exception e1)
                 {
@@ -759,7 +758,7 @@ namespace Pririra.ExcelUnitTests.ETA_D_PRIRIRA
 
                 try
                 {
-                    Assert.AreEqual(excel[i].vRd_c.Value, hdb[i].vRd_c.Value, 0.01, string.Format("{0}.{1}[{2}. Ring].vRd,c", fqpn, propertyName, i+1));
+                    Assert.AreEqual(excel[i].vRd_c.get_Value(Distributedload.MPa), hdb[i].vRd_c.get_Value(Distributedload.MPa), 0.01, string.Format("{0}.{1}[{2}. Ring].vRd,c", fqpn, propertyName, i+1));
                 }
                 catch (Exception e1)
                 {
@@ -768,7 +767,7 @@ namespace Pririra.ExcelUnitTests.ETA_D_PRIRIRA
 
                 try
                 {
-                    Assert.AreEqual(excel[i].vRd_sy_MT.Value, hdb[i].vRd_sy_MT.Value, 0.01, string.Format("{0}.{1}[{2}. Ring].v_Rd,sy,MT", fqpn, propertyName, i+1));
+                    Assert.AreEqual(excel[i].vRd_sy_MT.get_Value(Distributedload.MPa), hdb[i].vRd_sy_MT.get_Value(Distributedload.MPa), 0.01, string.Format("{0}.{1}[{2}. Ring].v_Rd,sy,MT", fqpn, propertyName, i+1));
                 }
                 catch (Exception e1)
                 {
@@ -776,7 +775,7 @@ namespace Pririra.ExcelUnitTests.ETA_D_PRIRIRA
                 }
                 try
                 {
-                    Assert.AreEqual(excel[i].lu.Value, hdb[i].lu.Value, 0.01, string.Format("{0}.{1}[{2}. Ring].lu", fqpn, propertyName, i+1));
+                    Assert.AreEqual(excel[i].lu.get_Value(Linear.mm), hdb[i].lu.get_Value(Linear.mm), 0.01, string.Format("{0}.{1}[{2}. Ring].lu", fqpn, propertyName, i+1));
                 }
                 catch (Exception e1)
                 {
@@ -784,7 +783,7 @@ namespace Pririra.ExcelUnitTests.ETA_D_PRIRIRA
                 }
                 try
                 {
-                    Assert.AreEqual(excel[i].u.Value, hdb[i].u.Value, 0.01, string.Format("{0}.{1}[{2}. Ring].u", fqpn, propertyName, i+1));
+                    Assert.AreEqual(excel[i].u.get_Value(Linear.mm), hdb[i].u.get_Value(Linear.mm), 0.01, string.Format("{0}.{1}[{2}. Ring].u", fqpn, propertyName, i+1));
                 }
                 catch (Exception e1)
                 {
@@ -792,7 +791,7 @@ namespace Pririra.ExcelUnitTests.ETA_D_PRIRIRA
                 }
                 try
                 {
-                    Assert.AreEqual(excel[i].Au.Value, hdb[i].Au.Value, 0.01, string.Format("{0}.{1}[{2}. Ring].Au", fqpn, propertyName, i+1));
+                    Assert.AreEqual(excel[i].Au.get_Value(Surface.mm2), hdb[i].Au.get_Value(Surface.mm2), 0.01, string.Format("{0}.{1}[{2}. Ring].Au", fqpn, propertyName, i+1));
                 }
                 catch (Exception e1)
                 {
@@ -801,7 +800,7 @@ namespace Pririra.ExcelUnitTests.ETA_D_PRIRIRA
 
                 try
                 {
-                    Assert.AreEqual(excel[i].ved.Value, hdb[i].ved.Value, 0.01, string.Format("{0}.{1}[{2}. Ring].v_Ed", fqpn, propertyName, i+1));
+                    Assert.AreEqual(excel[i].ved.get_Value(Distributedload.MPa), hdb[i].ved.get_Value(Distributedload.MPa), 0.01, string.Format("{0}.{1}[{2}. Ring].v_Ed", fqpn, propertyName, i+1));
                 }
                 catch (Exception e1)
                 {
@@ -814,7 +813,7 @@ namespace Pririra.ExcelUnitTests.ETA_D_PRIRIRA
                     // calculation. With v_Ed 0.5 and v_Rd,max 2.0 the calculated side is 0.25,
                     // checked within 0.01. The cast assumes every expected entry is an
                     // ExcelBondProofValues.
-                    Assert.AreEqual( (excel[i] as ExcelBondProofValues).VB_v_Ed_DiV_v_Rdmax , hdb[i].ved.Value / hdb[i].vrd_max.Value, 0.01, string.Format("{0}.{1}[{2}. Ring].v_Ed/v_Rd,max", fqpn, propertyName, i + 1));
+                    Assert.AreEqual( (excel[i] as ExcelBondProofValues).VB_v_Ed_DiV_v_Rdmax , hdb[i].ved.get_Value(Distributedload.MPa) / hdb[i].vrd_max.get_Value(Distributedload.MPa), 0.01, string.Format("{0}.{1}[{2}. Ring].v_Ed/v_Rd,max", fqpn, propertyName, i + 1));
                 }
                 catch (Exception e1)
                 {
@@ -823,7 +822,7 @@ namespace Pririra.ExcelUnitTests.ETA_D_PRIRIRA
 
                 try
                 {
-                    Assert.AreEqual(excel[i].vRd_sy_HDB.Value, hdb[i].vRd_sy_HDB.Value, 0.01, string.Format("{0}.{1}[{2}. Ring].v_Rd,sy,FDBII", fqpn, propertyName, i+1));
+                    Assert.AreEqual(excel[i].vRd_sy_HDB.get_Value(Distributedload.MPa), hdb[i].vRd_sy_HDB.get_Value(Distributedload.MPa), 0.01, string.Format("{0}.{1}[{2}. Ring].v_Rd,sy,FDBII", fqpn, propertyName, i+1));
                 }
                 catch (Exception e1)
                 {
@@ -831,7 +830,7 @@ namespace Pririra.ExcelUnitTests.ETA_D_PRIRIRA
                 }
                 try
                 {
-                    Assert.AreEqual(excel[i].req_vRd_sy_ZT.Value, hdb[i].req_vRd_sy_ZT.Value, 0.01, string.Format("{0}.{1}[{2}. Ring].v_Rd,sy,ZT", fqpn, propertyName, i+1));
+                    Assert.AreEqual(excel[i].req_vRd_sy_ZT.get_Value(Distributedload.MPa), hdb[i].req_vRd_sy_ZT.get_Value(Distributedload.MPa), 0.01, string.Format("{0}.{1}[{2}. Ring].v_Rd,sy,ZT", fqpn, propertyName, i+1));
                 }
                 catch (Exception e1)
                 {
@@ -839,7 +838,7 @@ namespace Pririra.ExcelUnitTests.ETA_D_PRIRIRA
                 }
                 try
                 {
-                    Assert.AreEqual(excel[i].req_Distance_ZT.Value, hdb[i].req_Distance_ZT.Value, 0.01, string.Format("{0}.{1}[{2}. Ring].s_GT", fqpn, propertyName, i + 1));
+                    Assert.AreEqual(excel[i].req_Distance_ZT.get_Value(Linear.mm), hdb[i].req_Distance_ZT.get_Value(Linear.mm), 0.01, string.Format("{0}.{1}[{2}. Ring].s_GT", fqpn, propertyName, i + 1));
                 }
                 catch (Exception e1)
                 {

@@ -86,7 +86,7 @@ namespace Pririra.ExcelUnitTests.ETA_EU
         [TestInitialize()]
         public void MyTestInitialize()
         {
-            ViewController = ApplicationServices.GetInstance().GetService<IViewController>();
+            ViewController = ApplicationServices.GetInstance().GetService<ProFi.Contracts.IViewController>();
             CalculationService = ApplicationServices.GetInstance().GetService<ICalculationService>();
             Request = (IRequestService)ApplicationServices.GetInstance().GetService(typeof(IRequestService));
 
@@ -200,20 +200,20 @@ namespace Pririra.ExcelUnitTests.ETA_EU
         /// </summary>
         private void Compare(int nr, IBasePosition position, ExcelPosition excelPosition)
         {
-            Pririra.Calculation.ETA.CalculationEU calculation = null;
+            global::Pririra.Calculation.ETA.CalculationEU calculation = null;
 
             //use error flag to suppress calculation and assertment on specific positions
             if (!noCalculations.Contains(nr))
             {
-                ViewController.Model = position;
+                ViewController.Model = (SellaVia.Common.IModel)position;
                 CalculationService.Start();
 
-                calculation = CalculationService.PririraCalculationStrategy as Pririra.Calculation.ETA.CalculationEU;
+                calculation = CalculationService.PririraCalculationStrategy as global::Pririra.Calculation.ETA.CalculationEU;
                 if (calculation == null)
                 {
                     // The ETA calculation is either the strategy itself or, under multiple design
                     // codes, its static part.
-                    calculation = ((Pririra.Calculation.Contracts.IDesignCodeMultipleCalculation)CalculationService.PririraCalculationStrategy).StaticCalculation as Pririra.Calculation.ETA.CalculationEU;
+                    calculation = ((global::Pririra.Calculation.Contracts.IDesignCodeMultipleCalculation)CalculationService.PririraCalculationStrategy).StaticCalculation as global::Pririra.Calculation.ETA.CalculationEU;
                 }
             }
 

@@ -1,10 +1,5 @@
-using SellaVia.Data.Collections;
-using SellaVia.Data.Exceptions;
-using SellaVia.Error;
-using SellaVia.Geometry;
 using SellaVia.Math;
 using SellaVia.Measurement;
-using ProFi.Contracts.BondProof;
 using System;
 using System.Collections.Generic;
 using System.Data;
@@ -13,10 +8,7 @@ using System.Linq;
 
 namespace Pririra.ExcelUnitTests.ETA_EU
 {
-    using Pririra.Calculation.ETA.Institut.Bauwesen;
-    using Pririra.Calculation.ETA.Structures;
     using Pririra.Contracts;
-    using Pririra.Contracts.Flowplan;
     using ProFi.Contracts;
     using static System.Diagnostics.Debug;
     /// <summary>

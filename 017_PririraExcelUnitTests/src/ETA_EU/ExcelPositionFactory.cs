@@ -1,7 +1,4 @@
 using Pririra.Contracts;
-using Pririra.Contracts.FimaDocu;
-using SellaVia.Data.Collections;
-using SellaVia.Error;
 using System;
 using System.Collections.Generic;
 using System.Data;

@@ -52,7 +52,7 @@ namespace Pririra.ExcelUnitTests.ETA_EU
         /// <summary>
         /// Liefert oder setzt den Controller, der die Modelle der Klassen <see cref="IBasePosition"/> verwaltet. 
         /// </summary>
-        public IViewController ViewController { get; set; }
+        public ProFi.Contracts.IViewController ViewController { get; set; }
 
         public ICalculationService CalculationService { get; set; }
 
@@ -151,7 +151,7 @@ namespace Pririra.ExcelUnitTests.ETA_EU
         [TestInitialize()]
         public void MyTestInitialize()
         {
-            this.ViewController = ApplicationServices.GetInstance().GetService<IViewController>();
+            this.ViewController = ApplicationServices.GetInstance().GetService<ProFi.Contracts.IViewController>();
             this.CalculationService = ApplicationServices.GetInstance().GetService<ICalculationService>();
             this.Request = ApplicationServices.GetInstance().GetService(typeof(IRequestService)) as IRequestService;
             ViewController.Refresh();
@@ -395,7 +395,7 @@ namespace Pririra.ExcelUnitTests.ETA_EU
 
         private void Compare(IBasePosition position, ExcelPosition excelPosition)
         {
-            this.ViewController.Model = position;
+            this.ViewController.Model = (SellaVia.Common.IModel)position;
             this.CalculationService.Start();
 
             // The calculation is either a CalculationEU itself or one wrapped as the

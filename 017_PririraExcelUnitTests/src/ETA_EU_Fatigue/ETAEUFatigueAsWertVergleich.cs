@@ -3,7 +3,6 @@ using System.Collections.Generic;
 using System.Linq;
 using Pririra.Calculation.Contracts;
 using Pririra.Contracts;
-using SellaVia.Contracts;
 using SellaVia.Data;
 using SellaVia.Math;
 using SellaVia.Measurement;
@@ -11,8 +10,6 @@ using Microsoft.VisualStudio.TestTools.UnitTesting;
 using ProFi.Contracts;
 using ProFi.Project;
 using System.IO;
-using ProFi.Project.Pririra;
-using ProFi.Project.Pririra.FDB_II;
 using System.Windows.Forms;
 using ExcelDataReader;
 using System.Data;
@@ -207,7 +204,7 @@ namespace Pririra.ExcelUnitTests.ETA_EU_Fatigue
 
 			if (!noCalculations.Contains(nr))
 			{
-                ViewController.Model = position;
+                ViewController.Model = (SellaVia.Common.IModel)position;
                 CalculationService.Start();
 
 				//General case
@@ -346,7 +343,7 @@ namespace Pririra.ExcelUnitTests.ETA_EU_Fatigue
 			pos.Name = (string)row[1];
 			pos.Common.DesignCode = designCode;
 			pos.Common.UnitCase = System.Convert.ToInt32(row[2]); // 1 Rundstütze, 2 Rechteckstütze
-			pos.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.Undefiniert;
+			pos.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.Undefiniert;
 			pos.Common.Product = EProduct.EtaEu;
 			pos.Pririra.DirectionOfFDB = ELatticeGirderDirection.HorizontalToSlabSpan;
 
@@ -377,7 +374,7 @@ namespace Pririra.ExcelUnitTests.ETA_EU_Fatigue
 
 			if (row[3].ToString() == "Einzelfundament")
 			{
-				pos.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.Einzelfundament;
+				pos.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.Einzelfundament;
 				pos.Geometry.Slab.set_SingleFoundationLX(Linear.mm, toDouble(row, EColumnIndex.l_x));
 				pos.Geometry.Slab.set_SingleFoundationLY(Linear.mm, toDouble(row, EColumnIndex.l_y));
 				// V_Ed in MN times 1000 gives kN, divided by the foundation area in m². Example:
@@ -385,17 +382,17 @@ namespace Pririra.ExcelUnitTests.ETA_EU_Fatigue
 				// afterwards for every slab type and replaces this value.
 				pos.Loads.StaticLoad.set_Sigma0(Distributedload.kN_m2, toDouble(row, EColumnIndex.V_Ed) * 1000 / (pos.Geometry.Slab.get_SingleFoundationLX(Linear.m) * pos.Geometry.Slab.get_SingleFoundationLY(Linear.m)));
 
-				pos.Arrangement.Art = EnumDictionary.HDBArt.A1; // B3
+				pos.Arrangement.Art = ProFi.Contracts.EnumDictionary.HDBArt.A1; // B3
 			}
 			else if (row[3].ToString() == "Bodenplatte")
 			{
-				pos.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.Bodenplatte;
+				pos.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.Bodenplatte;
 				pos.Loads.StaticLoad.set_Sigma0(Distributedload.kN_m2, toDouble(row, EColumnIndex.sig_0));
-				pos.Arrangement.Art = EnumDictionary.HDBArt.A1; // C3
+				pos.Arrangement.Art = ProFi.Contracts.EnumDictionary.HDBArt.A1; // C3
 			}
 			else if (row[3].ToString() == "Elementdecke")
 			{
-				pos.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.Elementdecke;
+				pos.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.Elementdecke;
 				pos.Pririra.VerificationOfShear = true;
 				pos.Pririra.SurfaceRoughness = (row[135].ToString() == "glatt") ? ESurfaceRoughness.Smooth : ESurfaceRoughness.Rough;
 				pos.Pririra.BondProof.DeductibleLoad.set_Value(Distributedload.kN_m2, toDouble(row, EColumnIndex.g_d_Plus_q_d));
@@ -483,7 +480,7 @@ namespace Pririra.ExcelUnitTests.ETA_EU_Fatigue
 			}
 
 
-			if (pos.Geometry.Slab.SlabType == EnumDictionary.SlabTyp.Einzelfundament)
+			if (pos.Geometry.Slab.SlabType == ProFi.Contracts.EnumDictionary.SlabTyp.Einzelfundament)
 			{
 				// For single foundations, automatic sigma0 applies only when the sig_0 cell is
 				// empty or practically zero. An entered value keeps the manual soil pressure.
@@ -493,7 +490,7 @@ namespace Pririra.ExcelUnitTests.ETA_EU_Fatigue
 			pos.Loads.StaticLoad.IsLoadDin4149 = row[9].ToString().Contains("ja"); //DIN4149/16F p bzw. p0 Automatisch aus Tragenlast ermitteln	Ja
 
 			pos.Loads.StaticLoad.PunchingShearforceEarthquake.set_Value(Pointload.MN, toDouble(row, EColumnIndex.V_Ed_Erdbeben));
-			pos.Loads.StaticLoad.set_Sigma0Earthquake(Distributedload.kN_m2, toDouble(row, EColumnIndex.sig_0_Erdbeben));
+			pos.Loads.StaticLoad[Distributedload.kN_m2] = toDouble(row, EColumnIndex.sig_0_Erdbeben);
 
 			pos.Geometry.OpeningsList.Clear();
 			var dx = toDouble(row, EColumnIndex.d_x);
@@ -503,7 +500,7 @@ namespace Pririra.ExcelUnitTests.ETA_EU_Fatigue
 			if (dx + dy > 1)
 			{
 				var openingItem = new Opening();
-				openingItem.set_xs(Linear.cm, toDouble(row, EColumnIndex.x_s));
+				openingItem[Linear.cm] = toDouble(row, EColumnIndex.x_s);
 				openingItem.set_ys(Linear.cm, toDouble(row, EColumnIndex.y_s));
 				openingItem.set_dx(Linear.cm, dx);
 				openingItem.set_dy(Linear.cm, dy);

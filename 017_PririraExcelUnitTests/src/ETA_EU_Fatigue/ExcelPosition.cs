@@ -1,4 +1,3 @@
-using Pririra.Contracts.Support;
 using SellaVia.Math;
 using SellaVia.Measurement;
 using ProFi.Contracts;

@@ -47,7 +47,7 @@ namespace Pririra.ExcelUnitTests.ETA_EU_Fatigue
 
         private TestContext m_testContextInstance;
 
-        public IViewController ViewController { get; set; }
+        public ProFi.Contracts.IViewController ViewController { get; set; }
         public ICalculationService CalculationService { get; set; }
         public IRequestService Request { get; set; }
         public IOptionsService OptionsService { get; set; }
@@ -151,7 +151,7 @@ namespace Pririra.ExcelUnitTests.ETA_EU_Fatigue
         [TestInitialize]
         public void MyTestInitialize()
         {
-            ViewController = ApplicationServices.GetInstance().GetService<IViewController>();
+            ViewController = ApplicationServices.GetInstance().GetService<ProFi.Contracts.IViewController>();
             CalculationService = ApplicationServices.GetInstance().GetService<ICalculationService>();
             Request = (IRequestService)ApplicationServices.GetInstance().GetService(typeof(IRequestService));
             this.ViewController.Refresh();
@@ -390,7 +390,7 @@ namespace Pririra.ExcelUnitTests.ETA_EU_Fatigue
         {
             // The model must be set before Start, because the calculation runs on the current
             // model.
-            this.ViewController.Model = position;
+            this.ViewController.Model = (SellaVia.Common.IModel)position;
             this.CalculationService.Start();
             // The strategy is either a CalculationEU itself or a MultipleCalculation. In the
             // second case its DynamicCalculation is the one compared.

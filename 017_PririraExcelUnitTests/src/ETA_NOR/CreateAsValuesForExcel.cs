@@ -5,7 +5,6 @@ using Pririra.Contracts;
 using System.Collections.Generic;
 using System.Linq;
 using ProFi.Contracts;
-using ProFi.Contracts.IO;
 using Pririra.Calculation.ETA;
 using ProFi.Project;
 using SellaVia.Measurement;
@@ -167,7 +166,7 @@ namespace Pririra.ExcelUnitTests.ETA_NOR
             // the output keeps one row per case.
             if (!noCalculations.Contains(nr))
             {
-                ViewController.Model = position;
+                ViewController.Model = (SellaVia.Common.IModel)position;
                 CalculationService.Start();
 
                 // The strategy may instead be a multiple calculation; its static calculation is

@@ -5,7 +5,6 @@ using System.IO;
 using Pririra.Calculation.ETA;
 using SellaVia.Data;
 using ExcelDataReader;
-using Pririra.Excel;
 using Pririra.Calculation.Contracts;
 using ProFi.Contracts;
 using ProFi.Project;
@@ -76,7 +75,7 @@ namespace Pririra.ExcelUnitTests.ETA_NOR
             position.Name = (string)row[(int)EColumnIndex.position_name];
             position.Common.DesignCode = designCode;
             position.Common.UnitCase = System.Convert.ToInt32(row[(int)EColumnIndex.unit_case]);
-            position.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.Pririra_Slab;
+            position.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.Pririra_Slab;
             position.Common.Product = EProduct.StbStbFDBII_betoniert;
             position.Pririra.DirectionOfFDB = ELatticeGirderDirection.FDB_LatticeGirderParallel; //default
             // Only the exact text "Stiel" gives a wall load; any other value gives a slab load.
@@ -105,21 +104,21 @@ namespace Pririra.ExcelUnitTests.ETA_NOR
             }
             if ((string)row[(int)EColumnIndex.slab_art] == "Einzelfundament")
             {
-                position.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.Pririra_Rect_Slab;
+                position.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.Pririra_Rect_Slab;
                 position.Geometry.Slab.set_SingleFoundationLX(Linear.mm, toDouble(row, EColumnIndex.l_x));
                 position.Geometry.Slab.set_SingleFoundationLY(Linear.mm, toDouble(row, EColumnIndex.l_y));
                 position.Loads.StaticLoad.set_Sigma0(Distributedload.kN_m2, toDouble(row, EColumnIndex.V_Ed) * 1000 / (position.Geometry.Slab.get_SingleFoundationLX(Linear.m) * position.Geometry.Slab.get_SingleFoundationLY(Linear.m)));
-                position.Arrangement.Art = EnumDictionary.HDBArt.ET_LosenBLStbFW;
+                position.Arrangement.Art = ProFi.Contracts.EnumDictionary.HDBArt.ET_LosenBLStbFW;
             }
             else if ((string)row[(int)EColumnIndex.slab_art] == "Bodenplatte")
             {
-                position.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.Pririra_Blind_Slab;
+                position.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.Pririra_Blind_Slab;
                 position.Loads.StaticLoad.set_Sigma0(Distributedload.kN_m2, toDouble(row, EColumnIndex.sig_0));
-                position.Arrangement.Art = EnumDictionary.HDBArt.ET_LosenBLStbFW;
+                position.Arrangement.Art = ProFi.Contracts.EnumDictionary.HDBArt.ET_LosenBLStbFW;
             }
             else if ((string)row[(int)EColumnIndex.slab_art] == "Elementdecke")
             {
-                position.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.Flat_Slab;
+                position.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.Flat_Slab;
                 position.Pririra.VerificationOfShear = true;
                 position.Pririra.SurfaceRoughness = (row[(int)EColumnIndex.SurfaceRoughness].ToString() == "glatt") ? Pririra.Contracts.ESurfaceRoughness.Smooth : Pririra.Contracts.ESurfaceRoughness.Ruffled;
                 position.Pririra.BondProof.DeductibleLoad.set_Value(Distributedload.kN_m2, toDouble(row, EColumnIndex.g_d_Plus_q_d));
@@ -200,14 +199,14 @@ namespace Pririra.ExcelUnitTests.ETA_NOR
 
             // Overrides the true set above: rectangular slabs use the automatic value only when
             // sig_0 is below 0.001.
-            if (position.Geometry.Slab.SlabType == EnumDictionary.SlabTyp.Pririra_Rect_Slab)
+            if (position.Geometry.Slab.SlabType == ProFi.Contracts.EnumDictionary.SlabTyp.Pririra_Rect_Slab)
                 position.Loads.StaticLoad.IsSigma0Auto = toDouble(row, EColumnIndex.sig_0) < 0.001; //ausw. Def. falls Sigma0 Null ist
 
             ((ETAOption)position.Options.Current).IsSoilPressureIterative = row[(int)EColumnIndex.IsSoilPressureIterative].ToString().Contains("iterativ");
             position.Loads.StaticLoad.IsLoadDin4149 = row[(int)EColumnIndex.Curve].ToString().Contains("ja");
 
             position.Loads.StaticLoad.PunchingShearforceEarthquake.set_Value(Pointload.MN, toDouble(row, EColumnIndex.V_Ed_Erdbeben));
-            position.Loads.StaticLoad.set_Sigma0Earthquake(Distributedload.kN_m2, toDouble(row, EColumnIndex.sig_0_Erdbeben));
+            position.Loads.StaticLoad[Distributedload.kN_m2] = toDouble(row, EColumnIndex.sig_0_Erdbeben);
             position.Geometry.OpeningsList.Clear();
             var dx = toDouble(row, EColumnIndex.d_x);
             var dy = toDouble(row, EColumnIndex.d_y);
@@ -216,7 +215,7 @@ namespace Pririra.ExcelUnitTests.ETA_NOR
             if (dx + dy > 1)
             {
                 var newOpening = new Opening();
-                newOpening.set_xs(Linear.cm, toDouble(row, EColumnIndex.x_s));
+                newOpening[Linear.cm] = toDouble(row, EColumnIndex.x_s);
                 newOpening.set_ys(Linear.cm, toDouble(row, EColumnIndex.y_s));
                 newOpening.set_dx(Linear.cm, dx);
                 newOpening.set_dy(Linear.cm, dy);

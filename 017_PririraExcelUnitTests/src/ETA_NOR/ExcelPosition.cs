@@ -2,7 +2,6 @@ using SellaVia.Common;
 using SellaVia.Math;
 using SellaVia.Measurement;
 using ProFi.Contracts;
-using ProFi.Project.Base.Reinforcements;
 using System;
 using System.Collections.Generic;
 using System.Data;

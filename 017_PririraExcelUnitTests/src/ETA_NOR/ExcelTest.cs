@@ -63,7 +63,7 @@ namespace Pririra.ExcelUnitTests.ETA_NOR
             set { m_testContextInstance = value; }
         }
 
-        public IViewController ViewController { get; set; }
+        public ProFi.Contracts.IViewController ViewController { get; set; }
         public ICalculationService CalculationService { get; set; }
         public IRequestService Request { get; set; }
         public IOptionsService OptionsService { get; set; }
@@ -121,7 +121,7 @@ namespace Pririra.ExcelUnitTests.ETA_NOR
         [TestInitialize]
         public void MyTestInitialize()
         {
-            ViewController = ApplicationServices.GetInstance().GetService<IViewController>();
+            ViewController = ApplicationServices.GetInstance().GetService<ProFi.Contracts.IViewController>();
             CalculationService = ApplicationServices.GetInstance().GetService<ICalculationService>();
             Request = (IRequestService)ApplicationServices.GetInstance().GetService(typeof(IRequestService));
             ViewController.Refresh();
@@ -311,7 +311,7 @@ namespace Pririra.ExcelUnitTests.ETA_NOR
 
         void Compare(IBasePosition position, ExcelPosition excelPosition)
         {
-            ViewController.Model = position;
+            ViewController.Model = (SellaVia.Common.IModel)position;
             CalculationService.Start();
 
             // Ergebnis der allgemeinen Berechnung

@@ -18,6 +18,7 @@ using System.Data;
 using ExcelDataReader;
 using System.Globalization;
 using System.Windows.Forms;
+using SellaVia.Measurement;
 
 namespace Pririra.ExcelUnitTests.ETA_NOR_Fatigue
 {
@@ -74,7 +75,7 @@ namespace Pririra.ExcelUnitTests.ETA_NOR_Fatigue
         [TestInitialize]
         public void MyTestInitialize()
         {
-            ViewController = ApplicationServices.GetInstance().GetService<IViewController>();
+            ViewController = ApplicationServices.GetInstance().GetService<ProFi.Contracts.IViewController>();
             CalculationService = ApplicationServices.GetInstance().GetService<ICalculationService>();
             Request = (IRequestService)ApplicationServices.GetInstance().GetService(typeof(IRequestService));
             ViewController.Refresh();
@@ -189,7 +190,7 @@ namespace Pririra.ExcelUnitTests.ETA_NOR_Fatigue
             // an all-zero row, so the output keeps one line per position.
             if (!noCalculations.Contains(nr))
             {
-                ViewController.Model = position;
+                ViewController.Model = (SellaVia.Common.IModel)position;
                 CalculationService.Start();
                 // The strategy is either a single CalculationEU or a multiple calculation. In the
                 // second case the static and dynamic parts are taken from it separately.
@@ -309,17 +310,17 @@ namespace Pririra.ExcelUnitTests.ETA_NOR_Fatigue
             position.Name = (string)row[(int)EColumnIndex.Pos_Nr];
             position.Common.DesignCode = designCode;
             position.Common.UnitCase = System.Convert.ToInt32(row[(int)EColumnIndex.UnitCase]);
-            position.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.SolidBridge;
+            position.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.SolidBridge;
             position.Common.Product = EProduct.FDBII;
             position.Pririra.DirectionOfFDB = ELatticeGirderDirection.MiddleOfPeriphery;
             // Only an exact name "Stiel" selects column loading. Every other name loads the slab.
             position.Pririra.DirectionOfLoad = row[(int)EColumnIndex.Pos_Nr].ToString() == "Stiel" ? EDirectionOfLoad.Column : EDirectionOfLoad.Slab;
-            position.Pririra.DistanceBesideColumn.Value = 39;
-            position.Pririra.DistanceToFaceOfColumn.Value = 0;
-            position.Pririra.MaxLatticeGirderLength.Value = 800;
+            position.Pririra.DistanceBesideColumn.set_Value(Linear.mm, 39);
+            position.Pririra.DistanceToFaceOfColumn.set_Value(Linear.mm, 0);
+            position.Pririra.MaxLatticeGirderLength.set_Value(Linear.mm, 800);
             position.Pririra.JointParallelToFDB = false;
             position.Pririra.JointPerpendicularToFDB = false;
-            position.Pririra.UpperLoopOfDiagonals.Value = 50;
+            position.Pririra.UpperLoopOfDiagonals.set_Value(Linear.mm, 50);
             position.Pririra.VerificationOfShear = false;
 
             position.Pririra.ParallelAligned = row[(int)EColumnIndex.parallelAlignedGridder].ToString() == "ja";
@@ -340,34 +341,34 @@ namespace Pririra.ExcelUnitTests.ETA_NOR_Fatigue
             // order, so the first match wins. A name matching none keeps SolidBridge.
             if (((string)row[(int)EColumnIndex.Pos_Nr]).IndexOf("Einzelfundament") >= 0)
             {
-                position.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.SingleFoundation;
-                position.Geometry.Slab.SingleFoundationLX.Value = toDouble(row, EColumnIndex.l_x); // in mm
-                position.Geometry.Slab.SingleFoundationLY.Value = toDouble(row, EColumnIndex.l_y); // in mm
+                position.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.SingleFoundation;
+                position.Geometry.Slab.set_SingleFoundationLX(Linear.mm, toDouble(row, EColumnIndex.l_x)); // in mm
+                position.Geometry.Slab.set_SingleFoundationLY(Linear.mm, toDouble(row, EColumnIndex.l_y)); // in mm
                 // Soil pressure from load over area, converted to kN/m². For example, V_Ed 0.5 MN
                 // on 2 m × 2 m gives 0.5 × 1000 / 4 = 125. Line 376 assigns Sigma0 again from
                 // sig_0 for every slab type.
-                position.Loads.StaticLoad.Sigma0.Value = toDouble(row, EColumnIndex.V_Ed) * 1000 / (position.Geometry.Slab.SingleFoundationLX.m * position.Geometry.Slab.SingleFoundationLY.m);
-                position.Arrangement.Art = EnumDictionary.HDBArt.Single;
+                position.Loads.StaticLoad.set_Sigma0(Distributedload.kN_m2, toDouble(row, EColumnIndex.V_Ed) * 1000 / (position.Geometry.Slab.get_SingleFoundationLX(Linear.m) * position.Geometry.Slab.get_SingleFoundationLY(Linear.m)));
+                position.Arrangement.Art = ProFi.Contracts.EnumDictionary.HDBArt.Single;
             }
             else if (((string)row[(int)EColumnIndex.Pos_Nr]).IndexOf("Bodenplatte") >= 0)
             {
-                position.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.BaseSlab;
-                position.Loads.StaticLoad.Sigma0.Value = toDouble(row, EColumnIndex.sig_0);
-                position.Arrangement.Art = EnumDictionary.HDBArt.Single;
+                position.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.BaseSlab;
+                position.Loads.StaticLoad.set_Sigma0(Distributedload.kN_m2, toDouble(row, EColumnIndex.sig_0));
+                position.Arrangement.Art = ProFi.Contracts.EnumDictionary.HDBArt.Single;
             }
             else if (((string)row[(int)EColumnIndex.Pos_Nr]).IndexOf("Elementdecke") >= 0)
             {
-                position.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.Prefabricated;
+                position.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.Prefabricated;
                 position.Pririra.VerificationOfShear = true;
                 position.Pririra.SurfaceRoughness = row[(int)EColumnIndex.Bond_ZO_Steg_Oberflaeche].ToString() == "glatt" ? ESurfaceRoughness.Smooth : ESurfaceRoughness.Rough;
-                position.Pririra.BondProof.DeductibleLoad.Value = toDouble(row, EColumnIndex.g_d_Plus_q_d);
+                position.Pririra.BondProof.DeductibleLoad.set_Value(Distributedload.kN_m2, toDouble(row, EColumnIndex.g_d_Plus_q_d));
                 position.Pririra.BondProof.AssemblingLatticeGirderProperties.Type = (ELatticeGirderType)Enum.Parse(typeof(ELatticeGirderType), row[(int)EColumnIndex.MT_Type].ToString());
-                position.Pririra.BondProof.AssemblingLatticeGirderProperties.Height.Value = toDouble(row, EColumnIndex.h_MT);
-                position.Pririra.BondProof.AssemblingLatticeGirderProperties.Diagonal.Value = toDouble(row, EColumnIndex.MT_d_s);
-                position.Pririra.BondProof.AssemblingGirderDistance.Value = toDouble(row, EColumnIndex.MT_r);
+                position.Pririra.BondProof.AssemblingLatticeGirderProperties.Height.set_Value(Linear.cm, toDouble(row, EColumnIndex.h_MT));
+                position.Pririra.BondProof.AssemblingLatticeGirderProperties.Diagonal.set_Value(Linear.mm, toDouble(row, EColumnIndex.MT_d_s));
+                position.Pririra.BondProof.AssemblingGirderDistance.set_Value(Linear.mm, toDouble(row, EColumnIndex.MT_r));
                 position.Pririra.BondProof.AdditionalLatticeGirderProperties.Type = (ELatticeGirderType)Enum.Parse(typeof(ELatticeGirderType), row[(int)EColumnIndex.ZT_Type].ToString());
-                position.Pririra.BondProof.AdditionalLatticeGirderProperties.Height.Value = toDouble(row, EColumnIndex.h_ZT);
-                position.Pririra.BondProof.AdditionalLatticeGirderProperties.Diagonal.Value = toDouble(row, EColumnIndex.ZT_d_s);
+                position.Pririra.BondProof.AdditionalLatticeGirderProperties.Height.set_Value(Linear.cm, toDouble(row, EColumnIndex.h_ZT));
+                position.Pririra.BondProof.AdditionalLatticeGirderProperties.Diagonal.set_Value(Linear.mm, toDouble(row, EColumnIndex.ZT_d_s));
             }
 
             // Spaces are removed from the strength class, so "C 30/37" becomes "C30/37".
@@ -381,9 +382,9 @@ namespace Pririra.ExcelUnitTests.ETA_NOR_Fatigue
                 rhoProvider.RhoY = Math.Min(toDouble(row, EColumnIndex.rho_l) * 100, Math.Min(Math.Round(0.5 * toDouble(row, EColumnIndex.f_cd) / 434.78260869565220 * 100, 2), 2));
             }
 
-            position.Geometry.Slab.h.Value = toDouble(row, EColumnIndex.h); // in mm
-            position.Geometry.Slab.dm.Value = toDouble(row, EColumnIndex.d_m); // in mm
-            position.Geometry.Column.PenetrationDepth.Value = toDouble(row, EColumnIndex.h_a); // in mm
+            position.Geometry.Slab.h.set_Value(Linear.mm, toDouble(row, EColumnIndex.h)); // in mm
+            position.Geometry.Slab.dm.set_Value(Linear.mm, toDouble(row, EColumnIndex.d_m)); // in mm
+            position.Geometry.Column.PenetrationDepth.set_Value(Linear.mm, toDouble(row, EColumnIndex.h_a)); // in mm
             // Unit cases 5–7 use a for both sides and case 8 uses b for both sides; both give a
             // square column. Case 9 swaps a and b. Cases 8 and 9 also switch on automatic
             // influence.
@@ -392,33 +393,33 @@ namespace Pririra.ExcelUnitTests.ETA_NOR_Fatigue
                 case 5:
                 case 6:
                 case 7:
-                    position.Geometry.Column.a.Value = toDouble(row, EColumnIndex.a); // in mm
-                    position.Geometry.Column.b.Value = toDouble(row, EColumnIndex.a); // in mm
+                    position.Geometry.Column.a.set_Value(Linear.mm, toDouble(row, EColumnIndex.a)); // in mm
+                    position.Geometry.Column.b.set_Value(Linear.mm, toDouble(row, EColumnIndex.a)); // in mm
                     break;
                 case 8:
-                    position.Geometry.Column.a.Value = toDouble(row, EColumnIndex.b); // in mm
-                    position.Geometry.Column.b.Value = toDouble(row, EColumnIndex.b); // in mm
+                    position.Geometry.Column.a.set_Value(Linear.mm, toDouble(row, EColumnIndex.b)); // in mm
+                    position.Geometry.Column.b.set_Value(Linear.mm, toDouble(row, EColumnIndex.b)); // in mm
                     position.Geometry.Column.IsAutoInfluence = true;
                     break;
                 case 9:
-                    position.Geometry.Column.a.Value = toDouble(row, EColumnIndex.b); // in mm
-                    position.Geometry.Column.b.Value = toDouble(row, EColumnIndex.a); // in mm
+                    position.Geometry.Column.a.set_Value(Linear.mm, toDouble(row, EColumnIndex.b)); // in mm
+                    position.Geometry.Column.b.set_Value(Linear.mm, toDouble(row, EColumnIndex.a)); // in mm
                     position.Geometry.Column.IsAutoInfluence = true;
                     break;
                 default:
-                    position.Geometry.Column.a.Value = toDouble(row, EColumnIndex.a); // in mm
-                    position.Geometry.Column.b.Value = toDouble(row, EColumnIndex.b); // in mm
+                    position.Geometry.Column.a.set_Value(Linear.mm, toDouble(row, EColumnIndex.a)); // in mm
+                    position.Geometry.Column.b.set_Value(Linear.mm, toDouble(row, EColumnIndex.b)); // in mm
                     break;
             }
-            position.Geometry.Column.c.Value = toDouble(row, EColumnIndex.a_r); // in mm
-            position.Geometry.Column.e.Value = toDouble(row, EColumnIndex.b_r); // in mm
-            position.Geometry.Slab.Co.Value = toDouble(row, EColumnIndex.c_nom_o); // in mm
-            position.Geometry.Slab.Cu.Value = toDouble(row, EColumnIndex.c_nom_u); // in mm
+            position.Geometry.Column.c.set_Value(Linear.mm, toDouble(row, EColumnIndex.a_r)); // in mm
+            position.Geometry.Column.e.set_Value(Linear.mm, toDouble(row, EColumnIndex.b_r)); // in mm
+            position.Geometry.Slab.Co.set_Value(Linear.mm, toDouble(row, EColumnIndex.c_nom_o)); // in mm
+            position.Geometry.Slab.Cu.set_Value(Linear.mm, toDouble(row, EColumnIndex.c_nom_u)); // in mm
 
-            position.Loads.StaticLoad.VEd.Value = toDouble(row, EColumnIndex.V_Ed); // in MN
-            position.Loads.StaticLoad.Sigma0.Value = toDouble(row, EColumnIndex.sig_0); // in kN/m²
-            position.Loads.StaticLoad.Mx.Value = toDouble(row, EColumnIndex.M_Ed_x); // in MNm
-            position.Loads.StaticLoad.My.Value = toDouble(row, EColumnIndex.M_Ed_y); // in MNm
+            position.Loads.StaticLoad.VEd.set_Value(Pointload.MN, toDouble(row, EColumnIndex.V_Ed)); // in MN
+            position.Loads.StaticLoad.set_Sigma0(Distributedload.kN_m2, toDouble(row, EColumnIndex.sig_0)); // in kN/m²
+            position.Loads.StaticLoad.set_Mx(PointMoment.MNm, toDouble(row, EColumnIndex.M_Ed_x)); // in MNm
+            position.Loads.StaticLoad.set_M_Y(PointMoment.MNm, toDouble(row, EColumnIndex.M_Ed_y)); // in MNm
             // beta is a factor. 1.15 becomes a 15 % increase, and an empty cell gives -100.
             position.Loads.StaticLoad.LoadIncreasePercent = (toDouble(row, EColumnIndex.beta) - 1) * 100;
             position.Loads.DynamicLoad.dynLoadIncreasePercent = (toDouble(row, EColumnIndex.beta) - 1) * 100;
@@ -433,7 +434,7 @@ namespace Pririra.ExcelUnitTests.ETA_NOR_Fatigue
                 opts.InnerOptions = (int)EQFactor.PSV;
             }
 
-            if (position.Geometry.Slab.SlabType == EnumDictionary.SlabTyp.SingleFoundation)
+            if (position.Geometry.Slab.SlabType == ProFi.Contracts.EnumDictionary.SlabTyp.SingleFoundation)
             {
                 // For single foundations, sigma0 is computed automatically only when the sheet
                 // gives sig_0 at or near zero.
@@ -442,8 +443,8 @@ namespace Pririra.ExcelUnitTests.ETA_NOR_Fatigue
 
             ((ETAOption)position.Options.Current).IsSoilPressureIterative = row[(int)EColumnIndex.Bodenpressung_Verlauf].ToString().Contains("iterativ");
             position.Loads.StaticLoad.IsLoadDin4149 = row[(int)EColumnIndex.Lasteinwirkungsverteilung_nach_din_4149].ToString().Contains("ja");
-            position.Loads.StaticLoad.PunchingShearforceEarthquake.Value = toDouble(row, EColumnIndex.V_Ed_Erdbeben); // in MN
-            position.Loads.StaticLoad.Sigma0Earthquake.Value = toDouble(row, EColumnIndex.sig_0_Erdbeben); // in kN/m²
+            position.Loads.StaticLoad.PunchingShearforceEarthquake.set_Value(Pointload.MN, toDouble(row, EColumnIndex.V_Ed_Erdbeben)); // in MN
+            position.Loads.StaticLoad[Distributedload.kN_m2] = toDouble(row, EColumnIndex.sig_0_Erdbeben); // in kN/m²
             // Öffnung
             position.Geometry.OpeningsList.Clear();
             double d_x = toDouble(row, EColumnIndex.d_x);
@@ -453,10 +454,10 @@ namespace Pririra.ExcelUnitTests.ETA_NOR_Fatigue
             if (d_x + d_y > 1.0) // gültige Werte
             {
                 Opening opening = new Opening();
-                opening.xs.Value = toDouble(row, EColumnIndex.x_s);
-                opening.ys.Value = toDouble(row, EColumnIndex.y_s);
-                opening.dx.Value = d_x;
-                opening.dy.Value = d_y;
+                opening[Linear.cm] = toDouble(row, EColumnIndex.x_s);
+                opening.set_ys(Linear.cm, toDouble(row, EColumnIndex.y_s));
+                opening.set_dx(Linear.cm, d_x);
+                opening.set_dy(Linear.cm, d_y);
                 position.Geometry.OpeningsList.Add(opening);
             }
 
@@ -475,8 +476,8 @@ namespace Pririra.ExcelUnitTests.ETA_NOR_Fatigue
                 position.Pririra.IsFatigueDesign = true;
                 position.Pririra.FatigueDesign.DesignCase = (int)toDouble(row, EColumnIndex.Method) == 1 ? EFatigueLoadingCase.FilibetA : EFatigueLoadingCase.FilibetC;
                 position.Pririra.FatigueDesign.NumberOfLoadCycles = (int)toDouble(row, EColumnIndex.Lastwechselzahl);
-                position.Pririra.FatigueDesign.Min.Value = toDouble(row, EColumnIndex.min_Ved);
-                position.Pririra.FatigueDesign.Max.Value = toDouble(row, EColumnIndex.max_Ved);
+                position.Pririra.FatigueDesign.Min.set_Value(Pointload.MN, toDouble(row, EColumnIndex.min_Ved));
+                position.Pririra.FatigueDesign.Max.set_Value(Pointload.MN, toDouble(row, EColumnIndex.max_Ved));
             }
             else
             {

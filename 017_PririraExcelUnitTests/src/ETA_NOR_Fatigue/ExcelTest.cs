@@ -74,7 +74,7 @@ namespace Pririra.ExcelUnitTests.ETA_NOR_Fatigue
 			set { m_testContextInstance = value; }
 		}
 
-		public IViewController ViewController { get; set; }
+		public ProFi.Contracts.IViewController ViewController { get; set; }
 		public ICalculationService CalculationService { get; set; }
 		public IRequestService Request { get; set; }
 		public IOptionsService OptionsService { get; set; }
@@ -134,7 +134,7 @@ namespace Pririra.ExcelUnitTests.ETA_NOR_Fatigue
 		[TestInitialize]
 		public void MyTestInitialize()
 		{
-			ViewController = ApplicationServices.GetInstance().GetService<IViewController>();
+			ViewController = ApplicationServices.GetInstance().GetService<ProFi.Contracts.IViewController>();
 			CalculationService = ApplicationServices.GetInstance().GetService<ICalculationService>();
 			Request = ApplicationServices.GetInstance().GetService(typeof(IRequestService)) as IRequestService;
 

@@ -179,7 +179,7 @@ namespace Pririra.ExcelUnitTests.ETA_SWE
             if (!noCalculations.Contains(nr))
             {
                 //Arrange, act
-                ViewController.Model = position;
+                ViewController.Model = (SellaVia.Common.IModel)position;
                 CalculationService.Start();
                 // Falls back to the static calculation when the strategy covers several design
                 // codes; any other strategy type makes the cast throw.

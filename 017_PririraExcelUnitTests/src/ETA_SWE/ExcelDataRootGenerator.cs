@@ -87,16 +87,16 @@ namespace Pririra.ExcelUnitTests.ETA_SWE
             pos.Pririra.DirectionOfFDB = ELatticeGirderDirection.X_V;
             //Richtung der Lasteinflussbreite
             pos.Pririra.DirectionOfLoad = ((string)row[(int)EColumnIndex.H] == "Stiel") ? EDirectionOfLoad.Stab : EDirectionOfLoad.Wand;
-            pos.Pririra.DistanceBesideColumn.Value = (double)Linear.mm * 39;
-            pos.Pririra.DistanceToFaceOfColumn.Value = (double)Linear.mm * 0;
+            pos.Pririra.DistanceBesideColumn.set_Value(Linear.mm, 39);
+            pos.Pririra.DistanceToFaceOfColumn.set_Value(Linear.mm, 0);
             //Maximale Gitterträgerlänge
-            pos.Pririra.MaxLatticeGirderLength.Value = (double)Linear.mm * 800;
+            pos.Pririra.MaxLatticeGirderLength.set_Value(Linear.mm, 800);
             //Plattenfuge parallel zum Gitterträger
             pos.Pririra.JointParallelToFDB = false;
             //Plattenfuge senkrecht zum Gitterträgern
             pos.Pririra.JointPerpendicularToFDB = false;
             //Gitterträger abknicken
-            pos.Pririra.UpperLoopOfDiagonals.Value = (double)Linear.mm * 50;
+            pos.Pririra.UpperLoopOfDiagonals.set_Value(Linear.mm, 50);
             //Gitterträgerhöhe vergößern
             pos.Pririra.VerificationOfShear = false;
 
@@ -120,18 +120,18 @@ namespace Pririra.ExcelUnitTests.ETA_SWE
             if ((string)row[(int)EColumnIndex.Art] == "Einzelfundament")
             {
                 pos.Geometry.Slab.SlabType = SlabTyp.SingleFoundation;
-                pos.Geometry.Slab.SingleFoundationLXProperty.Value = toDouble(row, EColumnIndex.l_x);
-                pos.Geometry.Slab.SingleFoundationLYProperty.Value = toDouble(row, EColumnIndex.l_y);
+                pos.Geometry.Slab.set_SingleFoundationLX(Linear.mm, toDouble(row, EColumnIndex.l_x));
+                pos.Geometry.Slab.set_SingleFoundationLY(Linear.mm, toDouble(row, EColumnIndex.l_y));
                 // The pressure is the load spread over the footing area, e.g. V_Ed 500 on 2 by 2.5
                 // gives 500 * 1000 / 5 = 100000; the sig_0 column is assigned to the same property
                 // further down.
-                pos.Loads.StaticLoad.Sigma0Property.Value = toDouble(row, EColumnIndex.V_Ed) * 1000 / (pos.Geometry.Slab.SingleFoundationLXProperty.Value * pos.Geometry.Slab.SingleFoundationLYProperty.Value);
+                pos.Loads.StaticLoad.set_Sigma0(Distributedload.kN_m2, toDouble(row, EColumnIndex.V_Ed) * 1000 / (pos.Geometry.Slab.get_SingleFoundationLX(Linear.m) * pos.Geometry.Slab.get_SingleFoundationLY(Linear.m)));
                 pos.Arrangement.Art = HDBArt.Multiple;
             }
             else if ((string)row[(int)EColumnIndex.Art] == "Bodenplatte")
             {
                 pos.Geometry.Slab.SlabType = SlabTyp.SingleFoundation;
-                pos.Loads.StaticLoad.Sigma0Property.Value = toDouble(row, EColumnIndex.sig_0);
+                pos.Loads.StaticLoad.set_Sigma0(Distributedload.kN_m2, toDouble(row, EColumnIndex.sig_0));
                 pos.Arrangement.Art = HDBArt.Multiple;
             }
             else if ((string)row[(int)EColumnIndex.Art] == "Elementdecke")
@@ -146,17 +146,17 @@ namespace Pririra.ExcelUnitTests.ETA_SWE
                 pos.Pririra.SurfaceRoughness = row[(int)EColumnIndex.Bemerkung].ToString() == "glatt" ? ESurfaceRoughness.Smooth : ESurfaceRoughness.Unevenness;
 
                 //Nachweis des Verbundes
-                pos.Pririra.BondProof.DeductibleLoad.Value = toDouble(row, EColumnIndex.g_d_Plus_q_d);
+                pos.Pririra.BondProof.DeductibleLoad.set_Value(Distributedload.kN_m2, toDouble(row, EColumnIndex.g_d_Plus_q_d));
                 //Montagegitterträgereigenschaften
                 pos.Pririra.BondProof.AssemblingLatticeGirderProperties.Type = (ProFi.Contracts.ELatticeGirderType)Enum.Parse(typeof(ProFi.Contracts.ELatticeGirderType), row[(int)EColumnIndex.Evolution_Nr].ToString());
                 // Enum.Parse throws for a cell text that is not an ELatticeGirderType name.
-                pos.Pririra.BondProof.AssemblingLatticeGirderProperties.Height.Value = toDouble(row, EColumnIndex.h_MT);
-                pos.Pririra.BondProof.AssemblingLatticeGirderProperties.Diagonal.Value = toDouble(row, EColumnIndex.MT_d_s);
-                pos.Pririra.BondProof.AssemblingGirderDistance.Value = toDouble(row, EColumnIndex.MT_r);
+                pos.Pririra.BondProof.AssemblingLatticeGirderProperties.Height.set_Value(Linear.cm, toDouble(row, EColumnIndex.h_MT));
+                pos.Pririra.BondProof.AssemblingLatticeGirderProperties.Diagonal.set_Value(Linear.mm, toDouble(row, EColumnIndex.MT_d_s));
+                pos.Pririra.BondProof.AssemblingGirderDistance.set_Value(Linear.mm, toDouble(row, EColumnIndex.MT_r));
                 //Sondergitterträgereigenschaften
                 pos.Pririra.BondProof.AdditionalLatticeGirderProperties.Type = (ProFi.Contracts.ELatticeGirderType)Enum.Parse(typeof(ProFi.Contracts.ELatticeGirderType), row[(int)EColumnIndex.Ausschluss_ETA].ToString());
-                pos.Pririra.BondProof.AdditionalLatticeGirderProperties.Height.Value = toDouble(row, EColumnIndex.h_ZT);
-                pos.Pririra.BondProof.AdditionalLatticeGirderProperties.Diagonal.Value = toDouble(row, EColumnIndex.ZT_d_s);
+                pos.Pririra.BondProof.AdditionalLatticeGirderProperties.Height.set_Value(Linear.cm, toDouble(row, EColumnIndex.h_ZT));
+                pos.Pririra.BondProof.AdditionalLatticeGirderProperties.Diagonal.set_Value(Linear.mm, toDouble(row, EColumnIndex.ZT_d_s));
             }
 
             //Platte
@@ -178,9 +178,9 @@ namespace Pririra.ExcelUnitTests.ETA_SWE
                 ((ProFi.Project.rhoSimple)pos.Geometry.Slab.RhoProvider).RhoY = Math.Min(toDouble(row, EColumnIndex.rho_l) * 100, Math.Min(Math.Round(0.5 * fck / 434.782608695652 * 100.0, 2), 2.0));
             }
 
-            pos.Geometry.Slab.h.Value = toDouble(row, EColumnIndex.h);
-            pos.Geometry.Slab.dm.Value = toDouble(row, EColumnIndex.d_m);
-            pos.Geometry.Column.PenetrationDepth.Value = toDouble(row, EColumnIndex.h_a);
+            pos.Geometry.Slab.h.set_Value(Linear.mm, toDouble(row, EColumnIndex.h));
+            pos.Geometry.Slab.dm.set_Value(Linear.mm, toDouble(row, EColumnIndex.d_m));
+            pos.Geometry.Column.PenetrationDepth.set_Value(Linear.mm, toDouble(row, EColumnIndex.h_a));
 
             // Cases 5 to 7 use a for both sides and case 8 uses b for both; case 9 swaps the sides
             // and, like case 8, sets IsAutoInfluence.
@@ -189,37 +189,37 @@ namespace Pririra.ExcelUnitTests.ETA_SWE
                 case 5:
                 case 6:
                 case 7:
-                    pos.Geometry.Column.a.Value = toDouble(row, EColumnIndex.a);
-                    pos.Geometry.Column.b.Value = toDouble(row, EColumnIndex.a);
+                    pos.Geometry.Column.a.set_Value(Linear.mm, toDouble(row, EColumnIndex.a));
+                    pos.Geometry.Column.b.set_Value(Linear.mm, toDouble(row, EColumnIndex.a));
                     break;
                 case 8:
-                    pos.Geometry.Column.a.Value = toDouble(row, EColumnIndex.b);
-                    pos.Geometry.Column.b.Value = toDouble(row, EColumnIndex.b);
+                    pos.Geometry.Column.a.set_Value(Linear.mm, toDouble(row, EColumnIndex.b));
+                    pos.Geometry.Column.b.set_Value(Linear.mm, toDouble(row, EColumnIndex.b));
                     pos.Geometry.Column.IsAutoInfluence = true;
                     break;
                 case 9:
-                    pos.Geometry.Column.a.Value = toDouble(row, EColumnIndex.b);
-                    pos.Geometry.Column.b.Value = toDouble(row, EColumnIndex.a);
+                    pos.Geometry.Column.a.set_Value(Linear.mm, toDouble(row, EColumnIndex.b));
+                    pos.Geometry.Column.b.set_Value(Linear.mm, toDouble(row, EColumnIndex.a));
                     pos.Geometry.Column.IsAutoInfluence = true;
                     break;
                 default:
-                    pos.Geometry.Column.a.Value = toDouble(row, EColumnIndex.a);
-                    pos.Geometry.Column.b.Value = toDouble(row, EColumnIndex.b);
+                    pos.Geometry.Column.a.set_Value(Linear.mm, toDouble(row, EColumnIndex.a));
+                    pos.Geometry.Column.b.set_Value(Linear.mm, toDouble(row, EColumnIndex.b));
                     break;
             }
 
 
-            pos.Geometry.Column.c.Value = toDouble(row, EColumnIndex.a_r);
-			pos.Geometry.Column.e.Value = toDouble(row, EColumnIndex.b_r);
-            pos.Geometry.Slab.Co.Value = toDouble(row, EColumnIndex.c_nom_o);
-            pos.Geometry.Slab.Cu.Value = toDouble(row, EColumnIndex.c_nom_u);
+            pos.Geometry.Column.c.set_Value(Linear.mm, toDouble(row, EColumnIndex.a_r));
+			pos.Geometry.Column.e.set_Value(Linear.mm, toDouble(row, EColumnIndex.b_r));
+            pos.Geometry.Slab.Co.set_Value(Linear.mm, toDouble(row, EColumnIndex.c_nom_o));
+            pos.Geometry.Slab.Cu.set_Value(Linear.mm, toDouble(row, EColumnIndex.c_nom_u));
 
             //Einwirkungen (bzw. Last für den Gesamten Nachweis)
-            pos.Loads.StaticLoad.VEdProperty.Value = toDouble(row, EColumnIndex.V_Ed);
+            pos.Loads.StaticLoad.VEd.set_Value(Pointload.MN, toDouble(row, EColumnIndex.V_Ed));
             // This assignment replaces any value set in the Art branches above.
-            pos.Loads.StaticLoad.Sigma0Property.Value = toDouble(row, EColumnIndex.sig_0);
-            pos.Loads.StaticLoad.MxProperty.Value = toDouble(row, EColumnIndex.M_Ed_x);
-            pos.Loads.StaticLoad.MyProperty.Value = toDouble(row, EColumnIndex.M_Ed_y);
+            pos.Loads.StaticLoad.set_Sigma0(Distributedload.kN_m2, toDouble(row, EColumnIndex.sig_0));
+            pos.Loads.StaticLoad.set_Mx(PointMoment.MNm, toDouble(row, EColumnIndex.M_Ed_x));
+            pos.Loads.StaticLoad.set_M_Y(PointMoment.MNm, toDouble(row, EColumnIndex.M_Ed_y));
             // beta is a factor, e.g. 1.15 gives 15 percent; an empty cell reads as 0 and gives
             // -100.
             pos.Loads.StaticLoad.LoadIncreasePercent = (toDouble(row, EColumnIndex.beta) - 1) * 100;
@@ -234,8 +234,8 @@ namespace Pririra.ExcelUnitTests.ETA_SWE
             {
 
                 ProFi.Project.Opening opening = new ProFi.Project.Opening();
-                opening.xsProperty.Value = toDouble(row, EColumnIndex.x_s);
-                opening.ysProperty.Value = toDouble(row, EColumnIndex.y_s);
+                opening[Linear.cm] = toDouble(row, EColumnIndex.x_s);
+                opening.set_ys(Linear.cm, toDouble(row, EColumnIndex.y_s));
                 opening.dxProperty.Value = dx;
                 opening.dyProperty.Value = dy;
                 pos.Geometry.OpeningsList.Add(opening);
@@ -249,8 +249,8 @@ namespace Pririra.ExcelUnitTests.ETA_SWE
 
             //Bodenreaktion
             pos.Loads.StaticLoad.IsSigma0Auto = true;
-            pos.Loads.StaticLoad.PunchingShearforceEarthquake.Value = toDouble(row, EColumnIndex.V_Ed_Erdbeben);
-            pos.Loads.StaticLoad.Sigma0EarthquakeProperty.Value = toDouble(row, EColumnIndex.sig_0_Erdbeben);
+            pos.Loads.StaticLoad.PunchingShearforceEarthquake.set_Value(Pointload.MN, toDouble(row, EColumnIndex.V_Ed_Erdbeben));
+            pos.Loads.StaticLoad[Distributedload.kN_m2] = toDouble(row, EColumnIndex.sig_0_Erdbeben);
 
             //Verformungrechnung
             IPerimeterOption option = (IPerimeterOption)pos.Loads.StaticLoad.CalcOptions.GetCalcOption<IPerimeterOption>();
@@ -272,8 +272,8 @@ namespace Pririra.ExcelUnitTests.ETA_SWE
             pos.Loads.StaticLoad.IsLoadDin4149 = row[(int)EColumnIndex.DIN_4149].ToString().Contains("ja");
 
             //Erdbeben
-            pos.Loads.StaticLoad.PunchingShearforceEarthquake.Value = toDouble(row, EColumnIndex.V_Ed_Erdbeben);
-            pos.Loads.StaticLoad.Sigma0EarthquakeProperty.Value = toDouble(row, EColumnIndex.sig_0_Erdbeben);
+            pos.Loads.StaticLoad.PunchingShearforceEarthquake.set_Value(Pointload.MN, toDouble(row, EColumnIndex.V_Ed_Erdbeben));
+            pos.Loads.StaticLoad[Distributedload.kN_m2] = toDouble(row, EColumnIndex.sig_0_Erdbeben);
 
             // Method 0 or empty means no fatigue design, 1 means Case1 and any larger value means
             // Case2.
@@ -282,8 +282,8 @@ namespace Pririra.ExcelUnitTests.ETA_SWE
                 pos.Pririra.IsFatigueDesign = true;
                 pos.Pririra.FatigueDesign.DesignCase = (int)toDouble(row, EColumnIndex.Method) == 1 ? EFatigueLoadingCase.Case1 : EFatigueLoadingCase.Case2;
                 pos.Pririra.FatigueDesign.NumberOfLoadCycles = (int)toDouble(row, EColumnIndex.Lastwechselzahl);
-                pos.Pririra.FatigueDesign.MinProperty.Value = toDouble(row, EColumnIndex.min_Ved);
-                pos.Pririra.FatigueDesign.MaxProperty.Value = toDouble(row, EColumnIndex.max_Ved);
+                pos.Pririra.FatigueDesign.Min.set_Value(Pointload.MN, toDouble(row, EColumnIndex.min_Ved));
+                pos.Pririra.FatigueDesign.Max.set_Value(Pointload.MN, toDouble(row, EColumnIndex.max_Ved));
             }
             else
                 pos.Pririra.IsFatigueDesign = false;

@@ -77,7 +77,7 @@ namespace Pririra.ExcelUnitTests.ETA_SWE
 
         #region services
 
-        public IViewController ViewController { get; set; }
+        public ProFi.Contracts.IViewController ViewController { get; set; }
 
         public ICalculationService CalculationService { get; set; }
 
@@ -159,7 +159,7 @@ namespace Pririra.ExcelUnitTests.ETA_SWE
         [TestInitialize()]
         public void MyTestInitialize()
         {
-            this.ViewController = ApplicationServices.GetInstance().GetService<IViewController>();
+            this.ViewController = ApplicationServices.GetInstance().GetService<ProFi.Contracts.IViewController>();
             this.CalculationService = (ApplicationServices.GetInstance().GetService<ICalculationService>());
             this.Request = (IRequestService)ApplicationServices.GetInstance().GetService(typeof(IRequestService));
             this.ViewController.Refresh();
@@ -394,7 +394,7 @@ namespace Pririra.ExcelUnitTests.ETA_SWE
 		/// <param name="excelPosition"></param>
 		private void Compare(IBasePosition position, ExcelPosition excelPosition)
         {
-            this.ViewController.Model = position;
+            this.ViewController.Model = (SellaVia.Common.IModel)position;
             this.CalculationService.Start();
 
             // The strategy is either a CalculationEU itself or a multiple-calculation wrapper

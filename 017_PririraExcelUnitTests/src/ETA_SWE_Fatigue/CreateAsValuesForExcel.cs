@@ -75,7 +75,7 @@ namespace Pririra.ExcelUnitTests.ETA_SWE_Fatigue
     [TestInitialize()]
     public void MyTestInitialize()
     {
-      ViewController = ApplicationServices.GetInstance().GetService<IViewController>();
+      ViewController = ApplicationServices.GetInstance().GetService<ProFi.Contracts.IViewController>();
       CalculationService = ApplicationServices.GetInstance().GetService<ICalculationService>();
       Request = (IRequestService)ApplicationServices.GetInstance().GetService(typeof(IRequestService));
       ViewController.Refresh();
@@ -183,7 +183,7 @@ namespace Pririra.ExcelUnitTests.ETA_SWE_Fatigue
       // null and a zero line is written.
       if (!noCalculations.Contains(nr))
       {
-        ViewController.Model = position;
+        ViewController.Model = (SellaVia.Common.IModel)position;
         CalculationService.Start();
 
         hdbCalculation = CalculationService.PririraCalculationStrategy as CalculationEU;

@@ -199,7 +199,7 @@ namespace Pririra.ExcelUnitTests.ETA_SWE_Fatigue
       ((ETAOption)hdbPosition.Options.Current).IsSoilPressureIterative = row[(int)EColumnIndex.Berechnung].ToString().Contains("iterativ");
       hdbPosition.Loads.StaticLoad.IsLoadDin4149 = (row[(int)EColumnIndex.NachDIN_4149_2005].ToString().Contains("ja"));
       hdbPosition.Loads.StaticLoad.PunchingShearforceEarthquake.set_Value(Pointload.MN, toDouble(row, EColumnIndex.V_Ed_Erdbeben));
-      hdbPosition.Loads.StaticLoad.set_Sigma0Earthquake(Distributedload.kN_m2, toDouble(row, EColumnIndex.sig_0_Erdbeben));
+      hdbPosition.Loads.StaticLoad[Distributedload.kN_m2] = toDouble(row, EColumnIndex.sig_0_Erdbeben);
 
       #region {ÖFFNUNG}
       hdbPosition.Geometry.OpeningsList.Clear();
@@ -209,7 +209,7 @@ namespace Pririra.ExcelUnitTests.ETA_SWE_Fatigue
       if (dx + dy > 1)
       {
         var opening = new Opening();
-        opening.set_xs(Linear.cm, toDouble(row, EColumnIndex.x_s));
+        opening[Linear.cm] = toDouble(row, EColumnIndex.x_s);
         opening.set_ys(Linear.cm, toDouble(row, EColumnIndex.y_s));
         opening.set_dx(Linear.cm, dx);
         opening.set_dy(Linear.cm, dy);

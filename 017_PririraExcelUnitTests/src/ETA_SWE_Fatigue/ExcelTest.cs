@@ -7,6 +7,7 @@ using System.Data;
 using System.IO;
 using Visao = Microsoft.VisualStudio;
 using Microsoft.VisualStudio.TestTools.UnitTesting;
+using SellaVia.Measurement;
 
 namespace Pririra.ExcelUnitTests.ETA_SWE_Fatigue
 {
@@ -365,7 +366,7 @@ namespace Pririra.ExcelUnitTests.ETA_SWE_Fatigue
         /// </summary>
         private void Compare(ProFi.Contracts.IBasePosition position, ExcelPosition excelPosition)
         {
-            ViewController.Model = position;
+            ViewController.Model = (SellaVia.Common.IModel)position;
             CalculationService.Start();
             // With a combined static and fatigue calculation, the strategy is a
             // MultipleCalculation, and its dynamic part is the one compared.
@@ -730,7 +731,7 @@ namespace Pririra.ExcelUnitTests.ETA_SWE_Fatigue
             {
                 try
                 {
-                    Assert.AreEqual(excel[i].z.mm, hdb[i].z.mm, 0.01, string.Format("{0}.{1}[{2}. Ring].z", fqpn, propertyName, i + 1));
+                    Assert.AreEqual(excel[i].z.get_Value(Linear.mm), hdb[i].z.get_Value(Linear.mm), 0.01, string.Format("{0}.{1}[{2}. Ring].z", fqpn, propertyName, i + 1));
                 }
                 catch (Exception e)
                 {
@@ -738,7 +739,7 @@ namespace Pririra.ExcelUnitTests.ETA_SWE_Fatigue
                 }
                 try
                 {
-                    Assert.AreEqual(excel[i].vRd_c.MPa, hdb[i].vRd_c.MPa, 0.01, string.Format("{0}.{1}[{2}. Ring].vRd,c", fqpn, propertyName, i + 1));
+                    Assert.AreEqual(excel[i].vRd_c.get_Value(Distributedload.MPa), hdb[i].vRd_c.get_Value(Distributedload.MPa), 0.01, string.Format("{0}.{1}[{2}. Ring].vRd,c", fqpn, propertyName, i + 1));
                 }
                 catch (Exception e)
                 {
@@ -746,7 +747,7 @@ namespace Pririra.ExcelUnitTests.ETA_SWE_Fatigue
                 }
                 try
                 {
-                    Assert.AreEqual(excel[i].vRd_sy_MT.MPa, hdb[i].vRd_sy_MT.MPa, 0.01, string.Format("{0}.{1}[{2}. Ring].v_Rd,sy,MT", fqpn, propertyName, i + 1));
+                    Assert.AreEqual(excel[i].vRd_sy_MT.get_Value(Distributedload.MPa), hdb[i].vRd_sy_MT.get_Value(Distributedload.MPa), 0.01, string.Format("{0}.{1}[{2}. Ring].v_Rd,sy,MT", fqpn, propertyName, i + 1));
                 }
                 catch (Exception e)
                 {
@@ -754,7 +755,7 @@ namespace Pririra.ExcelUnitTests.ETA_SWE_Fatigue
                 }
                 try
                 {
-                    Assert.AreEqual(excel[i].lu.mm, hdb[i].lu.mm, 0.01, string.Format("{0}.{1}[{2}. Ring].lu", fqpn, propertyName, i + 1));
+                    Assert.AreEqual(excel[i].lu.get_Value(Linear.mm), hdb[i].lu.get_Value(Linear.mm), 0.01, string.Format("{0}.{1}[{2}. Ring].lu", fqpn, propertyName, i + 1));
                 }
                 catch (Exception e)
                 {
@@ -762,7 +763,7 @@ namespace Pririra.ExcelUnitTests.ETA_SWE_Fatigue
                 }
                 try
                 {
-                    Assert.AreEqual(excel[i].u.mm, hdb[i].u.mm, 0.01, string.Format("{0}.{1}[{2}. Ring].u", fqpn, propertyName, i + 1));
+                    Assert.AreEqual(excel[i].u.get_Value(Linear.mm), hdb[i].u.get_Value(Linear.mm), 0.01, string.Format("{0}.{1}[{2}. Ring].u", fqpn, propertyName, i + 1));
                 }
                 catch (Exception e)
                 {
@@ -770,7 +771,7 @@ namespace Pririra.ExcelUnitTests.ETA_SWE_Fatigue
                 }
                 try
                 {
-                    Assert.AreEqual(excel[i].Au.mm2, hdb[i].Au.mm2, 0.01, string.Format("{0}.{1}[{2}. Ring].Au", fqpn, propertyName, i + 1));
+                    Assert.AreEqual(excel[i].Au.get_Value(Surface.mm2), hdb[i].Au.get_Value(Surface.mm2), 0.01, string.Format("{0}.{1}[{2}. Ring].Au", fqpn, propertyName, i + 1));
                 }
                 catch (Exception e)
                 {
@@ -778,7 +779,7 @@ namespace Pririra.ExcelUnitTests.ETA_SWE_Fatigue
                 }
                 try
                 {
-                    Assert.AreEqual(excel[i].ved.MPa, hdb[i].ved.MPa, 0.01, string.Format("{0}.{1}[{2}. Ring].v_Ed", fqpn, propertyName, i + 1));
+                    Assert.AreEqual(excel[i].ved.get_Value(Distributedload.MPa), hdb[i].ved.get_Value(Distributedload.MPa), 0.01, string.Format("{0}.{1}[{2}. Ring].v_Ed", fqpn, propertyName, i + 1));
                 }
                 catch (Exception e)
                 {
@@ -789,8 +790,8 @@ namespace Pririra.ExcelUnitTests.ETA_SWE_Fatigue
                     // The 'as' casts yield null when an entry is not the fatigue variant. The
                     // resulting NullReferenceException is caught and logged like any other
                     // deviation.
-                    Assert.AreEqual((excel[i] as ExcelBondProofValues_FatigueDesign).beta_x_Vedfat_Div_uz_Div_VRdimax.MPa,
-                                    (hdb[i] as ProFi.Contracts.IBondProofValues_FatigueDesign).beta_x_Vedfat_Div_uz_Div_VRdimax.MPa, 0.01,
+                    Assert.AreEqual((excel[i] as ExcelBondProofValues_FatigueDesign).beta_x_Vedfat_Div_uz_Div_VRdimax.get_Value(Distributedload.MPa),
+                                    (hdb[i] as ProFi.Contracts.IBondProofValues_FatigueDesign).beta_x_Vedfat_Div_uz_Div_VRdimax.get_Value(Distributedload.MPa), 0.01,
                         string.Format("{0}.{1}[{2}. Ring].BetaRed*max ved*gammaFat / VRd,max", fqpn, propertyName, i + 1));
                 }
                 catch (Exception e)
@@ -800,8 +801,8 @@ namespace Pririra.ExcelUnitTests.ETA_SWE_Fatigue
 
                 try
                 {
-                    Assert.AreEqual((excel[i] as ExcelBondProofValues_FatigueDesign).k_Add_045_x_beta_x_minVedfat_Div_uz_Div_VRdimax.MPa,
-                                    (hdb[i] as ProFi.Contracts.IBondProofValues_FatigueDesign).k_Add_045_x_beta_x_minVedfat_Div_uz_Div_VRdimax.MPa, 0.01,
+                    Assert.AreEqual((excel[i] as ExcelBondProofValues_FatigueDesign).k_Add_045_x_beta_x_minVedfat_Div_uz_Div_VRdimax.get_Value(Distributedload.MPa),
+                                    (hdb[i] as ProFi.Contracts.IBondProofValues_FatigueDesign).k_Add_045_x_beta_x_minVedfat_Div_uz_Div_VRdimax.get_Value(Distributedload.MPa), 0.01,
                         string.Format("{0}.{1}[{2}. Ring].BetaRed*max ved*gammaFat / VRd,max", fqpn, propertyName, i + 1));
                 }
                 catch (Exception e)
@@ -822,7 +823,7 @@ namespace Pririra.ExcelUnitTests.ETA_SWE_Fatigue
 
                 try
                 {
-                    Assert.AreEqual(excel[i].vRd_sy_HDB.MPa, hdb[i].vRd_sy_HDB.MPa, 0.01, string.Format("{0}.{1}[{2}. Ring].v_Rd,sy,FDBII", fqpn, propertyName, i + 1));
+                    Assert.AreEqual(excel[i].vRd_sy_HDB.get_Value(Distributedload.MPa), hdb[i].vRd_sy_HDB.get_Value(Distributedload.MPa), 0.01, string.Format("{0}.{1}[{2}. Ring].v_Rd,sy,FDBII", fqpn, propertyName, i + 1));
                 }
                 catch (Exception e)
                 {
@@ -831,7 +832,7 @@ namespace Pririra.ExcelUnitTests.ETA_SWE_Fatigue
 
                 try
                 {
-                    Assert.AreEqual(excel[i].req_vRd_sy_ZT.MPa, hdb[i].req_vRd_sy_ZT.MPa, 0.01, string.Format("{0}.{1}[{2}. Ring].v_Rd,sy,ZT", fqpn, propertyName, i + 1));
+                    Assert.AreEqual(excel[i].req_vRd_sy_ZT.get_Value(Distributedload.MPa), hdb[i].req_vRd_sy_ZT.get_Value(Distributedload.MPa), 0.01, string.Format("{0}.{1}[{2}. Ring].v_Rd,sy,ZT", fqpn, propertyName, i + 1));
                 }
                 catch (Exception e)
                 {
@@ -840,7 +841,7 @@ namespace Pririra.ExcelUnitTests.ETA_SWE_Fatigue
 
                 try
                 {
-                    Assert.AreEqual(excel[i].req_Distance_ZT.mm, hdb[i].req_Distance_ZT.mm, 0.01, string.Format("{0}.{1}[{2}. Ring].s_GT", fqpn, propertyName, i + 1));
+                    Assert.AreEqual(excel[i].req_Distance_ZT.get_Value(Linear.mm), hdb[i].req_Distance_ZT.get_Value(Linear.mm), 0.01, string.Format("{0}.{1}[{2}. Ring].s_GT", fqpn, propertyName, i + 1));
                 }
                 catch (Exception e)
                 {
