@@ -69,6 +69,12 @@ namespace Pririra.Export.Tests
             Assert.IsInstanceOfType(position.Results, typeof(IETAMultipleResults));
         }
 
+        [TestCleanup]
+        public void RemoveFiles()
+        {
+            Directory.Delete(folder, true);
+        }
+
         [TestMethod]
         public void CADExportWritesGirdersAndParameters()
         {
@@ -113,6 +119,7 @@ namespace Pririra.Export.Tests
             IPlugInService plugIns = services.GetService<IPlugInService>();
             CollectionAssert.AreEqual(new[] { "FDB II Arrangements", "FDB II Sections", "FDB II Sections (Bondproof)", "FDB II CAD import" },
                                       plugIns.List.Select(p => p.Name).ToArray());
+            Assert.IsTrue(plugIns.List.All(p => p.Image != null));
             string cadFile = Path.Combine(folder, "cad.cad");
             services.GetService<IPririraService>().CADExport(cadFile);
 
