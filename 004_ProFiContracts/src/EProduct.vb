@@ -190,6 +190,8 @@ Namespace EnumDictionary
         Regelanordn
         FrictionFreeHDB_v_Less_VRdc
         SingleHead
+        ' The arrangement of a footing or ground slab (the Excel comparison inputs of 017 set it for both).
+        Foundation
     End Enum
 
     Public Enum SlabTyp

@@ -74,10 +74,10 @@ namespace Pririra.ExcelUnitTests
 
 
             hdbPosition.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.Slab;
-            hdbPosition.Common.Product = EProduct.FDB2;
-            hdbPosition.Pririra.DirectionOfFDB = ELatticeGirderDirection.alongX;
+            hdbPosition.Common.Product = EProduct.Pririra;
+            hdbPosition.Pririra.DirectionOfFDB = ELatticeGirderDirection.Horizontal;
             // Column 10 equal to "Stiel" means a linear load; any other text means a surface load.
-            hdbPosition.Pririra.DirectionOfLoad = ((string)row[10] == "Stiel") ? EDirectionOfLoad.Linear : EDirectionOfLoad.Surface;
+            hdbPosition.Pririra.DirectionOfLoad = ((string)row[10] == "Stiel") ? EDirectionOfLoad.Tension : EDirectionOfLoad.Compression;
             hdbPosition.Pririra.DistanceBesideColumn.set_Value(Linear.mm, 39);
             hdbPosition.Pririra.DistanceToFaceOfColumn.set_Value(Linear.mm, 0);
             hdbPosition.Pririra.MaxLatticeGirderLength.set_Value(Linear.mm, 800);
@@ -90,36 +90,36 @@ namespace Pririra.ExcelUnitTests
             switch ((string)row[5])
             {
                 case "parallel2":
-                    hdbPosition.Pririra.ArrangementStrategy = EArrangementStrategy.Parallel;
+                    hdbPosition.Pririra.ArrangementStrategy = EArrangementStrategy.Simple075d;
                     break;
                 case "orthogonal":
-                    hdbPosition.Pririra.ArrangementStrategy = EArrangementStrategy.Orthogonal;
+                    hdbPosition.Pririra.ArrangementStrategy = EArrangementStrategy.Crosswise;
                     break;
                 default:
-                    hdbPosition.Pririra.ArrangementStrategy = EArrangementStrategy.Default;
+                    hdbPosition.Pririra.ArrangementStrategy = EArrangementStrategy.Standard;
                     break;
             }
 
             if ((string)row[3] == "Einzelfundament")
             {
-                hdbPosition.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.SingleFoundation;
+                hdbPosition.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.FootingCompact;
                 hdbPosition.Geometry.Slab.set_SingleFoundationLX(Linear.mm, toDouble(row, EColumnIndex.l_x));
                 hdbPosition.Geometry.Slab.set_SingleFoundationLY(Linear.mm, toDouble(row, EColumnIndex.l_y));
                 // Ground pressure = V_Ed * 1000 / (lx * ly in m); for example, 1.2 MN on 2 m x 1.5
                 // m gives 400 kN/m2. The value is set again from the sig_0 column further down for
                 // every slab type.
                 hdbPosition.Loads.StaticLoad.set_Sigma0(SellaVia.Measurement.Distributedload.kN_m2, toDouble(row, EColumnIndex.V_Ed) * 1000 / (hdbPosition.Geometry.Slab.get_SingleFoundationLX(Linear.m) * hdbPosition.Geometry.Slab.get_SingleFoundationLY(Linear.m)));
-                hdbPosition.Arrangement.Art = ProFi.Contracts.EnumDictionary.HDBArt.Downstands;
+                hdbPosition.Arrangement.Art = ProFi.Contracts.EnumDictionary.HDBArt.Foundation;
             }
             else if ((string)row[3] == "Bodenplatte")
             {
-                hdbPosition.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.BasePlate;
+                hdbPosition.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.Bottom;
                 hdbPosition.Loads.StaticLoad.set_Sigma0(SellaVia.Measurement.Distributedload.kN_m2, toDouble(row, EColumnIndex.sig_0));
-                hdbPosition.Arrangement.Art = ProFi.Contracts.EnumDictionary.HDBArt.Downstands;
+                hdbPosition.Arrangement.Art = ProFi.Contracts.EnumDictionary.HDBArt.Foundation;
             }
             else if((string)row[3] == "Elementdecke")
             {
-                hdbPosition.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.ElementSlab;
+                hdbPosition.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.Composite;
                 hdbPosition.Pririra.VerificationOfShear = true;
                 // Only the exact text "glatt" gives a smooth surface; anything else, including an
                 // empty cell, gives rough.
@@ -140,7 +140,7 @@ namespace Pririra.ExcelUnitTests
             hdbPosition.Geometry.Slab.Concrete = System.Convert.ToString(row[12]).Replace(" ", "");
            
 
-            hdbPosition.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.Reinforcement;
+            hdbPosition.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.Ratio;
             rhoSimple rho = hdbPosition.Geometry.Slab.RhoProvider as rhoSimple;
 
 
@@ -212,7 +212,7 @@ namespace Pririra.ExcelUnitTests
             }
 
 
-            if (hdbPosition.Geometry.Slab.SlabType == ProFi.Contracts.EnumDictionary.SlabTyp.SingleFoundation)
+            if (hdbPosition.Geometry.Slab.SlabType == ProFi.Contracts.EnumDictionary.SlabTyp.FootingCompact)
             {
                 // For single foundations, sigma0 is computed automatically only when the sig_0
                 // cell is below 0.001, which includes empty cells.
@@ -251,7 +251,7 @@ namespace Pririra.ExcelUnitTests
             {
 
                 hdbPosition.Pririra.IsFatigueDesign = true;
-                hdbPosition.Pririra.FatigueDesign.DesignCase = (int)toDouble(row, EColumnIndex.Method) == 1 ? EFatigueLoadingCase.FatigueStress : EFatigueLoadingCase.FatigueShear;
+                hdbPosition.Pririra.FatigueDesign.DesignCase = (int)toDouble(row, EColumnIndex.Method) == 1 ? EFatigueLoadingCase.Case1_1Directions : EFatigueLoadingCase.Case2_2Directions;
                 // The cycle count is truncated to int, not rounded.
                 hdbPosition.Pririra.FatigueDesign.NumberOfLoadCycles = (int)toDouble(row, EColumnIndex.Lastwechselzahl);
                 hdbPosition.Pririra.FatigueDesign.Min.set_Value(PointLoad.MN, toDouble(row, EColumnIndex.min_Ved));

@@ -78,10 +78,10 @@ namespace Pririra.ExcelUnitTests.ETA_A
 
             // These casts to string throw if a cell is empty or holds a number. The unit case must
             // convert to an integer.
-            position.Name = (string)row[(int)EColumnIndex.number]; position.Common.DesignCode = designCode; position.Common.UnitCase = System.Convert.ToInt32(row[(int)EColumnIndex.unit_case]);
-            position.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.INSITUSLAB; position.Common.Product = EProduct.Pririra;
+            position.Name = (string)row[(int)EColumnIndex.Name]; position.Common.DesignCode = designCode; position.Common.UnitCase = System.Convert.ToInt32(row[(int)EColumnIndex.Fall]);
+            position.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.Slab; position.Common.Product = EProduct.Pririra;
             // The load direction comes from fixed column 10, which is not taken from EColumnIndex.
-            position.Pririra.DirectionOfFDB = ELatticeGirderDirection.X; position.Pririra.DirectionOfLoad = (string)row[10] == "Stiel" ? EDirectionOfLoad.Column : EDirectionOfLoad.Slab;
+            position.Pririra.DirectionOfFDB = ELatticeGirderDirection.Horizontal; position.Pririra.DirectionOfLoad = (string)row[10] == "Stiel" ? EDirectionOfLoad.Tension : EDirectionOfLoad.Compression;
             position.Pririra.DistanceBesideColumn.set_Value(Linear.mm, 39);
             position.Pririra.DistanceToFaceOfColumn.set_Value(Linear.mm, 0);
             position.Pririra.MaxLatticeGirderLength.set_Value(Linear.mm, 800);
@@ -89,18 +89,18 @@ namespace Pririra.ExcelUnitTests.ETA_A
             position.Pririra.JointPerpendicularToFDB = false;
             position.Pririra.UpperLoopOfDiagonals.set_Value(Linear.mm, 50);
             position.Pririra.VerificationOfShear = false;
-            position.Pririra.ParallelAligned = (string)row[(int)EColumnIndex.parallel_isAligned] == "ja";
-            switch ((string)row[(int)EColumnIndex.parallel])
+            position.Pririra.ParallelAligned = (string)row[(int)EColumnIndex.ausgerichtet] == "ja";
+            switch ((string)row[(int)EColumnIndex.Anordnung])
             {
-                case "parallel2": position.Pririra.ArrangementStrategy = EArrangementStrategy.Parallel2; break;
-                case "orthogonal": position.Pririra.ArrangementStrategy = EArrangementStrategy.Orthogonal; break;
-                default: position.Pririra.ArrangementStrategy = EArrangementStrategy.Parallel; break;
+                case "parallel2": position.Pririra.ArrangementStrategy = EArrangementStrategy.Simple075d; break;
+                case "orthogonal": position.Pririra.ArrangementStrategy = EArrangementStrategy.Crosswise; break;
+                default: position.Pririra.ArrangementStrategy = EArrangementStrategy.Standard; break;
             }
 
             // SlabType
-            if ((string)row[(int)EColumnIndex.slab_type] == "Einzelfundament")
+            if ((string)row[(int)EColumnIndex.Art] == "Einzelfundament")
             {
-                position.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.SINGLEFOUNDATION;
+                position.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.FootingCompact;
                 position.Geometry.Slab.set_SingleFoundationLX(Linear.mm, this.toDouble(row, EColumnIndex.l_x));
                 position.Geometry.Slab.set_SingleFoundationLY(Linear.mm, this.toDouble(row, EColumnIndex.l_y));
                 // For single foundations the soil pressure is V_Ed spread over the footing. For
@@ -108,38 +108,38 @@ namespace Pririra.ExcelUnitTests.ETA_A
                 // metres. Line 402 later sets Sigma0 again from sig_0.
                 position.Loads.StaticLoad.set_Sigma0(Distributedload.kN_m2, this.toDouble(row, EColumnIndex.V_Ed) * 1000 / (position.Geometry.Slab.get_SingleFoundationLX(Linear.m) * position.Geometry.Slab.get_SingleFoundationLY(Linear.m)));
 
-                position.Arrangement.Art = ProFi.Contracts.EnumDictionary.HDBArt.STRENGTH;
+                position.Arrangement.Art = ProFi.Contracts.EnumDictionary.HDBArt.Foundation;
             }
-            else if ((string)row[(int)EColumnIndex.slab_type] == "Bodenplatte")
+            else if ((string)row[(int)EColumnIndex.Art] == "Bodenplatte")
             {
-                position.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.GROUNDSLAB;
+                position.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.Bottom;
                 position.Loads.StaticLoad.set_Sigma0(Distributedload.kN_m2, this.toDouble(row, EColumnIndex.sig_0));
 
-                position.Arrangement.Art = ProFi.Contracts.EnumDictionary.HDBArt.STRENGTH;
+                position.Arrangement.Art = ProFi.Contracts.EnumDictionary.HDBArt.Foundation;
             }
-            else if ((string)row[(int)EColumnIndex.slab_type] == "Elementdecke")
+            else if ((string)row[(int)EColumnIndex.Art] == "Elementdecke")
             {
-                position.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.ELEMENTSLAB;
+                position.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.Composite;
                 position.Pririra.VerificationOfShear = true;
-                position.Pririra.SurfaceRoughness = row[(int)EColumnIndex.rough_smooth].ToString() == "glatt" ? Pririra.Contracts.ESurfaceRoughness.Smooth : Pririra.Contracts.ESurfaceRoughness.Rough;
+                position.Pririra.SurfaceRoughness = row[(int)EColumnIndex.FugeArt].ToString() == "glatt" ? Pririra.Contracts.ESurfaceRoughness.smooth : Pririra.Contracts.ESurfaceRoughness.rough;
 
                 position.Pririra.BondProof.DeductibleLoad.set_Value(Distributedload.kN_m2, this.toDouble(row, EColumnIndex.g_d_Plus_q_d));
 
                 // Enum.Parse throws if the cell text is not an exact ELatticeGirderType name.
-                position.Pririra.BondProof.AssemblingLatticeGirderProperties.Type = (ELatticeGirderType)Enum.Parse(typeof(ELatticeGirderType), row[(int)EColumnIndex.Mt_typ].ToString());
+                position.Pririra.BondProof.AssemblingLatticeGirderProperties.Type = (ELatticeGirderType)Enum.Parse(typeof(ELatticeGirderType), row[(int)EColumnIndex.Type_MT].ToString());
                 // The heights are given in cm, while the diagonals and spacing are in mm.
                 position.Pririra.BondProof.AssemblingLatticeGirderProperties.Height.set_Value(Linear.cm, this.toDouble(row, EColumnIndex.h_MT));
                 position.Pririra.BondProof.AssemblingLatticeGirderProperties.Diagonal.set_Value(Linear.mm, this.toDouble(row, EColumnIndex.MT_d_s));
                 position.Pririra.BondProof.AssemblingGirderDistance.set_Value(Linear.mm, this.toDouble(row, EColumnIndex.MT_r));
 
-                position.Pririra.BondProof.AdditionalLatticeGirderProperties.Type = (ELatticeGirderType)Enum.Parse(typeof(ELatticeGirderType), row[(int)EColumnIndex.Zt_typ].ToString());
+                position.Pririra.BondProof.AdditionalLatticeGirderProperties.Type = (ELatticeGirderType)Enum.Parse(typeof(ELatticeGirderType), row[(int)EColumnIndex.Type_ZT].ToString());
                 position.Pririra.BondProof.AdditionalLatticeGirderProperties.Height.set_Value(Linear.cm, this.toDouble(row, EColumnIndex.h_ZT));
                 position.Pririra.BondProof.AdditionalLatticeGirderProperties.Diagonal.set_Value(Linear.mm, this.toDouble(row, EColumnIndex.ZT_d_s));
             }
 
             // Values
-            position.Geometry.Slab.Concrete = System.Convert.ToString(row[(int)EColumnIndex.Concrete]).Replace(" ", "");
-            position.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.AsSimple;
+            position.Geometry.Slab.Concrete = System.Convert.ToString(row[(int)EColumnIndex.Beton]).Replace(" ", "");
+            position.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.Ratio;
 
             // The rho values are set only if selecting AsSimple gives an rhoSimple provider.
             if ((position.Geometry.Slab.RhoProvider as rhoSimple) != null)
@@ -196,18 +196,18 @@ namespace Pririra.ExcelUnitTests.ETA_A
             position.Loads.StaticLoad.IsSigma0Auto = true;
 
             IPerimeterOption option = position.Loads.StaticLoad.CalcOptions.GetCalcOption<IPerimeterOption>();
-            option.InnerOptions = (int)EPerimeterMethodInterior.Normal;
-            if (row[(int)EColumnIndex.Perimeter_place].ToString().Contains("PSV")) option.InnerOptions = (int)EPerimeterMethodInterior.PSV;
+            option.InnerOptions = (int)EC2CalcOption.InnerPerimeterOptions.InputLoadIncreaseFactor;
+            if (row[(int)EColumnIndex.beta_Faktor].ToString().Contains("PSV")) option.InnerOptions = (int)EC2CalcOption.InnerPerimeterOptions.PlasticLoadIncrease;
 
-            if (position.Geometry.Slab.SlabType == ProFi.Contracts.EnumDictionary.SlabTyp.SINGLEFOUNDATION)
+            if (position.Geometry.Slab.SlabType == ProFi.Contracts.EnumDictionary.SlabTyp.FootingCompact)
             {
                 // A given sig_0 switches off the automatic soil pressure for single foundations; 0
                 // or empty keeps it automatic.
                 position.Loads.StaticLoad.IsSigma0Auto = this.toDouble(row, EColumnIndex.sig_0) < 0.001;
             }
 
-            (position.Options.Current as ProFi.Project.ETAOption).IsSoilPressureIterative = row[(int)EColumnIndex.Boden_Iteration].ToString().Contains("iterativ");
-            position.Loads.StaticLoad.IsLoadDin4149 = row[(int)EColumnIndex.Standard_DIN_1045_1].ToString().Contains("ja");
+            (position.Options.Current as ProFi.Project.ETAOption).IsSoilPressureIterative = row[(int)EColumnIndex.Iteration].ToString().Contains("iterativ");
+            position.Loads.StaticLoad.IsLoadDin4149 = row[(int)EColumnIndex.Erdbeben].ToString().Contains("ja");
 
             // Erdbeben
             position.Loads.StaticLoad.PunchingShearforceEarthquake.set_Value(Pointload.MN, this.toDouble(row, EColumnIndex.V_Ed_Erdbeben));
@@ -232,8 +232,8 @@ namespace Pririra.ExcelUnitTests.ETA_A
             if (this.toDouble(row, EColumnIndex.Method) > 0)
             {
                 position.Pririra.IsFatigueDesign = true;
-                // Method 1 means an existing structure; any other positive value means new.
-                position.Pririra.FatigueDesign.DesignCase = this.toDouble(row, EColumnIndex.Method) == 1 ? EFatigueLoadingCase.Existing : EFatigueLoadingCase.New;
+                // Method 1 is the case in one direction (it counts the load cycles); any other positive value the case in two.
+                position.Pririra.FatigueDesign.DesignCase = this.toDouble(row, EColumnIndex.Method) == 1 ? EFatigueLoadingCase.Case1_1Directions : EFatigueLoadingCase.Case2_2Directions;
 
                 position.Pririra.FatigueDesign.NumberOfLoadCycles = (int)this.toDouble(row, EColumnIndex.Lastwechselzahl);
 

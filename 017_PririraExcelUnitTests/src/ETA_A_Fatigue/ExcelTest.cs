@@ -407,7 +407,7 @@ namespace Pririra.ExcelUnitTests.ETA_A_Fatigue
 
             // A static value of LatticeGirderArrangementStrategyCase9 is reset after the run. This
             // line is reached only if all asserts above pass.
-            Pririra.Calculation.ETA.LatticeGirderArrangementStrategyCase9.default_nom_cr = 0;
+            global::Pririra.Calculation.ETA.LatticeGirderArrangementStrategyCase9.default_nom_cr = 0;
         }
 
         protected static void loadHDBPositions(string fileName)
@@ -664,7 +664,7 @@ namespace Pririra.ExcelUnitTests.ETA_A_Fatigue
                 excludeProperties.Add("IsFatigueDesign");
                 // NumberOfLoadCycles is compared only for the alternating fatigue case. For every
                 // other design case it is excluded.
-                if ((position as HDBPosition).Pririra.FatigueDesign.DesignCase != EFatigueLoadingCase.Alternating)
+                if ((position as HDBPosition).Pririra.FatigueDesign.DesignCase != EFatigueLoadingCase.Case1_1Directions)
                 {
                     excludeProperties.Add("NumberOfLoadCycles");
                 }
@@ -678,19 +678,19 @@ namespace Pririra.ExcelUnitTests.ETA_A_Fatigue
             /*IL02010|Ende Alle Ausnutzungsprüfungen steigen aus bei Ermüdungsnachweis einer Stützenkopfplatte*/
             switch (position.Common.UnitCase)
             {
-                case (int)PerimeterCase.RoundColumn:
-                case (int)PerimeterCase.RoundColumnHeadbeam:
-                case (int)PerimeterCase.RoundColumnResultant:
+                case 5:
+                case 6:
+                case 7:
                     excludeProperties.Add("b");
                     break;
 
-                case (int)PerimeterCase.SquareResultant:
+                case 8:
                     excludeProperties.Add("u0");
                     excludeProperties.Add("a");
                     excludeProperties.Add("b");
                     break;
 
-                case (int)PerimeterCase.RoundResultant:
+                case 9:
                     excludeProperties.Add("u0");
                     excludeProperties.Add("b");
                     break;

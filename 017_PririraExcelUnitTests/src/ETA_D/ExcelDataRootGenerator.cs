@@ -78,17 +78,17 @@ namespace Pririra.ExcelUnitTests.ETA_D
         {
             HDBPosition position = new HDBPosition();
 
-            position.Name = (string)row[(int)EColumnIndex.PositionName];
+            position.Name = (string)row[(int)EColumnIndex.Name];
             position.Common.DesignCode = designCode;
-            position.Common.UnitCase = System.Convert.ToInt32(row[(int)EColumnIndex.Unit_Factor]);
+            position.Common.UnitCase = System.Convert.ToInt32(row[(int)EColumnIndex.Fall]);
 
-            position.Geometry.Slab.SlabType = SlabTyp.Flat; 
-            position.Common.Product = EProduct.FDB;
-            position.Pririra.DirectionOfFDB = ELatticeGirderDirection.A;
+            position.Geometry.Slab.SlabType = SlabTyp.Slab; 
+            position.Common.Product = EProduct.Pririra;
+            position.Pririra.DirectionOfFDB = ELatticeGirderDirection.Horizontal;
             // Only the exact text "Stiel" gives load direction X; any other text gives Y.
-            position.Pririra.DirectionOfLoad = (string)row[(int)EColumnIndex.Beanspruchung] == "Stiel"
-                                                     ? EDirectionOfLoad.X
-                                                     : EDirectionOfLoad.Y;
+            position.Pririra.DirectionOfLoad = (string)row[(int)EColumnIndex.Lasteinleitung] == "Stiel"
+                                                     ? EDirectionOfLoad.Tension
+                                                     : EDirectionOfLoad.Compression;
             position.Pririra.DistanceBesideColumn.set_Value(Linear.mm, 39);
             position.Pririra.DistanceToFaceOfColumn.set_Value(Linear.mm, 0);
             position.Pririra.MaxLatticeGirderLength.set_Value(Linear.mm, 800);
@@ -98,51 +98,51 @@ namespace Pririra.ExcelUnitTests.ETA_D
             position.Pririra.VerificationOfShear = false;
 
             // Only the exact text "ja" counts as parallel laid.
-            position.Pririra.ParallelAligned = (string)row[(int)EColumnIndex.FDBVerlegerichtung] == "ja";
+            position.Pririra.ParallelAligned = (string)row[(int)EColumnIndex.ausgerichtet] == "ja";
 
             // Texts other than "parallel2" and "orthogonal", including empty cells, give constant
             // distance parallel arrangement.
             switch ((string)row[(int)EColumnIndex.Anordnung])
             {
                 case "parallel2":
-                    position.Pririra.ArrangementStrategy = EArrangementStrategy.ParallelMinDistance;
+                    position.Pririra.ArrangementStrategy = EArrangementStrategy.Simple075d;
                     break;
                 case "orthogonal":
-                    position.Pririra.ArrangementStrategy = EArrangementStrategy.Orthogonal1;
+                    position.Pririra.ArrangementStrategy = EArrangementStrategy.Crosswise;
                     break;
                 default:
-                    position.Pririra.ArrangementStrategy = EArrangementStrategy.ParallelConstantDistance;
+                    position.Pririra.ArrangementStrategy = EArrangementStrategy.Standard;
                     break;
 
             }  
             
 
-            if ((string)row[(int)EColumnIndex.Gassoconepos] == "Einzelfundament")
+            if ((string)row[(int)EColumnIndex.Art] == "Einzelfundament")
             {
-                position.Geometry.Slab.SlabType = SlabTyp.SingleFoundation;
+                position.Geometry.Slab.SlabType = SlabTyp.FootingCompact;
                 position.Geometry.Slab.set_SingleFoundationLX(Linear.mm, toDouble(row, EColumnIndex.l_x));
                 position.Geometry.Slab.set_SingleFoundationLY(Linear.mm, toDouble(row, EColumnIndex.l_y));
                 // Converts V_Ed to a soil pressure over the foundation area; 0.5 MN on 2 m by 2 m
                 // gives 500 / 4 = 125 kN/m².
                 position.Loads.StaticLoad.set_Sigma0(Distributedload.kN_m2, (toDouble(row, EColumnIndex.V_Ed) * 1000 / (position.Geometry.Slab.get_SingleFoundationLX(Linear.m) * position.Geometry.Slab.get_SingleFoundationLY(Linear.m))));
-                position.Arrangement.Art = HDBArt.DirRandusToRand;
+                position.Arrangement.Art = HDBArt.Foundation;
             }
-            else if ((string)row[(int)EColumnIndex.Gassoconepos] == "Bodenplatte")
+            else if ((string)row[(int)EColumnIndex.Art] == "Bodenplatte")
             {
-                position.Geometry.Slab.SlabType = SlabTyp.BaseSlab;
+                position.Geometry.Slab.SlabType = SlabTyp.Bottom;
                 position.Loads.StaticLoad.set_Sigma0(Distributedload.kN_m2, toDouble(row, EColumnIndex.sig_0));
-                position.Arrangement.Art = HDBArt.DirRandusToRand;
+                position.Arrangement.Art = HDBArt.Foundation;
 
             }
-            else if ((string)row[(int)EColumnIndex.Gassoconepos] == "Elementdecke")
+            else if ((string)row[(int)EColumnIndex.Art] == "Elementdecke")
             {
-                position.Geometry.Slab.SlabType = SlabTyp.Slab;
+                position.Geometry.Slab.SlabType = SlabTyp.Composite;
                 position.Pririra.VerificationOfShear = true;
-                position.Pririra.SurfaceRoughness = row[(int)EColumnIndex.Pririra_FDB_inside].ToString() == "glatt"
-                                                         ? ESurfaceRoughness.Smooth
-                                                         : ESurfaceRoughness.Profiled;
+                position.Pririra.SurfaceRoughness = row[(int)EColumnIndex.FugeArt].ToString() == "glatt"
+                                                         ? ESurfaceRoughness.smooth
+                                                         : ESurfaceRoughness.rough;
                 position.Pririra.BondProof.DeductibleLoad.set_Value(Distributedload.kN_m2, toDouble(row, EColumnIndex.g_d_Plus_q_d));
-                var latticeGirderType = row[(int)EColumnIndex.MT_Typ].ToString();
+                var latticeGirderType = row[(int)EColumnIndex.Type_MT].ToString();
                 // Any type name containing "FDB" maps to FDBII; other names must match an
                 // ELatticeGirderType member exactly or Enum.Parse throws.
                 if (latticeGirderType.Contains("FDB"))
@@ -152,7 +152,7 @@ namespace Pririra.ExcelUnitTests.ETA_D
                 position.Pririra.BondProof.AssemblingLatticeGirderProperties.Diagonal.set_Value(Linear.mm, toDouble(row, EColumnIndex.MT_d_s));
                 position.Pririra.BondProof.AssemblingGirderDistance.set_Value(Linear.mm, toDouble(row, EColumnIndex.MT_r));            
 
-                var latticeGirderType2 = row[(int)EColumnIndex.ZT_Typ_2].ToString();
+                var latticeGirderType2 = row[(int)EColumnIndex.Type_ZT].ToString();
                 if (latticeGirderType2.Contains("FDB"))
                     latticeGirderType2 = "FDBII";
 
@@ -163,7 +163,7 @@ namespace Pririra.ExcelUnitTests.ETA_D
 
             // Spaces are removed from the concrete name so a value like "C 30/37" matches
             // "C30/37".
-            position.Geometry.Slab.Concrete = System.Convert.ToString(row[(int)EColumnIndex.Betongu]).Replace(" ", "");
+            position.Geometry.Slab.Concrete = System.Convert.ToString(row[(int)EColumnIndex.Beton]).Replace(" ", "");
 
             position.Geometry.Slab.ReinforcementInputOptionIndex = 0;
             var rhoProvider = position.Geometry.Slab.RhoProvider as rhoSimple;
@@ -227,17 +227,17 @@ namespace Pririra.ExcelUnitTests.ETA_D
             calcOption.InnerOptions = 0;
 
             // Inner formwork corner option 1 is chosen only when the cell text contains "PSV".
-            if (row[(int)EColumnIndex.Innere_Schalungsecken].ToString().Contains("PSV"))
+            if (row[(int)EColumnIndex.beta_Faktor].ToString().Contains("PSV"))
                 calcOption.InnerOptions = 1;
 
-            if (position.Geometry.Slab.SlabType == SlabTyp.SingleFoundation)
+            if (position.Geometry.Slab.SlabType == SlabTyp.FootingCompact)
             {
                 position.Loads.StaticLoad.IsSigma0Auto = toDouble(row, EColumnIndex.sig_0) < 0.001;
             }
 
             ((ETAOption)position.Options.Current).IsSoilPressureIterative = row[7].ToString().Contains("iterativ");
 
-            position.Loads.StaticLoad.IsLoadDin4149 = row[(int)EColumnIndex.EN_1998_1].ToString().Contains("ja");
+            position.Loads.StaticLoad.IsLoadDin4149 = row[(int)EColumnIndex.Erdbeben].ToString().Contains("ja");
             position.Loads.StaticLoad.PunchingShearforceEarthquake.set_Value(Pointload.MN, toDouble(row, EColumnIndex.V_Ed_Erdbeben));
             position.Loads.StaticLoad[Distributedload.kN_m2] = toDouble(row, EColumnIndex.sig_0_Erdbeben);
 
@@ -265,7 +265,7 @@ namespace Pririra.ExcelUnitTests.ETA_D
             if ((int)toDouble(row, EColumnIndex.Method) > 0)
             {
                 position.Pririra.IsFatigueDesign = true;
-                position.Pririra.FatigueDesign.DesignCase = (int)toDouble(row, EColumnIndex.Method) == 1 ? EFatigueLoadingCase.Case1 : EFatigueLoadingCase.Case2;
+                position.Pririra.FatigueDesign.DesignCase = (int)toDouble(row, EColumnIndex.Method) == 1 ? EFatigueLoadingCase.Case1_1Directions : EFatigueLoadingCase.Case2_2Directions;
                 position.Pririra.FatigueDesign.NumberOfLoadCycles = (int)toDouble(row, EColumnIndex.Lastwechselzahl);
                 position.Pririra.FatigueDesign.Min.set_Value(Pointload.MN, toDouble(row, EColumnIndex.min_Ved));
                 position.Pririra.FatigueDesign.Max.set_Value(Pointload.MN, toDouble(row, EColumnIndex.max_Ved));

@@ -70,13 +70,13 @@ namespace Pririra.ExcelUnitTests.ETA_D_Earthquake
             forReturn.Common.UnitCase = System.Convert.ToInt32(row[2]);
 
             // Only a default; the Tragart switch below replaces it for the three known slab types.
-            forReturn.Geometry.Slab.SlabType = (SlabTyp)SlabTyp.oT; //SlabTyp.oT; Unterschiedliche Plattenarten werden unterschiedlich behandelt.
+            forReturn.Geometry.Slab.SlabType = (SlabTyp)SlabTyp.Slab; //SlabTyp.Slab; Unterschiedliche Plattenarten werden unterschiedlich behandelt.
 
-            forReturn.Common.Product = EProduct.DiagPro;
+            forReturn.Common.Product = EProduct.Pririra;
 
-            forReturn.Pririra.DirectionOfFDB = ELatticeGirderDirection.parallel;
+            forReturn.Pririra.DirectionOfFDB = ELatticeGirderDirection.Horizontal;
             // Only the exact text Stiel gives a column load; anything else counts as a slab load.
-            forReturn.Pririra.DirectionOfLoad = (string)(row[10]) == "Stiel" ? EDirectionOfLoad.column : EDirectionOfLoad.slab;
+            forReturn.Pririra.DirectionOfLoad = (string)(row[10]) == "Stiel" ? EDirectionOfLoad.Tension : EDirectionOfLoad.Compression;
             forReturn.Pririra.DistanceBesideColumn.set_Value(Linear.mm, 39);
             forReturn.Pririra.DistanceToFaceOfColumn.set_Value(Linear.mm, 0);
             forReturn.Pririra.MaxLatticeGirderLength.set_Value(Linear.mm, 800.0);
@@ -89,13 +89,13 @@ namespace Pririra.ExcelUnitTests.ETA_D_Earthquake
             switch ((string)row[5])
             {
                 case "parallel2":
-                    forReturn.Pririra.ArrangementStrategy = EArrangementStrategy.Parallel;
+                    forReturn.Pririra.ArrangementStrategy = EArrangementStrategy.Simple075d;
                     break;
                 case "orthogonal":
-                    forReturn.Pririra.ArrangementStrategy = EArrangementStrategy.Orthogonal;
+                    forReturn.Pririra.ArrangementStrategy = EArrangementStrategy.Crosswise;
                     break;
                 default:
-                    forReturn.Pririra.ArrangementStrategy = EArrangementStrategy.Radial;
+                    forReturn.Pririra.ArrangementStrategy = EArrangementStrategy.Standard;
                     break;
             }
 
@@ -105,7 +105,7 @@ namespace Pririra.ExcelUnitTests.ETA_D_Earthquake
             switch (tragart)
             {
                 case "Einzelfundament":
-                    forReturn.Geometry.Slab.SlabType = SlabTyp.EF;
+                    forReturn.Geometry.Slab.SlabType = SlabTyp.FootingCompact;
                     forReturn.Geometry.Slab.set_SingleFoundationLX(Linear.mm, toDouble(row, EColumnIndex.l_x));
                     forReturn.Geometry.Slab.set_SingleFoundationLY(Linear.mm, toDouble(row, EColumnIndex.l_y));
                     var V_Ed = toDouble(row, EColumnIndex.V_Ed);
@@ -113,15 +113,15 @@ namespace Pririra.ExcelUnitTests.ETA_D_Earthquake
                     // MN. Example: V_Ed 1.2 on a 2 m x 3 m footing gives 1200 / 6 = 200 kN/m2. A
                     // footing length of zero divides by zero.
                     forReturn.Loads.StaticLoad.set_Sigma0(Distributedload.kN_m2, V_Ed * 1000 / (forReturn.Geometry.Slab.get_SingleFoundationLX(Linear.m) * forReturn.Geometry.Slab.get_SingleFoundationLY(Linear.m)));
-                    forReturn.Arrangement.Art = HDBArt.Individual;
+                    forReturn.Arrangement.Art = HDBArt.Foundation;
                     break;
                 case "Bodenplatte":
-                    forReturn.Geometry.Slab.SlabType = SlabTyp.BP;
+                    forReturn.Geometry.Slab.SlabType = SlabTyp.Bottom;
                     forReturn.Loads.StaticLoad.set_Sigma0(Distributedload.kN_m2, toDouble(row, EColumnIndex.sig_0));
-                    forReturn.Arrangement.Art = HDBArt.Individual;
+                    forReturn.Arrangement.Art = HDBArt.Foundation;
                     break;
                 case "Elementdecke":
-                    forReturn.Geometry.Slab.SlabType = SlabTyp.ED;
+                    forReturn.Geometry.Slab.SlabType = SlabTyp.Composite;
                     forReturn.Pririra.VerificationOfShear = true;
                     // Columns 135, 241 and 244 are read by raw index rather than through
                     // EColumnIndex.
@@ -152,7 +152,7 @@ namespace Pririra.ExcelUnitTests.ETA_D_Earthquake
 
             // Spaces are stripped so that the grade reads like C30/37.
             forReturn.Geometry.Slab.Concrete = System.Convert.ToString(row[12]).Replace(" ", "");
-            forReturn.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.matchParameter; // C, MatchParameters
+            forReturn.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.Ratio; // C, MatchParameters
             rho = forReturn.Geometry.Slab.RhoProvider as rhoSimple;
             if (rho != null)
             {
@@ -225,7 +225,7 @@ namespace Pririra.ExcelUnitTests.ETA_D_Earthquake
                 perimeterOption.InnerOptions = 1;
             }
 
-            if (forReturn.Geometry.Slab.SlabType == SlabTyp.EF)
+            if (forReturn.Geometry.Slab.SlabType == SlabTyp.FootingCompact)
             {
                 forReturn.Loads.StaticLoad.IsSigma0Auto = toDouble(row, EColumnIndex.sig_0) < 0.001;
             }
@@ -258,7 +258,7 @@ namespace Pririra.ExcelUnitTests.ETA_D_Earthquake
             if ((int)toDouble(row, EColumnIndex.Method) > 0)
             {
                 forReturn.Pririra.IsFatigueDesign = true;
-                forReturn.Pririra.FatigueDesign.DesignCase = (int)toDouble(row, EColumnIndex.Method) == 1 ? EFatigueLoadingCase.FasteLast : EFatigueLoadingCase.RegelmasigPendelnd;
+                forReturn.Pririra.FatigueDesign.DesignCase = (int)toDouble(row, EColumnIndex.Method) == 1 ? EFatigueLoadingCase.Case1_1Directions : EFatigueLoadingCase.Case2_2Directions;
                 forReturn.Pririra.FatigueDesign.NumberOfLoadCycles = (int)toDouble(row, EColumnIndex.Lastwechselzahl);
                 forReturn.Pririra.FatigueDesign.Min.set_Value(Pointload.MN, toDouble(row, EColumnIndex.min_Ved));
                 forReturn.Pririra.FatigueDesign.Max.set_Value(Pointload.MN, toDouble(row, EColumnIndex.max_Ved));

@@ -121,11 +121,11 @@ namespace Pririra.ExcelUnitTests.ETA_D_Fatigue
             YesNoAnswers.Clear();
             // Every yes/no request the calculation raises is answered YES, so no dialog blocks the
             // run.
-            YesNoAnswers.Add("RohGreaterEqualMinRoh", YesNoRequest.YES);
-            YesNoAnswers.Add("VEdGreaterVRdmaxIncreaseRoh", YesNoRequest.YES);
-            YesNoAnswers.Add("ContinuousPerimeterIsNotPossible", YesNoRequest.YES);
-            YesNoAnswers.Add("ContinuousPerimeterIsPossible", YesNoRequest.YES);
-            YesNoAnswers.Add("BondProofLatticeGriderDistanceToSmallSwitchToFDBII", YesNoRequest.YES);
+            YesNoAnswers.Add("RohGreaterEqualMinRoh", YesNoRequest.Yes);
+            YesNoAnswers.Add("VEdGreaterVRdmaxIncreaseRoh", YesNoRequest.Yes);
+            YesNoAnswers.Add("ContinuousPerimeterIsNotPossible", YesNoRequest.Yes);
+            YesNoAnswers.Add("ContinuousPerimeterIsPossible", YesNoRequest.Yes);
+            YesNoAnswers.Add("BondProofLatticeGriderDistanceToSmallSwitchToFDBII", YesNoRequest.Yes);
             // answers for option request
 
             OptionAnswer = "Cancel";
@@ -355,13 +355,13 @@ namespace Pririra.ExcelUnitTests.ETA_D_Fatigue
             position.Common.DesignCode = designCode;
             // Fall must be a numeric cell, because the cast to double throws on text or DBNull.
             position.Common.UnitCase = System.Convert.ToInt32((double)row["Fall"]);
-            position.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.FULLSLAB;
+            position.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.Slab;
             position.Common.Product = EProduct.Pririra; // die Excel bezieht sich auf Pririra (FDB)
-            position.Pririra.DirectionOfFDB = ELatticeGirderDirection.downwards;
+            position.Pririra.DirectionOfFDB = ELatticeGirderDirection.Horizontal;
 
             // Only the exact text "Stiel" selects the unit-case direction. Anything else means
             // transverse.
-            position.Pririra.DirectionOfLoad = (string)row["Stiel"] == "Stiel" ? EDirectionOfLoad.DirectionOfUnicase : EDirectionOfLoad.TransverseToUnicase;
+            position.Pririra.DirectionOfLoad = (string)row["Stiel"] == "Stiel" ? EDirectionOfLoad.Tension : EDirectionOfLoad.Compression;
             position.Pririra.DistanceBesideColumn.set_Value(Linear.mm, 39);
             position.Pririra.DistanceToFaceOfColumn.set_Value(Linear.mm, 0);
             position.Pririra.MaxLatticeGirderLength.set_Value(Linear.mm, 800);
@@ -379,13 +379,13 @@ namespace Pririra.ExcelUnitTests.ETA_D_Fatigue
             switch ((string)row["Ausrichtung"])
             {
                 case "parallel2":
-                    position.Pririra.ArrangementStrategy = EArrangementStrategy.RadialLinear;
+                    position.Pririra.ArrangementStrategy = EArrangementStrategy.Simple075d;
                     break;
                 case "orthogonal":
-                    position.Pririra.ArrangementStrategy = EArrangementStrategy.RotatedInit;
+                    position.Pririra.ArrangementStrategy = EArrangementStrategy.Crosswise;
                     break;
                 default:
-                    position.Pririra.ArrangementStrategy = EArrangementStrategy.RadialQuadratic;
+                    position.Pririra.ArrangementStrategy = EArrangementStrategy.Standard;
                     break;
             }
 
@@ -393,26 +393,26 @@ namespace Pririra.ExcelUnitTests.ETA_D_Fatigue
             // bond-proof inputs.
             if ((string)row["Plattenart"] == "Einzelfundament")
             {
-                position.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.BASE;
+                position.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.FootingCompact;
                 position.Geometry.Slab.set_SingleFoundationLX(Linear.mm, toDouble(row, EColumnIndex.l_x));
                 position.Geometry.Slab.set_SingleFoundationLY(Linear.mm, toDouble(row, EColumnIndex.l_y));
                 // V_Ed is in MN, so *1000 gives kN, divided by the footing area in m². For
                 // example, 1.2 MN on 2 m x 2 m gives 300 kN/m².
                 position.Loads.StaticLoad.set_Sigma0(Distributedload.kN_m2, toDouble(row, EColumnIndex.V_Ed) * 1000 /
                     (position.Geometry.Slab.get_SingleFoundationLX(Linear.m) * position.Geometry.Slab.get_SingleFoundationLY(Linear.m)));
-                position.Arrangement.Art = ProFi.Contracts.EnumDictionary.HDBArt.Bae;
+                position.Arrangement.Art = ProFi.Contracts.EnumDictionary.HDBArt.Foundation;
             }
             else if ((string)row["Plattenart"] == "Bodenplatte")
             {
-                position.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.FLOOR;
+                position.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.Bottom;
                 position.Loads.StaticLoad.set_Sigma0(Distributedload.kN_m2, toDouble(row, EColumnIndex.sig_0));
-                position.Arrangement.Art = ProFi.Contracts.EnumDictionary.HDBArt.Bae;
+                position.Arrangement.Art = ProFi.Contracts.EnumDictionary.HDBArt.Foundation;
             }
             else if ((string)row["Plattenart"] == "Elementdecke")
             {
-                position.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.FULLSLAB;
+                position.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.Composite;
                 position.Pririra.VerificationOfShear = true;
-                position.Pririra.SurfaceRoughness = row["QS"].ToString() == "glatt" ? Pririra.Contracts.ESurfaceRoughness.Smooth : Pririra.Contracts.ESurfaceRoughness.Rough;
+                position.Pririra.SurfaceRoughness = row["QS"].ToString() == "glatt" ? Pririra.Contracts.ESurfaceRoughness.smooth : Pririra.Contracts.ESurfaceRoughness.rough;
                 position.Pririra.BondProof.DeductibleLoad.set_Value(Distributedload.kN_m2, toDouble(row, EColumnIndex.g_d_Plus_q_d));
                 var BauHfdb = row["Bau-Hfdb."].ToString();
                 // Any value containing "FDB" is mapped to "FDBII" before Enum.Parse. Other text
@@ -432,7 +432,7 @@ namespace Pririra.ExcelUnitTests.ETA_D_Fatigue
 
             // no matter which design slab it is, FULLSLAB, BASE(Einzelfundament), FLOOR(Bodenplatte)
             position.Geometry.Slab.Concrete = System.Convert.ToString(row["Gemisch"]).Replace(" ", "");
-            position.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.Rho;
+            position.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.Ratio;
             rhoSimple rhoOption = position.Geometry.Slab.RhoProvider as rhoSimple;
             if (rhoOption != null)
             {
@@ -496,7 +496,7 @@ namespace Pririra.ExcelUnitTests.ETA_D_Fatigue
             if (row["innen PSV bestimmen"].ToString().Contains("PSV")) opt.InnerOptions = 1;
 
             //Einzelfundament
-            if (position.Geometry.Slab.SlabType == ProFi.Contracts.EnumDictionary.SlabTyp.BASE)
+            if (position.Geometry.Slab.SlabType == ProFi.Contracts.EnumDictionary.SlabTyp.FootingCompact)
             {
                 // For a footing, Sigma0 is computed automatically only when the sig_0 cell is
                 // empty or below 0.001. Otherwise the sheet value is used as entered.
@@ -527,7 +527,7 @@ namespace Pririra.ExcelUnitTests.ETA_D_Fatigue
             if ((int)toDouble(row, EColumnIndex.Method) > 0)
             {
                 position.Pririra.IsFatigueDesign = true;
-                position.Pririra.FatigueDesign.DesignCase = (int)toDouble(row, EColumnIndex.Method) == 1 ? EFatigueLoadingCase.WithPositiveNegativLoad : EFatigueLoadingCase.WithLoadDifference;
+                position.Pririra.FatigueDesign.DesignCase = (int)toDouble(row, EColumnIndex.Method) == 1 ? EFatigueLoadingCase.Case1_1Directions : EFatigueLoadingCase.Case2_2Directions;
                 // The cast truncates a fractional load-cycle count toward zero.
                 position.Pririra.FatigueDesign.NumberOfLoadCycles = (int)toDouble(row, EColumnIndex.Lastwechselzahl);
                 position.Pririra.FatigueDesign.Min.set_Value(Pointload.MN, toDouble(row, EColumnIndex.min_Ved));

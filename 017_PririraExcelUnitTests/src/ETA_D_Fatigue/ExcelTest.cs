@@ -250,7 +250,7 @@ public class ExcelTest : ExcelTestBase
 
       // This resets a static field of the calculation; it is skipped whenever an assert above
       // fails.
-      Pririra.Calculation.ETA.LatticeGirderArrangementStrategyCase9.default_nom_cr = 0.0;
+      global::Pririra.Calculation.ETA.LatticeGirderArrangementStrategyCase9.default_nom_cr = 0.0;
    }
 
    protected static void loadHDBPositions(string fileName)
@@ -414,7 +414,7 @@ public class ExcelTest : ExcelTestBase
          excludedPropertyList.Add("IsFatigueDesign");
 
          // The number of load cycles is only compared for the dynamic-load design case.
-         if ((position as ProFi.Project.HDBPosition).Pririra.FatigueDesign.DesignCase != EFatigueLoadingCase.DynamicLoad)
+         if ((position as ProFi.Project.HDBPosition).Pririra.FatigueDesign.DesignCase != EFatigueLoadingCase.Case1_1Directions)
          {
             excludedPropertyList.Add("NumberOfLoadCycles");
          }

@@ -123,11 +123,11 @@ namespace Pririra.ExcelUnitTests.ETA_D_PRIRIRA
             Request.Requesting += new IRequesting.RequestingEventHandler(calculation_Requesting);
 
             YesNoAnswers.Clear();
-            YesNoAnswers.Add("RohGreaterEqualMinRoh", YesNoRequest.ja);
-            YesNoAnswers.Add("VEdGreaterVRdmaxIncreaseRoh", YesNoRequest.ja);
-            YesNoAnswers.Add("ContinuousPerimeterIsNotPossible", YesNoRequest.ja);
-            YesNoAnswers.Add("ContinuousPerimeterIsPossible", YesNoRequest.ja);
-            YesNoAnswers.Add("BondProofLatticeGriderDistanceToSmallSwitchToFDBII", YesNoRequest.ja);
+            YesNoAnswers.Add("RohGreaterEqualMinRoh", YesNoRequest.Yes);
+            YesNoAnswers.Add("VEdGreaterVRdmaxIncreaseRoh", YesNoRequest.Yes);
+            YesNoAnswers.Add("ContinuousPerimeterIsNotPossible", YesNoRequest.Yes);
+            YesNoAnswers.Add("ContinuousPerimeterIsPossible", YesNoRequest.Yes);
+            YesNoAnswers.Add("BondProofLatticeGriderDistanceToSmallSwitchToFDBII", YesNoRequest.Yes);
             OptionAnswer = "Cancel";
 
             List<AssertFailedException> exceptionList = new List<AssertFailedException>();
@@ -291,14 +291,14 @@ namespace Pririra.ExcelUnitTests.ETA_D_PRIRIRA
         public HDBPosition Convert(int excelRowId, DataRow row, string designCode)
         {
             HDBPosition position = new HDBPosition();
-            position.Name = (string)row[(int)EColumnIndex.PositionNr];
+            position.Name = (string)row[(int)EColumnIndex.Name];
             position.Common.DesignCode = designCode;
             position.Common.UnitCase = System.Convert.ToInt32(((object)row[2]));
 
             position.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.Slab;
             position.Common.Product = EProduct.Pririra;
-            position.Pririra.DirectionOfFDB = ELatticeGirderDirection.parallel;
-            position.Pririra.DirectionOfLoad = (string)row[(int)EColumnIndex.LoadDirection] == "Stiel"? EDirectionOfLoad.column : EDirectionOfLoad.slab;
+            position.Pririra.DirectionOfFDB = ELatticeGirderDirection.Horizontal;
+            position.Pririra.DirectionOfLoad = (string)row[(int)EColumnIndex.Lasteinleitung] == "Stiel"? EDirectionOfLoad.Tension : EDirectionOfLoad.Compression;
             position.Pririra.DistanceBesideColumn.set_Value(Linear.mm, 39);
             position.Pririra.DistanceToFaceOfColumn.set_Value(Linear.mm, 0);
             position.Pririra.MaxLatticeGirderLength.set_Value(Linear.mm, 800);
@@ -306,42 +306,42 @@ namespace Pririra.ExcelUnitTests.ETA_D_PRIRIRA
             position.Pririra.JointPerpendicularToFDB = false;
             position.Pririra.UpperLoopOfDiagonals.set_Value(Linear.mm, 50);
             position.Pririra.VerificationOfShear = false;
-            position.Pririra.ParallelAligned = (string)row[(int)EColumnIndex.FramedParallel] == "ja";
-            switch((string)row[(int)EColumnIndex.OrthogonalArrangement]) {
+            position.Pririra.ParallelAligned = (string)row[(int)EColumnIndex.ausgerichtet] == "ja";
+            switch((string)row[(int)EColumnIndex.Anordnung]) {
                 case "parallel2":
-                position.Pririra.ArrangementStrategy = EArrangementStrategy.plus;
+                position.Pririra.ArrangementStrategy = EArrangementStrategy.Simple075d;
                 break;
                 case "orthogonal":
-                position.Pririra.ArrangementStrategy = EArrangementStrategy.orthogonal;
+                position.Pririra.ArrangementStrategy = EArrangementStrategy.Crosswise;
                 break;
                 case "parallel":
                 default:
-                position.Pririra.ArrangementStrategy = EArrangementStrategy.parallel;
+                position.Pririra.ArrangementStrategy = EArrangementStrategy.Standard;
                 break;
             }
 
-            if((string)row[(int)EColumnIndex.SlabTyp] == "Einzelfundament") {
-                position.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.SingleFoundation;
+            if((string)row[(int)EColumnIndex.Art] == "Einzelfundament") {
+                position.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.FootingCompact;
                 position.Geometry.Slab.set_SingleFoundationLX(Linear.mm, toDouble(row, EColumnIndex.l_x));
                 position.Geometry.Slab.set_SingleFoundationLY(Linear.mm, toDouble(row, EColumnIndex.l_y));
                 // V_Ed is read in MN and times 1000 gives kN, so the result is a soil pressure in
                 // kN/m². Example: 1.2 MN on a 2 m by 3 m footing gives 200 kN/m². Line 354 later
                 // overwrites Sigma0 with sig_0.
                 position.Loads.StaticLoad.set_Sigma0(Distributedload.kN_m2, toDouble(row, EColumnIndex.V_Ed) * 1000 / (position.Geometry.Slab.get_SingleFoundationLX(Linear.m) * position.Geometry.Slab.get_SingleFoundationLY(Linear.m)));
-                position.Arrangement.Art = ProFi.Contracts.EnumDictionary.HDBArt.Core;
+                position.Arrangement.Art = ProFi.Contracts.EnumDictionary.HDBArt.Foundation;
             }
-            else if((string)row[(int)EColumnIndex.SlabTyp] == "Bodenplatte") {
-                position.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.BSB;
+            else if((string)row[(int)EColumnIndex.Art] == "Bodenplatte") {
+                position.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.Bottom;
                 position.Loads.StaticLoad.set_Sigma0(Distributedload.kN_m2, toDouble(row, EColumnIndex.sig_0));
-                position.Arrangement.Art = ProFi.Contracts.EnumDictionary.HDBArt.Core;
+                position.Arrangement.Art = ProFi.Contracts.EnumDictionary.HDBArt.Foundation;
             }
-            else if((string)row[(int)EColumnIndex.SlabTyp] == "Elementdecke") {
-                position.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.ElementSlab;
+            else if((string)row[(int)EColumnIndex.Art] == "Elementdecke") {
+                position.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.Composite;
                 position.Pririra.VerificationOfShear = true;
-                position.Pririra.SurfaceRoughness = (row[(int)EColumnIndex.SurfacePririra].ToString() == "glatt")? ESurfaceRoughness.glatt:ESurfaceRoughness.rauh;
+                position.Pririra.SurfaceRoughness = (row[(int)EColumnIndex.FugeArt].ToString() == "glatt")? ESurfaceRoughness.smooth:ESurfaceRoughness.rough;
                 position.Pririra.BondProof.DeductibleLoad.set_Value(Distributedload.kN_m2, toDouble(row, EColumnIndex.g_d_Plus_q_d));
 
-                string gt = row[(int)EColumnIndex.BondProofAssemblingLatticeGirderType].ToString();
+                string gt = row[(int)EColumnIndex.Type_MT].ToString();
                 // Any type name containing FDB is mapped to the single enum name FDBII; other text
                 // must match an ELatticeGirderType name exactly, or Enum.Parse throws.
                 if(gt.Contains("FDB"))
@@ -352,7 +352,7 @@ namespace Pririra.ExcelUnitTests.ETA_D_PRIRIRA
 
                 position.Pririra.BondProof.AssemblingGirderDistance.set_Value(Linear.mm, toDouble(row, EColumnIndex.MT_r));
 
-                string gt1 = row[(int)EColumnIndex.BondProofAdditionalLatticeGirderType].ToString();
+                string gt1 = row[(int)EColumnIndex.Type_ZT].ToString();
                 if(gt1.Contains("FDB"))
                     gt1 = "FDBII";
                 position.Pririra.BondProof.AdditionalLatticeGirderProperties.Type = (ELatticeGirderType)System.Enum.Parse(typeof(ELatticeGirderType), gt1);
@@ -360,8 +360,8 @@ namespace Pririra.ExcelUnitTests.ETA_D_PRIRIRA
                 position.Pririra.BondProof.AdditionalLatticeGirderProperties.Diagonal.set_Value(Linear.mm, toDouble(row, EColumnIndex.ZT_d_s));
             }
 
-            position.Geometry.Slab.Concrete = System.Convert.ToString(row[(int)EColumnIndex.ConcreteClass]).Replace(" ", "");
-            position.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.ReinforcementSimple;
+            position.Geometry.Slab.Concrete = System.Convert.ToString(row[(int)EColumnIndex.Beton]).Replace(" ", "");
+            position.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.Ratio;
 
             rhoSimple rho = position.Geometry.Slab.RhoProvider as rhoSimple;
             if(rho != null) {
@@ -416,18 +416,18 @@ namespace Pririra.ExcelUnitTests.ETA_D_PRIRIRA
 
             IPerimeterOption polarOption = position.Loads.StaticLoad.CalcOptions.GetCalcOption<IPerimeterOption>();
             int innerOption = 0;
-            if(row[(int)EColumnIndex.PolarOption].ToString().Contains("PSV"))
+            if(row[(int)EColumnIndex.beta_Faktor].ToString().Contains("PSV"))
                 innerOption = 1;
             polarOption.InnerOptions = innerOption;
 
-            if(position.Geometry.Slab.SlabType == ProFi.Contracts.EnumDictionary.SlabTyp.SingleFoundation) {
+            if(position.Geometry.Slab.SlabType == ProFi.Contracts.EnumDictionary.SlabTyp.FootingCompact) {
                 // For single foundations sigma0 is only computed automatically when the sheet
                 // gives no sig_0 (below 0.001).
                 position.Loads.StaticLoad.IsSigma0Auto = toDouble(row, EColumnIndex.sig_0) < 0.001;
             }
 
-            ((ETAOption)position.Options.Current).IsSoilPressureIterative = row[(int)EColumnIndex.IsSoilPressureIterative].ToString().Contains("iterativ");
-            position.Loads.StaticLoad.IsLoadDin4149 = row[(int)EColumnIndex.IsLoadsAccordingToDin4149].ToString().Contains("ja");
+            ((ETAOption)position.Options.Current).IsSoilPressureIterative = row[(int)EColumnIndex.Iteration].ToString().Contains("iterativ");
+            position.Loads.StaticLoad.IsLoadDin4149 = row[(int)EColumnIndex.Erdbeben].ToString().Contains("ja");
 
             position.Loads.StaticLoad.PunchingShearforceEarthquake.set_Value(Pointload.MN, toDouble(row, EColumnIndex.V_Ed_Erdbeben));
             position.Loads.StaticLoad[Distributedload.kN_m2] = toDouble(row, EColumnIndex.sig_0_Erdbeben);
@@ -450,7 +450,7 @@ namespace Pririra.ExcelUnitTests.ETA_D_PRIRIRA
             // cases.
             if((int)toDouble(row, EColumnIndex.Method) > 0) {
                 position.Pririra.IsFatigueDesign = true;
-                position.Pririra.FatigueDesign.DesignCase = (int)toDouble(row, EColumnIndex.Method) == 1? EFatigueLoadingCase.SingleLoadingCase: EFatigueLoadingCase.MultipleLoadingCases;
+                position.Pririra.FatigueDesign.DesignCase = (int)toDouble(row, EColumnIndex.Method) == 1? EFatigueLoadingCase.Case1_1Directions: EFatigueLoadingCase.Case2_2Directions;
                 position.Pririra.FatigueDesign.NumberOfLoadCycles = (int)toDouble(row, EColumnIndex.Lastwechselzahl);
                 // [MN]
                 position.Pririra.FatigueDesign.Min.set_Value(Pointload.MN, toDouble(row, EColumnIndex.min_Ved));

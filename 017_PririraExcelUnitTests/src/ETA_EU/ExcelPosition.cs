@@ -117,26 +117,26 @@ namespace Pririra.ExcelUnitTests.ETA_EU
             // Bond check case 1 of eight; quantities that have no column are passed as 0, while
             // vRdmax, vRdc and vRdsyMaxT are shared by all eight cases.
             var row1 = new ExcelBondProofValues(
-                      l_u: toDouble(row, EColumnIndex.VB_l_u_1),
-                      l_geo_r: 0.0,
-                      u_right: toDouble(row, EColumnIndex.VB_u_1),
-                      u_top: 0.0,
-                      u_bottom: 0.0,
-                      A_u: toDouble(row, EColumnIndex.VB_A_u_1),
-                      u_top_bottom: 0.0,
-                      CEd: toDouble(row, EColumnIndex.VB_v_Ed_1),
-                      CEd_red: 0.0,
-                      vRdmax: toDouble(row, EColumnIndex.VB_v_Rdmax),
-                      vRdc: toDouble(row, EColumnIndex.VB_v_Rdc),
-                      vRdsyFDB: toDouble(row, EColumnIndex.VB_v_RdsyFDBII_1),
-                      vRdsyMaxT: toDouble(row, EColumnIndex.VB_v_RdsyMT),
-                      vRdsyMaxC: 0.0,
-                      vRdsyZT: toDouble(row, EColumnIndex.VB_v_RdsyZT_1),
-                      s_cr: toDouble(row, EColumnIndex.VB_s_GT_1),
-                      N_th_Ed_1: 0.0,
-                      N_th_Ed: 0,
-                      N_th_Ed_2: 0,
-                      z: toDouble(row, EColumnIndex.VB_z_1));
+                      toDouble(row, EColumnIndex.VB_l_u_1),
+                      0.0,
+                      toDouble(row, EColumnIndex.VB_u_1),
+                      0.0,
+                      0.0,
+                      toDouble(row, EColumnIndex.VB_A_u_1),
+                      0.0,
+                      toDouble(row, EColumnIndex.VB_v_Ed_1),
+                      0.0,
+                      toDouble(row, EColumnIndex.VB_v_Rdmax),
+                      toDouble(row, EColumnIndex.VB_v_Rdc),
+                      toDouble(row, EColumnIndex.VB_v_RdsyFDBII_1),
+                      toDouble(row, EColumnIndex.VB_v_RdsyMT),
+                      0.0,
+                      toDouble(row, EColumnIndex.VB_v_RdsyZT_1),
+                      toDouble(row, EColumnIndex.VB_s_GT_1),
+                      0.0,
+                      0,
+                      0,
+                      toDouble(row, EColumnIndex.VB_z_1));
             // The ratio is set after construction because the constructor takes no parameter for
             // it.
             row1.VB_v_Ed_DiV_v_Rdmax = toDouble(row, EColumnIndex.VB_v_Ed_DiV_v_Rdmax_1);
@@ -146,168 +146,168 @@ namespace Pririra.ExcelUnitTests.ETA_EU
 
             // fall 2
             var row2 = new ExcelBondProofValues(
-                                  l_u: toDouble(row, EColumnIndex.VB_l_u_2),
-                                  l_geo_r: 0.0,
-                              u_right: toDouble(row, EColumnIndex.VB_u_2),
-                                  u_top: 0.0,
-                                  u_bottom: 0.0,
-                                  A_u: toDouble(row, EColumnIndex.VB_A_u_2),
-                                  u_top_bottom: 0.0,
-                                  CEd: toDouble(row, EColumnIndex.VB_v_Ed_2),
-                                  CEd_red: 0.0,
-                                  vRdmax: toDouble(row, EColumnIndex.VB_v_Rdmax),
-                                  vRdc: toDouble(row, EColumnIndex.VB_v_Rdc),
-                                  vRdsyFDB: toDouble(row, EColumnIndex.VB_v_RdsyFDBII_2),
-                                  vRdsyMaxT: toDouble(row, EColumnIndex.VB_v_RdsyMT),
-                                  vRdsyMaxC: 0.0,
-                                  vRdsyZT: toDouble(row, EColumnIndex.VB_v_RdsyZT_2),
-                                  s_cr: toDouble(row, EColumnIndex.VB_s_GT_2),
-                                  N_th_Ed_1: 0.0,
-                                  N_th_Ed: 0,
-                                  N_th_Ed_2: 0,
-                                  z: toDouble(row, EColumnIndex.VB_z_2));
+                                  toDouble(row, EColumnIndex.VB_l_u_2),
+                                  0.0,
+                              toDouble(row, EColumnIndex.VB_u_2),
+                                  0.0,
+                                  0.0,
+                                  toDouble(row, EColumnIndex.VB_A_u_2),
+                                  0.0,
+                                  toDouble(row, EColumnIndex.VB_v_Ed_2),
+                                  0.0,
+                                  toDouble(row, EColumnIndex.VB_v_Rdmax),
+                                  toDouble(row, EColumnIndex.VB_v_Rdc),
+                                  toDouble(row, EColumnIndex.VB_v_RdsyFDBII_2),
+                                  toDouble(row, EColumnIndex.VB_v_RdsyMT),
+                                  0.0,
+                                  toDouble(row, EColumnIndex.VB_v_RdsyZT_2),
+                                  toDouble(row, EColumnIndex.VB_s_GT_2),
+                                  0.0,
+                                  0,
+                                  0,
+                                  toDouble(row, EColumnIndex.VB_z_2));
             row2.VB_v_Ed_DiV_v_Rdmax = toDouble(row, EColumnIndex.VB_v_Ed_DiV_v_Rdmax_2);
             this.BoundProofList.Add(row2);
 
 
             var row3 = new ExcelBondProofValues(
-                                l_u: toDouble(row, EColumnIndex.VB_l_u_3),
-                                l_geo_r: 0.0,
-                            u_right: toDouble(row, EColumnIndex.VB_u_3),
-                                u_top: 0.0,
-                                u_bottom: 0.0,
-                                A_u: toDouble(row, EColumnIndex.VB_A_u_3),
-                                u_top_bottom: 0.0,
-                                CEd: toDouble(row, EColumnIndex.VB_v_Ed_3),
-                                CEd_red: 0.0,
-                                vRdmax: toDouble(row, EColumnIndex.VB_v_Rdmax),
-                                vRdc: toDouble(row, EColumnIndex.VB_v_Rdc),
-                                vRdsyFDB: toDouble(row, EColumnIndex.VB_v_RdsyFDBII_3),
-                                vRdsyMaxT: toDouble(row, EColumnIndex.VB_v_RdsyMT),
-                                vRdsyMaxC: 0.0,
-                                vRdsyZT: toDouble(row, EColumnIndex.VB_v_RdsyZT_3),
-                                s_cr: toDouble(row, EColumnIndex.VB_s_GT_3),
-                                N_th_Ed_1: 0.0,
-                                N_th_Ed: 0,
-                                N_th_Ed_2: 0,
-                                z: toDouble(row, EColumnIndex.VB_z_3));
+                                toDouble(row, EColumnIndex.VB_l_u_3),
+                                0.0,
+                            toDouble(row, EColumnIndex.VB_u_3),
+                                0.0,
+                                0.0,
+                                toDouble(row, EColumnIndex.VB_A_u_3),
+                                0.0,
+                                toDouble(row, EColumnIndex.VB_v_Ed_3),
+                                0.0,
+                                toDouble(row, EColumnIndex.VB_v_Rdmax),
+                                toDouble(row, EColumnIndex.VB_v_Rdc),
+                                toDouble(row, EColumnIndex.VB_v_RdsyFDBII_3),
+                                toDouble(row, EColumnIndex.VB_v_RdsyMT),
+                                0.0,
+                                toDouble(row, EColumnIndex.VB_v_RdsyZT_3),
+                                toDouble(row, EColumnIndex.VB_s_GT_3),
+                                0.0,
+                                0,
+                                0,
+                                toDouble(row, EColumnIndex.VB_z_3));
             row3.VB_v_Ed_DiV_v_Rdmax = toDouble(row, EColumnIndex.VB_v_Ed_DiV_v_Rdmax_3);
 
             this.BoundProofList.Add(row3);
             var row4 = new ExcelBondProofValues(
-                                l_u: toDouble(row, EColumnIndex.VB_l_u_4),
-                                l_geo_r: 0.0,
-                              u_right: toDouble(row, EColumnIndex.VB_u_4),
-                                u_top: 0.0,
-                                u_bottom: 0.0,
-                                A_u: toDouble(row, EColumnIndex.VB_A_u_4),
-                                u_top_bottom: 0.0,
-                                CEd: toDouble(row, EColumnIndex.VB_v_Ed_4),
-                                CEd_red: 0.0,
-                                vRdmax: toDouble(row, EColumnIndex.VB_v_Rdmax),
-                                vRdc: toDouble(row, EColumnIndex.VB_v_Rdc),
-                                vRdsyFDB: toDouble(row, EColumnIndex.VB_v_RdsyFDBII_4),
-                                vRdsyMaxT: toDouble(row, EColumnIndex.VB_v_RdsyMT),
-                                vRdsyMaxC: 0.0,
-                                vRdsyZT: toDouble(row, EColumnIndex.VB_v_RdsyZT_4),
-                                s_cr: toDouble(row, EColumnIndex.VB_s_GT_4),
-                                N_th_Ed_1: 0.0,
-                                N_th_Ed: 0,
-                                N_th_Ed_2: 0,
-                                z: toDouble(row, EColumnIndex.VB_z_4));
+                                toDouble(row, EColumnIndex.VB_l_u_4),
+                                0.0,
+                              toDouble(row, EColumnIndex.VB_u_4),
+                                0.0,
+                                0.0,
+                                toDouble(row, EColumnIndex.VB_A_u_4),
+                                0.0,
+                                toDouble(row, EColumnIndex.VB_v_Ed_4),
+                                0.0,
+                                toDouble(row, EColumnIndex.VB_v_Rdmax),
+                                toDouble(row, EColumnIndex.VB_v_Rdc),
+                                toDouble(row, EColumnIndex.VB_v_RdsyFDBII_4),
+                                toDouble(row, EColumnIndex.VB_v_RdsyMT),
+                                0.0,
+                                toDouble(row, EColumnIndex.VB_v_RdsyZT_4),
+                                toDouble(row, EColumnIndex.VB_s_GT_4),
+                                0.0,
+                                0,
+                                0,
+                                toDouble(row, EColumnIndex.VB_z_4));
             row4.VB_v_Ed_DiV_v_Rdmax = toDouble(row, EColumnIndex.VB_v_Ed_DiV_v_Rdmax_4);
             this.BoundProofList.Add(row4);
             var row5 = new ExcelBondProofValues(
-                                 l_u: toDouble(row, EColumnIndex.VB_l_u_5),
-                                 l_geo_r: 0.0,
-                               u_right: toDouble(row, EColumnIndex.VB_u_5),
-                                 u_top: 0.0,
-                                 u_bottom: 0.0,
-                                 A_u: toDouble(row, EColumnIndex.VB_A_u_5),
-                                 u_top_bottom: 0.0,
-                                 CEd: toDouble(row, EColumnIndex.VB_v_Ed_5),
-                                 CEd_red: 0.0,
-                                 vRdmax: toDouble(row, EColumnIndex.VB_v_Rdmax),
-                                 vRdc: toDouble(row, EColumnIndex.VB_v_Rdc),
-                                 vRdsyFDB: toDouble(row, EColumnIndex.VB_v_RdsyFDBII_5),
-                                 vRdsyMaxT: toDouble(row, EColumnIndex.VB_v_RdsyMT),
-                                 vRdsyMaxC: 0.0,
-                                 vRdsyZT: toDouble(row, EColumnIndex.VB_v_RdsyZT_5),
-                                 s_cr: toDouble(row, EColumnIndex.VB_s_GT_5),
-                                 N_th_Ed_1: 0.0,
-                                 N_th_Ed: 0,
-                                 N_th_Ed_2: 0,
-                                 z: toDouble(row, EColumnIndex.VB_z_5));
+                                 toDouble(row, EColumnIndex.VB_l_u_5),
+                                 0.0,
+                               toDouble(row, EColumnIndex.VB_u_5),
+                                 0.0,
+                                 0.0,
+                                 toDouble(row, EColumnIndex.VB_A_u_5),
+                                 0.0,
+                                 toDouble(row, EColumnIndex.VB_v_Ed_5),
+                                 0.0,
+                                 toDouble(row, EColumnIndex.VB_v_Rdmax),
+                                 toDouble(row, EColumnIndex.VB_v_Rdc),
+                                 toDouble(row, EColumnIndex.VB_v_RdsyFDBII_5),
+                                 toDouble(row, EColumnIndex.VB_v_RdsyMT),
+                                 0.0,
+                                 toDouble(row, EColumnIndex.VB_v_RdsyZT_5),
+                                 toDouble(row, EColumnIndex.VB_s_GT_5),
+                                 0.0,
+                                 0,
+                                 0,
+                                 toDouble(row, EColumnIndex.VB_z_5));
             row5.VB_v_Ed_DiV_v_Rdmax = toDouble(row, EColumnIndex.VB_v_Ed_DiV_v_Rdmax_5);
             this.BoundProofList.Add(row5);
             var row6 = new ExcelBondProofValues(
-                                  l_u: toDouble(row, EColumnIndex.VB_l_u_6),
-                                  l_geo_r: 0.0,
-                                u_right: toDouble(row, EColumnIndex.VB_u_6),
-                                  u_top: 0.0,
-                                  u_bottom: 0.0,
-                                  A_u: toDouble(row, EColumnIndex.VB_A_u_6),
-                                  u_top_bottom: 0.0,
-                                  CEd: toDouble(row, EColumnIndex.VB_v_Ed_6),
-                                  CEd_red: 0.0,
-                                  vRdmax: toDouble(row, EColumnIndex.VB_v_Rdmax),
-                                  vRdc: toDouble(row, EColumnIndex.VB_v_Rdc),
-                                  vRdsyFDB: toDouble(row, EColumnIndex.VB_v_RdsyFDBII_6),
-                                  vRdsyMaxT: toDouble(row, EColumnIndex.VB_v_RdsyMT),
-                                  vRdsyMaxC: 0.0,
-                                  vRdsyZT: toDouble(row, EColumnIndex.VB_v_RdsyZT_6),
-                                  s_cr: toDouble(row, EColumnIndex.VB_s_GT_6),
-                                  N_th_Ed_1: 0.0,
-                                  N_th_Ed: 0,
-                                  N_th_Ed_2: 0,
-                                  z: toDouble(row, EColumnIndex.VB_z_6));
+                                  toDouble(row, EColumnIndex.VB_l_u_6),
+                                  0.0,
+                                toDouble(row, EColumnIndex.VB_u_6),
+                                  0.0,
+                                  0.0,
+                                  toDouble(row, EColumnIndex.VB_A_u_6),
+                                  0.0,
+                                  toDouble(row, EColumnIndex.VB_v_Ed_6),
+                                  0.0,
+                                  toDouble(row, EColumnIndex.VB_v_Rdmax),
+                                  toDouble(row, EColumnIndex.VB_v_Rdc),
+                                  toDouble(row, EColumnIndex.VB_v_RdsyFDBII_6),
+                                  toDouble(row, EColumnIndex.VB_v_RdsyMT),
+                                  0.0,
+                                  toDouble(row, EColumnIndex.VB_v_RdsyZT_6),
+                                  toDouble(row, EColumnIndex.VB_s_GT_6),
+                                  0.0,
+                                  0,
+                                  0,
+                                  toDouble(row, EColumnIndex.VB_z_6));
             row6.VB_v_Ed_DiV_v_Rdmax = toDouble(row, EColumnIndex.VB_v_Ed_DiV_v_Rdmax_6);
             this.BoundProofList.Add(row6);
             var row7 = new ExcelBondProofValues(
-                                  l_u: toDouble(row, EColumnIndex.VB_l_u_7),
-                                  l_geo_r: 0.0,
-                                u_right: toDouble(row, EColumnIndex.VB_u_7),
-                                  u_top: 0.0,
-                                  u_bottom: 0.0,
-                                  A_u: toDouble(row, EColumnIndex.VB_A_u_7),
-                                  u_top_bottom: 0.0,
-                                  CEd: toDouble(row, EColumnIndex.VB_v_Ed_7),
-                                  CEd_red: 0.0,
-                                  vRdmax: toDouble(row, EColumnIndex.VB_v_Rdmax),
-                                  vRdc: toDouble(row, EColumnIndex.VB_v_Rdc),
-                                  vRdsyFDB: toDouble(row, EColumnIndex.VB_v_RdsyFDBII_7),
-                                  vRdsyMaxT: toDouble(row, EColumnIndex.VB_v_RdsyMT),
-                                  vRdsyMaxC: 0.0,
-                                  vRdsyZT: toDouble(row, EColumnIndex.VB_v_RdsyZT_7),
-                                  s_cr: toDouble(row, EColumnIndex.VB_s_GT_7),
-                                  N_th_Ed_1: 0.0,
-                                  N_th_Ed: 0,
-                                  N_th_Ed_2: 0,
-                                  z: toDouble(row, EColumnIndex.VB_z_7));
+                                  toDouble(row, EColumnIndex.VB_l_u_7),
+                                  0.0,
+                                toDouble(row, EColumnIndex.VB_u_7),
+                                  0.0,
+                                  0.0,
+                                  toDouble(row, EColumnIndex.VB_A_u_7),
+                                  0.0,
+                                  toDouble(row, EColumnIndex.VB_v_Ed_7),
+                                  0.0,
+                                  toDouble(row, EColumnIndex.VB_v_Rdmax),
+                                  toDouble(row, EColumnIndex.VB_v_Rdc),
+                                  toDouble(row, EColumnIndex.VB_v_RdsyFDBII_7),
+                                  toDouble(row, EColumnIndex.VB_v_RdsyMT),
+                                  0.0,
+                                  toDouble(row, EColumnIndex.VB_v_RdsyZT_7),
+                                  toDouble(row, EColumnIndex.VB_s_GT_7),
+                                  0.0,
+                                  0,
+                                  0,
+                                  toDouble(row, EColumnIndex.VB_z_7));
             row7.VB_v_Ed_DiV_v_Rdmax = toDouble(row, EColumnIndex.VB_v_Ed_DiV_v_Rdmax_7);
             this.BoundProofList.Add(row7);
 
             var row8 = new ExcelBondProofValues(
-                             l_u: toDouble(row, EColumnIndex.VB_l_u_8),
-                             l_geo_r: 0.0,
-                             u_right: toDouble(row, EColumnIndex.VB_u_8),
-                             u_top: 0.0,
-                             u_bottom: 0.0,
-                             A_u: toDouble(row, EColumnIndex.VB_A_u_8),
-                             u_top_bottom: 0.0,
-                             CEd: toDouble(row, EColumnIndex.VB_v_Ed_8),
-                             CEd_red: 0.0,
-                             vRdmax: toDouble(row, EColumnIndex.VB_v_Rdmax),
-                             vRdc: toDouble(row, EColumnIndex.VB_v_Rdc),
-                             vRdsyFDB: toDouble(row, EColumnIndex.VB_v_RdsyFDBII_8),
-                             vRdsyMaxT: toDouble(row, EColumnIndex.VB_v_RdsyMT),
-                             vRdsyMaxC: 0.0,
-                             vRdsyZT: toDouble(row, EColumnIndex.VB_v_RdsyZT_8),
-                             s_cr: toDouble(row, EColumnIndex.VB_s_GT_8),
-                             N_th_Ed_1: 0.0,
-                             N_th_Ed: 0,
-                             N_th_Ed_2: 0,
-                             z: toDouble(row, EColumnIndex.VB_z_8));
+                             toDouble(row, EColumnIndex.VB_l_u_8),
+                             0.0,
+                             toDouble(row, EColumnIndex.VB_u_8),
+                             0.0,
+                             0.0,
+                             toDouble(row, EColumnIndex.VB_A_u_8),
+                             0.0,
+                             toDouble(row, EColumnIndex.VB_v_Ed_8),
+                             0.0,
+                             toDouble(row, EColumnIndex.VB_v_Rdmax),
+                             toDouble(row, EColumnIndex.VB_v_Rdc),
+                             toDouble(row, EColumnIndex.VB_v_RdsyFDBII_8),
+                             toDouble(row, EColumnIndex.VB_v_RdsyMT),
+                             0.0,
+                             toDouble(row, EColumnIndex.VB_v_RdsyZT_8),
+                             toDouble(row, EColumnIndex.VB_s_GT_8),
+                             0.0,
+                             0,
+                             0,
+                             toDouble(row, EColumnIndex.VB_z_8));
             row8.VB_v_Ed_DiV_v_Rdmax = toDouble(row, EColumnIndex.VB_v_Ed_DiV_v_Rdmax_8);
             this.BoundProofList.Add(row8);
         }
@@ -421,15 +421,15 @@ namespace Pririra.ExcelUnitTests.ETA_EU
             {
                 switch (index)
                 {
-                    case (int)EAsIndex.AsC: return "A_s,C,stat.";
-                    case (int)EAsIndex.As1: return "1,125-1,875";
-                    case (int)EAsIndex.As2: return "1,875-2,625";
-                    case (int)EAsIndex.As3: return "2,625-3,375";
-                    case (int)EAsIndex.As4: return "3,375-4,125";
-                    case (int)EAsIndex.As5: return "4,125-4,875";
-                    case (int)EAsIndex.As6: return "4,875-5,625";
-                    case (int)EAsIndex.As7: return "5,625-6,375";
-                    case (int)EAsIndex.As8: return "6,375-7,125";
+                    case 0: return "A_s,C,stat.";
+                    case 1: return "1,125-1,875";
+                    case 2: return "1,875-2,625";
+                    case 3: return "2,625-3,375";
+                    case 4: return "3,375-4,125";
+                    case 5: return "4,125-4,875";
+                    case 6: return "4,875-5,625";
+                    case 7: return "5,625-6,375";
+                    case 8: return "6,375-7,125";
                     default: return index.ToString();
                 }
             }

@@ -343,13 +343,13 @@ namespace Pririra.ExcelUnitTests.ETA_EU_Fatigue
 			pos.Name = (string)row[1];
 			pos.Common.DesignCode = designCode;
 			pos.Common.UnitCase = System.Convert.ToInt32(row[2]); // 1 Rundstütze, 2 Rechteckstütze
-			pos.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.Undefiniert;
-			pos.Common.Product = EProduct.EtaEu;
-			pos.Pririra.DirectionOfFDB = ELatticeGirderDirection.HorizontalToSlabSpan;
+			pos.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.Slab;
+			pos.Common.Product = EProduct.Pririra;
+			pos.Pririra.DirectionOfFDB = ELatticeGirderDirection.Horizontal;
 
 			// Only the exact text "Stiel" selects YY. Any other text, including an empty cell,
 			// selects XX.
-			pos.Pririra.DirectionOfLoad = row[10].ToString() == "Stiel" ? EDirectionOfLoad.YY : EDirectionOfLoad.XX;
+			pos.Pririra.DirectionOfLoad = row[10].ToString() == "Stiel" ? EDirectionOfLoad.Tension : EDirectionOfLoad.Compression;
 			pos.Pririra.DistanceBesideColumn.set_Value(Linear.mm, 39);
 			pos.Pririra.DistanceToFaceOfColumn.set_Value(Linear.mm, 0);
 			pos.Pririra.MaxLatticeGirderLength.set_Value(Linear.mm, 800);
@@ -362,19 +362,19 @@ namespace Pririra.ExcelUnitTests.ETA_EU_Fatigue
 			switch (row[5].ToString())
 			{
 				case "parallel2":
-					pos.Pririra.ArrangementStrategy = EArrangementStrategy.Parallel2;
+					pos.Pririra.ArrangementStrategy = EArrangementStrategy.Simple075d;
 					break;
 				case "orthogonal":
-					pos.Pririra.ArrangementStrategy = EArrangementStrategy.Orthogonal;
+					pos.Pririra.ArrangementStrategy = EArrangementStrategy.Crosswise;
 					break;
 				default:
-					pos.Pririra.ArrangementStrategy = EArrangementStrategy.Parallel1;
+					pos.Pririra.ArrangementStrategy = EArrangementStrategy.Standard;
 					break;
 			}
 
 			if (row[3].ToString() == "Einzelfundament")
 			{
-				pos.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.Einzelfundament;
+				pos.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.FootingCompact;
 				pos.Geometry.Slab.set_SingleFoundationLX(Linear.mm, toDouble(row, EColumnIndex.l_x));
 				pos.Geometry.Slab.set_SingleFoundationLY(Linear.mm, toDouble(row, EColumnIndex.l_y));
 				// V_Ed in MN times 1000 gives kN, divided by the foundation area in m². Example:
@@ -382,19 +382,19 @@ namespace Pririra.ExcelUnitTests.ETA_EU_Fatigue
 				// afterwards for every slab type and replaces this value.
 				pos.Loads.StaticLoad.set_Sigma0(Distributedload.kN_m2, toDouble(row, EColumnIndex.V_Ed) * 1000 / (pos.Geometry.Slab.get_SingleFoundationLX(Linear.m) * pos.Geometry.Slab.get_SingleFoundationLY(Linear.m)));
 
-				pos.Arrangement.Art = ProFi.Contracts.EnumDictionary.HDBArt.A1; // B3
+				pos.Arrangement.Art = ProFi.Contracts.EnumDictionary.HDBArt.Foundation; // B3
 			}
 			else if (row[3].ToString() == "Bodenplatte")
 			{
-				pos.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.Bodenplatte;
+				pos.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.Bottom;
 				pos.Loads.StaticLoad.set_Sigma0(Distributedload.kN_m2, toDouble(row, EColumnIndex.sig_0));
-				pos.Arrangement.Art = ProFi.Contracts.EnumDictionary.HDBArt.A1; // C3
+				pos.Arrangement.Art = ProFi.Contracts.EnumDictionary.HDBArt.Foundation; // C3
 			}
 			else if (row[3].ToString() == "Elementdecke")
 			{
-				pos.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.Elementdecke;
+				pos.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.Composite;
 				pos.Pririra.VerificationOfShear = true;
-				pos.Pririra.SurfaceRoughness = (row[135].ToString() == "glatt") ? ESurfaceRoughness.Smooth : ESurfaceRoughness.Rough;
+				pos.Pririra.SurfaceRoughness = (row[135].ToString() == "glatt") ? ESurfaceRoughness.smooth : ESurfaceRoughness.rough;
 				pos.Pririra.BondProof.DeductibleLoad.set_Value(Distributedload.kN_m2, toDouble(row, EColumnIndex.g_d_Plus_q_d));
 				// Enum.Parse throws if the cell text does not match an ELatticeGirderType name
 				// exactly. This includes empty cells.
@@ -410,7 +410,7 @@ namespace Pririra.ExcelUnitTests.ETA_EU_Fatigue
 
 			// Spaces are removed from the concrete name before it is assigned.
 			pos.Geometry.Slab.Concrete = System.Convert.ToString(row[12]).Replace(" ", "");
-			pos.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.Default;
+			pos.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.Ratio;
 
 			var provider = pos.Geometry.Slab.RhoProvider as rhoSimple;
 			if (provider != null)
@@ -480,7 +480,7 @@ namespace Pririra.ExcelUnitTests.ETA_EU_Fatigue
 			}
 
 
-			if (pos.Geometry.Slab.SlabType == ProFi.Contracts.EnumDictionary.SlabTyp.Einzelfundament)
+			if (pos.Geometry.Slab.SlabType == ProFi.Contracts.EnumDictionary.SlabTyp.FootingCompact)
 			{
 				// For single foundations, automatic sigma0 applies only when the sig_0 cell is
 				// empty or practically zero. An entered value keeps the manual soil pressure.
@@ -513,7 +513,7 @@ namespace Pririra.ExcelUnitTests.ETA_EU_Fatigue
 			if ((int)method > 0)
 			{
 				pos.Pririra.IsFatigueDesign = true;
-				pos.Pririra.FatigueDesign.DesignCase = (int)method == 1 ? EFatigueLoadingCase.OneStage : EFatigueLoadingCase.TwoStages;
+				pos.Pririra.FatigueDesign.DesignCase = (int)method == 1 ? EFatigueLoadingCase.Case1_1Directions : EFatigueLoadingCase.Case2_2Directions;
 				pos.Pririra.FatigueDesign.NumberOfLoadCycles = (int)toDouble(row, EColumnIndex.Lastwechselzahl);
 				pos.Pririra.FatigueDesign.Min.set_Value(Pointload.MN, toDouble(row, EColumnIndex.min_Ved));
 				pos.Pririra.FatigueDesign.Max.set_Value(Pointload.MN, toDouble(row, EColumnIndex.max_Ved));

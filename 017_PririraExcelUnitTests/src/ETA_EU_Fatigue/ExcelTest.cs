@@ -225,11 +225,11 @@ namespace Pririra.ExcelUnitTests.ETA_EU_Fatigue
             errorCount = 0;
             ((IRequesting)Request).Requesting += new IRequesting.RequestingEventHandler(calculation_Requesting);
             YesNoAnswers.Clear();
-            YesNoAnswers.Add("RohGreaterEqualMinRoh", YesNoRequest.no);
-            YesNoAnswers.Add("VEdGreaterVRdmaxIncreaseRoh", YesNoRequest.no);
-            YesNoAnswers.Add("ContinuousPerimeterIsNotPossible", YesNoRequest.no);
-            YesNoAnswers.Add("ContinuousPerimeterIsPossible", YesNoRequest.no);
-            YesNoAnswers.Add("BondProofLatticeGriderDistanceToSmallSwitchToFDBII", YesNoRequest.no);
+            YesNoAnswers.Add("RohGreaterEqualMinRoh", YesNoRequest.No);
+            YesNoAnswers.Add("VEdGreaterVRdmaxIncreaseRoh", YesNoRequest.No);
+            YesNoAnswers.Add("ContinuousPerimeterIsNotPossible", YesNoRequest.No);
+            YesNoAnswers.Add("ContinuousPerimeterIsPossible", YesNoRequest.No);
+            YesNoAnswers.Add("BondProofLatticeGriderDistanceToSmallSwitchToFDBII", YesNoRequest.No);
             OptionAnswer = "Cancel";
 
             List<AssertFailedException> failed = new List<AssertFailedException>();
@@ -560,7 +560,7 @@ namespace Pririra.ExcelUnitTests.ETA_EU_Fatigue
                 excludedList.Add("IsFatigueDesign");
                 // Every position here is an HDBPosition, since loadHDBPositions casts each one.
                 // The load cycle count is compared only for the design case OnlyFatigueLoadCases.
-                if ((position as HDBPosition).Pririra.FatigueDesign.DesignCase != EFatigueLoadingCase.OnlyFatigueLoadCases)
+                if ((position as HDBPosition).Pririra.FatigueDesign.DesignCase != EFatigueLoadingCase.Case1_1Directions)
                     excludedList.Add("NumberOfLoadCycles");
                 excludedList.Add("Is_As_necessary_fat");
                 excludedList.Add("k_Fat_VRdc_out");
@@ -571,19 +571,19 @@ namespace Pririra.ExcelUnitTests.ETA_EU_Fatigue
             // The dimensions listed in each case are excluded for that geometry case only.
             switch (position.Common.UnitCase)
             {
-                case (int)EUEDesignCase.BondProoffCirc_3C:
-                case (int)EUEDesignCase.PunchingCirc_2B:
-                case (int)EUEDesignCase.ShearFlangesCirc_4D:
+                case 5:
+                case 6:
+                case 7:
                     excludedList.Add("b");
                     break;
 
-                case (int)EUEDesignCase.FreePeremeterPunching:
+                case 8:
                     excludedList.Add("u0");
                     excludedList.Add("a");
                     excludedList.Add("b");
                     break;
 
-                case (int)EUEDesignCase.ShearFlangesFreePeremeter:
+                case 9:
                     excludedList.Add("u0");
                     excludedList.Add("b");
                     break;

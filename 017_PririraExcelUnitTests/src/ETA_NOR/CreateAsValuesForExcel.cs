@@ -99,11 +99,11 @@ namespace Pririra.ExcelUnitTests.ETA_NOR
             Request.Requesting += calculation_Requesting;
            
             YesNoAnswers.Clear();
-            YesNoAnswers.Add("RohGreaterEqualMinRoh", YesNoRequest.first);
-            YesNoAnswers.Add("VEdGreaterVRdmaxIncreaseRoh", YesNoRequest.first); //IncreaseRoh muss mit Betonfestigkeit zusammenstimmen
-            YesNoAnswers.Add("ContinuousPerimeterIsNotPossible", YesNoRequest.first);
-            YesNoAnswers.Add("ContinuousPerimeterIsPossible", YesNoRequest.first);
-            YesNoAnswers.Add("BondProofLatticeGriderDistanceToSmallSwitchToFDBII", YesNoRequest.first);
+            YesNoAnswers.Add("RohGreaterEqualMinRoh", YesNoRequest.Yes);
+            YesNoAnswers.Add("VEdGreaterVRdmaxIncreaseRoh", YesNoRequest.Yes); //IncreaseRoh muss mit Betonfestigkeit zusammenstimmen
+            YesNoAnswers.Add("ContinuousPerimeterIsNotPossible", YesNoRequest.Yes);
+            YesNoAnswers.Add("ContinuousPerimeterIsPossible", YesNoRequest.Yes);
+            YesNoAnswers.Add("BondProofLatticeGriderDistanceToSmallSwitchToFDBII", YesNoRequest.Yes);
             OptionAnswer = "Cancel";//Abhängigkeit des Verbundes im Stb.+FW. Stb.-Fuge muss manuell für jeden FDB eingetragen werden!!!
 
             var asserts = new List<AssertFailedException>();

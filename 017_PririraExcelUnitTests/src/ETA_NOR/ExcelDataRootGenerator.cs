@@ -72,14 +72,14 @@ namespace Pririra.ExcelUnitTests.ETA_NOR
         {
             var position = new HDBPosition();
             // The cast throws if the name cell is empty or not text.
-            position.Name = (string)row[(int)EColumnIndex.position_name];
+            position.Name = (string)row[(int)EColumnIndex.Name];
             position.Common.DesignCode = designCode;
-            position.Common.UnitCase = System.Convert.ToInt32(row[(int)EColumnIndex.unit_case]);
-            position.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.Pririra_Slab;
-            position.Common.Product = EProduct.StbStbFDBII_betoniert;
-            position.Pririra.DirectionOfFDB = ELatticeGirderDirection.FDB_LatticeGirderParallel; //default
+            position.Common.UnitCase = System.Convert.ToInt32(row[(int)EColumnIndex.Fall]);
+            position.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.Slab;
+            position.Common.Product = EProduct.Pririra;
+            position.Pririra.DirectionOfFDB = ELatticeGirderDirection.Horizontal; //default
             // Only the exact text "Stiel" gives a wall load; any other value gives a slab load.
-            position.Pririra.DirectionOfLoad = ((string)row[(int)EColumnIndex.type] == "Stiel") ? EDirectionOfLoad.Wall : EDirectionOfLoad.Slab;
+            position.Pririra.DirectionOfLoad = ((string)row[(int)EColumnIndex.Lasteinleitung] == "Stiel") ? EDirectionOfLoad.Tension : EDirectionOfLoad.Compression;
             position.Pririra.DistanceBesideColumn.set_Value(Linear.mm, 39d); // default
             position.Pririra.DistanceToFaceOfColumn.set_Value(Linear.mm, 0d); // default
             position.Pririra.MaxLatticeGirderLength.set_Value(Linear.mm, 800d); //default
@@ -87,57 +87,57 @@ namespace Pririra.ExcelUnitTests.ETA_NOR
             position.Pririra.JointPerpendicularToFDB = false; // default
             position.Pririra.UpperLoopOfDiagonals.set_Value(Linear.mm, 50d); //default
             position.Pririra.VerificationOfShear = false; //default
-            position.Pririra.ParallelAligned = (string)row[(int)EColumnIndex.parallel_aligned] == "ja";
+            position.Pririra.ParallelAligned = (string)row[(int)EColumnIndex.ausgerichtet] == "ja";
             // Any value other than "parallel2" or "orthogonal", including an empty cell, gives the
             // Parallel strategy.
-            switch ((string)row[(int)EColumnIndex.ar_strategy])
+            switch ((string)row[(int)EColumnIndex.Anordnung])
             {
                 case "parallel2":
-                    position.Pririra.ArrangementStrategy = EArrangementStrategy.Parallel2;
+                    position.Pririra.ArrangementStrategy = EArrangementStrategy.Simple075d;
                     break;
                 case "orthogonal":
-                    position.Pririra.ArrangementStrategy = EArrangementStrategy.Orthogonal;
+                    position.Pririra.ArrangementStrategy = EArrangementStrategy.Crosswise;
                     break;
                 default:
-                    position.Pririra.ArrangementStrategy = EArrangementStrategy.Parallel;
+                    position.Pririra.ArrangementStrategy = EArrangementStrategy.Standard;
                     break;
             }
-            if ((string)row[(int)EColumnIndex.slab_art] == "Einzelfundament")
+            if ((string)row[(int)EColumnIndex.Art] == "Einzelfundament")
             {
-                position.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.Pririra_Rect_Slab;
+                position.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.FootingCompact;
                 position.Geometry.Slab.set_SingleFoundationLX(Linear.mm, toDouble(row, EColumnIndex.l_x));
                 position.Geometry.Slab.set_SingleFoundationLY(Linear.mm, toDouble(row, EColumnIndex.l_y));
                 position.Loads.StaticLoad.set_Sigma0(Distributedload.kN_m2, toDouble(row, EColumnIndex.V_Ed) * 1000 / (position.Geometry.Slab.get_SingleFoundationLX(Linear.m) * position.Geometry.Slab.get_SingleFoundationLY(Linear.m)));
-                position.Arrangement.Art = ProFi.Contracts.EnumDictionary.HDBArt.ET_LosenBLStbFW;
+                position.Arrangement.Art = ProFi.Contracts.EnumDictionary.HDBArt.Foundation;
             }
-            else if ((string)row[(int)EColumnIndex.slab_art] == "Bodenplatte")
+            else if ((string)row[(int)EColumnIndex.Art] == "Bodenplatte")
             {
-                position.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.Pririra_Blind_Slab;
+                position.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.Bottom;
                 position.Loads.StaticLoad.set_Sigma0(Distributedload.kN_m2, toDouble(row, EColumnIndex.sig_0));
-                position.Arrangement.Art = ProFi.Contracts.EnumDictionary.HDBArt.ET_LosenBLStbFW;
+                position.Arrangement.Art = ProFi.Contracts.EnumDictionary.HDBArt.Foundation;
             }
-            else if ((string)row[(int)EColumnIndex.slab_art] == "Elementdecke")
+            else if ((string)row[(int)EColumnIndex.Art] == "Elementdecke")
             {
-                position.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.Flat_Slab;
+                position.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.Composite;
                 position.Pririra.VerificationOfShear = true;
-                position.Pririra.SurfaceRoughness = (row[(int)EColumnIndex.SurfaceRoughness].ToString() == "glatt") ? Pririra.Contracts.ESurfaceRoughness.Smooth : Pririra.Contracts.ESurfaceRoughness.Ruffled;
+                position.Pririra.SurfaceRoughness = (row[(int)EColumnIndex.FugeArt].ToString() == "glatt") ? Pririra.Contracts.ESurfaceRoughness.smooth : Pririra.Contracts.ESurfaceRoughness.rough;
                 position.Pririra.BondProof.DeductibleLoad.set_Value(Distributedload.kN_m2, toDouble(row, EColumnIndex.g_d_Plus_q_d));
                 // Enum.Parse throws if the cell text is not the exact name of a lattice girder
                 // type.
-                position.Pririra.BondProof.AssemblingLatticeGirderProperties.Type = (ELatticeGirderType)Enum.Parse(typeof(ELatticeGirderType), row[(int)EColumnIndex.FDBTypeOben].ToString());
+                position.Pririra.BondProof.AssemblingLatticeGirderProperties.Type = (ELatticeGirderType)Enum.Parse(typeof(ELatticeGirderType), row[(int)EColumnIndex.Type_MT].ToString());
                 position.Pririra.BondProof.AssemblingLatticeGirderProperties.Height.set_Value(Linear.cm, toDouble(row, EColumnIndex.h_MT));
                 position.Pririra.BondProof.AssemblingLatticeGirderProperties.Diagonal.set_Value(Linear.mm, toDouble(row, EColumnIndex.MT_d_s));
                 position.Pririra.BondProof.AssemblingGirderDistance.set_Value(Linear.mm, toDouble(row, EColumnIndex.MT_r));
 
-                position.Pririra.BondProof.AdditionalLatticeGirderProperties.Type = (ELatticeGirderType)Enum.Parse(typeof(ELatticeGirderType), row[(int)EColumnIndex.FDBTypeUnten].ToString());
+                position.Pririra.BondProof.AdditionalLatticeGirderProperties.Type = (ELatticeGirderType)Enum.Parse(typeof(ELatticeGirderType), row[(int)EColumnIndex.Type_ZT].ToString());
                 position.Pririra.BondProof.AdditionalLatticeGirderProperties.Height.set_Value(Linear.cm, toDouble(row, EColumnIndex.h_ZT));
                 position.Pririra.BondProof.AdditionalLatticeGirderProperties.Diagonal.set_Value(Linear.mm, toDouble(row, EColumnIndex.ZT_d_s));
 
             }
             // Spaces are removed so that the concrete class is written without them, e.g. "C
             // 30/37" becomes "C30/37".
-            position.Geometry.Slab.Concrete = System.Convert.ToString(row[(int)EColumnIndex.Concrete]).Replace(" ", "");
-            position.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.CompressiveReinforcement;
+            position.Geometry.Slab.Concrete = System.Convert.ToString(row[(int)EColumnIndex.Beton]).Replace(" ", "");
+            position.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.Ratio;
             if (position.Geometry.Slab.RhoProvider is rhoSimple)
             {
                 var fcd = toDouble(row, EColumnIndex.f_cd);
@@ -194,16 +194,16 @@ namespace Pririra.ExcelUnitTests.ETA_NOR
             var perimeterOption = position.Loads.StaticLoad.CalcOptions.GetCalcOption<IPerimeterOption>();
             // Must come before the PSV check, which can only raise it to 1.
             perimeterOption.InnerOptions = 0; //ja und nur Spalte geschlossen
-            if (row[(int)EColumnIndex.Natural].ToString().Contains("PSV"))
+            if (row[(int)EColumnIndex.beta_Faktor].ToString().Contains("PSV"))
                 perimeterOption.InnerOptions = 1; //ja mit Waffel-, Rundrippe- oder Plattenbalken
 
             // Overrides the true set above: rectangular slabs use the automatic value only when
             // sig_0 is below 0.001.
-            if (position.Geometry.Slab.SlabType == ProFi.Contracts.EnumDictionary.SlabTyp.Pririra_Rect_Slab)
+            if (position.Geometry.Slab.SlabType == ProFi.Contracts.EnumDictionary.SlabTyp.FootingCompact)
                 position.Loads.StaticLoad.IsSigma0Auto = toDouble(row, EColumnIndex.sig_0) < 0.001; //ausw. Def. falls Sigma0 Null ist
 
-            ((ETAOption)position.Options.Current).IsSoilPressureIterative = row[(int)EColumnIndex.IsSoilPressureIterative].ToString().Contains("iterativ");
-            position.Loads.StaticLoad.IsLoadDin4149 = row[(int)EColumnIndex.Curve].ToString().Contains("ja");
+            ((ETAOption)position.Options.Current).IsSoilPressureIterative = row[(int)EColumnIndex.Iteration].ToString().Contains("iterativ");
+            position.Loads.StaticLoad.IsLoadDin4149 = row[(int)EColumnIndex.Erdbeben].ToString().Contains("ja");
 
             position.Loads.StaticLoad.PunchingShearforceEarthquake.set_Value(Pointload.MN, toDouble(row, EColumnIndex.V_Ed_Erdbeben));
             position.Loads.StaticLoad[Distributedload.kN_m2] = toDouble(row, EColumnIndex.sig_0_Erdbeben);
@@ -225,7 +225,7 @@ namespace Pririra.ExcelUnitTests.ETA_NOR
             var normMaterialOption = position.Geometry.Slab.MaterialOptions.GetMaterialOption<NORMaterialOptions>();
             if (normMaterialOption != null)
             {
-                normMaterialOption.IsMaximumAggregateSizeD_maxLittle16mm = row[(int)EColumnIndex.MaximumAggregateSizeD_maxLittle16mm].ToString().Contains("ja");
+                normMaterialOption.IsMaximumAggregateSizeD_maxLittle16mm = row[(int)EColumnIndex.Groesstkorn_kleiner_16_mm].ToString().Contains("ja");
                 normMaterialOption.IsCourseAggregateAmountLittle50Procent = false;
                 normMaterialOption.IsSoftRockAsCoarseAggregate = false;
             }
@@ -235,7 +235,7 @@ namespace Pririra.ExcelUnitTests.ETA_NOR
             if ((int)toDouble(row, EColumnIndex.Method) > 0)
             {
                 position.Pririra.IsFatigueDesign = true;
-                position.Pririra.FatigueDesign.DesignCase = ((int)toDouble(row, EColumnIndex.Method) == 1) ? EFatigueLoadingCase.Case1 : EFatigueLoadingCase.Case2a;
+                position.Pririra.FatigueDesign.DesignCase = ((int)toDouble(row, EColumnIndex.Method) == 1) ? EFatigueLoadingCase.Case1_1Directions : EFatigueLoadingCase.Case2_2Directions;
                 position.Pririra.FatigueDesign.NumberOfLoadCycles = (int)toDouble(row, EColumnIndex.Lastwechselzahl);
                 position.Pririra.FatigueDesign.Min.set_Value(Pointload.MN, toDouble(row, EColumnIndex.min_Ved));
                 position.Pririra.FatigueDesign.Max.set_Value(Pointload.MN, toDouble(row, EColumnIndex.max_Ved));

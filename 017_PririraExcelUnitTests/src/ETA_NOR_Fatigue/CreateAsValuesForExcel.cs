@@ -307,14 +307,14 @@ namespace Pririra.ExcelUnitTests.ETA_NOR_Fatigue
         {
             HDBPosition position = new HDBPosition();
             // The cast needs Pos_Nr to be a text cell. A numeric or empty cell throws here.
-            position.Name = (string)row[(int)EColumnIndex.Pos_Nr];
+            position.Name = (string)row[(int)EColumnIndex.Name];
             position.Common.DesignCode = designCode;
-            position.Common.UnitCase = System.Convert.ToInt32(row[(int)EColumnIndex.UnitCase]);
-            position.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.SolidBridge;
-            position.Common.Product = EProduct.FDBII;
-            position.Pririra.DirectionOfFDB = ELatticeGirderDirection.MiddleOfPeriphery;
+            position.Common.UnitCase = System.Convert.ToInt32(row[(int)EColumnIndex.Fall]);
+            position.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.Slab;
+            position.Common.Product = EProduct.Pririra;
+            position.Pririra.DirectionOfFDB = ELatticeGirderDirection.Horizontal;
             // Only an exact name "Stiel" selects column loading. Every other name loads the slab.
-            position.Pririra.DirectionOfLoad = row[(int)EColumnIndex.Pos_Nr].ToString() == "Stiel" ? EDirectionOfLoad.Column : EDirectionOfLoad.Slab;
+            position.Pririra.DirectionOfLoad = row[(int)EColumnIndex.Lasteinleitung].ToString() == "Stiel" ? EDirectionOfLoad.Tension : EDirectionOfLoad.Compression;
             position.Pririra.DistanceBesideColumn.set_Value(Linear.mm, 39);
             position.Pririra.DistanceToFaceOfColumn.set_Value(Linear.mm, 0);
             position.Pririra.MaxLatticeGirderLength.set_Value(Linear.mm, 800);
@@ -323,57 +323,57 @@ namespace Pririra.ExcelUnitTests.ETA_NOR_Fatigue
             position.Pririra.UpperLoopOfDiagonals.set_Value(Linear.mm, 50);
             position.Pririra.VerificationOfShear = false;
 
-            position.Pririra.ParallelAligned = row[(int)EColumnIndex.parallelAlignedGridder].ToString() == "ja";
-            switch (row[(int)EColumnIndex.ArrangementStrategy].ToString())
+            position.Pririra.ParallelAligned = row[(int)EColumnIndex.ausgerichtet].ToString() == "ja";
+            switch (row[(int)EColumnIndex.Anordnung].ToString())
             {
                 case "parallel2":
-                    position.Pririra.ArrangementStrategy = EArrangementStrategy.Parallel2;
+                    position.Pririra.ArrangementStrategy = EArrangementStrategy.Simple075d;
                     break;
                 case "orthogonal":
-                    position.Pririra.ArrangementStrategy = EArrangementStrategy.Orthogonal;
+                    position.Pririra.ArrangementStrategy = EArrangementStrategy.Crosswise;
                     break;
                 default:
-                    position.Pririra.ArrangementStrategy = EArrangementStrategy.Parallel;
+                    position.Pririra.ArrangementStrategy = EArrangementStrategy.Standard;
                     break;
             }
 
             // The slab type comes from substrings of the position name and is checked in this
             // order, so the first match wins. A name matching none keeps SolidBridge.
-            if (((string)row[(int)EColumnIndex.Pos_Nr]).IndexOf("Einzelfundament") >= 0)
+            if (((string)row[(int)EColumnIndex.Art]).IndexOf("Einzelfundament") >= 0)
             {
-                position.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.SingleFoundation;
+                position.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.FootingCompact;
                 position.Geometry.Slab.set_SingleFoundationLX(Linear.mm, toDouble(row, EColumnIndex.l_x)); // in mm
                 position.Geometry.Slab.set_SingleFoundationLY(Linear.mm, toDouble(row, EColumnIndex.l_y)); // in mm
                 // Soil pressure from load over area, converted to kN/m². For example, V_Ed 0.5 MN
                 // on 2 m × 2 m gives 0.5 × 1000 / 4 = 125. Line 376 assigns Sigma0 again from
                 // sig_0 for every slab type.
                 position.Loads.StaticLoad.set_Sigma0(Distributedload.kN_m2, toDouble(row, EColumnIndex.V_Ed) * 1000 / (position.Geometry.Slab.get_SingleFoundationLX(Linear.m) * position.Geometry.Slab.get_SingleFoundationLY(Linear.m)));
-                position.Arrangement.Art = ProFi.Contracts.EnumDictionary.HDBArt.Single;
+                position.Arrangement.Art = ProFi.Contracts.EnumDictionary.HDBArt.Foundation;
             }
-            else if (((string)row[(int)EColumnIndex.Pos_Nr]).IndexOf("Bodenplatte") >= 0)
+            else if (((string)row[(int)EColumnIndex.Art]).IndexOf("Bodenplatte") >= 0)
             {
-                position.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.BaseSlab;
+                position.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.Bottom;
                 position.Loads.StaticLoad.set_Sigma0(Distributedload.kN_m2, toDouble(row, EColumnIndex.sig_0));
-                position.Arrangement.Art = ProFi.Contracts.EnumDictionary.HDBArt.Single;
+                position.Arrangement.Art = ProFi.Contracts.EnumDictionary.HDBArt.Foundation;
             }
-            else if (((string)row[(int)EColumnIndex.Pos_Nr]).IndexOf("Elementdecke") >= 0)
+            else if (((string)row[(int)EColumnIndex.Art]).IndexOf("Elementdecke") >= 0)
             {
-                position.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.Prefabricated;
+                position.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.Composite;
                 position.Pririra.VerificationOfShear = true;
-                position.Pririra.SurfaceRoughness = row[(int)EColumnIndex.Bond_ZO_Steg_Oberflaeche].ToString() == "glatt" ? ESurfaceRoughness.Smooth : ESurfaceRoughness.Rough;
+                position.Pririra.SurfaceRoughness = row[(int)EColumnIndex.FugeArt].ToString() == "glatt" ? ESurfaceRoughness.smooth : ESurfaceRoughness.rough;
                 position.Pririra.BondProof.DeductibleLoad.set_Value(Distributedload.kN_m2, toDouble(row, EColumnIndex.g_d_Plus_q_d));
-                position.Pririra.BondProof.AssemblingLatticeGirderProperties.Type = (ELatticeGirderType)Enum.Parse(typeof(ELatticeGirderType), row[(int)EColumnIndex.MT_Type].ToString());
+                position.Pririra.BondProof.AssemblingLatticeGirderProperties.Type = (ELatticeGirderType)Enum.Parse(typeof(ELatticeGirderType), row[(int)EColumnIndex.Type_MT].ToString());
                 position.Pririra.BondProof.AssemblingLatticeGirderProperties.Height.set_Value(Linear.cm, toDouble(row, EColumnIndex.h_MT));
                 position.Pririra.BondProof.AssemblingLatticeGirderProperties.Diagonal.set_Value(Linear.mm, toDouble(row, EColumnIndex.MT_d_s));
                 position.Pririra.BondProof.AssemblingGirderDistance.set_Value(Linear.mm, toDouble(row, EColumnIndex.MT_r));
-                position.Pririra.BondProof.AdditionalLatticeGirderProperties.Type = (ELatticeGirderType)Enum.Parse(typeof(ELatticeGirderType), row[(int)EColumnIndex.ZT_Type].ToString());
+                position.Pririra.BondProof.AdditionalLatticeGirderProperties.Type = (ELatticeGirderType)Enum.Parse(typeof(ELatticeGirderType), row[(int)EColumnIndex.Type_ZT].ToString());
                 position.Pririra.BondProof.AdditionalLatticeGirderProperties.Height.set_Value(Linear.cm, toDouble(row, EColumnIndex.h_ZT));
                 position.Pririra.BondProof.AdditionalLatticeGirderProperties.Diagonal.set_Value(Linear.mm, toDouble(row, EColumnIndex.ZT_d_s));
             }
 
             // Spaces are removed from the strength class, so "C 30/37" becomes "C30/37".
-            position.Geometry.Slab.Concrete = System.Convert.ToString(row[(int)EColumnIndex.Material_Festigkeitsklasse]).Replace(" ", "");
-            position.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.EndOfMat;
+            position.Geometry.Slab.Concrete = System.Convert.ToString(row[(int)EColumnIndex.Beton]).Replace(" ", "");
+            position.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.Ratio;
             rhoSimple rhoProvider = position.Geometry.Slab.RhoProvider as rhoSimple;
             if (rhoProvider != null)
             {
@@ -429,20 +429,20 @@ namespace Pririra.ExcelUnitTests.ETA_NOR_Fatigue
             opts.InnerOptions = 0;
             // A row with "PSV" in the verification text switches the perimeter option to PSV. Any
             // other text leaves it at 0.
-            if (row[(int)EColumnIndex.Verifizierung_Durchstanzen].ToString().Contains("PSV"))
+            if (row[(int)EColumnIndex.beta_Faktor].ToString().Contains("PSV"))
             {
-                opts.InnerOptions = (int)EQFactor.PSV;
+                opts.InnerOptions = (int)EC2CalcOption.InnerPerimeterOptions.PlasticLoadIncrease;
             }
 
-            if (position.Geometry.Slab.SlabType == ProFi.Contracts.EnumDictionary.SlabTyp.SingleFoundation)
+            if (position.Geometry.Slab.SlabType == ProFi.Contracts.EnumDictionary.SlabTyp.FootingCompact)
             {
                 // For single foundations, sigma0 is computed automatically only when the sheet
                 // gives sig_0 at or near zero.
                 position.Loads.StaticLoad.IsSigma0Auto = toDouble(row, EColumnIndex.sig_0) < 1E-3;
             }
 
-            ((ETAOption)position.Options.Current).IsSoilPressureIterative = row[(int)EColumnIndex.Bodenpressung_Verlauf].ToString().Contains("iterativ");
-            position.Loads.StaticLoad.IsLoadDin4149 = row[(int)EColumnIndex.Lasteinwirkungsverteilung_nach_din_4149].ToString().Contains("ja");
+            ((ETAOption)position.Options.Current).IsSoilPressureIterative = row[(int)EColumnIndex.Iteration].ToString().Contains("iterativ");
+            position.Loads.StaticLoad.IsLoadDin4149 = row[(int)EColumnIndex.Erdbeben].ToString().Contains("ja");
             position.Loads.StaticLoad.PunchingShearforceEarthquake.set_Value(Pointload.MN, toDouble(row, EColumnIndex.V_Ed_Erdbeben)); // in MN
             position.Loads.StaticLoad[Distributedload.kN_m2] = toDouble(row, EColumnIndex.sig_0_Erdbeben); // in kN/m²
             // Öffnung
@@ -464,7 +464,7 @@ namespace Pririra.ExcelUnitTests.ETA_NOR_Fatigue
             var materialOpts = position.Geometry.Slab.MaterialOptions.GetMaterialOption<NORMaterialOptions>();
             if (materialOpts != null)
             {
-                materialOpts.IsMaximumAggregateSizeD_maxLittle16mm = row[(int)EColumnIndex.Grösstkorn_kleiner_16mm].ToString().Contains("ja");
+                materialOpts.IsMaximumAggregateSizeD_maxLittle16mm = row[(int)EColumnIndex.Groesstkorn_kleiner_16_mm].ToString().Contains("ja");
                 materialOpts.IsCourseAggregateAmountLittle50Procent = false;
                 materialOpts.IsSoftRockAsCoarseAggregate = false;
             }
@@ -474,7 +474,7 @@ namespace Pririra.ExcelUnitTests.ETA_NOR_Fatigue
             if ((int)toDouble(row, EColumnIndex.Method) > 0)
             {
                 position.Pririra.IsFatigueDesign = true;
-                position.Pririra.FatigueDesign.DesignCase = (int)toDouble(row, EColumnIndex.Method) == 1 ? EFatigueLoadingCase.FilibetA : EFatigueLoadingCase.FilibetC;
+                position.Pririra.FatigueDesign.DesignCase = (int)toDouble(row, EColumnIndex.Method) == 1 ? EFatigueLoadingCase.Case1_1Directions : EFatigueLoadingCase.Case2_2Directions;
                 position.Pririra.FatigueDesign.NumberOfLoadCycles = (int)toDouble(row, EColumnIndex.Lastwechselzahl);
                 position.Pririra.FatigueDesign.Min.set_Value(Pointload.MN, toDouble(row, EColumnIndex.min_Ved));
                 position.Pririra.FatigueDesign.Max.set_Value(Pointload.MN, toDouble(row, EColumnIndex.max_Ved));

@@ -381,7 +381,7 @@ namespace Pririra.ExcelUnitTests.ETA_NOR_Fatigue
 				@"GeoCase",
 				@"HasOpenings",
 
-				nameof(IPosition_Common.Openings),
+				nameof(CalculationEU.Openings),
 				@"PositionOfEdge",
 				@"LatticeGirderDirection",
 				@"JointParallelToFDB",
@@ -578,7 +578,7 @@ namespace Pririra.ExcelUnitTests.ETA_NOR_Fatigue
                 // The number of load cycles is compared only for Case0; for every other loading
                 // case it is ignored.
                 var designcase = (position as HDBPosition).Pririra.FatigueDesign.DesignCase;
-                if (designcase != EFatigueLoadingCase.Case0)
+                if (designcase != EFatigueLoadingCase.Case1_1Directions)
                 {
                     propertiesToIgnore.Add("NumberOfLoadCycles");
 				}

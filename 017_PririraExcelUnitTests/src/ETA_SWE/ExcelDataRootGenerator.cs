@@ -75,18 +75,18 @@ namespace Pririra.ExcelUnitTests.ETA_SWE
         {
             ProFi.Project.HDBPosition pos = new ProFi.Project.HDBPosition();
             // The cast throws if the cell does not hold text, e.g. a number.
-            pos.Name = (string)row[(int)EColumnIndex.SubsystemNo];
+            pos.Name = (string)row[(int)EColumnIndex.Name];
             pos.Common.DesignCode = designCode;
-            pos.Common.UnitCase = System.Convert.ToInt32(row[(int)EColumnIndex.Case]);
+            pos.Common.UnitCase = System.Convert.ToInt32(row[(int)EColumnIndex.Fall]);
             // This default holds unless one of the Art values below sets another slab type.
-            pos.Geometry.Slab.SlabType = SlabTyp.Two;
-            pos.Common.Product = EProduct.PririraETA;
+            pos.Geometry.Slab.SlabType = SlabTyp.Slab;
+            pos.Common.Product = EProduct.Pririra;
 
             //FDB II
             //FDB-Richtung ist immer x
-            pos.Pririra.DirectionOfFDB = ELatticeGirderDirection.X_V;
+            pos.Pririra.DirectionOfFDB = ELatticeGirderDirection.Horizontal;
             //Richtung der Lasteinflussbreite
-            pos.Pririra.DirectionOfLoad = ((string)row[(int)EColumnIndex.H] == "Stiel") ? EDirectionOfLoad.Stab : EDirectionOfLoad.Wand;
+            pos.Pririra.DirectionOfLoad = ((string)row[(int)EColumnIndex.Lasteinleitung] == "Stiel") ? EDirectionOfLoad.Tension : EDirectionOfLoad.Compression;
             pos.Pririra.DistanceBesideColumn.set_Value(Linear.mm, 39);
             pos.Pririra.DistanceToFaceOfColumn.set_Value(Linear.mm, 0);
             //Maximale Gitterträgerlänge
@@ -102,72 +102,72 @@ namespace Pririra.ExcelUnitTests.ETA_SWE
 
 
             ////Verlegung parallel (J)
-            pos.Pririra.ParallelAligned = ((string)row[(int)EColumnIndex.Parallel] == "ja");
+            pos.Pririra.ParallelAligned = ((string)row[(int)EColumnIndex.ausgerichtet] == "ja");
             //Anordnungsstrategie
-            switch ((string)row[(int)EColumnIndex.ArrangementStrategy])
+            switch ((string)row[(int)EColumnIndex.Anordnung])
             {
                 case "parallel2":
-                    pos.Pririra.ArrangementStrategy = EArrangementStrategy.Variant2;
+                    pos.Pririra.ArrangementStrategy = EArrangementStrategy.Simple075d;
                     break;
                 case "orthogonal":
-                    pos.Pririra.ArrangementStrategy = EArrangementStrategy.Orthogonal;
+                    pos.Pririra.ArrangementStrategy = EArrangementStrategy.Crosswise;
                     break;
                 default:
-                    pos.Pririra.ArrangementStrategy = EArrangementStrategy.Variant1;
+                    pos.Pririra.ArrangementStrategy = EArrangementStrategy.Standard;
                     break;
             }
 
             if ((string)row[(int)EColumnIndex.Art] == "Einzelfundament")
             {
-                pos.Geometry.Slab.SlabType = SlabTyp.SingleFoundation;
+                pos.Geometry.Slab.SlabType = SlabTyp.FootingCompact;
                 pos.Geometry.Slab.set_SingleFoundationLX(Linear.mm, toDouble(row, EColumnIndex.l_x));
                 pos.Geometry.Slab.set_SingleFoundationLY(Linear.mm, toDouble(row, EColumnIndex.l_y));
                 // The pressure is the load spread over the footing area, e.g. V_Ed 500 on 2 by 2.5
                 // gives 500 * 1000 / 5 = 100000; the sig_0 column is assigned to the same property
                 // further down.
                 pos.Loads.StaticLoad.set_Sigma0(Distributedload.kN_m2, toDouble(row, EColumnIndex.V_Ed) * 1000 / (pos.Geometry.Slab.get_SingleFoundationLX(Linear.m) * pos.Geometry.Slab.get_SingleFoundationLY(Linear.m)));
-                pos.Arrangement.Art = HDBArt.Multiple;
+                pos.Arrangement.Art = HDBArt.Foundation;
             }
             else if ((string)row[(int)EColumnIndex.Art] == "Bodenplatte")
             {
-                pos.Geometry.Slab.SlabType = SlabTyp.SingleFoundation;
+                pos.Geometry.Slab.SlabType = SlabTyp.Bottom;
                 pos.Loads.StaticLoad.set_Sigma0(Distributedload.kN_m2, toDouble(row, EColumnIndex.sig_0));
-                pos.Arrangement.Art = HDBArt.Multiple;
+                pos.Arrangement.Art = HDBArt.Foundation;
             }
             else if ((string)row[(int)EColumnIndex.Art] == "Elementdecke")
             {
-                pos.Geometry.Slab.SlabType = SlabTyp.One;
+                pos.Geometry.Slab.SlabType = SlabTyp.Composite;
 
                 //Nachweis der Schubkraftübertragung
                 pos.Pririra.VerificationOfShear = true;
                 
                 //Schub-Überstände
                 //Rauigkeit der Plattenoberseite
-                pos.Pririra.SurfaceRoughness = row[(int)EColumnIndex.Bemerkung].ToString() == "glatt" ? ESurfaceRoughness.Smooth : ESurfaceRoughness.Unevenness;
+                pos.Pririra.SurfaceRoughness = row[(int)EColumnIndex.FugeArt].ToString() == "glatt" ? ESurfaceRoughness.smooth : ESurfaceRoughness.rough;
 
                 //Nachweis des Verbundes
                 pos.Pririra.BondProof.DeductibleLoad.set_Value(Distributedload.kN_m2, toDouble(row, EColumnIndex.g_d_Plus_q_d));
                 //Montagegitterträgereigenschaften
-                pos.Pririra.BondProof.AssemblingLatticeGirderProperties.Type = (ProFi.Contracts.ELatticeGirderType)Enum.Parse(typeof(ProFi.Contracts.ELatticeGirderType), row[(int)EColumnIndex.Evolution_Nr].ToString());
+                pos.Pririra.BondProof.AssemblingLatticeGirderProperties.Type = (ProFi.Contracts.ELatticeGirderType)Enum.Parse(typeof(ProFi.Contracts.ELatticeGirderType), row[(int)EColumnIndex.Type_MT].ToString());
                 // Enum.Parse throws for a cell text that is not an ELatticeGirderType name.
                 pos.Pririra.BondProof.AssemblingLatticeGirderProperties.Height.set_Value(Linear.cm, toDouble(row, EColumnIndex.h_MT));
                 pos.Pririra.BondProof.AssemblingLatticeGirderProperties.Diagonal.set_Value(Linear.mm, toDouble(row, EColumnIndex.MT_d_s));
                 pos.Pririra.BondProof.AssemblingGirderDistance.set_Value(Linear.mm, toDouble(row, EColumnIndex.MT_r));
                 //Sondergitterträgereigenschaften
-                pos.Pririra.BondProof.AdditionalLatticeGirderProperties.Type = (ProFi.Contracts.ELatticeGirderType)Enum.Parse(typeof(ProFi.Contracts.ELatticeGirderType), row[(int)EColumnIndex.Ausschluss_ETA].ToString());
+                pos.Pririra.BondProof.AdditionalLatticeGirderProperties.Type = (ProFi.Contracts.ELatticeGirderType)Enum.Parse(typeof(ProFi.Contracts.ELatticeGirderType), row[(int)EColumnIndex.Type_ZT].ToString());
                 pos.Pririra.BondProof.AdditionalLatticeGirderProperties.Height.set_Value(Linear.cm, toDouble(row, EColumnIndex.h_ZT));
                 pos.Pririra.BondProof.AdditionalLatticeGirderProperties.Diagonal.set_Value(Linear.mm, toDouble(row, EColumnIndex.ZT_d_s));
             }
 
             //Platte
             //Beton
-            pos.Geometry.Slab.Concrete = System.Convert.ToString(row[(int)EColumnIndex.fck]).Replace(" ", "");
+            pos.Geometry.Slab.Concrete = System.Convert.ToString(row[(int)EColumnIndex.Beton]).Replace(" ", "");
 
             //Bestimmung ob Aufstossen notwendig ist (nicht in ETA)
             //Stützenabmessungen werden automatisch bestimmt (nicht in ETA)
             //Spannglieder werden automatisch bestimmt (nicht in ETA)
 
-            pos.Geometry.Slab.ReinforcementInputOptionIndex = ProFi.Project.EInputOptionsReinforcement.AreaPerMeterWithStd;
+            pos.Geometry.Slab.ReinforcementInputOptionIndex = ProFi.Project.EInputOptionsReinforcement.Ratio;
             // The ratio is set only when the provider is rhoSimple; other providers keep their own
             // values.
             if (pos.Geometry.Slab.RhoProvider is ProFi.Project.rhoSimple)
@@ -236,8 +236,8 @@ namespace Pririra.ExcelUnitTests.ETA_SWE
                 ProFi.Project.Opening opening = new ProFi.Project.Opening();
                 opening[Linear.cm] = toDouble(row, EColumnIndex.x_s);
                 opening.set_ys(Linear.cm, toDouble(row, EColumnIndex.y_s));
-                opening.dxProperty.Value = dx;
-                opening.dyProperty.Value = dy;
+                opening.set_dx(Linear.cm, dx);
+                opening.set_dy(Linear.cm, dy);
                 pos.Geometry.OpeningsList.Add(opening);
             }
 
@@ -256,20 +256,20 @@ namespace Pririra.ExcelUnitTests.ETA_SWE
             IPerimeterOption option = (IPerimeterOption)pos.Loads.StaticLoad.CalcOptions.GetCalcOption<IPerimeterOption>();
             option.InnerOptions = 0;
             // Cells whose text contains "PSV" select inner option 1; everything else stays 0.
-            if (row[(int)EColumnIndex.Bodenreaktion].ToString().Contains("PSV"))
+            if (row[(int)EColumnIndex.beta_Faktor].ToString().Contains("PSV"))
                 option.InnerOptions = 1;
 
-            if (pos.Geometry.Slab.SlabType == SlabTyp.SingleFoundation)
+            if (pos.Geometry.Slab.SlabType == SlabTyp.FootingCompact)
             {
                 // For single foundations, automatic soil pressure is used only when sig_0 is close
                 // to zero.
                 pos.Loads.StaticLoad.IsSigma0Auto = toDouble(row, EColumnIndex.sig_0) < 0.001;
             }
 
-            ((ETAOption)pos.Options.Current).IsSoilPressureIterative = row[(int)EColumnIndex.Bodenreaktion].ToString().Contains("iterativ");
+            ((ETAOption)pos.Options.Current).IsSoilPressureIterative = row[(int)EColumnIndex.Iteration].ToString().Contains("iterativ");
 
 
-            pos.Loads.StaticLoad.IsLoadDin4149 = row[(int)EColumnIndex.DIN_4149].ToString().Contains("ja");
+            pos.Loads.StaticLoad.IsLoadDin4149 = row[(int)EColumnIndex.Erdbeben].ToString().Contains("ja");
 
             //Erdbeben
             pos.Loads.StaticLoad.PunchingShearforceEarthquake.set_Value(Pointload.MN, toDouble(row, EColumnIndex.V_Ed_Erdbeben));
@@ -280,7 +280,7 @@ namespace Pririra.ExcelUnitTests.ETA_SWE
             if ((int)toDouble(row, EColumnIndex.Method) > 0)
             {
                 pos.Pririra.IsFatigueDesign = true;
-                pos.Pririra.FatigueDesign.DesignCase = (int)toDouble(row, EColumnIndex.Method) == 1 ? EFatigueLoadingCase.Case1 : EFatigueLoadingCase.Case2;
+                pos.Pririra.FatigueDesign.DesignCase = (int)toDouble(row, EColumnIndex.Method) == 1 ? EFatigueLoadingCase.Case1_1Directions : EFatigueLoadingCase.Case2_2Directions;
                 pos.Pririra.FatigueDesign.NumberOfLoadCycles = (int)toDouble(row, EColumnIndex.Lastwechselzahl);
                 pos.Pririra.FatigueDesign.Min.set_Value(Pointload.MN, toDouble(row, EColumnIndex.min_Ved));
                 pos.Pririra.FatigueDesign.Max.set_Value(Pointload.MN, toDouble(row, EColumnIndex.max_Ved));

@@ -69,10 +69,10 @@ namespace Pririra.ExcelUnitTests.ETA_SWE_Fatigue
       hdbPosition.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.Slab;
 
       //Pririra Part
-      hdbPosition.Common.Product = EProduct.FDB;
+      hdbPosition.Common.Product = EProduct.Pririra;
       hdbPosition.Pririra.DirectionOfFDB = ProFi.Contracts.ELatticeGirderDirection.Horizontal;
       // Any value other than "Stiel" selects lattice direction.
-      hdbPosition.Pririra.DirectionOfLoad = ((string)row[(int)EColumnIndex.Auflagerrichtung] == "Stiel") ? EDirectionOfLoad.Columns : EDirectionOfLoad.Lattice;
+      hdbPosition.Pririra.DirectionOfLoad = ((string)row[(int)EColumnIndex.Lasteinleitung] == "Stiel") ? EDirectionOfLoad.Tension : EDirectionOfLoad.Compression;
       hdbPosition.Pririra.DistanceBesideColumn.set_Value(Linear.mm, 39);
       hdbPosition.Pririra.DistanceToFaceOfColumn.set_Value(Linear.mm, 0);
       hdbPosition.Pririra.MaxLatticeGirderLength.set_Value(Linear.mm, 800);
@@ -81,56 +81,56 @@ namespace Pririra.ExcelUnitTests.ETA_SWE_Fatigue
       hdbPosition.Pririra.UpperLoopOfDiagonals.set_Value(Linear.mm, 50);
       hdbPosition.Pririra.VerificationOfShear = false;
 
-      hdbPosition.Pririra.ParallelAligned = ((string)row[(int)EColumnIndex.Auflagerrichtung_FDB] == "ja");
-      switch ((string)row[(int)EColumnIndex.ParallelFachwerk])
+      hdbPosition.Pririra.ParallelAligned = ((string)row[(int)EColumnIndex.ausgerichtet] == "ja");
+      switch ((string)row[(int)EColumnIndex.Anordnung])
       {
         case "parallel2":
-          hdbPosition.Pririra.ArrangementStrategy = ProFi.Contracts.EArrangementStrategy.Parallel2;
+          hdbPosition.Pririra.ArrangementStrategy = ProFi.Contracts.EArrangementStrategy.Simple075d;
           break;
         case "orthogonal":
-          hdbPosition.Pririra.ArrangementStrategy = ProFi.Contracts.EArrangementStrategy.Orthogonal;
+          hdbPosition.Pririra.ArrangementStrategy = ProFi.Contracts.EArrangementStrategy.Crosswise;
           break;
         default:
           // Any value other than "parallel2" or "orthogonal", including empty, selects Parallel.
-          hdbPosition.Pririra.ArrangementStrategy = ProFi.Contracts.EArrangementStrategy.Parallel;
+          hdbPosition.Pririra.ArrangementStrategy = ProFi.Contracts.EArrangementStrategy.Crosswise;
           break;
       }
 
       //Beton
-      if ((string)row[(int)EColumnIndex.Berechnung_mit] == "Einzelfundament")
+      if ((string)row[(int)EColumnIndex.Art] == "Einzelfundament")
       {
-        hdbPosition.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.FoundationSlab;
+        hdbPosition.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.FootingCompact;
         hdbPosition.Geometry.Slab.set_SingleFoundationLX(Linear.mm, toDouble(row, EColumnIndex.l_x));
         hdbPosition.Geometry.Slab.set_SingleFoundationLY(Linear.mm, toDouble(row, EColumnIndex.l_y));
         // V_Ed in MN times 1000 gives kN, divided by the footprint in m²; e.g. 1.2 MN on 2 m × 3 m
         // gives 200 kN/m². A zero length gives an infinite or NaN pressure.
         hdbPosition.Loads.StaticLoad.set_Sigma0(Distributedload.kN_m2, toDouble(row, EColumnIndex.V_Ed) * 1000 / (hdbPosition.Geometry.Slab.get_SingleFoundationLX(Linear.m) * hdbPosition.Geometry.Slab.get_SingleFoundationLY(Linear.m)));
-        hdbPosition.Arrangement.Art = ProFi.Contracts.EnumDictionary.HDBArt.XBOL;
+        hdbPosition.Arrangement.Art = ProFi.Contracts.EnumDictionary.HDBArt.Foundation;
       }
-      else if ((string)row[(int)EColumnIndex.Berechnung_mit] == "Bodenplatte")
+      else if ((string)row[(int)EColumnIndex.Art] == "Bodenplatte")
       {
-        hdbPosition.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.BasePlate;
+        hdbPosition.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.Bottom;
         hdbPosition.Loads.StaticLoad.set_Sigma0(Distributedload.kN_m2, toDouble(row, EColumnIndex.sig_0));
-        hdbPosition.Arrangement.Art = ProFi.Contracts.EnumDictionary.HDBArt.XBOL;
+        hdbPosition.Arrangement.Art = ProFi.Contracts.EnumDictionary.HDBArt.Foundation;
       }
-      else if ((string)row[(int)EColumnIndex.Berechnung_mit] == "Elementdecke")
+      else if ((string)row[(int)EColumnIndex.Art] == "Elementdecke")
       {
-        hdbPosition.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.Elementslab;
+        hdbPosition.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.Composite;
         hdbPosition.Pririra.VerificationOfShear = true;
-        hdbPosition.Pririra.SurfaceRoughness = (row[(int)EColumnIndex.UnbereteteAnschlussfugeZwischenHDBUndPlatte].ToString() == "glatt") ?
-          Pririra.Contracts.ESurfaceRoughness.Smooth : Pririra.Contracts.ESurfaceRoughness.Rough;
+        hdbPosition.Pririra.SurfaceRoughness = (row[(int)EColumnIndex.FugeArt].ToString() == "glatt") ?
+          Pririra.Contracts.ESurfaceRoughness.smooth : Pririra.Contracts.ESurfaceRoughness.rough;
         hdbPosition.Pririra.BondProof.DeductibleLoad.set_Value(Distributedload.kN_m2, toDouble(row, EColumnIndex.g_d_Plus_q_d));
         // Enum.Parse throws if the cell text is not an ELatticeGirderType name.
-        hdbPosition.Pririra.BondProof.AssemblingLatticeGirderProperties.Type = (ELatticeGirderType)System.Enum.Parse(typeof(ELatticeGirderType), row[(int)EColumnIndex.MT_FT_Typ_Länge_hMT_ds_r].ToString());
+        hdbPosition.Pririra.BondProof.AssemblingLatticeGirderProperties.Type = (ELatticeGirderType)System.Enum.Parse(typeof(ELatticeGirderType), row[(int)EColumnIndex.Type_MT].ToString());
         hdbPosition.Pririra.BondProof.AssemblingLatticeGirderProperties.Height.set_Value(Linear.cm, toDouble(row, EColumnIndex.h_MT));
         hdbPosition.Pririra.BondProof.AssemblingLatticeGirderProperties.Diagonal.set_Value(Linear.mm, toDouble(row, EColumnIndex.MT_d_s));
         hdbPosition.Pririra.BondProof.AssemblingGirderDistance.set_Value(Linear.mm, toDouble(row, EColumnIndex.MT_r));
-        hdbPosition.Pririra.BondProof.AdditionalLatticeGirderProperties.Type = (ELatticeGirderType)System.Enum.Parse(typeof(ELatticeGirderType), row[(int)EColumnIndex.ZT_FT_Typ_Länge_hZT_ds].ToString());
+        hdbPosition.Pririra.BondProof.AdditionalLatticeGirderProperties.Type = (ELatticeGirderType)System.Enum.Parse(typeof(ELatticeGirderType), row[(int)EColumnIndex.Type_ZT].ToString());
         hdbPosition.Pririra.BondProof.AdditionalLatticeGirderProperties.Height.set_Value(Linear.cm, toDouble(row, EColumnIndex.h_ZT));
         hdbPosition.Pririra.BondProof.AdditionalLatticeGirderProperties.Diagonal.set_Value(Linear.mm, toDouble(row, EColumnIndex.ZT_d_s));
       }
 
-      hdbPosition.Geometry.Slab.Concrete = System.Convert.ToString(row[(int)EColumnIndex.C_A_A]).Replace(" ", string.Empty);
+      hdbPosition.Geometry.Slab.Concrete = System.Convert.ToString(row[(int)EColumnIndex.Beton]).Replace(" ", string.Empty);
 
       hdbPosition.Geometry.Slab.ReinforcementInputOptionIndex = 0;
       var rho1 = hdbPosition.Geometry.Slab.RhoProvider as rhoSimple;
@@ -191,13 +191,13 @@ namespace Pririra.ExcelUnitTests.ETA_SWE_Fatigue
 
       IPerimeterOption opt = hdbPosition.Loads.StaticLoad.CalcOptions.GetCalcOption<IPerimeterOption>();
       opt.InnerOptions = 0;
-      if (row[(int)EColumnIndex.Variante].ToString().Contains("PSV"))
+      if (row[(int)EColumnIndex.beta_Faktor].ToString().Contains("PSV"))
         opt.InnerOptions = 1;
-      if (hdbPosition.Geometry.Slab.SlabType == ProFi.Contracts.EnumDictionary.SlabTyp.FoundationSlab)
+      if (hdbPosition.Geometry.Slab.SlabType == ProFi.Contracts.EnumDictionary.SlabTyp.FootingCompact)
         hdbPosition.Loads.StaticLoad.IsSigma0Auto = toDouble(row, EColumnIndex.sig_0) < 0.001;
 
-      ((ETAOption)hdbPosition.Options.Current).IsSoilPressureIterative = row[(int)EColumnIndex.Berechnung].ToString().Contains("iterativ");
-      hdbPosition.Loads.StaticLoad.IsLoadDin4149 = (row[(int)EColumnIndex.NachDIN_4149_2005].ToString().Contains("ja"));
+      ((ETAOption)hdbPosition.Options.Current).IsSoilPressureIterative = row[(int)EColumnIndex.Iteration].ToString().Contains("iterativ");
+      hdbPosition.Loads.StaticLoad.IsLoadDin4149 = (row[(int)EColumnIndex.Erdbeben].ToString().Contains("ja"));
       hdbPosition.Loads.StaticLoad.PunchingShearforceEarthquake.set_Value(Pointload.MN, toDouble(row, EColumnIndex.V_Ed_Erdbeben));
       hdbPosition.Loads.StaticLoad[Distributedload.kN_m2] = toDouble(row, EColumnIndex.sig_0_Erdbeben);
 
@@ -223,8 +223,8 @@ namespace Pririra.ExcelUnitTests.ETA_SWE_Fatigue
       {
         hdbPosition.Pririra.IsFatigueDesign = true;
         hdbPosition.Pririra.FatigueDesign.DesignCase = ((int)toDouble(row, EColumnIndex.Method) == 1)
-          ? EFatigueLoadingCase.OnlyWebWhenTension
-          : EFatigueLoadingCase.BothActive;
+          ? EFatigueLoadingCase.Case1_1Directions
+          : EFatigueLoadingCase.Case2_2Directions;
 
 
         hdbPosition.Pririra.FatigueDesign.NumberOfLoadCycles = (int)toDouble(row, EColumnIndex.Lastwechselzahl);

@@ -193,11 +193,11 @@ namespace Pririra.ExcelUnitTests.ETA_SWE_Fatigue
             // Every one of these prompts is answered with YESSKIPECHO, so the calculation
             // continues without a dialog. Add a new request ID here if the calculation starts
             // asking another yes/no question.
-            YesNoAnswers.Add("RohGreaterEqualMinRoh", ProFi.Contracts.YesNoRequest.YESSKIPECHO);
-            YesNoAnswers.Add("VEdGreaterVRdmaxIncreaseRoh", ProFi.Contracts.YesNoRequest.YESSKIPECHO);
-            YesNoAnswers.Add("ContinuousPerimeterIsNotPossible", ProFi.Contracts.YesNoRequest.YESSKIPECHO);
-            YesNoAnswers.Add("ContinuousPerimeterIsPossible", ProFi.Contracts.YesNoRequest.YESSKIPECHO);
-            YesNoAnswers.Add("BondProofLatticeGriderDistanceToSmallSwitchToFDBII", ProFi.Contracts.YesNoRequest.YESSKIPECHO);
+            YesNoAnswers.Add("RohGreaterEqualMinRoh", ProFi.Contracts.YesNoRequest.Yes);
+            YesNoAnswers.Add("VEdGreaterVRdmaxIncreaseRoh", ProFi.Contracts.YesNoRequest.Yes);
+            YesNoAnswers.Add("ContinuousPerimeterIsNotPossible", ProFi.Contracts.YesNoRequest.Yes);
+            YesNoAnswers.Add("ContinuousPerimeterIsPossible", ProFi.Contracts.YesNoRequest.Yes);
+            YesNoAnswers.Add("BondProofLatticeGriderDistanceToSmallSwitchToFDBII", ProFi.Contracts.YesNoRequest.Yes);
             // Option requests are answered with the option whose ID is "Cancel".
             OptionAnswer = "Cancel";
 
@@ -526,7 +526,7 @@ namespace Pririra.ExcelUnitTests.ETA_SWE_Fatigue
                 exceptionList.Add("IsFatigueDesign");
                 // The number of load cycles is compared only when the fatigue loading case is
                 // unknown.
-                if (((ProFi.Project.HDBPosition)position).Pririra.FatigueDesign.DesignCase != ProFi.Contracts.EFatigueLoadingCase.FatigueLoadingUnknown)
+                if (((ProFi.Project.HDBPosition)position).Pririra.FatigueDesign.DesignCase != ProFi.Contracts.EFatigueLoadingCase.Case1_1Directions)
                 {
                     exceptionList.Add("NumberOfLoadCycles");
                 }
