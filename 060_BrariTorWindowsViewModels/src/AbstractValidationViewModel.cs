@@ -16,7 +16,7 @@ namespace BrariTor.Windows.ViewModels
 	/// property appears in the store only while it has at least one message, which is what
 	/// HasErrors relies on.
 	/// </summary>
-	public abstract class AbstractValidationViewModel : AbstractViewModel, IValidationViewModel, INotifyDataErrorInfo
+	public abstract class AbstractValidationViewModel : FentaVan.WPF.Controls.AbstractViewModel, IValidationViewModel, INotifyDataErrorInfo
 	{
 
 		#region Events
@@ -155,6 +155,11 @@ namespace BrariTor.Windows.ViewModels
 
 		#region fields
 		private readonly Dictionary<String, List<Object>> m_messageStorage;
+
+		/// <summary>
+		/// Bindings of the deriving view models to their model, created with the view model.
+		/// </summary>
+		protected readonly FentaVan.Bindings.Storage.BindingCollection m_bindings = new FentaVan.Bindings.Storage.BindingCollection();
 		#endregion
 	}
 }

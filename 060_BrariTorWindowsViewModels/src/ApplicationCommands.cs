@@ -47,7 +47,7 @@ namespace BrariTor.Windows.ViewModels
             if (loadSave.SecurityQuestion())
             {
                 loadSave.FileName = string.Empty;
-                var command = m_serviceProvider.GetService<IViewController>().NewModelCommand;
+                var command = m_serviceProvider.GetService<BrariTor.Services.IViewController>().NewModelCommand;
                 if (command.CanExecute(null))
                 {
                     command.Execute(null);
@@ -72,7 +72,7 @@ namespace BrariTor.Windows.ViewModels
         {
             // Captures the model before the dialog opens, so the print uses that same position
             // instance even if the dialog changes provider state.
-            var position = ((AbstractModelProvider<Project.IPosition>)m_serviceProvider.GetService<PositionProvider>()).Model;
+            var position = ((AbstractModelProvider<BrariTor.Project.IPosition>)m_serviceProvider.GetService<PositionProvider>()).Model;
             // Validation runs before printing; the summary dialog appears only when ShouldShow is
             // true, and printing then requires the user to accept it.
             var vm = new ValidationSummaryDialog(m_serviceProvider.GetService<IValidationService>().GetValidator<PositionProvider>().Validate(m_serviceProvider.GetService<PositionProvider>()), m_serviceProvider);
@@ -99,7 +99,7 @@ namespace BrariTor.Windows.ViewModels
         [Obsolete("Nur public als Workaround da eigene Commandbindings nicht funktionieren")]
         public void OnPrintPreviewExecuted(object sender, ExecutedRoutedEventArgs e)
         {
-            var position = ((AbstractModelProvider<Project.IPosition>)m_serviceProvider.GetService<PositionProvider>()).Model;
+            var position = ((AbstractModelProvider<BrariTor.Project.IPosition>)m_serviceProvider.GetService<PositionProvider>()).Model;
             var vm = new ValidationSummaryDialog(m_serviceProvider.GetService<IValidationService>().GetValidator<PositionProvider>().Validate(m_serviceProvider.GetService<PositionProvider>()), m_serviceProvider);
             var Print = new Action(() =>
             {
@@ -127,17 +127,17 @@ namespace BrariTor.Windows.ViewModels
         /// Checks the assembling and the additional girder separately and shows one warning, even
         /// if both were switched.
         /// </summary>
-        private void SwitchToEVGirder(Project.IPosition position)
+        private void SwitchToEVGirder(BrariTor.Project.IPosition position)
         {
             var wasSwitched = false;
             if (CheckForEVproperties(position.LatticeGirder.AssemblingLatticeGirderProperties))
             {
-                position.LatticeGirder.AssemblingLatticeGirderProperties.Type = ELatticeGirderType.EVLatticeGirder;
+                position.LatticeGirder.AssemblingLatticeGirderProperties.Type = ELatticeGirderType.EV;
                 wasSwitched = true;
             }
             if (CheckForEVproperties(position.LatticeGirder.AdditionalLatticeGirderProperties))
             {
-                position.LatticeGirder.AdditionalLatticeGirderProperties.Type = ELatticeGirderType.EVLatticeGirder;
+                position.LatticeGirder.AdditionalLatticeGirderProperties.Type = ELatticeGirderType.EV;
                 wasSwitched = true;
             }
             if (wasSwitched)
@@ -152,9 +152,9 @@ namespace BrariTor.Windows.ViewModels
         /// of three combinations; values within 0.0001 mm count as equal, so a bound such as height
         /// 180 or 300 is included.
         /// </summary>
-        private bool CheckForEVproperties(Project.ILatticeGirderProperties latticeGirderProperties)
+        private bool CheckForEVproperties(BrariTor.Project.ILatticeGirderProperties latticeGirderProperties)
         {
-            if (latticeGirderProperties.Type != ELatticeGirderType.Default)
+            if (latticeGirderProperties.Type != ELatticeGirderType.E)
                 return false;
             // Top chord 10, diagonal 7, bottom chord at least 6 and height from 180 to 300.
             if (

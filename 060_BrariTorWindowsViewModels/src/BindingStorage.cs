@@ -122,7 +122,7 @@ namespace BrariTor.Windows.ViewModels
             m_positionBindings.AddOneWay(
                 () => positionProvider.Model.Slab.FatigueLoadingCase,
                 () => positionProvider.Model.Slab.NumberOfLoadCycles, 
-                modelData => modelData == EFatigueLoadingCase.stressRange ? 1000000 : positionProvider.Model.Slab.NumberOfLoadCycles);
+                modelData => modelData == EFatigueLoadingCase.StressRange ? 1000000 : positionProvider.Model.Slab.NumberOfLoadCycles);
         }
 
         private void addLatticeGirderBinding(IServiceProvider provider)
@@ -135,18 +135,18 @@ namespace BrariTor.Windows.ViewModels
                 () => mainWindow.Input.LatticeGirder.SlabType.SelectedItem);
             m_positionBindings.AddOneWay(() => positionProvider.Model.Slab.Type, 
                 () => mainWindow.Input.LatticeGirder.SurfaceRoughness.Header.IsVisible, 
-                modelData => modelData == ESlabType.completeSlab);
+                modelData => modelData == ESlabType.PrefabricatedSlab);
             m_positionBindings.AddOneWay(() => positionProvider.Model.Slab.Type, 
                 () => mainWindow.Input.LatticeGirder.SurfaceRoughness.Content.IsVisible, 
-                modelData => modelData == ESlabType.completeSlab);
+                modelData => modelData == ESlabType.PrefabricatedSlab);
             m_positionBindings.AddOneWay(()=> positionProvider.Model.Slab.Type, 
                 () => mainWindow.Input.LatticeGirder.IsBaseLatticeGirderEnabled,
-                modelData => modelData != ESlabType.completeSlab);
+                modelData => modelData != ESlabType.PrefabricatedSlab);
             // A complete slab always sets the base girder flag. Any other slab type leaves the
             // checkbox value as it currently is.
             m_positionBindings.AddOneWay(() => positionProvider.Model.Slab.Type,
                 () => mainWindow.Input.LatticeGirder.IsBaseLatticeGirder,
-                modelData => modelData == ESlabType.completeSlab || mainWindow.Input.LatticeGirder.IsBaseLatticeGirder);
+                modelData => modelData == ESlabType.PrefabricatedSlab || mainWindow.Input.LatticeGirder.IsBaseLatticeGirder);
             m_positionBindings.AddTwoWay(() => positionProvider.Model.Slab.JointRoughness,
                 () => mainWindow.Input.LatticeGirder.SurfaceRoughness.Content.SelectedItem);
             // The roughness cannot be edited while fatigue is on, because the binding below fixes
@@ -159,7 +159,7 @@ namespace BrariTor.Windows.ViewModels
             // the two-way roughness binding.
             m_positionBindings.AddOneWay(() => positionProvider.Model.Slab.IsFatigue, 
                 () => mainWindow.Input.LatticeGirder.SurfaceRoughness.Content.SelectedItem,
-                modelData => modelData                    ? ESurfaceRoughness.rough : positionProvider.Model.Slab.JointRoughness, ESurfaceRoughness.undefined);
+                modelData => modelData                    ? ESurfaceRoughness.rough : positionProvider.Model.Slab.JointRoughness, default(ESurfaceRoughness));
             m_positionBindings.AddTwoWay(() => positionProvider.Model.LatticeGirder.IsBaseLatticeGirder,
                 () => mainWindow.Input.LatticeGirder.IsBaseLatticeGirder);
 
@@ -190,11 +190,7 @@ namespace BrariTor.Windows.ViewModels
                 () => mainWindow.Input.LatticeGirder.LatticeGirderHeights.SelectedItem,
                 modelData => modelData switch
                 {
-                    ELatticeGirderType.L95 or ELatticeGirderType.L120 or ELatticeGirderType.L140 => 7,
-                    _                                                                           => Convert.ToInt32(
-                        MeasurementBase<Linear, MeasurementUnit<Linear>>.Create(
-                            positionProvider.Model.LatticeGirder.AssemblingLatticeGirderProperties.Height.Value,
-                            Linear.mm).ValueSI)
+                    _                                                                           => Convert.ToInt32(positionProvider.Model.LatticeGirder.AssemblingLatticeGirderProperties.Height[Linear.cm])
                 }, 0);
             // Chord and diagonal comboboxes list whole millimetres, for example 0.005 m shows as 5
             // and a selection of 5 is stored as 0.005 m.
@@ -211,11 +207,7 @@ namespace BrariTor.Windows.ViewModels
                 () => mainWindow.Input.LatticeGirder.LatticeGirderChordsBottom.SelectedItem,
                 modelData => modelData switch
                 {
-                    ELatticeGirderType.L95 or ELatticeGirderType.L120 or ELatticeGirderType.L140 => 5,
-                    _                                                                           => Convert.ToInt32(
-                        MeasurementBase<Linear, MeasurementUnit<Linear>>.Create(
-                            positionProvider.Model.LatticeGirder.AssemblingLatticeGirderProperties.BottomChord.Value,
-                            Linear.mm).ValueSI)
+                    _                                                                           => Convert.ToInt32(positionProvider.Model.LatticeGirder.AssemblingLatticeGirderProperties.BottomChord[Linear.mm])
                 }, 0);
             m_positionBindings.AddTwoWay(
                 () => positionProvider.Model.LatticeGirder.AssemblingLatticeGirderProperties.Diagonal.Value,
@@ -227,11 +219,7 @@ namespace BrariTor.Windows.ViewModels
                 () => mainWindow.Input.LatticeGirder.LatticeGirderDiagonals.SelectedItem,
                 modelData => modelData switch
                 {
-                    ELatticeGirderType.L95 or ELatticeGirderType.L120 or ELatticeGirderType.L140 => 5,
-                    _                                                                           => Convert.ToInt32(
-                        MeasurementBase<Linear, MeasurementUnit<Linear>>.Create(
-                            positionProvider.Model.LatticeGirder.AssemblingLatticeGirderProperties.Diagonal.Value,
-                            Linear.mm).ValueSI)
+                    _                                                                           => Convert.ToInt32(positionProvider.Model.LatticeGirder.AssemblingLatticeGirderProperties.Diagonal[Linear.mm])
                 }, 0);
             m_positionBindings.AddTwoWay(
                 () => positionProvider.Model.LatticeGirder.AssemblingLatticeGirderProperties.TopChord.Value,
@@ -245,11 +233,7 @@ namespace BrariTor.Windows.ViewModels
                 () => mainWindow.Input.LatticeGirder.LatticeGirderChordsTop.SelectedItem,
                 modelData => modelData switch
                 {
-                    ELatticeGirderType.L95 or ELatticeGirderType.L120 or ELatticeGirderType.L140 => 8,
-                    _                                                                           => Convert.ToInt32(
-                        MeasurementBase<Linear, MeasurementUnit<Linear>>.Create(
-                            positionProvider.Model.LatticeGirder.AssemblingLatticeGirderProperties.TopChord.Value,
-                            Linear.mm).ValueSI)
+                    _                                                                           => Convert.ToInt32(positionProvider.Model.LatticeGirder.AssemblingLatticeGirderProperties.TopChord[Linear.mm])
                 }, 0);
             m_positionBindings.AddOneWay(() => positionProvider.Model.Slab.IsFatigue, 
                 () => mainWindow.Input.LatticeGirder.IsFatigue, false);
@@ -271,11 +255,7 @@ namespace BrariTor.Windows.ViewModels
                 () => mainWindow.Input.LatticeGirder.AdditionalLatticeGirderHeights.SelectedItem,
                 modelData => modelData switch
                 {
-                    ELatticeGirderType.L95 or ELatticeGirderType.L120 or ELatticeGirderType.L140 => 7,
-                    _                                                                           => Convert.ToInt32(
-                        MeasurementBase<Linear, MeasurementUnit<Linear>>.Create(
-                            positionProvider.Model.LatticeGirder.AdditionalLatticeGirderProperties.Height.Value,
-                            Linear.mm).ValueSI)
+                    _                                                                           => Convert.ToInt32(positionProvider.Model.LatticeGirder.AdditionalLatticeGirderProperties.Height[Linear.cm])
                 }, 0);
             m_positionBindings.AddTwoWay(
                 () => positionProvider.Model.LatticeGirder.AdditionalLatticeGirderProperties.BottomChord.Value,
@@ -287,11 +267,7 @@ namespace BrariTor.Windows.ViewModels
                 () => mainWindow.Input.LatticeGirder.AdditionalLatticeGirderChordsBottom.SelectedItem,
                 modelData => modelData switch
                 {
-                    ELatticeGirderType.L95 or ELatticeGirderType.L120 or ELatticeGirderType.L140 => 5,
-                    _                                                                           => Convert.ToInt32(
-                        MeasurementBase<Linear, MeasurementUnit<Linear>>.Create(positionProvider.Model.LatticeGirder
-                                                               .AdditionalLatticeGirderProperties.BottomChord.Value,
-                            Linear.mm).ValueSI)
+                    _                                                                           => Convert.ToInt32(positionProvider.Model.LatticeGirder.AdditionalLatticeGirderProperties.BottomChord[Linear.mm])
                 }, 0);
             m_positionBindings.AddTwoWay(
                 () => positionProvider.Model.LatticeGirder.AdditionalLatticeGirderProperties.Diagonal.Value,
@@ -303,11 +279,7 @@ namespace BrariTor.Windows.ViewModels
                 () => mainWindow.Input.LatticeGirder.AdditionalLatticeGirderDiagonals.SelectedItem,
                 modelData => modelData switch
                 {
-                    ELatticeGirderType.L95 or ELatticeGirderType.L120 or ELatticeGirderType.L140 => 5,
-                    _                                                                           => Convert.ToInt32(
-                        MeasurementBase<Linear, MeasurementUnit<Linear>>.Create(positionProvider.Model.LatticeGirder
-                                                               .AdditionalLatticeGirderProperties.Diagonal.Value,
-                            Linear.mm).ValueSI)
+                    _                                                                           => Convert.ToInt32(positionProvider.Model.LatticeGirder.AdditionalLatticeGirderProperties.Diagonal[Linear.mm])
                 }, 0);
             m_positionBindings.AddTwoWay(
                 () => positionProvider.Model.LatticeGirder.AdditionalLatticeGirderProperties.TopChord.Value,
@@ -319,11 +291,7 @@ namespace BrariTor.Windows.ViewModels
                 () => mainWindow.Input.LatticeGirder.AdditionalLatticeGirderChordsTop.SelectedItem,
                 modelData => modelData switch
                 {
-                    ELatticeGirderType.L95 or ELatticeGirderType.L120 or ELatticeGirderType.L140 => 8,
-                    _                                                                           => Convert.ToInt32(
-                        MeasurementBase<Linear, MeasurementUnit<Linear>>.Create(positionProvider.Model.LatticeGirder
-                                                               .AdditionalLatticeGirderProperties.TopChord.Value,
-                            Linear.mm).ValueSI)
+                    _                                                                           => Convert.ToInt32(positionProvider.Model.LatticeGirder.AdditionalLatticeGirderProperties.TopChord[Linear.mm])
                 }, 0);
         }
 
@@ -344,18 +312,18 @@ namespace BrariTor.Windows.ViewModels
                        () => mainWindow.Input.LoadAreaList.ClearArea.Source);
 
             //PointLoad properties
-            m_bindings.AddOneWay(() => mainWindow.Input.LoadAreaList.SelectedLoadArea.PointLoads, 
+            m_bindings.AddOneWay<IElementCollection<IPointLoad>>(() => mainWindow.Input.LoadAreaList.SelectedLoadArea.PointLoads, 
                 () => mainWindow.Input.LoadAreaList.PointLoads.AddLoad.Source);
-            m_bindings.AddOneWay(() => mainWindow.Input.LoadAreaList.SelectedLoadArea.PointLoads, 
+            m_bindings.AddOneWay<IElementCollection<IPointLoad>>(() => mainWindow.Input.LoadAreaList.SelectedLoadArea.PointLoads, 
                 () => mainWindow.Input.LoadAreaList.PointLoads.RemoveLoad.Source);
-            m_bindings.AddOneWay(() => mainWindow.Input.LoadAreaList.SelectedLoadArea.PointLoads, 
+            m_bindings.AddOneWay<IElementCollection<IPointLoad>>(() => mainWindow.Input.LoadAreaList.SelectedLoadArea.PointLoads, 
                 () => mainWindow.Input.LoadAreaList.PointLoads.InsertLoad.Source);
-            m_bindings.AddOneWay(() => mainWindow.Input.LoadAreaList.SelectedLoadArea.PointLoads, 
+            m_bindings.AddOneWay<IElementCollection<IPointLoad>>(() => mainWindow.Input.LoadAreaList.SelectedLoadArea.PointLoads, 
                 () => mainWindow.Input.LoadAreaList.PointLoads.ClearLoad.Source);
             m_bindings.AddOneWay(() => mainWindow.Input.LoadAreaList.SelectedLoadArea,
                 () => imageController.LoadArea);
 
-            m_bindings.AddOneWay(()  => mainWindow.Input.LoadAreaList.SelectedLoadArea.PointLoads, 
+            m_bindings.AddOneWay<IElementCollection<IPointLoad>>(()  => mainWindow.Input.LoadAreaList.SelectedLoadArea.PointLoads, 
                       () => mainWindow.Input.LoadAreaList.PointLoads.PointLoads);
             // The point load panel is visible only while the selected area has Pointload set. The
             // fallback is false.
@@ -402,14 +370,14 @@ namespace BrariTor.Windows.ViewModels
         {
             foreach (IAdvancedBindingNode node in m_positionBindings.OfType<IAdvancedBindingNode>())
             {
-                node.Mode = BindingMode.Suspended;
+                node.Mode = BindingMode.Deactivated;
             }
 
             // These nodes are suspended too, so that the type-dependent default sizes are not
             // applied to a freshly loaded item while the bindings are refreshed.
             foreach (IAdvancedBindingNode node in m_notOnPositionChange.OfType<IAdvancedBindingNode>())
             {
-                node.Mode = BindingMode.Suspended;
+                node.Mode = BindingMode.Deactivated;
             }
 
             // Runs before any target is refreshed, so the view only ever shows the corrected
@@ -421,14 +389,14 @@ namespace BrariTor.Windows.ViewModels
             foreach (IAdvancedBindingNode node in m_positionBindings.OfType<IAdvancedBindingNode>())
             {
                 node.ForceTargetUpdate();
-                node.Mode = BindingMode.TwoWay;
+                node.Mode = BindingMode.Actived;
             }
 
             // These nodes get no forced update: the sizes of the loaded item must stay as stored.
             // They only react to later type changes made by the user.
             foreach (IAdvancedBindingNode node in m_notOnPositionChange.OfType<IAdvancedBindingNode>())
             {
-                node.Mode = BindingMode.TwoWay;
+                node.Mode = BindingMode.Actived;
             }
         }
 

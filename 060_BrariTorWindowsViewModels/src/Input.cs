@@ -1,7 +1,6 @@
 using FentaVan.WPF.Controls;
 using System;
 using System.ComponentModel;
-using BrariTor.Design;
 using BrariTor.Windows.ViewModels.LatticeGirder;
 
 namespace BrariTor.Windows.ViewModels

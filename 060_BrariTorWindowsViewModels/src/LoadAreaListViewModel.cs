@@ -5,7 +5,7 @@ namespace BrariTor.Windows.ViewModels {
     using System.Windows;
     using FentaVan.WPF.Controls;
     using Commands;
-    using Project;
+    using BrariTor.Project;
     using Properties;
     using static BrariTor.EventExtensions;
 

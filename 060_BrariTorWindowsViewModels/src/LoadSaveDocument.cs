@@ -30,7 +30,7 @@ namespace BrariTor.Windows.ViewModels {
         }
 
         public bool LoadFile() {
-            var viewController = m_serviceProvider.GetService<IViewController>();
+            var viewController = m_serviceProvider.GetService<BrariTor.Services.IViewController>();
             var command = viewController.LoadModelCommand;
 
             var filenName = m_serviceProvider.GetService<ILoadSaveService>().FileName;
@@ -77,7 +77,7 @@ namespace BrariTor.Windows.ViewModels {
         }
 
         public bool SaveFile() {
-            var viewController = m_serviceProvider.GetService<IViewController>();
+            var viewController = m_serviceProvider.GetService<BrariTor.Services.IViewController>();
             var command = viewController.SaveModelCommand;
 
             var filenName = m_serviceProvider.GetService<ILoadSaveService>().FileName;

@@ -7,7 +7,6 @@ using FentaVan.IO;
 using FentaVan.Windows.ViewModels;
 using FentaVan.WPF.Controls;
 using Pririra.Exchange;
-using Pririra.External;
 using SellaVia.Common;
 using SellaVia.ExceptionHandling;
 using BrariTor.Commands;
@@ -273,7 +272,7 @@ namespace BrariTor.Windows.ViewModels
                         string logFileName = projectName;
                         projectName = Path.Combine( ProgramProperties.UserDataPath, projectName );
 
-                        AbstractCommand<string> saveCommand = ServiceContainerExtensions.GetService<IViewController>(ServiceProvider).SaveModelCommand;
+                        AbstractCommand<string> saveCommand = ServiceContainerExtensions.GetService<BrariTor.Services.IViewController>(ServiceProvider).SaveModelCommand;
                         // A save failure is swallowed, so the mail opens even when nothing was
                         // saved; the attachment below is added only if the file exists.
                         if(saveCommand.CanExecute( projectName ))

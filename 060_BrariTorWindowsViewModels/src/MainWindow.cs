@@ -7,7 +7,6 @@ using static BrariTor.EventExtensions;
 
 using static BrariTor.ServiceContainerExtensions;
 using BrariTor.Commands;
-using BrariTor.Windows.ViewModels.Contracts;
 using FentaVan.WPF.Controls;
 using BrariTor.Services;
 using FentaVan.IO;

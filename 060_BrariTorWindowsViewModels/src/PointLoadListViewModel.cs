@@ -9,7 +9,7 @@ namespace BrariTor.Windows.ViewModels
     /// <summary>
     /// Editable list of point loads with add, remove, insert and clear commands and a fatigue flag.
     /// </summary>
-    public sealed class PointLoadListViewModel : AbstractControlViewModel
+    public sealed class PointLoadListViewModel : FentaVan.Windows.ViewModels.AbstractControlViewModel
         {
         static readonly PropertyChangedEventArgs m_isFatigueArgs = EventExtensions.CreatePropertyChangedArgs<PointLoadListViewModel>( p => p.IsFatigue );
         static readonly PropertyChangedEventArgs m_pointLoadsArgs = EventExtensions.CreatePropertyChangedArgs<PointLoadListViewModel>( p => p.PointLoads );

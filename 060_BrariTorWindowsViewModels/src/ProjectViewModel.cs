@@ -1,7 +1,5 @@
-using FentaVan.WPF.Executables;
 
 using SellaVia.Data;
-using SellaVia.Extensions;
 
 using System;
 using System.ComponentModel;

@@ -1,5 +1,4 @@
 using BrariTor.Project;
-using BrariTor.Design;
 using System;
 using System.Linq.Expressions;
 using System.ComponentModel;

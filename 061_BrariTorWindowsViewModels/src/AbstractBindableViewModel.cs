@@ -1,7 +1,6 @@
 using FentaVan.Bindings.Storage;
 using FentaVan.Bindings;
 using FentaVan.Windows.ViewModels;
-using FentaVan.Bindings.Core;
 
 namespace BrariTor.Windows.ViewModels {
     public abstract class AbstractBindableViewModel : AbstractControlViewModel {

@@ -15,7 +15,7 @@ namespace BrariTor.Windows.ViewModels.LatticeGirder
       /// The change args are built once per class from the property expression, so renaming a
       /// property keeps its notification name in step.
       /// </summary>
-      private static readonly PropertyChangedEventArgs m_typeArgs = ((Expression<System.Func<LatticeGirderProperties, object>>)(p => p.Type)).CreatePropertyChangedArgs();   
+      private static readonly PropertyChangedEventArgs m_typeArgs = EventExtensions.CreatePropertyChangedArgs<LatticeGirderProperties>(p => p.Type);   
       public string Type
       {
          get { return m_type; }
@@ -30,7 +30,7 @@ namespace BrariTor.Windows.ViewModels.LatticeGirder
          }
       }
       
-      private static readonly PropertyChangedEventArgs m_heightArgs = ((Expression<System.Func<LatticeGirderProperties, object>>)(p => p.Height)).CreatePropertyChangedArgs();   
+      private static readonly PropertyChangedEventArgs m_heightArgs = EventExtensions.CreatePropertyChangedArgs<LatticeGirderProperties>(p => p.Height);   
       public string Height
       {
          get { return m_height; }
@@ -47,7 +47,7 @@ namespace BrariTor.Windows.ViewModels.LatticeGirder
             }
          }
       }
-      private static readonly PropertyChangedEventArgs m_bottomChordArgs = ((Expression<System.Func<LatticeGirderProperties, object>>)(p => p.BottomChord)).CreatePropertyChangedArgs();   
+      private static readonly PropertyChangedEventArgs m_bottomChordArgs = EventExtensions.CreatePropertyChangedArgs<LatticeGirderProperties>(p => p.BottomChord);   
       public string BottomChord
       {
          get { return m_bottomChord; }
@@ -61,7 +61,7 @@ namespace BrariTor.Windows.ViewModels.LatticeGirder
             }
          }
       }
-      private static readonly PropertyChangedEventArgs m_diagonalArgs = ((Expression<System.Func<LatticeGirderProperties, object>>)(p => p.Diagonal)).CreatePropertyChangedArgs();   
+      private static readonly PropertyChangedEventArgs m_diagonalArgs = EventExtensions.CreatePropertyChangedArgs<LatticeGirderProperties>(p => p.Diagonal);   
       public string Diagonal
       {
          get { return m_diagonal; }
@@ -75,7 +75,7 @@ namespace BrariTor.Windows.ViewModels.LatticeGirder
             }
          }
       }
-      private static readonly PropertyChangedEventArgs m_topChordArgs = ((Expression<System.Func<LatticeGirderProperties, object>>)(p => p.TopChord)).CreatePropertyChangedArgs();   
+      private static readonly PropertyChangedEventArgs m_topChordArgs = EventExtensions.CreatePropertyChangedArgs<LatticeGirderProperties>(p => p.TopChord);   
       public string TopChord
       {
          get { return m_topChord; }

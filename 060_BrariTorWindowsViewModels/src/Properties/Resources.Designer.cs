@@ -141,6 +141,15 @@ namespace BrariTor.Windows.ViewModels.Properties {
         }
         
         /// <summary>
+        ///   Looks up a localized string similar to Company.
+        /// </summary>
+        internal static string Company {
+            get {
+                return ResourceManager.GetString("Company", resourceCulture);
+            }
+        }
+        
+        /// <summary>
         ///   Looks up a localized string similar to Firma:.
         /// </summary>
         internal static string CompanyName {

@@ -27,9 +27,9 @@ namespace BrariTor.Windows.ViewModels.Slab
 		{
 			switch (item)
 			{
-				case (ESurfaceRoughness.Smooth):
+				case (ESurfaceRoughness.smooth):
 					return Resources.Smooth;
-				case (ESurfaceRoughness.Rough):
+				case (ESurfaceRoughness.rough):
 					return Resources.Rough;
 				default:
 					return base.getString(item);

@@ -23,7 +23,7 @@ namespace BrariTor.Windows.ViewModels.Validation
         {
             // The dialog is needed only when at least one failure carries an Invalid state;
             // failures without a state or with other states alone do not count.
-            return m_summary.Failures.Any(f => f.State?.State == BrariTor.Validation.EValidationStatus.Invalid);
+            return m_summary.Failures.Any(f => f.State?.State == BrariTor.Validation.EValidationStatus.Error);
         }
 
         public Boolean? ShowDialog()

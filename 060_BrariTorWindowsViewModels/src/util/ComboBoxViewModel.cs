@@ -82,6 +82,16 @@ namespace BrariTor.Windows.ViewModels.util
 			//Nothing to do here
 		}
 
+		/// <summary>
+		/// Shows each item as the given provider writes it.
+		/// </summary>
+		public ComboBoxViewModel(Func<T, String> itemTextProvider)
+		{
+			m_itemTextProvider = itemTextProvider ?? throw new ArgumentNullException(nameof(itemTextProvider));
+		}
+
+		private readonly Func<T, String> m_itemTextProvider;
+
 		#endregion
 
 		#region IWeakEventListener Members
@@ -161,7 +171,7 @@ namespace BrariTor.Windows.ViewModels.util
 		protected virtual String getString(T item)
 		{
 			// A null item gives an empty text.
-			return String.Format("{0}", item);
+			return m_itemTextProvider == null ? String.Format("{0}", item) : m_itemTextProvider(item);
 		}
 
 		protected virtual String getForeground(T item)
