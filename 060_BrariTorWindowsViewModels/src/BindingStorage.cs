@@ -142,7 +142,7 @@ namespace BrariTor.Windows.ViewModels
             m_positionBindings.AddOneWay(()=> positionProvider.Model.Slab.Type, 
                 () => mainWindow.Input.LatticeGirder.IsBaseLatticeGirderEnabled,
                 modelData => modelData != ESlabType.PrefabricatedSlab);
-            // A complete slab always sets the base girder flag. Any other slab type leaves the
+            // A prefabricated slab always sets the base girder flag. Any other slab type leaves the
             // checkbox value as it currently is.
             m_positionBindings.AddOneWay(() => positionProvider.Model.Slab.Type,
                 () => mainWindow.Input.LatticeGirder.IsBaseLatticeGirder,
@@ -181,10 +181,8 @@ namespace BrariTor.Windows.ViewModels
                 () => mainWindow.Input.LatticeGirder.LatticeGirderHeights.SelectedItem,
                 modelData => Convert.ToInt32(positionProvider.Model.LatticeGirder.AssemblingLatticeGirderProperties.Height[Linear.cm]),
                 viewModelData => MeasurementBase<Linear, MeasurementUnit<Linear>>.Create(viewModelData, Linear.cm).ValueSI, 0);
-            // Kept in m_notOnPositionChange so this default applies only when the user changes the
-            // girder type, not when an item is loaded. For L95, L120 and L140 the height combobox
-            // is reset to 7. Any other type keeps its current height value, created as mm and read
-            // back as SI.
+            // Kept in m_notOnPositionChange so this applies only when the user changes the girder
+            // type, not when an item is loaded: the height combobox keeps the current height in cm.
             m_notOnPositionChange.AddOneWay(
                 () => positionProvider.Model.LatticeGirder.AssemblingLatticeGirderProperties.Type,
                 () => mainWindow.Input.LatticeGirder.LatticeGirderHeights.SelectedItem,
@@ -199,9 +197,8 @@ namespace BrariTor.Windows.ViewModels
                 () => mainWindow.Input.LatticeGirder.LatticeGirderChordsBottom.SelectedItem,
                 modelData => Convert.ToInt32(positionProvider.Model.LatticeGirder.AssemblingLatticeGirderProperties.BottomChord[Linear.mm]),
                 viewModelData => MeasurementBase<Linear, MeasurementUnit<Linear>>.Create(viewModelData, Linear.mm).ValueSI, 0);
-            // Same rule as for the height: for L95, L120 and L140 the bottom chord combobox is
-            // reset to 5, and other types keep their current value. The load of an item never
-            // triggers it.
+            // Same rule as for the height: the bottom chord keeps its current value in mm. The load
+            // of an item never triggers it.
             m_notOnPositionChange.AddOneWay(
                 () => positionProvider.Model.LatticeGirder.AssemblingLatticeGirderProperties.Type,
                 () => mainWindow.Input.LatticeGirder.LatticeGirderChordsBottom.SelectedItem,
@@ -226,8 +223,6 @@ namespace BrariTor.Windows.ViewModels
                 () => mainWindow.Input.LatticeGirder.LatticeGirderChordsTop.SelectedItem,
                 modelData => Convert.ToInt32(positionProvider.Model.LatticeGirder.AssemblingLatticeGirderProperties.TopChord[Linear.mm]),
                 viewModelData => MeasurementBase<Linear, MeasurementUnit<Linear>>.Create(viewModelData, Linear.mm).ValueSI, 0);
-            // For L95, L120 and L140 the top chord defaults to 8, and to 5 for the bottom chord
-            // and diagonals.
             m_notOnPositionChange.AddOneWay(
                 () => positionProvider.Model.LatticeGirder.AssemblingLatticeGirderProperties.Type,
                 () => mainWindow.Input.LatticeGirder.LatticeGirderChordsTop.SelectedItem,
@@ -248,8 +243,7 @@ namespace BrariTor.Windows.ViewModels
                 () => mainWindow.Input.LatticeGirder.AdditionalLatticeGirderHeights.SelectedItem,
                 modelData => Convert.ToInt32(positionProvider.Model.LatticeGirder.AdditionalLatticeGirderProperties.Height[Linear.cm]),
                 viewModelData => MeasurementBase<Linear, MeasurementUnit<Linear>>.Create(viewModelData, Linear.cm).ValueSI, 0);
-            // Mirrors the assembling girder defaults for the additional girder: height 7, bottom
-            // chord 5, diagonals 5, top chord 8 for L95, L120 and L140.
+            // Mirrors the assembling girder rules for the additional girder.
             m_notOnPositionChange.AddOneWay(
                 () => positionProvider.Model.LatticeGirder.AdditionalLatticeGirderProperties.Type,
                 () => mainWindow.Input.LatticeGirder.AdditionalLatticeGirderHeights.SelectedItem,

@@ -76,10 +76,10 @@ namespace BrariTor.Windows.ViewModels
 
             // add buttons
             m_exchangeButtons = new ObservableCollection<DataExchangeButton>();
-            // Both buttons share one generator; BrariTor is added before ProFi, and that order is
+            // Both buttons share one generator; FiMo is added before ProFi, and that order is
             // the order of the collection.
             m_exchangeButtons.Add(
-                DataExchangeButton.Create( EApplication.BrariTor, generator ) );
+                DataExchangeButton.Create( EApplication.FiMo, generator ) );
             m_exchangeButtons.Add(
                 DataExchangeButton.Create( EApplication.ProFi, generator ) );
             }

@@ -20,7 +20,18 @@ namespace SellaVia.Kernel
             if (string.IsNullOrEmpty(typeName))
                 throw new ConfigurationErrorsException($"The configuration names no {MainKey} class.");
 
-            var type = FindType(typeName);
+            Type type;
+            try
+            {
+                type = FindType(typeName);
+            }
+            catch (FileNotFoundException e) when (IsWpf(e.FileName))
+            {
+                // The class is there, but it is a WPF application and this runtime has no WPF.
+                Console.Error.WriteLine($"{typeName} is a WPF program, and WPF is missing here: this runtime has no {new AssemblyName(e.FileName).Name}. The program needs the .NET Framework with WPF (Windows).");
+                Environment.ExitCode = 1;
+                return;
+            }
             if (type == null || !typeof(IMain).IsAssignableFrom(type))
             {
                 Console.Error.WriteLine($"The class {typeName} that starts this program is not there.");
@@ -30,6 +41,12 @@ namespace SellaVia.Kernel
 
             var main = (IMain)Activator.CreateInstance(type);
             main.Main(args);
+        }
+
+        private static bool IsWpf(string assemblyName)
+        {
+            var name = assemblyName == null ? string.Empty : new AssemblyName(assemblyName).Name;
+            return name == "PresentationFramework" || name == "PresentationCore";
         }
 
         private static Type FindType(string typeName)

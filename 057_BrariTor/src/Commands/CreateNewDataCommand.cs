@@ -44,8 +44,11 @@ namespace BrariTor.Commands
             var root = ((SellaVia.Services.IDataElementService)dataElementService).Root;
             root.Clear();
             dataElementService.Add(new Position { Name = "1" });
-            // As after loading a file, the views hear the model from now on.
-            Services.GetService<IViewController>().Enabled = true;
+            // As after loading a file, the views hear the model from now on and are told of the
+            // new document's position once, which the position provider then serves.
+            var viewController = Services.GetService<IViewController>();
+            viewController.Enabled = true;
+            viewController.Refresh();
             root.Changed = false;
             LoadFileCommand.Baseline(Services);
         }
