@@ -7,7 +7,6 @@ using FentaVan.IO;
 using FentaVan.Windows.ViewModels;
 using FentaVan.WPF.Controls;
 using Pririra.Exchange;
-using Pririra.External;
 using SellaVia.Common;
 using SellaVia.ExceptionHandling;
 using BrariTor.Commands;
@@ -77,10 +76,10 @@ namespace BrariTor.Windows.ViewModels
 
             // add buttons
             m_exchangeButtons = new ObservableCollection<DataExchangeButton>();
-            // Both buttons share one generator; BrariTor is added before ProFi, and that order is
+            // Both buttons share one generator; FiMo is added before ProFi, and that order is
             // the order of the collection.
             m_exchangeButtons.Add(
-                DataExchangeButton.Create( EApplication.BrariTor, generator ) );
+                DataExchangeButton.Create( EApplication.FiMo, generator ) );
             m_exchangeButtons.Add(
                 DataExchangeButton.Create( EApplication.ProFi, generator ) );
             }
@@ -273,7 +272,7 @@ namespace BrariTor.Windows.ViewModels
                         string logFileName = projectName;
                         projectName = Path.Combine( ProgramProperties.UserDataPath, projectName );
 
-                        AbstractCommand<string> saveCommand = ServiceContainerExtensions.GetService<IViewController>(ServiceProvider).SaveModelCommand;
+                        AbstractCommand<string> saveCommand = ServiceContainerExtensions.GetService<BrariTor.Services.IViewController>(ServiceProvider).SaveModelCommand;
                         // A save failure is swallowed, so the mail opens even when nothing was
                         // saved; the attachment below is added only if the file exists.
                         if(saveCommand.CanExecute( projectName ))
