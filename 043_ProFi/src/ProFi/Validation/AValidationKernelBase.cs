@@ -2,7 +2,7 @@ using System;
 using System.Collections.Generic;
 using System.ComponentModel;
 using System.Data;
-using System.Data.OleDb;
+using System.Data.Odbc;
 using System.Reflection;
 using System.Windows;
 using SellaVia.Common;
@@ -601,22 +601,22 @@ namespace ProFi.Validation
 
         private DataTable loadVars()
         {
-            var cmd = new OleDbCommand("QueryVarEnums");
+            var cmd = new OdbcCommand("QueryVarEnums");
             cmd.CommandType = CommandType.StoredProcedure;
             return DataBaseService.readDataTable(cmd, "TAB_VALUEVARENUM");
         }
 
-        private OleDbCommand createRangeQuery(string propertyName, string designCodeID, int unitCase)
+        private OdbcCommand createRangeQuery(string propertyName, string designCodeID, int unitCase)
         {
-            var cmd = new OleDbCommand("QueryValueRangeByName");
+            var cmd = new OdbcCommand("QueryValueRangeByName");
             cmd.CommandType = CommandType.StoredProcedure;
-            var param = new OleDbParameter("@PropertyName", OleDbType.VarChar);
+            var param = new OdbcParameter("@PropertyName", OdbcType.VarChar);
             param.Value = propertyName;
             cmd.Parameters.Add(param);
-            param = new OleDbParameter("@DesignCode", OleDbType.VarChar);
+            param = new OdbcParameter("@DesignCode", OdbcType.VarChar);
             param.Value = designCodeID;
             cmd.Parameters.Add(param);
-            param = new OleDbParameter("@Case", OleDbType.Integer);
+            param = new OdbcParameter("@Case", OdbcType.Int);
             param.Value = unitCase;
             cmd.Parameters.Add(param);
             return cmd;
