@@ -58,6 +58,13 @@ Imports SellaVia.Measurement
         Assert.IsFalse(v.IsSuccess)
     End Sub
 
+    <TestMethod> Public Sub Sia2013AnchorsChosenAutomaticallyGetTheNoteOnTheirDiameter()
+        Dim v = Validate(NewPosition("SIA 262:2013")) ' anchors "auto": the note text holds braces of its formula
+        Dim note = v.Messages.Single(Function(m) m.ID = 100) ' WAR_SIA262_2013_DVAnchorDiameter
+        Assert.AreEqual(EValidationType.INFORMATION, note.Type)
+        StringAssert.Contains(note.Text, "c_{bu})/7")
+    End Sub
+
     <TestMethod> Public Sub StudRailsAreCheckedAgainstRulesAndStoredRanges()
         Dim spacing = NewPosition("SIA 262", EUnitCase.SI) ' the stud-rail case: the SIA 262 HDBS kernel
         Assert.IsTrue(spacing.IsHDBS)
