@@ -44,7 +44,7 @@ namespace BrariTor.Printing
 
                 // Only the container itself is checked for null here; the view controller returned
                 // from it is not.
-                return this.ServiceContainer.GetService<IViewController>().Model as IPosition;
+                return this.ServiceContainer.GetService<BrariTor.Services.IViewController>().Model as IPosition;
             }
         }
 
@@ -52,7 +52,7 @@ namespace BrariTor.Printing
         /// Each service is looked up on every access rather than cached, so a replaced registration
         /// is picked up on the next call.
         /// </summary>
-        protected IMeasurementService MeasurementService
+        protected ProFi.Contracts.IMeasurementService MeasurementService
         {
             get
             {
@@ -61,7 +61,7 @@ namespace BrariTor.Printing
                     return null;
                 }
 
-                return this.ServiceContainer.GetService<IMeasurementService>();
+                return this.ServiceContainer.GetService<ProFi.Contracts.IMeasurementService>();
             }
         }
 

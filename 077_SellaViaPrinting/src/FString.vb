@@ -1,5 +1,3 @@
-Imports System.Text.RegularExpressions
-
 ''' <summary>
 ''' Draws one line of text with the inline markup of the print pages:
 ''' &lt;/BOLD/x/&gt;, &lt;/ITA/x/&gt;, &lt;/UNL/x/&gt;, &lt;/SMALL/x/&gt; and combinations such as
@@ -7,11 +5,9 @@ Imports System.Text.RegularExpressions
 ''' characters of the symbol font (letters give Greek letters, &lt;/SYM/#198/&gt; a character
 ''' code), &lt;/WDS/#n/&gt; a character of the dingbat font; &lt;/TAB/mm/&gt; or &lt;/TAB[mm]/&gt;
 ''' a tab stop, measured from the point the text starts at; &lt;/SQR/n/&gt;x&lt;/SQR/E/&gt; the
-''' n-th root of x; &lt;/COLOR/c/&gt;x&lt;/COLOR/&gt; x in the colour c.
+''' n-th root of x; &lt;/COLOR/c/&gt;x&lt;/COLOR/&gt; x in the colour c. Tags may hold tags.
 ''' </summary>
 Public Class FString
-
-  Private Shared ReadOnly TagPattern As New Regex("</([A-Za-z]+(?:\+[A-Za-z]+)*)(?:\[([^\]]*)\])?/(?:([^/]*)/)?>", RegexOptions.Compiled)
 
   ' The symbol font's characters from code 32 on, as Unicode.
   Private Const SymbolLow As String =
@@ -68,86 +64,139 @@ Public Class FString
       Case StringAlignment.Far : top = y - lineHeight
     End Select
     If String.IsNullOrEmpty(text) Then Return x
+    Dim run As New RunState With {.Graphics = tg, .Font = font, .BaseBrush = brush, .Brush = brush, .X = x, .Top = top,
+                                  .LineHeight = lineHeight, .TabOrigin = tabOrigin, .Draw = draw}
+    RenderRun(run, text, FontStyle.Regular, 1.0F, 0.0F)
+    Return run.X
+  End Function
 
-    Dim current As Single = x
-    Dim currentBrush As Brush = brush
-    Dim rootStart As New Stack(Of Single)
-    Dim rootIndex As New Stack(Of String)
+  ''' <summary>
+  ''' Where a line's output stands while its parts are drawn.
+  ''' </summary>
+  Private Class RunState
+    Public Graphics As TextGraphics
+    Public Font As Font
+    Public BaseBrush As Brush
+    Public Brush As Brush
+    Public X As Single
+    Public Top As Single
+    Public LineHeight As Single
+    Public TabOrigin As Single
+    Public Draw As Boolean
+    Public ReadOnly RootStart As New Stack(Of Single)
+  End Class
+
+  ''' <summary>
+  ''' Draws a text whose tags may hold further tags (&lt;/UNL/&lt;/BOLD/x/&gt;/&gt;): a tag's
+  ''' content runs to the "/&gt;" that closes it.
+  ''' </summary>
+  Private Shared Sub RenderRun(ByVal run As RunState, ByVal text As String, ByVal style As FontStyle, ByVal scale As Single, ByVal shift As Single)
     Dim position As Integer = 0
-    For Each m As Match In TagPattern.Matches(text)
-      current = Part(tg, text.Substring(position, m.Index - position), font, FontStyle.Regular, 1.0F, 0, currentBrush, current, top, lineHeight, draw)
-      position = m.Index + m.Length
-      Dim tag As String = m.Groups(1).Value.ToUpperInvariant()
-      Dim content As String = If(m.Groups(3).Success, m.Groups(3).Value, m.Groups(2).Value)
-      Select Case tag
-        Case "BOT"
-          current = Part(tg, content, font, FontStyle.Regular, 0.7F, 0.42F, currentBrush, current, top, lineHeight, draw)
-        Case "TOP"
-          current = Part(tg, content, font, FontStyle.Regular, 0.7F, -0.08F, currentBrush, current, top, lineHeight, draw)
-        Case "SYM"
-          current = Part(tg, Symbol(content), font, FontStyle.Regular, 1.0F, 0, currentBrush, current, top, lineHeight, draw)
-        Case "WDS"
-          current = Part(tg, Dingbat(content), font, FontStyle.Regular, 1.0F, 0, currentBrush, current, top, lineHeight, draw)
-        Case "TAB"
-          Dim tab As Double
-          If Double.TryParse(content, Globalization.NumberStyles.Float, Globalization.CultureInfo.CurrentCulture, tab) OrElse
-             Double.TryParse(content, Globalization.NumberStyles.Float, Globalization.CultureInfo.InvariantCulture, tab) Then
-            current = tabOrigin + CSng(tab)
-          End If
-        Case "COLOR"
-          If content.Length = 0 Then
-            currentBrush = brush
-          Else
-            currentBrush = New SolidBrush(ToColor(content))
-          End If
-        Case "SQR"
-          If content.ToUpperInvariant() = "E" Then
-            If rootStart.Count > 0 Then
-              Dim start As Single = rootStart.Pop()
-              rootIndex.Pop()
-              If draw Then
-                Using pen As New Pen(currentBrush, lineHeight * 0.05F)
-                  tg.Graphics.DrawLine(pen, start, top + lineHeight * 0.1F, current, top + lineHeight * 0.1F)
-                End Using
-              End If
-            End If
-          Else
-            If content <> "2" AndAlso content.Length > 0 Then
-              current = Part(tg, content, font, FontStyle.Regular, 0.6F, -0.1F, currentBrush, current, top, lineHeight, draw)
-            End If
-            current = Part(tg, "√", font, FontStyle.Regular, 1.0F, 0, currentBrush, current, top, lineHeight, draw)
-            rootStart.Push(current)
-            rootIndex.Push(content)
-          End If
-        Case Else
-          Dim style As FontStyle = FontStyle.Regular
-          Dim scale As Single = 1.0F
-          For Each name As String In tag.Split("+"c)
-            Select Case name
-              Case "BOLD" : style = style Or FontStyle.Bold
-              Case "ITA" : style = style Or FontStyle.Italic
-              Case "UNL" : style = style Or FontStyle.Underline
-              Case "SMALL" : scale = 0.8F
-            End Select
-          Next
-          current = Part(tg, content, font, style, scale, 0, currentBrush, current, top, lineHeight, draw)
-      End Select
-    Next
-    current = Part(tg, text.Substring(position), font, FontStyle.Regular, 1.0F, 0, currentBrush, current, top, lineHeight, draw)
-    Return current
-  End Function
-
-  Private Shared Function Part(ByVal tg As TextGraphics, ByVal text As String, ByVal font As Font, ByVal style As FontStyle, ByVal scale As Single,
-                               ByVal shift As Single, ByVal brush As Brush, ByVal x As Single, ByVal top As Single, ByVal lineHeight As Single,
-                               ByVal draw As Boolean) As Single
-    If String.IsNullOrEmpty(text) Then Return x
-    Using worldFont As Font = tg.MakeFont(font, font.Style Or style, scale)
-      If draw Then
-        tg.DrawString(text, worldFont, brush, x, top + shift * lineHeight + (1.0F - scale) * lineHeight * 0.75F)
+    While position < text.Length
+      Dim open As Integer = text.IndexOf("</", position, StringComparison.Ordinal)
+      Dim slash As Integer = If(open < 0, -1, text.IndexOf("/"c, open + 2))
+      If slash < 0 Then
+        Part(run, text.Substring(position), style, scale, shift)
+        Return
       End If
-      Return x + tg.Width(text, worldFont)
+      Part(run, text.Substring(position, open - position), style, scale, shift)
+      Dim name As String = text.Substring(open + 2, slash - open - 2)
+      Dim content As String = String.Empty
+      Dim after As Integer
+      If slash + 1 < text.Length AndAlso text(slash + 1) = ">"c Then
+        after = slash + 2
+      Else
+        Dim depth As Integer = 1
+        Dim i As Integer = slash + 1
+        While i < text.Length - 1
+          If text(i) = "<"c AndAlso text(i + 1) = "/"c Then
+            depth += 1
+            i += 2
+          ElseIf text(i) = "/"c AndAlso text(i + 1) = ">"c Then
+            depth -= 1
+            If depth = 0 Then Exit While
+            i += 2
+          Else
+            i += 1
+          End If
+        End While
+        If depth <> 0 Then
+          Part(run, text.Substring(open), style, scale, shift)
+          Return
+        End If
+        content = text.Substring(slash + 1, i - slash - 1)
+        after = i + 2
+      End If
+      Dim bracket As Integer = name.IndexOf("["c)
+      If bracket >= 0 Then
+        content = name.Substring(bracket + 1).TrimEnd("]"c)
+        name = name.Substring(0, bracket)
+      End If
+      Tag(run, name.ToUpperInvariant(), content, style, scale, shift)
+      position = after
+    End While
+  End Sub
+
+  Private Shared Sub Tag(ByVal run As RunState, ByVal name As String, ByVal content As String, ByVal style As FontStyle, ByVal scale As Single, ByVal shift As Single)
+    Select Case name
+      Case "BOT"
+        RenderRun(run, content, style, scale * 0.7F, shift + 0.25F * scale)
+      Case "TOP"
+        RenderRun(run, content, style, scale * 0.7F, shift - 0.08F * scale)
+      Case "SYM"
+        Part(run, Symbol(content), style, scale, shift)
+      Case "WDS"
+        Part(run, Dingbat(content), style, scale, shift)
+      Case "TAB"
+        Dim tab As Double
+        If Double.TryParse(content, Globalization.NumberStyles.Float, Globalization.CultureInfo.CurrentCulture, tab) OrElse
+           Double.TryParse(content, Globalization.NumberStyles.Float, Globalization.CultureInfo.InvariantCulture, tab) Then
+          run.X = run.TabOrigin + CSng(tab)
+        End If
+      Case "COLOR"
+        run.Brush = If(content.Length = 0, run.BaseBrush, New SolidBrush(ToColor(content)))
+      Case "SQR"
+        If content.ToUpperInvariant() = "E" Then
+          If run.RootStart.Count > 0 Then
+            Dim start As Single = run.RootStart.Pop()
+            If run.Draw Then
+              Dim y As Single = run.Top + shift * run.LineHeight + run.LineHeight * 0.1F
+              Using pen As New Pen(run.Brush, run.LineHeight * 0.05F)
+                run.Graphics.Graphics.DrawLine(pen, start, y, run.X, y)
+              End Using
+            End If
+          End If
+        Else
+          If content <> "2" AndAlso content.Length > 0 Then
+            Part(run, content, style, scale * 0.6F, shift - 0.1F * scale)
+          End If
+          Part(run, "√", style, scale, shift)
+          run.RootStart.Push(run.X)
+        End If
+      Case Else
+        Dim tagStyle As FontStyle = style
+        Dim tagScale As Single = scale
+        For Each part As String In name.Split("+"c)
+          Select Case part
+            Case "BOLD" : tagStyle = tagStyle Or FontStyle.Bold
+            Case "ITA" : tagStyle = tagStyle Or FontStyle.Italic
+            Case "UNL" : tagStyle = tagStyle Or FontStyle.Underline
+            Case "SMALL" : tagScale = scale * 0.8F
+          End Select
+        Next
+        RenderRun(run, content, tagStyle, tagScale, shift)
+    End Select
+  End Sub
+
+  Private Shared Sub Part(ByVal run As RunState, ByVal text As String, ByVal style As FontStyle, ByVal scale As Single, ByVal shift As Single)
+    If String.IsNullOrEmpty(text) Then Return
+    Using worldFont As Font = run.Graphics.MakeFont(run.Font, run.Font.Style Or style, scale)
+      If run.Draw Then
+        run.Graphics.DrawString(text, worldFont, run.Brush, run.X, run.Top + shift * run.LineHeight + (1.0F - scale) * run.LineHeight * 0.75F)
+      End If
+      run.X += run.Graphics.Width(text, worldFont)
     End Using
-  End Function
+  End Sub
 
   ''' <summary>
   ''' The characters of the symbol font: "#198" is the code 198, other text goes letter by letter.

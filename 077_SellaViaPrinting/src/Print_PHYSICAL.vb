@@ -56,16 +56,31 @@ Public Class Print_PHYSICAL
 
   ''' <summary>
   ''' Turns the drawing by 270 degrees for a landscape page when the device gives a portrait
-  ''' surface, so the caller draws in landscape millimetres (x along the long side). A device that
-  ''' already gives a landscape surface is left as it is.
+  ''' surface, so the caller draws in landscape millimetres (x along the long side). Under Mono
+  ''' the print and preview surfaces stay portrait; a device that turns the page itself (page
+  ''' bounds wider than tall) is left as it is.
   ''' </summary>
   Public Sub Drive270(ByRef g As Graphics)
-    Dim bounds As RectangleF = g.VisibleClipBounds
-    If bounds.Height > bounds.Width Then
-      g.TranslateTransform(0, bounds.Height)
+    If Me.PrintDocument Is Nothing Then Return
+    Dim settings As PageSettings = Me.PrintDocument.DefaultPageSettings
+    Dim bounds As Rectangle = settings.Bounds
+    Dim portraitSurface As Boolean = bounds.Height > bounds.Width OrElse Type.GetType("Mono.Runtime") IsNot Nothing
+    If settings.Landscape AndAlso portraitSurface Then
+      Dim paperHeight As Single = Math.Max(settings.PaperSize.Width, settings.PaperSize.Height) * 0.254F
+      g.TranslateTransform(0, CSng(paperHeight * MillimeterToPageUnit(g.PageUnit, g.PageScale)))
       g.RotateTransform(270)
     End If
   End Sub
+
+  Private Shared Function MillimeterToPageUnit(ByVal unit As GraphicsUnit, ByVal scale As Single) As Double
+    Select Case unit
+      Case GraphicsUnit.Millimeter : Return 1 / scale
+      Case GraphicsUnit.Inch : Return 1 / 25.4 / scale
+      Case GraphicsUnit.Point : Return 72 / 25.4 / scale
+      Case GraphicsUnit.Document : Return 300 / 25.4 / scale
+      Case Else : Return 100 / 25.4 / scale
+    End Select
+  End Function
 
   Private Shared Function PageSizeMillimeter(ByVal settings As PageSettings) As SizeF
     Dim size As PaperSize = settings.PaperSize

@@ -26,11 +26,22 @@ Friend Class TextGraphics
       Case GraphicsUnit.Display : m_UnitsPerInch = 100.0F / scale
       Case Else : m_UnitsPerInch = g.DpiX / scale
     End Select
+    ' Device units per inch: the resolution, but a printer surface of libgdiplus (which shows no
+    ' visible area) takes text in points, and there a clip would cut the text at the wrong place:
+    ' the text goes unclipped (the caller's clip comes back on Dispose).
+    Dim deviceX As Single = g.DpiX
+    Dim deviceY As Single = g.DpiY
+    Dim visible As RectangleF = g.VisibleClipBounds
+    If visible.Width <= 0 OrElse visible.Height <= 0 Then
+      deviceX = 72.0F
+      deviceY = 72.0F
+      g.ResetClip()
+    End If
     Dim world As Matrix = g.Transform
     g.PageUnit = GraphicsUnit.Pixel
     g.PageScale = 1.0F
     g.ResetTransform()
-    g.ScaleTransform(g.DpiX / m_UnitsPerInch, g.DpiY / m_UnitsPerInch)
+    g.ScaleTransform(deviceX / m_UnitsPerInch, deviceY / m_UnitsPerInch)
     g.MultiplyTransform(world)
   End Sub
 

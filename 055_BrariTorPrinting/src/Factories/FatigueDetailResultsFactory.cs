@@ -1,4 +1,3 @@
-using SellaVia.Common.Foundation;
 using System;
 using System.Collections.Generic;
 using System.Drawing;
@@ -224,10 +223,10 @@ namespace BrariTor.Printing.Factories
         {
             var lfGirderType = leftGirder.LatticeGriderType;
             var rgGirderType = rightGirder.LatticeGriderType;
-            // Girder types ALR, ALR_SR and BS on either side are not counted for shear. Only a
+            // Girder types E, D and EV on either side are not counted for shear. Only a
             // notice is printed, and no values follow.
-            if (lfGirderType == ELatticeGirderType.ALR || lfGirderType == ELatticeGirderType.ALR_SR || lfGirderType == ELatticeGirderType.BS ||
-                rgGirderType == ELatticeGirderType.ALR || rgGirderType == ELatticeGirderType.ALR_SR || rgGirderType == ELatticeGirderType.BS)
+            if (lfGirderType == ELatticeGirderType.E || lfGirderType == ELatticeGirderType.D || lfGirderType == ELatticeGirderType.EV ||
+                rgGirderType == ELatticeGirderType.E || rgGirderType == ELatticeGirderType.D || rgGirderType == ELatticeGirderType.EV)
             {
                 m_content.AddLine(ArrowToLeft + "Die Gitterträger werden nicht für die Aufnahme der Querkraft angesetzt.");
                 m_content.AddLine();
@@ -249,12 +248,12 @@ namespace BrariTor.Printing.Factories
                 // and from the right value otherwise.
                 IVRdsValuesResults commonResult = leftResult ?? rightResult;
 
-                // For DiagonalLeft girders with α not equal to 90°, the formula uses (cotθ +
+                // For girders along with α not equal to 90°, the formula uses (cotθ +
                 // cotα)·sinα. At α = 90°, cotα = 0 and sinα = 1, so it reduces to plain cotθ. The
                 // 0.01° tolerance picks that case.
                 m_content.AddLine(Tab40 + delta 
                     + Bracket(ValueString(commonResult.Alpha[SellaVia.Measurement.Degree.DEG], "0.##") + "°") + EqualSign_Space + Asw(ESide.None) + Div_Space + sg(ESide.None) + Dot + dsRsd + Dot
-                    + (leftGirder.LatticeGirderDirection == ELatticeGirderDirection.DiagonalLeft && Math.Abs(commonResult.Alpha[SellaVia.Measurement.Degree.DEG] - 90) > 0.01 
+                    + (leftGirder.LatticeGirderDirection == ELatticeGirderDirection.along && Math.Abs(commonResult.Alpha[SellaVia.Measurement.Degree.DEG] - 90) > 0.01 
                         ? Bracket(cotTheta(ESide.None) + Plus + cotAlpha) + Dot + sinAlpha
                         : cotTheta(ESide.None)) 
                         + Dot + bw + Dot + "z");
@@ -276,7 +275,7 @@ namespace BrariTor.Printing.Factories
                     // Asw in mm² is multiplied by 1000 and printed over 10⁶, matching the m²/m²
                     // notation of the Asw formula line.
                     m_content.AddLine(Delta + VRdsy(ESide.Left) + Bracket(ValueString(commonResult.Alpha[SellaVia.Measurement.Degree.DEG], "0.##") + "°") + EqualSign_Space + ValueString(commonResult.Asw[SellaVia.Measurement.Surface.mm2] * 1000, 0) + Div_Space + "10" + Pow("6") + Div_Space + ValueString(leftGirder.sG[SellaVia.Measurement.Linear.m], "0.###") + Dot + ValueString(leftResult.fyd[SellaVia.Measurement.Distributedload.N_mm2], 1) + Dot +
-                        (leftGirder.LatticeGirderDirection == ELatticeGirderDirection.DiagonalLeft && Math.Abs(leftResult.Alpha[SellaVia.Measurement.Degree.DEG] - 90) > 0.01 
+                        (leftGirder.LatticeGirderDirection == ELatticeGirderDirection.along && Math.Abs(leftResult.Alpha[SellaVia.Measurement.Degree.DEG] - 90) > 0.01 
                         ? Bracket(ValueString(m_fatigueLeft.FatigueDetailResults.ShearDesignDetailResults.cotTheta, 2) + Plus + "1/tan " + ValueString(commonResult.Alpha[SellaVia.Measurement.Degree.DEG], "0.##") + "°") + Dot + "sin " + ValueString(commonResult.Alpha[SellaVia.Measurement.Degree.DEG], "0.##") + "°"
                         : ValueString(m_fatigueLeft.FatigueDetailResults.ShearDesignDetailResults.cotTheta, 2)) + Dot + ValueString(m_fatigueLeft.FatigueDetailResults.ShearDesignDetailResults.bw[SellaVia.Measurement.Linear.m], "0.##") + Dot + ValueString(m_fatigueLeft.FatigueDetailResults.ShearDesignDetailResults.z[SellaVia.Measurement.Linear.m], "0.###"));
 
@@ -286,7 +285,7 @@ namespace BrariTor.Printing.Factories
                 if (rightResult != null && m_fatigueRight.FatigueDetailResults.ShearDesignDetailResults.IsShearReinforcement_necessary)
                 {
                     m_content.AddLine(Tab40 + Delta + VRdsy(ESide.Right) + Bracket(ValueString(commonResult.Alpha[SellaVia.Measurement.Degree.DEG], "0.##") + "°") + EqualSign_Space + ValueString(commonResult.Asw[SellaVia.Measurement.Surface.mm2] * 1000, 0) + Div_Space + "10" + Pow("6") + Div_Space + ValueString(rightGirder.sG[SellaVia.Measurement.Linear.m], "0.###") + Dot + ValueString(rightResult.fyd[SellaVia.Measurement.Distributedload.N_mm2], 1) + Dot +
-                        (rightGirder.LatticeGirderDirection == ELatticeGirderDirection.DiagonalLeft && Math.Abs(rightResult.Alpha[SellaVia.Measurement.Degree.DEG] - 90) > 0.01 
+                        (rightGirder.LatticeGirderDirection == ELatticeGirderDirection.along && Math.Abs(rightResult.Alpha[SellaVia.Measurement.Degree.DEG] - 90) > 0.01 
                         ? Bracket(ValueString(m_fatigueRight.FatigueDetailResults.ShearDesignDetailResults.cotTheta, 2) + Plus + "1/tan " + ValueString(commonResult.Alpha[SellaVia.Measurement.Degree.DEG], "0.##") + "°") + Dot + "sin " + ValueString(commonResult.Alpha[SellaVia.Measurement.Degree.DEG], "0.##") + "°"
                         : ValueString(m_fatigueRight.FatigueDetailResults.ShearDesignDetailResults.cotTheta, 2)) + Dot + ValueString(m_fatigueRight.FatigueDetailResults.ShearDesignDetailResults.bw[SellaVia.Measurement.Linear.m], "0.##") + Dot + ValueString(m_fatigueRight.FatigueDetailResults.ShearDesignDetailResults.z[SellaVia.Measurement.Linear.m], "0.###"));
 
@@ -298,10 +297,10 @@ namespace BrariTor.Printing.Factories
 
 
             // && binds tighter than ||, so each side is checked on its own. The notice appears if
-            // either side has an ALR or BS girder with a geometric diagonal angle below 45°, with
+            // either side has an E or EV girder with a geometric diagonal angle below 45°, with
             // a small tolerance at 44.999.
-            if ((leftGirder.LatticeGriderType == ELatticeGirderType.ALR || leftGirder.LatticeGriderType == ELatticeGirderType.BS)
-                && leftGirder.AlphaGeo1[SellaVia.Measurement.Degree.DEG] < 44.999 || (rightGirder.LatticeGriderType == ELatticeGirderType.ALR || rightGirder.LatticeGriderType == ELatticeGirderType.BS) && rightGirder.AlphaGeo1[SellaVia.Measurement.Degree.DEG] < 44.999)
+            if ((leftGirder.LatticeGriderType == ELatticeGirderType.E || leftGirder.LatticeGriderType == ELatticeGirderType.EV)
+                && leftGirder.AlphaGeo1[SellaVia.Measurement.Degree.DEG] < 44.999 || (rightGirder.LatticeGriderType == ELatticeGirderType.E || rightGirder.LatticeGriderType == ELatticeGirderType.EV) && rightGirder.AlphaGeo1[SellaVia.Measurement.Degree.DEG] < 44.999)
             {
                 m_content.AddLine(ArrowToLeft + "Die Neigung der Diagonalen ist < 45°. Die Gitterträger können nicht für die Aufnahme der Querkraft angesetzt werden!");
                 m_content.AddLine();
@@ -314,7 +313,7 @@ namespace BrariTor.Printing.Factories
         /// </summary>
         private void CreateVRdsy_LatticeGriderServiceability(ILatticeGirderResults leftGirder, Action<ILatticeGirderResults, IVRdsValuesResults> dsRsdBlockCreator)
         {
-            if (leftGirder.LatticeGriderType == ELatticeGirderType.ALR || leftGirder.LatticeGriderType == ELatticeGirderType.ALR_SR || leftGirder.LatticeGriderType == ELatticeGirderType.BS)
+            if (leftGirder.LatticeGriderType == ELatticeGirderType.E || leftGirder.LatticeGriderType == ELatticeGirderType.D || leftGirder.LatticeGriderType == ELatticeGirderType.EV)
             {
                 m_content.AddLine(ArrowToLeft + "Die Gitterträger werden nicht für die Aufnahme der Querkraft angesetzt.");
                 m_content.AddLine();
@@ -332,7 +331,7 @@ namespace BrariTor.Printing.Factories
                 IVRdsValuesResults commonResult = leftResult;
 
                 m_content.AddLine(Tab40 + delta + Bracket(ValueString(commonResult.Alpha[SellaVia.Measurement.Degree.DEG], "0.##") + "°") + EqualSign_Space + Asw(ESide.None) + Div_Space + sg(ESide.None) + Dot + dsRsd + Dot
-                    + (leftGirder.LatticeGirderDirection == ELatticeGirderDirection.DiagonalLeft && Math.Abs(commonResult.Alpha[SellaVia.Measurement.Degree.DEG] - 90) > 0.01 
+                    + (leftGirder.LatticeGirderDirection == ELatticeGirderDirection.along && Math.Abs(commonResult.Alpha[SellaVia.Measurement.Degree.DEG] - 90) > 0.01 
                         ? Bracket(cotTheta(ESide.None) + Plus + cotAlpha) + Dot + sinAlpha
                         : cotTheta(ESide.None))
                     + Dot + bw + Dot + "z");
@@ -349,7 +348,7 @@ namespace BrariTor.Printing.Factories
                 if (leftResult != null && m_fatigueLeft.FatigueDetailResults.ShearDesignDetailResults.IsShearReinforcement_necessary)
                 {
                     m_content.AddLine(Delta + VRdsy(",GT") + Bracket(ValueString(commonResult.Alpha[SellaVia.Measurement.Degree.DEG], "0.##") + "°") + EqualSign_Space + ValueString(commonResult.Asw[SellaVia.Measurement.Surface.mm2] * 1000, 0) + Div_Space + "10" + Pow("6") + Div_Space + ValueString(leftGirder.sG[SellaVia.Measurement.Linear.m], "0.###") + Dot + ValueString(leftResult.fyd[SellaVia.Measurement.Distributedload.N_mm2], 1) + Dot +
-                        (leftGirder.LatticeGirderDirection == ELatticeGirderDirection.DiagonalLeft && Math.Abs(commonResult.Alpha[SellaVia.Measurement.Degree.DEG] - 90) > 0.01
+                        (leftGirder.LatticeGirderDirection == ELatticeGirderDirection.along && Math.Abs(commonResult.Alpha[SellaVia.Measurement.Degree.DEG] - 90) > 0.01
                         ? Bracket(ValueString(m_fatigueLeft.FatigueDetailResults.ShearDesignDetailResults.cotTheta, 2) + Plus + "1/tan " + ValueString(commonResult.Alpha[SellaVia.Measurement.Degree.DEG], "0.##") + "°") + Dot + "sin " + ValueString(commonResult.Alpha[SellaVia.Measurement.Degree.DEG], "0.##") + "°"
                         : ValueString(m_fatigueLeft.FatigueDetailResults.ShearDesignDetailResults.cotTheta, 2)) + Dot + ValueString(m_fatigueLeft.FatigueDetailResults.ShearDesignDetailResults.bw[SellaVia.Measurement.Linear.m], "0.##") + Dot + ValueString(m_fatigueLeft.FatigueDetailResults.ShearDesignDetailResults.z[SellaVia.Measurement.Linear.m], "0.###"));
 
@@ -359,9 +358,9 @@ namespace BrariTor.Printing.Factories
                 m_content.AddLine();
             }
 
-            // ALR and BS already returned early above, so this notice only matters if those types
+            // E and EV already returned early above, so this notice only matters if those types
             // reach this point.
-            if (leftGirder.LatticeGriderType == ELatticeGirderType.ALR || leftGirder.LatticeGriderType == ELatticeGirderType.BS)
+            if (leftGirder.LatticeGriderType == ELatticeGirderType.E || leftGirder.LatticeGriderType == ELatticeGirderType.EV)
             {
                 if (leftGirder.AlphaGeo1[SellaVia.Measurement.Degree.DEG] < 44.999)
                 {
@@ -526,7 +525,7 @@ namespace BrariTor.Printing.Factories
 
             // Non-solid slabs compare against the static vEdi of the bond proof. Solid slabs
             // compare against the fatigue vEdi of shear design.
-            if (SlabType != ESlabType.Solid)
+            if (SlabType != ESlabType.CastInSituSlab)
             {
                 m_content.AddBlock(BlockFactories.ShearCapacity.VrdiMax
                     (
@@ -585,9 +584,9 @@ namespace BrariTor.Printing.Factories
                 if (double.IsInfinity(resultLeft.sG.ValueSI) == false)
                 {
                     var girderType = resultLeft.LatticeGriderType;
-                    // Only DT3 and TT2 base girders contribute to the joint. Other types print a
+                    // Only EQ and FDBII base girders contribute to the joint. Other types print a
                     // notice and ΔvRdi = 0 N/mm².
-                    if (girderType == ELatticeGirderType.DT3 || girderType == ELatticeGirderType.TT2)
+                    if (girderType == ELatticeGirderType.EQ || girderType == ELatticeGirderType.FDBII)
                     {
                         // If shear design already printed the base ΔσRsd block, the callback
                         // returns it and only a short declaration with fyd is added. Otherwise the
@@ -801,7 +800,7 @@ namespace BrariTor.Printing.Factories
 
             #region Hinweis
             // The notice depends only on the left side's notices.
-            if (m_fatigueLeft.Notices.Contains(ENoticesID.NoticePlatteBS))
+            if (m_fatigueLeft.Notices.Contains(ENoticesID.Shearforce_Across))
             {
                 m_content.AddLine();
                 m_content.AddLine(ArrowToLeft + "Maximaler Abstand der Verbundbewehrung von 2 * Deckenstärke, im Bereich negativer Momente und in Fertigteil-");
@@ -819,30 +818,30 @@ namespace BrariTor.Printing.Factories
         /// </summary>
         private void CreateFormulaAsw(ILatticeGirderResults leftGirder, IVRdsValuesResults commonValues)
         {
-            // DiagonalLeft always uses 2 diagonals per 0.2 m node spacing. For example, with 7 mm
+            // Along always uses 2 diagonals per 0.2 m node spacing. For example, with 7 mm
             // diagonals, 2·π·0.007²/4/0.2 = 0.000385 m²/m², printed as 385/10⁶.
             switch (leftGirder.LatticeGirderDirection)
             {
-                case ELatticeGirderDirection.DiagonalLeft:
+                case ELatticeGirderDirection.along:
                     {
                         m_content.AddLine(Tab60 + Asw(ESide.None) + EqualSign_Space + "2" + Dot + Pi + Dot + ValueString(leftGirder.ds_DIA[SellaVia.Measurement.Linear.m], 3) + Pow("2") + Div + "4" + Div_Space + ValueString(0.2, 1) + EqualSign_Space + ValueString(commonValues.Asw[SellaVia.Measurement.Surface.mm2] * 1000.0, 0) + Div_Space + "10" + Pow("6") + " m²/m²");
                         m_content.AddLine(Tab60 + Bracket(string.Format("2 Diagonalen {0}{1} mm im Knotenpunktabstand {2} m", DiameterSign, ValueString(leftGirder.ds_DIA[SellaVia.Measurement.Linear.mm], 0), ValueString(0.2, 1))));
                         break;
                     }
-                // DiagonalRight adds a sin α factor. ALR, ALR_SR and BS use 4 diagonals, DT3 uses
+                // Across adds a sin α factor. E, D and EV use 4 diagonals, EQ uses
                 // 2, and any other type prints no Asw line.
-                case ELatticeGirderDirection.DiagonalRight:
+                case ELatticeGirderDirection.across:
                     switch (leftGirder.LatticeGriderType)
                     {
-                        case ELatticeGirderType.ALR:
-                        case ELatticeGirderType.ALR_SR:
-                        case ELatticeGirderType.BS:
+                        case ELatticeGirderType.E:
+                        case ELatticeGirderType.D:
+                        case ELatticeGirderType.EV:
                             {
                                 m_content.AddLine(Tab60 + Asw(ESide.None) + EqualSign_Space + "4" + Dot + Pi + Dot + ValueString(leftGirder.ds_DIA[SellaVia.Measurement.Linear.m], 3) + Pow("2") + Div + "4" + Div_Space + ValueString(0.2, 1) + Dot + sin + ValueString(commonValues.Alpha) + EqualSign_Space + ValueString(commonValues.Asw[SellaVia.Measurement.Surface.mm2] * 1000.0, 0) + Div_Space + "10" + Pow("6") + " m²/m²");
                                 m_content.AddLine(Tab60 + Bracket(string.Format("4 Diagonalen {0}{1} mm im Knotenpunktabstand {2} m", DiameterSign, ValueString(leftGirder.ds_DIA[SellaVia.Measurement.Linear.mm], 0), ValueString(0.2, 1))));
                                 break;
                             }
-                        case ELatticeGirderType.DT3:
+                        case ELatticeGirderType.EQ:
                             {
                                 m_content.AddLine(Tab60 + Asw(ESide.None) + EqualSign_Space + "2" + Dot + Pi + Dot + ValueString(leftGirder.ds_DIA[SellaVia.Measurement.Linear.m], 3) + Pow("2") + Div + "4" + Div_Space + ValueString(0.2, 1) + Dot + sin + ValueString(commonValues.Alpha) + EqualSign_Space + ValueString(commonValues.Asw[SellaVia.Measurement.Surface.mm2] * 1000.0, 0) + Div_Space + "10" + Pow("6") + " m²/m²");
                                 m_content.AddLine(Tab60 + Bracket(string.Format("2 Diagonalen {0}{1} mm im Knotenpunktabstand {2} m", DiameterSign, ValueString(leftGirder.ds_DIA[SellaVia.Measurement.Linear.mm], 0), ValueString(0.2, 1))));

@@ -212,15 +212,15 @@ namespace BrariTor.Printing.Factories
                 switch (left_zt.LatticeGriderType)
                 {
                     case ELatticeGirderType.E:
-                    case ELatticeGirderType.E_bewehrt:
-                    case ELatticeGirderType.ES:
-                    case ELatticeGirderType.ES_EX:
+                    case ELatticeGirderType.D:
+                    case ELatticeGirderType.EV:
+                    case ELatticeGirderType.FIL:
                         backgroundBitmap = (m_loadArea.ShearLoadAcrossToLatticeGirderLengthways) ? Properties.Resources.q_ZT_E_li : Properties.Resources.ZT_E_li;
                         break;
                     case ELatticeGirderType.EQ:
                         backgroundBitmap = (m_loadArea.ShearLoadAcrossToLatticeGirderLengthways) ? Properties.Resources.q_ZT_EQ_li : Properties.Resources.ZT_EQ_li;
                         break;
-                    case ELatticeGirderType.FD60:
+                    case ELatticeGirderType.FDBII:
                         backgroundBitmap = (m_loadArea.ShearLoadAcrossToLatticeGirderLengthways) ? Properties.Resources.q_ZT_FDB_li : Properties.Resources.ZT_FDB_li;
                         break;
                 }
@@ -235,15 +235,15 @@ namespace BrariTor.Printing.Factories
                 switch (right_zt.LatticeGriderType)
                 {
                     case ELatticeGirderType.E:
-                    case ELatticeGirderType.E_bewehrt:
-                    case ELatticeGirderType.ES:
-                    case ELatticeGirderType.ES_EX:
+                    case ELatticeGirderType.D:
+                    case ELatticeGirderType.EV:
+                    case ELatticeGirderType.FIL:
                         backgroundBitmap = (m_loadArea.ShearLoadAcrossToLatticeGirderLengthways) ? Properties.Resources.q_ZT_E_re : Properties.Resources.ZT_E_re;
                         break;
                     case ELatticeGirderType.EQ:
                         backgroundBitmap = (m_loadArea.ShearLoadAcrossToLatticeGirderLengthways) ? Properties.Resources.q_ZT_EQ_re : Properties.Resources.ZT_EQ_re;
                         break;
-                    case ELatticeGirderType.FD60:
+                    case ELatticeGirderType.FDBII:
                         backgroundBitmap = (m_loadArea.ShearLoadAcrossToLatticeGirderLengthways) ? Properties.Resources.q_ZT_FDB_re : Properties.Resources.ZT_FDB_re;
                         break;
                 }
@@ -274,15 +274,15 @@ namespace BrariTor.Printing.Factories
                 switch (mt.LatticeGriderType)
                 {
                     case ELatticeGirderType.E:
-                    case ELatticeGirderType.E_bewehrt:
-                    case ELatticeGirderType.ES:
-                    case ELatticeGirderType.ES_EX:
+                    case ELatticeGirderType.D:
+                    case ELatticeGirderType.EV:
+                    case ELatticeGirderType.FIL:
                         backgroundBitmap = (m_loadArea.ShearLoadAcrossToLatticeGirderLengthways) ? Properties.Resources.q_GT_E : Properties.Resources.GT_E;
                         break;
                     case ELatticeGirderType.EQ:
                         backgroundBitmap = (m_loadArea.ShearLoadAcrossToLatticeGirderLengthways) ? Properties.Resources.q_GT_EQ : Properties.Resources.GT_EQ;
                         break;
-                    case ELatticeGirderType.FD60:
+                    case ELatticeGirderType.FDBII:
                         backgroundBitmap = (m_loadArea.ShearLoadAcrossToLatticeGirderLengthways) ? Properties.Resources.q_GT_FDB : Properties.Resources.GT_FDB;
                         break;
                 }
@@ -298,15 +298,15 @@ namespace BrariTor.Printing.Factories
                 switch (left_zt.LatticeGriderType)
                 {
                     case ELatticeGirderType.E:
-                    case ELatticeGirderType.E_bewehrt:
-                    case ELatticeGirderType.ES:
-                    case ELatticeGirderType.ES_EX:
+                    case ELatticeGirderType.D:
+                    case ELatticeGirderType.EV:
+                    case ELatticeGirderType.FIL:
                         backgroundBitmap = (m_loadArea.ShearLoadAcrossToLatticeGirderLengthways) ? Properties.Resources.q_ZT_E_li : Properties.Resources.ZT_E_li;
                         break;
                     case ELatticeGirderType.EQ:
                         backgroundBitmap = (m_loadArea.ShearLoadAcrossToLatticeGirderLengthways) ? Properties.Resources.q_ZT_EQ_li : Properties.Resources.ZT_EQ_li;
                         break;
-                    case ELatticeGirderType.FD60:
+                    case ELatticeGirderType.FDBII:
                         backgroundBitmap = (m_loadArea.ShearLoadAcrossToLatticeGirderLengthways) ? Properties.Resources.q_ZT_FDB_li : Properties.Resources.ZT_FDB_li;
                         break;
                 }
@@ -319,15 +319,15 @@ namespace BrariTor.Printing.Factories
                 switch (right_zt.LatticeGriderType)
                 {
                     case ELatticeGirderType.E:
-                    case ELatticeGirderType.E_bewehrt:
-                    case ELatticeGirderType.ES:
-                    case ELatticeGirderType.ES_EX:
+                    case ELatticeGirderType.D:
+                    case ELatticeGirderType.EV:
+                    case ELatticeGirderType.FIL:
                         backgroundBitmap = (m_loadArea.ShearLoadAcrossToLatticeGirderLengthways) ? Properties.Resources.q_ZT_E_re : Properties.Resources.ZT_E_re;
                         break;
                     case ELatticeGirderType.EQ:
                         backgroundBitmap = (m_loadArea.ShearLoadAcrossToLatticeGirderLengthways) ? Properties.Resources.q_ZT_EQ_re : Properties.Resources.ZT_EQ_re;
                         break;
-                    case ELatticeGirderType.FD60:
+                    case ELatticeGirderType.FDBII:
                         backgroundBitmap = (m_loadArea.ShearLoadAcrossToLatticeGirderLengthways) ? Properties.Resources.q_ZT_FDB_re : Properties.Resources.ZT_FDB_re;
                         break;
                 }

@@ -78,12 +78,12 @@ namespace BrariTor.Printing.DetailResult.Fatigue
             {
                 switch (girderType)
                 {
-                    case ELatticeGirderType.VFT_E:
-                    case ELatticeGirderType.VFT_E_HAND:
+                    case ELatticeGirderType.E:
+                    case ELatticeGirderType.D: case ELatticeGirderType.EV: case ELatticeGirderType.FIL:
                         return DeltaSigmaRsd_E();
-                    case ELatticeGirderType.VFT_Eq:
+                    case ELatticeGirderType.EQ:
                         return DeltaSigmaRsd_Eq(numberOfLoadCycles, deltaSigmaRsd);
-                    case ELatticeGirderType.VFT_Fdb:
+                    case ELatticeGirderType.FDBII:
                         // gamma_fat is 1.2 when isStressRange is set and 1.0 otherwise; the flag
                         // is also passed on so the block can show it.
                         return DeltaSigmaRsd_Fdb(isStressRange, deltaSigmaRsd, isStressRange ? 1.2 : 1.0);
@@ -127,9 +127,9 @@ namespace BrariTor.Printing.DetailResult.Fatigue
             {
                 switch (girderType)
                 {
-                    case ELatticeGirderType.VFT_Eq:
+                    case ELatticeGirderType.EQ:
                         return DeltaSigmaRsk_Eq(numberOfLoadCycles, deltaSigmaRsd);
-                    case ELatticeGirderType.VFT_Fdb:
+                    case ELatticeGirderType.FDBII:
                         return DeltaSigmaRsk_Fdb(isStressRange, 1.2);
                     default:
                         return null;

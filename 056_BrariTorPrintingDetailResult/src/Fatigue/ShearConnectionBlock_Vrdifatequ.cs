@@ -42,7 +42,7 @@ namespace BrariTor.Printing.DetailResult.Fatigue
             // side gets its own line.
             if (string.Equals(leftTerm, rightTerm))
             {
-                yield return GetValuedFormula(ESide.Both, leftTerm);
+                yield return GetValuedFormula(ESide.None, leftTerm);
             }
             else
             {
@@ -72,7 +72,7 @@ namespace BrariTor.Printing.DetailResult.Fatigue
         public IEnumerable<string> GetFormula()
         {
             // The "*" marks the side-independent form, matching the suffix that GetValuedFormula
-            // adds for ESide.Both.
+            // adds for ESide.None.
             yield return Center($"{Varnames.ShearConnection.Delta_vrdifatequ()}* = {Varnames.Rho} / 100 · {Varnames.ShearCapacity.DeltaSigma_Rsd} · ({Both.Texts.SinFactor} · sin{Varnames.Alpha} + {Both.Texts.CosFactor} · cos{Varnames.Alpha})");
 
             // A second angle is printed only when Alpha2 has a value; the texts are used, not the
@@ -99,7 +99,7 @@ namespace BrariTor.Printing.DetailResult.Fatigue
         {
             string suffix = string.Empty;
 
-            if (side == ESide.Both)
+            if (side == ESide.None)
             {
                 suffix = "*";
             }

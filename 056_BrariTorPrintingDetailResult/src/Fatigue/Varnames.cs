@@ -18,13 +18,13 @@ namespace BrariTor.Printing.DetailResult.Fatigue
         private const string re = ",re";
 
         /// <summary>
-        /// Any value other than Both or Left maps to the right suffix.
+        /// Any value other than None or Left maps to the right suffix.
         /// </summary>
         public static string Side(ESide side)
         {
             switch (side)
             {
-                case ESide.Both:
+                case ESide.None:
                     return string.Empty;
                 case ESide.Left:
                     return li;
@@ -45,13 +45,13 @@ namespace BrariTor.Printing.DetailResult.Fatigue
             public const string Gamma_sfat = "</SYM/g/></BOT/s,fat/>";
             public const string Gamma_fat = "</SYM/g/></BOT/fat/>";
 
-            public static string VEdi(ESide side = ESide.Both) { return $"v</BOT/Edi{Side(side)}/>"; }
+            public static string VEdi(ESide side = ESide.None) { return $"v</BOT/Edi{Side(side)}/>"; }
             /// <summary>
             /// The comma is removed so the side alone forms the subscript, e.g. "li" instead of
             /// ",li".
             /// </summary>
-            public static string CotTheta(ESide side = ESide.Both) { return $"cot {Varnames.Theta}</BOT/{Side(side).Replace(",", string.Empty)}/>"; }
-            public static string CotThetafat(ESide side = ESide.Both) { return $"cot {Varnames.Theta}</BOT/fat{Side(side)}/>"; }
+            public static string CotTheta(ESide side = ESide.None) { return $"cot {Varnames.Theta}</BOT/{Side(side).Replace(",", string.Empty)}/>"; }
+            public static string CotThetafat(ESide side = ESide.None) { return $"cot {Varnames.Theta}</BOT/fat{Side(side)}/>"; }
         }
 
         public static class ShearConnection
@@ -67,8 +67,8 @@ namespace BrariTor.Printing.DetailResult.Fatigue
             public const string Gamma_fat = "</SYM/g/></BOT/fat/>";
             public const string Alpha1 = "</SYM/a/></BOT/1/>";
             public const string Alpha2 = "</SYM/a/></BOT/2/>";
-            public static string Delta_ved(ESide side = ESide.Both) { return $"</SYM/D/>v</BOT/Ed{Side(side)}/>"; }
-            public static string Delta_vrdifatequ(ESide side = ESide.Both) { return $"</SYM/D/>v</BOT/Rdi,fat equ{Side(side)}/>"; }
+            public static string Delta_ved(ESide side = ESide.None) { return $"</SYM/D/>v</BOT/Ed{Side(side)}/>"; }
+            public static string Delta_vrdifatequ(ESide side = ESide.None) { return $"</SYM/D/>v</BOT/Rdi,fat equ{Side(side)}/>"; }
         }
     }
 }

@@ -1,0 +1,136 @@
+using System;
+using System.Diagnostics;
+using System.Drawing;
+using System.Drawing.Printing;
+using System.IO;
+using System.Linq;
+using System.Reflection;
+using System.Threading;
+using BrariTor;
+using BrariTor.Project;
+using BrariTor.Services;
+using Microsoft.VisualStudio.TestTools.UnitTesting;
+using SellaVia.Measurement;
+
+namespace BrariTorPrintingTests
+{
+    /// <summary>
+    /// The printed report of two positions, each with two load areas with point loads, the second
+    /// with fatigue, started as ApplicationCommands starts it: validation, calculation, print.
+    /// Printing needs the PDF printer of CUPS as the default printer (.ci/run).
+    /// </summary>
+    [TestClass]
+    public class PrintingTests
+    {
+#pragma warning disable CS0618
+        private static IServiceProvider Services => ServiceManager.Services;
+#pragma warning restore CS0618
+
+        private static IPosition Input(string name, bool isFatigue)
+        {
+            var position = new Position { Name = name };
+            position.Slab.Concrete = "C30/37";
+            position.Slab.ConcreteCover[Linear.mm] = 20;
+            position.Slab.Height[Linear.mm] = 200;
+            position.Slab.StaticHeight[Linear.mm] = 170;
+            position.Slab.IsFatigue = isFatigue;
+            position.Slab.NumberOfLoadCycles = 2000000;
+            position.LatticeGirder.AssemblingLatticeGirderProperties.Type = ELatticeGirderType.EQ;
+            position.LatticeGirder.AssemblingLatticeGirderProperties.Height[Linear.mm] = 160;
+            position.LatticeGirder.AssemblingLatticeGirderProperties.Diagonal[Linear.mm] = 5;
+            position.LatticeGirder.AssemblingGirderDistance[Linear.mm] = 625;
+            position.LatticeGirder.AdditionalLatticeGirderProperties.Type = ELatticeGirderType.FDBII;
+            position.LatticeGirder.AdditionalLatticeGirderProperties.Height[Linear.mm] = 160;
+            position.LatticeGirder.AdditionalLatticeGirderProperties.Diagonal[Linear.mm] = 7;
+            foreach (var (length, left, right, across) in new[] { (4.0, 150.0, 120.0, true), (3.0, 60.0, 40.0, false) })
+            {
+                var area = position.LoadAreas.AddNew();
+                area.Length[Linear.m] = length;
+                area.ShearForceLeft[Lineload.kN_m] = area.ShearForceLeftMax[Lineload.kN_m] = left;
+                area.ShearForceRight[Lineload.kN_m] = area.ShearForceRightMax[Lineload.kN_m] = right;
+                area.ShearForceLeftMin[Lineload.kN_m] = left / 10;
+                area.ShearForceRightMin[Lineload.kN_m] = right / 10;
+                area.BendingReinforcementLeft[Surface.mm2] = area.BendingReinforcementRight[Surface.mm2] = 300;
+                area.ShearLoadAcrossToLatticeGirderLengthways = across;
+                area.DetailOutput = true;
+                area.Pointload = true;
+                var pointLoad = area.PointLoads.AddNew();
+                pointLoad.Distance[Linear.m] = length / 3;
+                pointLoad.Value[Lineload.kN_m] = pointLoad.VEd_fat_max[Lineload.kN_m] = left / 4;
+                pointLoad.VEd_fat_min[Lineload.kN_m] = left / 40;
+            }
+            var viewController = Services.GetService<IViewController>();
+            viewController.Enabled = true;
+            viewController.Model = position;
+            // As ApplicationCommands: the position is validated, then calculated right before printing.
+            Assert.IsTrue(Services.GetService<IValidationService>().GetValidator<PositionProvider>().Validate(Services.GetService<PositionProvider>()).IsValid);
+            Services.GetService<ICalculationService>().Start();
+            return position;
+        }
+
+        private static string V(double value) => value.ToString("0.00");
+
+        [DataTestMethod]
+        [DataRow("Pos P1", false)]
+        [DataRow("Pos P2", true)]
+        public void ReportIsPrintedToThePdfPrinterWithThePositionsValues(string name, bool isFatigue)
+        {
+            var position = Input(name, isFatigue);
+            var results = Services.GetService<ICalculationService>().Results;
+            var folder = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.Personal), "PDF");
+            var before = Directory.Exists(folder) ? Directory.GetFiles(folder, "*.pdf") : new string[0];
+
+            Services.GetService<IPrintService>().Print(position);
+
+            string pdf = null;
+            for (var i = 0; i < 60 && pdf == null; i++)
+            {
+                Thread.Sleep(500);
+                pdf = Directory.Exists(folder) ? Directory.GetFiles(folder, "*.pdf").Except(before).FirstOrDefault(f => new FileInfo(f).Length > 0) : null;
+            }
+            Assert.IsNotNull(pdf, "No PDF from the PDF printer");
+            Thread.Sleep(1000);
+            var text = Process.Start(new ProcessStartInfo("pdftotext", $"\"{pdf}\" -") { RedirectStandardOutput = true, UseShellExecute = false }).StandardOutput.ReadToEnd();
+
+            StringAssert.Contains(text, name);
+            foreach (var side in new[] { results.Left, results.Right })
+            {
+                foreach (var row in side.Rows)
+                {
+                    StringAssert.Contains(text, V(row.Static.VRdc[Lineload.kN_m]));
+                    StringAssert.Contains(text, V(row.Static.sG_req[Linear.mm]));
+                    if (isFatigue)
+                    {
+                        StringAssert.Contains(text, V(row.Fatigue.sG_req[Linear.mm]));
+                    }
+                }
+            }
+            // The detail results with their formula numbers, and the fatigue detail results.
+            StringAssert.Contains(text, "(6.2a)");
+            Assert.AreEqual(isFatigue, text.Contains("Verbundfuge (Ermüdung)"));
+        }
+
+        [TestMethod]
+        public void PreviewPagesAreImagesOfTheReport()
+        {
+            var position = Input("Pos P3", false);
+            // The preview window takes the pages of the item's document through a preview controller.
+            var type = typeof(PrintServiceFactory).Assembly.GetType("BrariTor.Printing.Items.PrintingItem");
+            var item = Activator.CreateInstance(type, Services);
+            type.GetProperty("Position").SetValue(item, position);
+            var document = (PrintDocument)type.GetField("m_printDocument", BindingFlags.NonPublic | BindingFlags.Instance).GetValue(item);
+            var controller = new PreviewPrintController();
+            document.PrintController = controller;
+            document.Print();
+
+            var pages = controller.GetPreviewPageInfo();
+            Assert.IsTrue(pages.Length >= 2, $"{pages.Length} pages");
+            var page = (Bitmap)pages[0].Image;
+            var dark = 0;
+            for (var x = 0; x < page.Width; x += 2)
+                for (var y = 0; y < page.Height; y += 2)
+                    if (page.GetPixel(x, y).A > 0 && page.GetPixel(x, y).GetBrightness() < 0.5) dark++;
+            Assert.IsTrue(dark > 1000, $"{dark} dark pixels");
+        }
+    }
+}
