@@ -70,6 +70,9 @@ namespace BrariTorPrintingTests
 
         private static string V(double value) => value.ToString("0.00");
 
+        private static string PdfText(string pdf) =>
+            Process.Start(new ProcessStartInfo("pdftotext", $"\"{pdf}\" -") { RedirectStandardOutput = true, UseShellExecute = false }).StandardOutput.ReadToEnd();
+
         [DataTestMethod]
         [DataRow("Pos P1", false)]
         [DataRow("Pos P2", true)]
@@ -82,17 +85,15 @@ namespace BrariTorPrintingTests
 
             Services.GetService<IPrintService>().Print(position);
 
-            string pdf = null;
-            for (var i = 0; i < 60 && pdf == null; i++)
+            // The PDF printer is shared: the print is the new PDF that holds the position's name.
+            string text = null;
+            for (var i = 0; i < 60 && text == null; i++)
             {
-                Thread.Sleep(500);
-                pdf = Directory.Exists(folder) ? Directory.GetFiles(folder, "*.pdf").Except(before).FirstOrDefault(f => new FileInfo(f).Length > 0) : null;
+                Thread.Sleep(1000);
+                text = (Directory.Exists(folder) ? Directory.GetFiles(folder, "*.pdf") : new string[0]).Except(before)
+                    .Select(PdfText).FirstOrDefault(t => t.Contains(name));
             }
-            Assert.IsNotNull(pdf, "No PDF from the PDF printer");
-            Thread.Sleep(1000);
-            var text = Process.Start(new ProcessStartInfo("pdftotext", $"\"{pdf}\" -") { RedirectStandardOutput = true, UseShellExecute = false }).StandardOutput.ReadToEnd();
-
-            StringAssert.Contains(text, name);
+            Assert.IsNotNull(text, "No PDF of the position from the PDF printer");
             foreach (var side in new[] { results.Left, results.Right })
             {
                 foreach (var row in side.Rows)
