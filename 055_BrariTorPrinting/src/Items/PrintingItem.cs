@@ -71,7 +71,6 @@ namespace BrariTor.Printing.Items
             var page = m_pageFrame.Page;
             DrawLayout(e.Graphics, page);
             m_printSubject.Draw(e.Graphics, page);
-            m_pageFrame.OutTextWatermark(e.Graphics);
             e.HasMorePages = page < m_printSubject.PageCount;
             m_pageFrame.Page += 1;
         }
