@@ -436,7 +436,7 @@ namespace ProFi.valdeVik.Services
                             case EValidationType.ERROR:
                                 xmlFehler.Add(new XElement("Fehler", string.Format("{0} {1}", varNameService[validationMessage[i].PropertyName], parseString(validationMessage[i].Text, varNameService))));
                                 break;
-                            case EValidationType.NONE:
+                            case EValidationType.INFORMATION:
                                 xmlInfo.Add(new XElement("Info", string.Format("{0} {1}", varNameService[validationMessage[i].PropertyName], parseString(validationMessage[i].Text, varNameService))));
                                 break;
                             case EValidationType.WARNING:

@@ -632,7 +632,7 @@ namespace ProFi.RIB.Services
                             case EValidationType.WARNING:
                                 warnings.Add(new XElement("Warnung", messages[i].Text));
                                 break;
-                            case EValidationType.NONE:
+                            case EValidationType.INFORMATION:
                                 information.Add(new XElement("Info", messages[i].Text));
                                 break;
                         }
