@@ -87,6 +87,7 @@ namespace Pririra.Export.Tests
             int girders = results.Arrangement.LatticeGirders.Count, additional = results.AdditionalCADExportGirders.Count;
             int zusatz = Array.IndexOf(lines, "\"#Beginn Zusatztraeger\""), parameter = Array.IndexOf(lines, "\"#Beginn Parameter\"");
             Assert.IsTrue(girders > 0 && additional > 0);
+            Assert.AreEqual("\"2302\"", lines[0]);
             Assert.AreEqual("\"FDBII\"", lines[1]);
             Assert.AreEqual((results.Arrangement.LatticeGirders[0].Height / 10.0).ToString("0"), lines[2]);
             Assert.AreEqual("0.9", lines[4]);
