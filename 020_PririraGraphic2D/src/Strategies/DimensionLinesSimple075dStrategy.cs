@@ -7,7 +7,7 @@ using System.Collections.Generic;
 using System.Drawing;
 using System.Linq;
 using ProFi.Project;
-using Pririra.Contracts.Extensions;
+using Pririra.Calculation.Contracts.Extensions;
 using SellaVia.Measurement;
 using ProFi.Contracts;
 
@@ -43,10 +43,10 @@ namespace Pririra.Graphic2D.Strategies
                 // the distance-to-column lines.
                 switch (position.Pririra.DirectionOfFDB)
                 {
-                    case ELatticeGirderDirection.ParallelX:
+                    case ELatticeGirderDirection.Horizontal:
                         AddDimensionLines_Column_ParallelA(position, arrangement, vp, bindingList, colorController);
                         break;
-                    case ELatticeGirderDirection.ParallelY:
+                    case ELatticeGirderDirection.Vertical:
                         AddDimensionLines_Column_ParallelB(position, arrangement, vp, bindingList, colorController);
                         break;
                 }
@@ -62,8 +62,8 @@ namespace Pririra.Graphic2D.Strategies
         {
             var viewport = vp.Viewport;
 
-            var a = position.Geometry.Column.a.Value(Linear.mm);
-            var b = position.Common.UnitCase == ECrossSection.RSection ? position.Geometry.Column.a.Value(Linear.mm) : position.Geometry.Column.b.Value(Linear.mm);
+            var a = position.Geometry.Column.a.get_Value(Linear.mm);
+            var b = (position.Common.UnitCase >= 5 && position.Common.UnitCase <= 7) ? position.Geometry.Column.a.get_Value(Linear.mm) : position.Geometry.Column.b.get_Value(Linear.mm);
 
             var a_2 = b / 2;
 
@@ -84,7 +84,7 @@ namespace Pririra.Graphic2D.Strategies
             respectToList.Add(a_2 / 10);
             // The first row sits 2.5 line heights in from the bounds edge, on the side set by
             // IsEdgeRight.
-            x += position.Geometry.Column.IsEdgeRight ? -initialDistanceFactor * dl.Height : initialDistanceFactor * dl.Height;
+            x += (float)(position.Geometry.Column.IsEdgeRight ? -initialDistanceFactor * dl.Height : initialDistanceFactor * dl.Height);
             for (var i = 1; i < respectToList.Count; i++)
             {
                 // With the edge on the right the endpoints are given in the reverse order, so each
@@ -138,7 +138,7 @@ namespace Pririra.Graphic2D.Strategies
             // Girders past the positive column face only.
             respectToList = arrangement.LatticeGirders.Where(n => n.BasePoint.Y > a_2).OrderBy(m => m.BasePoint.Y).Select(m => m.BasePoint.Y / 10).Distinct(doubleComparer).ToList();
             // With fewer than two girders, the pitch defaults to 2 * e in cm.
-            var distance075d = 2 * position.Geometry.Column.e.Value(Linear.cm);
+            var distance075d = 2 * position.Geometry.Column.e.get_Value(Linear.cm);
             if (respectToList.Count > 1)
             {
                 // The pitch is taken from the face to the second girder. Example: face at 20 cm
@@ -203,7 +203,7 @@ namespace Pririra.Graphic2D.Strategies
             // Girders past the negative face, sorted ascending, so the face itself is appended at
             // the end.
             respectToList = arrangement.LatticeGirders.Where(n => n.BasePoint.Y < -a_2).OrderBy(m => m.BasePoint.Y).Select(m => m.BasePoint.Y / 10).Distinct(doubleComparer).ToList();
-            distance075d = 2 * position.Geometry.Column.e.Value(Linear.cm);
+            distance075d = 2 * position.Geometry.Column.e.get_Value(Linear.cm);
             if (respectToList.Count > 1)
             {
                 // Mirrors the positive side by taking the second girder from the face. Example:
@@ -267,8 +267,8 @@ namespace Pririra.Graphic2D.Strategies
         {
             var viewport = vp.Viewport;
 
-            var a = position.Geometry.Column.a.Value(Linear.mm);
-            var b = position.Common.UnitCase == ECrossSection.RSection ? position.Geometry.Column.a.Value(Linear.mm) : position.Geometry.Column.b.Value(Linear.mm);
+            var a = position.Geometry.Column.a.get_Value(Linear.mm);
+            var b = (position.Common.UnitCase >= 5 && position.Common.UnitCase <= 7) ? position.Geometry.Column.a.get_Value(Linear.mm) : position.Geometry.Column.b.get_Value(Linear.mm);
 
             var b_2 = a / 2;
 
@@ -285,7 +285,7 @@ namespace Pririra.Graphic2D.Strategies
             respectToList.Add(b_2 / 10);
             // The first row sits 2.5 line heights in from the top or bottom bound, depending on
             // IsEdgeDown.
-            y += position.Geometry.Column.IsEdgeDown ? initialDistanceFactor * dl.Height : -initialDistanceFactor * dl.Height;
+            y += (float)(position.Geometry.Column.IsEdgeDown ? initialDistanceFactor * dl.Height : -initialDistanceFactor * dl.Height);
             for (var i = 1; i < respectToList.Count; i++)
             {
                 var to = position.Geometry.Column.IsEdgeDown ? i : i - 1;
@@ -333,7 +333,7 @@ namespace Pririra.Graphic2D.Strategies
             respectToList = arrangement.LatticeGirders.Where(n => n.BasePoint.X > b_2).OrderBy(m => m.BasePoint.X).Select(m => m.BasePoint.X / 10).Distinct(doubleComparer).ToList();
 
             // With fewer than two girders, the pitch defaults to 2 * c in cm.
-            var distance075d = 2 * position.Geometry.Column.c.Value(Linear.cm);
+            var distance075d = 2 * position.Geometry.Column.c.get_Value(Linear.cm);
             if (respectToList.Count > 1)
             {
                 // The pitch is taken from the face to the second girder past the positive face.
@@ -388,7 +388,7 @@ namespace Pririra.Graphic2D.Strategies
             }
 
             respectToList = arrangement.LatticeGirders.Where(n => n.BasePoint.X < -b_2).OrderBy(m => m.BasePoint.X).Select(m => m.BasePoint.X / 10).Distinct(doubleComparer).ToList();
-            distance075d = 2 * position.Geometry.Column.c.Value(Linear.cm);
+            distance075d = 2 * position.Geometry.Column.c.get_Value(Linear.cm);
             if (respectToList.Count > 1)
             {
                 // Pitch measured from the face to the second girder before it, as on the X side.

@@ -91,7 +91,7 @@ namespace Pririra.Graphic2D.Strategies
             // direction along X. Any other direction value draws nothing here.
             switch (direction)
             {
-                case ELatticeGirderDirection.LEFT_RIGHT_direction:
+                case ELatticeGirderDirection.Horizontal:
                     {
                         #region INPUT
                         // Girder base points are taken relative to the column centre, so the
@@ -183,7 +183,7 @@ namespace Pririra.Graphic2D.Strategies
                         #endregion
                         break;
                     }
-                case ELatticeGirderDirection.UP_DOWN_direction:
+                case ELatticeGirderDirection.Vertical:
                     {
                         #region INPUT
                         var halfColumnWidthMM = columnWidthMM / 2d;
@@ -267,7 +267,7 @@ namespace Pririra.Graphic2D.Strategies
             #region ALGORITHM
             switch (direction)
             {
-                case ELatticeGirderDirection.LEFT_RIGHT_direction:
+                case ELatticeGirderDirection.Horizontal:
                     {
                         #region INPUT
                         // Despite its name, this holds half the column length, the extent along Y
@@ -335,7 +335,7 @@ namespace Pririra.Graphic2D.Strategies
                         #endregion
                         break;
                     }
-                case ELatticeGirderDirection.UP_DOWN_direction:
+                case ELatticeGirderDirection.Vertical:
                     {
                         #region INPUT
                         // For UP_DOWN girders the X positions are measured, so half of a, the
@@ -491,7 +491,7 @@ namespace Pririra.Graphic2D.Strategies
             #region ALGORITHM
             switch (direction)
             {
-                case ELatticeGirderDirection.LEFT_RIGHT_direction:
+                case ELatticeGirderDirection.Horizontal:
                     {
                         // IsEdgeLeft decides which side of the picture holds the chain: the right
                         // edge when true, the left edge when false.
@@ -598,7 +598,7 @@ namespace Pririra.Graphic2D.Strategies
                         }
                         break;
                     }
-                case ELatticeGirderDirection.UP_DOWN_direction:
+                case ELatticeGirderDirection.Vertical:
                     {
                         // UP_DOWN girders are measured along X against half the width, a.
                         var halfColumnWidthMM = columnWidthMM / 2d;
@@ -715,7 +715,7 @@ namespace Pririra.Graphic2D.Strategies
             #region ALGORITHM
             switch (direction)
             {
-                case ELatticeGirderDirection.LEFT_RIGHT_direction:
+                case ELatticeGirderDirection.Horizontal:
                     {
                         #region INPUT
                         // Despite its name, this holds half the column length, used against the Y
@@ -906,7 +906,7 @@ namespace Pririra.Graphic2D.Strategies
                         #endregion
                         break;
                     }
-                case ELatticeGirderDirection.UP_DOWN_direction:
+                case ELatticeGirderDirection.Vertical:
                     {
                         #region INPUT
                         // IsEdgeUp places the horizontal chain near the top of the picture.

@@ -36,13 +36,13 @@ namespace Pririra.Graphic2D.Strategies
             int directionCount = 0;
             switch (position.Pririra.DirectionOfFDB)
             {
-                case ELatticeGirderDirection.xz:
+                case ELatticeGirderDirection.Horizontal:
                     // Counts the distinct signs of the girder direction along the axis. Two or
                     // more signs means girders run both ways. A single sign, or an empty girder
                     // list, goes to the one-direction drawing.
                     directionCount = arrangement.LatticeGirders.Select(n => Math.Sign(n.Direction.X)).Distinct().Count();
                     break;
-                case ELatticeGirderDirection.yz:
+                case ELatticeGirderDirection.Vertical:
                     directionCount = arrangement.LatticeGirders.Select(n => Math.Sign(n.Direction.Y)).Distinct().Count();
                     break;
             }
@@ -58,13 +58,13 @@ namespace Pririra.Graphic2D.Strategies
         private void AddDimensionLines_DistanceToColumn_TwoDirections(HDBPosition position, ILatticeGirderArrangement arrangement, vp_PartPicture vp, List<LambdaBinding> bindingList, IColorProxyController colorController)
         {
             var viewport = vp.Viewport;
-            var width = position.Geometry.Column.a.mm;
+            var width = position.Geometry.Column.a.get_Value(SellaVia.Measurement.Linear.mm);
             // For UnitCase 7 and 8 the column's a dimension is used for both sides. For all other
             // cases, b is used for the Y extent.
-            var height = position.Common.UnitCase == 7 || position.Common.UnitCase == 8 ? position.Geometry.Column.a.mm : position.Geometry.Column.b.mm;
+            var height = position.Common.UnitCase == 7 || position.Common.UnitCase == 8 ? position.Geometry.Column.a.get_Value(SellaVia.Measurement.Linear.mm) : position.Geometry.Column.b.get_Value(SellaVia.Measurement.Linear.mm);
             switch (position.Pririra.DirectionOfFDB)
             {
-                case ELatticeGirderDirection.xz:
+                case ELatticeGirderDirection.Horizontal:
                     // This repeats the check from the caller, so the method also returns early
                     // when it is called directly with one-way girders.
                     if (arrangement.LatticeGirders.Select(n => Math.Sign(n.Direction.X)).Distinct().Count() < 2)
@@ -126,7 +126,7 @@ namespace Pririra.Graphic2D.Strategies
                         vp.Add(vp_dimLine);
                     }
                     break;
-                case ELatticeGirderDirection.yz:
+                case ELatticeGirderDirection.Vertical:
                     if (arrangement.LatticeGirders.Select(n => Math.Sign(n.Direction.Y)).Distinct().Count() < 2)
                         return;
                     var yGirders = arrangement.LatticeGirders.Where(n => n.BasePoint.Y > 0.001);
@@ -172,11 +172,11 @@ namespace Pririra.Graphic2D.Strategies
         private void AddDimensionLines_DistanceToColumn_OneDirections(HDBPosition position, ILatticeGirderArrangement arrangement, vp_PartPicture vp, List<LambdaBinding> bindingList, IColorProxyController colorController)
         {
             var viewport = vp.Viewport;
-            var width = position.Geometry.Column.a.mm;
-            var height = position.Common.UnitCase == 7 || position.Common.UnitCase == 8 ? position.Geometry.Column.a.mm : position.Geometry.Column.b.mm;
+            var width = position.Geometry.Column.a.get_Value(SellaVia.Measurement.Linear.mm);
+            var height = position.Common.UnitCase == 7 || position.Common.UnitCase == 8 ? position.Geometry.Column.a.get_Value(SellaVia.Measurement.Linear.mm) : position.Geometry.Column.b.get_Value(SellaVia.Measurement.Linear.mm);
             switch (position.Pririra.DirectionOfFDB)
             {
-                case ELatticeGirderDirection.xz:
+                case ELatticeGirderDirection.Horizontal:
                     // Only the first girder's direction is checked. Here all girders are assumed
                     // to run the same way, which the caller's sign count guarantees. A positive X
                     // means dimensions are measured from the +X column edge; otherwise from the -X
@@ -262,7 +262,7 @@ namespace Pririra.Graphic2D.Strategies
                         }
                     }
                     break;
-                case ELatticeGirderDirection.yz:
+                case ELatticeGirderDirection.Vertical:
                     if (arrangement.LatticeGirders[0].Direction.Y > 0.0001)
                     {
                         // This is the same per-row grouping as the X case, with roles swapped.
