@@ -260,6 +260,9 @@ Public Interface IHDB2DGraphicController
     Property MirrorOn_Y_Axis As Action
     Property SetBaseTransformation As Action
     Property Rotation As Action(Of Double)
+    Property PerimeterVisibility As Boolean
+    Property CircleRingVisibility As Boolean
+    Property BondReinforcementVisibility As Boolean
 End Interface
 
 Public Interface IGraphic2D

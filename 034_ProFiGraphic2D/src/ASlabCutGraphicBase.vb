@@ -86,7 +86,7 @@ Public MustInherit Class ASlabCutGraphicBase
 		Get
 			' And binds tighter than OrElse, so this reads Fundament OrElse Bodenplatte OrElse
 			' (montage And nach_oben). And evaluates both of its operands.
-			Return m_position.Geometry.Slab.SlabType = SlabTyp.Fundament OrElse m_position.Geometry.Slab.SlabType = SlabTyp.Bodenplatte OrElse m_position.Common.Product = EProduct.montage And m_position.Pririra.DirectionOfLoad = EDirectionOfLoad.nach_oben
+			Return m_position.Geometry.Slab.SlabType = SlabTyp.SlabDampProof OrElse m_position.Geometry.Slab.SlabType = SlabTyp.SlabDampProof OrElse m_position.Common.Product = EProduct.Pririra And m_position.Pririra.DirectionOfLoad = EDirectionOfLoad.Tension
 		End Get
 	End Property
 

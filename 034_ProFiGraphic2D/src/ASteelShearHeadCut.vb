@@ -290,7 +290,7 @@ Public MustInherit Class ASteelShearHeadCut
             Add(p)
 
             Dim topY As Double
-            If position.Geometry.Slab.SlabType.Equals(SlabTyp.Doppelslab) Then
+            If position.Geometry.Slab.SlabType.Equals(SlabTyp.Composite) Then
 
                 ' For this slab type the width is E alone, replacing the mean from above.
                 bs = profile.E.Value(m_measurementUnit)
@@ -421,7 +421,7 @@ Public MustInherit Class ASteelShearHeadCut
     ''' sit at the +h/2 side.
     ''' </summary>
     Private Function SlabIsBottom(slabType As SlabTyp) As Boolean
-        Return slabType = SlabTyp.Geschossdeckenunterseite OrElse slabType = SlabTyp.Doppelslab
+        Return slabType = SlabTyp.Slab OrElse slabType = SlabTyp.Composite
     End Function
 #End Region
 

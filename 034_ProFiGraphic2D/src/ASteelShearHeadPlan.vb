@@ -89,7 +89,7 @@ Public MustInherit Class ASteelShearHeadPlan : Inherits AbstractBindingPartPictu
                 End If
 
                 .SetValue(-restA / 2, -restB / 2, restA / 2, restB / 2)
-                .Move(-Math.Abs(A - restA) / 2, -restA / 2)
+                .Move(-System.Math.Abs(A - restA) / 2, -restA / 2)
             End With
 
 
@@ -103,7 +103,7 @@ Public MustInherit Class ASteelShearHeadPlan : Inherits AbstractBindingPartPictu
 
 
                 .SetValue(-restB / 2, -restA / 2, restB / 2, restA / 2)
-                .Move(restA / 2, -Math.Abs(A - restA) / 2)
+                .Move(restA / 2, -System.Math.Abs(A - restA) / 2)
             End With
 
             With New vp_Rectangle
@@ -116,7 +116,7 @@ Public MustInherit Class ASteelShearHeadPlan : Inherits AbstractBindingPartPictu
 
 
                 .SetValue(-restA / 2, -restB / 2, restA / 2, restB / 2)
-                .Move(Math.Abs(A - restA) / 2, restA / 2)
+                .Move(System.Math.Abs(A - restA) / 2, restA / 2)
             End With
 
             With New vp_Rectangle
@@ -129,7 +129,7 @@ Public MustInherit Class ASteelShearHeadPlan : Inherits AbstractBindingPartPictu
 
 
                 .SetValue(-restB / 2, -restA / 2, restB / 2, restA / 2)
-                .Move(-restA / 2, Math.Abs(A - restA) / 2)
+                .Move(-restA / 2, System.Math.Abs(A - restA) / 2)
             End With
 
             setGraphic(profile, uProfile)
@@ -189,20 +189,20 @@ Public MustInherit Class ASteelShearHeadPlan : Inherits AbstractBindingPartPictu
         Dim columnHeight As Double
 
         Select Case position.Common.UnitCase
-            Case eProductBaseType.BFD _
-                 , eProductBaseType.BSD _
-                 , eProductBaseType.BFU _
-                 , eProductBaseType.BSU_2 _
-                 , eProductBaseType.BST_FS _
-                 , eProductBaseType.STANDART
+            Case 1 _
+                 , 2 _
+                 , 3 _
+                 , 4 _
+                 , 9 _
+                 , 10
 
                 columnHeight = position.Geometry.Column.b.Value(m_measurementUnit)
 
             ' For these cases the height is side a, the same value as getColumnWidth. Unit
             ' cases not listed give 0.
-            Case eProductBaseType.BSU _
-                 , eProductBaseType.BSUD _
-                 , eProductBaseType.RST_FS_UH
+            Case 5 _
+                 , 6 _
+                 , 7
 
                 columnHeight = position.Geometry.Column.a.Value(m_measurementUnit)
 

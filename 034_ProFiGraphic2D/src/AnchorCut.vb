@@ -107,7 +107,7 @@ Public Class AnchorCut
     End Sub
 
     Private Function isRISS(ByVal art As EnumDictionary.HDBArt) As Boolean
-        Return art = EnumDictionary.HDBArt.RISS
+        Return art = EnumDictionary.HDBArt.DK
     End Function
 
 #End Region

@@ -75,7 +75,7 @@ Public Class ArrangementPlan
             ' Needs Init to have been called first. Granulat always uses the plan's own bounds.
             ' The dimension bounds are used only when there are dimension items and both sides
             ' exceed 0.1, so an empty or zero-sized box falls back to Bounds.
-            If _position.Common.Product = EProduct.Granulat Then Return Bounds
+            If _position.Common.Product = EProduct.Pririra Then Return Bounds
             If _studRailDimensioning.Collection.Count > 0 AndAlso
                _studRailDimensioning.Bounds.Width > 0.1 AndAlso
                _studRailDimensioning.Bounds.Height > 0.1 Then
@@ -130,7 +130,7 @@ Public Class ArrangementPlan
 
         ' Stabmatten is drawn from the arrangement service's rail list. Every other product is
         ' drawn from the calculation results, and only when the status is OK.
-        If _position.Common.Product = EProduct.Stabmatten Then
+        If _position.Common.Product = EProduct.ProFi Then
             If arragementService Is Nothing OrElse arragementService.StudRailList Is Nothing Then Return
             Dim studRailList = arragementService.StudRailList
             For i As Integer = 0 To studRailList.Count - 1
@@ -141,7 +141,7 @@ Public Class ArrangementPlan
             ' For multiple results, the static results are drawn.
             Dim resultsToPrint As IResults = If(TypeOf _position.Results Is IETAMultipleResults, DirectCast(_position.Results, IETAMultipleResults).StaticResults, _position.Results)
             If resultsToPrint Is Nothing Then Return
-            Factories.PlanFactory.AddArrangement(_position, resultsToPrint.Arrangement, Me, m_bindings, GetService(Of ColorProxyController)(m_serviceProvider))
+            Pririra.Graphic2D.Factories.PlanFactory.AddArrangement(_position, resultsToPrint.Arrangement, Me, m_bindings, GetService(Of ColorProxyController)(m_serviceProvider))
         End If
 
         ' Applied after the items are added so the offset reaches the new items. The dimension

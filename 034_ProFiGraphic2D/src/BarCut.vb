@@ -86,7 +86,7 @@ Public Class BarCut
 
         ' Compares by name. A rail placed at the top site is drawn downward from the reference
         ' line.
-        m_isDown = String.Equals(m_position.Arrangement.Combinations.Site.ToString(), EElementPlacing.Top.ToString())
+        m_isDown = String.Equals(m_position.Arrangement.Combinations.Site.ToString(), EElementPlacing.UP.ToString())
 
         Dim anchors As List(Of IAnchor) = railList.Anchors
         Dim colorProxy As ColorProxyController = Me.m_serviceProvider.GetService(Of ColorProxyController)()
@@ -179,7 +179,7 @@ Public Class BarCut
     End Sub
 
     Private Function isRISS(ByVal art As EnumDictionary.HDBArt) As Boolean
-        Return art = EnumDictionary.HDBArt.RISS
+        Return art = EnumDictionary.HDBArt.DK
     End Function
 
 #End Region   ' Methoden 

@@ -74,7 +74,7 @@ Public Class BarCutCollection
                 m_markingVisible = value
 
                 If m_barList IsNot Nothing Then
-                    For Each bar In m_barList
+                    For Each bar As BarCut In m_barList
                         bar.Marking.Visible = value
                     Next
                 End If
@@ -140,8 +140,8 @@ Public Class BarCutCollection
 
     Private Sub InitGraphic(ByRef railList As IRailList)
         ' Compared as text, so Site matches whenever its string equals the name of
-        ' EElementPlacing.BOTTOM.
-        m_isDown = m_position.Arrangement.Combinations.Site.ToString() = EElementPlacing.BOTTOM.ToString()
+        ' EElementPlacing.DOWN.
+        m_isDown = m_position.Arrangement.Combinations.Site.ToString() = EElementPlacing.DOWN.ToString()
         Legend = New List(Of String)()
 
         Dim markings As New Dictionary(Of String, Integer)
@@ -194,7 +194,7 @@ Public Class BarCutCollection
     Public Overrides Sub MoveTo(dx As Double, dy As Double)
         ' Nothing moves while cleared; the flag is reset only after an arrangement is drawn.
         If Not m_isCleared Then
-            For Each bar In m_barList
+            For Each bar As BarCut In m_barList
                 ' Right bars sit at dx + Distance, left bars at dx - Distance + margin, e.g.
                 ' dx 100, Distance 15, margin 40 give 115 and 125.
                 bar.MoveTo(dx + IIf(bar.FromLeftToRight, bar.Distance, -bar.Distance) + IIf(bar.FromLeftToRight, 0, m_leftRailsMargin), dy)

@@ -191,7 +191,7 @@ Public Class GeoCut
         bar.Init(Me.position)
         ' Bars are always initialised, and for HLB they are taken out again so the lattice
         ' girder is drawn instead.
-        If position.Common.Product = EProduct.HLB Then
+        If position.Common.Product = EProduct.Pririra Then
             Remove(bar)
             Add(m_LatticeGirder)
             m_LatticeGirder.Init(Me.position)
@@ -215,7 +215,7 @@ Public Class GeoCut
         setSlab()
         Slab.InitPrinting(specification)
         ' The bar arrangement must exist before Slab.MoveBar places it.
-        If position.Common.Product = EProduct.HDB Then
+        If position.Common.Product = EProduct.ProFi Then
             bar.CreateArrangement()
             Slab.MoveBar(bar)
             bar.IsLegendVisible = True
@@ -282,7 +282,7 @@ Public Class GeoCut
 
         ' The product can change between calculations, so bars and lattice girder are swapped
         ' here. Only the lattice girder is reinitialised when it enters the picture.
-        If position.Common.Product = EProduct.HDB Then
+        If position.Common.Product = EProduct.ProFi Then
             If Collection.Contains(m_LatticeGirder) Then
                 Remove(m_LatticeGirder)
                 Add(bar)
@@ -316,13 +316,13 @@ Public Class GeoCut
     End Sub
 
     ''' <summary>
-    ''' position must be set before this runs. Only SlabTyp.OL uses the single-foundation
+    ''' position must be set before this runs. Only SlabTyp.SlabConsole uses the single-foundation
     ''' graphic, and every other type uses SlabCut. A slab that already has the right class is
     ''' kept together with its state.
     ''' </summary>
     Private Sub setSlab()
 
-        If position.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.OL Then
+        If position.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.SlabConsole Then
             If TypeOf Slab IsNot SlabCutGraphicSingleFoundation Then
                 Slab = New SlabCutGraphicSingleFoundation(Viewport, ServiceContainer, m_withEventHandling)
             End If

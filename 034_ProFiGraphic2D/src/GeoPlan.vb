@@ -24,7 +24,7 @@ Public Class GeoPlan
 
     Private _columnOffSet As new pointf(0,0)
 
-    Private viewController As IViewController = Nothing
+    Private viewController As ProFi.Contracts.IViewController = Nothing
     Private m_slab As SlabPlan = Nothing
 
     Private m_SlabEnvironment As SlabEnvironmentPlan = Nothing
@@ -100,7 +100,7 @@ Public Class GeoPlan
         ' transform.
         _Viewport.SubTransformationAeras.Add(me)
         steelShearHeadFactory = New SteelShearHead2DFactory(serviceContainer, m_withEventHandling)
-        viewController = serviceContainer.GetService(Of IViewController)()
+        viewController = serviceContainer.GetService(Of ProFi.Contracts.IViewController)()
 
         m_varNameService = serviceContainer.GetService(Of IVarNameService)()
         calculationService = serviceContainer.GetService(Of ICalculationService)()
@@ -250,7 +250,7 @@ Public Class GeoPlan
             m_dimLineUGTSWidth = value 
             if DimLineUGTSWidth IsNot Nothing then 
                 Add(DimLineUGTSWidth)
-                DimLineUGTSWidth.DXFLayer = DXFLayer_GT
+                DimLineUGTSWidth.DXFLayer = Graphic2D.DXFLayer_GT
             End If
         End Set
     End Property
@@ -264,7 +264,7 @@ Public Class GeoPlan
             m_dimLineUGTSHeight = value 
             if DimLineUGTSHeight IsNot Nothing then 
                 Add(DimLineUGTSHeight)
-                DimLineUGTSHeight.DXFLayer = DXFLayer_GT
+                DimLineUGTSHeight.DXFLayer = Graphic2D.DXFLayer_GT
             End If
         End Set
     End Property
@@ -277,7 +277,7 @@ Public Class GeoPlan
             m_dimLineUGTSiWidth = value 
             if DimLineUGTSiWidth IsNot Nothing then 
                 Add(DimLineUGTSiWidth)
-                DimLineUGTSiWidth.DXFLayer = DXFLayer_GT
+                DimLineUGTSiWidth.DXFLayer = Graphic2D.DXFLayer_GT
             End If
         End Set
     End Property
@@ -291,7 +291,7 @@ Public Class GeoPlan
             m_dimLineUGTSiHeight = Value 
             if DimLineUGTSiHeight IsNot Nothing then 
                 Add(DimLineUGTSiHeight)
-                DimLineUGTSiHeight.DXFLayer = DXFLayer_GT
+                DimLineUGTSiHeight.DXFLayer = Graphic2D.DXFLayer_GT
 
             End If
         End Set
@@ -368,7 +368,7 @@ Public Class GeoPlan
     Public Overrides Sub InitPrinting(ByVal specification As String)
         isPrinting = True
         m_reinforcementGrid.Visible = False
-        Dim txt As HDBPosition = DirectCast(DirectCast(serviceContainer.GetService(Of IViewController)(), IController).Model, HDBPosition)
+        Dim txt As HDBPosition = DirectCast(DirectCast(serviceContainer.GetService(Of ProFi.Contracts.IViewController)(), IController).Model, HDBPosition)
         Init(txt)
 
         Dim graphicService As IGraphicService = serviceContainer.GetService(Of IGraphicService)()
@@ -428,7 +428,7 @@ Public Class GeoPlan
 
         ' With elements placed at the top, the grid goes behind the arrangement. Otherwise it
         ' is drawn in front of it.
-        if position.Arrangement.Combinations.Site.Equals(EElementPlacing.Top) then
+        if position.Arrangement.Combinations.Site.Equals(EElementPlacing.UP) then
             BringToBack(m_reinforcementGrid,arrangement)
         Else
             BringToFront(m_reinforcementGrid,arrangement)
@@ -653,7 +653,7 @@ Public Class GeoPlan
     Private ReadOnly Property SlabLineParts() As list(Of DimensionLinePart)
         Get
             Dim dimLinePart As new List(Of DimensionLinePart)
-            If position.Geometry.Slab.SlabType = SlabTyp.SEF Then
+            If position.Geometry.Slab.SlabType = SlabTyp.Composite Then
                 dimLinePart.add(New DimensionLinePart(Slab.Bounds.Left, Slab.Bounds.Width, "Lx = ", True, "Lx"))
                 dimLinePart.add(new DimensionLinePart(Slab.Bounds.Bottom, Slab.Bounds.height, "Ly = ", False, "Ly"))
             End If

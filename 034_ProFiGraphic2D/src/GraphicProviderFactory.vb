@@ -22,7 +22,7 @@ Public NotInheritable Class GraphicProviderFactory
         ' this container.
         seviceContainer.ThrowIfNull("serviceContainer")
 
-        Dim serviceContainerGraph2d As New ServiceContainer()
+        Dim serviceContainerGraph2d As New GraphicServiceContainer()
         serviceContainerGraph2d.AddService(Of IApplicationService)(seviceContainer)
         ' The options and arrangement services are looked up from the application container and
         ' added under the same interface keys.

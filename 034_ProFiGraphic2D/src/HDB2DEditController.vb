@@ -23,7 +23,7 @@ Public Class HDB2DEditController
     Private _Message As String = String.Empty
     Private _UnitSymbol As String = String.Empty
 
-    Private _ViewController As IViewController
+    Private _ViewController As ProFi.Contracts.IViewController
 
     Private _locPosition As HDBPosition
     Private _locAppMeasureUnit As AppMeasureUnit
@@ -50,7 +50,7 @@ Public Class HDB2DEditController
 #End Region
 
     Public Sub New()
-        _ViewController = CType(ProFi.Project.ApplicationServices.GetInstance.GetService(GetType(IViewController)), IViewController)
+        _ViewController = CType(ProFi.Project.ApplicationServices.GetInstance.GetService(GetType(ProFi.Contracts.IViewController)), ProFi.Contracts.IViewController)
         ' Attaching is what delivers the "IModel" notification. Until one arrives,
         ' _locPosition is Nothing, so Init has nothing to read from.
         CType(_ViewController, IController).Attach(Me)

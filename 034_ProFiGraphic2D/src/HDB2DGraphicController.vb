@@ -69,7 +69,7 @@ Public Class HDB2DGraphicController
     End Property
 
     Private _PerimeterVisibility As Boolean
-    Public Property PerimeterVisibility As Boolean
+    Public Property PerimeterVisibility As Boolean Implements IHDB2DGraphicController.PerimeterVisibility
         Get
             Return _PerimeterVisibility
         End Get
@@ -82,7 +82,7 @@ Public Class HDB2DGraphicController
     End Property
 
     Private _CircleRingVisibility As Boolean
-    Public Property CircleRingVisibility As Boolean
+    Public Property CircleRingVisibility As Boolean Implements IHDB2DGraphicController.CircleRingVisibility
         Get
             Return _CircleRingVisibility
         End Get
@@ -95,7 +95,7 @@ Public Class HDB2DGraphicController
     End Property
 
     Private _BondReinforcementVisibility As Boolean
-    Public Property BondReinforcementVisibility As Boolean
+    Public Property BondReinforcementVisibility As Boolean Implements IHDB2DGraphicController.BondReinforcementVisibility
         Get
             Return _BondReinforcementVisibility
         End Get

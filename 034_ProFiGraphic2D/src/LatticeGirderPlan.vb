@@ -117,7 +117,7 @@ Public Class LatticeGirderPlan
     ' Because Or does not short-circuit, both operands are always evaluated. _position must
     ' already be set through Init before Modify or the Calculated event runs.
     If Not TypeOf _position.Results Is IBondProofResults Or
-      _position.Common.Product = EProduct.UnreinforcedMasonry Then Exit Sub
+      _position.Common.Product = EProduct.ProFi Then Exit Sub
     _bondproof = TryCast(_position.Results, IBondProofResults)
 
     If _bondproof Is Nothing OrElse _bondproof.BoundProofList Is Nothing OrElse _

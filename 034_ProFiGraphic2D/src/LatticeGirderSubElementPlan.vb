@@ -211,7 +211,7 @@ Public Class LatticeGirderSubElementPlan
 
     ' Pieces of 0.001 units or shorter, such as a line that only touches a polygon corner, are
     ' not drawn.
-    If Geo.Distance(clippedp0, clippedp1) > 0.001 Then
+    If FentaVan.ViewGraphic.Geo.Distance(clippedp0, clippedp1) > 0.001 Then
       Me.Add(line)
       line.SetValue(clippedp0, clippedp1)
 

@@ -337,7 +337,7 @@ Public Class OpeningGraphic
     ''' sets new xs and ys relative to opening
     ''' </summary>
     ''' <remarks></remarks>
-    Public Sub release()
+    Public Sub release() Implements IDragable.release
         SetBounds()
 
         ' The drawn centre is snapped down to the grid and the grab offset is removed, so this
@@ -346,7 +346,7 @@ Public Class OpeningGraphic
         _ys = Bounds.Top + Bounds.Height / 2.0F - (Bounds.Top + Bounds.Height / 2.0F) Mod marginStep - midPoint.Y
         ' This needs an IViewController in the container. Both coordinates are written while
         ' the controller is disabled, so keep any further writes inside that pair.
-        Dim vc As IViewController = ServiceContainer.GetService(Of ProFi.Contracts.IViewController)()
+        Dim vc As ProFi.Contracts.IViewController = ServiceContainer.GetService(Of ProFi.Contracts.IViewController)()
         vc.Enabled = False
         Opening.xs(measurementUnit) = XS
         Opening.ys(measurementUnit) = YS

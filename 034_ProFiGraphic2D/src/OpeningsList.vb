@@ -171,7 +171,7 @@ Public Class OpeningsList
         ' The circle centre comes from the bounds, so the dragged position is used, with
         ' radius DX/2.
         If opening.DY = 0 Then 'round opening or column
-            Geo.TangentToCircle(Me.lineP1, New PointD(opening.Bounds.Left + opening.Bounds.Width / 2, opening.Bounds.Top + opening.Bounds.Height / 2), opening.DX / 2.0#, opening.DX, lineP2, lineP3)
+            SellaVia.Math.Geo.TangentToCircle(Me.lineP1, New PointD(opening.Bounds.Left + opening.Bounds.Width / 2, opening.Bounds.Top + opening.Bounds.Height / 2), opening.DX / 2.0#, opening.DX, lineP2, lineP3)
         Else 'rectangular opening
             Calculation_TangentToRectangleOpening(opening, lineP2, lineP3)
         End If
@@ -208,7 +208,7 @@ Public Class OpeningsList
     Private Sub Calculation_TangentToRectangleOpening(ByVal opening As OpeningGraphic, ByRef nP1 As PointD, ByRef nP2 As PointD)
         Dim cm As PointD = Me.lineP1
         'middlePoint of concrete section
-        Geo.TangentToRectangle(cm, opening.Bounds.Left, opening.Bounds.Top, opening.Bounds.Width, opening.Bounds.Height, (((opening.Bounds.Width + opening.Bounds.Height) / 2)), nP1, nP2)
+        SellaVia.Math.Geo.TangentToRectangle(cm, opening.Bounds.Left, opening.Bounds.Top, opening.Bounds.Width, opening.Bounds.Height, (((opening.Bounds.Width + opening.Bounds.Height) / 2)), nP1, nP2)
 
         ' Only these exact design-code strings adjust the tangent points, and other codes keep
         ' the plain rectangle tangents.

@@ -38,7 +38,7 @@ Public Class Graphic2D
 
   Private _View2DWindow As frmHDBViewEdit = Nothing
   Private _VisibilityController As HDB2DGraphicController = New HDB2DGraphicController
-  Private _ViewController As IViewController
+  Private _ViewController As ProFi.Contracts.IViewController
   Private _ServiceContainer As IApplicationService
   Private _reinforcementGridService As IReinforcementGridService = Nothing
 
@@ -64,14 +64,14 @@ Public Class Graphic2D
 			' The picture stays hidden until an "IModel" change loads a position.
 			_Picture.Visible = False
 
-			_Picture.Viewport.PrinterMeasure = vp_Viewport.eLongMeasure.mm
-			_Picture.Viewport.SecondaryLMeasure = vp_Viewport.eLongMeasure.mm
+			_Picture.Viewport.PrinterMeasure = vp_Viewport.eLongMeasure.millimeter
+			_Picture.Viewport.SecondaryLMeasure = vp_Viewport.eLongMeasure.millimeter
 
 			_Vp2D.TextPortrayal = vp_Viewport.eTextPortrayal.Max
 			_Picture.Viewport.DXFLayer = DXFLayer_Main
 
 			_ServiceContainer = appService
-			_ViewController = appService.GetService(Of IViewController)
+			_ViewController = appService.GetService(Of ProFi.Contracts.IViewController)
 			_ViewController.Attach(Me) 'the conroller notifies this class if the model has changed
 
       If TypeOf Me Is IViewArea Then
@@ -146,7 +146,7 @@ Public Class Graphic2D
     End Get
   End Property
 
-  Public ReadOnly Property MainControl As Control Implements IView.MainControl
+  Public ReadOnly Property MainControl As Control Implements IViewArea.MainControl
     Get
       ' The edit window is created lazily on first access and then reused.
       If _View2DWindow Is Nothing Then CreateView2DWindow()

@@ -142,7 +142,7 @@ Public Class SlabCut
            ' dash-dot axis. The slab is centred on y = 0, with faces at ±h/2, and the stub stands
            ' support beyond one face.
            If Me.SupportIsTop Then
-               If slab.SlabType = EnumDictionary.SlabTyp.Voellbelag Then
+               If slab.SlabType = EnumDictionary.SlabTyp.Composite Then
                    polygon.SetPoint(0, 0, slab.h.Value(measurementUnit) / 2 + support.Value(measurementUnit))
                    polygon.SetPointDelta(1, column.a.Value(measurementUnit), 0)
                    polygon.SetPointDelta(2, 0, -support.Value(measurementUnit))
@@ -173,7 +173,7 @@ Public Class SlabCut
                ' Only for this product, girder direction and unit cases outside 5 to 7 does the
                ' column width come from b instead of a. Points 1 and 5 have to use the same width
                ' so that point 5 returns to x = 0.
-               Dim useColumnB = m_position.Common.Product = EProduct.Pririra And m_position.Pririra.DirectionOfFDB.Equals(ELatticeGirderDirection.AuflagerebeneGunterGurtYHZUF) And (m_position.Common.UnitCase < 5 Or m_position.Common.UnitCase > 7)
+               Dim useColumnB = m_position.Common.Product = EProduct.Pririra And m_position.Pririra.DirectionOfFDB.Equals(ELatticeGirderDirection.Vertical) And (m_position.Common.UnitCase < 5 Or m_position.Common.UnitCase > 7)
                If useColumnB Then
                    polygon.SetPointDelta(1, column.b.Value(measurementUnit), 0)
                Else
@@ -198,7 +198,7 @@ Public Class SlabCut
 
            ' The end edge of the slab is closed only for this slab type. For others the cut end
            ' stays open.
-           LineEnd.Visible = slab.SlabType = EnumDictionary.SlabTyp.Voellbelag
+           LineEnd.Visible = slab.SlabType = EnumDictionary.SlabTyp.Composite
            If LineEnd.Visible Then
                LineEnd.SetValue(polygon.Point(3), polygon.Point(4))
            End If
@@ -207,7 +207,7 @@ Public Class SlabCut
 
            m_penetrationLine.Visible = IsPenetrationLineVisible()
 
-           If m_position.Common.Product = EProduct.Pririra AndAlso m_position.Pririra.DirectionOfLoad = EDirectionOfLoad.LatticeOpensToDown Then
+           If m_position.Common.Product = EProduct.Pririra AndAlso m_position.Pririra.DirectionOfLoad = EDirectionOfLoad.Tension Then
                ' The precast layer is at least 4 high and otherwise 2.9 + cu in cm. For example,
                ' cu = 2 gives 4.9 and cu = 1 gives 4. It sits at the face toward which the
                ' lattice opens downward.
@@ -217,7 +217,7 @@ Public Class SlabCut
            End If
 
            ' The layer is drawn only for precast slabs.
-           Me.rectangle.Visible = slab.SlabType = EnumDictionary.SlabTyp.Vorfabrizierte_Platte
+           Me.rectangle.Visible = slab.SlabType = EnumDictionary.SlabTyp.Composite
 
        End Sub
        Public Overrides Sub MoveBar(ByRef bar As BarCutCollection)
@@ -229,7 +229,7 @@ Public Class SlabCut
 
            ' With a stirrup system the covers grow by the bar height, which moves the bar
            ' reference inward by that amount. BarHeight is given in cm and converted first.
-           If m_position.Arrangement.Art = EnumDictionary.HDBArt.Stirrup_System AndAlso bar.Count > 0 Then
+           If m_position.Arrangement.Art = EnumDictionary.HDBArt.BALKEN AndAlso bar.Count > 0 Then
                Dim barHeigth = MeasurementBase(Of Linear, MeasurementUnit(Of Linear)).Convert(bar(0).BarHeight, Linear.cm, measurementUnit)
                co += barHeigth
                cu += barHeigth
@@ -342,7 +342,7 @@ Public Class SlabCut
            i += -1
            If i >= 0 Then
                Dim barCut As BarCut = bars(i)
-               If m_position.Arrangement.Art <> EnumDictionary.HDBArt.Individual_Cutting Then
+               If m_position.Arrangement.Art <> EnumDictionary.HDBArt.Undefiniert Then
                    dimdistBottom.Add(New DimensionLinePart(lastBarBottom, barCut.LastDistance, String.Empty, True, "", Nothing))
                End If
                If cs > 0.0 Then
@@ -365,12 +365,12 @@ Public Class SlabCut
                ' cover, and a stirrup bar height shifts the start down by that height.
                If barCut.isDown Then
                    yPosVert = slab.h.Value(measurementUnit) - (slab.Cu.Value(measurementUnit) + barCut.AnchorHeigth)
-                   If m_position.Arrangement.Art = EnumDictionary.HDBArt.Stirrup_System Then
+                   If m_position.Arrangement.Art = EnumDictionary.HDBArt.BALKEN Then
                        yPosVert -= barCut.BarHeight
                    End If
                    dimdistVert.Add(New DimensionLinePart(yPosVert, barCut.AnchorHeigth, String.Empty, False, ""))
                    yPosVert += barCut.AnchorHeigth
-                   If m_position.Arrangement.Art = EnumDictionary.HDBArt.Stirrup_System Then
+                   If m_position.Arrangement.Art = EnumDictionary.HDBArt.BALKEN Then
                        dimdistVert.Add(New DimensionLinePart(yPosVert, barCut.BarHeight, String.Empty, False, ""))
                        yPosVert += barCut.BarHeight
                    End If
@@ -378,7 +378,7 @@ Public Class SlabCut
                Else
                    dimdistVert.Add(New DimensionLinePart(yPosVert, slab.Co.Value(measurementUnit), String.Empty, False, ""))
                    yPosVert += slab.Co.Value(measurementUnit)
-                   If m_position.Arrangement.Art = EnumDictionary.HDBArt.Stirrup_System Then
+                   If m_position.Arrangement.Art = EnumDictionary.HDBArt.BALKEN Then
                        dimdistVert.Add(New DimensionLinePart(yPosVert, barCut.BarHeight, String.Empty, False, ""))
                        yPosVert += barCut.BarHeight
                    End If
@@ -483,10 +483,10 @@ Public Class SlabCut
            Dim dimLinesVert As New DimensionLines(Me.Viewport, Me.ServiceContainer)
 
            ' The height chain is anchored at the face toward which the lattice opens.
-           Dim dimPositionUpper As Double = CType(IIf(m_position.Pririra.DirectionOfLoad = EDirectionOfLoad.LatticeOpensToUp, Me.LineUp.EndPoint.Y, Me.LineBottom.EndPoint.Y), Double)
+           Dim dimPositionUpper As Double = CType(IIf(m_position.Pririra.DirectionOfLoad = EDirectionOfLoad.Compression, Me.LineUp.EndPoint.Y, Me.LineBottom.EndPoint.Y), Double)
            ' colTikke is the column side lying along the girder direction: a for the X direction
            ' and b otherwise.
-           Dim colTikke As Double = CType(IIf(Me.m_position.Pririra.DirectionOfFDB.Equals(ELatticeGirderDirection.AuflagerebeneGunterGurtXHZUF), Me.m_position.Geometry.Column.a.Value(Linear.cm), Me.m_position.Geometry.Column.b.Value(Linear.cm)), Double)
+           Dim colTikke As Double = CType(IIf(Me.m_position.Pririra.DirectionOfFDB.Equals(ELatticeGirderDirection.Horizontal), Me.m_position.Geometry.Column.a.Value(Linear.cm), Me.m_position.Geometry.Column.b.Value(Linear.cm)), Double)
            ' The dimensions sit to the right of whichever is wider, the slab or the girder, plus
            ' the column size.
            Dim PositionDim As Double = Math.Max(Me.LineBottom.Bounds.Width + colTikke, latticeGirder.Bounds.Width + colTikke)
@@ -543,7 +543,7 @@ Public Class SlabCut
                MyBase.Add(dimLinesUpperLoopOfDiagonals)
 
                dimDistPartUpper.Add(New DimensionLinePart(0, slab.h.Value(Linear.cm), String.Empty, False, ""))
-               If m_position.Pririra.DirectionOfLoad = EDirectionOfLoad.LatticeOpensToUp Then
+               If m_position.Pririra.DirectionOfLoad = EDirectionOfLoad.Compression Then
                    ' The total thickness sits one element height outside the cover chain.
                    dimLinesPartUpper.setValues(PositionDim + dimLinesPartUpperBottom.ElementHeigth, Me.LineUp.EndPoint.Y, dimDistPartUpper, False)
                Else
@@ -586,7 +586,7 @@ Public Class SlabCut
                If TypeOf Collection(i) Is DimensionLines OrElse TypeOf Collection(i) Is vp_Dimensional_Line Then
                    If TypeOf Collection(i) Is IMouseClick Then
                        Dim mouseClicked = CType(CObj(Collection(i)), IMouseClick)
-                       mouseClicked.allowMouseOver = False
+                       CType(CObj(mouseClicked), IMouseOver).allowMouseOver = False
                        mouseClicked.allowMouseClick = False
                    End If
 

@@ -217,14 +217,14 @@ Public Class SlabCutGraphicSingleFoundation
                 ' The chain starts so that it ends at the slab height. Example h=40, Cu=5,
                 ' anchor 10: parts 25..35 and 35..40.
                 height = SlabPoints.Height - (.Cu.Value(measurementUnit) + cutDown.AnchorHeigth)
-                If m_position.Arrangement.Art = HDBArt.eckstab Then
+                If m_position.Arrangement.Art = HDBArt.STEGELEMENT Then
                     height -= cutDown.BarHeight
                 End If
 
                 parts.Add(New DimensionLinePart(height, cutDown.AnchorHeigth, String.Empty, False, "", Nothing))
                 height += cutDown.AnchorHeigth
 
-                If m_position.Arrangement.Art = HDBArt.eckstab Then
+                If m_position.Arrangement.Art = HDBArt.STEGELEMENT Then
                     parts.Add(New DimensionLinePart(height, cutDown.BarHeight, String.Empty, False, "", Nothing))
                     height += cutDown.BarHeight
                 End If
@@ -236,7 +236,7 @@ Public Class SlabCutGraphicSingleFoundation
                 parts.Add(New DimensionLinePart(height, .Co.Value(measurementUnit), String.Empty, False, "", Nothing))
                 height += .Co.Value(measurementUnit)
 
-                If m_position.Arrangement.Art = HDBArt.eckstab Then
+                If m_position.Arrangement.Art = HDBArt.STEGELEMENT Then
                     parts.Add(New DimensionLinePart(height, cutDown.BarHeight, String.Empty, False, "", Nothing))
                     height += cutDown.BarHeight
                 End If
@@ -333,7 +333,7 @@ Public Class SlabCutGraphicSingleFoundation
             Dim csbLast As BarCut = bars(index)
 
             ' The closing gap after the last bar is left out for liegend.
-            If m_position.Arrangement.Art <> HDBArt.liegend Then
+            If m_position.Arrangement.Art <> HDBArt.Folie Then
                 parts.Add(New DimensionLinePart(rightDistance, csbLast.LastDistance, String.Empty, True, "", Nothing))
             End If
 

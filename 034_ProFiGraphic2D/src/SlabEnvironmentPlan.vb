@@ -58,10 +58,10 @@ Public Class SlabEnvironmentPlan
     Private Sub InitGraphic()
         Dim cl_count As Integer = 0
         Select Case geoCase
-            Case Geometry.Rectangle
+            Case 1, 2, 3, 4, 9
                 ' These counts must match the indices SetGraphic writes to for each case.
                 cl_count = 4
-            Case Geometry.Round
+            Case 5, 6, 7
                 cl_count = 2
             Case Else 'nothing
         End Select
@@ -94,7 +94,7 @@ Public Class SlabEnvironmentPlan
     Private Sub SetGraphic()
         Select Case geoCase
 
-            Case Geometry.Rectangle
+            Case 1, 2, 3, 4, 9
                 Dim minCol As Double = Math.Min(column.a.Value(measurementUnit), column.b.Value(measurementUnit))
                 Dim acol As Double = column.a.Value(measurementUnit)
                 Dim bcol As Double = column.b.Value(measurementUnit)
@@ -111,7 +111,7 @@ Public Class SlabEnvironmentPlan
                 If column.IsEdgeRight Then Mirror(New vp_Point, 90.0)
                 If column.IsEdgeDown Then Mirror(New vp_Point, 0.0)
 
-            Case Geometry.Round
+            Case 5, 6, 7
                 Dim radcol As Double = 0.0
                 Dim redcolcent As Double = 0.0
                 radcol = column.a.Value(measurementUnit)

@@ -71,7 +71,7 @@ Public Class SlabPlan
     Public Overrides Sub InitPrinting(ByVal specification As String)
         ' Display slabs keep their screen look in print. Other slabs get a hidden outline with a
         ' transparent fill and gray line before colours are bound again.
-        If slab.SlabType <> SlabTyp.Display Then
+        If slab.SlabType <> SlabTyp.Slab Then
             m_rectangle.FillColor = Color.Transparent
             m_rectangle.LineColor = Color.Gray
             m_rectangle.Visible = False
@@ -129,7 +129,7 @@ Public Class SlabPlan
 
                 ' Display slabs are drawn as the single foundation's rectangle centred on the
                 ' origin, instead of the band round the column.
-                If slab.SlabType = SlabTyp.Display Then
+                If slab.SlabType = SlabTyp.Slab Then
 
 
                     lx = slab.SingleFoundationLX(measurementUnit)
@@ -211,7 +211,7 @@ Public Class SlabPlan
 
             Case 5 ' Kreis
 
-                If slab.SlabType = SlabTyp.Display Then
+                If slab.SlabType = SlabTyp.Slab Then
 
                     lx = slab.SingleFoundationLX(measurementUnit)
                     ly = slab.SingleFoundationLY(measurementUnit)
@@ -298,7 +298,7 @@ Public Class SlabPlan
 
             Case 10   ' Dalle normale ohne pririra
 
-                If slab.SlabType = SlabTyp.Display Then
+                If slab.SlabType = SlabTyp.Slab Then
 
 
                     lx = slab.SingleFoundationLX(measurementUnit)
@@ -434,7 +434,7 @@ Public Class SlabPlan
         ' Not applies to the comparison only. So axes are dropped for every slab type other than
         ' Dalle, and for the Layher product whatever the type. The lines stay allocated, and the
         ' Contains checks below add them back on a later call.
-        If Not slab.SlabType = SlabTyp.Dalle Or Me.m_position.Common.Product = EProduct.Layher Then
+        If Not slab.SlabType = SlabTyp.Slab Or Me.m_position.Common.Product = EProduct.Pririra Then
             Remove(axis(0))
             Remove(axis(1))
             Remove(axis(2))
@@ -959,7 +959,7 @@ Public Class SlabPlan
 
         ' This is the same test as in SetAxis but keyed on the Vektor product, so the two products
         ' lose different parts.
-        If Not slab.SlabType = SlabTyp.Dalle Or Me.m_position.Common.Product = EProduct.Vektor Then
+        If Not slab.SlabType = SlabTyp.Slab Or Me.m_position.Common.Product = EProduct.ProFi Then
 
             Remove(joint(0))
             Remove(joint(1))
@@ -1009,9 +1009,9 @@ Public Class SlabPlan
         Select Case Me.m_position.Pririra.JointVerticalAlignment
             ' v is set the same way on the y axis. Down gives aY − jointWidth_2 and Up its
             ' negative; any other value keeps 0.
-            Case EJointVerticalAlignment.Down
+            Case EJointVerticalAlignment.Bottom
                 v = aY - jointWidth_2
-            Case EJointVerticalAlignment.Up
+            Case EJointVerticalAlignment.Top
                 v = -aY + jointWidth_2
         End Select
 
@@ -1191,8 +1191,8 @@ Public Class SlabPlan
                     ' The outer end is pulled in only when the alignment points to the same side
                     ' as the slab's edge. Otherwise p_fu_y stays 0 while the strip still runs on
                     ' to the centre.
-                    If (Me.m_position.Pririra.JointVerticalAlignment = EJointVerticalAlignment.Down And Column.IsEdgeDown) Or
-                       (Me.m_position.Pririra.JointVerticalAlignment = EJointVerticalAlignment.Up And Column.IsEdgeUp) Then
+                    If (Me.m_position.Pririra.JointVerticalAlignment = EJointVerticalAlignment.Bottom And Column.IsEdgeDown) Or
+                       (Me.m_position.Pririra.JointVerticalAlignment = EJointVerticalAlignment.Top And Column.IsEdgeUp) Then
 
                         p_fu_y = (aX + size) * (1 - System.Math.Cos(j_fu_y))
 
@@ -1248,8 +1248,8 @@ Public Class SlabPlan
                     f_fu_y = aX
                     j_fu_y = System.Math.Asin((aX - jointWidth_2) / (aX + size))
 
-                    If (Me.m_position.Pririra.JointVerticalAlignment = EJointVerticalAlignment.Down And Column.IsEdgeDown) Or
-                       (Me.m_position.Pririra.JointVerticalAlignment = EJointVerticalAlignment.Up And Column.IsEdgeUp) Then
+                    If (Me.m_position.Pririra.JointVerticalAlignment = EJointVerticalAlignment.Bottom And Column.IsEdgeDown) Or
+                       (Me.m_position.Pririra.JointVerticalAlignment = EJointVerticalAlignment.Top And Column.IsEdgeUp) Then
 
                         p_fu_y = (aX + size) * (1 - System.Math.Cos(j_fu_y))
 
@@ -1494,11 +1494,11 @@ Public Class SlabPlan
         ' when the girder direction and the joint's parallel or perpendicular flag match as
         ' written. With both flags set, both pairs show. Removed joints still receive a Visible
         ' value.
-        Me.joint(0).Visible = (Me.m_position.Pririra.DirectionOfFDB = ELatticeGirderDirection.Longitudinal And Me.m_position.Pririra.JointParallelToFDB) _
-                              Or (Me.m_position.Pririra.DirectionOfFDB = ELatticeGirderDirection.Transversal And Me.m_position.Pririra.JointPerpendicularToFDB)
+        Me.joint(0).Visible = (Me.m_position.Pririra.DirectionOfFDB = ELatticeGirderDirection.Horizontal And Me.m_position.Pririra.JointParallelToFDB) _
+                              Or (Me.m_position.Pririra.DirectionOfFDB = ELatticeGirderDirection.Vertical And Me.m_position.Pririra.JointPerpendicularToFDB)
         Me.joint(1).Visible = Me.joint(0).Visible
-        Me.joint(2).Visible = (Me.m_position.Pririra.DirectionOfFDB = ELatticeGirderDirection.Transversal And Me.m_position.Pririra.JointParallelToFDB) _
-                              Or (Me.m_position.Pririra.DirectionOfFDB = ELatticeGirderDirection.Longitudinal And Me.m_position.Pririra.JointPerpendicularToFDB)
+        Me.joint(2).Visible = (Me.m_position.Pririra.DirectionOfFDB = ELatticeGirderDirection.Vertical And Me.m_position.Pririra.JointParallelToFDB) _
+                              Or (Me.m_position.Pririra.DirectionOfFDB = ELatticeGirderDirection.Horizontal And Me.m_position.Pririra.JointPerpendicularToFDB)
         Me.joint(3).Visible = Me.joint(2).Visible
         SetBounds()
 

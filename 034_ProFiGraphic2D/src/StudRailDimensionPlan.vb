@@ -164,10 +164,10 @@ Public Class StudRailDimensionPlan
 
             If _arragementService.StudRailList.Count > 0 Then
                 stripOffset = _arragementService.StudRailList(0).Elements.Item(0).StripWidth
-                leftPoints = Geo.GetPointsLineAround(motionCorridor.StartVec.ToPointD, motionCorridor.EndVec.ToPointD, stripOffset / 2, stripOffset / 2)
+                leftPoints = SellaVia.Math.Geo.GetPointsLineAround(motionCorridor.StartVec.ToPointD, motionCorridor.EndVec.ToPointD, stripOffset / 2, stripOffset / 2)
 
                 For Each studRail As IStudRail In _arragementService.StudRailList
-                    If Geo.PointInPolygon(leftPoints, studRail.InsertPoint.ToPointD) Then
+                    If SellaVia.Math.Geo.PointInPolygon(leftPoints, studRail.InsertPoint.ToPointD) Then
                         dimensionPoints.Add(studRail.InsertPoint.ToPointD)
                     End If
                 Next

@@ -15,7 +15,7 @@ Imports ProFi.Contracts
 Public Class StudRailPlan
     Inherits AbstractBindingPartPicture
     Implements IDragable
-    Implements IMouseClick
+    Implements IMouseClick, IMouseOver
 
     Private _studRail As IStudRail
 
@@ -161,7 +161,7 @@ Public Class StudRailPlan
 
     Public Overrides Sub Drive(DrivePoint As vp_Point, Angle As Double)
         MyBase.Drive(DrivePoint, Angle)
-        Geo.DrivePoint_DEG(DrivePoint, _instertPoint, Angle)
+        FentaVan.ViewGraphic.Geo.DrivePoint_DEG(DrivePoint, _instertPoint, Angle)
     End Sub
 
     ''' <summary>
@@ -237,7 +237,7 @@ Public Class StudRailPlan
     ''' <returns>
     ''' Liefert die ID.
     ''' </returns>
-    Public Property ID As String Implements IMouseClick.ID
+    Public Property ID As String Implements IMouseClick.ID, IMouseOver.ID
         Get
             Return _ID
         End Get
@@ -250,7 +250,7 @@ Public Class StudRailPlan
     ''' A rail counts as hit when any of its elements is hit. A rail with no elements is never
     ''' hit.
     ''' </summary>
-    Public Function MouseOver(e As MouseEventArgs) As Boolean
+    Public Function MouseOver(e As MouseEventArgs) As Boolean Implements IMouseOver.MouseOver
         For i = 0 To Collection.Count - 1
             If Collection(i).IsMouseOver(e) Then Return True
         Next
@@ -283,7 +283,7 @@ Public Class StudRailPlan
     ''' <summary>
     ''' The constructor stores the IStudRail here so that click handlers can reach the rail.
     ''' </summary>
-    Public Property Tag As Object Implements IMouseClick.Tag
+    Public Property Tag As Object Implements IMouseClick.Tag, IMouseOver.Tag
         Get
             Return MyBase.Tag
         End Get

@@ -104,7 +104,7 @@ Public Class SupportPlan
                 Dim p As New vp_Polygon()
 
                 Dim edgeL As Double = column.a.Value(measurementUnit)
-                Dim edgeC As Double = Math.Min(column.a.Value(measurementUnit), column.b.Value(measurementUnit))
+                Dim edgeC As Double = System.Math.Min(column.a.Value(measurementUnit), column.b.Value(measurementUnit))
                 _Graphic = p
                 Me.Add(_Graphic)
 
@@ -232,7 +232,7 @@ Public Class SupportPlan
             Select Case caseId
                 Case 8
                     Dim edgeL As Double = column.a.Value(measurementUnit)
-                    Dim edgeC As Double = Math.Min(column.a.Value(measurementUnit), column.b.Value(measurementUnit))
+                    Dim edgeC As Double = System.Math.Min(column.a.Value(measurementUnit), column.b.Value(measurementUnit))
                     Dim pm As vp_Polygon = CType(_Graphic, vp_Polygon)
                     ' Points are reset by index 0 to 5, so this relies on the six points created
                     ' in InitGraphic, in the same order.

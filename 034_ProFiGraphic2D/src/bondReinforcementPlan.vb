@@ -258,12 +258,12 @@ Public Class BondReinforcementPlan
         innerPolyLine3.LineDashPattern = lineDashPattern
 
         ' Crossing diagonals: from base-n to base+n+L, and from base+n to base-n+L.
-        If position.Pririra.BondProof.AdditionalLatticeGirderProperties.Type = ELatticeGirderType.DrittGed Or position.Pririra.BondProof.AdditionalLatticeGirderProperties.Type = ELatticeGirderType.EinsGed Then
+        If position.Pririra.BondProof.AdditionalLatticeGirderProperties.Type = ELatticeGirderType.D Or position.Pririra.BondProof.AdditionalLatticeGirderProperties.Type = ELatticeGirderType.E Then
             innerPolyLine2.NewPoint(polygon.Point(5))
             innerPolyLine2.NewPoint(polygon.Point(2))
             innerPolyLine3.NewPoint(polygon.Point(1))
             innerPolyLine3.NewPoint(polygon.Point(4))
-        ElseIf position.Pririra.BondProof.AdditionalLatticeGirderProperties.Type = ELatticeGirderType.DubT Then
+        ElseIf position.Pririra.BondProof.AdditionalLatticeGirderProperties.Type = ELatticeGirderType.EQ Then
             innerPolyLine2.NewPoint(polygon.Point(0))
             innerPolyLine2.NewPoint(polygon.Point(4))
             innerPolyLine3.NewPoint(polygon.Point(0))

@@ -440,7 +440,7 @@ Public Class frmHDBViewEdit
     ''' </summary>
     Protected Overrides Function GetFileName() As String
         Dim fileName As String
-        Dim viewController As IViewController = ProFi.Project.ApplicationServices.GetInstance.GetService(GetType(IViewController))
+        Dim viewController As ProFi.Contracts.IViewController = ProFi.Project.ApplicationServices.GetInstance.GetService(GetType(ProFi.Contracts.IViewController))
         If viewController IsNot Nothing Then
             Dim pos As HDBPosition = viewController.Model
             fileName = String.Format("Position {0}", pos.Position)

@@ -14,9 +14,15 @@ namespace FentaVan.Extensions
             return (T)provider.ThrowIfNull("provider").GetService(typeof(T));
         }
 
+        /// <summary>
+        /// A missing (null) service is not added, so GetService of its type gives null, as the
+        /// callers that pass optional services (arrangement, options) expect.
+        /// </summary>
         public static void AddService<T>(this IServiceContainer container, T service)
         {
-            container.ThrowIfNull("container").AddService(typeof(T), service);
+            container.ThrowIfNull("container");
+            if (service == null) return;
+            container.AddService(typeof(T), service);
         }
     }
 }

@@ -89,7 +89,7 @@ End Class
 Public MustInherit Class vp_PointShape
     Inherits vp_AreaBasis
 
-    Protected ReadOnly m_points As New List(Of vp_Point)
+    Protected ReadOnly mPoint As New List(Of vp_Point)
 
     Public Sub New()
     End Sub
@@ -100,39 +100,39 @@ Public MustInherit Class vp_PointShape
 
     Public ReadOnly Property Count As Integer
         Get
-            Return m_points.Count
+            Return mPoint.Count
         End Get
     End Property
 
     Public ReadOnly Property Point(index As Integer) As vp_Point
         Get
-            Return m_points(index)
+            Return mPoint(index)
         End Get
     End Property
 
     Public ReadOnly Property LastPoint As vp_Point
         Get
-            If m_points.Count = 0 Then Return Nothing
-            Return m_points(m_points.Count - 1)
+            If mPoint.Count = 0 Then Return Nothing
+            Return mPoint(mPoint.Count - 1)
         End Get
     End Property
 
     Protected Overrides Function GetPoints() As IEnumerable(Of vp_Point)
-        Return m_points
+        Return mPoint
     End Function
 
     Public Overrides Sub Clear()
-        m_points.Clear()
+        mPoint.Clear()
         SetBounds()
     End Sub
 
     Public Sub NewPoint(x As Double, y As Double)
-        m_points.Add(New vp_Point(x, y))
+        mPoint.Add(New vp_Point(x, y))
         SetBounds()
     End Sub
 
     Public Sub NewPoint(p As vp_Point)
-        m_points.Add(p.Clone())
+        mPoint.Add(p.Clone())
         SetBounds()
     End Sub
 
@@ -144,22 +144,22 @@ Public MustInherit Class vp_PointShape
 
     ''' <summary>Makes the shape hold n points at the origin.</summary>
     Public Sub CreatePoints(n As Integer)
-        m_points.Clear()
+        mPoint.Clear()
         For i As Integer = 1 To n
-            m_points.Add(New vp_Point())
+            mPoint.Add(New vp_Point())
         Next
         SetBounds()
     End Sub
 
     Public Sub SetPoint(index As Integer, x As Double, y As Double)
-        m_points(index).X = x
-        m_points(index).Y = y
+        mPoint(index).X = x
+        mPoint(index).Y = y
         SetBounds()
     End Sub
 
     ''' <summary>Sets a point at a distance from the point before it.</summary>
     Public Sub SetPointDelta(index As Integer, dx As Double, dy As Double)
-        Dim before As vp_Point = If(index > 0, m_points(index - 1), New vp_Point())
+        Dim before As vp_Point = If(index > 0, mPoint(index - 1), New vp_Point())
         SetPoint(index, before.X + dx, before.Y + dy)
     End Sub
 
@@ -174,9 +174,14 @@ Public MustInherit Class vp_PointShape
         For i As Integer = 1 To n
             Dim p As vp_Point = start.Clone()
             Geo.DrivePoint_DEG(p, center, angle * i / n)
-            m_points.Add(p)
+            mPoint.Add(p)
         Next
         SetBounds()
+    End Sub
+
+    ''' <summary>The same arc; the z distance of the centre is not drawn.</summary>
+    Public Sub CreateCurve(dx As Double, dy As Double, dz As Double, angle As Double, n As Integer)
+        CreateCurve(dx, dy, angle, n)
     End Sub
 
     ''' <summary>Adds a cubic Bezier segment from the last point through the two control points to p3.</summary>
@@ -186,15 +191,15 @@ Public MustInherit Class vp_PointShape
         For i As Integer = 1 To n
             Dim t As Double = i / n
             Dim u As Double = 1 - t
-            m_points.Add(New vp_Point(u * u * u * p0.X + 3 * u * u * t * p1.X + 3 * u * t * t * p2.X + t * t * t * p3.X,
+            mPoint.Add(New vp_Point(u * u * u * p0.X + 3 * u * u * t * p1.X + 3 * u * t * t * p2.X + t * t * t * p3.X,
                                       u * u * u * p0.Y + 3 * u * u * t * p1.Y + 3 * u * t * t * p2.Y + t * t * t * p3.Y))
         Next
         SetBounds()
     End Sub
 
     Public Overrides Sub Draw(ByRef g As Graphics)
-        If Not Visible OrElse m_points.Count < 2 Then Return
-        Dim pts() As PointF = DevicePoints(m_points)
+        If Not Visible OrElse mPoint.Count < 2 Then Return
+        Dim pts() As PointF = DevicePoints(mPoint)
         If Closed Then
             Dim fill As Color = FillingColor()
             If fill.A > 0 AndAlso pts.Length > 2 Then
@@ -213,7 +218,7 @@ Public MustInherit Class vp_PointShape
     End Sub
 
     Public Overrides Sub DXF()
-        Writer.PolyLine(CurrentDXFLayer, DXFColor, m_points.Select(Function(p) WorldPoint(p)).ToList(), Closed)
+        Writer.PolyLine(CurrentDXFLayer, DXFColor, mPoint.Select(Function(p) WorldPoint(p)).ToList(), Closed)
     End Sub
 End Class
 
@@ -260,11 +265,11 @@ Public Class vp_Rectangle
 
     ''' <summary>The rectangle between two corners.</summary>
     Public Sub SetValue(x1 As Double, y1 As Double, x2 As Double, y2 As Double)
-        m_points.Clear()
-        m_points.Add(New vp_Point(x1, y1))
-        m_points.Add(New vp_Point(x2, y1))
-        m_points.Add(New vp_Point(x2, y2))
-        m_points.Add(New vp_Point(x1, y2))
+        mPoint.Clear()
+        mPoint.Add(New vp_Point(x1, y1))
+        mPoint.Add(New vp_Point(x2, y1))
+        mPoint.Add(New vp_Point(x2, y2))
+        mPoint.Add(New vp_Point(x1, y2))
         SetBounds()
     End Sub
 
@@ -311,19 +316,19 @@ Public Class vp_PolygonArrow
         StartPoint = New vp_Point(x, y)
         EndPoint = New vp_Point(x + ux * length, y + uy * length)
         Dim hx As Double = x + ux * headLength, hy As Double = y + uy * headLength
-        m_points.Clear()
-        m_points.Add(New vp_Point(x, y))
-        m_points.Add(New vp_Point(hx + nx * hw, hy + ny * hw))
-        m_points.Add(New vp_Point(hx + nx * w, hy + ny * w))
-        m_points.Add(New vp_Point(EndPoint.X + nx * w, EndPoint.Y + ny * w))
-        m_points.Add(New vp_Point(EndPoint.X - nx * w, EndPoint.Y - ny * w))
-        m_points.Add(New vp_Point(hx - nx * w, hy - ny * w))
-        m_points.Add(New vp_Point(hx - nx * hw, hy - ny * hw))
+        mPoint.Clear()
+        mPoint.Add(New vp_Point(x, y))
+        mPoint.Add(New vp_Point(hx + nx * hw, hy + ny * hw))
+        mPoint.Add(New vp_Point(hx + nx * w, hy + ny * w))
+        mPoint.Add(New vp_Point(EndPoint.X + nx * w, EndPoint.Y + ny * w))
+        mPoint.Add(New vp_Point(EndPoint.X - nx * w, EndPoint.Y - ny * w))
+        mPoint.Add(New vp_Point(hx - nx * w, hy - ny * w))
+        mPoint.Add(New vp_Point(hx - nx * hw, hy - ny * hw))
         SetBounds()
     End Sub
 
     Protected Overrides Function GetPoints() As IEnumerable(Of vp_Point)
-        Return m_points.Concat(New vp_Point() {StartPoint, EndPoint}).Distinct()
+        Return mPoint.Concat(New vp_Point() {StartPoint, EndPoint}).Distinct()
     End Function
 End Class
 

@@ -23,6 +23,7 @@ Namespace HDBS
         ''' Suppressed => Breite wird nicht angezeigt
         ''' </summary>
         ''' <remarks></remarks>
+        Property SlabType As EnumDictionary.SlabTyp
         Property SlabWidthOption As ESlabWidthOption        'SUPPRESSED, siehe imbCalculation.SuppressedConstants.HauptTyp
 
 

@@ -103,7 +103,7 @@ Namespace HDBS
                 ' Taken from the rail list placing and passed to every StudRailCut so they all
                 ' draw with the same correction.
                 Dim supportToStudRailCorrection As Boolean =
-                _arragementService.StudRailList.Placing.Equals(ElementPlacing.SupportToStudrail)
+                _arragementService.StudRailList.Placing.Equals(ElementPlacing.Head)
 
                 Dim studRailList As IRailList = _arragementService.StudRailList
 
@@ -129,7 +129,7 @@ Namespace HDBS
                         studRailCut.Mirror(New vp_Point(CType(studRail, IStudrailPosition).InsertPoint.X / 10, 0), 90)
                     End If
 
-                    If _position.AnchorConfig.Alignment.Equals(EAnchorAlignment.Outside) Then
+                    If _position.AnchorConfig.Alignment.Equals(EAnchorAlignment.Plumb) Then
                         ' The split uses the left edge of the drawn cut, not the insert point. The
                         ' dimension point is the cut's horizontal midpoint on the baseline Y = 0.
                         If studRailCut.Bounds.X >= 0 Then
@@ -147,7 +147,7 @@ Namespace HDBS
 
                 ' Rail-to-rail spacing lines are drawn only for outside alignment, matching the
                 ' collection of points above.
-                If _position.AnchorConfig.Alignment.Equals(EAnchorAlignment.Outside) Then
+                If _position.AnchorConfig.Alignment.Equals(EAnchorAlignment.Plumb) Then
                     CreateDimensionLines(dimensionPointsRight, dimensionPointsLeft)
                 End If
 
@@ -168,9 +168,9 @@ Namespace HDBS
         ''' </summary>
         Private Sub CreateDimensionLines(ByRef dimensionPointsRight As List(Of PointD), dimensionPointsLeft As List(Of PointD))
 
-            dimensionPointsRight.Sort(New PointSorter())
+            dimensionPointsRight.Sort(New SOLMENIA.PointSorter())
 
-            dimensionPointsLeft.Sort(New PointSorter())
+            dimensionPointsLeft.Sort(New SOLMENIA.PointSorter())
 
             'Create HDBS Length Area
             Dim colorProxyController As ColorProxyController = m_serviceProvider.GetService(Of ColorProxyController)()
@@ -244,7 +244,7 @@ Namespace HDBS
                 Me.m_bindings.Add(LambdaBinding.BindOneWay(Function() colorProxyController.DimensionLineColor, Function() anchorAreaDimensionLine.LineColor))
             End If
 
-            If _position.AnchorConfig.Alignment.Equals(EAnchorAlignment.Outside) Then
+            If _position.AnchorConfig.Alignment.Equals(EAnchorAlignment.Plumb) Then
 
                 Dim outmostRightStudRail As IStudRail = GetOutmostStudRail(False)
                 Dim outmostLeftStudRail As IStudRail = GetOutmostStudRail(True)
@@ -295,7 +295,7 @@ Namespace HDBS
 
             ' With inside alignment the rails are picked by direction: angle 0 is right and 180 is
             ' left. The first match is used, not the one farthest out.
-            If _position.AnchorConfig.Alignment.Equals(EAnchorAlignment.Inside) Then
+            If _position.AnchorConfig.Alignment.Equals(EAnchorAlignment.Parallel) Then
                 outmostRightStudRail = _arragementService.StudRailList.Where(Function(d) CType(d, IStudrailPosition).Direction.Angle.Equals(0.0)).FirstOrDefault()
                 outmostLeftStudRail = _arragementService.StudRailList.Where(Function(d) CType(d, IStudrailPosition).Direction.Angle.Equals(180.0)).FirstOrDefault()
 

@@ -133,7 +133,7 @@ Namespace HDBS
                         Add(New StudRailPlan(Viewport, _position, rails(i), _OffSet, m_serviceProvider))
                     Next
 
-                    If _position.GeometryS.Slab.SlabWidthOption.Equals(ESlabWidthOption.VariableWidth) Then
+                    If _position.GeometryS.Slab.SlabWidthOption.Equals(ESlabWidthOption.Combined) Then
                         AddShadowRails()
                     End If
 
@@ -154,7 +154,7 @@ Namespace HDBS
 
             ' Shadow rails are only added here for inline anchors. For alternating anchors, each
             ' StudRailPlan adds its own shadow elements.
-            If _position.AnchorConfigS.Alignment.Equals(EAnchorAlignment.Inline) AndAlso
+            If _position.AnchorConfigS.Alignment.Equals(EAnchorAlignment.Plumb) AndAlso
                 (arragementService.StudRailList.Count) > 0 Then
 
                 ' Results must be an IResultHDBS. Otherwise breaks is Nothing, and reading
@@ -180,7 +180,7 @@ Namespace HDBS
                 End If
 
                 'Left side
-                If _position.Common.SupportType.Equals(ESupportType.DoubleSupport) Then
+                If _position.Common.SupportType.Equals(ESupportType.IntermediatesSupports) Then
                     downElement = getBottomMostRail(False)
                     If Not (downElement Is Nothing) Then
                         downElement.InsertPoint.Y = downElement.InsertPoint.Y - MeasurementConverter(breaks.Left.sb)
@@ -328,7 +328,7 @@ Namespace HDBS
                 _strip.FillColor = Color.LightGray
                 _strip.Transparent = 60
 
-                If position.AnchorConfigS.Alignment.Equals(EAnchorAlignment.Inline) Then
+                If position.AnchorConfigS.Alignment.Equals(EAnchorAlignment.Plumb) Then
                     _strip.NewPoint(0, 0)
                     _strip.NewPointDelta((studRailElement.Length - 2) / 10.0, 0)
                     _strip.NewPointDelta(0, studRailElement.StripWidth / 10.0)
@@ -398,7 +398,7 @@ Namespace HDBS
 
             Else
 
-                If position.AnchorConfigS.Alignment.Equals(EAnchorAlignment.Inline) Then
+                If position.AnchorConfigS.Alignment.Equals(EAnchorAlignment.Plumb) Then
                     Dim distanceToHead As Double = 0.0
                     For i As Int32 = 0 To (studRailElement.Anchors.Count - 1) Step 1
 
@@ -492,8 +492,8 @@ Namespace HDBS
                 End If
             Next
 
-            If position.GeometryS.Slab.SlabWidthOption.Equals(ESlabWidthOption.VariableWidth) Then
-                If position.AnchorConfigS.Alignment.Equals(EAnchorAlignment.Alternating) Then
+            If position.GeometryS.Slab.SlabWidthOption.Equals(ESlabWidthOption.Combined) Then
+                If position.AnchorConfigS.Alignment.Equals(EAnchorAlignment.Parallel) Then
                     If studRail.Elements.Count > 0 Then
 
                         Dim downElement As IStudRailElement = studRail.Elements(0)
@@ -554,7 +554,7 @@ Namespace HDBS
             MyBase.Drive(DrivePoint, Angle)
 
             ' Rotates the tracked point by the same angle in degrees as the graphics.
-            Geo.DrivePoint_DEG(DrivePoint, _instertPoint, Angle)
+            FentaVan.ViewGraphic.Geo.DrivePoint_DEG(DrivePoint, _instertPoint, Angle)
 
         End Sub
 
@@ -586,7 +586,7 @@ Namespace HDBS
 #Region " IMouseHightlighting -Member"
 
         Private _allowHightlighting As Boolean
-        Public Property allowHightlighting() As Boolean
+        Public Property allowHightlighting() As Boolean Implements IMouseOver.allowHightlighting
             Get
                 Return _allowHightlighting
             End Get
@@ -618,7 +618,7 @@ Namespace HDBS
         End Property
 
         Private _ID As String
-        Public Property ID() As String Implements IMouseOver.ID
+        Public Property ID() As String Implements IMouseOver.ID, IMouseClick.ID
             Get
                 Return _ID
             End Get
@@ -644,7 +644,7 @@ Namespace HDBS
         ''' Paints every element red, draws once, then restores each saved colour, so the highlight
         ''' does not persist. Every child must be a StudRailElementPlan for the cast to succeed.
         ''' </summary>
-        Public Sub SetHightLighting(ByVal g As Graphics, ByVal hightLighting As Boolean)
+        Public Sub SetHightLighting(ByVal g As Graphics, ByVal hightLighting As Boolean) Implements IMouseOver.SetHightLighting
             Dim tmpColor As System.Collections.Hashtable = New System.Collections.Hashtable
             If hightLighting = True Then
                 For i As Int32 = 0 To Collection.Count - 1 Step 1

@@ -24,7 +24,7 @@ Namespace HDBS
         ''' with the slab only if those bounds use the same unit.
         ''' </summary>
         Protected ReadOnly m_measurementUnit As MeasurementUnit(Of Linear) = Linear.cm
-        Private viewController As IViewController = Nothing
+        Private viewController As ProFi.Contracts.IViewController = Nothing
         Private structuralComponent As StructuralComponentCut = Nothing
         Private wall As WallCut = Nothing
         Private loads As LoadsCut = Nothing
@@ -53,7 +53,7 @@ Namespace HDBS
             Me.ServiceContainer = serviceContainer
             m_withEventHandling = withEventHandling
 
-            viewController = serviceContainer.GetService(Of IViewController)()
+            viewController = serviceContainer.GetService(Of ProFi.Contracts.IViewController)()
             structuralComponent = New StructuralComponentCut(_Viewport, serviceContainer)
             wall = New WallCut(_Viewport, serviceContainer)
             loads = New LoadsCut(_Viewport, serviceContainer)
@@ -196,7 +196,7 @@ Namespace HDBS
             loads.Init(position)
             ' Loads are hidden for RSt slabs. Init, InitPrinting and Modify each repeat this
             ' check.
-            loads.Visible = Not position.Geometry.Slab.SlabType = SlabTyp.RSt
+            loads.Visible = Not position.Geometry.Slab.SlabType = SlabTyp.SlabConsole
             loads.Reset()
             MyBase.Add(arrangement)
             arrangement.Init(position)
@@ -208,9 +208,9 @@ Namespace HDBS
             ' For PP only the loads shift by the slab height. For RSt the wall and the loads both
             ' shift by the slab height plus the wall height. The same moves follow Reset in Init,
             ' InitPrinting and Modify, so all three must be kept in step.
-            If position.Geometry.Slab.SlabType.Equals(SlabTyp.PP) Then
+            If position.Geometry.Slab.SlabType.Equals(SlabTyp.Composite) Then
                 loads.Move(0, structuralComponent.Bounds.Height)
-            ElseIf position.Geometry.Slab.SlabType.Equals(SlabTyp.RSt) Then
+            ElseIf position.Geometry.Slab.SlabType.Equals(SlabTyp.SlabConsole) Then
                 wall.Move(0, structuralComponent.Bounds.Height + wall.Bounds.Height)
                 loads.Move(0, structuralComponent.Bounds.Height + wall.Bounds.Height)
             End If
@@ -219,7 +219,7 @@ Namespace HDBS
             SetLines()
             ' IIf evaluates both branches, so dimLinesWall and wall must already be set even when
             ' the slab type is not RSt. The Object result is converted implicitly to the Single Y.
-            arrangement.DimensionLineInsertPoint = New PointF(0, IIf(position.Geometry.Slab.SlabType.Equals(SlabTyp.RSt), -dimLinesWall.Bounds.Height - 10, wall.Bounds.Y))
+            arrangement.DimensionLineInsertPoint = New PointF(0, IIf(position.Geometry.Slab.SlabType.Equals(SlabTyp.SlabConsole), -dimLinesWall.Bounds.Height - 10, wall.Bounds.Y))
             ' The shear force path sits below the wall dimension line, the wall, a gap of 15 and
             ' shearForcePathDistance. For example, with a dimension line height of 8 and a wall
             ' height of 24 it moves by -(8 + 24 + 15 + 100) = -147.
@@ -233,7 +233,7 @@ Namespace HDBS
         ''' </summary>
         Public Sub InitPrinting(ByVal specification As String) Implements IGraphicHDBS.InitPrinting
             isPrinting = True
-            Dim geo As IPositionHDBS = ServiceContainer.GetService(Of IViewController)().Model
+            Dim geo As IPositionHDBS = ServiceContainer.GetService(Of ProFi.Contracts.IViewController)().Model
 
             Init(geo)
             shearForcePath.Visible = False
@@ -244,18 +244,18 @@ Namespace HDBS
             structuralComponent.InitPrinting(specification)
             structuralComponent.Reset()
 
-            loads.Visible = Not geo.Geometry.Slab.SlabType = SlabTyp.RSt
+            loads.Visible = Not geo.Geometry.Slab.SlabType = SlabTyp.SlabConsole
             loads.InitPrinting(specification)
 
-            If geo.Geometry.Slab.SlabType.Equals(SlabTyp.PP) Then
+            If geo.Geometry.Slab.SlabType.Equals(SlabTyp.Composite) Then
                 loads.Move(0, structuralComponent.Bounds.Height)
-            ElseIf geo.Geometry.Slab.SlabType.Equals(SlabTyp.RSt) Then
+            ElseIf geo.Geometry.Slab.SlabType.Equals(SlabTyp.SlabConsole) Then
                 wall.Move(0, structuralComponent.Bounds.Height + wall.Bounds.Height)
                 loads.Move(0, structuralComponent.Bounds.Height + wall.Bounds.Height)
 
             End If
             SetLines()
-            arrangement.DimensionLineInsertPoint = New PointF(0, IIf(geo.Geometry.Slab.SlabType.Equals(SlabTyp.RSt), -dimLinesWall.Bounds.Height - 10, wall.Bounds.Y))
+            arrangement.DimensionLineInsertPoint = New PointF(0, IIf(geo.Geometry.Slab.SlabType.Equals(SlabTyp.SlabConsole), -dimLinesWall.Bounds.Height - 10, wall.Bounds.Y))
             Reset()
             isPrinting = False
 
@@ -269,22 +269,22 @@ Namespace HDBS
             wall.Reset()
 
             loads.Modify(changedProperty)
-            loads.Visible = Not position.Geometry.Slab.SlabType = SlabTyp.RSt
+            loads.Visible = Not position.Geometry.Slab.SlabType = SlabTyp.SlabConsole
             loads.Reset()
 
             shearForcePath.Modify(changedProperty)
             shearForcePath.Reset()
 
-            If position.Geometry.Slab.SlabType.Equals(SlabTyp.PP) Then
+            If position.Geometry.Slab.SlabType.Equals(SlabTyp.Composite) Then
                 loads.Move(0, structuralComponent.Bounds.Height)
-            ElseIf position.Geometry.Slab.SlabType.Equals(SlabTyp.RSt) Then
+            ElseIf position.Geometry.Slab.SlabType.Equals(SlabTyp.SlabConsole) Then
                 wall.Move(0, structuralComponent.Bounds.Height + wall.Bounds.Height)
                 loads.Move(0, structuralComponent.Bounds.Height + wall.Bounds.Height)
 
             End If
 
             SetLines()
-            arrangement.DimensionLineInsertPoint = New PointF(0, IIf(position.Geometry.Slab.SlabType.Equals(SlabTyp.RSt), -dimLinesWall.Bounds.Height - 10, wall.Bounds.Y))
+            arrangement.DimensionLineInsertPoint = New PointF(0, IIf(position.Geometry.Slab.SlabType.Equals(SlabTyp.SlabConsole), -dimLinesWall.Bounds.Height - 10, wall.Bounds.Y))
             shearForcePath.Move(0, -dimLinesWall.Bounds.Height - wall.Bounds.Height - 15 - shearForcePathDistance)
         End Sub
 
@@ -299,7 +299,7 @@ Namespace HDBS
 
             ' IIf evaluates both branches, so both bounds are read whatever the slab type. For RSt
             ' the wall line starts at the slab top, otherwise one element height above the wall.
-            dimLinesWall.setValues(wall.Bounds.Left, CDbl(IIf(position.Geometry.Slab.SlabType.Equals(SlabTyp.RSt), structuralComponent.Bounds.Top, wall.Bounds.Top - dimLinesWall.ElementHeigth)), WallLineParts, True, True)
+            dimLinesWall.setValues(wall.Bounds.Left, CDbl(IIf(position.Geometry.Slab.SlabType.Equals(SlabTyp.SlabConsole), structuralComponent.Bounds.Top, wall.Bounds.Top - dimLinesWall.ElementHeigth)), WallLineParts, True, True)
 
             dimLinesConcreteCover.Reset()
             dimLinesStructuralComponent.Reset()

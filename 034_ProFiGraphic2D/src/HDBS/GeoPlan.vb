@@ -19,7 +19,7 @@ Public Class GeoPlan
     Private position As IPositionHDBS
     Protected ReadOnly m_measurementUnit As MeasurementUnit(Of Linear) = Linear.cm
     Private m_serviceContainer As IApplicationService = Nothing
-    Private viewController As IViewController = Nothing
+    Private viewController As ProFi.Contracts.IViewController = Nothing
     Dim _offSet As PointF = New PointF(0, 0)
     Dim structuralComponent As StructuralComponentPlan = Nothing
     Dim wall As WallPlan = Nothing
@@ -56,7 +56,7 @@ Public Class GeoPlan
         Me.ServiceContainer = serviceContainer
         ' This is set before ArrangementPlan is created, which receives the flag.
         Me.m_withEventHandling = withEventHandling
-        Me.viewController = serviceContainer.GetService(Of IViewController)()
+        Me.viewController = serviceContainer.GetService(Of ProFi.Contracts.IViewController)()
 
         Me.structuralComponent = New StructuralComponentPlan(_Viewport, serviceContainer)
         Me.wall = New WallPlan(_Viewport, serviceContainer)
@@ -134,7 +134,7 @@ Public Class GeoPlan
         Me.structuralComponent.InitPrinting(specification)
         Me.structuralComponent.Reset()
         ' Loads are shown only when the slab type is not none.
-        Me.loads.Visible = Not position.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.none
+        Me.loads.Visible = Not position.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.Slab
         Me.loads.InitPrinting(specification)
         Me.loads.Reset()
         Me._coordinateSystem.MoveTo(0, 0)
@@ -156,7 +156,7 @@ Public Class GeoPlan
         Me.wall.Modify(changedProperty)
         Me.wall.Reset()
         Me.loads.Modify(changedProperty)
-        Me.loads.Visible = Not position.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.none
+        Me.loads.Visible = Not position.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.Slab
         Me.loads.Reset()
 
         Me._coordinateSystem.MoveTo(0, 0)
@@ -182,7 +182,7 @@ Public Class GeoPlan
         Me.arrangement.Init(DirectCast(position, HDBPosition))
         Me.Add(Me.loads)
         Me.loads.Init(position)
-        Me.loads.Visible = Not position.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.none
+        Me.loads.Visible = Not position.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.Slab
         Me.loads.Reset()
         Me.Add(Me._coordinateSystem)
         Me._coordinateSystem.SetValues(0, 0, 15)
@@ -238,7 +238,7 @@ Public Class GeoPlan
 
         ' The Add order differs: MasonryWall adds the wall first, none adds the slab first. For
         ' any other slab type neither is re-added, so both stay removed.
-        If Me.position.Geometry.Slab.SlabType.Equals(EnumDictionary.SlabTyp.MasonryWall) Then
+        If Me.position.Geometry.Slab.SlabType.Equals(EnumDictionary.SlabTyp.SlabDampProof) Then
             Me.Add(Me.wall)
             Me.wall.Init(Me.position)
             Me.wall.Reset()
@@ -246,7 +246,7 @@ Public Class GeoPlan
             Me.Add(Me.structuralComponent)
             Me.structuralComponent.Init(Me.position)
             Me.structuralComponent.Reset()
-        ElseIf Me.position.Geometry.Slab.SlabType.Equals(EnumDictionary.SlabTyp.none) Then
+        ElseIf Me.position.Geometry.Slab.SlabType.Equals(EnumDictionary.SlabTyp.Slab) Then
             Me.Add(Me.structuralComponent)
             Me.structuralComponent.Init(Me.position)
             Me.structuralComponent.Reset()

@@ -58,7 +58,7 @@ Namespace HDBS
             ' Clearing first means switching away from detailed loads leaves nothing drawn.
             Clear()
 
-            If Not _pos.Common.ShearReinforcementInputType.Equals(EShearReinforcementInputType.EnterDetailedLoads) Then
+            If Not _pos.Common.ShearReinforcementInputType.Equals(EShearReinforcementInputType.Calculation) Then
                 Exit Sub
             End If
 
@@ -116,7 +116,7 @@ Namespace HDBS
 
             SetHeightFactor(loadAreaLeft, loadAreaRight)
 
-            Dim isCalcSquaredSupportDetermined As Boolean = _pos.Common.SupportType.Equals(ESupportType.SquaredSupport)
+            Dim isCalcSquaredSupportDetermined As Boolean = _pos.Common.SupportType.Equals(ESupportType.IntermediatesSupports)
 
             ' A zero load removes any existing area load arrow. A non-zero load reuses the
             ' existing item.
@@ -132,7 +132,7 @@ Namespace HDBS
                 Dim LF As Double
                 Dim LK As Double
 
-                GetSlabPartsLength(ServiceContainer, _pos, AbstFESlab, LF, LK)
+                SlabHelper.GetSlabPartsLength(ServiceContainer, _pos, AbstFESlab, LF, LK)
 
                 ' Both branches end at LF + LK/2 as start plus extent. With LF = 100 and LK = 40,
                 ' a squared support gives 0 + 120, otherwise -20 + 140.
@@ -154,7 +154,7 @@ Namespace HDBS
                 _areaLoadRight = Nothing
             End If
 
-            If Not loadAreaLeft = 0 AndAlso _pos.Common.SupportType.Equals(ESupportType.SquaredSupport) Then
+            If Not loadAreaLeft = 0 AndAlso _pos.Common.SupportType.Equals(ESupportType.IntermediatesSupports) Then
                 Dim text = $"{_varNameService.Items("HDBS.Loads.DistributedGd").Name}{_varNameService.Items("HDBS.Loads.DistributedGd").Index} + {_varNameService.Items("HDBS.Loads.DistributedQd").Name}{_varNameService.Items("HDBS.Loads.DistributedQd").Index} = {loadAreaLeft} {_distributedLoadUnit.Symbol}"
 
                 If _areaLoadLeft Is Nothing Then
@@ -166,7 +166,7 @@ Namespace HDBS
                 Dim LF As Double
                 Dim LK As Double
 
-                GetSlabPartsLength(ServiceContainer, _pos, AbstFESlab, LF, LK)
+                SlabHelper.GetSlabPartsLength(ServiceContainer, _pos, AbstFESlab, LF, LK)
 
                 ' Mirrors the squared right load: it starts at -(LF + LK/2) and ends at 0.
                 _areaLoadLeft.SetValue(
@@ -210,7 +210,7 @@ Namespace HDBS
 
             ' A right line load is drawn only when it is non-zero and its side's load option is
             ' LineLoad.
-            If Not loadLineRight = 0 AndAlso _pos.Loads.Right.LoadOption.Equals(ELoadOption.LineLoad) Then
+            If Not loadLineRight = 0 AndAlso _pos.Loads.Right.LoadOption.Equals(ELoadOption.Line) Then
                 Dim text = $"{_varNameService.Items("HDBS.Loads.LineQd").Name}{_varNameService.Items("HDBS.Loads.LineQd").Index};{_varNameService.Items("HDBS.Loads.LineGd").Name}{_varNameService.Items("HDBS.Loads.LineGd").Index} = {loadLineRight} {_lineLoadUnit.Symbol}"
 
                 _lineLoadRight = New vp_PointLoad(Viewport)
@@ -244,7 +244,7 @@ Namespace HDBS
                 _lineLoadRight.Reset()
             End If
 
-            If Not loadLineLeft = 0 AndAlso _pos.Loads.Left.LoadOption.Equals(ELoadOption.LineLoad) AndAlso _pos.Common.SupportType.Equals(ESupportType.SquaredSupport) Then
+            If Not loadLineLeft = 0 AndAlso _pos.Loads.Left.LoadOption.Equals(ELoadOption.Line) AndAlso _pos.Common.SupportType.Equals(ESupportType.IntermediatesSupports) Then
                 Dim text = $"{_varNameService.Items("HDBS.Loads.LineQd").Name}{_varNameService.Items("HDBS.Loads.LineQd").Index};{_varNameService.Items("HDBS.Loads.LineGd").Name}{_varNameService.Items("HDBS.Loads.LineGd").Index} = {loadLineLeft} {_lineLoadUnit.Symbol}"
 
                 _lineLoadLeft = New vp_PointLoad(Viewport)
@@ -290,7 +290,7 @@ Namespace HDBS
                 _pointLoadLeft = Nothing
             End If
 
-            If Not loadPointRight = 0 AndAlso _pos.Loads.Right.LoadOption.Equals(ELoadOption.PointLoad) Then
+            If Not loadPointRight = 0 AndAlso _pos.Loads.Right.LoadOption.Equals(ELoadOption.Point) Then
                 Dim text = $"({_varNameService.Items("HDBS.Loads.PointQd").Name}{_varNameService.Items("HDBS.Loads.PointQd").Index};{_varNameService.Items("HDBS.Loads.PointGd").Name}{_varNameService.Items("HDBS.Loads.PointGd").Index}) = {loadPointRight} {_pointLoadUnit.Symbol}"
 
                 _pointLoadRight = New vp_PointLoad(Viewport)
@@ -317,7 +317,7 @@ Namespace HDBS
                 _pointLoadRight.Reset()
             End If
 
-            If Not loadPointLeft = 0 AndAlso _pos.Loads.Left.LoadOption.Equals(ELoadOption.PointLoad) AndAlso _pos.Common.SupportType.Equals(ESupportType.SquaredSupport) Then
+            If Not loadPointLeft = 0 AndAlso _pos.Loads.Left.LoadOption.Equals(ELoadOption.Point) AndAlso _pos.Common.SupportType.Equals(ESupportType.IntermediatesSupports) Then
                 Dim text = $"({_varNameService.Items("HDBS.Loads.PointQd").Name}{_varNameService.Items("HDBS.Loads.PointQd").Index};{_varNameService.Items("HDBS.Loads.PointGd").Name}{_varNameService.Items("HDBS.Loads.PointGd").Index}) = {loadPointLeft} {_pointLoadUnit.Symbol}"
 
                 _pointLoadLeft = New vp_PointLoad(Viewport)

@@ -102,7 +102,7 @@ Namespace HDBS
             Clear()
 
             ' Ist There a reinforcement?
-            If _pos.Common.ShearReinforcementInputType.Equals(EShearReinforcementInputType.none) Then
+            If _pos.Common.ShearReinforcementInputType.Equals(EShearReinforcementInputType.InputAswReq) Then
 
                 ' Reset Line Loads
                 ResetLineLoad()
@@ -125,7 +125,7 @@ Namespace HDBS
             slabWidth = SlabHelper.GetSlabWidth(ServiceContainer, _pos)
 
             ' The right line load needs load option none and is drawn for every support type.
-            If (lineLoadRight <> 0 And _pos.Loads.Right.LoadOption.Equals(ELoadOption.none)) Then
+            If (lineLoadRight <> 0 And _pos.Loads.Right.LoadOption.Equals(ELoadOption.Line)) Then
 
 
                 If _lineLoadRight Is Nothing Then
@@ -171,7 +171,7 @@ Namespace HDBS
 
             ' The left side is drawn only for a cantilevered support, in addition to load option
             ' none and a nonzero load.
-            If (lineLoadLeft <> 0 And _pos.Loads.Left.LoadOption.Equals(ELoadOption.none) And _pos.Common.SupportType.Equals(ESupportType.cantilevered)) Then
+            If (lineLoadLeft <> 0 And _pos.Loads.Left.LoadOption.Equals(ELoadOption.Line) And _pos.Common.SupportType.Equals(ESupportType.IntermediatesSupports)) Then
 
                 If _lineLoadLeft Is Nothing Then
                     _lineLoadLeft = New vp_Rectangle
@@ -220,7 +220,7 @@ Namespace HDBS
 
             ' A point load needs load option single and a nonzero value. As with the line load,
             ' the left one also requires a cantilevered support.
-            If (pointLoadRight <> 0 And _pos.Loads.Right.LoadOption.Equals(ELoadOption.single)) Then
+            If (pointLoadRight <> 0 And _pos.Loads.Right.LoadOption.Equals(ELoadOption.Point)) Then
 
                 If _pointLoadRight Is Nothing Then
                     _pointLoadRight = New vp_Rectangle
@@ -275,7 +275,7 @@ Namespace HDBS
 
             End If
 
-            If (pointLoadLeft <> 0 And _pos.Loads.Left.LoadOption.Equals(ELoadOption.single) And _pos.Common.SupportType.Equals(ESupportType.cantilevered)) Then
+            If (pointLoadLeft <> 0 And _pos.Loads.Left.LoadOption.Equals(ELoadOption.Point) And _pos.Common.SupportType.Equals(ESupportType.IntermediatesSupports)) Then
 
                 If _pointLoadLeft Is Nothing Then
                     _pointLoadLeft = New vp_Rectangle

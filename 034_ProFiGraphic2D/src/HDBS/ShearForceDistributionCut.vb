@@ -35,7 +35,7 @@ Namespace HDBS
 
             ' Visibility depends on the input type alone. The paths are still added and
             ' initialised when hidden, so they are ready when the type changes.
-            Visible = _pos.Common.ShearReinforcementInputType = EShearReinforcementInputType.EnterLoadSum
+            Visible = _pos.Common.ShearReinforcementInputType = EShearReinforcementInputType.InputVd
             MyBase.Add(leftPath)
             leftPath.Init(position)
             MyBase.Add(rightPath)
@@ -62,7 +62,7 @@ Namespace HDBS
                 ' Only a change of input type changes visibility. Every change is still passed on
                 ' to all four paths.
                 Case "Common.ShearReinforcementInputType"
-                    Visible = _pos.Common.ShearReinforcementInputType = EShearReinforcementInputType.EnterLoadSum
+                    Visible = _pos.Common.ShearReinforcementInputType = EShearReinforcementInputType.InputVd
             End Select
             leftPath.Modify(changedProperty)
             rightPath.Modify(changedProperty)

@@ -99,7 +99,7 @@ Namespace HDBS
             Dim DstPortValue As Double = 0
 
             ' Solid and ribbed slabs draw no jump for line or point loads.
-            Dim isDistributed As Boolean = _pos.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.Solid Or _pos.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.Ribbed
+            Dim isDistributed As Boolean = _pos.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.Slab Or _pos.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.Composite
             If isDistributed = False Then
                 If m_loads.LoadOption = ELoadOption.Line AndAlso m_loads.LineGdQd.Value(Lineload.kN_m) <> 0 Then
                     ' Shifts the load position into the diagram's own x coordinate, which starts
@@ -168,7 +168,7 @@ Namespace HDBS
             SlabHelper.GetSlabPartsLength(ServiceContainer, _pos, slabTop, slabCriticalSection, slabBottom)
 
             Dim length As Double = slabCriticalSection + _pos.Geometry.Support.T.Value(Linear.cm) / 2
-            If _pos.Common.SupportType = Contracts.HDBS.ESupportType.Integated Then
+            If _pos.Common.SupportType = Contracts.HDBS.ESupportType.IntermediatesSupports Then
                 ' Must match the integrated-support length in ShearForcePathCutRight.RefreshPath,
                 ' or the scale won't fit the drawn path.
                 length = slabCriticalSection + _pos.Geometry.Support.T.Value(Linear.cm) / 3
@@ -177,7 +177,7 @@ Namespace HDBS
             Dim loads As Contracts.HDBS.ILoadValues = _pos.Loads.Right
             SetHeightFactor(loads, length)
             'set heightsettings for left part of beam when beam is not integrated
-            If _pos.Common.SupportType <> Contracts.HDBS.ESupportType.Integated Then
+            If _pos.Common.SupportType <> Contracts.HDBS.ESupportType.IntermediatesSupports Then
                 length = slabTop + _pos.Geometry.Support.T.Value(Linear.cm) / 2
                 loads = _pos.Loads.Left
                 Dim HeightFactor As Double = m_HeightFactor
@@ -383,7 +383,7 @@ Namespace HDBS
         Protected Overrides Sub RefreshPath()
 
             ' The left part is shown only for simple supports.
-            Visible = _pos.Common.SupportType = Contracts.HDBS.ESupportType.Simple
+            Visible = _pos.Common.SupportType = Contracts.HDBS.ESupportType.EndSupport
 
             ' Init
             Clear()
@@ -441,7 +441,7 @@ Namespace HDBS
 
             m_xBase = 0
             m_length = slabCriticalSection + _pos.Geometry.Support.T.Value(Linear.cm) / 2
-            If _pos.Common.SupportType = Contracts.HDBS.ESupportType.Integated Then
+            If _pos.Common.SupportType = Contracts.HDBS.ESupportType.IntermediatesSupports Then
                 ' For integrated supports the path starts T/6 from the axis and spans T/3 plus the
                 ' critical section.
                 m_xBase = _pos.Geometry.Support.T.Value(Linear.cm) / 6

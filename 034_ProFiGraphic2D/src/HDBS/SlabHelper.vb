@@ -11,7 +11,7 @@ Public Class SlabHelper
 
         ' All lengths are read in cm, so lL, lR, t and the returned total are cm values.
         Dim _mu As MeasurementUnit(Of Linear) = Linear.cm
-        Dim slab As ISlab = pos.Geometry.Slab
+        Dim slab As ProFi.Contracts.HDBS.ISlab = pos.Geometry.Slab
         t = pos.Geometry.Support.T.Value(_mu)
         Dim lP As Double = 0.0
         Dim lE As Double = 0.0
@@ -54,14 +54,14 @@ Public Class SlabHelper
         lP = maxXCoordinate / 10 - t / 2
         lR = IIf(lP > 0, lP + slab.H.Value(_mu), 6 * slab.H.Value(_mu))
         ' The left part exists only for support type Model2D_to_DB; otherwise lL is 0.
-        lL = IIf(pos.Common.SupportType.Equals(ESupportType.Model2D_to_DB), IIf(lE > 0, lE + slab.H.Value(_mu), 6 * slab.H.Value(_mu)), 0)
+        lL = IIf(pos.Common.SupportType.Equals(ESupportType.IntermediatesSupports), IIf(lE > 0, lE + slab.H.Value(_mu), 6 * slab.H.Value(_mu)), 0)
 
         ' A positive left load pushes the left end out to its distance A plus one slab thickness.
         ' It never shortens lL, and zero loads are ignored.
-        If pos.Common.SupportType.Equals(ESupportType.Model2D_to_DB) = True And pos.Loads.Left.LoadOption.Equals(ELoadOption.Line) = True And pos.Loads.Left.LineGdQd.Value(Lineload.kN_m) > 0.0 Then
+        If pos.Common.SupportType.Equals(ESupportType.IntermediatesSupports) = True And pos.Loads.Left.LoadOption.Equals(ELoadOption.Line) = True And pos.Loads.Left.LineGdQd.Value(Lineload.kN_m) > 0.0 Then
             lL = Math.Max(lL, pos.Loads.Left.LineA.Value(_mu) + slab.H.Value(_mu))
         End If
-        If pos.Common.SupportType.Equals(ESupportType.Model2D_to_DB) = True And pos.Loads.Left.LoadOption.Equals(ELoadOption.Point) = True And pos.Loads.Left.PointGdQd.Value(Pointload.kN) > 0.0 Then
+        If pos.Common.SupportType.Equals(ESupportType.IntermediatesSupports) = True And pos.Loads.Left.LoadOption.Equals(ELoadOption.Point) = True And pos.Loads.Left.PointGdQd.Value(Pointload.kN) > 0.0 Then
             lL = Math.Max(lL, pos.Loads.Left.PointA.Value(_mu) + slab.H.Value(_mu))
         End If
 
@@ -82,7 +82,7 @@ Public Class SlabHelper
         Dim _mu As MeasurementUnit(Of Linear) = Linear.cm
         Dim slabWidth As Double
         ' Polypattern uses a fixed width of 100 cm instead of Beff.
-        If pos.Geometry.Slab.SlabWidthOption.Equals(ESlabWidthOption.Polypattern) Then
+        If pos.Geometry.Slab.SlabWidthOption.Equals(ESlabWidthOption.Combined) Then
             slabWidth = 100
         Else
             slabWidth = pos.Geometry.Slab.Beff.Value(_mu)

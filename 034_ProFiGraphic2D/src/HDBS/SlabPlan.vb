@@ -116,7 +116,7 @@ Namespace HDBS
             leftLine.SetValue(rectangle.Bounds.X, rectangle.Bounds.Y, rectangle.Bounds.X, rectangle.Bounds.Y + rectangle.Bounds.Height)
             ' The left edge is dashed for a cantilevered support, where the slab continues past
             ' it.
-            If pos.Common.SupportType = ESupportType.cantilevered Then
+            If pos.Common.SupportType = ESupportType.IntermediatesSupports Then
                 leftLine.LineDashPattern = New Single() {5, 5}
             Else
                 ' Lines are reused between calls, so the solid pattern must be set explicitly, or
@@ -135,7 +135,7 @@ Namespace HDBS
             topLine.SetValue(rectangle.Bounds.X, rectangle.Bounds.Y + rectangle.Bounds.Height, rectangle.Bounds.X + rectangle.Bounds.Width, rectangle.Bounds.Y + rectangle.Bounds.Height)
             ' Top and bottom edges are dashed for width option exact or bErmittlung. Or evaluates
             ' both tests.
-            If pos.Geometry.Slab.SlabWidthOption.Equals(ESlabWidthOption.exact) Or pos.Geometry.Slab.SlabWidthOption.Equals(ESlabWidthOption.bErmittlung) Then
+            If pos.Geometry.Slab.SlabWidthOption.Equals(ESlabWidthOption.ActualWidth) Or pos.Geometry.Slab.SlabWidthOption.Equals(ESlabWidthOption.EffectiveWidth) Then
                 topLine.LineDashPattern = New Single() {5, 5}
             Else
                 topLine.LineDashPattern = Array.Empty(Of System.Single)
@@ -163,7 +163,7 @@ Namespace HDBS
 
             '// Set bottom line
             bottomLine.SetValue(rectangle.Bounds.X + rectangle.Bounds.Width, rectangle.Bounds.Y, rectangle.Bounds.X, rectangle.Bounds.Y)
-            If pos.Geometry.Slab.SlabWidthOption.Equals(ESlabWidthOption.exact) Or pos.Geometry.Slab.SlabWidthOption.Equals(ESlabWidthOption.bErmittlung) Then
+            If pos.Geometry.Slab.SlabWidthOption.Equals(ESlabWidthOption.ActualWidth) Or pos.Geometry.Slab.SlabWidthOption.Equals(ESlabWidthOption.EffectiveWidth) Then
                 bottomLine.LineDashPattern = New Single() {5, 5}
             Else
                 bottomLine.LineDashPattern = Array.Empty(Of System.Single)

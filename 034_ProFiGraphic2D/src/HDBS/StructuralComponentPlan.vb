@@ -55,7 +55,7 @@ Namespace HDBS
             Select Case position.Common.UnitCase
 
 
-                Case EUnitCase.SlabApartmentHouse
+                Case 1
 
                     '// Create slab if not exists
                     If slab Is Nothing Then

@@ -135,7 +135,7 @@ Public Class StudRailDimensionPlan
             Dim anchorAlignment As EAnchorAlignment = _position.AnchorConfig.Alignment
 
             ' Here every rail contributes its insert point. A rail with X = 0 counts as right.
-            If anchorAlignment.Equals(EAnchorAlignment.eFromSlab) Then
+            If anchorAlignment.Equals(EAnchorAlignment.Parallel) Then
                 For Each stud In _arragementService.StudRailList
                     If (stud.InsertPoint.X >= 0) Then
                         pointsRight.Add(New PointD(stud.InsertPoint.X + (GMP * 10) + 214, stud.InsertPoint.Y))
@@ -183,7 +183,7 @@ Public Class StudRailDimensionPlan
             Dim widthOption As ESlabWidthOption = _position.Geometry.Slab.SlabWidthOption
 
             ' Results can be Nothing after the cast, and then no extension points are added.
-            If widthOption.Equals(ESlabWidthOption.eArbitrary) And results IsNot Nothing Then
+            If widthOption.Equals(ESlabWidthOption.ActualWidth) And results IsNot Nothing Then
                 If pointsRight.Count > 0 Then
                     ' sb is converted from the main linear unit to mm before being added.
                     pointsRight.Add(New PointD(pointsRight(0).X, pointsRight(0).Y - MeasurementConverter(results.Right.sb)))

@@ -98,9 +98,9 @@ Namespace HDBS
 
                 If _isDown Then
                     ' Anchors are offset by half their radius, +y when down and -y when up.
-                    anchor.Move(xPos, yPos + ConvertLinear(firstAnchor.Radius / 2).Value(measurementUnit))
+                    anchor.Move(xPos, yPos + ConvertLinear(firstAnchor.Dk / 2).Value(measurementUnit))
                 Else
-                    anchor.Move(xPos, yPos - ConvertLinear(firstAnchor.Radius / 2).Value(measurementUnit))
+                    anchor.Move(xPos, yPos - ConvertLinear(firstAnchor.Dk / 2).Value(measurementUnit))
                 End If
             Else
 
@@ -120,9 +120,9 @@ Namespace HDBS
                     xPos += ConvertLinear(anchorPos.Distance).Value(measurementUnit)
 
                     If _isDown Then
-                        anchor.Move(xPos, yPos + ConvertLinear(anchorPos.Radius / 2).Value(measurementUnit))
+                        anchor.Move(xPos, yPos + ConvertLinear(anchorPos.Dk / 2).Value(measurementUnit))
                     Else
-                        anchor.Move(xPos, yPos - ConvertLinear(anchorPos.Radius / 2).Value(measurementUnit))
+                        anchor.Move(xPos, yPos - ConvertLinear(anchorPos.Dk / 2).Value(measurementUnit))
                     End If
                 Next
             End If

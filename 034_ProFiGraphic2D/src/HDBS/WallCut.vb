@@ -79,7 +79,7 @@ Namespace HDBS
             End If
             topLine.SetValue(rectangle.Bounds.X, rectangle.Bounds.Y + rectangle.Bounds.Height, rectangle.Bounds.X + rectangle.Bounds.Width, rectangle.Bounds.Y + rectangle.Bounds.Height)
 
-            If pos.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.horizontal Then
+            If pos.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.Slab Then
                 'Für ein horizontales Bauteil soll die oberer Linie dargestellt werden
                 topLine.LineDashPattern = New Single() {5, 5}
             Else
@@ -102,7 +102,7 @@ Namespace HDBS
 
             ' This mirrors the top edge: a vertical slab dashes the bottom edge, and an empty
             ' pattern draws it solid.
-            If pos.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.vertical Then
+            If pos.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.SlabConsole Then
                 bottomLine.LineDashPattern = New Single() {5, 5}
             Else
                 bottomLine.LineDashPattern = {}

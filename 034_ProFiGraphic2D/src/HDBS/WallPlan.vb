@@ -84,7 +84,7 @@ Public Class WallPlan
 
         ' The two edges across the slab width are dashed when the width is arbitrary and solid
         ' otherwise. The empty pattern means solid.
-        If pos.Geometry.Slab.SlabWidthOption.Equals(ESlabWidthOption.eArbitrary) Then
+        If pos.Geometry.Slab.SlabWidthOption.Equals(ESlabWidthOption.ActualWidth) Then
             topLine.LineDashPattern = New Single() {5, 5}
         Else
             topLine.LineDashPattern = New Single() {}
@@ -105,7 +105,7 @@ Public Class WallPlan
                          rectangle.Bounds.X, rectangle.Bounds.Y)
 
 
-        If pos.Geometry.Slab.SlabWidthOption.Equals(ESlabWidthOption.eArbitrary) Then
+        If pos.Geometry.Slab.SlabWidthOption.Equals(ESlabWidthOption.ActualWidth) Then
             bottomLine.LineDashPattern = New Single() {5, 5}
         Else
             bottomLine.LineDashPattern = New Single() {}

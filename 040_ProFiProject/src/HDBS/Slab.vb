@@ -75,7 +75,7 @@ Namespace HDBS
 
 #Region "properties"
 
-        Public Property SlabType() As SlabTyp
+        Public Property SlabType() As SlabTyp Implements ISlab.SlabType
             Get
                 Return m_slabType
             End Get

@@ -3,14 +3,14 @@ Option Explicit On
 Imports ProFi.Graphic2D
 Imports SellaVia.Measurement
 
-Imports PelsaLin.Contracts
-Imports PelsaLin.Contracts.HDBS
-Imports PelsaLin.Contracts.HDBS.Extensions
-Imports PelsaLin.Project.Extensions
+Imports ProFi.Contracts
+Imports ProFi.Contracts.HDBS
+Imports ProFi.Project
+Imports ProFi.Project.HDBS
 
 Imports vp = FentaVan.ViewGraphic
 
-Namespace Global.PelsaLin.Graphic2D.HDBS
+Namespace HDBS
     ''' <summary>
     ''' Draws the slab section as a translucent rectangle with four edge lines. When the shear input
     ''' type is VEd it also draws VEd arrows with labels. All lengths are in centimetres.
@@ -19,24 +19,24 @@ Namespace Global.PelsaLin.Graphic2D.HDBS
         Inherits AGraphicItemHDBS
 
 
-        Sub New(_Viewport As vp.vp_Viewport, serviceContainer As PelsaLin.Contracts.IApplicationService)
+        Sub New(_Viewport As vp.vp_Viewport, serviceContainer As ProFi.Contracts.IApplicationService)
             MyBase.New(_Viewport, serviceContainer)
         End Sub
 
         Dim rectangle As vp.vp_Rectangle = Nothing
         Dim pos As IPositionHDBS = Nothing
 
-        Protected ReadOnly m_measurementUnit As MeasurementUnit(Of Measurement.Linear) = Linear.cm
+        Protected ReadOnly m_measurementUnit As MeasurementUnit(Of Linear) = Linear.cm
 
-        Private _cu As IMeasurementProperty(Of Measurement.Linear)
-        Private _co As IMeasurementProperty(Of Measurement.Linear)
-        Public ReadOnly Property CO As IMeasurementProperty(Of Measurement.Linear)
+        Private _cu As IMeasurementProperty(Of Linear)
+        Private _co As IMeasurementProperty(Of Linear)
+        Public ReadOnly Property CO As IMeasurementProperty(Of Linear)
             Get
                 Return _co
             End Get
         End Property
 
-        Public ReadOnly Property CU As IMeasurementProperty(Of Measurement.Linear)
+        Public ReadOnly Property CU As IMeasurementProperty(Of Linear)
             Get
                 Return _cu
             End Get
@@ -96,7 +96,7 @@ Namespace Global.PelsaLin.Graphic2D.HDBS
             End If
             leftLine.SetValue(rectangle.Bounds.X, rectangle.Bounds.Y, rectangle.Bounds.X, rectangle.Bounds.Y + rectangle.Bounds.Height)
             ' The left edge is dashed only for a linear support. The right edge is always dashed.
-            If pos.Common.SupportType = ESupportType.Linear Then
+            If pos.Common.SupportType = ESupportType.EndSupport Then
                 leftLine.LineDashPattern = New Single() {5, 5}
             Else
                 leftLine.LineDashPattern = New Single() {}
@@ -163,7 +163,7 @@ Namespace Global.PelsaLin.Graphic2D.HDBS
             ne(Me.rightVdArrowText)
 
             'only show the VEd arrows when the VEd are shown.
-            If pos.Common.ShearReinforcementInputType.Equals(EShearReinforcementInputType.VEd) Then
+            If pos.Common.ShearReinforcementInputType.Equals(EShearReinforcementInputType.InputVd) Then
 
                 Dim slab = pos.Geometry.Slab
                 Dim support = pos.Geometry.Support
@@ -193,7 +193,7 @@ Namespace Global.PelsaLin.Graphic2D.HDBS
                 arrow.LineColor = Color.Blue
                 ' For a punctual support only this arrow is drawn, at x = T/6, with full usable
                 ' height and no scaling.
-                If pos.Common.SupportType = ESupportType.Punctual Then
+                If pos.Common.SupportType = ESupportType.IntermediatesSupports Then
                     arrowstartpoint = support.T.Value(Me.m_measurementUnit) / 6
                     arrow.SetValue(arrowstartpoint, arrowHiehgt, arrowmaxheight, 1, 0.1, -90)
                 Else
@@ -218,7 +218,7 @@ Namespace Global.PelsaLin.Graphic2D.HDBS
                 Me.rightVdArrowText = txt
 
                 'left Vd text
-                If Not pos.Common.SupportType = ESupportType.Punctual Then
+                If Not pos.Common.SupportType = ESupportType.IntermediatesSupports Then
                     'Left Vd
                     arrow = New vp.vp_PolygonArrow(Me.Viewport)
                     MyBase.Add(arrow)

@@ -1,9 +1,9 @@
 Imports ProFi.Graphic2D
 Imports SellaVia.Measurement
 
-Imports PelsaLin.Contracts
+Imports ProFi.Contracts
 
-Namespace Global.PelsaLin.Graphic2D.HDBS
+Namespace HDBS
     ''' <summary>
     ''' A container that builds its content from the unit case. Only 101 adds a SlabCut; any other
     ''' value leaves it empty.
@@ -11,7 +11,7 @@ Namespace Global.PelsaLin.Graphic2D.HDBS
     Public Class StructuralComponentCut
         Inherits AGraphicItemHDBS
 
-        Public Shared ReadOnly measurementUnit As MeasurementUnit(Of Measurement.Linear) = Linear.cm
+        Public Shared ReadOnly measurementUnit As MeasurementUnit(Of Linear) = Linear.cm
 
         Sub New(_Viewport As FentaVan.ViewGraphic.vp_Viewport, serviceContainer As IApplicationService)
             MyBase.New(_Viewport, serviceContainer)
@@ -27,13 +27,13 @@ Namespace Global.PelsaLin.Graphic2D.HDBS
         ''' Returns Nothing when no slab has been built, either before Init or for another unit
         ''' case.
         ''' </summary>
-        Public ReadOnly Property CO As IMeasurementProperty(Of Measurement.Linear)
+        Public ReadOnly Property CO As IMeasurementProperty(Of Linear)
             Get
                 Return If(Me.slab IsNot Nothing, Me.slab.CO, Nothing)
             End Get
         End Property
 
-        Public ReadOnly Property CU As IMeasurementProperty(Of Measurement.Linear)
+        Public ReadOnly Property CU As IMeasurementProperty(Of Linear)
             Get
                 Return If(Me.slab IsNot Nothing, Me.slab.CU, Nothing)
             End Get

@@ -4,11 +4,11 @@ Imports ProFi.Graphic2D
 Imports SellaVia.Clipping
 Imports SellaVia.Measurement
 
-Imports PelsaLin.Contracts
+Imports ProFi.Contracts
 
 Imports vp = FentaVan.ViewGraphic
 
-Namespace Global.PelsaLin.Graphic2D.HDBS
+Namespace HDBS
     ''' <summary>
     ''' Draws a stud rail in section. One StudRailElementCut is placed per element at its distance
     ''' from the rail's insert point, and then the whole rail is shifted to that insert point's X.
@@ -18,7 +18,7 @@ Namespace Global.PelsaLin.Graphic2D.HDBS
 
         Public Shared ReadOnly measurementUnit As MeasurementUnit(Of Linear) = Linear.cm
 
-        Private _position As PelsaLin.Contracts.HDBS.IPositionHDBS
+        Private _position As ProFi.Contracts.HDBS.IPositionHDBS
         Private _studRail As IStudRail
         Private _insertPoint As New vp.vp_Point(0, 0)
         Private _offSet As System.Drawing.PointF
@@ -31,7 +31,7 @@ Namespace Global.PelsaLin.Graphic2D.HDBS
         ''' <param name="viewPort">The viewPort assigned.</param>
         ''' <param name="studRail">The stud rail.</param>
         ''' <param name="offSet">The offSet.</param>
-        Public Sub New(viewPort As vp.vp_Viewport, studRail As PelsaLin.Contracts.IStudRail, offSet As System.Drawing.PointF, isDown As Boolean, serviceContainer As IApplicationService)
+        Public Sub New(viewPort As vp.vp_Viewport, studRail As ProFi.Contracts.IStudRail, offSet As System.Drawing.PointF, isDown As Boolean, serviceContainer As IApplicationService)
             MyBase.New(viewPort, serviceContainer)
             _studRail = studRail
             _offSet = offSet
@@ -55,7 +55,7 @@ Namespace Global.PelsaLin.Graphic2D.HDBS
         ''' <summary>
         ''' Initializes the stud rail.
         ''' </summary>
-        Public Sub Init(position As PelsaLin.Contracts.HDBS.IPositionHDBS)
+        Public Sub Init(position As ProFi.Contracts.HDBS.IPositionHDBS)
             _position = position
 
             ' At angle 90 or 360 only the first element is drawn, with the flag True. This
