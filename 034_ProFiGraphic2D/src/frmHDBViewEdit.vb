@@ -203,7 +203,7 @@ Public Class frmHDBViewEdit
         PlanToolStripButton.Checked = VisibilityController.PlanVisibility
         CutToolStripButton.Checked = VisibilityController.CutVisibility
         ReinforcementGridToolStripButton.Checked = VisibilityController.ReinforcementGridVisibility
-        CircleRingToolstripButton.Checked = VisibilityController.ReinforcementGridVisibility
+        CircleRingToolstripButton.Checked = VisibilityController.CircleRingVisibility
     End Sub
 
     ''' <summary>
@@ -222,6 +222,7 @@ Public Class frmHDBViewEdit
         ElseIf (e.ClickedItem Is CutToolStripButton) Then
             VisibilityController.CutVisibility = Not VisibilityController.CutVisibility
         ElseIf (e.ClickedItem Is ReinforcementGridToolStripButton) Then
+            VisibilityController.ReinforcementGridVisibility = Not VisibilityController.ReinforcementGridVisibility
         ElseIf (e.ClickedItem Is ReinforcementGridOptionsToolStripButton) Then
             Dim reinforcementGridService As IReinforcementGridService = _ReinforcementGridService
             reinforcementGridService.ShowReinforcementGridOptionsDialog()
@@ -310,9 +311,9 @@ Public Class frmHDBViewEdit
                     ' The Ctrl+Alt test comes first because the Ctrl-only branch would otherwise
                     ' catch it. Alt alone falls through to 90 degrees. The modifiers are read when
                     ' the command runs, not when it was triggered.
-                    If (System.Windows.Input.Keyboard.Modifiers And System.Windows.Input.ModifierKeys.Alt) > 0 AndAlso (System.Windows.Input.Keyboard.Modifiers And System.Windows.Input.ModifierKeys.Control) > 0 Then
+                    If (Control.ModifierKeys And Keys.Alt) > 0 AndAlso (Control.ModifierKeys And Keys.Control) > 0 Then
                         VisibilityController.Rotation.Invoke(1)
-                    ElseIf (System.Windows.Input.Keyboard.Modifiers And System.Windows.Input.ModifierKeys.Control) > 0 Then
+                    ElseIf (Control.ModifierKeys And Keys.Control) > 0 Then
                         VisibilityController.Rotation.Invoke(10)
                     Else
                         VisibilityController.Rotation.Invoke(90)
@@ -320,9 +321,9 @@ Public Class frmHDBViewEdit
                 End If
             Case "Rotation_Minus90" 'fine=1 degree, medium=10 degree, large=90 degree
                 If VisibilityController IsNot Nothing AndAlso VisibilityController.MirrorOn_Y_Axis IsNot Nothing Then
-                    If (System.Windows.Input.Keyboard.Modifiers And System.Windows.Input.ModifierKeys.Alt) > 0 AndAlso (System.Windows.Input.Keyboard.Modifiers And System.Windows.Input.ModifierKeys.Control) > 0 Then
+                    If (Control.ModifierKeys And Keys.Alt) > 0 AndAlso (Control.ModifierKeys And Keys.Control) > 0 Then
                         VisibilityController.Rotation.Invoke(-1)
-                    ElseIf (System.Windows.Input.Keyboard.Modifiers And System.Windows.Input.ModifierKeys.Control) > 0 Then
+                    ElseIf (Control.ModifierKeys And Keys.Control) > 0 Then
                         VisibilityController.Rotation.Invoke(-10)
                     Else
                         VisibilityController.Rotation.Invoke(-90)

@@ -172,6 +172,40 @@ Public Class frmViewEdit2D
     End Function
 #End Region
 
+#Region "Tool strips"
+    Private ReadOnly m_itemClicked As New HashSet(Of ToolStripItem)
+
+    ''' <summary>
+    ''' Once the form (and a derived form) has placed its tool strips, every button click reaches
+    ''' the strip's ItemClicked, also a click made by PerformClick: Mono's PerformClick raises
+    ''' only the item's Click. A click whose ItemClicked was already raised is not raised again.
+    ''' </summary>
+    Protected Overrides Sub OnLoad(e As EventArgs)
+        MyBase.OnLoad(e)
+        For Each strip As ToolStrip In ToolStrips(Me).ToList()
+            AddHandler strip.ItemClicked, Sub(sender, args) m_itemClicked.Add(args.ClickedItem)
+            For Each item As ToolStripItem In strip.Items
+                Dim owner As ToolStrip = strip
+                Dim clicked As ToolStripItem = item
+                AddHandler item.Click, Sub(sender, args)
+                                           If m_itemClicked.Remove(clicked) Then Return
+                                           GetType(ToolStrip).GetMethod("OnItemClicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(owner, {New ToolStripItemClickedEventArgs(clicked)})
+                                           m_itemClicked.Remove(clicked)
+                                       End Sub
+            Next
+        Next
+    End Sub
+
+    Private Shared Iterator Function ToolStrips(parent As Control) As IEnumerable(Of ToolStrip)
+        For Each c As Control In parent.Controls
+            If TypeOf c Is ToolStrip AndAlso Not TypeOf c Is StatusStrip Then Yield DirectCast(c, ToolStrip)
+            For Each inner As ToolStrip In ToolStrips(c)
+                Yield inner
+            Next
+        Next
+    End Function
+#End Region
+
 #Region "Painting"
     Private Overloads Sub Paint(g As Graphics, size As Size)
         If m_picture Is Nothing Then

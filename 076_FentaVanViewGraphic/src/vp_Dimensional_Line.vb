@@ -19,7 +19,7 @@ Public Class vp_DimensionalObject
 
     Protected m_start As New vp_Point
     Protected m_end As New vp_Point
-    Protected m_textSet As Boolean
+    Protected m_prefix As String = String.Empty
     Private m_allowMouseOver As Boolean
     Private m_allowMouseClick As Boolean
 
@@ -130,13 +130,13 @@ Public Class vp_DimensionalObject
         SetValue(x1, y1, x2, y2, Nothing)
     End Sub
 
-    ''' <summary>Sets the two points; an empty text shows the measured value in the viewport's unit.</summary>
+    ''' <summary>Sets the two points; the text (e.g. "a = ") stands before the measured value in the viewport's unit.</summary>
     Public Sub SetValue(x1 As Double, y1 As Double, x2 As Double, y2 As Double, text As String)
         m_start = New vp_Point(x1, y1)
         m_end = New vp_Point(x2, y2)
-        m_textSet = Not String.IsNullOrEmpty(text)
+        m_prefix = If(text, String.Empty)
         SetBounds()
-        Me.Text.Text = If(m_textSet, text, FormatValue(Length))
+        Me.Text.Text = m_prefix & FormatValue(Length)
     End Sub
 
     ''' <summary>The value text of a length: converted and formatted by the viewport's delegates.</summary>
@@ -153,7 +153,7 @@ Public Class vp_DimensionalObject
     End Function
 
     Public Overrides Sub Reset()
-        If Not m_textSet Then Me.Text.Text = FormatValue(Length)
+        Me.Text.Text = m_prefix & FormatValue(Length)
         MyBase.Reset()
     End Sub
 

@@ -94,7 +94,8 @@ Public Class vp_PartPicture
         For Each item As vp_ViewBase In m_collection
             If Not item.Visible Then Continue For
             Dim b As RectangleF = item.Bounds
-            If b.Width = 0 AndAlso b.Height = 0 AndAlso b.X = 0 AndAlso b.Y = 0 AndAlso TypeOf item Is vp_PartPicture AndAlso DirectCast(item, vp_PartPicture).Collection.Count = 0 Then Continue For
+            ' A part picture that holds nothing drawn has no bounds and does not count.
+            If b.Width = 0 AndAlso b.Height = 0 AndAlso b.X = 0 AndAlso b.Y = 0 AndAlso TypeOf item Is vp_PartPicture Then Continue For
             If first Then
                 r = b
                 first = False
