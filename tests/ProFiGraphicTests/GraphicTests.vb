@@ -191,4 +191,25 @@ Imports SellaVia.Measurement
             Assert.AreEqual(0, Inked(bmp, 0, 0, 19, 200) + Inked(bmp, 125, 0, 200, 200))
         End Using
     End Sub
+
+    <TestMethod> Public Sub ZoomAllMeasuringAndTheCompositeWindow()
+        CalculatedPosition()
+        graphic.ZoomAll()
+        Dim all = Picture.Viewport.View
+        view.Execute("ZoomPlus")
+        Assert.IsTrue(Picture.Viewport.View.Width < all.Width)
+        graphic.ZoomAll()
+        Assert.AreEqual(all, Picture.Viewport.View)
+        Pixels()
+        Dim vp = Picture.Viewport
+        view.Execute("Measuring")
+        Mouse("OnMouseDown", MouseButtons.Left, New PointF(vp.DeviceX(0), vp.DeviceY(100)))
+        Mouse("OnMouseDown", MouseButtons.Left, New PointF(vp.DeviceX(30), vp.DeviceY(140)))
+        Assert.AreEqual(50, Double.Parse(view.StatusText.Split(" "c)(0)), 1)
+        Dim composite = DirectCast(view.GetType().GetProperty("CompositeToolStripButton", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(view), ToolStripButton)
+        composite.PerformClick()
+        Dim window = Application.OpenForms.OfType(Of CompositeView)().Single()
+        Assert.AreSame(Picture, window.Picture)
+        window.Close()
+    End Sub
 End Class
