@@ -212,4 +212,21 @@ Imports SellaVia.Measurement
         Assert.AreSame(Picture, window.Picture)
         window.Close()
     End Sub
+
+    <TestMethod> Public Sub DrawsAnEdgeColumnAndAWall()
+        Dim edge As New HDBPosition
+        edge.Common.DesignCode = "ETAD"
+        edge.Common.UnitCase = 9
+        edge.Common.Product = EProduct.Pririra
+        Services.GetService(Of IViewController)().Model = edge
+        Services.GetService(Of ICalculationService)().Start()
+        Assert.IsTrue(Items(Of vp_Line)(Items(Of ArrangementPlan)(Picture).Single()).Count > 100)
+        Dim wall As New HDBPosition
+        wall.Common.UnitCase = 101
+        Services.GetService(Of IViewController)().Model = wall
+        graphic.ZoomAll()
+        Assert.IsInstanceOfType(Picture.Collection(0), GetType(ProFi.Graphic2D.HDBS.GeoCut))
+        Assert.IsTrue(Items(Of vp_Dimensional_Line)(Picture).Any(Function(d) d.Text.Text = "t = 25"))
+        Assert.IsTrue(Pixels().Count(Function(c) c <> Color.White.ToArgb()) > 20000)
+    End Sub
 End Class
