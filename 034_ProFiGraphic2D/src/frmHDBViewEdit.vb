@@ -203,7 +203,7 @@ Public Class frmHDBViewEdit
         PlanToolStripButton.Checked = VisibilityController.PlanVisibility
         CutToolStripButton.Checked = VisibilityController.CutVisibility
         ReinforcementGridToolStripButton.Checked = VisibilityController.ReinforcementGridVisibility
-        CircleRingToolstripButton.Checked = VisibilityController.ReinforcementGridVisibility
+        CircleRingToolstripButton.Checked = VisibilityController.CircleRingVisibility
     End Sub
 
     ''' <summary>
@@ -222,6 +222,7 @@ Public Class frmHDBViewEdit
         ElseIf (e.ClickedItem Is CutToolStripButton) Then
             VisibilityController.CutVisibility = Not VisibilityController.CutVisibility
         ElseIf (e.ClickedItem Is ReinforcementGridToolStripButton) Then
+            VisibilityController.ReinforcementGridVisibility = Not VisibilityController.ReinforcementGridVisibility
         ElseIf (e.ClickedItem Is ReinforcementGridOptionsToolStripButton) Then
             Dim reinforcementGridService As IReinforcementGridService = _ReinforcementGridService
             reinforcementGridService.ShowReinforcementGridOptionsDialog()
@@ -233,7 +234,7 @@ Public Class frmHDBViewEdit
     End Sub
 
     Private Sub ToolStripStatusLabel1_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
-        If e.Button = Windows.Forms.MouseButtons.Right Then
+        If e.Button = System.Windows.Forms.MouseButtons.Right Then
             ' e.X and e.Y are relative to the label. Adding the label bounds gives the position on
             ' StatusStrip1 that Show expects.
             MeasureContextMenuStrip.Show(StatusStrip1, New Point(ToolStripStatusLabel1.Bounds.X + e.X, ToolStripStatusLabel1.Bounds.Y + e.Y))
@@ -310,9 +311,9 @@ Public Class frmHDBViewEdit
                     ' The Ctrl+Alt test comes first because the Ctrl-only branch would otherwise
                     ' catch it. Alt alone falls through to 90 degrees. The modifiers are read when
                     ' the command runs, not when it was triggered.
-                    If (System.Windows.Input.Keyboard.Modifiers And System.Windows.Input.ModifierKeys.Alt) > 0 AndAlso (System.Windows.Input.Keyboard.Modifiers And System.Windows.Input.ModifierKeys.Control) > 0 Then
+                    If (Control.ModifierKeys And Keys.Alt) > 0 AndAlso (Control.ModifierKeys And Keys.Control) > 0 Then
                         VisibilityController.Rotation.Invoke(1)
-                    ElseIf (System.Windows.Input.Keyboard.Modifiers And System.Windows.Input.ModifierKeys.Control) > 0 Then
+                    ElseIf (Control.ModifierKeys And Keys.Control) > 0 Then
                         VisibilityController.Rotation.Invoke(10)
                     Else
                         VisibilityController.Rotation.Invoke(90)
@@ -320,9 +321,9 @@ Public Class frmHDBViewEdit
                 End If
             Case "Rotation_Minus90" 'fine=1 degree, medium=10 degree, large=90 degree
                 If VisibilityController IsNot Nothing AndAlso VisibilityController.MirrorOn_Y_Axis IsNot Nothing Then
-                    If (System.Windows.Input.Keyboard.Modifiers And System.Windows.Input.ModifierKeys.Alt) > 0 AndAlso (System.Windows.Input.Keyboard.Modifiers And System.Windows.Input.ModifierKeys.Control) > 0 Then
+                    If (Control.ModifierKeys And Keys.Alt) > 0 AndAlso (Control.ModifierKeys And Keys.Control) > 0 Then
                         VisibilityController.Rotation.Invoke(-1)
-                    ElseIf (System.Windows.Input.Keyboard.Modifiers And System.Windows.Input.ModifierKeys.Control) > 0 Then
+                    ElseIf (Control.ModifierKeys And Keys.Control) > 0 Then
                         VisibilityController.Rotation.Invoke(-10)
                     Else
                         VisibilityController.Rotation.Invoke(-90)
@@ -357,7 +358,7 @@ Public Class frmHDBViewEdit
     End Sub
 
     Public Sub MouseClick(ByVal sender As Object, ByVal e As MouseClickEventArgs) Implements IMouseClickObserver.MouseClick
-        If e.Button = Windows.Forms.MouseButtons.Right And Not e.MouseOverObject Is Nothing Then
+        If e.Button = System.Windows.Forms.MouseButtons.Right And Not e.MouseOverObject Is Nothing Then
             ' The view's own context menu is detached so that the same right click opens only the
             ' edit menu. EditContextMenuStrip_Closed puts it back.
             _OldContextMenu = ViewBox.ContextMenuStrip
@@ -440,7 +441,7 @@ Public Class frmHDBViewEdit
     ''' </summary>
     Protected Overrides Function GetFileName() As String
         Dim fileName As String
-        Dim viewController As IViewController = ProFi.Project.ApplicationServices.GetInstance.GetService(GetType(IViewController))
+        Dim viewController As ProFi.Contracts.IViewController = ProFi.Project.ApplicationServices.GetInstance.GetService(GetType(ProFi.Contracts.IViewController))
         If viewController IsNot Nothing Then
             Dim pos As HDBPosition = viewController.Model
             fileName = String.Format("Position {0}", pos.Position)
