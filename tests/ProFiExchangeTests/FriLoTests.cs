@@ -1,4 +1,5 @@
 using System.IO;
+using System.Linq;
 using Microsoft.VisualStudio.TestTools.UnitTesting;
 using ProFi.Contracts;
 using ProFi.Project;
@@ -88,7 +89,8 @@ namespace ProFi.Exchange.Tests
             var slab = position.Geometry.Slab;
             Assert.AreEqual(2, position.Common.UnitCase);
             Assert.AreEqual(15, position.Geometry.Column.e.get_Value(Linear.cm), 1e-9);
-            CollectionAssert.AreEqual(new float[] { 1, 0, 0, -1, 0, 0 }, position.Pririra.ColumnEdgeTransformation.Elements);
+            // The mirror; the 2D drawing re-anchors the offset of the stored matrix (GeoPlan.SetTransformBoundsToBasePoint).
+            CollectionAssert.AreEqual(new float[] { 1, 0, 0, -1 }, position.Pririra.ColumnEdgeTransformation.Elements.Take(4).ToArray());
             Assert.AreEqual("ETAA", position.Common.DesignCode);
             Assert.AreEqual("C35/45", slab.Concrete);
             Assert.AreEqual(600, position.Pririra.YieldStrengthFyk.get_Value(Distributedload.N_mm2), 1e-9);

@@ -126,7 +126,8 @@ namespace ProFi.Exchange.Tests
                     HostFile(dir, c.Item1, "<Stuetze_Lage_OU>aiRandUnten</Stuetze_Lage_OU>",
                         "<Lasterhoehung>aiLastManuell</Lasterhoehung><Lasterhoehung_beta>35</Lasterhoehung_beta>"));
                 Assert.AreEqual(c.Item2, position.Common.DesignCode);
-                CollectionAssert.AreEqual(new float[] { 1, 0, 0, -1, 0, 0 }, position.Pririra.ColumnEdgeTransformation.Elements);
+                // The mirror; the 2D drawing re-anchors the offset of the stored matrix (GeoPlan.SetTransformBoundsToBasePoint).
+                CollectionAssert.AreEqual(new float[] { 1, 0, 0, -1 }, position.Pririra.ColumnEdgeTransformation.Elements.Take(4).ToArray());
                 Assert.AreEqual(35, position.Loads.StaticLoad.LoadIncreasePercent, 1e-9);
                 Assert.AreEqual(300, position.Loads.StaticLoad.VEd.get_Value(Pointload.kN), 1e-9);
                 Assert.AreEqual("1", (string)results.Element("Status"), c.Item2);
