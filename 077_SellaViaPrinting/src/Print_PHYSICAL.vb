@@ -56,15 +56,16 @@ Public Class Print_PHYSICAL
 
   ''' <summary>
   ''' Turns the drawing by 270 degrees for a landscape page when the device gives a portrait
-  ''' surface, so the caller draws in landscape millimetres (x along the long side). Under Mono
-  ''' the print and preview surfaces stay portrait; a device that turns the page itself (page
-  ''' bounds wider than tall) is left as it is.
+  ''' surface (its visible area taller than wide, as Mono's preview pages), so the caller draws in
+  ''' landscape millimetres (x along the long side). A device that turns the page itself is left as
+  ''' it is; so is a printer surface of libgdiplus, which shows no visible area (an empty one, or
+  ''' one of negative size once a clip is set) and which Mono makes in the page's orientation.
   ''' </summary>
   Public Sub Drive270(ByRef g As Graphics)
     If Me.PrintDocument Is Nothing Then Return
     Dim settings As PageSettings = Me.PrintDocument.DefaultPageSettings
-    Dim bounds As Rectangle = settings.Bounds
-    Dim portraitSurface As Boolean = bounds.Height > bounds.Width OrElse Type.GetType("Mono.Runtime") IsNot Nothing
+    Dim surface As RectangleF = g.VisibleClipBounds
+    Dim portraitSurface As Boolean = surface.Width > 0 AndAlso surface.Height > surface.Width
     If settings.Landscape AndAlso portraitSurface Then
       Dim paperHeight As Single = Math.Max(settings.PaperSize.Width, settings.PaperSize.Height) * 0.254F
       g.TranslateTransform(0, CSng(paperHeight * MillimeterToPageUnit(g.PageUnit, g.PageScale)))

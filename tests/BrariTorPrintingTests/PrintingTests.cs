@@ -2,9 +2,11 @@ using System;
 using System.Diagnostics;
 using System.Drawing;
 using System.Drawing.Printing;
+using System.Globalization;
 using System.IO;
 using System.Linq;
 using System.Reflection;
+using System.Text.RegularExpressions;
 using System.Threading;
 using BrariTor;
 using BrariTor.Project;
@@ -70,8 +72,10 @@ namespace BrariTorPrintingTests
 
         private static string V(double value) => value.ToString("0.00");
 
-        private static string PdfText(string pdf) =>
-            Process.Start(new ProcessStartInfo("pdftotext", $"\"{pdf}\" -") { RedirectStandardOutput = true, UseShellExecute = false }).StandardOutput.ReadToEnd();
+        private static string Poppler(string tool, string arguments) =>
+            Process.Start(new ProcessStartInfo(tool, arguments) { RedirectStandardOutput = true, UseShellExecute = false }).StandardOutput.ReadToEnd();
+
+        private static string PdfText(string pdf) => Poppler("pdftotext", $"\"{pdf}\" -");
 
         [DataTestMethod]
         [DataRow("Pos P1", false)]
@@ -86,14 +90,20 @@ namespace BrariTorPrintingTests
             Services.GetService<IPrintService>().Print(position);
 
             // The PDF printer is shared: the print is the new PDF that holds the position's name.
-            string text = null;
-            for (var i = 0; i < 60 && text == null; i++)
+            string pdf = null;
+            for (var i = 0; i < 60 && pdf == null; i++)
             {
                 Thread.Sleep(1000);
-                text = (Directory.Exists(folder) ? Directory.GetFiles(folder, "*.pdf") : new string[0]).Except(before)
-                    .Select(PdfText).FirstOrDefault(t => t.Contains(name));
+                pdf = (Directory.Exists(folder) ? Directory.GetFiles(folder, "*.pdf") : new string[0]).Except(before)
+                    .FirstOrDefault(f => PdfText(f).Contains(name));
             }
-            Assert.IsNotNull(text, "No PDF of the position from the PDF printer");
+            Assert.IsNotNull(pdf, "No PDF of the position from the PDF printer");
+            var text = PdfText(pdf);
+            // Landscape pages: each page of the PDF is wider than tall, and none is turned.
+            var info = Poppler("pdfinfo", $"-f 1 -l 999 \"{pdf}\"");
+            var sizes = Regex.Matches(info, @"size: +([\d.]+) x ([\d.]+)").Cast<Match>().ToList();
+            Assert.IsTrue(sizes.Count >= 2 && sizes.All(m => double.Parse(m.Groups[1].Value, CultureInfo.InvariantCulture) > double.Parse(m.Groups[2].Value, CultureInfo.InvariantCulture)), info);
+            Assert.IsFalse(Regex.IsMatch(info, @"rot: +[1-9]"), info);
             foreach (var side in new[] { results.Left, results.Right })
             {
                 foreach (var row in side.Rows)

@@ -28,6 +28,8 @@ namespace BrariTor.Printing.Items
             m_printDocument.PrintPage += OnPrintPage;
             m_printDocument.EndPrint += OnEndPrint;
 
+            // The report's pages are landscape (the subjects turn them through Drive270).
+            m_printDocument.DefaultPageSettings.Landscape = true;
             m_printer.SetMarginBounds(m_printDocument);
             m_pageFrame.Header_Height = 15;
             m_pageFrame.Init(m_printer, new Font("Arial", 9));
@@ -83,12 +85,20 @@ namespace BrariTor.Printing.Items
 
         /// <summary>
         /// The frame of the page in millimetres: a box round the margin bounds, the header with
-        /// the program, the position and the date, and the page number below the frame.
+        /// the program, the position and the date, and the page number below the frame; the
+        /// landscape page turned as the subject turns it.
         /// </summary>
         private void DrawLayout(Graphics g, int page)
         {
             g.PageUnit = GraphicsUnit.Millimeter;
             g.PageScale = 1.0F;
+            // Mono's printer hands every page the same graphics: the last page's clip goes.
+            g.ResetClip();
+            var world = g.Transform;
+            if (m_printDocument.DefaultPageSettings.Landscape)
+            {
+                m_printer.Drive270(ref g);
+            }
             var bounds = m_printer.MarginBounds;
             var font = m_pageFrame.Font;
             var text = new FString();
@@ -108,6 +118,7 @@ namespace BrariTor.Printing.Items
                 var pageText = $"Seite {page}";
                 text.Draw(pageText, g, font, Brushes.Black, bounds.Left + (bounds.Width - text.Measure(pageText, g, font)) / 2, bounds.Bottom + 1);
             }
+            g.Transform = world;
         }
     }
 }
