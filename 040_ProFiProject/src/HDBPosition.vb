@@ -477,12 +477,16 @@ Public Class HDBPosition
         Set(ByVal value As ProFi.Contracts.ICalculationResult)
             _CalculationResults = value
             ' Setting Results raises no change event; only Status follows. Nothing resets to
-            ' Stopped and clears the lattice girder list on CAD.
+            ' Stopped and clears the lattice girder list on CAD; a calculated result puts the
+            ' girders of its (static) arrangement there.
             If value Is Nothing Then
                 Me.m_Status = PositionStatus.Stopped
                 LatticeGirderList = Nothing
             ElseIf CType(value, ProFi.Contracts.ICalculationErrorResult).ErrorID = 0 Then
                 Me.m_Status = PositionStatus.CalculationFinished
+                Dim results As IResults = If(TryCast(value, IResults), TryCast(value, IETAMultipleResults)?.StaticResults)
+                Dim girders = If(results Is Nothing OrElse results.Arrangement Is Nothing, Nothing, results.Arrangement.LatticeGirders)
+                LatticeGirderList = If(girders Is Nothing, Nothing, New List(Of ILatticeGirder)(girders))
             Else
                 Me.m_Status = PositionStatus.Error
             End If

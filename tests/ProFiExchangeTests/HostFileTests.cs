@@ -134,5 +134,18 @@ namespace ProFi.Exchange.Tests
                 Directory.Delete(dir, true);
             }
         }
+
+        [TestMethod]
+        public void ValidationErrorsReachTheResultFiles()
+        {
+            var dir = Path.Combine(Path.GetTempPath(), "host-messages");
+            var xml = HostFile(dir, "FDB II - ETA (A)", "", "").Replace("<Platte_d>21<", "<Platte_d>25<"); // dm above h - c
+            var rib = Run<IRibService>(ProgramMode.RIB2013, new[] { "RIB", Path.Combine(dir, "rib.xml") }, dir, xml.Replace("FDB II - ETA (A)", "HDB-CE, ETA Zulassung Europa")).Item2;
+            var valdeVik = Run<ImbAECService>(ProgramMode.Fertigteilproduktion, new[] { "/VALDEVIK", "x", Path.Combine(dir, "v.xml") }, dir, xml).Item2;
+            Assert.AreEqual("42,44", string.Join(",", ApplicationServices.Instance.GetService<IValidationService>().Messages.Select(m => m.ID)));
+            foreach (var results in new[] { rib, valdeVik })
+                Assert.AreEqual(2, results.Element("Fehlermeldungen").Elements("Fehler").Count(), results.ToString());
+            Directory.Delete(dir, true);
+        }
     }
 }

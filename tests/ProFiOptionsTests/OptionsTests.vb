@@ -92,6 +92,30 @@ Imports SellaVia.Measurement
         Assert.AreEqual(0.628, bars.GetRoh(), 0.00001) ' over 160 mm
     End Sub
 
+    <TestMethod> Public Sub PartsListTakesTheGirdersOfCalculatedEtaPositions()
+        Controller.Root.Clear()
+        For Each vEd In {600.0, 900.0}
+            Dim p As New HDBPosition With {.Text = "P" & vEd}
+            p.Common.DesignCode = "ETAD"
+            p.Common.Product = EProduct.Pririra
+            p.Geometry.Slab.h.Value(Linear.cm) = 24
+            p.Geometry.Slab.dm.Value(Linear.cm) = 20
+            p.Geometry.Column.a.Value(Linear.cm) = 40
+            p.Geometry.Column.b.Value(Linear.cm) = 40
+            p.Loads.StaticLoad.VEd.Value(Pointload.kN) = vEd
+            Controller.Model = p
+            Services.GetService(Of ICalculationService)().Start()
+            Controller.Add(p, True)
+        Next
+        Dim manager As Object = Services.GetService(Of IPartsListManager)()
+        Dim partsList = GetType(ProFi.PartsList.Factories.PartsListManagerFactory).Assembly
+        Activator.CreateInstance(partsList.GetType("ProFi.PartsList.ViewModel.TreeViewViewModel"), New Object() {Nothing}) ' hands the checked positions on
+        Dim list = DirectCast(Activator.CreateInstance(partsList.GetType("ProFi.PartsList.PartsList.PartsList"), New Object() {manager.Positions}), IPartsLists)
+        Assert.AreEqual("P600 FDB 19 / 5 - 40 8|P600 FDB 19 / 5 - 60 8|P600 FDB 19 / 5 - 80 4|P900 FDB 19 / 5 - 40 24|P900 FDB 19 / 5 - 60 12|P900 FDB 19 / 5 - 80 8",
+                        String.Join("|", list.PartsListSinglePositionsList.Select(Function(r) String.Join(" ", r.Position, r.Description, r.CombinationsPerPosition))))
+        Assert.AreEqual("FDB 19 / 5 - 40 32|FDB 19 / 5 - 60 20|FDB 19 / 5 - 80 12", String.Join("|", list.PartsListSumOfPositionsList.Select(Function(r) r.Description & " " & r.CombinationsSumTotal)))
+    End Sub
+
     Private Shared Function RailPosition(text As String, count As Integer, ParamArray markings As String()) As HDBPosition
         Dim p As New HDBPosition With {.Text = text}
         p.Common.Count = count
