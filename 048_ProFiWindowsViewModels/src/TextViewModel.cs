@@ -123,11 +123,11 @@ namespace ProFi.Windows.ViewModels
             // ValueType tells the view which kind of input to expect: Integer, Double, or
             // DefaultType for everything else.
             if (typeof(int).IsAssignableFrom(typeof(T)))
-                ValueType = ValueTypeOf.Integer;
+                ValueType = ValueTypeOf.Int;
             else if (typeof(double).IsAssignableFrom(typeof(T)))
                 ValueType = ValueTypeOf.Double;
             else
-                ValueType = ValueTypeOf.DefaultType;
+                ValueType = ValueTypeOf.Object;
         }
 
         public TextViewModel(Func<string, T> converter)
@@ -162,11 +162,11 @@ namespace ProFi.Windows.ViewModels
         protected TwoWayTextViewModel()
         {
             if (typeof(int).IsAssignableFrom(typeof(T)))
-                ValueType = ValueTypeOf.Integer;
+                ValueType = ValueTypeOf.Int;
             else if (typeof(double).IsAssignableFrom(typeof(T)))
                 ValueType = ValueTypeOf.Double;
             else
-                ValueType = ValueTypeOf.DefaultType;
+                ValueType = ValueTypeOf.Object;
         }
 
         public TwoWayTextViewModel(
