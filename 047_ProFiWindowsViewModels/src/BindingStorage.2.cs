@@ -9,7 +9,7 @@ namespace ProFi.Windows.ViewModels
     /// Each binding watches the culture name and, when it changes, writes a fresh localized string
     /// into the target.
     /// </summary>
-    public sealed class BindingStorage : BindingCollection
+    public sealed partial class BindingStorage : BindingCollection
     {
         /// <summary>
         /// Both services are resolved once, here, and captured by every lambda below. Every binding

@@ -17,7 +17,7 @@ namespace ProFi.Windows.ViewModels
 	/// Binding setup for the parameter page and commands; both methods resolve PositionProvider and
 	/// MainWindow from the provider, so both services must be registered first.
 	/// </summary>
-	public sealed class BindingStorage : BindingCollection
+	public sealed partial class BindingStorage : BindingCollection
 	{
 		private void addParameterBinding(IServiceProvider provider)
 		{
