@@ -98,7 +98,7 @@ namespace ProFi.Windows.ViewModels
       ExchangeGenerator exchangeGenerator = new ExchangeGenerator(serviceProvider);
       this.m_exchangeButtons = new ObservableCollection<DataExchangeButton>();
       // The order of the buttons here is the order they appear in the ribbon.
-      this.m_exchangeButtons.Add(DataExchangeButton.Create(EApplication.Standalone, exchangeGenerator));
+      this.m_exchangeButtons.Add(DataExchangeButton.Create(EApplication.FiMo, exchangeGenerator));
       this.m_exchangeButtons.Add(DataExchangeButton.Create(EApplication.BrariTor, exchangeGenerator));
     }
 
@@ -432,12 +432,12 @@ namespace ProFi.Windows.ViewModels
     /// <summary>
     /// True when the program was started in External mode.
     /// </summary>
-    public bool IsMBControled => HdbData.StartProgramMode == EnumDictionary.ProgramMode.External;
+    public bool IsMBControled => HdbData.StartProgramMode == ProFi.Contracts.EnumDictionary.ProgramMode.External;
 
     /// <summary>
     /// Load-case selection is disabled in External mode and in BrariTor mode.
     /// </summary>
-    public bool IsCasesEnabled => !this.IsMBControled && HdbData.StartProgramMode != EnumDictionary.ProgramMode.BrariTor;
+    public bool IsCasesEnabled => !this.IsMBControled && HdbData.StartProgramMode != ProFi.Contracts.EnumDictionary.ProgramMode.BrariTor;
 
     public ObservableCollection<DataExchangeButton> ExchangeButtons => this.m_exchangeButtons;
 

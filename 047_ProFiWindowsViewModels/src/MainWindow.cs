@@ -90,18 +90,18 @@ namespace ProFi.Windows.ViewModels
 
       CommandBindings = new CommandBindingCollection
             {
-                new CommandBinding(ApplicationCommands.New, ApplicationCommandsNew_Executed),
-                new CommandBinding(ApplicationCommands.Open, ApplicationCommandsOpen_Executed),
-                new CommandBinding(ApplicationCommands.Save, ApplicationCommandsSave_Executed),
-                new CommandBinding(ApplicationCommands.SaveAs, ApplicationCommandsSaveAs_Executed),
-                new CommandBinding(ApplicationCommands.Close, ApplicationCommandsClose_Executed),
-                new CommandBinding(ApplicationCommands.Print, ApplicationCommandsPrint_Executed, ApplicationCommandsPrint_CanExecute),
-                new CommandBinding(ApplicationCommands.PrintPreview,ApplicationCommandsPreview_Executed),
+                new CommandBinding(System.Windows.Input.ApplicationCommands.New, ApplicationCommandsNew_Executed),
+                new CommandBinding(System.Windows.Input.ApplicationCommands.Open, ApplicationCommandsOpen_Executed),
+                new CommandBinding(System.Windows.Input.ApplicationCommands.Save, ApplicationCommandsSave_Executed),
+                new CommandBinding(System.Windows.Input.ApplicationCommands.SaveAs, ApplicationCommandsSaveAs_Executed),
+                new CommandBinding(System.Windows.Input.ApplicationCommands.Close, ApplicationCommandsClose_Executed),
+                new CommandBinding(System.Windows.Input.ApplicationCommands.Print, ApplicationCommandsPrint_Executed, ApplicationCommandsPrint_CanExecute),
+                new CommandBinding(System.Windows.Input.ApplicationCommands.PrintPreview,ApplicationCommandsPreview_Executed),
                 new CommandBinding(Commands.ProFiCommands.PrintExport, ProFiCommandsPrintExport_Executed)
             };
 
       // CommandBindings an die CommandManager-Klasse des MainWindow-Typs binden
-      foreach (var item in CommandBindings)
+      foreach (CommandBinding item in CommandBindings)
       {
         // Class bindings apply to every instance of this type, and each construction with services
         // registers them again.
@@ -249,7 +249,7 @@ namespace ProFi.Windows.ViewModels
         }
         if (getPosition().Results != null)
         {
-          Printing.PreView(EPrintSubject.PrintPosition);
+          Printing.PreView(EPrintSubject.Results);
         }
       }
     }
@@ -265,7 +265,7 @@ namespace ProFi.Windows.ViewModels
         }
         if (getPosition().Results != null)
         {
-          Printing.Print(EPrintSubject.PrintPosition);
+          Printing.Print(EPrintSubject.Results);
         }
       }
     }
@@ -285,7 +285,7 @@ namespace ProFi.Windows.ViewModels
         _messageBoxQuestion.Filter = "PNG files (*.png)|*.png|JPG files (*.jpg)|*.jpg|GIF files (*.gif)|*.gif|EMF files (*.emf)|*.emf";
         if (_messageBoxQuestion.ShowDialog() == System.Windows.Forms.DialogResult.OK)
         {
-          Printing.PrintImage(EPrintSubject.PrintPosition, _messageBoxQuestion.FileName);
+          Printing.PrintImage(EPrintSubject.Results, _messageBoxQuestion.FileName);
         }
       }
     }

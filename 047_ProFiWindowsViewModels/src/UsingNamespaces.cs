@@ -168,12 +168,6 @@ namespace ProFi.Windows.Dialogs
     }
 }
 
-namespace ProFi.Windows.Resources
-{
-    internal static class NamespacePlaceholder
-    {
-    }
-}
 
 namespace ProFi.Windows.ViewModels.Contracts
 {

@@ -30,6 +30,15 @@ namespace ProFi.Windows.ViewModels
             return result;
         }
 
+        /// <summary>
+        /// A row whose content is given as a plain object (often none), so that its type is object.
+        /// </summary>
+        public static ContentViewModel<HeaderType, object> CreateContent<HeaderType>(
+            Func<HeaderType> headerCreator, Func<object> contentCreator, Func<object> detailInputCreator)
+        {
+            return CreateContent<HeaderType, object>(headerCreator, contentCreator, detailInputCreator);
+        }
+
         public static HeaderViewModel CreateHeader(string description, string symbol = "", string varName = "", string varIndex = "")
         {
             var header = new HeaderViewModel();

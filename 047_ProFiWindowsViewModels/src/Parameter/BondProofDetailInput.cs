@@ -211,9 +211,9 @@ namespace ProFi.Windows.ViewModels.Parameter
         {
             switch (roughness)
             {
-                case ESurfaceRoughness.Smooth:
+                case ESurfaceRoughness.smooth:
                     return Properties.Resources.Smooth;
-                case ESurfaceRoughness.Rough:
+                case ESurfaceRoughness.rough:
                     return Properties.Resources.Rough;
             }
 
@@ -226,7 +226,7 @@ namespace ProFi.Windows.ViewModels.Parameter
         /// </summary>
         private ComboBoxViewModel<ESurfaceRoughness> CreateSurfaceRoughnessComboBox()
         {
-            return ViewModelFactory.CreateComboBox<ESurfaceRoughness>(ConvertToString, new[] { ESurfaceRoughness.Rough, ESurfaceRoughness.Smooth }, ESurfaceRoughness.Smooth);
+            return ViewModelFactory.CreateComboBox<ESurfaceRoughness>(ConvertToString, new[] { ESurfaceRoughness.rough, ESurfaceRoughness.smooth }, ESurfaceRoughness.smooth);
         }
     }
 }

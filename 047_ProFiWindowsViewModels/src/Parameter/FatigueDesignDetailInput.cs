@@ -48,19 +48,19 @@ namespace ProFi.Windows.ViewModels.Parameter
             m_numberOfLoadCyclesChoice = new RadioButtonViewModel<string> { Content = Properties.Resources.GivenNumberOfLoadCycles };
             m_stressRangeChoice = new RadioButtonViewModel<string> { Content = Properties.Resources.DamageEquivalentStressRange };
             m_min = ViewModelFactory.CreateContent<HeaderViewModel, TwoWayTextViewModel<double>>(
-                headerFactory: () => ViewModelFactory.CreateHeader("min", Pointload.kN, "V", "Ed,fat"),
-                contentFactory: () => ViewModelFactory.CreateTwoWayText<double>(null, null),
-                actionFactory: () => null);
+                headerCreator: () => ViewModelFactory.CreateHeader("min", Pointload.kN, "V", "Ed,fat"),
+                contentCreator: () => ViewModelFactory.CreateTwoWayText<double>(null, null),
+                detailInputCreator: () => null);
             m_max = ViewModelFactory.CreateContent<HeaderViewModel, TwoWayTextViewModel<double>>(
-                headerFactory: () => ViewModelFactory.CreateHeader("max", Pointload.kN, "V", "Ed,fat"),
-                contentFactory: () => ViewModelFactory.CreateTwoWayText<double>(null, null),
-                actionFactory: () => null);
+                headerCreator: () => ViewModelFactory.CreateHeader("max", Pointload.kN, "V", "Ed,fat"),
+                contentCreator: () => ViewModelFactory.CreateTwoWayText<double>(null, null),
+                detailInputCreator: () => null);
             // Parsing accepts thousands separators and formatting writes them, so a value shown as
             // "2,000,000" in an English culture can be typed back unchanged.
             m_numberOfLoadCycles = ViewModelFactory.CreateContent<HeaderViewModel, TwoWayTextViewModel<int>>(
-                headerFactory: () => ViewModelFactory.CreateHeader(Properties.Resources.NumberOfLoadCylces, string.Empty, "n", ""),
-                contentFactory: () => ViewModelFactory.CreateTwoWayText<int>(s => int.Parse(s, System.Globalization.NumberStyles.AllowThousands), i => i.ToString("N0")),
-                actionFactory: () => null);
+                headerCreator: () => ViewModelFactory.CreateHeader(Properties.Resources.NumberOfLoadCylces, string.Empty, "n", ""),
+                contentCreator: () => ViewModelFactory.CreateTwoWayText<int>(s => int.Parse(s, System.Globalization.NumberStyles.AllowThousands), i => i.ToString("N0")),
+                detailInputCreator: () => null);
 
             // Ties the flag directly to the load-cycle radio button; forcing the target update
             // pushes the initial false to the button at once instead of waiting for a later

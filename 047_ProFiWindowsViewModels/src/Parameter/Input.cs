@@ -78,13 +78,13 @@ namespace ProFi.Windows.ViewModels.Parameter
             // The joint checkboxes get no content control here. Which alignment combo box belongs
             // to each joint depends on the direction, via GetParallelGapViewModel and
             // GetPerpendicularGapViewModel.
-            GapParallelToPunchingShearReinforcement = ViewModelFactory.CreateContent(() => new CheckBoxViewModel<HeaderViewModel>()
+            GapParallelToPunchingShearReinforcement = ViewModelFactory.CreateContent<CheckBoxViewModel<HeaderViewModel>, IControlViewModel>(() => new CheckBoxViewModel<HeaderViewModel>()
                                                                          {
                                                                              Content = ViewModelFactory.CreateHeader(Resources.JointParallelToPunchingShearReinforcement)
                                                                          },
                                                                          () => null,
                                                                          () => ViewModelFactory.CreateDetailInput(null));
-            GapPerpendicularToPunchingShearReinforcement = ViewModelFactory.CreateContent(() => new CheckBoxViewModel<HeaderViewModel>()
+            GapPerpendicularToPunchingShearReinforcement = ViewModelFactory.CreateContent<CheckBoxViewModel<HeaderViewModel>, IControlViewModel>(() => new CheckBoxViewModel<HeaderViewModel>()
                                                                                           {
                                                                                               Content = ViewModelFactory.CreateHeader(Resources.JointPerpendicularToPunchingShearReinforcement)
                                                                                           },
@@ -406,9 +406,9 @@ namespace ProFi.Windows.ViewModels.Parameter
         {
             switch (direction)
             {
-                case ELatticeGirderDirection.A:
+                case ELatticeGirderDirection.Horizontal:
                     return m_verticalGapAlignment;
-                case ELatticeGirderDirection.B:
+                case ELatticeGirderDirection.Vertical:
                     return m_horizontalGapAlignment;
                 default:
                     // Throws for any value outside A and B, such as an integer cast to the enum.
@@ -424,9 +424,9 @@ namespace ProFi.Windows.ViewModels.Parameter
         {
             switch (direction)
             {
-                case ELatticeGirderDirection.A:
+                case ELatticeGirderDirection.Horizontal:
                     return m_horizontalGapAlignment;
-                case ELatticeGirderDirection.B:
+                case ELatticeGirderDirection.Vertical:
                     return m_verticalGapAlignment;
                 default:
                     throw new ArgumentException("Unbekannter Enum-Wert");
@@ -445,9 +445,9 @@ namespace ProFi.Windows.ViewModels.Parameter
         {
             switch (direction)
             {
-                case ELatticeGirderDirection.A:
+                case ELatticeGirderDirection.Horizontal:
                     return "|| a";
-                case ELatticeGirderDirection.B:
+                case ELatticeGirderDirection.Vertical:
                     return "|| b";
                 default:
                     // Throws for undefined enum values rather than showing an empty entry.

@@ -32,15 +32,15 @@ namespace ProFi.Windows.ViewModels.Position
             // The factories let the content view model create its header, content and action
             // itself; the action opens a detail window using the image from the controls assembly.
             Description = ViewModelFactory.CreateContent<HeaderViewModel, TextViewModel>(
-                headerFactory: () => ViewModelFactory.CreateHeader(Properties.Resources.Description, "", "", ""),
-                contentFactory: () => new TextViewModel(),
-                actionFactory: () => ViewModelFactory.CreateDetailInput(null, "pack://application:,,,/Profi.Windows.Controls;component/Images/openWindow.png"));
+                headerCreator: () => ViewModelFactory.CreateHeader(Properties.Resources.Description, "", "", ""),
+                contentCreator: () => new TextViewModel(),
+                detailInputCreator: () => ViewModelFactory.CreateDetailInput(null, "pack://application:,,,/Profi.Windows.Controls;component/Images/openWindow.png"));
             // Null parse and format delegates are passed for the integer field, so conversion is
             // left to the factory's defaults.
             Count = ViewModelFactory.CreateContent<HeaderViewModel, TwoWayTextViewModel<int>>(
-                headerFactory: () => ViewModelFactory.CreateHeader(Properties.Resources.NumberOfColumns, "", "", ""),
-                contentFactory: () => ViewModelFactory.CreateTwoWayText<int>(null, null),
-                actionFactory: () => ViewModelFactory.CreateDetailInput(null, "pack://application:,,,/Profi.Windows.Controls;component/Images/openWindow.png"));
+                headerCreator: () => ViewModelFactory.CreateHeader(Properties.Resources.NumberOfColumns, "", "", ""),
+                contentCreator: () => ViewModelFactory.CreateTwoWayText<int>(null, null),
+                detailInputCreator: () => ViewModelFactory.CreateDetailInput(null, "pack://application:,,,/Profi.Windows.Controls;component/Images/openWindow.png"));
         }
         #endregion
 

@@ -16,7 +16,7 @@ namespace ProFi.Windows.ViewModels.Project
     using System.Windows;
     using System.Windows.Controls;
     using ProFi.Windows.Controls.Input;
-    using ProFi.Windows.Resources;
+    using ProFi.Windows.ViewModels.Properties;
     using Contracts;
     using Structure;
     using System.Xml.Serialization;

@@ -198,16 +198,16 @@ namespace ProFi.Windows.ViewModels.Slab
             {
                 switch (optionData)
                 {
-                    case EInputOptionsReinforcement.ReinforcementRatio:
+                    case EInputOptionsReinforcement.Ratio:
                         return null;
-                    case EInputOptionsReinforcement.ReinforcementArea:
+                    case EInputOptionsReinforcement.Area:
                         // The option view models are set by the provider constructor after this
                         // binding is created; they are read when the lambda runs, so they are
                         // there by the time a selection is made.
                         return this.m_rohOptionArea;
-                    case EInputOptionsReinforcement.CountAndDiameter:
+                    case EInputOptionsReinforcement.BarCountAndDiameter:
                         return this.m_rohOptionCountAndDiameter;
-                    case EInputOptionsReinforcement.DistanceAndDiameter:
+                    case EInputOptionsReinforcement.BarDistanceAndDiameter:
                         return this.m_rohOptionDistanceAndDiameter;
                     default: return null;
                 }
@@ -266,13 +266,13 @@ namespace ProFi.Windows.ViewModels.Slab
         {
             switch (option)
             {
-                case EInputOptionsReinforcement.ReinforcementRatio:
+                case EInputOptionsReinforcement.Ratio:
                     return Properties.Resources.ReinforcementRatio;
-                case EInputOptionsReinforcement.ReinforcementArea:
+                case EInputOptionsReinforcement.Area:
                     return Properties.Resources.BiaxialReinforcement;
-                case EInputOptionsReinforcement.CountAndDiameter:
+                case EInputOptionsReinforcement.BarCountAndDiameter:
                     return Properties.Resources.NumberAndDiameterOfBars;
-                case EInputOptionsReinforcement.DistanceAndDiameter:
+                case EInputOptionsReinforcement.BarDistanceAndDiameter:
                     return Properties.Resources.DistanceAndDiameterOfBars;
                 default: throw new ArgumentException("Unbekannter Enum-Wert");
             }
@@ -407,7 +407,7 @@ namespace ProFi.Windows.ViewModels.Slab
         {
             get
             {
-                return VarNameService.get_Items("rhoSimple.Rho");
+                return VarNameService["rhoSimple.Rho"];
             }
         }
         public string p_Value
@@ -440,7 +440,7 @@ namespace ProFi.Windows.ViewModels.Slab
         {
             get
             {
-                return VarNameService.get_Items("rhoSimple.RhoX");
+                return VarNameService["rhoSimple.RhoX"];
             }
         }
         public string py_Value
@@ -459,7 +459,7 @@ namespace ProFi.Windows.ViewModels.Slab
         {
             get
             {
-                return VarNameService.get_Items("rhoSimple.RhoY");
+                return VarNameService["rhoSimple.RhoY"];
             }
         }
 

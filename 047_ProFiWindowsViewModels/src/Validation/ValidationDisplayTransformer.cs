@@ -44,7 +44,7 @@ namespace ProFi.Windows.ViewModels.Validation
             var varNameService = provider.GetService<IVarNameService>();
             if (varNameService != null)
             {
-                operand = varNameService.Items[propertyKey].AsOperand();
+                operand = varNameService[propertyKey].AsOperand();
             }
 
             if (operand == null)
@@ -87,7 +87,7 @@ namespace ProFi.Windows.ViewModels.Validation
                 {
                     // This line expects the service to be present; if it is missing, a message
                     // that has any words throws.
-                    var varName = varNameService.Items[vars[i]];
+                    var varName = varNameService[vars[i]];
                     if (varName != null)
                     {
                         // Replace swaps every occurrence, so a key that is also part of a longer

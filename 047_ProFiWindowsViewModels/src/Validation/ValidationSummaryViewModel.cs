@@ -28,7 +28,7 @@ namespace ProFi.Windows.ViewModels.Validation
         public bool ShouldShow()
         {
             // Messages that are neither errors nor warnings alone do not open the dialog.
-            return m_summary.Failures.Any(f => f.State == EValidationType.Error || f.State == EValidationType.Warning);
+            return m_summary.Failures.Any(f => f.State == EValidationType.ERROR || f.State == EValidationType.WARNING);
         }
 
         public bool? ShowDialog()
@@ -122,7 +122,7 @@ namespace ProFi.Windows.ViewModels.Validation
         {
             get
             {
-                if (!m_failures.Any(n => n.State == EValidationType.Error))
+                if (!m_failures.Any(n => n.State == EValidationType.ERROR))
                 {
                     return Visibility.Visible;
                 }

@@ -175,12 +175,12 @@ namespace ProFi.Windows.ViewModels.InfoArea.SpecificResults
             viewModel.BetaVisibility = Visibility.Visible;
             IETAResults m_StaticResultsFDBII;
             m_StaticResultsFDBII = this.GetStaticResultsFDBII();
-            double VEdForBeta = Position.Loads.StaticLoad.VEd.Value(measurementService.PointloadUnit) *
+            double VEdForBeta = Position.Loads.StaticLoad.VEd.get_Value(measurementService.PointloadUnit) *
                                 m_StaticResultsFDBII.BetaFactor;
             IETAResults m_SeismicResultsFDBII;
             m_SeismicResultsFDBII = this.GetSeismicResultsFDBII();
             double VEdForBetaSeismic = Position.Loads.StaticLoad.PunchingShearforceEarthquake
-                .Value(measurementService.PointloadUnit) * m_StaticResultsFDBII.BetaFactor;
+                .get_Value(measurementService.PointloadUnit) * m_StaticResultsFDBII.BetaFactor;
             IETAResults m_DynamicResultsFDBII;
             m_DynamicResultsFDBII = this.GetFatigueDesignResultsFDBII();
 

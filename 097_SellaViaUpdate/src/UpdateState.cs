@@ -1,0 +1,12 @@
+namespace SellaVia.Update.Contracts
+{
+    /// <summary>
+    /// The outcome of an update check.
+    /// </summary>
+    public enum UpdateState
+    {
+        NotChecked,
+        CurrentVersion,
+        NewVersion
+    }
+}
