@@ -24,7 +24,7 @@ namespace ProFi.Windows.ViewModels
             // ReducedModulus; every other choice leaves it disabled.
             AddOneWay(() => mainWindow.Input.Slab.ReinforcementDetailInput.ReinforcementInputOption.Content.SelectedItem,
                       () => mainWindow.Input.Slab.DegreeOfReinforcement.Content.IsEnabled,
-                      (EInputOptionsReinforcement optionData) => optionData == EInputOptionsReinforcement.ReducedModulus);
+                      (EInputOptionsReinforcement optionData) => optionData == EInputOptionsReinforcement.Ratio);
         }
 
         private void addColumnDetailInputBinding(IServiceProvider provider)

@@ -73,16 +73,16 @@ namespace ProFi.Windows.ViewModels
                       "StaticLoad.IsLoadDin4149");
             // The value passes unchanged in both directions, so model and view share the same
             // unit.
-            AddTwoWay<double, double>(() => positionsProvider.Model.Loads.StaticLoad.PunchingShearforceEarthquake.Value,
+            AddTwoWay<double, double>(() => positionsProvider.Model.Loads.StaticLoad.PunchingShearforceEarthquake.ValueSI,
                                       () => mainWindow.Input.Parameter.GeneralCalculationOptionsDetailInput.PunchingShearForceEarthquake.Content.Value,
                                       modelData => modelData,
                                       viewData => viewData);
             // The selected item is written back as a double, so the list's items must be doubles.
-            AddTwoWay<double, double>(() => positionsProvider.Model.Pririra.YieldStrengthFyk.Value,
+            AddTwoWay<double, double>(() => positionsProvider.Model.Pririra.YieldStrengthFyk.ValueSI,
                                       () => mainWindow.Input.Parameter.GeneralCalculationOptionsDetailInput.YieldStrengthFyk.Content.SelectedItem,
                                       modelData => modelData,
                                       viewData => viewData);
-            AddTwoWay<double, double>(() => positionsProvider.Model.Geometry.Column.PenetrationDepth.Value,
+            AddTwoWay<double, double>(() => positionsProvider.Model.Geometry.Column.PenetrationDepth.ValueSI,
                                        () => mainWindow.Input.Parameter.GeneralCalculationOptionsDetailInput.PenetrationDepth.Content.Value,
                                        modelData => modelData,
                                        viewData => viewData);

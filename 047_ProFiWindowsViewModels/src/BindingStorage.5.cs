@@ -37,19 +37,19 @@ namespace ProFi.Windows.ViewModels
             // The check box maps true to CyclesAtFixLoadLimit and false to
             // CyclesAtFixPercentalStressRange, so only these two cases survive a round trip
             // through the view.
-            AddTwoWay(() => positionsProvider.Model.Pririra.FatigueDesign.DesignCase, () => mainWindow.Input.Parameter.FatigueDesignDetailInput.IsNumberOfLoadCycles, modelData => modelData == EFatigueLoadingCase.CyclesAtFixLoadLimit, viewModelData => viewModelData ? EFatigueLoadingCase.CyclesAtFixLoadLimit : EFatigueLoadingCase.CyclesAtFixPercentalStressRange, viewControllerTriggers: nameof(HDBPosition.Pririra) + "." + nameof(ProFi.Project.Pririra.FatigueDesign) + "." + nameof(IFatigueDesign.DesignCase));
+            AddTwoWay(() => positionsProvider.Model.Pririra.FatigueDesign.DesignCase, () => mainWindow.Input.Parameter.FatigueDesignDetailInput.IsNumberOfLoadCycles, modelData => modelData == EFatigueLoadingCase.Case1_1Directions, viewModelData => viewModelData ? EFatigueLoadingCase.Case1_1Directions : EFatigueLoadingCase.Case2_2Directions, viewControllerTriggers: nameof(HDBPosition.Pririra) + "." + nameof(ProFi.Project.Pririra.FatigueDesign) + "." + nameof(IFatigueDesign.DesignCase));
             // The model holds SI values while the screen shows centimetres, so both directions
             // convert through Linear.cm.
-            AddTwoWay(() => positionsProvider.Model.Pririra.FatigueDesign.Min.Value, () => mainWindow.Input.Parameter.FatigueDesignDetailInput.Min.Content.Value, modelData => m_valueSIConverter.FromValueSI(modelData, Linear.cm), viewModelData => m_valueSIConverter.ToValueSI(viewModelData, Linear.cm), viewControllerTriggers: nameof(HDBPosition.Pririra) + "." + nameof(ProFi.Project.Pririra.FatigueDesign) + "." + nameof(IFatigueDesign.Min));
-            AddTwoWay(() => positionsProvider.Model.Pririra.FatigueDesign.Max.Value, () => mainWindow.Input.Parameter.FatigueDesignDetailInput.Max.Content.Value, modelData => m_valueSIConverter.FromValueSI(modelData, Linear.cm), viewModelData => m_valueSIConverter.ToValueSI(viewModelData, Linear.cm), viewControllerTriggers: nameof(HDBPosition.Pririra) + "." + nameof(ProFi.Project.Pririra.FatigueDesign) + "." + nameof(IFatigueDesign.Max));
+            AddTwoWay(() => positionsProvider.Model.Pririra.FatigueDesign.Min.ValueSI, () => mainWindow.Input.Parameter.FatigueDesignDetailInput.Min.Content.Value, modelData => m_valueSIConverter.FromValueSI(modelData, Linear.cm), viewModelData => m_valueSIConverter.ToValueSI(viewModelData, Linear.cm), viewControllerTriggers: nameof(HDBPosition.Pririra) + "." + nameof(ProFi.Project.Pririra.FatigueDesign) + "." + nameof(IFatigueDesign.Min));
+            AddTwoWay(() => positionsProvider.Model.Pririra.FatigueDesign.Max.ValueSI, () => mainWindow.Input.Parameter.FatigueDesignDetailInput.Max.Content.Value, modelData => m_valueSIConverter.FromValueSI(modelData, Linear.cm), viewModelData => m_valueSIConverter.ToValueSI(viewModelData, Linear.cm), viewControllerTriggers: nameof(HDBPosition.Pririra) + "." + nameof(ProFi.Project.Pririra.FatigueDesign) + "." + nameof(IFatigueDesign.Max));
             AddTwoWay(() => positionsProvider.Model.Pririra.FatigueDesign.NumberOfLoadCycles, () => mainWindow.Input.Parameter.FatigueDesignDetailInput.NumberOfLoadCycles.Content.Value, viewControllerTriggers: nameof(HDBPosition.Pririra) + "." + nameof(ProFi.Project.Pririra.FatigueDesign) + "." + nameof(IFatigueDesign.Max));
             // The load cycles field can only be edited in the fix load limit case. In the other
             // case its value comes from the binding below.
-            AddOneWay(() => positionsProvider.Model.Pririra.FatigueDesign.DesignCase, () => mainWindow.Input.Parameter.FatigueDesignDetailInput.NumberOfLoadCycles.Content.IsEnabled, modelData => modelData == EFatigueLoadingCase.CyclesAtFixLoadLimit, viewControllerTriggers: nameof(HDBPosition.Pririra) + "." + nameof(ProFi.Project.Pririra.FatigueDesign) + "." + nameof(IFatigueDesign.DesignCase));
+            AddOneWay(() => positionsProvider.Model.Pririra.FatigueDesign.DesignCase, () => mainWindow.Input.Parameter.FatigueDesignDetailInput.NumberOfLoadCycles.Content.IsEnabled, modelData => modelData == EFatigueLoadingCase.Case1_1Directions, viewControllerTriggers: nameof(HDBPosition.Pririra) + "." + nameof(ProFi.Project.Pririra.FatigueDesign) + "." + nameof(IFatigueDesign.DesignCase));
             // This binding writes back into the model: switching to the percental stress range
             // case sets NumberOfLoadCycles to 2000000, and switching to the fix load limit case
             // resets it to 0, so any value the user typed is lost on every case change.
-            AddOneWay(() => positionsProvider.Model.Pririra.FatigueDesign.DesignCase, () => positionsProvider.Model.Pririra.FatigueDesign.NumberOfLoadCycles, modelData => modelData == EFatigueLoadingCase.CyclesAtFixPercentalStressRange ? 2000000 : 0, viewControllerTriggers: nameof(HDBPosition.Pririra) + "." + nameof(ProFi.Project.Pririra.FatigueDesign) + "." + nameof(IFatigueDesign.DesignCase));
+            AddOneWay(() => positionsProvider.Model.Pririra.FatigueDesign.DesignCase, () => positionsProvider.Model.Pririra.FatigueDesign.NumberOfLoadCycles, modelData => modelData == EFatigueLoadingCase.Case2_2Directions ? 2000000 : 0, viewControllerTriggers: nameof(HDBPosition.Pririra) + "." + nameof(ProFi.Project.Pririra.FatigueDesign) + "." + nameof(IFatigueDesign.DesignCase));
         }
 
         /// <summary>
@@ -136,18 +136,18 @@ namespace ProFi.Windows.ViewModels
         {
             //see DIN 15018-3:2016-11; chapter 6.5.2.2
             //Danach darf die Schotterlast nach DIN EN 1991-1-1:2010-12 mit einem Wert von höchstens 33,75 kN/m2 in Rechnung gestellt werden.
-            return 33.75 * position.Geometry.Slab.h.Value(Linear.m);
+            return 33.75 * position.Geometry.Slab.h.get_Value(Linear.m);
         }
 
         private IEnumerable<ESurfaceRoughness> GetSurfaceRoughness(HDBPosition position)
         {
-            var surfaceRoughness = new[] { ESurfaceRoughness.Smooth, ESurfaceRoughness.Regular };
+            var surfaceRoughness = new[] { ESurfaceRoughness.smooth, ESurfaceRoughness.rough };
 
             // Regular roughness is offered only when at least one of these conditions fails, so a
             // fatigue design of an ETAD concrete slab always falls back to a smooth joint surface.
-            if (position.Pririra.IsFatigueDesign && position.Geometry.Slab.SlabType == EnumDictionary.SlabTyp.ConcreteSlab && position.Common.DesignCode == "ETAD")
+            if (position.Pririra.IsFatigueDesign && position.Geometry.Slab.SlabType == ProFi.Contracts.EnumDictionary.SlabTyp.Slab && position.Common.DesignCode == "ETAD")
             {
-                surfaceRoughness = new[] { ESurfaceRoughness.Smooth };
+                surfaceRoughness = new[] { ESurfaceRoughness.smooth };
             }
 
             return surfaceRoughness;

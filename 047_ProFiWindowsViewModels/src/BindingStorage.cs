@@ -44,32 +44,32 @@ namespace ProFi.Windows.ViewModels
 			AddTwoWay
 				(() => positionsProvider.Model.Geometry.Slab.SlabType,
 				 () => mainWindow.Input.Parameter.BondProof.Content.IsChecked,
-					modelData => modelData == SlabTyp.RoundSpanSteel,
-					viewModelData => viewModelData ? SlabTyp.RoundSpanSteel : SlabTyp.PrecastConcreteSlabs,
-					nameof(IPanelAssignment.Slab) + "." + nameof(ISlab.SlabType));
+					modelData => modelData == ProFi.Contracts.EnumDictionary.SlabTyp.Composite,
+					viewModelData => viewModelData ? ProFi.Contracts.EnumDictionary.SlabTyp.Composite : ProFi.Contracts.EnumDictionary.SlabTyp.Slab,
+					nameof(ProFi.Project.Geometry.Slab) + "." + nameof(ISlab.SlabType));
 
 			AddTwoWay
 				(() => positionsProvider.Model.Pririra.JointParallelToFDB,
 				() => mainWindow.Input.Parameter.GapParallelToPunchingShearReinforcement.Header.IsChecked,
-				"Pririra" + "." + nameof(IPririraAssignment.JointParallelToFDB));
+				"Pririra" + "." + nameof(ProFi.Project.Pririra.JointParallelToFDB));
 
 			AddTwoWay
 				(() => positionsProvider.Model.Pririra.JointPerpendicularToFDB,
 				 () => mainWindow.Input.Parameter.GapPerpendicularToPunchingShearReinforcement.Header.IsChecked,
-				 "Pririra" + "." + nameof(IPririraAssignment.JointPerpendicularToFDB));
+				 "Pririra" + "." + nameof(ProFi.Project.Pririra.JointPerpendicularToFDB));
 
 			AddTwoWay
 				(() => positionsProvider.Model.Pririra.IsFatigueDesign,
 				 () => mainWindow.Input.Parameter.FatigueDesignOptions.Content.IsChecked,
-				 "Pririra" + "." + nameof(IPririraAssignment.IsFatigueDesign));
+				 "Pririra" + "." + nameof(ProFi.Project.Pririra.IsFatigueDesign));
 
 			//One Way
 
 			AddOneWay
 				(() => positionsProvider.Model.Geometry.Slab.SlabType,
 				 () => ((ButtonViewModel)mainWindow.Input.Parameter.BondProof.DetailInput).IsEnabled,
-				 modelData => modelData == SlabTyp.RoundSpanSteel,
-				 nameof(IPanelAssignment.Slab) + "." + nameof(ISlab.SlabType));
+				 modelData => modelData == ProFi.Contracts.EnumDictionary.SlabTyp.Composite,
+				 nameof(ProFi.Project.Geometry.Slab) + "." + nameof(ISlab.SlabType));
 
 			// Model-to-model link: when the arrangement strategy changes, both joint flags are
 			// overwritten, true only for Normal. A user's joint choice is lost on each strategy
@@ -77,13 +77,13 @@ namespace ProFi.Windows.ViewModels
 			AddOneWay
 				 (() => positionsProvider.Model.Pririra.ArrangementStrategy,
 					() => positionsProvider.Model.Pririra.JointParallelToFDB,
-					modelData => modelData == EArrangementStrategy.Normal,
-					"Pririra" + "." + nameof(IPririraAssignment.ArrangementStrategy));
+					modelData => modelData == EArrangementStrategy.Standard,
+					"Pririra" + "." + nameof(ProFi.Project.Pririra.ArrangementStrategy));
 			AddOneWay
 				 (() => positionsProvider.Model.Pririra.ArrangementStrategy,
 					() => positionsProvider.Model.Pririra.JointPerpendicularToFDB,
-					modelData => modelData == EArrangementStrategy.Normal,
-					"Pririra" + "." + nameof(IPririraAssignment.ArrangementStrategy));
+					modelData => modelData == EArrangementStrategy.Standard,
+					"Pririra" + "." + nameof(ProFi.Project.Pririra.ArrangementStrategy));
 
 			// Joint header checkboxes stay enabled for every strategy except Redistribution, while
 			// the joint flags are forced true only for Normal, so other strategies leave them
@@ -91,14 +91,14 @@ namespace ProFi.Windows.ViewModels
 			AddOneWay
 				(() => positionsProvider.Model.Pririra.ArrangementStrategy,
 				 () => mainWindow.Input.Parameter.GapParallelToPunchingShearReinforcement.Header.IsEnabled,
-				modelData => modelData != EArrangementStrategy.Redistribution,
-				"Pririra" + "." + nameof(IPririraAssignment.ArrangementStrategy));
+				modelData => modelData != EArrangementStrategy.Crosswise,
+				"Pririra" + "." + nameof(ProFi.Project.Pririra.ArrangementStrategy));
 
 			AddOneWay
 				(() => positionsProvider.Model.Pririra.ArrangementStrategy,
 				 () => mainWindow.Input.Parameter.GapPerpendicularToPunchingShearReinforcement.Header.IsEnabled,
-				modelData => modelData != EArrangementStrategy.Redistribution,
-				"Pririra" + "." + nameof(IPririraAssignment.ArrangementStrategy));
+				modelData => modelData != EArrangementStrategy.Crosswise,
+				"Pririra" + "." + nameof(ProFi.Project.Pririra.ArrangementStrategy));
 
 
 
@@ -109,12 +109,12 @@ namespace ProFi.Windows.ViewModels
 			AddOneWay
 				(() => positionsProvider.Model.Pririra.DirectionOfFDB,
 				 () => mainWindow.Input.Parameter.GapParallelToPunchingShearReinforcement.Content,
-				 mainWindow.Input.Parameter.GetParallelGapViewModel,"Pririra"+"."+nameof(IPririraAssignment.DirectionOfFDB));
+				 mainWindow.Input.Parameter.GetParallelGapViewModel,"Pririra"+"."+nameof(ProFi.Project.Pririra.DirectionOfFDB));
 
 			AddOneWay
 				(() => positionsProvider.Model.Pririra.DirectionOfFDB,
 				 () => mainWindow.Input.Parameter.GapPerpendicularToPunchingShearReinforcement.Content,
-				 mainWindow.Input.Parameter.GetPerpendicularGapViewModel, "Pririra" + "." + nameof(IPririraAssignment.DirectionOfFDB));
+				 mainWindow.Input.Parameter.GetPerpendicularGapViewModel, "Pririra" + "." + nameof(ProFi.Project.Pririra.DirectionOfFDB));
 
 
 			//Enabled
@@ -122,49 +122,49 @@ namespace ProFi.Windows.ViewModels
 			AddOneWay
 				(() => positionsProvider.Model.Pririra.JointParallelToFDB,
 				 () => mainWindow.Input.Parameter.GapParallelToPunchingShearReinforcement.Content.IsEnabled,
-				  "Pririra" + "." + nameof(IPririraAssignment.DirectionOfFDB),
-				 "Pririra" + "." + nameof(IPririraAssignment.JointParallelToFDB),
-				 "Pririra" + "." + nameof(IPririraAssignment.ArrangementStrategy));
+				  "Pririra" + "." + nameof(ProFi.Project.Pririra.DirectionOfFDB),
+				 "Pririra" + "." + nameof(ProFi.Project.Pririra.JointParallelToFDB),
+				 "Pririra" + "." + nameof(ProFi.Project.Pririra.ArrangementStrategy));
 			//Sichtbarkeit
 			AddOneWay
 				(() => positionsProvider.Model.Geometry.Slab.SlabType,
 				()=> mainWindow.Input.Parameter.GapParallelToPunchingShearReinforcement.Header.IsVisible,
-				modelData => modelData == SlabTyp.RoundSpanSteel,
-				 nameof(IPanelAssignment.Slab) + "." + nameof(ISlab.SlabType));
+				modelData => modelData == ProFi.Contracts.EnumDictionary.SlabTyp.Composite,
+				 nameof(ProFi.Project.Geometry.Slab) + "." + nameof(ISlab.SlabType));
 
 			// Header and content are hidden together unless the slab is RoundSpanSteel, the same
 			// condition as the bond proof.
 			AddOneWay
 				(() => positionsProvider.Model.Geometry.Slab.SlabType,
 				()=> mainWindow.Input.Parameter.GapParallelToPunchingShearReinforcement.Content.IsVisible,
-				modelData => modelData == SlabTyp.RoundSpanSteel,
-				 nameof(IPanelAssignment.Slab) + "." + nameof(ISlab.SlabType));
+				modelData => modelData == ProFi.Contracts.EnumDictionary.SlabTyp.Composite,
+				 nameof(ProFi.Project.Geometry.Slab) + "." + nameof(ISlab.SlabType));
 
 			// Vertikale
 			AddOneWay
 				(() => positionsProvider.Model.Pririra.JointPerpendicularToFDB,
 				  () => mainWindow.Input.Parameter.GapPerpendicularToPunchingShearReinforcement.Content.IsEnabled,
-				  "Pririra" + "." + nameof(IPririraAssignment.DirectionOfFDB),
-				  "Pririra" + "." + nameof(IPririraAssignment.JointPerpendicularToFDB),
-				  "Pririra" + "." + nameof(IPririraAssignment.ArrangementStrategy));
+				  "Pririra" + "." + nameof(ProFi.Project.Pririra.DirectionOfFDB),
+				  "Pririra" + "." + nameof(ProFi.Project.Pririra.JointPerpendicularToFDB),
+				  "Pririra" + "." + nameof(ProFi.Project.Pririra.ArrangementStrategy));
 			//Sichtbarkeit
 
 			AddOneWay
 				(() => positionsProvider.Model.Geometry.Slab.SlabType,
 				()=> mainWindow.Input.Parameter.GapPerpendicularToPunchingShearReinforcement.Header.IsVisible,
-				modelData => modelData == SlabTyp.RoundSpanSteel,
-				 nameof(IPanelAssignment.Slab) + "." + nameof(ISlab.SlabType));
+				modelData => modelData == ProFi.Contracts.EnumDictionary.SlabTyp.Composite,
+				 nameof(ProFi.Project.Geometry.Slab) + "." + nameof(ISlab.SlabType));
 
 			AddOneWay
 				(() => positionsProvider.Model.Geometry.Slab.SlabType,
 				()=> mainWindow.Input.Parameter.GapPerpendicularToPunchingShearReinforcement.Content.IsVisible,
-				modelData => modelData == SlabTyp.RoundSpanSteel,
-				 nameof(IPanelAssignment.Slab) + "." + nameof(ISlab.SlabType));
+				modelData => modelData == ProFi.Contracts.EnumDictionary.SlabTyp.Composite,
+				 nameof(ProFi.Project.Geometry.Slab) + "." + nameof(ISlab.SlabType));
 			// Fatigue
 			AddOneWay
 				(() => positionsProvider.Model.Pririra.IsFatigueDesign,
 				  () => ((ButtonViewModel)mainWindow.Input.Parameter.FatigueDesignOptions.DetailInput).IsEnabled,
-				 "Pririra" + "." + nameof(IPririraAssignment.IsFatigueDesign));
+				 "Pririra" + "." + nameof(ProFi.Project.Pririra.IsFatigueDesign));
 
 
 

@@ -51,6 +51,18 @@ namespace FentaVan.Bindings.Storage
         public IBindingNode AddTwoWay<SourceType, TargetType>(Expression<Func<SourceType>> source, Expression<Func<TargetType>> target, Func<SourceType, TargetType> forwardConverter, Func<TargetType, SourceType> reverseConverter, TargetType defaultValue = default(TargetType))
             => Add(source, target, true, forwardConverter, reverseConverter, defaultValue);
 
+        /// <summary>
+        /// The forms of Add that derived collections call without a converter, default value or reverse converter.
+        /// </summary>
+        protected LambdaBindingNode<T, T> Add<T>(Expression<Func<T>> source, Expression<Func<T>> target, bool isTwoWay)
+            => Add<T, T>(source, target, isTwoWay, null, null, default(T));
+
+        protected LambdaBindingNode<SourceType, TargetType> Add<SourceType, TargetType>(Expression<Func<SourceType>> source, Expression<Func<TargetType>> target, bool isTwoWay, Func<SourceType, TargetType> forwardConverter)
+            => Add(source, target, isTwoWay, forwardConverter, null, default(TargetType));
+
+        protected LambdaBindingNode<SourceType, TargetType> Add<SourceType, TargetType>(Expression<Func<SourceType>> source, Expression<Func<TargetType>> target, bool isTwoWay, Func<SourceType, TargetType> forwardConverter, Func<TargetType, SourceType> reverseConverter)
+            => Add(source, target, isTwoWay, forwardConverter, reverseConverter, default(TargetType));
+
         protected LambdaBindingNode<SourceType, TargetType> Add<SourceType, TargetType>(Expression<Func<SourceType>> source, Expression<Func<TargetType>> target, bool isTwoWay, Func<SourceType, TargetType> forwardConverter, Func<TargetType, SourceType> reverseConverter, TargetType defaultValue)
         {
             var descriptor = new LambdaBindingDescriptor<SourceType, TargetType>(source, target, isTwoWay, defaultValue, forwardConverter, reverseConverter);

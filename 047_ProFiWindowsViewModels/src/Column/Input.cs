@@ -1,10 +1,16 @@
 using System;
 using FentaVan.Extensions;
+using ProFi.Contracts;
+using ProFi.Project;
+using SellaVia.Measurement;
 
 namespace ProFi.Windows.ViewModels.Column
 {
     /// <summary>
-    /// The column panel of the input area.
+    /// The column panel of the input area: design load, column type and case, the widths a and b (their captions
+    /// from the column's behaviour), the edge distances parallel to a and b, and the load-increase factor, which
+    /// is editable only while its detail input asks for a manual factor. Captions follow the language through
+    /// BindingStorage.
     /// </summary>
     public class Input : AbstractBindableViewModel
     {
@@ -12,12 +18,54 @@ namespace ProFi.Windows.ViewModels.Column
 
         public Input()
         {
+            Header = Properties.Resources.Column;
+            DesignLoad = createValue(Properties.Resources.AppliedFactoredLoad, "kN");
+            ColumnType = ViewModelFactory.CreateContent(() => ViewModelFactory.CreateHeader(Properties.Resources.ColumnType),
+                                                        () => ViewModelFactory.CreateComboBox<ColumnTypeKeSIA>(o => o.ToString()),
+                                                        () => null);
+            ColumnCase = ViewModelFactory.CreateContent(() => ViewModelFactory.CreateHeader(Properties.Resources.CaseOfColumn),
+                                                        () => ViewModelFactory.CreateComboBox<EUnitCase>(o => o.ToString()),
+                                                        () => null);
+            Behavior = new ColumnBehavior();
+            WidthA = createValue(Behavior.ColumnWidthA, Linear.cm.Symbol);
+            WidthB = createValue(Behavior.ColumnWidthB, Linear.cm.Symbol);
+            EdgeDistanceParallelA = createValue(Properties.Resources.EdgeDistance, Linear.cm.Symbol);
+            EdgeDistanceParallelB = createValue(Properties.Resources.EdgeDistance, Linear.cm.Symbol);
+            LoadIncreaseFactor = createValue(Properties.Resources.LoadIncreaseFactor, string.Empty);
+            LoadIncreaseDateilInput = new LoadIncreaseDetailInput();
         }
 
         public Input(IServiceProvider serviceProvider)
             : this()
         {
             m_serviceProvider = serviceProvider.ThrowIfNull(nameof(serviceProvider));
+        }
+
+        public string Header { get; set; }
+
+        public ContentViewModel<HeaderViewModel, TwoWayTextViewModel<double>> DesignLoad { get; }
+
+        public ContentViewModel<HeaderViewModel, ComboBoxViewModel<ColumnTypeKeSIA>> ColumnType { get; }
+
+        public ContentViewModel<HeaderViewModel, ComboBoxViewModel<EUnitCase>> ColumnCase { get; }
+
+        public ColumnBehavior Behavior { get; }
+
+        public ContentViewModel<HeaderViewModel, TwoWayTextViewModel<double>> WidthA { get; }
+
+        public ContentViewModel<HeaderViewModel, TwoWayTextViewModel<double>> WidthB { get; }
+
+        public ContentViewModel<HeaderViewModel, TwoWayTextViewModel<double>> EdgeDistanceParallelA { get; }
+
+        public ContentViewModel<HeaderViewModel, TwoWayTextViewModel<double>> EdgeDistanceParallelB { get; }
+
+        public ContentViewModel<HeaderViewModel, TwoWayTextViewModel<double>> LoadIncreaseFactor { get; }
+
+        public LoadIncreaseDetailInput LoadIncreaseDateilInput { get; }
+
+        private static ContentViewModel<HeaderViewModel, TwoWayTextViewModel<double>> createValue(string caption, string symbol)
+        {
+            return ViewModelFactory.CreateContent(() => ViewModelFactory.CreateHeader(caption, symbol), () => ViewModelFactory.CreateTwoWayText<double>(), () => null);
         }
     }
 }
