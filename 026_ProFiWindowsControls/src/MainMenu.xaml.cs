@@ -143,7 +143,7 @@ namespace ProFi.Windows.Controls
                IPlugInService plugInService = viewModel.ServiceProvider.GetService<IPlugInService>();
                if (plugInService != null)
                {
-                  plugInService.List[index].PlugIn.Activate(viewModel.ServiceProvider.GetService<IApplicationService>());
+                  plugInService.List[index].PlugIn.Activate((SellaVia.Common.IApplicationServices)viewModel.ServiceProvider.GetService<IApplicationService>());
                }
             }
         }
