@@ -238,7 +238,7 @@ namespace ProFi.Windows
 
         void VEdGreaterVRdmaxError()
         {
-            MessageBox.Show(nameof(position.Loads.StaticLoad.VEd) + " > " + $"{nameof(position.Loads.StaticLoad.VRd)},max",
+            MessageBox.Show(nameof(position.Loads.StaticLoad.VEd) + " > " + "VRd,max",
                 Windows.Properties.Resources.Error,
                 MessageBoxButton.OK,
                 MessageBoxImage.Hand);
@@ -260,7 +260,7 @@ namespace ProFi.Windows
         {
             double roh = request.Params["roh"];
             double maxRoh = request.Params["maxRoh"];
-            MessageBox.Show(string.Format(Windows.Properties.Resources.MaxReinforcementRatio, $"{nameof(position.Foundation.RhoX)} , {nameof(position.Foundation.RhoY)}", maxRoh),
+            MessageBox.Show(string.Format(Windows.Properties.Resources.MaxReinforcementRatio, "RhoX , RhoY", maxRoh),
                 Windows.Properties.Resources.Error,
                 MessageBoxButton.OK,
                 MessageBoxImage.Hand);
@@ -501,7 +501,7 @@ namespace ProFi.Windows
             // The stored answer is the inverse of the button pressed: Yes stores YesNoRequest.No
             // and No stores YesNoRequest.Yes. The preselected button still comes straight from the
             // request's current answer.
-            if (MessageBox.Show(string.Format(Windows.Properties.Resources.SigmaIsToLow, position.Loads.StaticLoad.Sigma0[Distributedload.kN_m2], Distributedload.kN_m2.Symbol),
+            if (MessageBox.Show(string.Format(Windows.Properties.Resources.SigmaIsToLow, position.Loads.StaticLoad.get_Sigma0(Distributedload.kN_m2), Distributedload.kN_m2.Symbol),
                 Windows.Properties.Resources.Information,
                 MessageBoxButton.YesNo,
                 MessageBoxImage.Asterisk,
@@ -517,7 +517,7 @@ namespace ProFi.Windows
         /// </summary>
         void Sigma0UpperBound(IParameterRequest<OkRequest> request)
         {
-            MessageBox.Show(string.Format(Windows.Properties.Resources.SigmaIsToHigh, position.Loads.StaticLoad.Sigma0[Distributedload.kN_m2], Distributedload.kN_m2.Symbol),
+            MessageBox.Show(string.Format(Windows.Properties.Resources.SigmaIsToHigh, position.Loads.StaticLoad.get_Sigma0(Distributedload.kN_m2), Distributedload.kN_m2.Symbol),
                 Windows.Properties.Resources.Error,
                 MessageBoxButton.OK,
                 MessageBoxImage.Hand);
@@ -551,7 +551,7 @@ namespace ProFi.Windows
             double approximateValue = request.Params["approximate"];
 
             MessageBoxResult result = MessageBox.Show(Windows.Properties.Resources.TheEffectiveDepthDoesNotCorrespondToBarDiameter + System.Environment.NewLine + System.Environment.NewLine +
-                        string.Format(Windows.Properties.Resources.ApplyPropertyToValue_Format, nameof(position.Geometry.dm), approximateValue, "mm"),
+                        string.Format(Windows.Properties.Resources.ApplyPropertyToValue_Format, nameof(position.Geometry.Slab.dm), approximateValue, "mm"),
                         Windows.Properties.Resources.Warning,
                         MessageBoxButton.YesNo,
                         MessageBoxImage.Exclamation,

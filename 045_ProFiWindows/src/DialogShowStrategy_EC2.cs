@@ -94,7 +94,7 @@ namespace ProFi.Windows
             var product = request.Params.ContainsKey("Product") == false ? 0 : (int)Math.Round(request.Params["Product"], 0) == 1 ? 1 : 0;
             // Only an exact Monolithic value after rounding keeps Monolithic. Every other value,
             // and a missing key, becomes Rough.
-            var surface = request.Params.ContainsKey("SurfaceRoughness") == false ? ESurfaceRoughness.Rough : (int)Math.Round(request.Params["SurfaceRoughness"], 0) == (int)ESurfaceRoughness.Monolithic ? ESurfaceRoughness.Monolithic : ESurfaceRoughness.Rough;
+            var surface = request.Params.ContainsKey("SurfaceRoughness") == false ? ESurfaceRoughness.rough : (int)Math.Round(request.Params["SurfaceRoughness"], 0) == (int)ESurfaceRoughness.indented ? ESurfaceRoughness.indented : ESurfaceRoughness.rough;
 
             // Only product 1 gets the surface-dependent distance text. Every other product gets
             // the relocation and bond texts.
@@ -102,12 +102,12 @@ namespace ProFi.Windows
             {
                 switch (surface)
                 {
-                    case ESurfaceRoughness.Monolithic:
-                    case ESurfaceRoughness.Smooth:
+                    case ESurfaceRoughness.indented:
+                    case ESurfaceRoughness.smooth:
                         text = Properties.Resources.TheNecessaryDistanceBetweenTheAdditionalLatticeGirders;
                         break;
 
-                    case ESurfaceRoughness.Rough:
+                    case ESurfaceRoughness.rough:
                     default:
                         text = Properties.Resources.TheNecessaryDistanceBetweenTheAdditionalLGRough;
                         break;
@@ -149,18 +149,18 @@ namespace ProFi.Windows
         {
             var text = string.Empty;
             var product = request.Params.ContainsKey("Product") == false ? 0 : (int)Math.Round(request.Params["Product"], 0) == 1 ? 1 : 0;
-            var surface = request.Params.ContainsKey("SurfaceRoughness") == false ? ESurfaceRoughness.Rough : (int)Math.Round(request.Params["SurfaceRoughness"], 0) == (int)ESurfaceRoughness.Monolithic ? ESurfaceRoughness.Monolithic : ESurfaceRoughness.Rough;
+            var surface = request.Params.ContainsKey("SurfaceRoughness") == false ? ESurfaceRoughness.rough : (int)Math.Round(request.Params["SurfaceRoughness"], 0) == (int)ESurfaceRoughness.indented ? ESurfaceRoughness.indented : ESurfaceRoughness.rough;
 
             if (product == 1)
             {
                 switch (surface)
                 {
-                    case ESurfaceRoughness.Monolithic:
-                    case ESurfaceRoughness.Smooth:
+                    case ESurfaceRoughness.indented:
+                    case ESurfaceRoughness.smooth:
                         text = Properties.Resources.TheUpperLimitOfShearAtTheInterfaceIsExceededPleaseCheck;
                         break;
 
-                    case ESurfaceRoughness.Rough:
+                    case ESurfaceRoughness.rough:
                     default:
                         text = Properties.Resources.TheUpperLimitOfShearAtTheInterfaceIsExceeded;
                         break;

@@ -72,7 +72,7 @@ namespace ProFi.Windows
             sw.Application.Run(sw.MainWindow);
             // Run blocks until the application shuts down. Settings are saved only in Normal mode,
             // so other start modes leave ProFi.cfg unchanged.
-            if (ProFi.Project.HdbData.StartProgramMode == EnumDictionary.ProgramMode.Normal)
+            if (ProFi.Project.HdbData.StartProgramMode == EnumDictionary.ProgramMode.SHD)
                 SellaVia.Setting.Save();
         }
 
