@@ -44,7 +44,7 @@ namespace ProFi.Windows
         void RequestService_Requesting(object sender, RequestEventArgs e)
         {
             // Every request from the request service is routed through the current strategy. No
-            // strategy exists until SetDialogShowStrategy has matched a listed design code.
+            // strategy exists until SetDialogShowStrategy has run for a position.
             dialogShowStrategy.ShowDialog(e.Request);
         }
 
@@ -60,9 +60,12 @@ namespace ProFi.Windows
                 case "ETASWE":
                     dialogShowStrategy = new DialogShowStrategy_ETA(position);
                     break;
-                // Design codes outside the list leave the field unchanged, so the previous
-                // strategy, possibly built for another position, stays in use.
+                // Any other design code gets the EC2 dialogs where it is an EC2 code, else the
+                // common ones, so a request never finds the strategy of another position.
                 default:
+                    dialogShowStrategy = designCode != null && designCode.Contains("EC2")
+                        ? new DialogShowStrategy_EC2(position)
+                        : new DialogShowStrategyBase(position);
                     break;
             }
         }

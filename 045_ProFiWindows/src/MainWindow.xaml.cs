@@ -34,6 +34,9 @@ namespace ProFi.Windows
                         };
 
             dialogManager = new DialogManager ();
+
+            // The 2D drawing of the graphic service is a Windows Forms control.
+            GraphicHost.Child = ApplicationServices.getSingletonService<IGraphicService>()?.Graphic2D?.MainControl;
         }
 
         private void TemplateCmd_Executed ( object sender , ExecutedRoutedEventArgs e )
