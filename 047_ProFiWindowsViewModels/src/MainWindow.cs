@@ -103,8 +103,8 @@ namespace ProFi.Windows.ViewModels
       // CommandBindings an die CommandManager-Klasse des MainWindow-Typs binden
       foreach (CommandBinding item in CommandBindings)
       {
-        // Class bindings apply to every instance of this type, and each construction with services
-        // registers them again.
+        // This type is the view model, which no command is routed to: the window gets the same
+        // bindings when it is assigned to ApplicationMainWindow.
         CommandManager.RegisterClassCommandBinding(typeof(MainWindow), item);
       }
     }
@@ -168,6 +168,7 @@ namespace ProFi.Windows.ViewModels
           {
             m_mainWindow.Loaded += MainWindow_Loaded;
             m_mainWindow.Closing += MainWindow_Closing;
+            m_mainWindow.CommandBindings.AddRange(CommandBindings);
           }
 
           // Close always acts on Application.Current.MainWindow, so it must point at the window
