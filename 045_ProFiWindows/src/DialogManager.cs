@@ -44,7 +44,7 @@ namespace ProFi.Windows
         void RequestService_Requesting(object sender, RequestEventArgs e)
         {
             // Every request from the request service is routed through the current strategy. No
-            // strategy exists until SetDialogShowStrategy has matched a listed design code.
+            // strategy exists until SetDialogShowStrategy has run for a position.
             dialogShowStrategy.ShowDialog(e.Request);
         }
 
@@ -60,9 +60,12 @@ namespace ProFi.Windows
                 case "ETASWE":
                     dialogShowStrategy = new DialogShowStrategy_ETA(position);
                     break;
-                // Design codes outside the list leave the field unchanged, so the previous
-                // strategy, possibly built for another position, stays in use.
+                // Any other design code gets the EC2 dialogs where it is an EC2 code, else the
+                // common ones, so a request never finds the strategy of another position.
                 default:
+                    dialogShowStrategy = designCode != null && designCode.Contains("EC2")
+                        ? new DialogShowStrategy_EC2(position)
+                        : new DialogShowStrategyBase(position);
                     break;
             }
         }
@@ -238,7 +241,7 @@ namespace ProFi.Windows
 
         void VEdGreaterVRdmaxError()
         {
-            MessageBox.Show(nameof(position.Loads.StaticLoad.VEd) + " > " + $"{nameof(position.Loads.StaticLoad.VRd)},max",
+            MessageBox.Show(nameof(position.Loads.StaticLoad.VEd) + " > " + "VRd,max",
                 Windows.Properties.Resources.Error,
                 MessageBoxButton.OK,
                 MessageBoxImage.Hand);
@@ -260,7 +263,7 @@ namespace ProFi.Windows
         {
             double roh = request.Params["roh"];
             double maxRoh = request.Params["maxRoh"];
-            MessageBox.Show(string.Format(Windows.Properties.Resources.MaxReinforcementRatio, $"{nameof(position.Foundation.RhoX)} , {nameof(position.Foundation.RhoY)}", maxRoh),
+            MessageBox.Show(string.Format(Windows.Properties.Resources.MaxReinforcementRatio, "RhoX , RhoY", maxRoh),
                 Windows.Properties.Resources.Error,
                 MessageBoxButton.OK,
                 MessageBoxImage.Hand);
@@ -501,7 +504,7 @@ namespace ProFi.Windows
             // The stored answer is the inverse of the button pressed: Yes stores YesNoRequest.No
             // and No stores YesNoRequest.Yes. The preselected button still comes straight from the
             // request's current answer.
-            if (MessageBox.Show(string.Format(Windows.Properties.Resources.SigmaIsToLow, position.Loads.StaticLoad.Sigma0[Distributedload.kN_m2], Distributedload.kN_m2.Symbol),
+            if (MessageBox.Show(string.Format(Windows.Properties.Resources.SigmaIsToLow, position.Loads.StaticLoad.get_Sigma0(Distributedload.kN_m2), Distributedload.kN_m2.Symbol),
                 Windows.Properties.Resources.Information,
                 MessageBoxButton.YesNo,
                 MessageBoxImage.Asterisk,
@@ -517,7 +520,7 @@ namespace ProFi.Windows
         /// </summary>
         void Sigma0UpperBound(IParameterRequest<OkRequest> request)
         {
-            MessageBox.Show(string.Format(Windows.Properties.Resources.SigmaIsToHigh, position.Loads.StaticLoad.Sigma0[Distributedload.kN_m2], Distributedload.kN_m2.Symbol),
+            MessageBox.Show(string.Format(Windows.Properties.Resources.SigmaIsToHigh, position.Loads.StaticLoad.get_Sigma0(Distributedload.kN_m2), Distributedload.kN_m2.Symbol),
                 Windows.Properties.Resources.Error,
                 MessageBoxButton.OK,
                 MessageBoxImage.Hand);
@@ -551,7 +554,7 @@ namespace ProFi.Windows
             double approximateValue = request.Params["approximate"];
 
             MessageBoxResult result = MessageBox.Show(Windows.Properties.Resources.TheEffectiveDepthDoesNotCorrespondToBarDiameter + System.Environment.NewLine + System.Environment.NewLine +
-                        string.Format(Windows.Properties.Resources.ApplyPropertyToValue_Format, nameof(position.Geometry.dm), approximateValue, "mm"),
+                        string.Format(Windows.Properties.Resources.ApplyPropertyToValue_Format, nameof(position.Geometry.Slab.dm), approximateValue, "mm"),
                         Windows.Properties.Resources.Warning,
                         MessageBoxButton.YesNo,
                         MessageBoxImage.Exclamation,
