@@ -242,6 +242,11 @@ Public Interface IArrangementService
     Function MoveStudRail(ByVal rail As IStudRail, ByVal xGrid As Double, ByVal yGrid As Double, ByVal position As SellaVia.Math.Vector2D) As Boolean
     Function RotateStudRail(ByVal rail As IStudRail, ByVal xGrid As Double, ByVal yGrid As Double, ByVal position As SellaVia.Math.Vector2D) As Boolean
     Sub DragDropStudRail()
+    ''' <summary>
+    ''' The largest distance between neighbouring rails at the first (InSide) or last (OutSide) anchor, in the unit given.
+    ''' </summary>
+    Function GetMaxTangentialDistanceInSide(ByVal unit As MeasurementUnit(Of Linear)) As Double
+    Function GetMaxTangentialDistanceOutSide(ByVal unit As MeasurementUnit(Of Linear)) As Double
 
 End Interface
 
@@ -273,6 +278,7 @@ End Interface
 
 Public Interface ISpecificPrinting
 
+    Property PageFrame As SellaVia.PageFrame
     Property Position As IBasePosition
     Property TabStop As Integer
     Property ServiceContainer As IApplicationService
@@ -292,6 +298,7 @@ End Interface
 ''' </summary>
 Public Interface IMergedPrintingItem
     Property ServiceContainer As IApplicationService
+    Sub Init(ByVal position As IPosition, ByVal subject As EPrintSubject, ByVal options As IPrintOption, ByVal pageFrame As SellaVia.PageFrame)
     Sub Print(ByVal sender As Object, ByVal e As Drawing.Printing.PrintPageEventArgs)
 End Interface
 

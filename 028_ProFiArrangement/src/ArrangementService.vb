@@ -122,6 +122,42 @@ Public Class ArrangementService
         OnEdited("DragDropStudRail")
     End Sub
 
+    Public Function GetMaxTangentialDistanceInSide(unit As SellaVia.Measurement.MeasurementUnit(Of SellaVia.Measurement.Linear)) As Double Implements IArrangementService.GetMaxTangentialDistanceInSide
+        Return GetMaxTangentialDistance(unit, True)
+    End Function
+
+    Public Function GetMaxTangentialDistanceOutSide(unit As SellaVia.Measurement.MeasurementUnit(Of SellaVia.Measurement.Linear)) As Double Implements IArrangementService.GetMaxTangentialDistanceOutSide
+        Return GetMaxTangentialDistance(unit, False)
+    End Function
+
+    ''' <summary>
+    ''' The rails' positions (mm) measured by the stud-rail position service at the distance of the
+    ''' innermost first anchor or of the outermost last anchor from the insert points.
+    ''' </summary>
+    Private Function GetMaxTangentialDistance(unit As SellaVia.Measurement.MeasurementUnit(Of SellaVia.Measurement.Linear), inSide As Boolean) As Double
+        Dim rails As IRailList = StudRailList
+        If rails Is Nothing OrElse rails.Count = 0 OrElse m_studrailPositionService Is Nothing Then Return 0.0
+        Dim positions As New StudrailPositions("Rails")
+        Dim distance As Double = If(inSide, Double.MaxValue, 0.0)
+        For Each rail As IStudRail In rails
+            positions.PositionList.Add(rail)
+            For Each element As IStudRailElement In rail.Elements
+                Dim elementDistance As Double = element.DistanceToInsertPoint
+                For Each anchor As IAnchor In element.Anchors
+                    elementDistance += anchor.Distance
+                    If inSide Then
+                        distance = System.Math.Min(distance, elementDistance)
+                    Else
+                        distance = System.Math.Max(distance, elementDistance)
+                    End If
+                Next
+            Next
+        Next
+        If distance = Double.MaxValue Then distance = 0.0
+        Dim mm As Double = m_studrailPositionService.GetMaxTangentialDistance(positions, distance)
+        Return SellaVia.Measurement.MeasurementBase(Of SellaVia.Measurement.Linear, SellaVia.Measurement.MeasurementUnit(Of SellaVia.Measurement.Linear)).Convert(mm, SellaVia.Measurement.Linear.mm, unit)
+    End Function
+
     Private Sub OnEdited(propertyName As String)
         Position.Arrangement.IsSafeArrangement = True
         OnPropertyChanged(propertyName)

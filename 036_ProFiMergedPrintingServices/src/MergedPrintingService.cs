@@ -793,7 +793,7 @@ namespace ProFi.MergedPrinting.Services
             private IDesignCodeService codeService;
 
             object m_lock = new object();
-            static readonly EPrintSubject PRINT_SUBJECT = EPrintSubject.ALL;
+            static readonly EPrintSubject PRINT_SUBJECT = EPrintSubject.Results;
 
             private int m_sideCounter;
             private string Version;

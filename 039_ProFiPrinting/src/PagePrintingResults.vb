@@ -190,7 +190,7 @@ Friend Class PagePrintingResults : Inherits APrintingSubject
             CutPartPicture.Reset()
             ' The height keeps the model's aspect ratio but never exceeds the space left down
             ' to the bottom of the client area.
-            PartPictureHeight = Math.Min(DefaultSNWidth / CutPartPicture.Bounds.Width * CutPartPicture.Bounds.Height, OldHeight)
+            PartPictureHeight = System.Math.Min(DefaultSNWidth / CutPartPicture.Bounds.Width * CutPartPicture.Bounds.Height, OldHeight)
             CutPartPicture.Viewport.Size(locLeft, locTop, DefaultSNWidth, PartPictureHeight, False)
             CutPartPicture.Viewport.ColorBlackWhite = _PrintOptions.ColorBlackWhite
             CutPartPicture.Viewport.Reset()
@@ -218,7 +218,7 @@ Friend Class PagePrintingResults : Inherits APrintingSubject
             GeoCut.Reset()
 
             'Ermitteln der Objekthöhe an der Bounds des Objects ausgerichtet ist
-            PartPictureHeight = Math.Min(DefaultSNWidth / GeoCut.Bounds.Width * GeoCut.Bounds.Height, OldHeight)
+            PartPictureHeight = System.Math.Min(DefaultSNWidth / GeoCut.Bounds.Width * GeoCut.Bounds.Height, OldHeight)
 
             'Zeichnen eines Rechteckes mit der vorgegebenen Zieldimension 
             GeoCut.Viewport.Size(locLeft + DefaultSNWidth + locDistance, locTop, DefaultSNWidth, PartPictureHeight, False)
@@ -294,7 +294,7 @@ Friend Class PagePrintingResults : Inherits APrintingSubject
             ' base of MeasurementConverter. The larger of the height and width ratio is used
             ' so the whole drawing fits, e.g. 500 / 180 mm gives 27.8, printed as M 1:28.
             Scale = 10 * GeoCut.Bounds.Height / locHeight
-            Scale = Math.Max(Scale, 10 * GeoCut.Bounds.Width / locWidth)
+            Scale = System.Math.Max(Scale, 10 * GeoCut.Bounds.Width / locWidth)
             p.OutTextRowf(g, "</TAB/25/>M 1:" & CInt(Scale).ToString(""))
             GeoCut.Viewport.Reset()
             GeoCut.Reset()
@@ -346,10 +346,10 @@ Friend Class PagePrintingResults : Inherits APrintingSubject
             GeoPlan.Reset()
             ' The height ratio is rounded to one decimal and the width ratio to a whole number
             ' before the larger is printed.
-            Scale = Math.Round(10 * GeoPlan.Bounds.Height / PartPictureHeight, 1)
-            Scale = Math.Max(Scale, Math.Round(10 * GeoPlan.Bounds.Width / locWidth))
+            Scale = System.Math.Round(10 * GeoPlan.Bounds.Height / PartPictureHeight, 1)
+            Scale = System.Math.Max(Scale, System.Math.Round(10 * GeoPlan.Bounds.Width / locWidth))
             p.OutTextRowf(g, "</TAB/25/>M 1:" & CInt(Scale).ToString(""))
-            If _Pos.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.Twinwall Then
+            If _Pos.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.Double Then
                 p.OutTextRow(g, My.Resources.DrawingRessource.LatticeGirderMTNotShown)
             End If
             GeoPlan.Viewport.ColorBlackWhite = _PrintOptions.ColorBlackWhite

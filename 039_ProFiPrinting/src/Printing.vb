@@ -53,7 +53,7 @@ Public Class Printing
         Dim sp As New Stopwatch
         sp.Start()
 
-        Dim PrintImages As IList(Of Drawing.Image) = Me.PrintingItem.PrintEMF(EPrintSubject.LongPrinting, Position, ServiceContainer)
+        Dim PrintImages As IList(Of Drawing.Image) = Me.PrintingItem.PrintEMF(EPrintSubject.Results, Position, ServiceContainer)
         Dim count = 0
         For Each img As Drawing.Image In PrintImages
             count += 1
@@ -113,7 +113,7 @@ Public Class Printing
     Public Sub PrintJpg(ByVal subject As EPrintSubject) Implements IPrintingService.PrintJpg
         Dim sp As New Stopwatch
         sp.Start()
-        Dim PrintImages As IList(Of Drawing.Image) = Me.PrintingItem.PrintEMF(EPrintSubject.LongPrinting, Position, ServiceContainer)
+        Dim PrintImages As IList(Of Drawing.Image) = Me.PrintingItem.PrintEMF(EPrintSubject.Results, Position, ServiceContainer)
         Dim count = 0
         For Each img As Drawing.Image In PrintImages
             count += 1
@@ -132,7 +132,7 @@ Public Class Printing
     Public Sub PrintGif(ByVal subject As EPrintSubject) Implements IPrintingService.PrintGif
         Dim sp As New Stopwatch
         sp.Start()
-        Dim PrintImages As IList(Of Drawing.Image) = Me.PrintingItem.PrintEMF(EPrintSubject.LongPrinting, Position, ServiceContainer)
+        Dim PrintImages As IList(Of Drawing.Image) = Me.PrintingItem.PrintEMF(EPrintSubject.Results, Position, ServiceContainer)
         Dim count = 0
         For Each img As Drawing.Image In PrintImages
             count += 1
@@ -163,7 +163,7 @@ Public Class Printing
         Dim sp As New Stopwatch
         sp.Start()
 
-        Dim PrintImages As IList(Of Drawing.Image) = Me.PrintingItem.PrintEMF(EPrintSubject.LongPrinting, Position, ServiceContainer)
+        Dim PrintImages As IList(Of Drawing.Image) = Me.PrintingItem.PrintEMF(EPrintSubject.Results, Position, ServiceContainer)
         Dim count = 0
         For Each img As Drawing.Image In PrintImages
             count += 1
@@ -189,7 +189,7 @@ Public Class Printing
     ''' </summary>
     ''' <value>The name.</value>
     ''' <returns>System.String.</returns>
-    Public ReadOnly Property Name() As String Implements IView.Name
+    Public ReadOnly Property Name() As String Implements SellaVia.Common.IService.Name
         Get
             Return Me.GetType.Name
         End Get
@@ -202,7 +202,7 @@ Public Class Printing
     ''' </summary>
     ''' <value>The service container.</value>
     ''' <returns>IApplicationService.</returns>
-    Public Property ServiceContainer() As IApplicationService Implements IView.ServiceContainer
+    Public Property ServiceContainer() As IApplicationService Implements IMergedPrintingItem.ServiceContainer
         <DebuggerStepThrough()>
         Get
             Return m_serviceContainer
@@ -244,7 +244,7 @@ Public Class Printing
     End Property
 
     Private m_ResultPrintImages As IList(Of Drawing.Image) = New List(Of Drawing.Image)()
-    Public ReadOnly Property ResultPrintImages As IList(Of Drawing.Image)
+    Public ReadOnly Property ResultPrintImages As IList(Of Drawing.Image) Implements IPrintingService.ResultPrintImages
         Get
             Return m_ResultPrintImages
         End Get
@@ -277,36 +277,36 @@ Public Class Printing
 #End Region
 
     Public Sub ModelPropertyChanged(ByVal sender As Object, ByVal e As System.ComponentModel.PropertyChangedEventArgs) Implements SellaVia.Common.IView.ModelPropertyChanged
-        ' Only an "IModel" change updates Position. The sender must be an IViewController, and a
+        ' Only an "IModel" change updates Position. The sender must be an ProFi.Contracts.IViewController, and a
         ' model that is not an IPosition sets Position to Nothing.
         If (String.Equals(e.PropertyName, "IModel")) Then
-            Me.Position = TryCast((CType(sender, IViewController)).Model, IPosition)
+            Me.Position = TryCast((CType(sender, ProFi.Contracts.IViewController)).Model, IPosition)
         End If
     End Sub
 
 
-    Private Sub OnApplicationServiceLoadFinished(sender As IApplicationService) Implements IService.OnApplicationServiceLoadFinished
+    Private Sub OnApplicationServiceLoadFinished(sender As IApplicationService) Implements ProFi.Contracts.IService.OnApplicationServiceLoadFinished
         ' PrintingItem is created before the view attaches to the controller, because Options and
         ' every print method read it.
         Me.PrintingItem = New PrintingItem()
         ServiceContainer = sender
 
-        Dim ctrl As IViewController = sender.GetService(Of IViewController)()
+        Dim ctrl As ProFi.Contracts.IViewController = sender.GetService(Of ProFi.Contracts.IViewController)()
         If ctrl IsNot Nothing Then
             ctrl.Attach(Me)
         End If
     End Sub
 
-    Public Sub executeLongPrinting()
+    Public Sub executeLongPrinting() Implements IDSIPrintingService.executeLongPrinting
         ' Sets the flag on the item's shared options before rendering. Options is Nothing before
         ' the service has loaded.
         Options.LongPrinting = True
-        PrintingItem.PrintEMF(EPrintSubject.LongPrinting, Position, ServiceContainer)
+        PrintingItem.PrintEMF(EPrintSubject.Results, Position, ServiceContainer)
     End Sub
 
-    Public Sub executeShortPrinting()
+    Public Sub executeShortPrinting() Implements IDSIPrintingService.executeShortPrinting
         Options.LongPrinting = False
-        PrintingItem.PrintEMF(EPrintSubject.LongPrinting, Position, ServiceContainer)
+        PrintingItem.PrintEMF(EPrintSubject.Results, Position, ServiceContainer)
     End Sub
 
     Public Sub Init(position As IPosition, subject As EPrintSubject, options As IPrintOption, pageFrame As SellaVia.PageFrame) Implements IPrintingService.Init
@@ -336,7 +336,7 @@ Public Class Printing
             ' the caller sees no failure. The model must be an HDBPosition for this logging to
             ' work.
             Dim ds = m_serviceContainer.GetService(Of IDataElementService)()
-            Dim Model = CType(m_serviceContainer.GetService(Of IViewController)().Model, HDBPosition)
+            Dim Model = CType(m_serviceContainer.GetService(Of ProFi.Contracts.IViewController)().Model, HDBPosition)
             LogWriter.Write(ELogType.Error, ex, ds.Root.GetDataXML(Model))
 
         End Try
@@ -348,13 +348,13 @@ Public Class Printing
             Print(subject, Position, ServiceContainer)
         Catch ex As Exception
             Dim ds = m_serviceContainer.GetService(Of IDataElementService)()
-            Dim Model = CType(m_serviceContainer.GetService(Of IViewController)().Model, HDBPosition)
+            Dim Model = CType(m_serviceContainer.GetService(Of ProFi.Contracts.IViewController)().Model, HDBPosition)
             LogWriter.Write(ELogType.Error, ex, ds.Root.GetDataXML(Model))
 
         End Try
     End Sub
 
-    Public Sub PageSettings()
+    Public Sub PageSettings() Implements IPrintingService.PageSettings
         Try
             If Not (PrintingItem Is Nothing) Then
                 PrintingItem.ShowPageSettingDialog()
@@ -390,7 +390,7 @@ Public Class Printing
     Private syncObject As New Object
     Private isPrintImagesRefresh As Boolean
 
-    Public Sub PrintImagesRefresh()
+    Public Sub PrintImagesRefresh() Implements IPrintingService.PrintImagesRefresh
         SyncLock syncObject
             isPrintImagesRefresh = True
 
@@ -402,7 +402,7 @@ Public Class Printing
 
             ' The list is replaced, not refilled. A reference taken earlier from ResultPrintImages
             ' still points to the old, cleared list.
-            m_ResultPrintImages = PrintingItem.PrintEMF(EPrintSubject.LongPrinting, Position, ServiceContainer)
+            m_ResultPrintImages = PrintingItem.PrintEMF(EPrintSubject.Results, Position, ServiceContainer)
             PrintingItem.PrintOptions = Options
 
             isPrintImagesRefresh = False

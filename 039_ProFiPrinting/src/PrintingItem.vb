@@ -249,7 +249,7 @@ Public Class PrintingItem : Implements IPrintingItem
       previewDialog.ShowDialog()
       ' Zoom is saved only when it changed by more than 0.001, stored as a percentage; 1.25 is
       ' stored as "125".
-      If Math.Abs(m_PreviewZoom - previewDialog.Zoom) > 0.001 Then
+      If System.Math.Abs(m_PreviewZoom - previewDialog.Zoom) > 0.001 Then
         m_PreviewZoom = previewDialog.Zoom
         Setting.SetValue("PrintPreView", "Zoom", (m_PreviewZoom * 100).ToString)
       End If
@@ -388,7 +388,7 @@ Public Class PrintingItem : Implements IPrintingItem
     m_printDocument.PrinterSettings.MaximumPage = 1
     If m_printDocument.PrinterSettings.PrintRange = PrintRange.SomePages Then
       ' Max guards against a FromPage of 0.
-      m_pageFrame.Page = Math.Max(1, m_printDocument.PrinterSettings.FromPage)
+      m_pageFrame.Page = System.Math.Max(1, m_printDocument.PrinterSettings.FromPage)
     End If
 
     ' This is captured once per run; DrawLayout reads it on every page, so it must not be
@@ -512,7 +512,7 @@ Public Class PrintingItem : Implements IPrintingItem
     Dim proFiLogoHeight As Single = CType(proFiLogo.Height / proFiLogo.VerticalResolution * 25.4, Single)
     ' Both sides are fitted into a square of part2/3 - 1 = 12.33 mm, keeping the aspect ratio,
     ' and placed 5 mm left of the 50 mm right column, vertically centred.
-    Dim proFiLogoZoom As Single = Math.Min((part2 / 3 - 1) / proFiLogoWidth, (part2 / 3 - 1) / proFiLogoHeight)
+    Dim proFiLogoZoom As Single = System.Math.Min((part2 / 3 - 1) / proFiLogoWidth, (part2 / 3 - 1) / proFiLogoHeight)
     proFiLogoWidth *= proFiLogoZoom
     proFiLogoHeight *= proFiLogoZoom
     ' CType to Integer rounds to the nearest whole millimetre, so logo placement and size snap
@@ -526,7 +526,7 @@ Public Class PrintingItem : Implements IPrintingItem
     proFiLogoHeight = CType(proFiLogo.Height / proFiLogo.VerticalResolution * 25.4, Single)
     ' The logo fits within 39 mm by h1 - 1 mm; the x offset (part1 - part2) / 2 = 5 mm
     ' right-aligns it 5 mm inside the right column.
-    proFiLogoZoom = Math.Min((part2 - 1) / proFiLogoWidth, (h1 - 1) / proFiLogoHeight)
+    proFiLogoZoom = System.Math.Min((part2 - 1) / proFiLogoWidth, (h1 - 1) / proFiLogoHeight)
     proFiLogoWidth *= proFiLogoZoom
     proFiLogoHeight *= proFiLogoZoom
     proFiLogoRectangle = New Rectangle(CType(m_printer.MarginBounds.Right - proFiLogoWidth - (part1 - part2) / 2, Integer), CType(m_printer.MarginBounds.Top + ((h1 - proFiLogoHeight) / 2), Integer),
@@ -570,7 +570,7 @@ Public Class PrintingItem : Implements IPrintingItem
     Dim proFiLeftCaptionCount As Single = (h1 - 1.5F) / 5
     ' The value column starts 10 mm past the wider of the two captions, so project lines and the
     ' position name line up.
-    Dim proFiLeftCaptionWidth As Single = Math.Max(e.Graphics.MeasureString($"{My.Resources.Resources.Project} :", m_pageFrame.Font).Width, e.Graphics.MeasureString($"{My.Resources.Resources.Position} :", m_pageFrame.Font).Width) + 10
+    Dim proFiLeftCaptionWidth As Single = System.Math.Max(e.Graphics.MeasureString($"{My.Resources.Resources.Project} :", m_pageFrame.Font).Width, e.Graphics.MeasureString($"{My.Resources.Resources.Position} :", m_pageFrame.Font).Width) + 10
     Dim data_project As ProjectData = CType(ServiceContainer.GetService(Of IDataElementService).Root.Project, ProjectData)
     Dim position As Integer = 0
     e.Graphics.DrawString($"{My.Resources.Resources.Project} :", m_pageFrame.Font, Brushes.Black, New PointF(m_printer.MarginBounds.Left + 10, m_printer.MarginBounds.Top + 1))

@@ -120,7 +120,7 @@ Public MustInherit Class SpecificPrintingBase
   ''' Format double with unit
   ''' </summary>
   Protected Function F(Of T As MeasurementBase)(value As IMeasurementProperty(Of T), unit As MeasurementUnit(Of T), Optional withUnit As Boolean = False) As String
-    Return F(value(unit), unit, withUnit)
+    Return F(value.Value(unit), unit, withUnit)
   End Function
 
   ''' <summary>
@@ -237,13 +237,13 @@ Public MustInherit Class SpecificPrintingBase
   ''' </summary>
   Protected Function GetFormatCalculatedAsPerimeterTypeString(perimeterType As PerimeterType) As String
     Select Case perimeterType
-      Case PerimeterType.PerimeterAsEdgeColumn
+      Case PerimeterType.RectangularFk
         Return (String.Format("{0}", My.Resources.InputRessource.PerimeterAsEdgeColumn))
-      Case PerimeterType.PerimeterAsEdgeColumn_EdgeParallelToa
+      Case PerimeterType.RectangularFkUp
         Return (String.Format("{0}, {1} {2}", My.Resources.InputRessource.PerimeterAsEdgeColumn, My.Resources.InputRessource.EdgeParallelTo, V("Column.a")))
-      Case PerimeterType.PerimeterAsEdgeColumn_EdgeParallelTob
+      Case PerimeterType.RectangularFkLeft
         Return (String.Format("{0}, {1} {2}", My.Resources.InputRessource.PerimeterAsEdgeColumn, My.Resources.InputRessource.EdgeParallelTo, V("Column.b")))
-      Case PerimeterType.PerimeterAsInternalColumn
+      Case PerimeterType.Rectangular
         Return (String.Format("{0}", My.Resources.InputRessource.CalculatedAsInternalColumn))
       Case Else
         Return (String.Empty)
@@ -398,10 +398,10 @@ Public MustInherit Class SpecificPrintingBase
     ' The description row is left open (crlf False), so the slab type is appended on the same
     ' row at Current.X. An unlisted slab type just ends the row.
     Select Case Pos.Geometry.Slab.SlabType
-      Case SlabTyp.Cast_in_situ_Slab : PageFrame.OutTextRowf(g, PageFrame.Current.X, PageFrame.Row, String.Format("  (</BOLD/{0}/>)", My.Resources.InputRessource.CastInSituSlab))
-      Case SlabTyp.Prefabricated_Slab : PageFrame.OutTextRowf(g, PageFrame.Current.X, PageFrame.Row, String.Format("  (</BOLD/{0}/>)", My.Resources.InputRessource.PrefabricatedSlab))
-      Case SlabTyp.Floor_Slab : PageFrame.OutTextRowf(g, PageFrame.Current.X, PageFrame.Row, String.Format("  (</BOLD/{0}/>)", My.Resources.InputRessource.FloorSlab))
-      Case SlabTyp.Foundation : PageFrame.OutTextRowf(g, PageFrame.Current.X, PageFrame.Row, String.Format("  (</BOLD/{0}/>)", My.Resources.InputRessource.Foundation))
+      Case SlabTyp.Slab : PageFrame.OutTextRowf(g, PageFrame.Current.X, PageFrame.Row, String.Format("  (</BOLD/{0}/>)", My.Resources.InputRessource.CastInSituSlab))
+      Case SlabTyp.Composite : PageFrame.OutTextRowf(g, PageFrame.Current.X, PageFrame.Row, String.Format("  (</BOLD/{0}/>)", My.Resources.InputRessource.PrefabricatedSlab))
+      Case SlabTyp.SlabDampProof : PageFrame.OutTextRowf(g, PageFrame.Current.X, PageFrame.Row, String.Format("  (</BOLD/{0}/>)", My.Resources.InputRessource.FloorSlab))
+      Case SlabTyp.FootingCompact : PageFrame.OutTextRowf(g, PageFrame.Current.X, PageFrame.Row, String.Format("  (</BOLD/{0}/>)", My.Resources.InputRessource.Foundation))
       Case Else : PageFrame.OutTextRow(False)
     End Select
   End Sub
@@ -516,12 +516,12 @@ Public MustInherit Class SpecificPrintingBase
         Next
         ' Converts the table height into text rows plus one spacing row. CInt also rounds half
         ' to even. For example, height 30 with HeightRow 4 gives 7.5 + 1 = 8.5, which becomes 8.
-        If liste.Count > 0 Then .Row += CInt(Math.Round(oTab.Height / .HeightRow, 1, MidpointRounding.ToEven) + 1)
+        If liste.Count > 0 Then .Row += CInt(System.Math.Round(oTab.Height / .HeightRow, 1, MidpointRounding.ToEven) + 1)
       Else
         ' This mirrors the row advance of the drawn table, using the same height formula and one
         ' additional row. It keeps later rows at the same positions whether or not this page
         ' rendered the table.
-        If liste.Count > 0 Then .Row += CInt(Math.Round(((liste.Count + 1) * .Font.Size * 0.75F) / .HeightRow, 1, MidpointRounding.ToEven) + 1) + 1
+        If liste.Count > 0 Then .Row += CInt(System.Math.Round(((liste.Count + 1) * .Font.Size * 0.75F) / .HeightRow, 1, MidpointRounding.ToEven) + 1) + 1
       End If
 
     End With
@@ -532,7 +532,7 @@ Public MustInherit Class SpecificPrintingBase
     ' RhoProvider is cast to the concrete type that matches the input option. A provider of
     ' another type throws InvalidCastException here, and an option not listed prints nothing.
     Select Case Pos.Geometry.Slab.ReinforcementInputOptionIndex
-      Case EInputOptionsReinforcement.Reinforcements_area
+      Case EInputOptionsReinforcement.Area
         Dim value, v1, v2 As String
         ' asX and asY are printed in AsSurfaceUnit per metre. Each is followed by its
         ' directional ratio in percent.
@@ -550,7 +550,7 @@ Public MustInherit Class SpecificPrintingBase
 
         PrintLine(g, My.Resources.InputRessource.ReinforcementRatio, locVarNameService.Items("rhoSimple.Rho").Name, locVarNameService.Items("rhoSimple.Rho").Index, value, v1)
 
-      Case EInputOptionsReinforcement.Count_and_diameter_of_the_reinforcement_bars
+      Case EInputOptionsReinforcement.BarCountAndDiameter
         Dim value, v1, v2 As String
         ' Bar counts are printed with ToString, while diameters are printed in SlabLinearUnit
         ' with that unit's format.
@@ -567,7 +567,7 @@ Public MustInherit Class SpecificPrintingBase
         v1 = "%"
         PrintLine(g, My.Resources.InputRessource.ReinforcementRatio, locVarNameService.Items("rhoSimple.Rho").Name, locVarNameService.Items("rhoSimple.Rho").Index, value, v1)
 
-      Case EInputOptionsReinforcement.Diameter_and_distance_of_the_reinforcement_bars
+      Case EInputOptionsReinforcement.BarDistanceAndDiameter
         Dim value, v1, v2 As String
         value = "</SYM/#198/>" & DirectCast(Pos.Geometry.Slab.RhoProvider, BarDistanceAndDiameter).DiameterX(locAppMeasureUnit.SlabLinearUnit).ToString(locAppMeasureUnit.Format(CType((locAppMeasureUnit.SlabLinearUnit), MeasurementUnit))) & " / " & DirectCast(Pos.Geometry.Slab.RhoProvider, BarDistanceAndDiameter).BarDistanceX(locAppMeasureUnit.SlabLinearUnit).ToString(locAppMeasureUnit.Format(CType(locAppMeasureUnit.SlabLinearUnit, MeasurementUnit)))
         v1 = CType(locAppMeasureUnit.SlabLinearUnit, MeasurementUnit).Symbol
@@ -582,7 +582,7 @@ Public MustInherit Class SpecificPrintingBase
         v1 = "%"
         PrintLine(g, My.Resources.InputRessource.ReinforcementRatio, locVarNameService.Items("rhoSimple.Rho").Name, locVarNameService.Items("rhoSimple.Rho").Index, value, v1)
 
-      Case EInputOptionsReinforcement.Reinforcement_ratio
+      Case EInputOptionsReinforcement.Ratio
         Dim value, v1, v2 As String
         value = DirectCast(Pos.Geometry.Slab.RhoProvider, rhoSimple).Rho.ToString("0.0##")
         ' The reinforcement area per metre width is derived from the ratio in percent times the
@@ -617,7 +617,7 @@ Public MustInherit Class SpecificPrintingBase
     PrintLine(g, My.Resources.InputRessource.LoadIncrease, locVarNameService.Items("StaticLoad.LoadIncreasePercent").Name, locVarNameService.Items("StaticLoad.LoadIncreasePercent").Index, value, v1)
 
     'Nur falls mit Boto
-    If Pos.Geometry.Slab.SlabType = SlabTyp.Floor_Slab AndAlso Pos.Loads.StaticLoad.Sigma0(locAppMeasureUnit.DistributedloadUnit) > 0 Then
+    If Pos.Geometry.Slab.SlabType = SlabTyp.SlabDampProof AndAlso Pos.Loads.StaticLoad.Sigma0(locAppMeasureUnit.DistributedloadUnit) > 0 Then
       ' Reached only for floor slabs with Sigma0 > 0. The soil pressure row is followed by the
       ' punching area hook.
       value = Pos.Loads.StaticLoad.Sigma0(locAppMeasureUnit.DistributedloadUnit).ToString(locAppMeasureUnit.Format(CType((locAppMeasureUnit.DistributedloadUnit), MeasurementUnit)))
@@ -857,8 +857,8 @@ Public MustInherit Class SpecificPrintingBase
     Dim edge As Char = " "c
 
     'check if the comparing values were near
-    Dim rdSyRounded = Math.Round(results.VRdSy, 1)
-    Dim vEdBetafactorRounded = Math.Round(results.VEdBetaFactor, 1)
+    Dim rdSyRounded = System.Math.Round(results.VRdSy, 1)
+    Dim vEdBetafactorRounded = System.Math.Round(results.VEdBetaFactor, 1)
     If rdSyRounded < vEdBetafactorRounded Then
       edge = "<"c
     ElseIf rdSyRounded > vEdBetafactorRounded Then
@@ -901,7 +901,7 @@ Public MustInherit Class SpecificPrintingBase
 
     ' The type text normally starts at tabDescription. A longer text is moved left so that it
     ' ends at the right edge instead of running past it.
-    PageFrame.OutTextRowf(g, CSng(Math.Min(PageFrame.ClientBound.Left + tabDescription, PageFrame.ClientBound.Right - inOutValuesSize.Width)), PageFrame.Row, typeText)
+    PageFrame.OutTextRowf(g, CSng(System.Math.Min(PageFrame.ClientBound.Left + tabDescription, PageFrame.ClientBound.Right - inOutValuesSize.Width)), PageFrame.Row, typeText)
 
   End Sub
 
@@ -968,13 +968,13 @@ Public MustInherit Class SpecificPrintingBase
       .OutTextRowf(g, U(My.Resources.BondVerification.bj), False)
 
       Select Case Pos.LatticeBeam.BoundProofType
-        Case EBondProofTypes.MT_OBW
+        Case EBondProofTypes.HdbOptionalLatticeGriders
           .OutTextRow(g, .Current.X + 5, .Row, String.Format("({0})", My.Resources.BondVerification.HDBOptionalLatticeGirders))
 
-        Case EBondProofTypes.MT_OT
+        Case EBondProofTypes.HdbWithoutLatticeGriders
           .OutTextRow(g, .Current.X + 5, .Row, String.Format("({0})", My.Resources.BondVerification.HDBWithoutLatticeGirders))
 
-        Case EBondProofTypes.ZT_OT
+        Case EBondProofTypes.LatticeGridersOnly
           .OutTextRow(g, .Current.X + 5, .Row, String.Format("({0})", My.Resources.BondVerification.LatticeGirdersOnly))
       End Select
       .OutTextRow(False) 'EmptyRow
@@ -1017,11 +1017,11 @@ Public MustInherit Class SpecificPrintingBase
         .OutTextRowf(g, String.Concat(T(String.Concat(My.Resources.BondVerification.Angel, ":"), x1), T(valueText, x1 + dx)))
         ' The right column can be shorter or longer than the left one. Taking the maximum puts
         ' the cursor below whichever column ends lower.
-        row0 = Math.Max(.Row, row0)
+        row0 = System.Math.Max(.Row, row0)
       Else
         Dim valueText As String = V(Pos.LatticeBeam.LatticeGriderAgainstShear.vRdsy(Distributedload.N_mm2), Distributedload.N_mm2, True, "")
         .OutTextRowf(g, String.Concat(T("v</bot/Rd,sy/>:", x1), T(valueText, x1 + dx))) 'A03 bis zBG max
-        row0 = Math.Max(.Row, row0)
+        row0 = System.Math.Max(.Row, row0)
       End If
       ' From here on the cursor sits below both columns, whichever branches ran.
       .Row = row0
@@ -1085,7 +1085,7 @@ Public MustInherit Class SpecificPrintingBase
 
         ' Last column index of the first block. For example, 3 results give 2 and 8 results give
         ' 4.
-        Dim valueTo = Math.Min(MaxResultsPerLine, results.Count) - 1
+        Dim valueTo = System.Math.Min(MaxResultsPerLine, results.Count) - 1
 
         .OutTextRowf(g, B(My.Resources.BondVerification.CaluclatedPerimeter))
 
@@ -1291,7 +1291,7 @@ Public MustInherit Class SpecificPrintingBase
   Protected Sub PrintComment133212(ByRef g As Graphics)
     ' Floor slabs never get this note. For other slab types it is printed only for unit cases 1,
     ' 2, 3, 5, 6, 8 and 9; cases 4 and 7 print nothing.
-    If Pos.Geometry.Slab.SlabType <> SlabTyp.Floor_Slab Then
+    If Pos.Geometry.Slab.SlabType <> SlabTyp.SlabDampProof Then
       Select Case Pos.Common.UnitCase
         Case 1, 2, 3, 5, 6, 8, 9
           With PageFrame

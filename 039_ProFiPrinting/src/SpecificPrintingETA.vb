@@ -15,7 +15,7 @@ Imports ProFi.Printing.My.Resources
 ''' input sections, error notes, bond verification tables, failure reinforcement and quality
 ''' marks.
 ''' </summary>
-<HdbSpecificPrinting(0, "1,2,3,4,5,6,7,8,9,10", "ETA", True, EProduct.ETA)>
+<HdbSpecificPrinting(0, "1,2,3,4,5,6,7,8,9,10", "ETA", True, EProduct.ProFi)>
 Public Class SpecificPrintingETA
     Inherits SpecificPrintingEC2
 
@@ -28,7 +28,7 @@ Public Class SpecificPrintingETA
         Get
             ' Or does not short-circuit, so StaticLoad is read even for foundations and must
             ' not be Nothing. Foundations and DIN 4149 loads reserve no info-text rows.
-            If Pos.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.Foundation Or Pos.Loads.StaticLoad.IsLoadDin4149 Then
+            If Pos.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.FootingCompact Or Pos.Loads.StaticLoad.IsLoadDin4149 Then
                 Return 0
             ElseIf Pos.Common.UnitCase = EUnitCases.ECUK _
                 OrElse Pos.Common.UnitCase = EUnitCases.ECUS _
@@ -121,7 +121,7 @@ Public Class SpecificPrintingETA
 
         ' Foundations also list their plan size in X and Y; unitStr is still the main linear
         ' unit here.
-        If Pos.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.Foundation Then
+        If Pos.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.FootingCompact Then
             valueStr = Pos.Geometry.Slab.SingleFoundationLX(locAppMeasureUnit.MainLinearUnit).ToString(locAppMeasureUnit.Format(locAppMeasureUnit.MainLinearUnit))
             unitStr = locAppMeasureUnit.MainLinearUnit.Symbol
             PrintLine(g, InputRessource.SizeInXDirection, locVarNameService.Items("Slab.LX").Name, locVarNameService.Items("Slab.LX").Index, valueStr, unitStr)
@@ -164,7 +164,7 @@ Public Class SpecificPrintingETA
             factorUnit = String.Empty
             PrintLine(g, InputRessource.LoadIncrease, locVarNameService.Items("DynamicLoads.dynLoadIncreasePercent").Name, locVarNameService.Items("DynamicLoads.dynLoadIncreasePercent").Index, factorStr, factorUnit)
         End If
-        If Pos.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.Topping Then
+        If Pos.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.Composite Then
             printFunDB(g)
             PrintPunchingArea(g)
         End If
@@ -267,7 +267,7 @@ Public Class SpecificPrintingETA
         With PageFrame
             ' Only the plastic inner-perimeter model prints the load-increase derivation; in
             ' every other case only a blank row is written.
-            If Pos.Loads.StaticLoad.CalcOptions.GetCalcOption(Of EC2CalcOption).InnerOptions = EC2CalcOption.InnerPerimeterOptions.PlasticModel Then
+            If Pos.Loads.StaticLoad.CalcOptions.GetCalcOption(Of EC2CalcOption).InnerOptions = EC2CalcOption.InnerPerimeterOptions.PlasticLoadIncrease Then
                 ' Builds β = 1 + u·√((kx·MEd,x/(VEd·W1x))² + (ky·MEd,y/(VEd·W1y))²).
                 ' Placeholder 7 is the multiplication dot, and u carries UIndex as subscript.
                 Dim exstr As String = String.Format("1 + {0} </sqr/2/>({1}{7}{2}/({3}{7}{4}))²+({5}{7}{6}/({8}{7}{9}))²</sqr/E/>", V("u", UIndex), V("StaticLoad.kx"), V("M", "Ed, x"), V("StaticLoad.VEd"), V("StaticLoad.W1x"), V("StaticLoad.ky"), V("M", "Ed,y"), Dot, V("StaticLoad.VEd"), V("StaticLoad.W1y"))
@@ -386,7 +386,7 @@ Public Class SpecificPrintingETA
                                                results.MinRhoMomentsX * Pos.Geometry.Slab.dm.Value(Linear.cm),
                                                results.MinRhoMomentsY,
                                                results.MinRhoMomentsY * Pos.Geometry.Slab.dm.Value(Linear.cm),
-                                               "cm²/m").Replace("\n", "|").Split("|"c).ToList(Of String)
+                                               "cm²/m").Replace("\n", "|").Split("|"c).ToList()
                     .OutTextRowf(g, line)
                 Next
 
@@ -474,11 +474,11 @@ Public Class SpecificPrintingETA
             .OutTextRowf(g, U((BondVerification.bj.Replace("DIN 1045-1:2008-08", String.Empty).Trim & " EN 1992-1-1:2011-01 + NA(D)")), False)
 
             Select Case Pos.LatticeBeam.BoundProofType
-                Case EBondProofTypes.LatticeGirdersOnly
+                Case EBondProofTypes.HdbOptionalLatticeGriders
                     .OutTextRow(g, .Current.X + 5, .Row, String.Format("({0})", BondVerification.HDBOptionalLatticeGirders))
-                Case EBondProofTypes.HDBWithoutLatticeGirders
+                Case EBondProofTypes.HdbWithoutLatticeGriders
                     .OutTextRow(g, .Current.X + 5, .Row, String.Format("({0})", BondVerification.HDBWithoutLatticeGirders))
-                Case EBondProofTypes.OptPerimeterOnly
+                Case EBondProofTypes.LatticeGridersOnly
                     .OutTextRow(g, .Current.X + 5, .Row, String.Format("({0})", BondVerification.LatticeGirdersOnly))
             End Select
             .OutTextRow()
@@ -578,7 +578,7 @@ Public Class SpecificPrintingETA
                 Dim colWidth As Double = 20
                 Dim xCord As Double = 0
                 .OutTextRowf(g, String.Concat(V("l", "u"), T(String.Concat("(", unitL.Symbol, ")"), lenColUnit)), False)
-                For i = 0 To Math.Min(valuePerLine, results.Count) - 1
+                For i As Integer = 0 To Math.Min(valuePerLine, results.Count) - 1
                     local_lentext = V(results(i).lu.Value(unitL), unitL, False)
                     ' Column x position is 15 + 20 + 20·i; for example, the third perimeter (i
                     ' = 2) is placed at 75. The last column passes True so the row is
@@ -588,7 +588,7 @@ Public Class SpecificPrintingETA
                 Next
                 .OutTextRowf(g, String.Concat(V("u", String.Empty), T(String.Concat("(", unitL.Symbol, ")"), lenColUnit)), False)
 
-                For i = 0 To Math.Min(valuePerLine, results.Count) - 1
+                For i As Integer = 0 To Math.Min(valuePerLine, results.Count) - 1
                     local_lentext = V(results(i).u.Value(unitL), unitL, False)
                     xCord = lenHead + lenColUnit + colWidth * i
                     .OutTextRowf(g, T(local_lentext, xCord), i = Math.Min(valuePerLine, results.Count) - 1)
@@ -596,7 +596,7 @@ Public Class SpecificPrintingETA
 
                 .OutTextRowf(g, String.Concat(V("A", "u"), T(String.Concat("(", Surface.m2.Symbol, ")"), lenColUnit)), False)
 
-                For i = 0 To Math.Min(valuePerLine, results.Count) - 1
+                For i As Integer = 0 To Math.Min(valuePerLine, results.Count) - 1
                     local_lentext = V(results(i).Au.Value(Surface.m2), Surface.m2, False)
                     xCord = lenHead + lenColUnit + colWidth * i
                     .OutTextRowf(g, T(local_lentext, xCord), i = Math.Min(valuePerLine, results.Count) - 1)
@@ -607,7 +607,7 @@ Public Class SpecificPrintingETA
 
                 .OutTextRowf(g, String.Concat(V("v", "Ed"), T(String.Concat("(", unitV.Symbol, ")"), lenColUnit)), False)
 
-                For i = 0 To Math.Min(valuePerLine, results.Count) - 1
+                For i As Integer = 0 To Math.Min(valuePerLine, results.Count) - 1
                     local_lentext = V(results(i).ved.Value(unitV), unitV, False)
                     xCord = lenHead + lenColUnit + colWidth * i
                     .OutTextRowf(g, T(local_lentext, xCord), i = Math.Min(valuePerLine, results.Count) - 1)
@@ -615,7 +615,7 @@ Public Class SpecificPrintingETA
 
                 .OutTextRowf(g, String.Concat(V("v", "Ed"), "/", V("v", "Rd,max"), T("(%)", lenColUnit)), False)
 
-                For i = 0 To Math.Min(valuePerLine, results.Count) - 1
+                For i As Integer = 0 To Math.Min(valuePerLine, results.Count) - 1
                     ' The utilisation is vEd/vRd,max in percent. A vRd,max of zero yields an
                     ' infinite or NaN value in the table.
                     local_lentext = F(results(i).ved.Value(unitV) / results(i).vrd_max.Value(unitV) * 100.0, "0.00")
@@ -627,7 +627,7 @@ Public Class SpecificPrintingETA
 
                 .OutTextRowf(g, String.Concat(V("v", "Rd,c"), T(String.Concat("(", unitV.Symbol, ")"), lenColUnit)), False)
 
-                For i = 0 To Math.Min(valuePerLine, results.Count) - 1
+                For i As Integer = 0 To Math.Min(valuePerLine, results.Count) - 1
                     local_lentext = V(results(i).vRd_c.Value(unitV), unitV, False)
                     xCord = lenHead + lenColUnit + colWidth * i
                     .OutTextRowf(g, T(local_lentext, xCord), i = Math.Min(valuePerLine, results.Count) - 1)
@@ -635,7 +635,7 @@ Public Class SpecificPrintingETA
 
                 .OutTextRowf(g, String.Concat(V("v", "Rd,max"), T(String.Concat("(", unitV.Symbol, ")"), lenColUnit)), False)
 
-                For i = 0 To Math.Min(valuePerLine, results.Count) - 1
+                For i As Integer = 0 To Math.Min(valuePerLine, results.Count) - 1
                     local_lentext = V(results(i).vrd_max.Value(unitV), unitV, False)
                     xCord = lenHead + lenColUnit + colWidth * i
                     .OutTextRowf(g, T(local_lentext, xCord), i = Math.Min(valuePerLine, results.Count) - 1)
@@ -643,7 +643,7 @@ Public Class SpecificPrintingETA
 
                 .OutTextRowf(g, String.Concat(V("v", "Rd,sy,HDB"), T(String.Concat("(", unitV.Symbol, ")"), lenColUnit)), False)
 
-                For i = 0 To Math.Min(valuePerLine, results.Count) - 1
+                For i As Integer = 0 To Math.Min(valuePerLine, results.Count) - 1
                     local_lentext = V(results(i).vRd_sy_HDB.Value(unitV), unitV, False)
                     xCord = lenHead + lenColUnit + colWidth * i
                     .OutTextRowf(g, T(local_lentext, xCord), i = Math.Min(valuePerLine, results.Count) - 1)
@@ -651,7 +651,7 @@ Public Class SpecificPrintingETA
 
                 .OutTextRowf(g, String.Concat(V("v", "Rd,sy,MT"), T(String.Concat("(", unitV.Symbol, ")"), lenColUnit)), False)
 
-                For i = 0 To Math.Min(valuePerLine, results.Count) - 1
+                For i As Integer = 0 To Math.Min(valuePerLine, results.Count) - 1
                     local_lentext = V(results(i).vRd_sy_MT.Value(unitV), unitV, False)
                     xCord = lenHead + lenColUnit + colWidth * i
                     .OutTextRowf(g, T(local_lentext, xCord), i = Math.Min(valuePerLine, results.Count) - 1)
@@ -659,7 +659,7 @@ Public Class SpecificPrintingETA
 
                 .OutTextRowf(g, String.Concat(V(InputRessource.Required & " v", "Rd,sy,ZT"), T(String.Concat("(", unitV.Symbol, ")"), lenColUnit)), False)
 
-                For i = 0 To Math.Min(valuePerLine, results.Count) - 1
+                For i As Integer = 0 To Math.Min(valuePerLine, results.Count) - 1
                     local_lentext = V(results(i).req_vRd_sy_ZT.Value(unitV), unitV, False)
                     xCord = lenHead + lenColUnit + colWidth * i
                     .OutTextRowf(g, T(local_lentext, xCord), i = Math.Min(valuePerLine, results.Count) - 1)
@@ -669,7 +669,7 @@ Public Class SpecificPrintingETA
                 .OutTextRowf(g, B(BondVerification.MaxGTS))
                 .OutTextRowf(g, String.Concat(" s</bot/ZT/>", T(String.Concat("(", unitL.Symbol, ")"), lenColUnit)), False)
 
-                For i = 0 To Math.Min(valuePerLine, results.Count) - 1
+                For i As Integer = 0 To Math.Min(valuePerLine, results.Count) - 1
                     ' The required maximum spacing s_ZT is printed in bold.
                     local_lentext = B(V(results(i).req_Distance_ZT.Value(unitL), unitL, False))
                     xCord = lenHead + lenColUnit + colWidth * i
@@ -683,14 +683,14 @@ Public Class SpecificPrintingETA
 
                     .OutTextRowf(g, String.Concat(V("l", "u"), T(String.Concat("(", unitL.Symbol, ")"), lenColUnit)), False)
 
-                    For i = valuePerLine To results.Count - 1
+                    For i As Integer = valuePerLine To results.Count - 1
                         local_lentext = V(results(i).lu.Value(unitL), unitL, False)
                         xCord = lenHead + lenColUnit + colWidth * (i - valuePerLine)
                         .OutTextRowf(g, T(local_lentext, xCord), i = results.Count - 1)
                     Next
                     .OutTextRowf(g, String.Concat(V("u", String.Empty), T(String.Concat("(", unitL.Symbol, ")"), lenColUnit)), False)
 
-                    For i = valuePerLine To results.Count - 1
+                    For i As Integer = valuePerLine To results.Count - 1
                         local_lentext = V(results(i).u.Value(unitL), unitL, False)
                         xCord = lenHead + lenColUnit + colWidth * (i - valuePerLine)
                         .OutTextRowf(g, T(local_lentext, xCord), i = results.Count - 1)
@@ -698,7 +698,7 @@ Public Class SpecificPrintingETA
 
                     .OutTextRowf(g, String.Concat(V("A", "u"), T(String.Concat("(", Surface.m2.Symbol, ")"), lenColUnit)), False)
 
-                    For i = valuePerLine To results.Count - 1
+                    For i As Integer = valuePerLine To results.Count - 1
                         local_lentext = V(results(i).Au.Value(Surface.m2), Surface.m2, False)
                         xCord = lenHead + lenColUnit + colWidth * (i - valuePerLine)
                         .OutTextRowf(g, T(local_lentext, xCord), i = results.Count - 1)
@@ -709,7 +709,7 @@ Public Class SpecificPrintingETA
 
                     .OutTextRowf(g, String.Concat(V("v", "Ed"), T(String.Concat("(", unitV.Symbol, ")"), lenColUnit)), False)
 
-                    For i = valuePerLine To results.Count - 1
+                    For i As Integer = valuePerLine To results.Count - 1
                         local_lentext = V(results(i).ved.Value(unitV), unitV, False)
                         xCord = lenHead + lenColUnit + colWidth * (i - valuePerLine)
                         .OutTextRowf(g, T(local_lentext, xCord), i = results.Count - 1)
@@ -717,7 +717,7 @@ Public Class SpecificPrintingETA
 
                     .OutTextRowf(g, String.Concat(V("v", "Ed"), "/", V("v", "Rd,max"), T("(%)", lenColUnit)), False)
 
-                    For i = valuePerLine To results.Count - 1
+                    For i As Integer = valuePerLine To results.Count - 1
                         local_lentext = F(results(i).ved.Value(unitV) / results(i).vrd_max.Value(unitV) * 100.0, "0.00")
                         xCord = lenHead + lenColUnit + colWidth * (i - valuePerLine)
                         .OutTextRowf(g, T(local_lentext, xCord), i = results.Count - 1)
@@ -727,7 +727,7 @@ Public Class SpecificPrintingETA
 
                     .OutTextRowf(g, String.Concat(V("v", "Rd,c"), T(String.Concat("(", unitV.Symbol, ")"), lenColUnit)), False)
 
-                    For i = valuePerLine To results.Count - 1
+                    For i As Integer = valuePerLine To results.Count - 1
                         local_lentext = V(results(i).vRd_c.Value(unitV), unitV, False)
                         xCord = lenHead + lenColUnit + colWidth * (i - valuePerLine)
                         .OutTextRowf(g, T(local_lentext, xCord), i = results.Count - 1)
@@ -735,7 +735,7 @@ Public Class SpecificPrintingETA
 
                     .OutTextRowf(g, String.Concat(V("v", "Rd,max"), T(String.Concat("(", unitV.Symbol, ")"), lenColUnit)), False)
 
-                    For i = valuePerLine To results.Count - 1
+                    For i As Integer = valuePerLine To results.Count - 1
                         local_lentext = V(results(i).vrd_max.Value(unitV), unitV, False)
                         xCord = lenHead + lenColUnit + colWidth * (i - valuePerLine)
                         .OutTextRowf(g, T(local_lentext, xCord), i = results.Count - 1)
@@ -743,7 +743,7 @@ Public Class SpecificPrintingETA
 
                     .OutTextRowf(g, String.Concat(V("v", "Rd,sy,HDB"), T(String.Concat("(", unitV.Symbol, ")"), lenColUnit)), False)
 
-                    For i = valuePerLine To results.Count - 1
+                    For i As Integer = valuePerLine To results.Count - 1
                         local_lentext = V(results(i).vRd_sy_HDB.Value(unitV), unitV, False)
                         xCord = lenHead + lenColUnit + colWidth * (i - valuePerLine)
                         .OutTextRowf(g, T(local_lentext, xCord), i = results.Count - 1)
@@ -751,7 +751,7 @@ Public Class SpecificPrintingETA
 
                     .OutTextRowf(g, String.Concat(V("v", "Rd,sy,MT"), T(String.Concat("(", unitV.Symbol, ")"), lenColUnit)), False)
 
-                    For i = valuePerLine To results.Count - 1
+                    For i As Integer = valuePerLine To results.Count - 1
                         local_lentext = V(results(i).vRd_sy_MT.Value(unitV), unitV, False)
                         xCord = lenHead + lenColUnit + colWidth * (i - valuePerLine)
                         .OutTextRowf(g, T(local_lentext, xCord), i = results.Count - 1)
@@ -759,7 +759,7 @@ Public Class SpecificPrintingETA
 
                     .OutTextRowf(g, String.Concat(V(InputRessource.Required & " v", "Rd,sy,ZT"), T(String.Concat("(", unitV.Symbol, ")"), lenColUnit)), False)
 
-                    For i = valuePerLine To results.Count - 1
+                    For i As Integer = valuePerLine To results.Count - 1
                         local_lentext = V(results(i).req_vRd_sy_ZT.Value(unitV), unitV, False)
                         xCord = lenHead + lenColUnit + colWidth * (i - valuePerLine)
                         .OutTextRowf(g, T(local_lentext, xCord), i = results.Count - 1)
@@ -768,7 +768,7 @@ Public Class SpecificPrintingETA
                     .OutTextRowf(g, B(BondVerification.MaxGTS))
                     .OutTextRowf(g, String.Concat(" s</bot/ZT/>", T(String.Concat("(", unitL.Symbol, ")"), lenColUnit)), False)
 
-                    For i = valuePerLine To results.Count - 1
+                    For i As Integer = valuePerLine To results.Count - 1
                         local_lentext = B(V(results(i).req_Distance_ZT.Value(unitL), unitL, False))
                         xCord = lenHead + lenColUnit + colWidth * (i - valuePerLine)
                         .OutTextRowf(g, T(local_lentext, xCord), i = results.Count - 1)
@@ -782,7 +782,7 @@ Public Class SpecificPrintingETA
 
     Protected Sub PrintFailureReinforcement(ByRef g As Graphics)
         ' Topping slabs get no failure reinforcement note.
-        If Pos.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.Topping Then Return
+        If Pos.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.Composite Then Return
         Select Case Pos.Common.UnitCase
             ' Norwegen and Finnland, like any unlisted unit case, print no failure
             ' reinforcement.

@@ -1,6 +1,6 @@
 Imports System.Drawing
 Imports ProFi.Contracts
-<HdbSpecificPrinting(0, "1,2,3,4,5,6,7,8,9,10", "ETAA", True, EProduct.FDBII)>
+<HdbSpecificPrinting(0, "1,2,3,4,5,6,7,8,9,10", "ETAA", True, EProduct.Pririra)>
 Public Class SpecificPrintingETAA_FDBII
     Inherits SpecificPrintingETA_FDBII
 

@@ -7,7 +7,7 @@ Imports SellaVia.Measurement
 ''' The attribute registers this printer for the "ETAD" code string and the punching product, next
 ''' to the static printer it inherits from.
 ''' </summary>
-<SolritoSpecificPrinting(0, "1,2,3,4,5,6,7,8,9,10", "ETAD", True, EProduct.Punching)>
+<SolritoSpecificPrinting(0, "1,2,3,4,5,6,7,8,9,10", "ETAD", True, EProduct.Pririra)>
 Public Class SpecificPrintingETAD_FDBII : Inherits SpecificPrintingETA_FDBII
 
   ''' <summary>
@@ -25,6 +25,8 @@ Public Class SpecificPrintingETAD_FDBII : Inherits SpecificPrintingETA_FDBII
   ''' </summary>
   Protected Overrides Sub PrintLoads(ByRef g As Drawing.Graphics)
 
+    Dim locStr As String
+    Dim locUnit As String
     ''' <summary>
     ''' Space for additional definition for ETAD. 
     ''' </summary>
@@ -39,11 +41,8 @@ Public Class SpecificPrintingETAD_FDBII : Inherits SpecificPrintingETA_FDBII
         PrintLine(graphic, My.Resources.InputRessource.SoilPressure, locVarNameService.Items("StaticLoad.Sigma0").Name, locVarNameService.Items("StaticLoad.Sigma0").Index, locStr, locUnit)
       End Sub
 
-    Dim locStr As String
-    Dim locUnit As String
-
     'Punching shear force
-    locStr = Pos.Loads.StaticLoad.VEd(locAppMeasureUnit.PointloadUnit).ToString(locAppMeasureUnit.Format(locAppMeasureUnit.PointloadUnit))
+    locStr = Pos.Loads.StaticLoad.VEd.Value(locAppMeasureUnit.PointloadUnit).ToString(locAppMeasureUnit.Format(locAppMeasureUnit.PointloadUnit))
     locUnit = locAppMeasureUnit.PointloadUnit.Symbol
     PrintLine(g, My.Resources.InputRessource.PiercingLoad, locVarNameService.Items("StaticLoad.VEd").Name, _
           locVarNameService.Items("StaticLoad.VEd").Index, locStr, locUnit)
@@ -54,8 +53,8 @@ Public Class SpecificPrintingETAD_FDBII : Inherits SpecificPrintingETA_FDBII
       Dim locFatMax As String
 
       locFatString = String.Format(" ({0}  </SYM/g/></BOT/f/> ={1:0.0})", My.Resources.InputRessource.Fatique, 1)
-      locFatMin = Pos.Pririra.FatigueDesign.Min(locAppMeasureUnit.PointloadUnit).ToString(locAppMeasureUnit.Format(locAppMeasureUnit.PointloadUnit))
-      locFatMax = Pos.Pririra.FatigueDesign.Max(locAppMeasureUnit.PointloadUnit).ToString(locAppMeasureUnit.Format(locAppMeasureUnit.PointloadUnit))
+      locFatMin = Pos.Pririra.FatigueDesign.Min.Value(locAppMeasureUnit.PointloadUnit).ToString(locAppMeasureUnit.Format(locAppMeasureUnit.PointloadUnit))
+      locFatMax = Pos.Pririra.FatigueDesign.Max.Value(locAppMeasureUnit.PointloadUnit).ToString(locAppMeasureUnit.Format(locAppMeasureUnit.PointloadUnit))
 
       locUnit = locAppMeasureUnit.PointloadUnit.Symbol
       _PageFrame.OutTextRowf(g, String.Format("{0} {1}</TAB/{2}/>{3} / {4} = {5} {6} / {7} {8}", _
@@ -67,12 +66,12 @@ Public Class SpecificPrintingETAD_FDBII : Inherits SpecificPrintingETA_FDBII
       locStr = Pos.Pririra.FatigueDesign.NumberOfLoadCycles.ToString("N0")
 
       Select Case Pos.Pririra.FatigueDesign.DesignCase
-        Case EFatigueLoadingCase.OnlyStaedig
+        Case EFatigueLoadingCase.Manual
           PrintLine(g, My.Resources.InputRessource.LoadAlternationCount, "n", String.Empty, _
                     String.Format("{0:N0}", Pos.Pririra.FatigueDesign.NumberOfLoadCycles), String.Empty)
         ' This case always prints a fixed 1,000,000 cycles (N0 format) instead of the entered
         ' NumberOfLoadCycles.
-        Case EFatigueLoadingCase.StaedigAndPermanent
+        Case EFatigueLoadingCase.Case2_2Directions
           PrintLine(g, My.Resources.InputRessource.LoadAlternationCount & My.Resources.InputRessource.DamageEquivalentWorkingStroke & " n", "", _
                     String.Empty, String.Format("{0:N0}", 1000000), String.Empty)
 
@@ -95,7 +94,7 @@ Public Class SpecificPrintingETAD_FDBII : Inherits SpecificPrintingETA_FDBII
 
     ' Soil pressure and punching area belong only to Stray slabs. The soil pressure row is
     ' printed before the area.
-    If Pos.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.Stray Then
+    If Pos.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.FootingCompact Then
       DefineAdditionalContent(g)
       PrintPunchingArea(g)
     End If
@@ -105,15 +104,15 @@ Public Class SpecificPrintingETAD_FDBII : Inherits SpecificPrintingETA_FDBII
       GetSeismicResults()
 
       'Punching shear force
-      locStr = Pos.Loads.StaticLoad.PunchingShearforceEarthquake(locAppMeasureUnit.PointloadUnit).ToString(locAppMeasureUnit.Format(locAppMeasureUnit.PointloadUnit))
+      locStr = Pos.Loads.StaticLoad.PunchingShearforceEarthquake.Value(locAppMeasureUnit.PointloadUnit).ToString(locAppMeasureUnit.Format(locAppMeasureUnit.PointloadUnit))
       locUnit = locAppMeasureUnit.PointloadUnit.Symbol
       PrintLine(g, My.Resources.InputRessource.PiercingLoad & " " & My.Resources.InputRessource.Seismic, locVarNameService.Items("StaticLoad.VEd").Name, _
             locVarNameService.Items("StaticLoad.VEd").Index & _seismicAddon, locStr, locUnit)
 
       ' Seismic soil pressure prints for Stray slabs always. For InnerSupport it prints only
       ' when sigma0 was entered rather than taken automatically.
-      If Pos.Geometry.Slab.SlabType.Equals(EnumDictionary.SlabTyp.Stray) _
-            Or (Pos.Geometry.Slab.SlabType.Equals(EnumDictionary.SlabTyp.InnerSupport) And _
+      If Pos.Geometry.Slab.SlabType.Equals(EnumDictionary.SlabTyp.FootingCompact) _
+            Or (Pos.Geometry.Slab.SlabType.Equals(EnumDictionary.SlabTyp.SlabDampProof) And _
          Not Pos.Loads.StaticLoad.IsSigma0Auto) Then
 
         Dim locStr2 As String = Pos.Loads.StaticLoad.Sigma0Earthquake(locAppMeasureUnit.DistributedloadUnit).ToString(locAppMeasureUnit.Format(locAppMeasureUnit.DistributedloadUnit))
@@ -146,7 +145,7 @@ Public Class SpecificPrintingETAD_FDBII : Inherits SpecificPrintingETA_FDBII
         Dim locRightStr As String = String.Empty
         ' The seismic design force includes beta. For example, 400 kN × 1.15 = 460 kN, in the
         ' point-load unit.
-        Dim locVEd As Double = Pos.Loads.StaticLoad.PunchingShearforceEarthquake(locAppMeasureUnit.PointloadUnit) * locSeismicResult.BetaFactor
+        Dim locVEd As Double = Pos.Loads.StaticLoad.PunchingShearforceEarthquake.Value(locAppMeasureUnit.PointloadUnit) * locSeismicResult.BetaFactor
 
         .OutTextRowf(g, U(My.Resources.InputRessource.AtTheControlPerimeterSeismic))
 
@@ -170,7 +169,7 @@ Public Class SpecificPrintingETAD_FDBII : Inherits SpecificPrintingETA_FDBII
           ' IsLoadDin4149 is already true inside this block, so the cap always applies. Both
           ' 1.96 and 1.5 become 1.4.
           Dim locFactor As Double = 1.96
-          If Pos.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.Stray OrElse Pos.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.InnerSupport Then
+          If Pos.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.FootingCompact OrElse Pos.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.SlabDampProof Then
             locFactor = 1.5
           End If
           If Pos.Loads.StaticLoad.IsLoadDin4149 Then
@@ -180,7 +179,7 @@ Public Class SpecificPrintingETAD_FDBII : Inherits SpecificPrintingETA_FDBII
           ' InnerSupport prints no left-hand formula. locLeftStr stays empty, but the compare
           ' line is still printed.
           Select Case Pos.Geometry.Slab.SlabType
-            Case EnumDictionary.SlabTyp.Stray
+            Case EnumDictionary.SlabTyp.FootingCompact
               If Pos.Common.DesignCode = "ETAD" Then
                 PrintLine(g, String.Format(My.Resources.InputRessource.PrefactorForX0ToETA120454X1, "V</bot/Rd,max,E/>", "C</bot/Rd,c/>"), String.Empty, (0.12).ToString("0.00"), True)
               End If
@@ -198,7 +197,7 @@ Public Class SpecificPrintingETAD_FDBII : Inherits SpecificPrintingETA_FDBII
                       V(locVarNameService.Items("StaticLoad.Sigma0").Name, locVarNameService.Items("StaticLoad.Sigma0").Index) & " = " & _
                       V(locSeismicResult.VRdc_max, locAppMeasureUnit.PointloadUnit, True))
               End If
-            Case EnumDictionary.SlabTyp.InnerSupport
+            Case EnumDictionary.SlabTyp.SlabDampProof
             Case Else
               ' When the two CRdc values differ, VRdc is rescaled before the factor is applied.
               ' For example, 300 kN / 0.15 × 0.18 = 360 kN.
@@ -216,7 +215,7 @@ Public Class SpecificPrintingETAD_FDBII : Inherits SpecificPrintingETA_FDBII
 
           ' The note is shown only when DesignCode is exactly "ETA", VRdmax_u0 is below
           ' beta·VEd,E, and VRdc still covers VEd·beta.
-          If (Pos.Common.DesignCode = "ETA" AndAlso locSeismicResult.VRdmax_u0 < locSeismicResult.BetaFactor * Pos.Loads.StaticLoad.PunchingShearforceEarthquake(locAppMeasureUnit.PointloadUnit)) _
+          If (Pos.Common.DesignCode = "ETA" AndAlso locSeismicResult.VRdmax_u0 < locSeismicResult.BetaFactor * Pos.Loads.StaticLoad.PunchingShearforceEarthquake.Value(locAppMeasureUnit.PointloadUnit)) _
               And locSeismicResult.VRdc >= locSeismicResult.VEd_x_BetaFactor Then
             .OutTextRow()
             .OutTextMultiRowf(g, String.Format(My.Resources.InputRessource.ThePunchingShearResistanceWithoutShearRein, _
@@ -264,7 +263,7 @@ Public Class SpecificPrintingETAD_FDBII : Inherits SpecificPrintingETA_FDBII
       Dim addOnStr As String = String.Empty
       Dim VaulueString As String = String.Empty
       ' The outer perimeter uses BetaRed, not the BetaFactor used at the control perimeter.
-      Dim locVEd As Double = Pos.Loads.StaticLoad.PunchingShearforceEarthquake(locAppMeasureUnit.PointloadUnit) * locSeismicResult.BetaRed
+      Dim locVEd As Double = Pos.Loads.StaticLoad.PunchingShearforceEarthquake.Value(locAppMeasureUnit.PointloadUnit) * locSeismicResult.BetaRed
 
       With PageFrame
         'Output Seismic

@@ -2,7 +2,7 @@ Imports Pririra.Contracts
 Imports ProFi.Project
 Imports ProFi.Contracts
 
-<SolritoSpecificPrinting(0, "1,2,3,4,5,6,7,8,9,10", "ETANOR", True, EProduct.Punching)>
+<SolritoSpecificPrinting(0, "1,2,3,4,5,6,7,8,9,10", "ETANOR", True, EProduct.Pririra)>
 Public Class SpecificPrintingETANOR_FDBII : Inherits SpecificPrintingETA_FDBII
 
   Public Sub New()

@@ -10,7 +10,7 @@ Imports Pririra.Contracts
 Imports System.Text.RegularExpressions
 
 
-<HdbSpecificPrinting(0, "1,2,3,4,5,6,7,8,9,10", "ETA", True, EProduct.ProfiDurchstanzbewehrungFDBII)>
+<HdbSpecificPrinting(0, "1,2,3,4,5,6,7,8,9,10", "ETA", True, EProduct.Pririra)>
 Public Class SpecificPrintingETA_FDBII
 Inherits SpecificPrintingETA
 
@@ -124,7 +124,7 @@ Inherits SpecificPrintingETA
         With PageFrame
             ' The load increase block is printed only for the PlusWxy_Beta1 option. For all other
             ' options this method prints nothing.
-            If (Pos.Loads.StaticLoad.CalcOptions.GetCalcOption(Of EC2CalcOption).InnerOptions = EC2CalcOption.InnerPerimeterOptions.PlusWxy_Beta1) Then
+            If (Pos.Loads.StaticLoad.CalcOptions.GetCalcOption(Of EC2CalcOption).InnerOptions = EC2CalcOption.InnerPerimeterOptions.PlasticLoadIncrease) Then
                 ' Placeholders {0}–{8} build 1 + u·√((kx·MEd,x/(VEd·W1x))² +
                 ' (ky·MEd,y/(VEd·W1y))²). Example: u = 2.0 m, kx = 0.6, MEd,x = 50 kNm, VEd = 500
                 ' kN, W1x = 4 m² and no y moment give 1 + 2.0 · 0.015 = 1.03. The printed β comes
@@ -173,7 +173,7 @@ Inherits SpecificPrintingETA
             ' This is the design shear in PointloadUnit, already multiplied by β. It is compared
             ' against the resistances below and printed as V Ed · β.
             Dim Ved As Double = Pos.Loads.StaticLoad.VEd.Value(locAppMeasureUnit.PointloadUnit) * results.BetaFactor
-            If Pos.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.FreiAufgelagerteStahlbetondecke Or Pos.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.Stahlbetonkragplatte Then
+            If Pos.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.Slab Or Pos.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.SlabConsole Then
                 UIndex = String.Empty
             End If
 
@@ -187,7 +187,7 @@ Inherits SpecificPrintingETA
             End If
 
             Select Case Pos.Geometry.Slab.SlabType
-                Case EnumDictionary.SlabTyp.FreiAufgelagerteStahlbetondecke, EnumDictionary.SlabTyp.Stahlbetonkragplatte
+                Case EnumDictionary.SlabTyp.Slab, EnumDictionary.SlabTyp.SlabConsole
                     Dim ls As String = F(results.InnerPerimeter.u0 / results.d_crit, locAppMeasureUnit.MainLinearUnit, False)
                     Dim ldminus As ProFi.Contracts.IVarNameWrapper = locVarNameService.Items("Slab.dm")
                     Dim frac As New FentaVan.Formula.Operation With {.Operand1 = New FentaVan.Formula.VarnameOperand With {.Name = "u", .Index = "0"}, .[Operator] = "/", .Operand2 = New FentaVan.Formula.VarnameOperand With {.Name = ldminus.Name, .Index = ldminus.Index}}
@@ -227,7 +227,7 @@ Inherits SpecificPrintingETA
             ' resistance includes the soil pressure inside A crit, so the comparison uses
             ' VRdcAddDeltaVEd. All other slab types compare plain VRdc.
             Select Case Pos.Geometry.Slab.SlabType
-                Case EnumDictionary.SlabTyp.FreiAufgelagerteStahlbetondecke
+                Case EnumDictionary.SlabTyp.Slab
                     PrintLine(g, V("v", "Rd,c,1"), String.Concat("C</bot/Rd,c/>", Dot, "k", Dot, "(100", Dot, "</sym/#114/></bot/l/>", Dot, "f</bot/ck/>)</top/1/3/>", Dot, "2d/a</bot/crit/>"), V(results.InnerPerimeter.vRdc1_m2, locAppMeasureUnit.DistributedloadUnit, True, ""), True)
                     PrintLine(g, V("v", "Rd,c,2"), String.Concat(V("v", "min"), String.Format(" = {0:0.0000}/", results.InnerPerimeter.vmin_Factor), V(S("g"), "C"), Dot, "k", T("3/2"), Dot, V("f", "ck"), T("1/2"), Dot, "2d/a</bot/crit/>"), V(results.InnerPerimeter.vmin_m2, locAppMeasureUnit.DistributedloadUnit, True, ""), True)
                     compareS = GetCompareChar(results.InnerPerimeter.VRdcAddDeltaVEd, Ved)
@@ -241,7 +241,7 @@ Inherits SpecificPrintingETA
                         PrintLine(g, String.Concat(V("V", "Rd,c"), "+ ", S("b"), Dot, "</SYM/D/>V</BOT/Ed/> = </ITA/max/> {", V("v", "Rd,c,1"), "; ", V("v", "Rd,c,2"), "} ", Dot, V("u", UIndex), Dot, "d + ", S("b"), Dot, 0.5.ToString("0.0"), Dot, V("A", "crit"), Dot, V(locVarNameService.Items("StaticLoad.Sigma0").Name, locVarNameService.Items("StaticLoad.Sigma0").Index), " = ", V(results.InnerPerimeter.VRdcAddDeltaVEd, locAppMeasureUnit.PointloadUnit, True, "")), compareS, rhs)
                     End If
 
-                Case EnumDictionary.SlabTyp.Stahlbetonkragplatte
+                Case EnumDictionary.SlabTyp.SlabConsole
                     PrintLine(g, V("v", "Rd,c,1"), String.Concat("C</bot/Rd,c/>", Dot, "k", Dot, "(100", Dot, "</sym/#114/></bot/l/>", Dot, "f</bot/ck/>)</top/1/3/>", Dot, "2d/a</bot/crit/>"), V(results.InnerPerimeter.vRdc1_m2, locAppMeasureUnit.DistributedloadUnit, True, ""), True)
                     PrintLine(g, V("v", "Rd,c,2"), String.Concat(V("v", "min"), String.Format(" = {0:0.0000}/", results.InnerPerimeter.vmin_Factor), V(S("g"), "C"), Dot, "k", T("3/2"), Dot, V("f", "ck"), T("1/2"), Dot, "2d/a</bot/crit/>"), V(results.InnerPerimeter.vmin_m2, locAppMeasureUnit.DistributedloadUnit, True, ""), True)
                     compareS = GetCompareChar(results.InnerPerimeter.VRdcAddDeltaVEd, Ved)
@@ -472,14 +472,14 @@ Inherits SpecificPrintingETA
             ' pressure over A lsw and is compared as VRdc_aAddDeltaVEd. Other slab types compare
             ' VRdc_a.
             Select Case Pos.Geometry.Slab.SlabType
-                Case EnumDictionary.SlabTyp.FreiAufgelagerteStahlbetondecke
+                Case EnumDictionary.SlabTyp.Slab
                     PrintLine(g, V("v", "Rd,c,out 1"), String.Concat("C</bot/Rd,c,out/>", Dot, "k", Dot, "(100", Dot, "</sym/#114/></bot/l/>", Dot, "f</bot/ck/>)</top/1/3/>"), V(results.OuterPerimeter.vRdc_a_m2, locAppMeasureUnit.DistributedloadUnit, True, ""), True)
                     PrintLine(g, V("v", "Rd,c,out 2"), String.Concat(V("v", "min"), String.Format(" = {0:0.0000}/", results.InnerPerimeter.vmin_Factor), V(S("g"), "C"), Dot, "k", T("3/2"), Dot, V("f", "ck"), T("1/2")), V(results.OuterPerimeter.vmin_a_m2, locAppMeasureUnit.DistributedloadUnit, True, ""), True)
                     compareS = GetCompareChar(results.OuterPerimeter.VRdc_aAddDeltaVEd, Ved)
                     rhs = String.Format(V(Ved, locAppMeasureUnit.PointloadUnit, True, "") & " = " & V("V", "Ed") & Dot & betaRedSymbol)
                     PrintLine(g, String.Concat(V("V", "Rd,c,out"), "+ </SYM/D/>V</BOT/Ed,out/> = </ITA/max/> {", V("v", "Rd,c,out 1"), "; ", V("v", "Rd,c,out 2"), "} ", Dot, V("u", "out, prov"), Dot, "d + ", V("A", "lsw"), Dot, V(locVarNameService.Items("StaticLoad.Sigma0").Name, locVarNameService.Items("StaticLoad.Sigma0").Index), " = ", V(results.OuterPerimeter.VRdc_aAddDeltaVEd, locAppMeasureUnit.PointloadUnit, True, "")), compareS, rhs)
 
-                Case EnumDictionary.SlabTyp.Stahlbetonkragplatte
+                Case EnumDictionary.SlabTyp.SlabConsole
                     PrintLine(g, V("v", "Rd,c,out 1"), String.Concat("C</bot/Rd,c,out/>", Dot, "k", Dot, "(100", Dot, "</sym/#114/></bot/l/>", Dot, "f</bot/ck/>)</top/1/3/>"), V(results.OuterPerimeter.vRdc_a_m2, locAppMeasureUnit.DistributedloadUnit, True, ""), True)
                     PrintLine(g, V("v", "Rd,c,out 2"), String.Concat(V("v", "min"), String.Format(" = {0:0.0000}/", results.InnerPerimeter.vmin_Factor), V(S("g"), "C"), Dot, "k", T("3/2"), Dot, V("f", "ck"), T("1/2")), V(results.OuterPerimeter.vmin_a_m2, locAppMeasureUnit.DistributedloadUnit, True, ""), True)
                     compareS = GetCompareChar(results.OuterPerimeter.VRdc_aAddDeltaVEd, Ved)
@@ -525,9 +525,9 @@ Inherits SpecificPrintingETA
                         ' Case2 prints the min formula and Case3 prints the value alone. Any other
                         ' case prints no k fat,c row.
                         Select Case Pos.Pririra.FatigueDesign.DesignCase
-                            Case EFatigueLoadingCase.Case2
+                            Case EFatigueLoadingCase.Case1_1Directions
                                 PrintLine(g, V("k", "fat,c"), "</ITA/min/> {0.5; 1-log n/ 14}", fatResults.k_Fat_VRdc_out.ToString(FatigueDesign_NumberFormat), True)
-                            Case EFatigueLoadingCase.Case3
+                            Case EFatigueLoadingCase.Case2_2Directions
                                 PrintLine(g, V("k", "fat,c"), "", fatResults.k_Fat_VRdc_out.ToString(FatigueDesign_NumberFormat), True)
                         End Select
 
@@ -716,7 +716,7 @@ Inherits SpecificPrintingETA
 
             t.HeaderCells(0).Content = New FentaVan.Printing.Table.TableCells.TextCell(My.Resources.InputRessource.CircularRing, .Font)
 
-            t.HeaderCells(1).Content = New FentaVan.Printing.Table.TableCells.FormatCell(My.Resources.InputRessource.Provided & IIf(Pos.Pririra.DirectionOfLoad = EDirectionOfLoad.Up, "</TOP/1)/>", String.Empty).ToString(), .Font)
+            t.HeaderCells(1).Content = New FentaVan.Printing.Table.TableCells.FormatCell(My.Resources.InputRessource.Provided & IIf(Pos.Pririra.DirectionOfLoad = EDirectionOfLoad.Tension, "</TOP/1)/>", String.Empty).ToString(), .Font)
 
             t.HeaderCells(2).Content = New FentaVan.Printing.Table.TableCells.TextCell(My.Resources.InputRessource.RequiredWrittenOut, .Font)
 
@@ -749,7 +749,7 @@ Inherits SpecificPrintingETA
 
             ' The footnote for the marker on the "Provided" header sits one row back. Without it,
             ' the cursor moves back two rows.
-            If Pos.Pririra.DirectionOfLoad = EDirectionOfLoad.Up Then
+            If Pos.Pririra.DirectionOfLoad = EDirectionOfLoad.Tension Then
                 .Row -= 1
                 .OutTextRowf(g, "</TOP/1)/>" & My.Resources.InputRessource.SpecificPrintingETA_FDBII_PrintCalculation_InCaseOfLoadDirectionDownOnlyApproximatelyVerticalBarsAreTakenIntoAccount)
             Else
@@ -785,10 +785,10 @@ Inherits SpecificPrintingETA
             Dim fatiqueFactor As Double = 1
             ' fatiqueFactor is used only in the header text and does not change the values in the
             ' table.
-            If Pos.Pririra.FatigueDesign.DesignCase = EFatigueLoadingCase.Case3 Then fatiqueFactor = 1.2
+            If Pos.Pririra.FatigueDesign.DesignCase = EFatigueLoadingCase.Case2_2Directions Then fatiqueFactor = 1.2
 
             t.HeaderCells(0).Content = New FentaVan.Printing.Table.TableCells.TextCell(My.Resources.InputRessource.CircularRing, .Font)
-            t.HeaderCells(1).Content = New FentaVan.Printing.Table.TableCells.FormatCell(My.Resources.InputRessource.Provided & IIf(Pos.Pririra.DirectionOfLoad = EDirectionOfLoad.Up, "</TOP/1)/>", String.Empty).ToString(), .Font)
+            t.HeaderCells(1).Content = New FentaVan.Printing.Table.TableCells.FormatCell(My.Resources.InputRessource.Provided & IIf(Pos.Pririra.DirectionOfLoad = EDirectionOfLoad.Tension, "</TOP/1)/>", String.Empty).ToString(), .Font)
             t.HeaderCells(2).Content = New ColumnSpan2Cell(.Font, My.Resources.InputRessource.RequiredWrittenOut, String.Format("{0} (</SYM/g/></BOT/fat/> = {1:0.0})*", My.Resources.InputRessource.Fatique, fatiqueFactor), My.Resources.InputRessource.AtRest)
             t.HeaderCells(2).ColumnSpan = 2
 
@@ -808,7 +808,7 @@ Inherits SpecificPrintingETA
             Next
 
             t.Draw(g, PageFrame)
-            If Pos.Pririra.DirectionOfLoad = EDirectionOfLoad.Up Then
+            If Pos.Pririra.DirectionOfLoad = EDirectionOfLoad.Tension Then
                 .Row -= 1
                 .OutTextRowf(g, "</TOP/1)/>" & My.Resources.InputRessource.SpecificPrintingETA_FDBII_PrintCalculation_InCaseOfLoadDirectionDownOnlyApproximatelyVerticalBarsAreTakenIntoAccount)
             Else
@@ -855,7 +855,7 @@ Inherits SpecificPrintingETA
                 End If
                 .OutTextRow(False)
 
-                If Pos.Pririra.BondProof.AssemblingLatticeGirderProperties.Type = ELatticeGirderType.AssemblingLatticeGirder Then
+                If Pos.Pririra.BondProof.AssemblingLatticeGirderProperties.Type = ELatticeGirderType.E Then
                     .OutTextRowf(g, String.Concat(My.Resources.BondVerification.LatticeGirder, " (MT): ", T(Pos.Pririra.BondProof.AssemblingLatticeGirderProperties.Name, tabLeft), T(String.Concat(My.Resources.BondVerification.ShearTruss, "(ZT): "), tabStr), T(Pos.Pririra.BondProof.AdditionalLatticeGirderProperties.Name, tabStr + tabLeft)))
                 Else
                     .OutTextRowf(g, String.Concat(My.Resources.BondVerification.TrussAssembly, "(MT): ", T(Pos.Pririra.BondProof.AssemblingLatticeGirderProperties.Name, tabLeft), T(String.Concat(My.Resources.BondVerification.ShearTruss, "(ZT): "), tabStr), T(Pos.Pririra.BondProof.AdditionalLatticeGirderProperties.Name, tabStr + tabLeft)))
@@ -881,7 +881,7 @@ Inherits SpecificPrintingETA
                     deductibleLoad = V(0.0, locAppMeasureUnit.DistributedloadUnit, True, "")
                 End If
                 ' An upward load prints the deductible load with a leading minus.
-                If Pos.Pririra.DirectionOfLoad = EDirectionOfLoad.Up Then deductibleLoad = "-" & deductibleLoad
+                If Pos.Pririra.DirectionOfLoad = EDirectionOfLoad.Tension Then deductibleLoad = "-" & deductibleLoad
                 .OutTextRowf(g, String.Concat(My.Resources.BondVerification.DeductibleLoad, ":", T(deductibleLoad, tabLeft)))
                 .Row -= 1
                 ' β is derived from the load increase percentage. Example: 10 % gives 1.10, which
@@ -906,9 +906,9 @@ Inherits SpecificPrintingETA
 
                 .OutTextRowf(g, String.Concat(T(String.Concat(My.Resources.BondVerification.LoadFactorIncrease, ":"), tabStr), T(String.Concat(beta.ToString("0.00"), strComeFromFD2), tabStr + tabLeft)))
                 Select Case Pos.Pririra.DirectionOfLoad
-                    Case EDirectionOfLoad.Down
+                    Case EDirectionOfLoad.Compression
                         .OutTextRowf(g, String.Concat(My.Resources.BondVerification.LoadFrom, ":", T(My.Resources.BondVerification.down, tabLeft)))
-                    Case EDirectionOfLoad.Up
+                    Case EDirectionOfLoad.Tension
                         .OutTextRowf(g, String.Concat(My.Resources.BondVerification.LoadFrom, ":", T(My.Resources.BondVerification.up, tabLeft)))
                 End Select
 
@@ -1178,7 +1178,7 @@ Inherits SpecificPrintingETA
         Select Case Pos.Geometry.Slab.ReinforcementInputOptionIndex
             ' Each case casts RhoProvider to the type matching the input option. A mismatch throws
             ' InvalidCastException.
-            Case EInputOptionsReinforcement.AsProv
+            Case EInputOptionsReinforcement.Area
                 asProv = CType(Pos.Geometry.Slab.RhoProvider, reinfArea).asX(locAppMeasureUnit.AsSurfaceUnit).ToString(locAppMeasureUnit.Format(locAppMeasureUnit.AsSurfaceUnit))
                 rhoX = locAppMeasureUnit.AsSurfaceUnit.Symbol & "/m"
                 rho = "(" & V(locVarNameService.Items("rhoSimple.RhoX")) & " = " & F(Pos.Geometry.Slab.RhoProvider.GetRohX, "0.00") & " %)"
@@ -1191,7 +1191,7 @@ Inherits SpecificPrintingETA
                 If Not results Is Nothing Then rhoX &= compare(Pos.Geometry.Slab.RhoProvider.GetRoh(), results.MaxRho) & F(results.MaxRho, "0.00") & " %"
                 PrintLine(g, My.Resources.InputRessource.ReinforcementRatio, locVarNameService.Items("rhoSimple.Rho").Name, locVarNameService.Items("rhoSimple.Rho").Index, asProv, rhoX)
 
-            Case EInputOptionsReinforcement.CountAndDiameter
+            Case EInputOptionsReinforcement.BarCountAndDiameter
                 asProv = CType(Pos.Geometry.Slab.RhoProvider, BarCountAndDiameter).BarCountX.ToString & " </SYM/#198/>" & CType(Pos.Geometry.Slab.RhoProvider, BarCountAndDiameter).DiameterX(locAppMeasureUnit.SlabLinearUnit).ToString(locAppMeasureUnit.Format(locAppMeasureUnit.SlabLinearUnit))
                 rhoX = String.Empty
                 rho = "(" & V(locVarNameService.Items("rhoSimple.RhoX")) & " = " & F(Pos.Geometry.Slab.RhoProvider.GetRohX, "0.00") & " %)"
@@ -1204,7 +1204,7 @@ Inherits SpecificPrintingETA
                 If Not results Is Nothing Then rhoX &= compare(Pos.Geometry.Slab.RhoProvider.GetRoh(), results.MaxRho) & F(results.MaxRho, "0.00") & " %"
                 PrintLine(g, My.Resources.InputRessource.ReinforcementRatio, locVarNameService.Items("rhoSimple.Rho").Name, locVarNameService.Items("rhoSimple.Rho").Index, asProv, rhoX)
 
-            Case EInputOptionsReinforcement.CenterDistanceAndDiameter
+            Case EInputOptionsReinforcement.BarDistanceAndDiameter
                 asProv = "</SYM/#198/>" & CType(Pos.Geometry.Slab.RhoProvider, BarDistanceAndDiameter).DiameterX(locAppMeasureUnit.SlabLinearUnit).ToString(locAppMeasureUnit.Format(locAppMeasureUnit.SlabLinearUnit)) & " / " & CType(Pos.Geometry.Slab.RhoProvider, BarDistanceAndDiameter).BarDistanceX(locAppMeasureUnit.SlabLinearUnit).ToString(locAppMeasureUnit.Format(locAppMeasureUnit.SlabLinearUnit))
                 rhoX = locAppMeasureUnit.SlabLinearUnit.Symbol
                 rho = "(" & V(locVarNameService.Items("rhoSimple.RhoX")) & " = " & F(Pos.Geometry.Slab.RhoProvider.GetRohX, "0.00") & " %)"
@@ -1217,7 +1217,7 @@ Inherits SpecificPrintingETA
                 If Not results Is Nothing Then rhoX &= compare(Pos.Geometry.Slab.RhoProvider.GetRoh(), results.MaxRho) & F(results.MaxRho, "0.00") & " %"
                 PrintLine(g, My.Resources.InputRessource.ReinforcementRatio, locVarNameService.Items("rhoSimple.Rho").Name, locVarNameService.Items("rhoSimple.Rho").Index, asProv, rhoX)
 
-            Case EInputOptionsReinforcement.Rho
+            Case EInputOptionsReinforcement.Ratio
                 asProv = CType(Pos.Geometry.Slab.RhoProvider, rhoSimple).Rho.ToString("0.0##")
                 ' As per metre width equals ρ[%] · d[cm] in cm²/m. Example: 0.5 % and d = 20 cm
                 ' give 10 cm²/m. The X value is shown for both the x and y labels.

@@ -6,7 +6,7 @@ Imports FentaVan.Formula.Core
 Imports Pririra.Contracts
 Imports System.Text.RegularExpressions
 
-<HdbSpecificPrinting(0, "1,2,3,4,5,6,7,8,9,10", "ETA, ETAD", False, EProduct.FDBII)>
+<HdbSpecificPrinting(0, "1,2,3,4,5,6,7,8,9,10", "ETA, ETAD", False, EProduct.Pririra)>
 Public Class SpecificShortPrintingETA_FDBII
 	Inherits SpecificShortPrintingETA
 
@@ -134,9 +134,9 @@ Public Class SpecificShortPrintingETA_FDBII
 			svalue = Me.Pos.Pririra.FatigueDesign.NumberOfLoadCycles.ToString("N0")
 			Select Case Me.Pos.Pririra.FatigueDesign.DesignCase
 				'Falls beides maßgebend ist. 
-				Case EFatigueLoadingCase.LongLivedCaseOrBoth
+				Case EFatigueLoadingCase.Manual
 					Me.PrintLine(g, My.Resources.InputRessource.LoadAlternationCount, "n", String.Empty, String.Format("{0:N0}", Me.Pos.Pririra.FatigueDesign.NumberOfLoadCycles), String.Empty)
-				Case EFatigueLoadingCase.DamageEquivalentStrokeCase
+				Case EFatigueLoadingCase.Case2_2Directions
 					' The damage-equivalent case always prints 1,000,000 cycles, not
 					' NumberOfLoadCycles. Other design cases print no cycle line.
 					Me.PrintLine(g, String.Concat(My.Resources.InputRessource.LoadAlternationCount, My.Resources.InputRessource.DamageEquivalentWorkingStroke, " n"), "", String.Empty, String.Format("{0:N0}", 1000000), String.Empty)
@@ -158,7 +158,7 @@ Public Class SpecificShortPrintingETA_FDBII
 		End If
 		' Soil pressure prints only for circular slabs, and the seismic one at 142 prints for
 		' raft foundations too when Sigma0 is not automatic.
-		If (Me.Pos.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.CircularSlab) Then
+		If (Me.Pos.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.FootingCompact) Then
 			PrintPrunchingArea(g)
 			Me.PrintPunchingArea(g)
 		End If
@@ -173,7 +173,7 @@ Public Class SpecificShortPrintingETA_FDBII
 			Me.PrintLine(g, My.Resources.InputRessource.PiercingLoad & " " & My.Resources.InputRessource.Seismic, locVarNameService.Items("StaticLoad.VEd").Name, locVarNameService.Items("StaticLoad.VEd").Index & _seismicAddon, svalue, sunit)
 
 			' And binds tighter than Or: circular slab, or raft foundation with manual Sigma0.
-			If Me.Pos.Geometry.Slab.SlabType.Equals(EnumDictionary.SlabTyp.CircularSlab) Or (Me.Pos.Geometry.Slab.SlabType.Equals(EnumDictionary.SlabTyp.RaftFoss) And Not Me.Pos.Loads.StaticLoad.IsSigma0Auto) Then
+			If Me.Pos.Geometry.Slab.SlabType.Equals(EnumDictionary.SlabTyp.FootingCompact) Or (Me.Pos.Geometry.Slab.SlabType.Equals(EnumDictionary.SlabTyp.SlabDampProof) And Not Me.Pos.Loads.StaticLoad.IsSigma0Auto) Then
 				Dim sig0value, sig0unit As String
 				sig0value = Me.Pos.Loads.StaticLoad.Sigma0Earthquake(locAppMeasureUnit.DistributedloadUnit).ToString(locAppMeasureUnit.Format(locAppMeasureUnit.DistributedloadUnit))
 				sig0unit = locAppMeasureUnit.DistributedloadUnit.Symbol
@@ -187,7 +187,7 @@ Public Class SpecificShortPrintingETA_FDBII
 		' 0.556 rounds to 0.56, and against Rho 0.55 that exceeds 0.5501, so the proof fails.
 		' A True result means the failure text is already printed and the caller must not
 		' print results.
-		If Math.Round(results.MinRhoMoments(), 2) > results.Rho + 0.0001 Then
+		If System.Math.Round(results.MinRhoMoments(), 2) > results.Rho + 0.0001 Then
 			With Me._PageFrame
 				Me.PrintComment10529(g, results)
 
@@ -205,7 +205,7 @@ Public Class SpecificShortPrintingETA_FDBII
 		' Both values are rounded to three decimals to match the "0.0##" format, so the sign
 		' agrees with the printed numbers. 0.8764 and 0.8756 both give 0.876, which yields
 		' "=".
-		Dim value = Math.Round(value1, 3) - Math.Round(value2, 3)
+		Dim value = System.Math.Round(value1, 3) - System.Math.Round(value2, 3)
 
 		If value < 0 Then
 			Return "<"c
@@ -230,7 +230,7 @@ Public Class SpecificShortPrintingETA_FDBII
 				' The maximum check runs before the minimum check. MaxRho is rounded to two
 				' decimals: MaxRho 1.999 becomes 2.00, which does not fall below Rho 2.00 −
 				' 0.0001, so the check passes.
-				If (Math.Round(result.MaxRho, 2) < result.Rho - 0.0001) Then
+				If (System.Math.Round(result.MaxRho, 2) < result.Rho - 0.0001) Then
 					.OutTextRow()
 					.OutTextRowf(g, String.Format(My.Resources.InputRessource.ExistingReinforcementRatioIsLargerThanTheMaxPermitted, result.Rho, result.MaxRho))
 
@@ -248,7 +248,7 @@ Public Class SpecificShortPrintingETA_FDBII
 					svalue = result.InnerPerimeter.u1().ToString(locAppMeasureUnit.Format(locAppMeasureUnit.MainLinearUnit))
 					sunit = locAppMeasureUnit.MainLinearUnit.Symbol
 					' These slab types print the perimeter symbol without the index "1".
-					If Me.Pos.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.CircularSlab Or Me.Pos.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.RaftFoss Then
+					If Me.Pos.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.FootingCompact Or Me.Pos.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.SlabDampProof Then
 						Me.PrintLine(g, My.Resources.InputRessource.LengthOfPerimeter, "u", "", svalue, sunit)
 					Else
 						Me.PrintLine(g, My.Resources.InputRessource.LengthOfPerimeter, "u", "1", svalue, sunit)
@@ -352,7 +352,7 @@ Public Class SpecificShortPrintingETA_FDBII
 							' Counts the girders whose Length is within 0.001 of 200. A
 							' non-zero count adds the footnote mark "1)" to every type key
 							' ending in "- 40" or "- 400", and prints the footnote line below.
-							init.LatticeGirderCount = result.Arrangement.LatticeGirders.Where(Function(n) Math.Abs(n.Length - 200) < 0.001).Count
+							init.LatticeGirderCount = result.Arrangement.LatticeGirders.Where(Function(n) System.Math.Abs(n.Length - 200) < 0.001).Count
 							' Aggregate has no seed, so GirdersCount must hold at least one
 							' entry or it throws InvalidOperationException. Nothing here
 							' catches that. Output looks like "2 x A; 4 x B".
@@ -392,10 +392,10 @@ Public Class SpecificShortPrintingETA_FDBII
 			Function(value1, value2)
 				' Both values are rounded to two decimals like the "0.00" display, so 1.996
 				' against 2.00 prints " = ".
-				Dim value As Double = Math.Round(value1, 2)
-				If value < Math.Round(value2, 2) Then
+				Dim value As Double = System.Math.Round(value1, 2)
+				If value < System.Math.Round(value2, 2) Then
 					Return " < "
-				ElseIf value > Math.Round(value2, 2) Then
+				ElseIf value > System.Math.Round(value2, 2) Then
 					Return " > "
 				Else
 					Return " = "
@@ -404,7 +404,7 @@ Public Class SpecificShortPrintingETA_FDBII
 
 		Dim svalue, sRelation, sunit As String
 		Select Case Me.Pos.Geometry.Slab.ReinforcementInputOptionIndex
-			Case Project.EInputOptionsReinforcement.Simple
+			Case Project.EInputOptionsReinforcement.Area
 				' RhoProvider must be a reinfArea for this option, or CType throws.
 				svalue = CType(Me.Pos.Geometry.Slab.RhoProvider, reinfArea).asX(locAppMeasureUnit.AsSurfaceUnit).ToString(locAppMeasureUnit.Format(locAppMeasureUnit.AsSurfaceUnit))
 				sunit = locAppMeasureUnit.AsSurfaceUnit.Symbol & "/m"
@@ -420,7 +420,7 @@ Public Class SpecificShortPrintingETA_FDBII
 				sunit &= PrintRelation(Me.Pos.Geometry.Slab.RhoProvider.GetRoh, result.MaxRho) & F(result.MaxRho, "0.00") & " %"
 				Me.PrintLine(g, My.Resources.InputRessource.ReinforcementRatio, locVarNameService.Items("rhoSimple.Rho").Name, locVarNameService.Items("rhoSimple.Rho").Index, svalue, sunit)
 
-			Case Project.EInputOptionsReinforcement.BarsAndDiameter
+			Case Project.EInputOptionsReinforcement.BarCountAndDiameter
 				' RhoProvider must be a BarCountAndDiameter for this option.
 				svalue = CType(Me.Pos.Geometry.Slab.RhoProvider, BarCountAndDiameter).BarCountX.ToString & " </SYM/#198/>" & CType(Me.Pos.Geometry.Slab.RhoProvider, BarCountAndDiameter).DiameterX(locAppMeasureUnit.SlabLinearUnit).ToString(locAppMeasureUnit.Format(locAppMeasureUnit.SlabLinearUnit))
 				sunit = String.Empty
@@ -436,7 +436,7 @@ Public Class SpecificShortPrintingETA_FDBII
 				sunit &= PrintRelation(Me.Pos.Geometry.Slab.RhoProvider.GetRoh, result.MaxRho) & F(result.MaxRho, "0.00") & " %"
 				Me.PrintLine(g, My.Resources.InputRessource.ReinforcementRatio, locVarNameService.Items("rhoSimple.Rho").Name, locVarNameService.Items("rhoSimple.Rho").Index, svalue, sunit)
 
-			Case Project.EInputOptionsReinforcement.DistanceAndDiameter
+			Case Project.EInputOptionsReinforcement.BarDistanceAndDiameter
 				' RhoProvider must be a BarDistanceAndDiameter for this option.
 				svalue = "</SYM/#198/>" & CType(Me.Pos.Geometry.Slab.RhoProvider, BarDistanceAndDiameter).DiameterX(locAppMeasureUnit.SlabLinearUnit).ToString(locAppMeasureUnit.Format(locAppMeasureUnit.SlabLinearUnit)) &
 				   " / " & CType(Me.Pos.Geometry.Slab.RhoProvider, BarDistanceAndDiameter).BarDistanceX(locAppMeasureUnit.SlabLinearUnit).ToString(locAppMeasureUnit.Format(locAppMeasureUnit.SlabLinearUnit))
@@ -454,7 +454,7 @@ Public Class SpecificShortPrintingETA_FDBII
 				sunit &= PrintRelation(Me.Pos.Geometry.Slab.RhoProvider.GetRoh, result.MaxRho) & F(result.MaxRho, "0.00") & " %"
 				Me.PrintLine(g, My.Resources.InputRessource.ReinforcementRatio, locVarNameService.Items("rhoSimple.Rho").Name, locVarNameService.Items("rhoSimple.Rho").Index, svalue, sunit)
 
-			Case Project.EInputOptionsReinforcement.ReinforcementRatio
+			Case Project.EInputOptionsReinforcement.Ratio
 				' RhoProvider must be a rhoSimple for this option.
 				svalue = CType(Me.Pos.Geometry.Slab.RhoProvider, rhoSimple).Rho.ToString("0.0##")
 				' asX and asY are both derived from the X ratio as rho(%) times dm(cm), which

@@ -249,7 +249,7 @@ namespace ProFi.Windows.ViewModels
         }
         if (getPosition().Results != null)
         {
-          Printing.PreView(EPrintSubject.PrintPosition);
+          Printing.PreView(EPrintSubject.Results);
         }
       }
     }
@@ -265,7 +265,7 @@ namespace ProFi.Windows.ViewModels
         }
         if (getPosition().Results != null)
         {
-          Printing.Print(EPrintSubject.PrintPosition);
+          Printing.Print(EPrintSubject.Results);
         }
       }
     }
@@ -285,7 +285,7 @@ namespace ProFi.Windows.ViewModels
         _messageBoxQuestion.Filter = "PNG files (*.png)|*.png|JPG files (*.jpg)|*.jpg|GIF files (*.gif)|*.gif|EMF files (*.emf)|*.emf";
         if (_messageBoxQuestion.ShowDialog() == System.Windows.Forms.DialogResult.OK)
         {
-          Printing.PrintImage(EPrintSubject.PrintPosition, _messageBoxQuestion.FileName);
+          Printing.PrintImage(EPrintSubject.Results, _messageBoxQuestion.FileName);
         }
       }
     }

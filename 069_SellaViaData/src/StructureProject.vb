@@ -9,10 +9,11 @@ Imports SellaVia.Data.Internal
 Public Class StructureProject
     Inherits DataElement
     Implements IDataXMLValues
+    Implements SellaVia.IStructureProject
 
     Private ReadOnly m_bp() As String = {String.Empty, String.Empty, String.Empty}
 
-    Public Property PrNr As String = String.Empty
+    Public Property PrNr As String = String.Empty Implements SellaVia.IStructureProject.PrNr
     Public Property Memo1 As String = String.Empty
     Public Property Memo2 As String = String.Empty
     Public Property Memo3 As String = String.Empty
@@ -20,7 +21,7 @@ Public Class StructureProject
     ''' <summary>
     ''' Building-project line 0 to 2.
     ''' </summary>
-    Public Property BP(ByVal index As Byte) As String
+    Public Property BP(ByVal index As Byte) As String Implements SellaVia.IStructureProject.BP
         Get
             Return m_bp(index)
         End Get

@@ -402,5 +402,14 @@ Namespace My.Resources
                 Return ResourceManager.GetString("VerySmooth", resourceCulture)
             End Get
         End Property
+        
+        '''<summary>
+        '''  Looks up a localized string similar to bj DIN 1045-1:2008-08.
+        '''</summary>
+        Friend Shared ReadOnly Property bj() As String
+            Get
+                Return ResourceManager.GetString("bj", resourceCulture)
+            End Get
+        End Property
     End Class
 End Namespace
