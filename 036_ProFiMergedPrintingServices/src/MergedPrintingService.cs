@@ -108,7 +108,8 @@ namespace ProFi.MergedPrinting.Services
         #endregion //IApplicationServices
 
         #region IMergedPrintingService
-        ImageSource m_IconImageSource = new ImageSourceConverter().ConvertFromString("pack://application:,,,/ProFi.Windows.Controls;component/Images/ProFi.ico") as ImageSource;
+        // Made when the WPF preview asks for it: a field of a WPF type would keep the class from loading where WPF is missing (Mono).
+        ImageSource m_IconImageSource => new ImageSourceConverter().ConvertFromString("pack://application:,,,/ProFi.Windows.Controls;component/Images/ProFi.ico") as ImageSource;
         /// <summary>
         /// Positions for the print job to place in the visitor string array
         /// </summary>
@@ -161,6 +162,14 @@ namespace ProFi.MergedPrinting.Services
         /// delegate. Without a WPF application it returns at once, and the loops just spin.
         /// </summary>
         public static void DoEvents()
+        {
+            // Where WPF is not loaded there is no WPF application (Mono has no WPF at all).
+            if (Array.Exists(AppDomain.CurrentDomain.GetAssemblies(), assembly => assembly.GetName().Name == "PresentationFramework"))
+                DoDispatcherEvents();
+        }
+
+        [System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.NoInlining)]
+        private static void DoDispatcherEvents()
         {
             if (Application.Current != null)
             {

@@ -25,14 +25,6 @@ Public Class Printing
     Private _PrintOrPreView As PrintOrPreView
 
 
-    <Runtime.InteropServices.DllImport("gdi32.dll")> _
-    Private Shared Function CopyEnhMetaFile(ByVal hemfSrc As System.IntPtr, ByVal lpszFile As String) As System.IntPtr
-    End Function
-
-    <Runtime.InteropServices.DllImport("gdi32.dll")> _
-    Private Shared Function DeleteEnhMetaFile(ByVal hemf As System.IntPtr) As Integer
-    End Function
-
     Private Enum PrintOrPreView
         PreView
         Print
@@ -57,52 +49,20 @@ Public Class Printing
         Dim count = 0
         For Each img As Drawing.Image In PrintImages
             count += 1
-            Dim x As Drawing.Imaging.Metafile
-            Using stream As New System.IO.MemoryStream()
-                ' The Metafile constructor needs a reference device context. The screen DC is used
-                ' and released right after the metafile is created.
-                Using grap = Drawing.Graphics.FromHwndInternal(IntPtr.Zero)
-                    Dim hdc As IntPtr = grap.GetHdc()
-                    ' The frame is a tenth of the image's physical size, and ScaleTransform(10,
-                    ' 10) below multiplies the drawing back by ten, so the two factors must change
-                    ' together. For example, a width of 21000 gives a frame 2100 wide.
-                    x = New System.Drawing.Imaging.Metafile(stream, hdc,
-                                                            New System.Drawing.RectangleF(0, 0, img.PhysicalDimension.Width / 10, img.PhysicalDimension.Height / 10), Imaging.MetafileFrameUnit.Millimeter, Imaging.EmfType.EmfPlusOnly)
-
-                    grap.ReleaseHdc(hdc)
-                    grap.Dispose()
-                End Using
-            End Using
-            Using g As Drawing.Graphics = Drawing.Graphics.FromImage(CType(x, Drawing.Image))
-
-                g.SmoothingMode = Drawing.Drawing2D.SmoothingMode.HighQuality
-                g.InterpolationMode = Drawing.Drawing2D.InterpolationMode.HighQualityBicubic
-                g.PixelOffsetMode = Drawing.Drawing2D.PixelOffsetMode.HighQuality
-                g.CompositingQuality = Drawing.Drawing2D.CompositingQuality.HighQuality
-                Dim vv = x.GetMetafileHeader
-                g.ScaleTransform(10, 10)
-                g.PageUnit = System.Drawing.GraphicsUnit.Millimeter
-                g.DrawImage(CType(img, Drawing.Image), 0, 0)
-
-            End Using
-            ' Taken after the Graphics above is disposed, so the recording is complete. The caller
-            ' owns this handle, so DeleteEnhMetaFile must follow the copy.
-            Dim hemf As IntPtr = x.GetHenhmetafile()
             If (Not System.IO.Directory.Exists(path)) Then
                 System.IO.Directory.CreateDirectory(path)
             End If
 
-            ' The path must be non-empty. The backslash is added only once, even though this runs
+            ' The path must be non-empty. The separator is added only once, even though this runs
             ' for every page.
-            If path.Chars(path.Length - 1) <> "\" Then
-                path = path & "\"
+            If path.Chars(path.Length - 1) <> IO.Path.DirectorySeparatorChar Then
+                path = path & IO.Path.DirectorySeparatorChar
             End If
 
             ' File names count from 1 per call, so a later export with the same prefix overwrites
-            ' earlier pages.
-            CopyEnhMetaFile(hemf, $"{path}{prefix}{count}.emf")
-
-            DeleteEnhMetaFile(hemf)
+            ' earlier pages. The page is written at its physical size (gdi32's CopyEnhMetaFile is
+            ' not there outside Windows).
+            EnhancedMetafileFile.Write($"{path}{prefix}{count}.emf", img)
 
         Next
 
@@ -171,8 +131,8 @@ Public Class Printing
                 System.IO.Directory.CreateDirectory(directory)
             End If
 
-            If directory.Chars(directory.Length - 1) <> "\" Then
-                directory = directory & "\"
+            If directory.Chars(directory.Length - 1) <> IO.Path.DirectorySeparatorChar Then
+                directory = directory & IO.Path.DirectorySeparatorChar
             End If
 
             img.Save($"{directory}{_Prefix}{count}{ext}")

@@ -82,7 +82,12 @@ Public Class PrintingItem : Implements IPrintingItem
   ''' 1.0 means 100 percent.
   ''' </summary>
   Private m_PreviewZoom As Double = 1.0
-  Private m_IconImageSource As System.Windows.Media.ImageSource = New System.Windows.Media.ImageSourceConverter().ConvertFromString("pack://application:,,,/ProFi.Windows.Controls;component/Images/ProFi.ico")
+  ' Made when the WPF preview asks for it: a field of a WPF type would keep the class from loading where WPF is missing (Mono).
+  Private ReadOnly Property m_IconImageSource As System.Windows.Media.ImageSource
+    Get
+      Return New System.Windows.Media.ImageSourceConverter().ConvertFromString("pack://application:,,,/ProFi.Windows.Controls;component/Images/ProFi.ico")
+    End Get
+  End Property
 
   Private Version As String
   Private ShortDate As String
@@ -142,8 +147,9 @@ Public Class PrintingItem : Implements IPrintingItem
     m_printOption = New PrintOptions
 
     ' The entry assembly must carry an AssemblyDescription attribute, otherwise indexing (0)
-    ' throws.
-    Dim description As String = CType(System.Reflection.Assembly.GetEntryAssembly.GetCustomAttributes(GetType(System.Reflection.AssemblyDescriptionAttribute), False)(0), System.Reflection.AssemblyDescriptionAttribute).Description
+    ' throws. In a host without an entry assembly (a test runner) the version is the program's.
+    Dim entryAssembly As System.Reflection.Assembly = System.Reflection.Assembly.GetEntryAssembly
+    Dim description As String = If(entryAssembly Is Nothing, String.Empty, CType(entryAssembly.GetCustomAttributes(GetType(System.Reflection.AssemblyDescriptionAttribute), False)(0), System.Reflection.AssemblyDescriptionAttribute).Description)
     ' The test is case-sensitive.
     If description.Contains("Beta") Then
       Me.Version = String.Format("ProFi {0}", description)

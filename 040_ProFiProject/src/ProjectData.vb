@@ -93,7 +93,8 @@ Public Class ProjectData
     ''' Goes through the setters, so every contact field raises PropertyChanged; only BP indexes 0
     ''' to 2 are used in this class.
     ''' </summary>
-    Public Sub Clear()
+    Public Overrides Sub Clear()
+        MyBase.Clear()
         For i As Byte = 0 To 2
             Me.BP(i) = String.Empty
         Next

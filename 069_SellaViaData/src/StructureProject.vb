@@ -30,7 +30,7 @@ Public Class StructureProject
         End Set
     End Property
 
-    Public Sub Clear()
+    Public Overridable Sub Clear()
         For i = 0 To m_bp.Length - 1
             m_bp(i) = String.Empty
         Next

@@ -31,6 +31,7 @@ namespace ProFi.Exchange.Tests
             public void PrintEmf(EPrintSubject subject, string path, string prefix) => Printed.Add(Path.Combine(path, prefix));
             public void OnApplicationServiceLoadFinished(IApplicationService sender) { }
             public void Dispose() { }
+            public void Init(IPosition position, EPrintSubject subject, IPrintOption options, SellaVia.PageFrame pageFrame) { }
             public void Print(object sender, PrintPageEventArgs e) { }
             public void Print(EPrintSubject subject) { }
             public void PreView(EPrintSubject subject) { }

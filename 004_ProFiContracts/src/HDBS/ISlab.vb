@@ -23,7 +23,6 @@ Namespace HDBS
         ''' Suppressed => Breite wird nicht angezeigt
         ''' </summary>
         ''' <remarks></remarks>
-        Property SlabType As EnumDictionary.SlabTyp
         Property SlabWidthOption As ESlabWidthOption        'SUPPRESSED, siehe imbCalculation.SuppressedConstants.HauptTyp
 
 

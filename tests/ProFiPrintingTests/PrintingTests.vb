@@ -1,0 +1,221 @@
+Imports System.Drawing.Printing
+Imports System.IO
+Imports System.Threading
+Imports Microsoft.VisualStudio.TestTools.UnitTesting
+Imports ProFi.Arrangement
+Imports ProFi.Contracts
+Imports ProFi.Project
+Imports Pririra.Contracts
+Imports SellaVia.Measurement
+
+''' <summary>
+''' ProFi's printing as the program joins it: the services from ProFi.exe.config, the position as the
+''' view controller's model, calculated, then printed. The dialogs before a print are WinForms and WPF
+''' windows; the tests take the document they would hand on, as PrintingItem.Print does after them.
+''' Prints go to the PDF printer of CUPS (.ci/run).
+''' </summary>
+<TestClass()> Public Class PrintingTests
+
+    Private Shared ReadOnly Property Services As IApplicationService
+        Get
+            Return ApplicationServices.Instance
+        End Get
+    End Property
+
+    <ClassInitialize()> Public Shared Sub StartProgram(context As TestContext)
+        ' ProFi.exe as the entry assembly, whose description the page footer reads.
+        If Reflection.Assembly.GetEntryAssembly() Is Nothing Then
+            AppDomain.CurrentDomain.ExecuteAssembly(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "ProFi.exe"))
+            Environment.ExitCode = 0
+        End If
+    End Sub
+
+    Private Shared Function Position(name As String, code As String, unitCase As Integer, h As Double, vEd As Double, withOpening As Boolean) As HDBPosition
+        Dim p As New HDBPosition With {.Text = name}
+        p.Common.DesignCode = code
+        p.Common.UnitCase = unitCase
+        p.Common.Product = EProduct.Pririra
+        p.Geometry.Slab.Concrete = "C25/30"
+        p.Geometry.Slab.h.Value(Linear.cm) = h
+        p.Geometry.Slab.dm.Value(Linear.cm) = h - 4
+        p.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.Ratio
+        CType(p.Geometry.Slab.RhoProvider, rhoSimple).Rho = 1.0
+        p.Geometry.Column.a.Value(Linear.cm) = 40
+        p.Geometry.Column.b.Value(Linear.cm) = 40
+        p.Geometry.Column.IsEdgeDown = unitCase <> 1
+        p.Loads.StaticLoad.VEd.Value(Pointload.kN) = vEd
+        If withOpening Then p.Geometry.OpeningsList.Add(New Opening(Linear.Create(20, Linear.cm), Linear.Create(20, Linear.cm), Linear.Create(80, Linear.cm), Linear.Create(0, Linear.cm)))
+        Return p
+    End Function
+
+    ''' <summary>
+    ''' An ETA inner column with an opening, an ETAD edge column, and one whose calculation fails.
+    ''' </summary>
+    Private Shared ReadOnly Property Positions As HDBPosition()
+        Get
+            Return {Position("ETAinner", "ETA", 1, 26, 900, True), Position("ETADedge", "ETAD", 2, 26, 450, False), Position("ETAfails", "ETA", 1, 14, 3000, False)}
+        End Get
+    End Property
+
+    Private Shared Function Calculated(p As HDBPosition) As HDBPosition
+        Services.GetService(Of IViewController)().Model = p
+        Services.GetService(Of ICalculationService)().Start()
+        Return p
+    End Function
+
+    Private Shared Function Item() As PrivateObject
+        Return New PrivateObject(New PrivateObject(Services.GetService(Of IPrintingService)()).GetProperty("PrintingItem"))
+    End Function
+
+    Private Shared Function Flat(text As String) As String
+        Return String.Concat(text.Where(Function(c) Not Char.IsWhiteSpace(c)))
+    End Function
+
+    ''' <summary>
+    ''' Prints the printing item's document as PrintingItem.Print does once its dialogs are confirmed,
+    ''' and gives the text (without blanks) of the new PDF that holds the marker.
+    ''' </summary>
+    Private Shared Function PrintToPdf(subject As EPrintSubject, p As IPosition, marker As String) As String
+        Dim folder = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.Personal), "PDF")
+        Dim before = If(Directory.Exists(folder), Directory.GetFiles(folder, "*.pdf"), New String() {})
+        Dim printing = Item()
+        printing.SetFieldOrProperty("m_CalculationService", Services.GetService(Of ICalculationService)())
+        printing.SetProperty("PrintAction", subject)
+        printing.SetProperty("CurrentPosition", p)
+        printing.SetProperty("ServiceContainer", Services)
+        Dim frame = CType(printing.GetField("m_pageFrame"), SellaVia.PageFrame)
+        frame.Page = 1
+        frame.Data_Project = Services.GetService(Of IDataElementService)().Root.Project
+        CType(printing.GetField("m_printDocument"), PrintDocument).Print()
+        Return NewPdf(folder, before, marker)
+    End Function
+
+    Private Shared Function NewPdf(folder As String, before As String(), marker As String) As String
+        For i = 1 To 90
+            Thread.Sleep(1000)
+            For Each pdf In If(Directory.Exists(folder), Directory.GetFiles(folder, "*.pdf"), New String() {}).Except(before)
+                Dim info As New ProcessStartInfo("pdftotext", """" & pdf & """ -") With {.RedirectStandardOutput = True, .UseShellExecute = False}
+                Dim text = Flat(Process.Start(info).StandardOutput.ReadToEnd())
+                If text.Contains(marker) Then Return text
+            Next
+        Next
+        Assert.Fail("No PDF with " & marker & " from the PDF printer")
+        Return Nothing
+    End Function
+
+    <TestMethod()> Public Sub ReportOfCalculatedPositionsIsPrintedWithTheirValues()
+        For Each p In Positions
+            Calculated(p)
+            Dim ok = Services.GetService(Of ICalculationService)().Status.OK
+            Dim text = PrintToPdf(EPrintSubject.Results, p, p.Text)
+            Assert.AreEqual(Not ok, CType(Item().GetField("m_pageFrame"), SellaVia.PageFrame).WaterMarkVisible, p.Text)
+            StringAssert.Contains(text, Flat(p.Loads.StaticLoad.VEd.Value(Pointload.kN).ToString("0.0") & " kN"), p.Text)
+            StringAssert.Contains(text, "d=" & (p.Geometry.Slab.dm.Value(Linear.cm)).ToString() & "cm", p.Text)
+            If ok Then
+                StringAssert.Contains(text, "M1:", p.Text)
+            End If
+        Next
+    End Sub
+
+    <TestMethod()> Public Sub PreviewPagesAreSavedAsImages()
+        Dim folder = Path.Combine(Path.GetTempPath(), "ProFiPrintingTests", Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(folder)
+        Calculated(Positions(0))
+        Dim printing = Services.GetService(Of IPrintingService)()
+        printing.PrintImage(EPrintSubject.Results, Path.Combine(folder, "Page.png"))
+        printing.PrintEmf(EPrintSubject.Results, folder, "Page")
+        Dim pngs = Directory.GetFiles(folder, "Page*.png")
+        Assert.IsTrue(pngs.Length >= 2, String.Join(" ", Directory.GetFiles(folder)))
+        Assert.AreEqual(pngs.Length, Directory.GetFiles(folder, "Page*.emf").Length)
+        Using page = Image.FromFile(pngs.OrderBy(Function(f) f).First())
+            Assert.IsTrue(page.Height > page.Width)
+        End Using
+        ' An enhanced metafile whose frame (0.01 mm) is the A4 page of the preview.
+        Dim emf = File.ReadAllBytes(Directory.GetFiles(folder, "Page*.emf").First())
+        Assert.AreEqual(&H464D4520, BitConverter.ToInt32(emf, 40))
+        Assert.AreEqual(21000, BitConverter.ToInt32(emf, 32), 300)
+        Assert.AreEqual(29700, BitConverter.ToInt32(emf, 36), 300)
+    End Sub
+
+    <TestMethod()> Public Sub MarginsOfThePageSetupAreKeptForTheNextPrint()
+        Dim printer = CType(Item().GetField("m_printer"), SellaVia.Print_PHYSICAL)
+        Dim left = printer.Margins.Left
+        Try
+            ' As the page setup dialog takes its margins on OK.
+            printer.Margins.Left = 35
+            Call New PrivateObject(Item().GetField("m_pageSettings")).Invoke("SetSettings")
+            Dim nextPrint = New PrivateObject(New ProFi.Printing.PrintingItem())
+            Dim nextPrinter = CType(nextPrint.GetField("m_printer"), SellaVia.Print_PHYSICAL)
+            Assert.AreEqual(35, nextPrinter.Margins.Left)
+            Assert.AreEqual(35, nextPrinter.MarginBounds.Left)
+            Assert.AreEqual(printer.Margins.Right, nextPrinter.Margins.Right)
+        Finally
+            printer.Margins.Left = left
+            Call New PrivateObject(Item().GetField("m_pageSettings")).Invoke("SetSettings")
+        End Try
+    End Sub
+
+    <TestMethod()> Public Sub PartsListIsPrintedFromThePartsListService()
+        Dim controller = Services.GetService(Of IViewController)()
+        controller.Root.Clear()
+        For Each entry In {("P1", "HDB-N 10/130-2/250"), ("P2", "HDB-N 12/160-3/300")}
+            Dim p As New HDBPosition With {.Text = entry.Item1}
+            p.RailList = New StudrailList(Services)
+            Dim rail As New Studrail()
+            Dim element As New StudrailElement()
+            element.Create(0, 0, entry.Item2, EnumDictionary.HDBArt.HDB20)
+            rail.Elements.Add(element)
+            p.RailList.Add(rail)
+            controller.Add(p, True)
+        Next
+        Dim manager As Object = Services.GetService(Of IPartsListManager)()
+        Dim partsList = GetType(ProFi.PartsList.Factories.PartsListManagerFactory).Assembly
+        ' The positions and the list as the parts-list wizard leaves them (the wizard is WPF).
+        Activator.CreateInstance(partsList.GetType("ProFi.PartsList.ViewModel.TreeViewViewModel"), New Object() {Nothing})
+        Call New PrivateObject(manager).SetProperty("PartsListy", Activator.CreateInstance(partsList.GetType("ProFi.PartsList.PartsList.PartsList"), New Object() {manager.Positions}))
+        Dim text = PrintToPdf(EPrintSubject.STCList, Nothing, "HDB-N12/160-3/300")
+        StringAssert.Contains(text, "P1")
+        StringAssert.Contains(text, "HDB-N10/130-2/250")
+    End Sub
+
+    <TestMethod()> Public Sub MergedPrintingRecalculatesEachPositionIntoOneDocument()
+        ' As MergePreviewCommand starts it: the service from the registry, with the positions that
+        ' its wizard (WPF) returns; then the document of the job that start() hands to the print dialog.
+        Services.GetService(Of IViewController)().Root.Clear()
+        Dim merged = Services.GetService(Of IMergedPrintingService)()
+        Assert.IsNotNull(merged)
+        Dim service = New PrivateObject(merged)
+        service.Invoke("init")
+        Dim chosen = CType(service.GetProperty("Positions"), ICollection(Of IPosition))
+        For Each p In Positions.Take(2)
+            chosen.Add(p)
+        Next
+        Dim folder = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.Personal), "PDF")
+        Dim before = If(Directory.Exists(folder), Directory.GetFiles(folder, "*.pdf"), New String() {})
+        Dim controlerType = merged.GetType().GetNestedType("PrintingControler", Reflection.BindingFlags.NonPublic)
+        Assert.IsNotNull(controlerType, "type")
+        Dim runtime = Services.CreateNewRuntime()
+        Assert.IsNotNull(runtime.GetService(Of IPrintingService)(), "printing in the runtime")
+        Dim job = New PrivateObject(Activator.CreateInstance(controlerType, runtime, chosen, False))
+        Assert.IsNotNull(job.GetProperty("PrintingObject"), "object")
+        Assert.IsNotNull(job.GetProperty("PrintDocument"), "document")
+        Dim printingObject = New PrivateObject(job.GetProperty("PrintingObject"))
+        printingObject.SetProperty("PrintOptions", service.GetProperty("PrintOption"))
+        printingObject.SetProperty("Project", Services.GetService(Of IDataElementService)().Root.Project)
+        Try
+            CType(job.GetProperty("PrintDocument"), PrintDocument).Print()
+        Catch ex As Exception
+            Assert.Fail(ex.ToString())
+        End Try
+        Try
+            CType(job.Target, IDisposable).Dispose()
+        Catch ex As Exception
+            Assert.Fail(ex.ToString())
+        End Try
+        Dim text = NewPdf(folder, before, "ETADedge")
+        StringAssert.Contains(text, "ETAinner")
+        StringAssert.Contains(text, "450.0kN")
+        StringAssert.Contains(text, "900.0kN")
+    End Sub
+
+End Class
