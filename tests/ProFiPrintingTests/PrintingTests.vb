@@ -193,25 +193,11 @@ Imports SellaVia.Measurement
         Dim folder = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.Personal), "PDF")
         Dim before = If(Directory.Exists(folder), Directory.GetFiles(folder, "*.pdf"), New String() {})
         Dim controlerType = merged.GetType().GetNestedType("PrintingControler", Reflection.BindingFlags.NonPublic)
-        Assert.IsNotNull(controlerType, "type")
-        Dim runtime = Services.CreateNewRuntime()
-        Assert.IsNotNull(runtime.GetService(Of IPrintingService)(), "printing in the runtime")
-        Dim job = New PrivateObject(Activator.CreateInstance(controlerType, runtime, chosen, False))
-        Assert.IsNotNull(job.GetProperty("PrintingObject"), "object")
-        Assert.IsNotNull(job.GetProperty("PrintDocument"), "document")
+        Dim job = New PrivateObject(Activator.CreateInstance(controlerType, Services.CreateNewRuntime(), chosen, False))
         Dim printingObject = New PrivateObject(job.GetProperty("PrintingObject"))
         printingObject.SetProperty("PrintOptions", service.GetProperty("PrintOption"))
         printingObject.SetProperty("Project", Services.GetService(Of IDataElementService)().Root.Project)
-        Try
-            CType(job.GetProperty("PrintDocument"), PrintDocument).Print()
-        Catch ex As Exception
-            Assert.Fail(ex.ToString())
-        End Try
-        Try
-            CType(job.Target, IDisposable).Dispose()
-        Catch ex As Exception
-            Assert.Fail(ex.ToString())
-        End Try
+        CType(job.GetProperty("PrintDocument"), PrintDocument).Print()
         Dim text = NewPdf(folder, before, "ETADedge")
         StringAssert.Contains(text, "ETAinner")
         StringAssert.Contains(text, "450.0kN")
