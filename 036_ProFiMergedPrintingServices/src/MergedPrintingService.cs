@@ -873,7 +873,8 @@ namespace ProFi.MergedPrinting.Services
 
                 // The entry assembly must carry an AssemblyDescriptionAttribute; indexing [0]
                 // throws otherwise.
-                Version = ((AssemblyDescriptionAttribute)Assembly.GetEntryAssembly().GetCustomAttributes(typeof(AssemblyDescriptionAttribute), false)[0]).Description;
+                // In a host without an entry assembly (a test runner) the version is the program's.
+                Version = Assembly.GetEntryAssembly() == null ? ProgramProperties.Version : ((AssemblyDescriptionAttribute)Assembly.GetEntryAssembly().GetCustomAttributes(typeof(AssemblyDescriptionAttribute), false)[0]).Description;
                 Version = "ProFi " + Version;
                 // DrawLayout overwrites this with PrintOptions.Date, which is the date actually
                 // printed.
@@ -1192,7 +1193,7 @@ namespace ProFi.MergedPrinting.Services
                 e.Graphics.DrawRectangle(pen, PrintAbleRect);
 
                 // Print version bottom left
-                e.Graphics.DrawString(Version + " – www.vendor.example", PageFrame.Font, System.Drawing.Brushes.Black, new System.Drawing.PointF(m_printer.MarginBounds.Left, m_printer.MarginBounds.Bottom + 1));
+                new SellaVia.FString().Draw(Version + " – www.vendor.example", e.Graphics, PageFrame.Font, System.Drawing.Brushes.Black, m_printer.MarginBounds.Left, m_printer.MarginBounds.Bottom + 1);
 
                 // Draw page notation
                 string sideNotation = string.Empty;
@@ -1214,11 +1215,11 @@ namespace ProFi.MergedPrinting.Services
                 }
                 // Centred between the left and right margins. Version, notation and date share one
                 // baseline 1 mm below the frame.
-                e.Graphics.DrawString(sideNotation, PageFrame.Font, System.Drawing.Brushes.Black, new System.Drawing.PointF(m_printer.MarginBounds.Left + ((m_printer.MarginBounds.Right - m_printer.MarginBounds.Left) - e.Graphics.MeasureString(sideNotation, PageFrame.Font).Width) / 2, m_printer.MarginBounds.Bottom + 1));
+                new SellaVia.FString().Draw(sideNotation, e.Graphics, PageFrame.Font, System.Drawing.Brushes.Black, m_printer.MarginBounds.Left + ((m_printer.MarginBounds.Right - m_printer.MarginBounds.Left) - new SellaVia.FString().Measure(sideNotation, e.Graphics, PageFrame.Font)) / 2, m_printer.MarginBounds.Bottom + 1);
 
                 // Draw date
                 ShortDate = PrintOptions.Date.ToShortDateString();
-                e.Graphics.DrawString(ShortDate, PageFrame.Font, System.Drawing.Brushes.Black, new System.Drawing.PointF(m_printer.MarginBounds.Right - e.Graphics.MeasureString(ShortDate, PageFrame.Font).Width, m_printer.MarginBounds.Bottom + 1));
+                new SellaVia.FString().Draw(ShortDate, e.Graphics, PageFrame.Font, System.Drawing.Brushes.Black, m_printer.MarginBounds.Right - new SellaVia.FString().Measure(ShortDate, e.Graphics, PageFrame.Font), m_printer.MarginBounds.Bottom + 1);
 
                 System.Drawing.PointF oTemp1 = new System.Drawing.PointF(m_printer.MarginBounds.Left, m_printer.MarginBounds.Top + HeightLayout);
                 System.Drawing.PointF oTemp2 = new System.Drawing.PointF(oTemp1.X + m_printer.MarginBounds.Width, oTemp1.Y);
@@ -1235,11 +1236,11 @@ namespace ProFi.MergedPrinting.Services
 
                 // Horizontal offset for the values: the wider of the two labels plus 10 mm.
                 float marginTop = Math.Max(
-                    e.Graphics.MeasureString(Properties.Resources.Project + " :", PageFrame.Font).Width,
-                    e.Graphics.MeasureString(Properties.Resources.Position + " :", PageFrame.Font).Width)
+                    new SellaVia.FString().Measure(Properties.Resources.Project + " :", e.Graphics, PageFrame.Font),
+                    new SellaVia.FString().Measure(Properties.Resources.Position + " :", e.Graphics, PageFrame.Font))
                     + 10;
                 //Draw the project name
-                e.Graphics.DrawString(Properties.Resources.Project + " :", PageFrame.Font, System.Drawing.Brushes.Black, new System.Drawing.PointF(m_printer.MarginBounds.Left + 10, m_printer.MarginBounds.Top + 1));
+                new SellaVia.FString().Draw(Properties.Resources.Project + " :", e.Graphics, PageFrame.Font, System.Drawing.Brushes.Black, m_printer.MarginBounds.Left + 10, m_printer.MarginBounds.Top + 1);
                 // Draw project information
 
                 ProjectData _ProjectData = Project as ProjectData;
@@ -1253,7 +1254,7 @@ namespace ProFi.MergedPrinting.Services
                     // Empty project lines are skipped without leaving a gap.
                     if (projectLine.Length > 0)
                     {
-                        e.Graphics.DrawString(projectLine, PageFrame.Font, System.Drawing.Brushes.Black, new System.Drawing.PointF(m_printer.MarginBounds.Left + marginTop, m_printer.MarginBounds.Top + 1 + marginLine * i));
+                        new SellaVia.FString().Draw(projectLine, e.Graphics, PageFrame.Font, System.Drawing.Brushes.Black, m_printer.MarginBounds.Left + marginTop, m_printer.MarginBounds.Top + 1 + marginLine * i);
                         i++;
                     }
                 }
@@ -1265,7 +1266,7 @@ namespace ProFi.MergedPrinting.Services
 
                 //Draw position name + number of count
                 string sCount = GetComponentNames((HDBPosition)OriginalPosition);
-                e.Graphics.DrawString(Ressources.PrintOptionRessource.Component + " : " + sCount, PageFrame.Font, System.Drawing.Brushes.Black, new System.Drawing.PointF(m_printer.MarginBounds.Left + 10, m_printer.MarginBounds.Top + 1 + marginLine * i));
+                new SellaVia.FString().Draw(Ressources.PrintOptionRessource.Component + " : " + sCount, e.Graphics, PageFrame.Font, System.Drawing.Brushes.Black, m_printer.MarginBounds.Left + 10, m_printer.MarginBounds.Top + 1 + marginLine * i);
                 i++;
 
                 string ItemCount = string.Empty;
@@ -1275,8 +1276,8 @@ namespace ProFi.MergedPrinting.Services
                     ItemCount = string.Format("      ({0} {1})", Position.Common.Count, Properties.Resources.Times);
                 }
 
-                e.Graphics.DrawString(Properties.Resources.Position + " :", PageFrame.Font, System.Drawing.Brushes.Black, new System.Drawing.PointF(m_printer.MarginBounds.Left + 10, m_printer.MarginBounds.Top + 1 + marginLine * i));
-                e.Graphics.DrawString(m_position.Name + ItemCount, PageFrame.Font, System.Drawing.Brushes.Black, new System.Drawing.PointF(m_printer.MarginBounds.Left + marginTop, m_printer.MarginBounds.Top + 1 + marginLine * i));
+                new SellaVia.FString().Draw(Properties.Resources.Position + " :", e.Graphics, PageFrame.Font, System.Drawing.Brushes.Black, m_printer.MarginBounds.Left + 10, m_printer.MarginBounds.Top + 1 + marginLine * i);
+                new SellaVia.FString().Draw(m_position.Name + ItemCount, e.Graphics, PageFrame.Font, System.Drawing.Brushes.Black, m_printer.MarginBounds.Left + marginTop, m_printer.MarginBounds.Top + 1 + marginLine * i);
                 //Rotate the rest of test -90 degree
                 System.Drawing.Drawing2D.GraphicsState graphicState = e.Graphics.Save();
                 // Moves the origin to one text line left of the frame's bottom-left corner, so
@@ -1299,7 +1300,7 @@ namespace ProFi.MergedPrinting.Services
                 if (_ProjectData.Website.Length > 0) stemp += _ProjectData.Website;
                 if (stemp.Length > 0 && _ProjectData.Editor.Length > 0) stemp += ", ";
                 if (_ProjectData.Editor.Length > 0) stemp += _ProjectData.Editor;
-                e.Graphics.DrawString(stemp, PageFrame.Font, System.Drawing.Brushes.Black, 0, 0);
+                new SellaVia.FString().Draw(stemp, e.Graphics, PageFrame.Font, System.Drawing.Brushes.Black, 0, 0);
                 e.Graphics.Restore(graphicState);
 
                 pen.Dispose();

@@ -543,9 +543,9 @@ Public Class PrintingItem : Implements IPrintingItem
     e.Graphics.DrawRectangle(framePen, rect)
 
     If ProFi.Project.HdbData.StartProgramMode = EnumDictionary.ProgramMode.FriLoEditor Then
-      e.Graphics.DrawString($"{Version} (FriLo) – www.vendor.example", m_pageFrame.Font, Brushes.Black, New PointF(m_printer.MarginBounds.Left, m_printer.MarginBounds.Bottom + 1))
+      Call New SellaVia.FString().Draw($"{Version} (FriLo) – www.vendor.example", e.Graphics, m_pageFrame.Font, Brushes.Black, m_printer.MarginBounds.Left, m_printer.MarginBounds.Bottom + 1)
     Else
-      e.Graphics.DrawString($"{Version} – www.vendor.example", m_pageFrame.Font, Brushes.Black, New PointF(m_printer.MarginBounds.Left, m_printer.MarginBounds.Bottom + 1))
+      Call New SellaVia.FString().Draw($"{Version} – www.vendor.example", e.Graphics, m_pageFrame.Font, Brushes.Black, m_printer.MarginBounds.Left, m_printer.MarginBounds.Bottom + 1)
     End If
 
     Dim printNumber As String = String.Empty
@@ -558,11 +558,11 @@ Public Class PrintingItem : Implements IPrintingItem
                                   IIf((printSideNotation.SideSuffix.Length > 0), printSideNotation.Separator, String.Empty),
                                   My.Resources.InputRessource.Page)
     End If
-    e.Graphics.DrawString(printNumber, m_pageFrame.Font, Brushes.Black, New PointF(m_printer.MarginBounds.Left + (m_printer.MarginBounds.Right - m_printer.MarginBounds.Left - e.Graphics.MeasureString(printNumber, m_pageFrame.Font).Width) / 2, m_printer.MarginBounds.Bottom + 1))
+    Call New SellaVia.FString().Draw(printNumber, e.Graphics, m_pageFrame.Font, Brushes.Black, m_printer.MarginBounds.Left + (m_printer.MarginBounds.Right - m_printer.MarginBounds.Left - New SellaVia.FString().Measure(printNumber, e.Graphics, m_pageFrame.Font)) / 2, m_printer.MarginBounds.Bottom + 1)
     ' The footer date comes from the print options, not the current day, and replaces ShortDate
     ' on every page.
     ShortDate = m_printOption.Date.ToShortDateString
-    e.Graphics.DrawString(ShortDate, m_pageFrame.Font, Brushes.Black, New PointF(m_printer.MarginBounds.Right - e.Graphics.MeasureString(ShortDate, m_pageFrame.Font).Width, m_printer.MarginBounds.Bottom + 1))
+    Call New SellaVia.FString().Draw(ShortDate, e.Graphics, m_pageFrame.Font, Brushes.Black, m_printer.MarginBounds.Right - New SellaVia.FString().Measure(ShortDate, e.Graphics, m_pageFrame.Font), m_printer.MarginBounds.Bottom + 1)
 
     Dim pointTopLeft As New PointF(m_printer.MarginBounds.Left, m_printer.MarginBounds.Top + h1)
     Dim pointTopRight As New PointF(pointTopLeft.X + m_printer.MarginBounds.Width, pointTopLeft.Y)
@@ -576,22 +576,22 @@ Public Class PrintingItem : Implements IPrintingItem
     Dim proFiLeftCaptionCount As Single = (h1 - 1.5F) / 5
     ' The value column starts 10 mm past the wider of the two captions, so project lines and the
     ' position name line up.
-    Dim proFiLeftCaptionWidth As Single = System.Math.Max(e.Graphics.MeasureString($"{My.Resources.Resources.Project} :", m_pageFrame.Font).Width, e.Graphics.MeasureString($"{My.Resources.Resources.Position} :", m_pageFrame.Font).Width) + 10
+    Dim proFiLeftCaptionWidth As Single = System.Math.Max(New SellaVia.FString().Measure($"{My.Resources.Resources.Project} :", e.Graphics, m_pageFrame.Font), New SellaVia.FString().Measure($"{My.Resources.Resources.Position} :", e.Graphics, m_pageFrame.Font)) + 10
     Dim data_project As ProjectData = CType(ServiceContainer.GetService(Of IDataElementService).Root.Project, ProjectData)
     Dim position As Integer = 0
-    e.Graphics.DrawString($"{My.Resources.Resources.Project} :", m_pageFrame.Font, Brushes.Black, New PointF(m_printer.MarginBounds.Left + 10, m_printer.MarginBounds.Top + 1))
+    Call New SellaVia.FString().Draw($"{My.Resources.Resources.Project} :", e.Graphics, m_pageFrame.Font, Brushes.Black, m_printer.MarginBounds.Left + 10, m_printer.MarginBounds.Top + 1)
     ' Empty project lines are skipped and later lines move up; BP must hold at least three
     ' entries.
     If (data_project.BP(0).Length > 0) Then
-      e.Graphics.DrawString(data_project.BP(0), m_pageFrame.Font, Brushes.Black, New PointF(m_printer.MarginBounds.Left + proFiLeftCaptionWidth, m_printer.MarginBounds.Top + 1 + proFiLeftCaptionCount * position))
+      Call New SellaVia.FString().Draw(data_project.BP(0), e.Graphics, m_pageFrame.Font, Brushes.Black, m_printer.MarginBounds.Left + proFiLeftCaptionWidth, m_printer.MarginBounds.Top + 1 + proFiLeftCaptionCount * position)
       position += 1
     End If
     If (data_project.BP(1).Length > 0) Then
-      e.Graphics.DrawString(data_project.BP(1), m_pageFrame.Font, Brushes.Black, New PointF(m_printer.MarginBounds.Left + proFiLeftCaptionWidth, m_printer.MarginBounds.Top + 1 + proFiLeftCaptionCount * position))
+      Call New SellaVia.FString().Draw(data_project.BP(1), e.Graphics, m_pageFrame.Font, Brushes.Black, m_printer.MarginBounds.Left + proFiLeftCaptionWidth, m_printer.MarginBounds.Top + 1 + proFiLeftCaptionCount * position)
       position += 1
     End If
     If (data_project.BP(2).Length > 0) Then
-      e.Graphics.DrawString(data_project.BP(2), m_pageFrame.Font, Brushes.Black, New PointF(m_printer.MarginBounds.Left + proFiLeftCaptionWidth, m_printer.MarginBounds.Top + 1 + proFiLeftCaptionCount * position))
+      Call New SellaVia.FString().Draw(data_project.BP(2), e.Graphics, m_pageFrame.Font, Brushes.Black, m_printer.MarginBounds.Left + proFiLeftCaptionWidth, m_printer.MarginBounds.Top + 1 + proFiLeftCaptionCount * position)
       position += 1
     End If
 
@@ -601,15 +601,15 @@ Public Class PrintingItem : Implements IPrintingItem
       If (position = 0) Then
         position += 1
       End If
-      e.Graphics.DrawString($"{My.Resources.Resources.Component} : {Me.m_ComponentNames}", m_pageFrame.Font, Brushes.Black, New PointF(m_printer.MarginBounds.Left + 10, m_printer.MarginBounds.Top + 1 + proFiLeftCaptionCount * position))
+      Call New SellaVia.FString().Draw($"{My.Resources.Resources.Component} : {Me.m_ComponentNames}", e.Graphics, m_pageFrame.Font, Brushes.Black, m_printer.MarginBounds.Left + 10, m_printer.MarginBounds.Top + 1 + proFiLeftCaptionCount * position)
       position += 1
 
       Dim anzahl As String = String.Empty
       If CurrentPosition.Common.Count > 1 Then
         anzahl = $"      ({CurrentPosition.Common.Count} {My.Resources.Resources.times})"
       End If
-      e.Graphics.DrawString($"{My.Resources.Resources.Position} :", m_pageFrame.Font, Brushes.Black, New PointF(m_printer.MarginBounds.Left + 10, m_printer.MarginBounds.Top + 1 + proFiLeftCaptionCount * position))
-      e.Graphics.DrawString($"{m_position.Name}{anzahl}", m_pageFrame.Font, Brushes.Black, New PointF(m_printer.MarginBounds.Left + proFiLeftCaptionWidth, m_printer.MarginBounds.Top + 1 + proFiLeftCaptionCount * position))
+      Call New SellaVia.FString().Draw($"{My.Resources.Resources.Position} :", e.Graphics, m_pageFrame.Font, Brushes.Black, m_printer.MarginBounds.Left + 10, m_printer.MarginBounds.Top + 1 + proFiLeftCaptionCount * position)
+      Call New SellaVia.FString().Draw($"{m_position.Name}{anzahl}", e.Graphics, m_pageFrame.Font, Brushes.Black, m_printer.MarginBounds.Left + proFiLeftCaptionWidth, m_printer.MarginBounds.Top + 1 + proFiLeftCaptionCount * position)
     End If
 
     ' Draw footer 
@@ -656,7 +656,7 @@ Public Class PrintingItem : Implements IPrintingItem
       footerText += data_project.Editor
     End If
 
-    e.Graphics.DrawString(footerText, m_pageFrame.Font, Brushes.Black, 0, 0)
+    Call New SellaVia.FString().Draw(footerText, e.Graphics, m_pageFrame.Font, Brushes.Black, 0, 0)
 
     ' Restoring the state is needed because the subject draws afterwards and must not inherit
     ' the rotation.

@@ -313,7 +313,8 @@ Public MustInherit Class SpecificPrintingBase
     Dim ActualAssembly As Assembly = System.Reflection.Assembly.GetEntryAssembly()
     ' Requires the entry assembly to carry an AssemblyDescriptionAttribute. Indexing (0) on the
     ' empty array throws otherwise.
-    Dim version As String = CType(ActualAssembly.GetCustomAttributes(GetType(AssemblyDescriptionAttribute), False)(0), System.Reflection.AssemblyDescriptionAttribute).Description
+    ' In a host without an entry assembly (a test runner) the version is the program's.
+    Dim version As String = If(ActualAssembly Is Nothing, ProFi.Contracts.ProgramProperties.Version, CType(ActualAssembly.GetCustomAttributes(GetType(AssemblyDescriptionAttribute), False)(0), System.Reflection.AssemblyDescriptionAttribute).Description)
 
     With PageFrame
 

@@ -51,7 +51,9 @@ Public Class SpecificPrintingETA
         ' Reads the version from the AssemblyDescriptionAttribute of the entry assembly.
         ' Indexing (0) throws if that attribute is absent. GetEntryAssembly returns Nothing
         ' when the code is hosted from unmanaged code.
-        Dim version As String = CType(System.Reflection.Assembly.GetEntryAssembly().GetCustomAttributes(GetType(System.Reflection.AssemblyDescriptionAttribute), False)(0), System.Reflection.AssemblyDescriptionAttribute).Description
+        ' In a host without an entry assembly (a test runner) the version is the program's.
+        Dim entryAssembly As System.Reflection.Assembly = System.Reflection.Assembly.GetEntryAssembly()
+        Dim version As String = If(entryAssembly Is Nothing, ProFi.Contracts.ProgramProperties.Version, CType(entryAssembly.GetCustomAttributes(GetType(System.Reflection.AssemblyDescriptionAttribute), False)(0), System.Reflection.AssemblyDescriptionAttribute).Description)
         With _PageFrame
 
             Dim calcBaseAddon As String = DesignCode.Approval
