@@ -3,8 +3,8 @@ Imports ProFi.Contracts
 Imports SellaVia
 
 ''' <summary>
-''' The base of the printing subjects. Draw sets millimetres, turns the page for landscape, clips to the
-''' client area of the page frame and counts the pages the subject has drawn.
+''' The base of the printing subjects. Draw sets millimetres, turns the page for landscape and counts the
+''' pages the subject has drawn.
 ''' </summary>
 Friend MustInherit Class APrintingSubject
     Implements IPrintingSubject
@@ -38,10 +38,9 @@ Friend MustInherit Class APrintingSubject
         If Printer.PrintDocument IsNot Nothing AndAlso Printer.PrintDocument.DefaultPageSettings.Landscape Then
             Printer.Drive270(g)
         End If
-        Dim clip As Region = g.Clip
-        g.SetClip(PageFrame.ClientBound)
+        ' No clip: the page frame draws only the rows of the page, and a clip in millimetres would cut the
+        ' drawings, which the viewport prints through transforms of its own.
         Draw(g, page)
-        g.Clip = clip
         _PageCount = PageFrame.PageOfRow(PageFrame.Row)
     End Sub
 
