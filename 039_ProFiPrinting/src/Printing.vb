@@ -25,14 +25,6 @@ Public Class Printing
     Private _PrintOrPreView As PrintOrPreView
 
 
-    <Runtime.InteropServices.DllImport("gdi32.dll")> _
-    Private Shared Function CopyEnhMetaFile(ByVal hemfSrc As System.IntPtr, ByVal lpszFile As String) As System.IntPtr
-    End Function
-
-    <Runtime.InteropServices.DllImport("gdi32.dll")> _
-    Private Shared Function DeleteEnhMetaFile(ByVal hemf As System.IntPtr) As Integer
-    End Function
-
     Private Enum PrintOrPreView
         PreView
         Print
@@ -53,56 +45,24 @@ Public Class Printing
         Dim sp As New Stopwatch
         sp.Start()
 
-        Dim PrintImages As IList(Of Drawing.Image) = Me.PrintingItem.PrintEMF(EPrintSubject.LongPrinting, Position, ServiceContainer)
+        Dim PrintImages As IList(Of Drawing.Image) = Me.PrintingItem.PrintEMF(EPrintSubject.Results, Position, ServiceContainer)
         Dim count = 0
         For Each img As Drawing.Image In PrintImages
             count += 1
-            Dim x As Drawing.Imaging.Metafile
-            Using stream As New System.IO.MemoryStream()
-                ' The Metafile constructor needs a reference device context. The screen DC is used
-                ' and released right after the metafile is created.
-                Using grap = Drawing.Graphics.FromHwndInternal(IntPtr.Zero)
-                    Dim hdc As IntPtr = grap.GetHdc()
-                    ' The frame is a tenth of the image's physical size, and ScaleTransform(10,
-                    ' 10) below multiplies the drawing back by ten, so the two factors must change
-                    ' together. For example, a width of 21000 gives a frame 2100 wide.
-                    x = New System.Drawing.Imaging.Metafile(stream, hdc,
-                                                            New System.Drawing.RectangleF(0, 0, img.PhysicalDimension.Width / 10, img.PhysicalDimension.Height / 10), Imaging.MetafileFrameUnit.Millimeter, Imaging.EmfType.EmfPlusOnly)
-
-                    grap.ReleaseHdc(hdc)
-                    grap.Dispose()
-                End Using
-            End Using
-            Using g As Drawing.Graphics = Drawing.Graphics.FromImage(CType(x, Drawing.Image))
-
-                g.SmoothingMode = Drawing.Drawing2D.SmoothingMode.HighQuality
-                g.InterpolationMode = Drawing.Drawing2D.InterpolationMode.HighQualityBicubic
-                g.PixelOffsetMode = Drawing.Drawing2D.PixelOffsetMode.HighQuality
-                g.CompositingQuality = Drawing.Drawing2D.CompositingQuality.HighQuality
-                Dim vv = x.GetMetafileHeader
-                g.ScaleTransform(10, 10)
-                g.PageUnit = System.Drawing.GraphicsUnit.Millimeter
-                g.DrawImage(CType(img, Drawing.Image), 0, 0)
-
-            End Using
-            ' Taken after the Graphics above is disposed, so the recording is complete. The caller
-            ' owns this handle, so DeleteEnhMetaFile must follow the copy.
-            Dim hemf As IntPtr = x.GetHenhmetafile()
             If (Not System.IO.Directory.Exists(path)) Then
                 System.IO.Directory.CreateDirectory(path)
             End If
 
-            ' The path must be non-empty. The backslash is added only once, even though this runs
+            ' The path must be non-empty. The separator is added only once, even though this runs
             ' for every page.
-            If path.Chars(path.Length - 1) <> "\" Then
-                path = path & "\"
+            If path.Chars(path.Length - 1) <> IO.Path.DirectorySeparatorChar Then
+                path = path & IO.Path.DirectorySeparatorChar
             End If
 
             ' File names count from 1 per call, so a later export with the same prefix overwrites
-            ' earlier pages.
-            CopyEnhMetaFile(hemf, $"{path}{prefix}{count}.emf")
-
-            DeleteEnhMetaFile(hemf)
+            ' earlier pages. The page is written at its physical size (gdi32's CopyEnhMetaFile is
+            ' not there outside Windows).
+            EnhancedMetafileFile.Write($"{path}{prefix}{count}.emf", img)
 
         Next
 
@@ -113,7 +73,7 @@ Public Class Printing
     Public Sub PrintJpg(ByVal subject As EPrintSubject) Implements IPrintingService.PrintJpg
         Dim sp As New Stopwatch
         sp.Start()
-        Dim PrintImages As IList(Of Drawing.Image) = Me.PrintingItem.PrintEMF(EPrintSubject.LongPrinting, Position, ServiceContainer)
+        Dim PrintImages As IList(Of Drawing.Image) = Me.PrintingItem.PrintEMF(EPrintSubject.Results, Position, ServiceContainer)
         Dim count = 0
         For Each img As Drawing.Image In PrintImages
             count += 1
@@ -132,7 +92,7 @@ Public Class Printing
     Public Sub PrintGif(ByVal subject As EPrintSubject) Implements IPrintingService.PrintGif
         Dim sp As New Stopwatch
         sp.Start()
-        Dim PrintImages As IList(Of Drawing.Image) = Me.PrintingItem.PrintEMF(EPrintSubject.LongPrinting, Position, ServiceContainer)
+        Dim PrintImages As IList(Of Drawing.Image) = Me.PrintingItem.PrintEMF(EPrintSubject.Results, Position, ServiceContainer)
         Dim count = 0
         For Each img As Drawing.Image In PrintImages
             count += 1
@@ -163,7 +123,7 @@ Public Class Printing
         Dim sp As New Stopwatch
         sp.Start()
 
-        Dim PrintImages As IList(Of Drawing.Image) = Me.PrintingItem.PrintEMF(EPrintSubject.LongPrinting, Position, ServiceContainer)
+        Dim PrintImages As IList(Of Drawing.Image) = Me.PrintingItem.PrintEMF(EPrintSubject.Results, Position, ServiceContainer)
         Dim count = 0
         For Each img As Drawing.Image In PrintImages
             count += 1
@@ -171,8 +131,8 @@ Public Class Printing
                 System.IO.Directory.CreateDirectory(directory)
             End If
 
-            If directory.Chars(directory.Length - 1) <> "\" Then
-                directory = directory & "\"
+            If directory.Chars(directory.Length - 1) <> IO.Path.DirectorySeparatorChar Then
+                directory = directory & IO.Path.DirectorySeparatorChar
             End If
 
             img.Save($"{directory}{_Prefix}{count}{ext}")
@@ -189,7 +149,7 @@ Public Class Printing
     ''' </summary>
     ''' <value>The name.</value>
     ''' <returns>System.String.</returns>
-    Public ReadOnly Property Name() As String Implements IView.Name
+    Public ReadOnly Property Name() As String Implements SellaVia.Common.IService.Name
         Get
             Return Me.GetType.Name
         End Get
@@ -202,7 +162,7 @@ Public Class Printing
     ''' </summary>
     ''' <value>The service container.</value>
     ''' <returns>IApplicationService.</returns>
-    Public Property ServiceContainer() As IApplicationService Implements IView.ServiceContainer
+    Public Property ServiceContainer() As IApplicationService Implements IMergedPrintingItem.ServiceContainer
         <DebuggerStepThrough()>
         Get
             Return m_serviceContainer
@@ -244,7 +204,7 @@ Public Class Printing
     End Property
 
     Private m_ResultPrintImages As IList(Of Drawing.Image) = New List(Of Drawing.Image)()
-    Public ReadOnly Property ResultPrintImages As IList(Of Drawing.Image)
+    Public ReadOnly Property ResultPrintImages As IList(Of Drawing.Image) Implements IPrintingService.ResultPrintImages
         Get
             Return m_ResultPrintImages
         End Get
@@ -277,36 +237,36 @@ Public Class Printing
 #End Region
 
     Public Sub ModelPropertyChanged(ByVal sender As Object, ByVal e As System.ComponentModel.PropertyChangedEventArgs) Implements SellaVia.Common.IView.ModelPropertyChanged
-        ' Only an "IModel" change updates Position. The sender must be an IViewController, and a
+        ' Only an "IModel" change updates Position. The sender must be an ProFi.Contracts.IViewController, and a
         ' model that is not an IPosition sets Position to Nothing.
         If (String.Equals(e.PropertyName, "IModel")) Then
-            Me.Position = TryCast((CType(sender, IViewController)).Model, IPosition)
+            Me.Position = TryCast((CType(sender, ProFi.Contracts.IViewController)).Model, IPosition)
         End If
     End Sub
 
 
-    Private Sub OnApplicationServiceLoadFinished(sender As IApplicationService) Implements IService.OnApplicationServiceLoadFinished
+    Private Sub OnApplicationServiceLoadFinished(sender As IApplicationService) Implements ProFi.Contracts.IService.OnApplicationServiceLoadFinished
         ' PrintingItem is created before the view attaches to the controller, because Options and
         ' every print method read it.
         Me.PrintingItem = New PrintingItem()
         ServiceContainer = sender
 
-        Dim ctrl As IViewController = sender.GetService(Of IViewController)()
+        Dim ctrl As ProFi.Contracts.IViewController = sender.GetService(Of ProFi.Contracts.IViewController)()
         If ctrl IsNot Nothing Then
             ctrl.Attach(Me)
         End If
     End Sub
 
-    Public Sub executeLongPrinting()
+    Public Sub executeLongPrinting() Implements IDSIPrintingService.executeLongPrinting
         ' Sets the flag on the item's shared options before rendering. Options is Nothing before
         ' the service has loaded.
         Options.LongPrinting = True
-        PrintingItem.PrintEMF(EPrintSubject.LongPrinting, Position, ServiceContainer)
+        PrintingItem.PrintEMF(EPrintSubject.Results, Position, ServiceContainer)
     End Sub
 
-    Public Sub executeShortPrinting()
+    Public Sub executeShortPrinting() Implements IDSIPrintingService.executeShortPrinting
         Options.LongPrinting = False
-        PrintingItem.PrintEMF(EPrintSubject.LongPrinting, Position, ServiceContainer)
+        PrintingItem.PrintEMF(EPrintSubject.Results, Position, ServiceContainer)
     End Sub
 
     Public Sub Init(position As IPosition, subject As EPrintSubject, options As IPrintOption, pageFrame As SellaVia.PageFrame) Implements IPrintingService.Init
@@ -336,7 +296,7 @@ Public Class Printing
             ' the caller sees no failure. The model must be an HDBPosition for this logging to
             ' work.
             Dim ds = m_serviceContainer.GetService(Of IDataElementService)()
-            Dim Model = CType(m_serviceContainer.GetService(Of IViewController)().Model, HDBPosition)
+            Dim Model = CType(m_serviceContainer.GetService(Of ProFi.Contracts.IViewController)().Model, HDBPosition)
             LogWriter.Write(ELogType.Error, ex, ds.Root.GetDataXML(Model))
 
         End Try
@@ -348,13 +308,13 @@ Public Class Printing
             Print(subject, Position, ServiceContainer)
         Catch ex As Exception
             Dim ds = m_serviceContainer.GetService(Of IDataElementService)()
-            Dim Model = CType(m_serviceContainer.GetService(Of IViewController)().Model, HDBPosition)
+            Dim Model = CType(m_serviceContainer.GetService(Of ProFi.Contracts.IViewController)().Model, HDBPosition)
             LogWriter.Write(ELogType.Error, ex, ds.Root.GetDataXML(Model))
 
         End Try
     End Sub
 
-    Public Sub PageSettings()
+    Public Sub PageSettings() Implements IPrintingService.PageSettings
         Try
             If Not (PrintingItem Is Nothing) Then
                 PrintingItem.ShowPageSettingDialog()
@@ -390,7 +350,7 @@ Public Class Printing
     Private syncObject As New Object
     Private isPrintImagesRefresh As Boolean
 
-    Public Sub PrintImagesRefresh()
+    Public Sub PrintImagesRefresh() Implements IPrintingService.PrintImagesRefresh
         SyncLock syncObject
             isPrintImagesRefresh = True
 
@@ -402,7 +362,7 @@ Public Class Printing
 
             ' The list is replaced, not refilled. A reference taken earlier from ResultPrintImages
             ' still points to the old, cleared list.
-            m_ResultPrintImages = PrintingItem.PrintEMF(EPrintSubject.LongPrinting, Position, ServiceContainer)
+            m_ResultPrintImages = PrintingItem.PrintEMF(EPrintSubject.Results, Position, ServiceContainer)
             PrintingItem.PrintOptions = Options
 
             isPrintImagesRefresh = False

@@ -82,7 +82,12 @@ Public Class PrintingItem : Implements IPrintingItem
   ''' 1.0 means 100 percent.
   ''' </summary>
   Private m_PreviewZoom As Double = 1.0
-  Private m_IconImageSource As System.Windows.Media.ImageSource = New System.Windows.Media.ImageSourceConverter().ConvertFromString("pack://application:,,,/ProFi.Windows.Controls;component/Images/ProFi.ico")
+  ' Made when the WPF preview asks for it: a field of a WPF type would keep the class from loading where WPF is missing (Mono).
+  Private ReadOnly Property m_IconImageSource As System.Windows.Media.ImageSource
+    Get
+      Return New System.Windows.Media.ImageSourceConverter().ConvertFromString("pack://application:,,,/ProFi.Windows.Controls;component/Images/ProFi.ico")
+    End Get
+  End Property
 
   Private Version As String
   Private ShortDate As String
@@ -142,8 +147,9 @@ Public Class PrintingItem : Implements IPrintingItem
     m_printOption = New PrintOptions
 
     ' The entry assembly must carry an AssemblyDescription attribute, otherwise indexing (0)
-    ' throws.
-    Dim description As String = CType(System.Reflection.Assembly.GetEntryAssembly.GetCustomAttributes(GetType(System.Reflection.AssemblyDescriptionAttribute), False)(0), System.Reflection.AssemblyDescriptionAttribute).Description
+    ' throws. In a host without an entry assembly (a test runner) the version is the program's.
+    Dim entryAssembly As System.Reflection.Assembly = System.Reflection.Assembly.GetEntryAssembly
+    Dim description As String = If(entryAssembly Is Nothing, String.Empty, CType(entryAssembly.GetCustomAttributes(GetType(System.Reflection.AssemblyDescriptionAttribute), False)(0), System.Reflection.AssemblyDescriptionAttribute).Description)
     ' The test is case-sensitive.
     If description.Contains("Beta") Then
       Me.Version = String.Format("ProFi {0}", description)
@@ -249,7 +255,7 @@ Public Class PrintingItem : Implements IPrintingItem
       previewDialog.ShowDialog()
       ' Zoom is saved only when it changed by more than 0.001, stored as a percentage; 1.25 is
       ' stored as "125".
-      If Math.Abs(m_PreviewZoom - previewDialog.Zoom) > 0.001 Then
+      If System.Math.Abs(m_PreviewZoom - previewDialog.Zoom) > 0.001 Then
         m_PreviewZoom = previewDialog.Zoom
         Setting.SetValue("PrintPreView", "Zoom", (m_PreviewZoom * 100).ToString)
       End If
@@ -388,7 +394,7 @@ Public Class PrintingItem : Implements IPrintingItem
     m_printDocument.PrinterSettings.MaximumPage = 1
     If m_printDocument.PrinterSettings.PrintRange = PrintRange.SomePages Then
       ' Max guards against a FromPage of 0.
-      m_pageFrame.Page = Math.Max(1, m_printDocument.PrinterSettings.FromPage)
+      m_pageFrame.Page = System.Math.Max(1, m_printDocument.PrinterSettings.FromPage)
     End If
 
     ' This is captured once per run; DrawLayout reads it on every page, so it must not be
@@ -512,7 +518,7 @@ Public Class PrintingItem : Implements IPrintingItem
     Dim proFiLogoHeight As Single = CType(proFiLogo.Height / proFiLogo.VerticalResolution * 25.4, Single)
     ' Both sides are fitted into a square of part2/3 - 1 = 12.33 mm, keeping the aspect ratio,
     ' and placed 5 mm left of the 50 mm right column, vertically centred.
-    Dim proFiLogoZoom As Single = Math.Min((part2 / 3 - 1) / proFiLogoWidth, (part2 / 3 - 1) / proFiLogoHeight)
+    Dim proFiLogoZoom As Single = System.Math.Min((part2 / 3 - 1) / proFiLogoWidth, (part2 / 3 - 1) / proFiLogoHeight)
     proFiLogoWidth *= proFiLogoZoom
     proFiLogoHeight *= proFiLogoZoom
     ' CType to Integer rounds to the nearest whole millimetre, so logo placement and size snap
@@ -526,7 +532,7 @@ Public Class PrintingItem : Implements IPrintingItem
     proFiLogoHeight = CType(proFiLogo.Height / proFiLogo.VerticalResolution * 25.4, Single)
     ' The logo fits within 39 mm by h1 - 1 mm; the x offset (part1 - part2) / 2 = 5 mm
     ' right-aligns it 5 mm inside the right column.
-    proFiLogoZoom = Math.Min((part2 - 1) / proFiLogoWidth, (h1 - 1) / proFiLogoHeight)
+    proFiLogoZoom = System.Math.Min((part2 - 1) / proFiLogoWidth, (h1 - 1) / proFiLogoHeight)
     proFiLogoWidth *= proFiLogoZoom
     proFiLogoHeight *= proFiLogoZoom
     proFiLogoRectangle = New Rectangle(CType(m_printer.MarginBounds.Right - proFiLogoWidth - (part1 - part2) / 2, Integer), CType(m_printer.MarginBounds.Top + ((h1 - proFiLogoHeight) / 2), Integer),
@@ -537,9 +543,9 @@ Public Class PrintingItem : Implements IPrintingItem
     e.Graphics.DrawRectangle(framePen, rect)
 
     If ProFi.Project.HdbData.StartProgramMode = EnumDictionary.ProgramMode.FriLoEditor Then
-      e.Graphics.DrawString($"{Version} (FriLo) – www.vendor.example", m_pageFrame.Font, Brushes.Black, New PointF(m_printer.MarginBounds.Left, m_printer.MarginBounds.Bottom + 1))
+      Call New SellaVia.FString().Draw($"{Version} (FriLo) – www.vendor.example", e.Graphics, m_pageFrame.Font, Brushes.Black, m_printer.MarginBounds.Left, m_printer.MarginBounds.Bottom + 1)
     Else
-      e.Graphics.DrawString($"{Version} – www.vendor.example", m_pageFrame.Font, Brushes.Black, New PointF(m_printer.MarginBounds.Left, m_printer.MarginBounds.Bottom + 1))
+      Call New SellaVia.FString().Draw($"{Version} – www.vendor.example", e.Graphics, m_pageFrame.Font, Brushes.Black, m_printer.MarginBounds.Left, m_printer.MarginBounds.Bottom + 1)
     End If
 
     Dim printNumber As String = String.Empty
@@ -552,11 +558,11 @@ Public Class PrintingItem : Implements IPrintingItem
                                   IIf((printSideNotation.SideSuffix.Length > 0), printSideNotation.Separator, String.Empty),
                                   My.Resources.InputRessource.Page)
     End If
-    e.Graphics.DrawString(printNumber, m_pageFrame.Font, Brushes.Black, New PointF(m_printer.MarginBounds.Left + (m_printer.MarginBounds.Right - m_printer.MarginBounds.Left - e.Graphics.MeasureString(printNumber, m_pageFrame.Font).Width) / 2, m_printer.MarginBounds.Bottom + 1))
+    Call New SellaVia.FString().Draw(printNumber, e.Graphics, m_pageFrame.Font, Brushes.Black, m_printer.MarginBounds.Left + (m_printer.MarginBounds.Right - m_printer.MarginBounds.Left - New SellaVia.FString().Measure(printNumber, e.Graphics, m_pageFrame.Font)) / 2, m_printer.MarginBounds.Bottom + 1)
     ' The footer date comes from the print options, not the current day, and replaces ShortDate
     ' on every page.
     ShortDate = m_printOption.Date.ToShortDateString
-    e.Graphics.DrawString(ShortDate, m_pageFrame.Font, Brushes.Black, New PointF(m_printer.MarginBounds.Right - e.Graphics.MeasureString(ShortDate, m_pageFrame.Font).Width, m_printer.MarginBounds.Bottom + 1))
+    Call New SellaVia.FString().Draw(ShortDate, e.Graphics, m_pageFrame.Font, Brushes.Black, m_printer.MarginBounds.Right - New SellaVia.FString().Measure(ShortDate, e.Graphics, m_pageFrame.Font), m_printer.MarginBounds.Bottom + 1)
 
     Dim pointTopLeft As New PointF(m_printer.MarginBounds.Left, m_printer.MarginBounds.Top + h1)
     Dim pointTopRight As New PointF(pointTopLeft.X + m_printer.MarginBounds.Width, pointTopLeft.Y)
@@ -570,22 +576,22 @@ Public Class PrintingItem : Implements IPrintingItem
     Dim proFiLeftCaptionCount As Single = (h1 - 1.5F) / 5
     ' The value column starts 10 mm past the wider of the two captions, so project lines and the
     ' position name line up.
-    Dim proFiLeftCaptionWidth As Single = Math.Max(e.Graphics.MeasureString($"{My.Resources.Resources.Project} :", m_pageFrame.Font).Width, e.Graphics.MeasureString($"{My.Resources.Resources.Position} :", m_pageFrame.Font).Width) + 10
+    Dim proFiLeftCaptionWidth As Single = System.Math.Max(New SellaVia.FString().Measure($"{My.Resources.Resources.Project} :", e.Graphics, m_pageFrame.Font), New SellaVia.FString().Measure($"{My.Resources.Resources.Position} :", e.Graphics, m_pageFrame.Font)) + 10
     Dim data_project As ProjectData = CType(ServiceContainer.GetService(Of IDataElementService).Root.Project, ProjectData)
     Dim position As Integer = 0
-    e.Graphics.DrawString($"{My.Resources.Resources.Project} :", m_pageFrame.Font, Brushes.Black, New PointF(m_printer.MarginBounds.Left + 10, m_printer.MarginBounds.Top + 1))
+    Call New SellaVia.FString().Draw($"{My.Resources.Resources.Project} :", e.Graphics, m_pageFrame.Font, Brushes.Black, m_printer.MarginBounds.Left + 10, m_printer.MarginBounds.Top + 1)
     ' Empty project lines are skipped and later lines move up; BP must hold at least three
     ' entries.
     If (data_project.BP(0).Length > 0) Then
-      e.Graphics.DrawString(data_project.BP(0), m_pageFrame.Font, Brushes.Black, New PointF(m_printer.MarginBounds.Left + proFiLeftCaptionWidth, m_printer.MarginBounds.Top + 1 + proFiLeftCaptionCount * position))
+      Call New SellaVia.FString().Draw(data_project.BP(0), e.Graphics, m_pageFrame.Font, Brushes.Black, m_printer.MarginBounds.Left + proFiLeftCaptionWidth, m_printer.MarginBounds.Top + 1 + proFiLeftCaptionCount * position)
       position += 1
     End If
     If (data_project.BP(1).Length > 0) Then
-      e.Graphics.DrawString(data_project.BP(1), m_pageFrame.Font, Brushes.Black, New PointF(m_printer.MarginBounds.Left + proFiLeftCaptionWidth, m_printer.MarginBounds.Top + 1 + proFiLeftCaptionCount * position))
+      Call New SellaVia.FString().Draw(data_project.BP(1), e.Graphics, m_pageFrame.Font, Brushes.Black, m_printer.MarginBounds.Left + proFiLeftCaptionWidth, m_printer.MarginBounds.Top + 1 + proFiLeftCaptionCount * position)
       position += 1
     End If
     If (data_project.BP(2).Length > 0) Then
-      e.Graphics.DrawString(data_project.BP(2), m_pageFrame.Font, Brushes.Black, New PointF(m_printer.MarginBounds.Left + proFiLeftCaptionWidth, m_printer.MarginBounds.Top + 1 + proFiLeftCaptionCount * position))
+      Call New SellaVia.FString().Draw(data_project.BP(2), e.Graphics, m_pageFrame.Font, Brushes.Black, m_printer.MarginBounds.Left + proFiLeftCaptionWidth, m_printer.MarginBounds.Top + 1 + proFiLeftCaptionCount * position)
       position += 1
     End If
 
@@ -595,15 +601,15 @@ Public Class PrintingItem : Implements IPrintingItem
       If (position = 0) Then
         position += 1
       End If
-      e.Graphics.DrawString($"{My.Resources.Resources.Component} : {Me.m_ComponentNames}", m_pageFrame.Font, Brushes.Black, New PointF(m_printer.MarginBounds.Left + 10, m_printer.MarginBounds.Top + 1 + proFiLeftCaptionCount * position))
+      Call New SellaVia.FString().Draw($"{My.Resources.Resources.Component} : {Me.m_ComponentNames}", e.Graphics, m_pageFrame.Font, Brushes.Black, m_printer.MarginBounds.Left + 10, m_printer.MarginBounds.Top + 1 + proFiLeftCaptionCount * position)
       position += 1
 
       Dim anzahl As String = String.Empty
       If CurrentPosition.Common.Count > 1 Then
         anzahl = $"      ({CurrentPosition.Common.Count} {My.Resources.Resources.times})"
       End If
-      e.Graphics.DrawString($"{My.Resources.Resources.Position} :", m_pageFrame.Font, Brushes.Black, New PointF(m_printer.MarginBounds.Left + 10, m_printer.MarginBounds.Top + 1 + proFiLeftCaptionCount * position))
-      e.Graphics.DrawString($"{m_position.Name}{anzahl}", m_pageFrame.Font, Brushes.Black, New PointF(m_printer.MarginBounds.Left + proFiLeftCaptionWidth, m_printer.MarginBounds.Top + 1 + proFiLeftCaptionCount * position))
+      Call New SellaVia.FString().Draw($"{My.Resources.Resources.Position} :", e.Graphics, m_pageFrame.Font, Brushes.Black, m_printer.MarginBounds.Left + 10, m_printer.MarginBounds.Top + 1 + proFiLeftCaptionCount * position)
+      Call New SellaVia.FString().Draw($"{m_position.Name}{anzahl}", e.Graphics, m_pageFrame.Font, Brushes.Black, m_printer.MarginBounds.Left + proFiLeftCaptionWidth, m_printer.MarginBounds.Top + 1 + proFiLeftCaptionCount * position)
     End If
 
     ' Draw footer 
@@ -650,7 +656,7 @@ Public Class PrintingItem : Implements IPrintingItem
       footerText += data_project.Editor
     End If
 
-    e.Graphics.DrawString(footerText, m_pageFrame.Font, Brushes.Black, 0, 0)
+    Call New SellaVia.FString().Draw(footerText, e.Graphics, m_pageFrame.Font, Brushes.Black, 0, 0)
 
     ' Restoring the state is needed because the subject draws afterwards and must not inherit
     ' the rotation.
