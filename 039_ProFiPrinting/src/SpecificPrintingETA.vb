@@ -107,11 +107,11 @@ Public Class SpecificPrintingETA
     End Sub
 
     Protected Function GetStaticResults() As IETAResults
-        Return Nothing
+        Return If(TryCast(Pos.Results, IETAMultipleResults)?.StaticResults, TryCast(Pos.Results, IETAResults))
     End Function
 
     Protected Function GetSeismicResults() As IETAResults
-        Return Nothing
+        Return TryCast(Pos.Results, IETAMultipleResults)?.SeismicResults
     End Function
 
     Protected Overrides Sub PrintSlab(ByRef g As Graphics)
@@ -209,7 +209,7 @@ Public Class SpecificPrintingETA
                 PrintLine(g, InputRessource.AreaOfReinforcement, locVarNameService.Items("reinfArea.asY").Name, locVarNameService.Items("reinfArea.asY").Index, valueStr, $"{unitStr} {addStr}")
                 valueStr = F(Pos.Geometry.Slab.RhoProvider.GetRoh(), "0.00")
                 unitStr = "%"
-                unitStr &= getCompareStr(Pos.Geometry.Slab.RhoProvider.GetRoh(), staticResults.MaxRho) & F(staticResults.MaxRho, "0.00") & " %"
+                If staticResults IsNot Nothing Then unitStr &= getCompareStr(Pos.Geometry.Slab.RhoProvider.GetRoh(), staticResults.MaxRho) & F(staticResults.MaxRho, "0.00") & " %"
                 PrintLine(g, InputRessource.ReinforcementRatio, locVarNameService.Items("rhoSimple.Rho").Name, locVarNameService.Items("rhoSimple.Rho").Index, valueStr, unitStr)
             Case 2
                 valueStr = CType(Pos.Geometry.Slab.RhoProvider, BarCountAndDiameter).BarCountX.ToString & " </SYM/#198/>" & CType(Pos.Geometry.Slab.RhoProvider, BarCountAndDiameter).DiameterX(locAppMeasureUnit.SlabLinearUnit).ToString(locAppMeasureUnit.Format(locAppMeasureUnit.SlabLinearUnit))
@@ -221,7 +221,7 @@ Public Class SpecificPrintingETA
                 PrintLine(g, String.Format("{0} x {1} {2}", InputRessource.CountXY, InputRessource.DiameterXY, InputRessource.InTheYDirection), String.Empty, String.Empty, valueStr, $"{unitStr} {addStr}")
                 valueStr = F(Pos.Geometry.Slab.RhoProvider.GetRoh(), "0.00")
                 unitStr = "%"
-                unitStr &= getCompareStr(Pos.Geometry.Slab.RhoProvider.GetRoh(), staticResults.MaxRho) & F(staticResults.MaxRho, "0.00") & " %"
+                If staticResults IsNot Nothing Then unitStr &= getCompareStr(Pos.Geometry.Slab.RhoProvider.GetRoh(), staticResults.MaxRho) & F(staticResults.MaxRho, "0.00") & " %"
                 PrintLine(g, InputRessource.ReinforcementRatio, locVarNameService.Items("rhoSimple.Rho").Name, locVarNameService.Items("rhoSimple.Rho").Index, valueStr, unitStr)
             Case 3
                 valueStr = "</SYM/#198/>" & CType(Pos.Geometry.Slab.RhoProvider, BarDistanceAndDiameter).DiameterX(locAppMeasureUnit.SlabLinearUnit).ToString(locAppMeasureUnit.Format(locAppMeasureUnit.SlabLinearUnit)) &
@@ -235,7 +235,7 @@ Public Class SpecificPrintingETA
                 PrintLine(g, $"{InputRessource.DiameterXY} / {InputRessource.DistanceXY}", String.Empty, String.Empty, valueStr, $"{unitStr} {addStr}")
                 valueStr = F(Pos.Geometry.Slab.RhoProvider.GetRoh(), "0.00")
                 unitStr = "%"
-                unitStr &= getCompareStr(Pos.Geometry.Slab.RhoProvider.GetRoh(), staticResults.MaxRho) & F(staticResults.MaxRho, "0.00") & " %"
+                If staticResults IsNot Nothing Then unitStr &= getCompareStr(Pos.Geometry.Slab.RhoProvider.GetRoh(), staticResults.MaxRho) & F(staticResults.MaxRho, "0.00") & " %"
                 PrintLine(g, InputRessource.ReinforcementRatio, locVarNameService.Items("rhoSimple.Rho").Name, locVarNameService.Items("rhoSimple.Rho").Index, valueStr, unitStr)
             Case 0
                 valueStr = CType(Pos.Geometry.Slab.RhoProvider, rhoSimple).Rho.ToString("0.0##")
@@ -251,8 +251,9 @@ Public Class SpecificPrintingETA
                         locAppMeasureUnit.AsSurfaceUnit.Symbol)
                 unitStr = "%"
                 ' Written directly with tab stops instead of PrintLine, because the comparison
-                ' with MaxRho sits inside the variable column and MaxRho uses "0.0##" here.
-                _PageFrame.OutTextRowf(g, String.Format("{3}</TAB/{0}/>{4}</BOT/{5}/> ({8}{9} %)</TAB/{1}/>=</TAB/{2}/>{6} {7}", tabDescription, tabVarname, tabEquals, InputRessource.ReinforcementRatio, locVarNameService.Items("rhoSimple.Rho").Name, locVarNameService.Items("rhoSimple.Rho").Index, valueStr, $"{unitStr} {addStr}", getCompareStr(Pos.Geometry.Slab.RhoProvider.GetRoh(), staticResults.MaxRho), staticResults.MaxRho.ToString("0.0##")))
+                ' with MaxRho sits inside the variable column and MaxRho uses "0.0##" here. Without
+                ' results (a position not calculated) the ratio is printed without the comparison.
+                _PageFrame.OutTextRowf(g, String.Format("{3}</TAB/{0}/>{4}</BOT/{5}/>{8}</TAB/{1}/>=</TAB/{2}/>{6} {7}", tabDescription, tabVarname, tabEquals, InputRessource.ReinforcementRatio, locVarNameService.Items("rhoSimple.Rho").Name, locVarNameService.Items("rhoSimple.Rho").Index, valueStr, $"{unitStr} {addStr}", If(staticResults Is Nothing, "", $" ({getCompareStr(Pos.Geometry.Slab.RhoProvider.GetRoh(), staticResults.MaxRho)}{staticResults.MaxRho.ToString("0.0##")} %)")))
         End Select
     End Sub
 
