@@ -268,6 +268,8 @@ End Interface
 Public Interface IGraphic2D
     Inherits INotifyPropertyChanged
     Property LinearUnit As MeasurementUnit(Of Linear)
+    Function CanExecute(parameter As Object) As Boolean
+    Sub Execute(parameter As Object)
 End Interface
 
 Public Interface IGraphic2DMeasurementController

@@ -271,6 +271,19 @@ Public Class frmHDBViewEdit
     Private Sub paint_coordinateSystem(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs)
     End Sub
 
+    ''' <summary>
+    ''' The commands of this view (see Execute) can always run; the others are decided by the base view.
+    ''' </summary>
+    Public Overrides Function CanExecute(ByVal parameter As Object) As Boolean Implements IGraphic2D.CanExecute
+        If parameter Is Nothing Then Return False
+        Select Case parameter.ToString
+            Case "Cut", "Plan", "ReinforcementGrid", "ReinforcementGridOptions", "Perimeter", "CircleRing", "SetBaseTransformation",
+                 "MirrorOn_X_Axis", "MirrorOn_Y_Axis", "Rotation_Plus90", "Rotation_Minus90", "BondReinforcement"
+                Return True
+        End Select
+        Return MyBase.CanExecute(parameter)
+    End Function
+
     ''' <summary>Diese Methode führt mehrere Befehle aus.</summary>
     ''' <param name="parameter">Das auszuführende Kommando</param>
     ''' <remarks>
@@ -279,7 +292,7 @@ Public Class frmHDBViewEdit
     ''' Plan: Umschalten der Sichtbarkeit der Ansicht-Position
     '''  
     ''' </remarks>
-    Public Overrides Sub Execute(ByVal parameter As Object)
+    Public Overrides Sub Execute(ByVal parameter As Object) Implements IGraphic2D.Execute
         ' The parameter must not be Nothing. Unknown command names are passed to the base class.
         Select Case parameter.ToString
             Case "Cut"
