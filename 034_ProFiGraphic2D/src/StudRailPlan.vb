@@ -109,10 +109,10 @@ Public Class StudRailPlan
         ' The key test is an exact equality. Ctrl together with another modifier does not
         ' rotate; it falls through to the move branch.
         If Control.ModifierKeys = Keys.Control Then                       'Whith Ctrl-Key the StudRail will rotate 5°
-            ' The grab offset is removed from the mouse position, which is then converted to
-            ' physical units and scaled by 10 into rail units. A True result means the service
+            ' The mouse position is converted to drawing units, the plan's offset is removed and
+            ' the result is scaled by 10 into rail units. A True result means the service
             ' accepted a change.
-            If _arrangement.RotateStudRail(_studRail, xgrid, ygrid, New Vector2D(Me.Viewport.X_phys(e.X - _offSet.X) * 10, Me.Viewport.Y_phys(e.Y - _offSet.Y) * 10)) Then
+            If _arrangement.RotateStudRail(_studRail, xgrid, ygrid, New Vector2D((Me.Viewport.X_phys(e.X) - _offSet.X) * 10, (Me.Viewport.Y_phys(e.Y) - _offSet.Y) * 10)) Then
                 ' OldAngle now holds the angle difference. Going from 30 to 35 rotates the
                 ' picture by 5 degrees. Differences within ±0.0001 are skipped.
                 OldAngle = _studRail.Direction.Angle - OldAngle
@@ -127,7 +127,7 @@ Public Class StudRailPlan
                 ygrid = 1
             End If
 
-            If _arrangement.MoveStudRail(_studRail, xgrid, ygrid, New Vector2D(Me.Viewport.X_phys(e.X - _offSet.X) * 10, Me.Viewport.Y_phys(e.Y - _offSet.Y) * 10)) Then
+            If _arrangement.MoveStudRail(_studRail, xgrid, ygrid, New Vector2D((Me.Viewport.X_phys(e.X) - _offSet.X) * 10, (Me.Viewport.Y_phys(e.Y) - _offSet.Y) * 10)) Then
                 ' These are deltas in drawing units. For example, X going from 1200 to 1250
                 ' gives a move of 5.
                 OldX = (_studRail.InsertPoint.X - OldX) / 10

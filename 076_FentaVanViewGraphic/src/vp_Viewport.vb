@@ -60,6 +60,7 @@ Public Class vp_Viewport
     Public Property Enabled As Boolean = True
     ''' <summary>The control that shows the picture; Nothing while printing.</summary>
     Public Property Cover As Control
+    ''' <summary>Set when a dragged opening is dropped, before the model is drawn anew; the zoom window stays as it is and later drags go on.</summary>
     Public Property IsFrozen As Boolean
     ''' <summary>While set, Reset of the objects leaves the zoom window alone.</summary>
     Public Property MinMaxXYLocked As Boolean
@@ -364,7 +365,6 @@ Public Class vp_Viewport
     End Function
 
     Public Function FindDragable(e As MouseEventArgs) As IDragable
-        If IsFrozen Then Return Nothing
         For i As Integer = m_dragables.Count - 1 To 0 Step -1
             If IsShown(m_dragables(i)) AndAlso m_dragables(i).IsMouseOver(e) Then Return m_dragables(i)
         Next

@@ -229,4 +229,71 @@ Imports SellaVia.Measurement
         Assert.IsTrue(Items(Of vp_Dimensional_Line)(Picture).Any(Function(d) d.Text.Text = "t = 25"))
         Assert.IsTrue(Pixels().Count(Function(c) c <> Color.White.ToArgb()) > 20000)
     End Sub
+
+    Private Shared Function Member(Of T)(name As String) As T
+        Return DirectCast(GetType(frmHDBViewEdit).GetProperty(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(view), T)
+    End Function
+
+    ''' <summary>A click on an item of the open stud-rail menu (Mono's PerformClick skips ItemClicked).</summary>
+    Private Shared Sub Click(item As String)
+        GetType(ToolStrip).GetMethod("OnItemClicked", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Member(Of ContextMenuStrip)("EditContextMenuStrip"), {New ToolStripItemClickedEventArgs(Member(Of ToolStripItem)(item))})
+    End Sub
+
+    <TestMethod> Public Sub StudRailsDragRotateAndTheirContextMenu()
+        Dim p As New HDBPosition
+        p.Common.DesignCode = "EC2D"
+        p.Common.UnitCase = 1
+        p.Common.Product = EProduct.ProFi
+        p.Arrangement.IsSafeArrangement = True
+        p.RailList = New ProFi.Arrangement.StudrailList(Services)
+        Dim rail As New ProFi.Arrangement.Studrail(New SellaVia.Math.Vector2D(500, 0), New SellaVia.Math.Vector2D(1, 0)) With {.Marking = "HDB-N 10/130-2/250"}
+        Dim element As New ProFi.Arrangement.StudrailElement()
+        element.Create(0, 0, rail.Marking, EnumDictionary.HDBArt.HDB20)
+        rail.Elements.Add(element)
+        p.RailList.Add(rail)
+        Services.GetService(Of IViewController)().Model = p
+        Services.GetService(Of ICalculationService)().Start()
+        graphic.ZoomAll()
+        Pixels()
+        Dim off = Items(Of ArrangementPlan)(Picture).Single().OffSet
+        Dim vp = Picture.Viewport
+        Dim at = Function(x As Double, y As Double) New PointF(vp.DeviceX(off.X + x), vp.DeviceY(off.Y + y))
+        ' Tooltip over the rail.
+        Mouse("OnMouseMove", MouseButtons.None, at(52, 0))
+        Assert.AreEqual(rail.Marking, Member(Of ToolTip)("ToolTip1").GetToolTip(view.PictureBox))
+        ' Dragging: the insert point follows the mouse on a 5 cm grid.
+        Mouse("OnMouseDown", MouseButtons.Left, at(52, 0))
+        Mouse("OnMouseMove", MouseButtons.Left, at(70, 30))
+        Mouse("OnMouseUp", MouseButtons.Left, at(70, 30))
+        Assert.AreEqual(700, rail.InsertPoint.X, 1)
+        Assert.AreEqual(300, rail.InsertPoint.Y, 1)
+        ' With Ctrl held (Mono's X11 key state) the rail turns towards the mouse in 5 degree steps.
+        Dim keys = DirectCast(GetType(Control).Assembly.GetType("System.Windows.Forms.X11Keyboard").GetField("key_state_table", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(
+            GetType(Control).Assembly.GetType("System.Windows.Forms.XplatUIX11").GetField("Keyboard", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)), Byte())
+        keys(17) = &H80
+        Mouse("OnMouseDown", MouseButtons.Left, at(72, 30))
+        Mouse("OnMouseMove", MouseButtons.Left, at(70, 60))
+        Mouse("OnMouseUp", MouseButtons.Left, at(70, 60))
+        keys(17) = 0
+        Assert.AreEqual(90, rail.Direction.Angle, 0.001)
+        ' Context menu: copy, insert, delete.
+        Dim start = at(70, 32)
+        Mouse("OnMouseUp", MouseButtons.Right, start)
+        Click("CopyToolStripMenuItem")
+        Mouse("OnMouseUp", MouseButtons.Right, start)
+        Click("InsertToolStripMenuItem")
+        Assert.AreEqual(2, p.RailList.Count)
+        Assert.AreEqual(2, Items(Of StudRailPlan)(Picture).Count)
+        Mouse("OnMouseUp", MouseButtons.Right, start)
+        Dim yes As New Timer With {.Interval = 200}
+        AddHandler yes.Tick, Sub()
+                                 For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(w) w.Modal).ToList()
+                                     f.DialogResult = DialogResult.Yes
+                                 Next
+                             End Sub
+        yes.Start()
+        Click("DeleteToolStripMenuItem")
+        yes.Dispose()
+        Assert.AreEqual(1, p.RailList.Count)
+    End Sub
 End Class
