@@ -90,16 +90,16 @@ Imports SellaVia.Measurement
         Return NewPdf(folder, before, marker)
     End Function
 
-    Private Shared Function NewPdf(folder As String, before As String(), marker As String) As String
+    Private Shared Function NewPdf(folder As String, before As String(), ParamArray markers As String()) As String
         For i = 1 To 90
             Thread.Sleep(1000)
             For Each pdf In If(Directory.Exists(folder), Directory.GetFiles(folder, "*.pdf"), New String() {}).Except(before)
                 Dim info As New ProcessStartInfo("pdftotext", """" & pdf & """ -") With {.RedirectStandardOutput = True, .UseShellExecute = False}
                 Dim text = Flat(Process.Start(info).StandardOutput.ReadToEnd())
-                If text.Contains(marker) Then Return text
+                If markers.All(Function(m) text.Contains(m)) Then Return text
             Next
         Next
-        Assert.Fail("No PDF with " & marker & " from the PDF printer")
+        Assert.Fail("No PDF with " & String.Join(", ", markers) & " from the PDF printer")
         Return Nothing
     End Function
 
@@ -198,7 +198,7 @@ Imports SellaVia.Measurement
         printingObject.SetProperty("PrintOptions", service.GetProperty("PrintOption"))
         printingObject.SetProperty("Project", Services.GetService(Of IDataElementService)().Root.Project)
         CType(job.GetProperty("PrintDocument"), PrintDocument).Print()
-        Dim text = NewPdf(folder, before, "ETADedge")
+        Dim text = NewPdf(folder, before, "ETADedge", "ETAinner")
         StringAssert.Contains(text, "ETAinner")
         StringAssert.Contains(text, "450.0kN")
         StringAssert.Contains(text, "900.0kN")
