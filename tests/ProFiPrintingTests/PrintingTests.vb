@@ -178,6 +178,34 @@ Imports SellaVia.Measurement
         StringAssert.Contains(text, "HDB-N10/130-2/250")
     End Sub
 
+    <TestMethod()> Public Sub OrderListIsPrintedWithItsHeaderAndThePositionsElementsAndKeptInTheProjectFile()
+        Dim controller = Services.GetService(Of IViewController)()
+        controller.Root.Clear()
+        controller.Add(Calculated(Position("OL1", "ETA", 1, 26, 900, False)), True)
+        Dim p = CType(controller.Root.RootComponent.List.Last(), HDBPosition)
+        Dim orderList = Services.GetService(Of IOrderListService)()
+        Dim header As New Xml.XmlDocument()
+        header.LoadXml("<HDB><ORDER_LIST><HEADER><ListNo value=""L-4711""/><DrawingNo value=""D-0815""/>" &
+            "<Company><Name value=""Baubetrieb""/><Street value=""Hauptweg 1""/><PostalCode value=""12345 Stadt""/><Person value=""Frau Muster""/><Phone value=""0301""/><Fax value=""0302""/></Company>" &
+            "<Delivery><Name value=""Baustelle""/><Street value=""Feldweg 9""/><PostalCode value=""54321 Dorf""/></Delivery></HEADER></ORDER_LIST></HDB>")
+        orderList.ReadXML(header)
+        Dim elements = orderList.Elements
+        Assert.IsTrue(elements.Count > 0)
+        Assert.AreEqual("OL1", elements(0).Position)
+        Assert.AreEqual(p.LatticeGirderList.Count * p.Common.Count, elements.Sum(Function(e) e.Count))
+        Dim text = PrintToPdf(EPrintSubject.OrderList, Nothing, "L-4711")
+        For Each expected In {"D-0815", "Baubetrieb", "Hauptweg1", "12345Stadt", "FrauMuster", "Baustelle", "Feldweg9", "54321Dorf", "OL1", Flat(elements(0).Marking)}
+            StringAssert.Contains(text, expected)
+        Next
+        ' The header is the project file's ORDER_LIST part.
+        Dim file = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".ProFi")
+        controller.Root.Save(file)
+        orderList.ReadXML(New Xml.XmlDocument())
+        controller.Root.Load(file)
+        Assert.AreEqual("L-4711", orderList.AddressData.ListNo)
+        Assert.AreEqual("Feldweg 9", orderList.AddressData.Delivery.Street)
+    End Sub
+
     <TestMethod()> Public Sub MergedPrintingRecalculatesEachPositionIntoOneDocument()
         ' As MergePreviewCommand starts it: the service from the registry, with the positions that
         ' its wizard (WPF) returns; then the document of the job that start() hands to the print dialog.
