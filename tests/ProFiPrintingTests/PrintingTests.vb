@@ -225,11 +225,27 @@ Imports SellaVia.Measurement
         Dim printingObject = New PrivateObject(job.GetProperty("PrintingObject"))
         printingObject.SetProperty("PrintOptions", service.GetProperty("PrintOption"))
         printingObject.SetProperty("Project", Services.GetService(Of IDataElementService)().Root.Project)
-        CType(job.GetProperty("PrintDocument"), PrintDocument).Print()
+        ' The program prints on its UI thread, where the job's RunWorkerCompleted (it clears the position)
+        ' waits until that thread pumps again; a test thread has no such context and runs it at once.
+        Dim previous = SynchronizationContext.Current
+        SynchronizationContext.SetSynchronizationContext(New UiThreadContext())
+        Try
+            CType(job.GetProperty("PrintDocument"), PrintDocument).Print()
+        Finally
+            SynchronizationContext.SetSynchronizationContext(previous)
+        End Try
         Dim text = NewPdf(folder, before, "ETADedge", "ETAinner")
         StringAssert.Contains(text, "ETAinner")
         StringAssert.Contains(text, "450.0kN")
         StringAssert.Contains(text, "900.0kN")
     End Sub
+
+    ''' <summary>Runs nothing posted to the printing thread: a UI thread busy printing runs it after the print, where this test ends.</summary>
+    Private Class UiThreadContext
+        Inherits SynchronizationContext
+
+        Public Overrides Sub Post(d As SendOrPostCallback, state As Object)
+        End Sub
+    End Class
 
 End Class
