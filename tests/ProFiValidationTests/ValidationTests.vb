@@ -58,11 +58,20 @@ Imports SellaVia.Measurement
         Assert.IsFalse(v.IsSuccess)
     End Sub
 
-    <TestMethod> Public Sub Sia2013AnchorsChosenAutomaticallyGetTheNoteOnTheirDiameter()
-        Dim v = Validate(NewPosition("SIA 262:2013")) ' anchors "auto": the note text holds braces of its formula
+    <TestMethod> Public Sub SiaAnchorDiameterAndColumnPenetrationAreCheckedWithTheirTexts()
+        Dim p = NewPosition("SIA 262:2013") ' anchors "auto": the note text holds braces of its formula
+        Dim v = Validate(p)
         Dim note = v.Messages.Single(Function(m) m.ID = 100) ' WAR_SIA262_2013_DVAnchorDiameter
         Assert.AreEqual(EValidationType.INFORMATION, note.Type)
         StringAssert.Contains(note.Text, "c_{bu})/7")
+        p.Arrangement.AnchorChoice = "30" ' a chosen diameter above the maximum: the error, its text with braces too
+        Assert.AreEqual(EValidationType.ERROR, v.Messages.Single(Function(m) m.ID = 100).Type)
+
+        Dim column = NewPosition("SIA 262")
+        column.Arrangement.Art = EnumDictionary.HDBArt.SingleHead
+        column.Geometry.Column.PenetrationDepth.Value(Linear.mm) = column.Geometry.Slab.Cu.Value(Linear.mm) + 10
+        Dim deep = Validate(column).Messages.Single(Function(m) m.ID = 51) ' ERR_SIA262_hacRISS
+        StringAssert.Contains(deep.Text, "(" & column.Geometry.Column.PenetrationDepth.Value(Linear.mm) & " mm)")
     End Sub
 
     <TestMethod> Public Sub StudRailsAreCheckedAgainstRulesAndStoredRanges()

@@ -256,17 +256,17 @@ namespace ProFi.Validation.SIA262
             var check = checkSIA262hacRISS(Position);
             if (check)
             {
-                Position.Geometry.Slab.Cu.get_Value(Linear.mm);
+                var cover = Position.Geometry.Slab.Cu.get_Value(Linear.mm);
                 var measure = "Slab.cu";
                 if (Position.Geometry.Slab.SlabType == SlabTyp.Bottom ||
                     Position.Geometry.Slab.SlabType == SlabTyp.Double)
                 {
-                    Position.Geometry.Slab.Co.get_Value(Linear.mm);
+                    cover = Position.Geometry.Slab.Co.get_Value(Linear.mm);
                     measure = "Slab.co";
                 }
 
                 Remove(EValidationMessageID.ERR_SIA262_hacRISS); 
-                Add(EValidationType.ERROR, EValidationMessageID.ERR_SIA262_hacRISS, "Column.PenetrationDepth", measure, string.Format(ValueRangeRessource.TheColumnPenetrationDepthMustNotBeGreaterT));
+                Add(EValidationType.ERROR, EValidationMessageID.ERR_SIA262_hacRISS, "Column.PenetrationDepth", measure, string.Format(ValueRangeRessource.TheColumnPenetrationDepthMustNotBeGreaterT, Position.Geometry.Column.PenetrationDepth.get_Value(Linear.mm) + " mm", cover + " mm"));
             }
             else
             {
