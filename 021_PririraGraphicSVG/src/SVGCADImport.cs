@@ -50,7 +50,7 @@ namespace Pririra.GraphicSVG
 
                 do
                 {
-                    string pattern = @"(?<Direction>L?)(?<value>-?\d*)";
+                    string pattern = @"(?<Direction>L?)(?<value>-?\d*(\.\d+)?)";
                     var match = Regex.Match(lines[lineCount], pattern);
                     if (!match.Success || match.Length <= 0)
                         break;

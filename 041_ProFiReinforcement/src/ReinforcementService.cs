@@ -61,16 +61,9 @@ namespace ProFi.Reinforcement
 					SetRohProvider();
 					break;
 
-				// A dm change writes dm into both directions, replacing any earlier dmY.
+				// A dm change sets both depths as SetRohProvider does for the design code (SIA 262 keeps its own dmY).
 				case "Slab.dm":
-					if(_RhoCalculation is not null)
-					{
-						// The cast throws if the model is not an HDBPosition.
-						HDBPosition befehl = (HDBPosition)this._ViewController.Model;
-						_RhoCalculation.set_dm(Linear.mm, befehl.Geometry.Slab.dm.get_Value(Linear.mm));
-						_RhoCalculation.set_dmY(Linear.mm, befehl.Geometry.Slab.dm.get_Value(Linear.mm));
-						_RhoCalculation.RohCalculation();
-					}
+					SetRohProvider();
 					break;
 				case "Slab.DmY":
 					if(_RhoCalculation is not null)

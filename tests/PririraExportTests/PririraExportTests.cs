@@ -115,6 +115,23 @@ namespace Pririra.Export.Tests
         }
 
         [TestMethod]
+        public void CADImportDrawsTheGirdersWhereTheFilePutsThem()
+        {
+            string file = Path.Combine(folder, "cad.cad");
+            ((HDBPosition)services.GetService<ProFi.Contracts.IViewController>().Model).Geometry.Slab.dm.set_Value(Linear.cm, 21);
+            services.GetService<ICalculationService>().Start(); // girders at decimals of a cm, such as -62.1
+            services.GetService<IPririraService>().CADExport(file);
+            try { new FDBIICADImportPlugIn().Import(file); }
+            catch (System.ComponentModel.Win32Exception) { } // showing the folder (README), after the drawing
+            string[] lines = File.ReadAllLines(file);
+            double[] written = lines.Skip(5).Take(Array.IndexOf(lines, "\"#Beginn Zusatztraeger\"") - 5).Where((l, i) => i % 3 < 2)
+                                    .Select(l => double.Parse(l, System.Globalization.CultureInfo.InvariantCulture) * 10.0).ToArray();
+            double[] drawn = System.Xml.Linq.XDocument.Load(Path.Combine(folder, "cad.html")).Descendants().Where(e => e.Name.LocalName == "line")
+                                   .SelectMany(e => new[] { (double)e.Attribute("x1"), (double)e.Attribute("y1") }).Take(written.Length).ToArray();
+            CollectionAssert.AreEqual(written, drawn); // x and y of each girder in mm, decimals of the cm included
+        }
+
+        [TestMethod]
         public void EachPlugInWritesItsDrawings()
         {
             IPlugInService plugIns = services.GetService<IPlugInService>();

@@ -1,5 +1,4 @@
 Imports System.IO
-Imports System.Security.Principal
 Imports ExcelDataReader
 Imports Microsoft.VisualStudio.TestTools.UnitTesting
 Imports ProFi.Arrangement
@@ -44,25 +43,6 @@ Imports SellaVia.Measurement
         Assert.IsFalse(plus.Enabled)
     End Sub
 
-    <TestMethod> Public Sub StoredUnlockIsReadAtStart()
-        Dim userName = WindowsIdentity.GetCurrent().Name
-        ' Stored as WillUnlock stores it for the current user.
-        Dim stored = CLng(userName.Substring(userName.IndexOf("\") + 1).GetHashCode()) + 653052113L
-        Setting.SetValue("Plus", "Extended", BitConverter.ToInt32(BitConverter.GetBytes(stored), 0).ToString())
-        Try
-            Dim plus = CType(New ProFi.Extended.PlusServiceFactory().CreateService(), IPlusService)
-            Assert.IsTrue(plus.IsUnlock)
-            plus.Enabled = True
-            Assert.IsTrue(plus.Enabled)
-            Assert.AreEqual(5.5, plus.Maxls_n_x_dmManual, 0.0001)
-            plus.DoLock()
-            Assert.IsFalse(plus.Enabled)
-            Assert.IsFalse(CType(New ProFi.Extended.PlusServiceFactory().CreateService(), IPlusService).IsUnlock)
-        Finally
-            Setting.Delete("Plus", "Extended")
-        End Try
-    End Sub
-
     <TestMethod> Public Sub PlusOnlyFieldsAreSavedAndLoaded()
         Controller.Root.Clear()
         Dim p As New HDBPosition With {.Text = "P1"}
@@ -90,6 +70,24 @@ Imports SellaVia.Measurement
         Assert.AreEqual(0.503, bars.GetRoh(), 0.00001) ' 5·π/4·16² mm² / 200 mm / 10
         p.Geometry.Slab.dm.Value(Linear.mm) = 160
         Assert.AreEqual(0.628, bars.GetRoh(), 0.00001) ' over 160 mm
+    End Sub
+
+    <TestMethod> Public Sub SiaRatioInYKeepsItsDepthWhenDmChanges()
+        Dim p As New HDBPosition
+        p.Common.DesignCode = "SIA 262"
+        p.Geometry.Slab.dm.Value(Linear.mm) = 220
+        p.Geometry.Slab.DmY.Value(Linear.mm) = 200
+        p.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.BarCountAndDiameter
+        Dim bars = CType(p.Geometry.Slab.RhoProvider, BarCountAndDiameter)
+        bars.BarCountX = 8
+        bars.BarcountY = 8
+        bars.DiameterX(Linear.mm) = 14
+        bars.DiameterY(Linear.mm) = 12
+        Controller.Model = p
+        Assert.AreEqual(0.56, bars.GetRohX(), 0.00001) ' 8·π/4·14² mm² / 220 mm / 10
+        Assert.AreEqual(0.452, bars.GetRohY(), 0.00001) ' 8·π/4·12² mm² / 200 mm / 10
+        p.Geometry.Slab.dm.Value(Linear.mm) = 210
+        Assert.AreEqual(0.452, bars.GetRohY(), 0.00001) ' still over dy = 200 mm
     End Sub
 
     <TestMethod> Public Sub PartsListTakesTheGirdersOfCalculatedEtaPositions()

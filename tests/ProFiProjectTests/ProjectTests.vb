@@ -79,4 +79,10 @@ Imports SellaVia.Measurement
         File.WriteAllText(FileName & ".ProFi", "no XML")
         Assert.ThrowsException(Of XmlException)(Sub() Root.Load(FileName & ".ProFi"))
     End Sub
+
+    <TestMethod> Public Sub LicenceAtTodayWithoutAnUpdateCheckThatReachedTheServerHasExpired()
+        Dim licence = Services.GetService(Of ILicenseService)()
+        Assert.IsNotNull(licence, "the licence service comes with ProFi.Project")
+        Assert.IsTrue(licence.RemainingTime < 0)
+    End Sub
 End Class

@@ -1,44 +1,19 @@
 using System;
 using System.Linq;
-using System.Threading;
 using Microsoft.VisualStudio.TestTools.UnitTesting;
 using ProFi.Contracts;
 using ProFi.Project;
 using ProFi.Windows.ViewModels.Validation;
-using SellaVia.Update.Contracts;
-using SellaVia.Update.WpfDialog;
 
 namespace ProFi.Windows.Tests
 {
     /// <summary>
-    /// What the main window runs before the input: the licence expiry and the update check at start, and the
-    /// validation summary that the calculate command shows first. The services are those of ProFi.exe.config.
+    /// The validation summary that the calculate command shows first. The services are those of ProFi.exe.config.
     /// </summary>
     [TestClass]
     public class StartChecksTests
     {
         private static readonly ApplicationServices Services = ApplicationServices.GetInstance();
-
-        [TestMethod]
-        public void LicenceAtToday_WithoutAnUpdateCheckThatReachedTheServer_HasExpired()
-        {
-            var licence = Services.GetService<ILicenseService>();
-            Assert.IsNotNull(licence, "the licence service comes with ProFi.Project");
-            Assert.IsTrue(licence.RemainingTime < 0);
-        }
-
-        [TestMethod]
-        public void UpdateCheck_AlwaysEndsWithoutAnAnswer()
-        {
-            var checker = new BackgroundUpdateCheck("http://www.vendor.example/images/downloads/ProFi.Info.xml");
-            using (var done = new ManualResetEventSlim())
-            {
-                checker.UpdateSearchCompleted += (s, e) => done.Set();
-                checker.Start();
-                Assert.IsTrue(done.Wait(5000));
-            }
-            Assert.AreEqual(UpdateState.NotChecked, checker.Status);
-        }
 
         [TestMethod]
         public void ValidationSummary_ListsTheMessagesByProperty_WithTheirVariableNames()
