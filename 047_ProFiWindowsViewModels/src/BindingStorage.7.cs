@@ -26,6 +26,8 @@ namespace ProFi.Windows.ViewModels
             addGeneralCalculationOptionsBinding(provider);
             addFatigueDesignDetailInputBinding(provider);
             addParameterBinding(provider);
+            addInputBinding(provider);
+            addFdbCalculationOptionsDetailInputBinding(provider);
             addCommandBinding(provider);
         }
     }

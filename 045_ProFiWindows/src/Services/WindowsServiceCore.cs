@@ -33,6 +33,9 @@ namespace ProFi.Windows.Services
         public void OnContainerLoadFinished(global::System.IServiceProvider container)
         {
             m_serviceContainer = new ServiceContainer(container);
+            // The registry answers only the services it holds, not itself: it is added here, as 034's
+            // GraphicProviderFactory adds it to its container, so that GetService<IApplicationService>() answers.
+            m_serviceContainer.AddService(container as global::ProFi.Contracts.IApplicationService);
 
             ILoadSaveDocument xdoc = new global::ProFi.Windows.ViewModels.LoadSaveDocument(m_serviceContainer);
 
