@@ -446,52 +446,42 @@ Public Class PageSettings
         psDialog.AllowOrientation = False
         If Not _PrintDocument.DefaultPageSettings.Landscape Then
             With psDialog.PageSettings.Margins
-                ' Printer margins are held in millimetres, and times 10 the dialog gets tenths
-                ' of a millimetre, e.g. 20 mm becomes 200. For landscape the edges are
-                ' rotated, so the printer's Top becomes the dialog's Left and Left becomes
-                ' Bottom.
-                .Left = _Printer.Margins.Left * 10
-                .Right = _Printer.Margins.Right * 10
-                .Top = _Printer.Margins.Top * 10
-                .Bottom = _Printer.Margins.Bottom * 10
+                ' Printer margins are held in millimetres, and the dialog takes and gives its
+                ' margins in hundredths of an inch, e.g. 20 mm becomes 79. For landscape the
+                ' edges are rotated, so the printer's Top becomes the dialog's Left and Left
+                ' becomes Bottom.
+                .Left = _Printer.Margins.Left / 0.254
+                .Right = _Printer.Margins.Right / 0.254
+                .Top = _Printer.Margins.Top / 0.254
+                .Bottom = _Printer.Margins.Bottom / 0.254
             End With
         Else
             With psDialog.PageSettings.Margins
-                .Left = _Printer.Margins.Top * 10
-                .Right = _Printer.Margins.Bottom * 10
-                .Top = _Printer.Margins.Right * 10
-                .Bottom = _Printer.Margins.Left * 10
-            End With
-        End If
-        ' Outside metric regions the tenths of a millimetre become hundredths of an inch: 200
-        ' / 2.54 = 78.7, and 78.7 hundredths of an inch is 20 mm.
-        If Not New System.Globalization.RegionInfo(System.Threading.Thread.CurrentThread.CurrentCulture.Name).IsMetric Then
-            With psDialog.PageSettings.Margins
-                .Left /= 2.54
-                .Right /= 2.54
-                .Top /= 2.54
-                .Bottom /= 2.54
+                .Left = _Printer.Margins.Top / 0.254
+                .Right = _Printer.Margins.Bottom / 0.254
+                .Top = _Printer.Margins.Right / 0.254
+                .Bottom = _Printer.Margins.Left / 0.254
             End With
         End If
 
         If psDialog.ShowDialog() = DialogResult.OK Then
             If psDialog.PageSettings.Landscape Then
                 With psDialog.PageSettings.Margins
-                    ' Back in printer millimetres: one millimetre is about 3.9 hundredths of
-                    ' an inch, so 79 / 3.9 = 20.3 and CInt makes 20. This mapping is the
-                    ' inverse of the rotation applied before the dialog opened, and it runs
-                    ' the same way in both regional settings.
-                    _Printer.Margins.Left = CInt(.Bottom / 3.9)
-                    _Printer.Margins.Right = CInt(.Top / 3.9)
-                    _Printer.Margins.Top = CInt(.Left / 3.9)
-                    _Printer.Margins.Bottom = CInt(.Right / 3.9)
+                    ' Back in printer millimetres, the unit handed in: 79 hundredths of an inch
+                    ' are 20.07 mm, and CInt makes 20, so an untouched margin stays as it was.
+                    ' This mapping is the inverse of the rotation applied before the dialog
+                    ' opened.
+                    _Printer.Margins.Left = CInt(.Bottom * 0.254)
+                    _Printer.Margins.Right = CInt(.Top * 0.254)
+                    _Printer.Margins.Top = CInt(.Left * 0.254)
+                    _Printer.Margins.Bottom = CInt(.Right * 0.254)
                 End With
             Else
                 With psDialog.PageSettings.Margins
-                    _Printer.Margins.Left = CInt(.Left / 3.9)
-                    _Printer.Margins.Right = CInt(.Right / 3.9)
-                    _Printer.Margins.Top = CInt(.Top / 3.9)
-                    _Printer.Margins.Bottom = CInt(.Bottom / 3.9)
+                    _Printer.Margins.Left = CInt(.Left * 0.254)
+                    _Printer.Margins.Right = CInt(.Right * 0.254)
+                    _Printer.Margins.Top = CInt(.Top * 0.254)
+                    _Printer.Margins.Bottom = CInt(.Bottom * 0.254)
                 End With
             End If
             ' The printer margins are updated first so the stored settings and the page frame

@@ -94,7 +94,7 @@ Public Class SpecificPrintingETAD_FDBII : Inherits SpecificPrintingETA_FDBII
 
     ' Soil pressure and punching area belong only to Stray slabs. The soil pressure row is
     ' printed before the area.
-    If Pos.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.FootingCompact Then
+    If Pos.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.SlabDampProof Then
       DefineAdditionalContent(g)
       PrintPunchingArea(g)
     End If
@@ -111,8 +111,8 @@ Public Class SpecificPrintingETAD_FDBII : Inherits SpecificPrintingETA_FDBII
 
       ' Seismic soil pressure prints for Stray slabs always. For InnerSupport it prints only
       ' when sigma0 was entered rather than taken automatically.
-      If Pos.Geometry.Slab.SlabType.Equals(EnumDictionary.SlabTyp.FootingCompact) _
-            Or (Pos.Geometry.Slab.SlabType.Equals(EnumDictionary.SlabTyp.SlabDampProof) And _
+      If Pos.Geometry.Slab.SlabType.Equals(EnumDictionary.SlabTyp.SlabDampProof) _
+            Or (Pos.Geometry.Slab.SlabType.Equals(EnumDictionary.SlabTyp.SlabConsole) And _
          Not Pos.Loads.StaticLoad.IsSigma0Auto) Then
 
         Dim locStr2 As String = Pos.Loads.StaticLoad.Sigma0Earthquake(locAppMeasureUnit.DistributedloadUnit).ToString(locAppMeasureUnit.Format(locAppMeasureUnit.DistributedloadUnit))
@@ -169,7 +169,7 @@ Public Class SpecificPrintingETAD_FDBII : Inherits SpecificPrintingETA_FDBII
           ' IsLoadDin4149 is already true inside this block, so the cap always applies. Both
           ' 1.96 and 1.5 become 1.4.
           Dim locFactor As Double = 1.96
-          If Pos.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.FootingCompact OrElse Pos.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.SlabDampProof Then
+          If Pos.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.SlabDampProof OrElse Pos.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.SlabConsole Then
             locFactor = 1.5
           End If
           If Pos.Loads.StaticLoad.IsLoadDin4149 Then
@@ -179,7 +179,7 @@ Public Class SpecificPrintingETAD_FDBII : Inherits SpecificPrintingETA_FDBII
           ' InnerSupport prints no left-hand formula. locLeftStr stays empty, but the compare
           ' line is still printed.
           Select Case Pos.Geometry.Slab.SlabType
-            Case EnumDictionary.SlabTyp.FootingCompact
+            Case EnumDictionary.SlabTyp.SlabDampProof
               If Pos.Common.DesignCode = "ETAD" Then
                 PrintLine(g, String.Format(My.Resources.InputRessource.PrefactorForX0ToETA120454X1, "V</bot/Rd,max,E/>", "C</bot/Rd,c/>"), String.Empty, (0.12).ToString("0.00"), True)
               End If
@@ -197,7 +197,7 @@ Public Class SpecificPrintingETAD_FDBII : Inherits SpecificPrintingETA_FDBII
                       V(locVarNameService.Items("StaticLoad.Sigma0").Name, locVarNameService.Items("StaticLoad.Sigma0").Index) & " = " & _
                       V(locSeismicResult.VRdc_max, locAppMeasureUnit.PointloadUnit, True))
               End If
-            Case EnumDictionary.SlabTyp.SlabDampProof
+            Case EnumDictionary.SlabTyp.SlabConsole
             Case Else
               ' When the two CRdc values differ, VRdc is rescaled before the factor is applied.
               ' For example, 300 kN / 0.15 × 0.18 = 360 kN.

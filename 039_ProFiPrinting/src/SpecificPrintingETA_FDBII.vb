@@ -173,7 +173,7 @@ Inherits SpecificPrintingETA
             ' This is the design shear in PointloadUnit, already multiplied by β. It is compared
             ' against the resistances below and printed as V Ed · β.
             Dim Ved As Double = Pos.Loads.StaticLoad.VEd.Value(locAppMeasureUnit.PointloadUnit) * results.BetaFactor
-            If Pos.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.Slab Or Pos.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.SlabConsole Then
+            If Pos.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.SlabDampProof Or Pos.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.SlabConsole Then
                 UIndex = String.Empty
             End If
 
@@ -187,7 +187,7 @@ Inherits SpecificPrintingETA
             End If
 
             Select Case Pos.Geometry.Slab.SlabType
-                Case EnumDictionary.SlabTyp.Slab, EnumDictionary.SlabTyp.SlabConsole
+                Case EnumDictionary.SlabTyp.SlabDampProof, EnumDictionary.SlabTyp.SlabConsole
                     Dim ls As String = F(results.InnerPerimeter.u0 / results.d_crit, locAppMeasureUnit.MainLinearUnit, False)
                     Dim ldminus As ProFi.Contracts.IVarNameWrapper = locVarNameService.Items("Slab.dm")
                     Dim frac As New FentaVan.Formula.Operation With {.Operand1 = New FentaVan.Formula.VarnameOperand With {.Name = "u", .Index = "0"}, .[Operator] = "/", .Operand2 = New FentaVan.Formula.VarnameOperand With {.Name = ldminus.Name, .Index = ldminus.Index}}
@@ -227,7 +227,7 @@ Inherits SpecificPrintingETA
             ' resistance includes the soil pressure inside A crit, so the comparison uses
             ' VRdcAddDeltaVEd. All other slab types compare plain VRdc.
             Select Case Pos.Geometry.Slab.SlabType
-                Case EnumDictionary.SlabTyp.Slab
+                Case EnumDictionary.SlabTyp.SlabDampProof
                     PrintLine(g, V("v", "Rd,c,1"), String.Concat("C</bot/Rd,c/>", Dot, "k", Dot, "(100", Dot, "</sym/#114/></bot/l/>", Dot, "f</bot/ck/>)</top/1/3/>", Dot, "2d/a</bot/crit/>"), V(results.InnerPerimeter.vRdc1_m2, locAppMeasureUnit.DistributedloadUnit, True, ""), True)
                     PrintLine(g, V("v", "Rd,c,2"), String.Concat(V("v", "min"), String.Format(" = {0:0.0000}/", results.InnerPerimeter.vmin_Factor), V(S("g"), "C"), Dot, "k", T("3/2"), Dot, V("f", "ck"), T("1/2"), Dot, "2d/a</bot/crit/>"), V(results.InnerPerimeter.vmin_m2, locAppMeasureUnit.DistributedloadUnit, True, ""), True)
                     compareS = GetCompareChar(results.InnerPerimeter.VRdcAddDeltaVEd, Ved)
@@ -472,7 +472,7 @@ Inherits SpecificPrintingETA
             ' pressure over A lsw and is compared as VRdc_aAddDeltaVEd. Other slab types compare
             ' VRdc_a.
             Select Case Pos.Geometry.Slab.SlabType
-                Case EnumDictionary.SlabTyp.Slab
+                Case EnumDictionary.SlabTyp.SlabDampProof
                     PrintLine(g, V("v", "Rd,c,out 1"), String.Concat("C</bot/Rd,c,out/>", Dot, "k", Dot, "(100", Dot, "</sym/#114/></bot/l/>", Dot, "f</bot/ck/>)</top/1/3/>"), V(results.OuterPerimeter.vRdc_a_m2, locAppMeasureUnit.DistributedloadUnit, True, ""), True)
                     PrintLine(g, V("v", "Rd,c,out 2"), String.Concat(V("v", "min"), String.Format(" = {0:0.0000}/", results.InnerPerimeter.vmin_Factor), V(S("g"), "C"), Dot, "k", T("3/2"), Dot, V("f", "ck"), T("1/2")), V(results.OuterPerimeter.vmin_a_m2, locAppMeasureUnit.DistributedloadUnit, True, ""), True)
                     compareS = GetCompareChar(results.OuterPerimeter.VRdc_aAddDeltaVEd, Ved)
@@ -704,7 +704,7 @@ Inherits SpecificPrintingETA
             ' when adding a column.
             Dim widths() As Double = New Double() {40, 30, 30}
 
-            Dim t As New FentaVan.Printing.Table.Table(.ClientBound.Left + 1, .Current.Y - .HeightRow, 100, results.AsReq.Count, widths) With {
+            Dim t As New FentaVan.Printing.Table.Table(.ClientBound.Left + 1, .Current.Y, 100, results.AsReq.Count, widths) With {
                 .HeaderHeight = 5,
                 .RowHeight = 5
             }
@@ -774,7 +774,7 @@ Inherits SpecificPrintingETA
             ' read for every row, so both must have rowcount entries. fatResults must not be
             ' Nothing here.
             Dim rowcount As Integer = Math.Max(results.AsReq.Count, fatResults.AsReq.Count)
-            Dim t As New FentaVan.Printing.Table.Table(.ClientBound.Left + 1, .Current.Y - .HeightRow, 150, rowcount, widths) With {
+            Dim t As New FentaVan.Printing.Table.Table(.ClientBound.Left + 1, .Current.Y, 150, rowcount, widths) With {
                 .HeaderHeight = 11,
                 .RowHeight = 5
             }

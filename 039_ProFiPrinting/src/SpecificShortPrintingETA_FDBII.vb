@@ -158,7 +158,7 @@ Public Class SpecificShortPrintingETA_FDBII
 		End If
 		' Soil pressure prints only for circular slabs, and the seismic one at 142 prints for
 		' raft foundations too when Sigma0 is not automatic.
-		If (Me.Pos.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.FootingCompact) Then
+		If (Me.Pos.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.SlabDampProof) Then
 			PrintPrunchingArea(g)
 			Me.PrintPunchingArea(g)
 		End If
@@ -173,7 +173,7 @@ Public Class SpecificShortPrintingETA_FDBII
 			Me.PrintLine(g, My.Resources.InputRessource.PiercingLoad & " " & My.Resources.InputRessource.Seismic, locVarNameService.Items("StaticLoad.VEd").Name, locVarNameService.Items("StaticLoad.VEd").Index & _seismicAddon, svalue, sunit)
 
 			' And binds tighter than Or: circular slab, or raft foundation with manual Sigma0.
-			If Me.Pos.Geometry.Slab.SlabType.Equals(EnumDictionary.SlabTyp.FootingCompact) Or (Me.Pos.Geometry.Slab.SlabType.Equals(EnumDictionary.SlabTyp.SlabDampProof) And Not Me.Pos.Loads.StaticLoad.IsSigma0Auto) Then
+			If Me.Pos.Geometry.Slab.SlabType.Equals(EnumDictionary.SlabTyp.SlabDampProof) Or (Me.Pos.Geometry.Slab.SlabType.Equals(EnumDictionary.SlabTyp.SlabConsole) And Not Me.Pos.Loads.StaticLoad.IsSigma0Auto) Then
 				Dim sig0value, sig0unit As String
 				sig0value = Me.Pos.Loads.StaticLoad.Sigma0Earthquake(locAppMeasureUnit.DistributedloadUnit).ToString(locAppMeasureUnit.Format(locAppMeasureUnit.DistributedloadUnit))
 				sig0unit = locAppMeasureUnit.DistributedloadUnit.Symbol
@@ -248,7 +248,7 @@ Public Class SpecificShortPrintingETA_FDBII
 					svalue = result.InnerPerimeter.u1().ToString(locAppMeasureUnit.Format(locAppMeasureUnit.MainLinearUnit))
 					sunit = locAppMeasureUnit.MainLinearUnit.Symbol
 					' These slab types print the perimeter symbol without the index "1".
-					If Me.Pos.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.FootingCompact Or Me.Pos.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.SlabDampProof Then
+					If Me.Pos.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.SlabDampProof Or Me.Pos.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.SlabConsole Then
 						Me.PrintLine(g, My.Resources.InputRessource.LengthOfPerimeter, "u", "", svalue, sunit)
 					Else
 						Me.PrintLine(g, My.Resources.InputRessource.LengthOfPerimeter, "u", "1", svalue, sunit)

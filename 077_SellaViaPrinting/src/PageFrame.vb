@@ -307,14 +307,21 @@ Public Class PageFrame
     Try
       g.PageUnit = GraphicsUnit.Millimeter
       g.PageScale = 1.0F
-      g.TranslateTransform(ClientBound.Left + ClientBound.Width / 2, ClientBound.Top + ClientBound.Height / 2)
-      g.RotateTransform(CSng(-Math.Atan2(ClientBound.Height, ClientBound.Width) * 180 / Math.PI))
+      Dim angle As Single = CSng(-Math.Atan2(ClientBound.Height, ClientBound.Width) * 180 / Math.PI)
+      g.RotateTransform(angle)
+      ' The frame's middle goes into the text's point, turned back, not into a translation: on
+      ' libgdiplus' printer surface a translation of the text is taken in its device pixels.
+      Dim middle() As PointF = {New PointF(ClientBound.Left + ClientBound.Width / 2, ClientBound.Top + ClientBound.Height / 2)}
+      Using back As New Matrix()
+        back.Rotate(-angle)
+        back.TransformPoints(middle)
+      End Using
       Using tg As New TextGraphics(g)
         Using markFont As New Font(Me.Font.FontFamily, 72, FontStyle.Bold)
           Using worldFont As Font = tg.MakeFont(markFont, FontStyle.Bold, 1.0F)
             Dim w As Single = tg.Width(WaterMarkText, worldFont)
             Using brush As New SolidBrush(Color.FromArgb(64, Color.Gray))
-              tg.DrawString(WaterMarkText, worldFont, brush, -w / 2, -tg.LineHeight(markFont) / 2)
+              tg.DrawString(WaterMarkText, worldFont, brush, middle(0).X - w / 2, middle(0).Y - tg.LineHeight(markFont) / 2)
             End Using
           End Using
         End Using

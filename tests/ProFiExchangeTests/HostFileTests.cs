@@ -91,7 +91,11 @@ namespace ProFi.Exchange.Tests
             }
             if (printing is PrintRecorder recorder) Assert.AreEqual(Path.Combine(dir, "D1"), recorder.Printed.Last());
             Assert.IsTrue(printing.Options.LongPrinting);
-            return ((HDBPosition)services.GetService<IViewController>().Model, XElement.Load(file).Element("Ergebnisse"));
+            // The report is the FDB II one, which prints the results and draws the girders in the plan.
+            var options = printing.Options;
+            var position = (HDBPosition)services.GetService<IViewController>().Model;
+            StringAssert.EndsWith(new ProFi.Printing.SpecificPrintingFactory().GetSpecificPrinting(ref options, position).GetType().Name, "FDBII");
+            return (position, XElement.Load(file).Element("Ergebnisse"));
         }
 
         [TestMethod]

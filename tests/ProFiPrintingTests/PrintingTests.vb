@@ -90,13 +90,26 @@ Imports SellaVia.Measurement
         Return NewPdf(folder, before, marker)
     End Function
 
+    Private Shared lastPdf As String
+
+    ''' <summary>The light grey (watermark) pixels in the lower half of the last PDF's first page at 20 dpi.</summary>
+    Private Shared Function LowerHalfGrey() As Integer
+        Dim info As New ProcessStartInfo("pdftoppm", "-r 20 -gray -singlefile -f 1 """ & lastPdf & """") With {.RedirectStandardOutput = True, .UseShellExecute = False}
+        Dim pgm As New MemoryStream()
+        Process.Start(info).StandardOutput.BaseStream.CopyTo(pgm)
+        Return pgm.ToArray().Skip(CInt(pgm.Length / 2)).Count(Function(v) v > 200 AndAlso v < 240)
+    End Function
+
     Private Shared Function NewPdf(folder As String, before As String(), ParamArray markers As String()) As String
         For i = 1 To 90
             Thread.Sleep(1000)
             For Each pdf In If(Directory.Exists(folder), Directory.GetFiles(folder, "*.pdf"), New String() {}).Except(before)
                 Dim info As New ProcessStartInfo("pdftotext", """" & pdf & """ -") With {.RedirectStandardOutput = True, .UseShellExecute = False}
                 Dim text = Flat(Process.Start(info).StandardOutput.ReadToEnd())
-                If markers.All(Function(m) text.Contains(m)) Then Return text
+                If markers.All(Function(m) text.Contains(m)) Then
+                    lastPdf = pdf
+                    Return text
+                End If
             Next
         Next
         Assert.Fail("No PDF with " & String.Join(", ", markers) & " from the PDF printer")
@@ -113,6 +126,13 @@ Imports SellaVia.Measurement
             StringAssert.Contains(text, "d=" & (p.Geometry.Slab.dm.Value(Linear.cm)).ToString() & "cm", p.Text)
             If ok Then
                 StringAssert.Contains(text, "M1:", p.Text)
+                ' VRd,c against β·VEd, and each ring's provided and required As (mm², printed in cm²).
+                Dim r = CType(p.Results, IETAMultipleResults).StaticResults
+                Dim expected = {"·d=" & r.InnerPerimeter.VRdc.ToString("0.0") & "kN<" & (r.BetaFactor * p.Loads.StaticLoad.VEd.Value(Pointload.kN)).ToString("0.0") & "kN=VEd·β"}.Concat(
+                    r.AsReq.Select(Function(a, i) (r.Arrangement.AsProv(i) / 100).ToString("0.0") & (a / 100).ToString("0.0")))
+                Assert.AreEqual("", String.Join(" ", expected.Where(Function(e) Not text.Contains(e))), p.Text)
+            Else
+                Assert.IsTrue(LowerHalfGrey() > 200, "The watermark is not on the printed page")
             End If
         Next
     End Sub
@@ -141,6 +161,16 @@ Imports SellaVia.Measurement
         Dim printer = CType(Item().GetField("m_printer"), SellaVia.Print_PHYSICAL)
         Dim left = printer.Margins.Left
         Try
+            ' OK in the page setup dialog with nothing changed keeps every margin.
+            Dim before = printer.Margins.ToString()
+            Dim ok As New Windows.Forms.Timer With {.Interval = 300}
+            AddHandler ok.Tick, Sub()
+                                    ok.Stop()
+                                    Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form)().Last().AcceptButton.PerformClick()
+                                End Sub
+            ok.Start()
+            Call New PrivateObject(Item().GetField("m_pageSettings")).Invoke("ShowDialog")
+            Assert.AreEqual(before, printer.Margins.ToString())
             ' As the page setup dialog takes its margins on OK.
             printer.Margins.Left = 35
             Call New PrivateObject(Item().GetField("m_pageSettings")).Invoke("SetSettings")

@@ -27,9 +27,9 @@ namespace FentaVan.Printing.Table.TableCells
 
             if (!string.IsNullOrEmpty(Text))
             {
-                // Unlike FormatCell, alignment is left to DrawString with the cell's StringFormat,
-                // which clips the text to the rectangle.
-                g.DrawString(Text, Font, Brushes.Black, rect, Format);
+                // Drawn as FormatCell draws, placed by the cell's StringFormat and through FString:
+                // libgdiplus draws no DrawString into a rectangle on a millimetre page.
+                new FormatCell(Text, Font) { Format = Format }.Draw(g, rect);
             }
         }
     }

@@ -228,6 +228,10 @@ namespace ProFi.valdeVik.Services
                 return value;
             };
 
+            // The file holds an FDB II position: the calculation, the report and the plan's girders
+            // are those of the Pririra product.
+            position.Common.Product = EProduct.Pririra;
+
             // Any unrecognised code name falls back to ETAD, the same as the German entry.
             switch (this.m_strNorm)
             {

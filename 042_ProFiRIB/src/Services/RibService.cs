@@ -390,6 +390,10 @@ namespace ProFi.RIB.Services
             };
             
 
+            // The file holds an FDB II position: the calculation, the report and the plan's girders
+            // are those of the Pririra product.
+            position.Common.Product = EProduct.Pririra;
+
             // Set DesignCode
             var norm = GetDataInfo("DefSystem", "Norm");
             // The norm under DefSystem takes precedence; only when it matches none of these does
