@@ -71,21 +71,21 @@ namespace ProFi.Windows.ViewModels
             AddOneWay(() => positionsProvider.Model.Loads.StaticLoad.IsLoadDin4149,
                       () => mainWindow.Input.Parameter.GeneralCalculationOptionsDetailInput.PunchingShearForceEarthquake.Content.IsVisible,
                       "StaticLoad.IsLoadDin4149");
-            // The value passes unchanged in both directions, so model and view share the same
-            // unit.
+            // The model holds SI values; each row shows the unit of its header (kN, N/mm², cm),
+            // so both directions convert through it.
             AddTwoWay<double, double>(() => positionsProvider.Model.Loads.StaticLoad.PunchingShearforceEarthquake.ValueSI,
                                       () => mainWindow.Input.Parameter.GeneralCalculationOptionsDetailInput.PunchingShearForceEarthquake.Content.Value,
-                                      modelData => modelData,
-                                      viewData => viewData);
+                                      modelData => m_valueSIConverter.FromValueSI(modelData, Pointload.kN),
+                                      viewData => m_valueSIConverter.ToValueSI(viewData, Pointload.kN));
             // The selected item is written back as a double, so the list's items must be doubles.
             AddTwoWay<double, double>(() => positionsProvider.Model.Pririra.YieldStrengthFyk.ValueSI,
                                       () => mainWindow.Input.Parameter.GeneralCalculationOptionsDetailInput.YieldStrengthFyk.Content.SelectedItem,
-                                      modelData => modelData,
-                                      viewData => viewData);
+                                      modelData => m_valueSIConverter.FromValueSI(modelData, Distributedload.N_mm2),
+                                      viewData => m_valueSIConverter.ToValueSI(viewData, Distributedload.N_mm2));
             AddTwoWay<double, double>(() => positionsProvider.Model.Geometry.Column.PenetrationDepth.ValueSI,
                                        () => mainWindow.Input.Parameter.GeneralCalculationOptionsDetailInput.PenetrationDepth.Content.Value,
-                                       modelData => modelData,
-                                       viewData => viewData);
+                                       modelData => m_valueSIConverter.FromValueSI(modelData, Linear.cm),
+                                       viewData => m_valueSIConverter.ToValueSI(viewData, Linear.cm));
             // SingleOrDefault yields null when no Norwegian option is in the list and throws when
             // there is more than one. The binding is tied to the design-code path rather than to
             // the list.

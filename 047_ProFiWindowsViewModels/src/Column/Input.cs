@@ -1,5 +1,7 @@
 using System;
+using System.Windows.Controls;
 using FentaVan.Extensions;
+using FentaVan.WPF.Controls;
 using ProFi.Contracts;
 using ProFi.Project;
 using SellaVia.Measurement;
@@ -31,7 +33,13 @@ namespace ProFi.Windows.ViewModels.Column
             WidthB = createValue(Behavior.ColumnWidthB, Linear.cm.Symbol);
             EdgeDistanceParallelA = createValue(Properties.Resources.EdgeDistance, Linear.cm.Symbol);
             EdgeDistanceParallelB = createValue(Properties.Resources.EdgeDistance, Linear.cm.Symbol);
-            LoadIncreaseFactor = createValue(Properties.Resources.LoadIncreaseFactor, string.Empty);
+            // The detail button opens the load-increase dialog, whose flag makes the factor editable (BindingStorage).
+            LoadIncreaseFactor = ViewModelFactory.CreateContent(() => ViewModelFactory.CreateHeader(Properties.Resources.LoadIncreaseFactor, string.Empty),
+                                                                () => ViewModelFactory.CreateTwoWayText<double>(),
+                                                                () => ViewModelFactory.CreateDetailInput(new DelegateCommand(p =>
+                                                                                                         {
+                                                                                                             m_serviceProvider.GetService<IDetailDialogWindowFactory>().CreateNewDetailDialogAndShow(p as Button, LoadIncreaseDateilInput);
+                                                                                                         })));
             LoadIncreaseDateilInput = new LoadIncreaseDetailInput();
         }
 

@@ -50,6 +50,38 @@ namespace ProFi.Windows.ViewModels.Parameter
         private ContentViewModel<HeaderViewModel, ComboBoxViewModel<double>> m_jointWidth;
         #endregion
 
+        /// <summary>
+        /// Captions from the resources (BindingStorage renews them with the language), each row in the unit of the
+        /// position's value: the girder distance and the joint width in mm, the deductible load in kN/m². No list of
+        /// joint widths is stated anywhere, so that combo box starts empty.
+        /// </summary>
+        public BondProofDetailInput()
+        {
+            Header = Properties.Resources.BondProof;
+
+            TypeHeader = ViewModelFactory.CreateHeader(Properties.Resources.Type);
+            HeightHeader = ViewModelFactory.CreateHeader(Properties.Resources.Height);
+            BottomChordHeader = ViewModelFactory.CreateHeader(Properties.Resources.BottomChordHeader);
+            DiagonalHeader = ViewModelFactory.CreateHeader(Properties.Resources.DiagonalHeader);
+            TopChordHeader = ViewModelFactory.CreateHeader(Properties.Resources.TopChordHeader);
+            AssemblingGirders = new LatticeGirderProperties { Header = ViewModelFactory.CreateHeader(Properties.Resources.AssemblyLatticeGirder) };
+            AdditionalGirders = new LatticeGirderProperties { Header = ViewModelFactory.CreateHeader(Properties.Resources.AdditionalLatticeGirder) };
+
+            m_heightsFreelySelectable = new CheckBoxViewModel<HeaderViewModel> { Content = ViewModelFactory.CreateHeader(Properties.Resources.LatticeGirderHeightsFreelySelectable) };
+            AssemblingGirderDistance = ViewModelFactory.CreateContent(() => ViewModelFactory.CreateHeader(Properties.Resources.LatticeGirderDistance, Linear.mm),
+                                                                      () => ViewModelFactory.CreateTwoWayText<double>(),
+                                                                      () => null);
+            DeductibleLoad = ViewModelFactory.CreateContent(() => ViewModelFactory.CreateHeader(Properties.Resources.DeductibleLoad, Distributedload.kN_m2),
+                                                            () => ViewModelFactory.CreateTwoWayText<double>(),
+                                                            () => null);
+            SurfaceRoughness = ViewModelFactory.CreateContent(() => ViewModelFactory.CreateHeader(Properties.Resources.SurfaceRoughness),
+                                                              () => CreateSurfaceRoughnessComboBox(),
+                                                              () => null);
+            JointWidth = ViewModelFactory.CreateContent(() => ViewModelFactory.CreateHeader(Properties.Resources.JointWidth, Linear.mm),
+                                                        () => ViewModelFactory.CreateComboBox<double>(OutSource.DefaultConverter<double, string>),
+                                                        () => null);
+        }
+
         #region properties
         public string Header
         {
