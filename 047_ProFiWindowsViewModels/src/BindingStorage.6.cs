@@ -104,6 +104,27 @@ namespace ProFi.Windows.ViewModels
       AddTwoWay(() => positionsProvider.Model.Pririra.DistanceToFaceOfColumn.ValueSI, () => mainWindow.Input.Parameter.FdbCalculationOptionsDetailInput.DistanceToFaceOfColumn.Content.Value, modelData => m_valueSIConverter.FromValueSI(modelData, Linear.mm), viewModelData => m_valueSIConverter.ToValueSI(viewModelData, Linear.mm), "Pririra" + "." + nameof(ProFi.Project.Pririra.DistanceToFaceOfColumn));
     }
 
+    /// <summary>
+    /// The rows of the bond-proof dialog (a detail input of the parameter page), each in the unit its header shows.
+    /// The girder table holds only captions, so it has no value to bind.
+    /// </summary>
+    private void addBondProofDetailInputBinding(IServiceProvider provider)
+    {
+      PositionProvider positionsProvider = provider.GetService<PositionProvider>();
+      MainWindow mainWindow = provider.GetService<MainWindow>();
+
+      // A change inside the bond proof reaches the view controller as "Pririra.BondProof.<name>".
+      AddTwoWay(() => positionsProvider.Model.Pririra.BondProof.LatticeGirderHeightsFreelySelectable, () => mainWindow.Input.Parameter.BondProofDetailInput.HeightsFreelySelectable.IsChecked, "Pririra" + "." + nameof(ProFi.Project.Pririra.BondProof) + "." + nameof(IBondProofPririra.LatticeGirderHeightsFreelySelectable));
+      AddTwoWay(() => positionsProvider.Model.Pririra.BondProof.AssemblingGirderDistance.ValueSI, () => mainWindow.Input.Parameter.BondProofDetailInput.AssemblingGirderDistance.Content.Value, modelData => m_valueSIConverter.FromValueSI(modelData, Linear.mm), viewModelData => m_valueSIConverter.ToValueSI(viewModelData, Linear.mm), "Pririra" + "." + nameof(ProFi.Project.Pririra.BondProof) + "." + nameof(IBondProofPririra.AssemblingGirderDistance));
+      AddTwoWay(() => positionsProvider.Model.Pririra.BondProof.DeductibleLoad.ValueSI, () => mainWindow.Input.Parameter.BondProofDetailInput.DeductibleLoad.Content.Value, modelData => m_valueSIConverter.FromValueSI(modelData, Distributedload.kN_m2), viewModelData => m_valueSIConverter.ToValueSI(viewModelData, Distributedload.kN_m2), "Pririra" + "." + nameof(ProFi.Project.Pririra.BondProof) + "." + nameof(IBondProofPririra.DeductibleLoad));
+      // The roughnesses that the position allows (they follow its fatigue design, slab type and design code) come
+      // before the selection, which would otherwise fall back to the first item and write it to the position.
+      AddOneWay(() => positionsProvider.Model, () => mainWindow.Input.Parameter.BondProofDetailInput.SurfaceRoughness.Content.Items, modelData => modelData == null ? Enumerable.Empty<ESurfaceRoughness>() : GetSurfaceRoughness(modelData), "Pririra" + "." + nameof(ProFi.Project.Pririra.IsFatigueDesign), "Slab.SlabType", "Common.DesignCode");
+      AddTwoWay(() => positionsProvider.Model.Pririra.SurfaceRoughness, () => mainWindow.Input.Parameter.BondProofDetailInput.SurfaceRoughness.Content.SelectedItem, "Pririra" + "." + nameof(ProFi.Project.Pririra.SurfaceRoughness));
+      // No list of joint widths is stated, so the combo box keeps its items; its selection carries the width in mm.
+      AddTwoWay(() => positionsProvider.Model.Pririra.JointWidth.ValueSI, () => mainWindow.Input.Parameter.BondProofDetailInput.JointWidth.Content.SelectedItem, modelData => m_valueSIConverter.FromValueSI(modelData, Linear.mm), viewModelData => m_valueSIConverter.ToValueSI(viewModelData, Linear.mm), "Pririra" + "." + nameof(ProFi.Project.Pririra.JointWidth));
+    }
+
     private static ProFi.Project.ColumnTypeKeSIA getColumnType(ProFi.Project.HDBCalcOptions calcOptions)
     {
       return calcOptions.GetCalcOption<ProFi.Project.SIA262CalcOption>()?.ColumnType

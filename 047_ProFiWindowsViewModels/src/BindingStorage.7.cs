@@ -28,6 +28,7 @@ namespace ProFi.Windows.ViewModels
             addParameterBinding(provider);
             addInputBinding(provider);
             addFdbCalculationOptionsDetailInputBinding(provider);
+            addBondProofDetailInputBinding(provider);
             addCommandBinding(provider);
         }
     }

@@ -100,6 +100,8 @@ namespace ProFi.Windows.ViewModels.Parameter
                                                                                                                                       // dialog factory as null because of the "as" cast.
                                                                                                                                       // The same openings input instance is passed each
                                                                                                                                       // time, so edits persist between dialog openings.
+                                                                                                                                      // The list is read from the current position each time the dialog opens.
+                                                                                                                                      m_openingsDetailInput.Refresh();
                                                                                                                                       m_serviceProvider.GetService<IDetailDialogWindowFactory>().CreateNewDetailDialogAndShow(p as Button, m_openingsDetailInput);
                                                                                                                                   })));
 
