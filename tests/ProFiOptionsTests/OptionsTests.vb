@@ -56,34 +56,33 @@ Imports SellaVia.Measurement
         Assert.AreEqual(1.25, q.Geometry.Slab.ScaleFactorManually, 0.0001)
     End Sub
 
-    <TestMethod> Public Sub RatioFollowsTheEffectiveDepth()
+    ''' <summary>The shown position, with its bars given by count and Ø over dm and dmY [mm].</summary>
+    Private Shared Function ShownWithBars(designCode As String, dm As Double, dmY As Double, count As Integer, diameterX As Double, diameterY As Double) As HDBPosition
         Dim p As New HDBPosition
-        p.Common.DesignCode = "ETAD"
-        p.Geometry.Slab.dm.Value(Linear.mm) = 200
+        p.Common.DesignCode = designCode
+        p.Geometry.Slab.dm.Value(Linear.mm) = dm
+        p.Geometry.Slab.DmY.Value(Linear.mm) = dmY
         p.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.BarCountAndDiameter
         Dim bars = CType(p.Geometry.Slab.RhoProvider, BarCountAndDiameter)
-        bars.BarCountX = 5
-        bars.BarcountY = 5
-        bars.DiameterX(Linear.mm) = 16
-        bars.DiameterY(Linear.mm) = 16
+        bars.BarCountX = count
+        bars.BarcountY = count
+        bars.DiameterX(Linear.mm) = diameterX
+        bars.DiameterY(Linear.mm) = diameterY
         Controller.Model = p
+        Return p
+    End Function
+
+    <TestMethod> Public Sub RatioFollowsTheEffectiveDepth()
+        Dim p = ShownWithBars("ETAD", 200, 200, 5, 16, 16)
+        Dim bars = CType(p.Geometry.Slab.RhoProvider, BarCountAndDiameter)
         Assert.AreEqual(0.503, bars.GetRoh(), 0.00001) ' 5·π/4·16² mm² / 200 mm / 10
         p.Geometry.Slab.dm.Value(Linear.mm) = 160
         Assert.AreEqual(0.628, bars.GetRoh(), 0.00001) ' over 160 mm
     End Sub
 
     <TestMethod> Public Sub SiaRatioInYKeepsItsDepthWhenDmChanges()
-        Dim p As New HDBPosition
-        p.Common.DesignCode = "SIA 262"
-        p.Geometry.Slab.dm.Value(Linear.mm) = 220
-        p.Geometry.Slab.DmY.Value(Linear.mm) = 200
-        p.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.BarCountAndDiameter
+        Dim p = ShownWithBars("SIA 262", 220, 200, 8, 14, 12)
         Dim bars = CType(p.Geometry.Slab.RhoProvider, BarCountAndDiameter)
-        bars.BarCountX = 8
-        bars.BarcountY = 8
-        bars.DiameterX(Linear.mm) = 14
-        bars.DiameterY(Linear.mm) = 12
-        Controller.Model = p
         Assert.AreEqual(0.56, bars.GetRohX(), 0.00001) ' 8·π/4·14² mm² / 220 mm / 10
         Assert.AreEqual(0.452, bars.GetRohY(), 0.00001) ' 8·π/4·12² mm² / 200 mm / 10
         p.Geometry.Slab.dm.Value(Linear.mm) = 210
