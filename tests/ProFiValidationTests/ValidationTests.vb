@@ -92,5 +92,7 @@ Imports SellaVia.Measurement
         Assert.AreEqual("HDBS.Loads.PointA", range.PropertyName)
         StringAssert.EndsWith(range.Text, "10000 cm")
         Assert.AreEqual(EValidationType.ERROR, range.Type) ' no Plus service turns errors into warnings
+        load.LoadsS.Right.DistributedGdQd.Value(Distributedload.kN_m2) = 2000 ' gd+qd: 0 to 1000 kN/m²
+        StringAssert.Matches(v.Messages.Single(Function(m) m.ID = 69).Text, New Text.RegularExpressions.Regex("1000 kN/m².* 0 kN/m²")) ' ERR_DistributedLoad: max, min, unit
     End Sub
 End Class
