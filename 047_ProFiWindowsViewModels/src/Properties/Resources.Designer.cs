@@ -168,7 +168,7 @@ namespace ProFi.Windows.ViewModels.Properties {
         }
         
         /// <summary>
-        ///   Looks up a localized string similar to Case: %s.
+        ///   Looks up a localized string similar to Case {0}.
         /// </summary>
         public static string Case_Format {
             get {
