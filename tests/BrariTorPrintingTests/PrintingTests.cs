@@ -119,6 +119,9 @@ namespace BrariTorPrintingTests
             // The detail results with their formula numbers, and the fatigue detail results.
             StringAssert.Contains(text, "(6.2a)");
             Assert.AreEqual(isFatigue, text.Contains("Verbundfuge (Ermüdung)"));
+            // The first graphic's label "62.5 cm" (assembly girder distance) stands in its frame, mid-page, not top left.
+            var label = Regex.Match(Poppler("pdftotext", $"-bbox \"{pdf}\" -"), @"xMin=""([\d.]+)"" yMin=""([\d.]+)""[^>]*>62\.5<");
+            Assert.IsTrue(label.Success && double.Parse(label.Groups[1].Value, CultureInfo.InvariantCulture) > 300 && double.Parse(label.Groups[2].Value, CultureInfo.InvariantCulture) > 200, label.Value);
         }
 
         [TestMethod]

@@ -205,15 +205,30 @@ namespace BrariTor.Printing.Class.SpecificPrinting.Long
                     g.DrawRectangle(pen, left, top, width, height);
                 }
                 var text = new FString();
+                // A printer surface of libgdiplus shows no visible area and takes a translation of the text in its
+                // device pixels: there the label's point goes into the text's point, turned back. Other surfaces keep
+                // the translation, with which libgdiplus moves the frame's clip for the text.
+                var visible = g.VisibleClipBounds;
+                var printerSurface = visible.Width <= 0 || visible.Height <= 0;
                 foreach (var label in graphic.Texts)
                 {
                     var state = g.Save();
-                    g.TranslateTransform(left + label.InsertPoint.X * scale, top + label.InsertPoint.Y * scale);
+                    var point = new[] { new PointF(left + label.InsertPoint.X * scale, top + label.InsertPoint.Y * scale) };
+                    if (!printerSurface)
+                    {
+                        g.TranslateTransform(point[0].X, point[0].Y);
+                        point[0] = PointF.Empty;
+                    }
                     g.RotateTransform(-label.Inclination);
+                    using (var back = new System.Drawing.Drawing2D.Matrix())
+                    {
+                        back.Rotate(label.Inclination);
+                        back.TransformPoints(point);
+                    }
                     text.VerticalAlignment = label.LineAlignment;
                     var textWidth = text.Measure(label.Text, g, frame.Font);
                     var x = label.Alignment == StringAlignment.Center ? -textWidth / 2 : label.Alignment == StringAlignment.Far ? -textWidth : 0;
-                    text.Draw(label.Text, g, frame.Font, Brushes.Black, x, 0);
+                    text.Draw(label.Text, g, frame.Font, Brushes.Black, point[0].X + x, point[0].Y);
                     g.Restore(state);
                 }
             }
