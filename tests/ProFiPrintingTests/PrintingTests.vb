@@ -118,6 +118,7 @@ Imports SellaVia.Measurement
 
     <TestMethod()> Public Sub ReportOfCalculatedPositionsIsPrintedWithTheirValues()
         For Each p In Positions
+            Services.GetService(Of IDesignCodeService)().SetCodeAsString(p.Common.DesignCode) ' as selecting the position does
             Calculated(p)
             Dim ok = Services.GetService(Of ICalculationService)().Status.OK
             Dim text = PrintToPdf(EPrintSubject.Results, p, p.Text)
@@ -133,6 +134,9 @@ Imports SellaVia.Measurement
                 Assert.AreEqual("", String.Join(" ", expected.Where(Function(e) Not text.Contains(e))), p.Text)
             Else
                 Assert.IsTrue(LowerHalfGrey() > 200, "The watermark is not on the printed page")
+                ' Error 1060 with the girder height h − co − cu = 140 − 25 − 25 mm, under the heading with its code.
+                Assert.IsTrue(text.Contains("2013(EU)"), "The heading does not end in (EU) on the page")
+                Assert.IsTrue(text.Contains("heightof90mmfallsbelow"), "The required girder height is not printed")
             End If
         Next
     End Sub
