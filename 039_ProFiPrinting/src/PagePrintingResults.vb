@@ -328,7 +328,9 @@ Friend Class PagePrintingResults : Inherits APrintingSubject
             vp.UnitSymbol = AddressOf UnitSymbol
             vp.FormatConverter = AddressOf FormatConverter
 
-            locTop = p.Current.Y
+            ' The plan starts below its title row (the title and the scale): its slab's fill would
+            ' cover them.
+            locTop = p.Current.Y + p.HeightRow
             locWidth = p.ClientBound.Width
             PartPictureHeight = p.ClientBound.Bottom - locTop
             ' The space reserved for the info text is taken off and the rest rounded down to

@@ -457,6 +457,7 @@ Public Class vp_Text
         Try
             g.TranslateTransform(p.X, p.Y)
             If Angle <> 0 Then g.RotateTransform(CSng(-Angle * 180 / Math.PI))
+            If Viewport.TextScale <> 1 Then g.ScaleTransform(Viewport.TextScale, Viewport.TextScale)
             Using f As Font = Viewport.DeviceFont(Font)
                 Using b As New SolidBrush(Viewport.OutputColor(Color))
                     Using sf As New StringFormat()

@@ -32,6 +32,7 @@ Public Class vp_Viewport
     Private m_originY As Double
     Private m_printing As Boolean
     Private m_pointsPerDevice As Double = 96.0 / 72.0
+    Private m_textScale As Single = 1
     Private m_savedState As GraphicsState
     Private m_savedUnit As GraphicsUnit
 
@@ -230,11 +231,15 @@ Public Class vp_Viewport
     ''' <summary>
     ''' Starts output into a printer Graphics: the device rectangle set by Size is in millimetres.
     ''' The page unit is turned into a world transform, as libgdiplus places text right only so.
+    ''' Its printer surface (which shows no visible area) takes a text's size through that transform
+    ''' in points, not in device pixels (its translation stays in device pixels): there a text is
+    ''' scaled by TextScale at its point and its font is sized in points.
     ''' </summary>
     Friend Sub BeginPrint(g As Graphics, bounds As RectangleF)
         m_printing = True
         m_savedState = g.Save()
         m_savedUnit = g.PageUnit
+        Dim visible As RectangleF = g.VisibleClipBounds
         Dim pagePerMm As Double = PageUnitsPerMillimeter(g)
         Dim m As Matrix = g.Transform
         Dim pxPerPage As Double = g.DpiX / (pagePerMm * 25.4)
@@ -246,12 +251,17 @@ Public Class vp_Viewport
         If m_view.IsEmpty Then m_view = bounds
         UpdateMapping(True)
         m_pointsPerDevice = 25.4 / 72.0
+        If visible.Width <= 0 OrElse visible.Height <= 0 Then
+            m_pointsPerDevice = 1
+            m_textScale = CSng(25.4 / g.DpiY)
+        End If
         g.SmoothingMode = SmoothingMode.AntiAlias
     End Sub
 
     Friend Sub EndPrint(g As Graphics)
         g.Restore(m_savedState)
         m_printing = False
+        m_textScale = 1
     End Sub
 
     Private Shared Function PageUnitsPerMillimeter(g As Graphics) As Double
@@ -270,6 +280,13 @@ Public Class vp_Viewport
         If font Is Nothing Then font = Me.Font
         Return New Font(font.FontFamily, CSng(font.SizeInPoints * m_pointsPerDevice), font.Style, GraphicsUnit.World)
     End Function
+
+    ''' <summary>The scale a text takes at its point for the current output: 1 but on libgdiplus' printer surface (see BeginPrint).</summary>
+    Friend ReadOnly Property TextScale As Single
+        Get
+            Return m_textScale
+        End Get
+    End Property
 
     ''' <summary>A pen width in device units.</summary>
     Public Function DeviceLineWidth(width As cLineWith) As Single

@@ -100,6 +100,21 @@ Imports SellaVia.Measurement
         Return pgm.ToArray().Skip(CInt(pgm.Length / 2)).Count(Function(v) v > 200 AndAlso v < 240)
     End Function
 
+    ''' <summary>The box (left, top, right, bottom in points) of a word on page 2 of the last PDF.</summary>
+    Private Shared Function WordBox(word As String) As Double()
+        Dim info As New ProcessStartInfo("pdftotext", "-bbox -f 2 -l 2 """ & lastPdf & """ -") With {.RedirectStandardOutput = True, .UseShellExecute = False}
+        Dim line = Process.Start(info).StandardOutput.ReadToEnd().Split(ChrW(10)).First(Function(l) l.EndsWith(">" & word & "</word>"))
+        Return Text.RegularExpressions.Regex.Matches(line, "[\d.]+").Cast(Of Text.RegularExpressions.Match)().Select(Function(m) Double.Parse(m.Value, Globalization.CultureInfo.InvariantCulture)).ToArray()
+    End Function
+
+    ''' <summary>The share of the slab's grey (200) among the pixels of a box on page 2 of the last PDF at 72 dpi.</summary>
+    Private Shared Function GreyShare(b As Double()) As Double
+        Dim info As New ProcessStartInfo("pdftoppm", String.Format("-r 72 -gray -f 2 -l 2 -x {0:0} -y {1:0} -W {2:0} -H {3:0} ""{4}""", b(0), b(1), b(2) - b(0), b(3) - b(1), lastPdf)) With {.RedirectStandardOutput = True, .UseShellExecute = False}
+        Dim pgm As New MemoryStream()
+        Process.Start(info).StandardOutput.BaseStream.CopyTo(pgm)
+        Return pgm.ToArray().Count(Function(v) v > 195 AndAlso v < 205) / ((b(2) - b(0)) * (b(3) - b(1)))
+    End Function
+
     Private Shared Function NewPdf(folder As String, before As String(), ParamArray markers As String()) As String
         For i = 1 To 90
             Thread.Sleep(1000)
@@ -131,6 +146,11 @@ Imports SellaVia.Measurement
                 Dim expected = {"·d=" & r.InnerPerimeter.VRdc.ToString("0.0") & "kN<" & (r.BetaFactor * p.Loads.StaticLoad.VEd.Value(Pointload.kN)).ToString("0.0") & "kN=VEd·β"}.Concat(
                     r.AsReq.Select(Function(a, i) (r.Arrangement.AsProv(i) / 100).ToString("0.0") & (a / 100).ToString("0.0")))
                 Assert.AreEqual("", String.Join(" ", expected.Where(Function(e) Not text.Contains(e))), p.Text)
+                If p.Geometry.OpeningsList.Count > 0 Then
+                    ' Page 2: the opening's dimension text "xs" as high as in the preview (Arial 7), the plan's title off its grey slab.
+                    Assert.AreEqual(6.7, WordBox("xs")(3) - WordBox("xs")(1), 1.3, "xs")
+                    Assert.IsTrue(GreyShare(WordBox("Plan")) < 0.25, "The plan covers its title")
+                End If
             Else
                 Assert.IsTrue(LowerHalfGrey() > 200, "The watermark is not on the printed page")
             End If
