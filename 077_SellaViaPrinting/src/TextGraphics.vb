@@ -37,12 +37,17 @@ Friend Class TextGraphics
       deviceY = 72.0F
       g.ResetClip()
     End If
+    ' libgdiplus keeps the clip's numbers when the page unit changes: it is taken in the caller's
+    ' units here and set back once the transform gives the same units again.
+    Dim clip As Region = g.Clip
     Dim world As Matrix = g.Transform
     g.PageUnit = GraphicsUnit.Pixel
     g.PageScale = 1.0F
     g.ResetTransform()
     g.ScaleTransform(deviceX / m_UnitsPerInch, deviceY / m_UnitsPerInch)
     g.MultiplyTransform(world)
+    g.Clip = clip
+    clip.Dispose()
   End Sub
 
   Friend ReadOnly Property Graphics() As Graphics

@@ -141,10 +141,12 @@ namespace BrariTorPrintingTests
             Assert.IsTrue(pages.Length >= 2, $"{pages.Length} pages");
             var page = (Bitmap)pages[0].Image;
             var dark = 0;
+            var body = 0; // in the body, away from the frame's top-left corner (the landscape page turned on the bitmap)
             for (var x = 0; x < page.Width; x += 2)
                 for (var y = 0; y < page.Height; y += 2)
-                    if (page.GetPixel(x, y).A > 0 && page.GetPixel(x, y).GetBrightness() < 0.5) dark++;
+                    if (page.GetPixel(x, y).A > 0 && page.GetPixel(x, y).GetBrightness() < 0.5) { dark++; body += x > 100 && x < 700 && y > 50 && y < 850 ? 1 : 0; }
             Assert.IsTrue(dark > 1000, $"{dark} dark pixels");
+            Assert.IsTrue(body > 500, $"{body} dark pixels in the body");
         }
     }
 }

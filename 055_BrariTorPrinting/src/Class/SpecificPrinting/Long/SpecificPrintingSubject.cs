@@ -205,20 +205,12 @@ namespace BrariTor.Printing.Class.SpecificPrinting.Long
                     g.DrawRectangle(pen, left, top, width, height);
                 }
                 var text = new FString();
-                // A printer surface of libgdiplus shows no visible area and takes a translation of the text in its
-                // device pixels: there the label's point goes into the text's point, turned back. Other surfaces keep
-                // the translation, with which libgdiplus moves the frame's clip for the text.
-                var visible = g.VisibleClipBounds;
-                var printerSurface = visible.Width <= 0 || visible.Height <= 0;
+                // A printer surface of libgdiplus takes a translation of the text in its device pixels: the label's
+                // point goes into the text's point, turned back.
                 foreach (var label in graphic.Texts)
                 {
                     var state = g.Save();
                     var point = new[] { new PointF(left + label.InsertPoint.X * scale, top + label.InsertPoint.Y * scale) };
-                    if (!printerSurface)
-                    {
-                        g.TranslateTransform(point[0].X, point[0].Y);
-                        point[0] = PointF.Empty;
-                    }
                     g.RotateTransform(-label.Inclination);
                     using (var back = new System.Drawing.Drawing2D.Matrix())
                     {
