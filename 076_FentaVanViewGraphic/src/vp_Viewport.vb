@@ -33,6 +33,7 @@ Public Class vp_Viewport
     Private m_printing As Boolean
     Private m_pointsPerDevice As Double = 96.0 / 72.0
     Private m_textScale As Single = 1
+    Private m_lineScale As Single = 1
     Private m_savedState As GraphicsState
     Private m_savedUnit As GraphicsUnit
 
@@ -233,7 +234,8 @@ Public Class vp_Viewport
     ''' The page unit is turned into a world transform, as libgdiplus places text right only so.
     ''' Its printer surface (which shows no visible area) takes a text's size through that transform
     ''' in points, not in device pixels (its translation stays in device pixels): there a text is
-    ''' scaled by TextScale at its point and its font is sized in points.
+    ''' scaled by TextScale at its point and its font is sized in points. A pen width in device pixels
+    ''' is taken there in points as well: DeviceLineWidth scales it by 72 / dpi.
     ''' </summary>
     Friend Sub BeginPrint(g As Graphics, bounds As RectangleF)
         m_printing = True
@@ -254,6 +256,7 @@ Public Class vp_Viewport
         If visible.Width <= 0 OrElse visible.Height <= 0 Then
             m_pointsPerDevice = 1
             m_textScale = CSng(25.4 / g.DpiY)
+            m_lineScale = CSng(72 / g.DpiY)
         End If
         g.SmoothingMode = SmoothingMode.AntiAlias
     End Sub
@@ -262,6 +265,7 @@ Public Class vp_Viewport
         g.Restore(m_savedState)
         m_printing = False
         m_textScale = 1
+        m_lineScale = 1
     End Sub
 
     Private Shared Function PageUnitsPerMillimeter(g As Graphics) As Double
@@ -291,7 +295,7 @@ Public Class vp_Viewport
     ''' <summary>A pen width in device units.</summary>
     Public Function DeviceLineWidth(width As cLineWith) As Single
         If width Is Nothing Then width = New cLineWith()
-        Return If(m_printing, width.Printer, width.Screen)
+        Return If(m_printing, width.Printer * m_lineScale, width.Screen)
     End Function
 
     ''' <summary>The colour as output shows it: grey values for black and white printing.</summary>

@@ -148,9 +148,11 @@ Imports SellaVia.Measurement
                     r.AsReq.Select(Function(a, i) (r.Arrangement.AsProv(i) / 100).ToString("0.0") & (a / 100).ToString("0.0")))
                 Assert.AreEqual("", String.Join(" ", expected.Where(Function(e) Not text.Contains(e))), p.Text)
                 If p.Geometry.OpeningsList.Count > 0 Then
-                    ' Page 2: the opening's dimension text "xs" as high as in the preview (Arial 7), the plan's title off its grey slab.
+                    ' Page 2: the opening's dimension text "xs" as high as in the preview (Arial 7), the plan's title off its grey slab,
+                    ' its lines about as wide as in the preview, leaving its slab grey (0.57 with pens four times too wide).
                     Assert.AreEqual(6.7, WordBox("xs")(3) - WordBox("xs")(1), 1.3, "xs")
                     Assert.IsTrue(GreyShare(WordBox("Plan")) < 0.25, "The plan covers its title")
+                    Assert.IsTrue(GreyShare({WordBox("Plan")(0), WordBox("Plan")(3), WordBox("xs")(2), WordBox("xs")(1)}) > 0.63, "The plan's lines print too wide")
                 End If
             Else
                 Assert.IsTrue(LowerHalfGrey() > 200, "The watermark is not on the printed page")
