@@ -328,9 +328,10 @@ Friend Class PagePrintingResults : Inherits APrintingSubject
             vp.UnitSymbol = AddressOf UnitSymbol
             vp.FormatConverter = AddressOf FormatConverter
 
-            ' The plan starts below its title row (the title and the scale): its slab's fill would
-            ' cover them.
+            ' The plan starts below its title row (the title and the scale) and a double slab's note
+            ' row: its slab's fill would cover them.
             locTop = p.Current.Y + p.HeightRow
+            If _Pos.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.Double Then locTop += p.HeightRow
             locWidth = p.ClientBound.Width
             PartPictureHeight = p.ClientBound.Bottom - locTop
             ' The space reserved for the info text is taken off and the rest rounded down to

@@ -343,7 +343,7 @@ namespace ProFi.Windows.ViewModels
 
           if (plicence.RemainingTime < 31)
           {
-            MessageBox.Show(string.Format(Ressource.GeneralRessource.ProgramVersionExpiresIn0, plicence.RemainingTime), "ProFi", MessageBoxButton.OK, MessageBoxImage.Warning);
+            MessageBox.Show(string.Format(Ressource.GeneralRessource.ProgramVersionExpiresIn0, plicence.RemainingTime, Environment.NewLine), "ProFi", MessageBoxButton.OK, MessageBoxImage.Warning);
           }
         }
       }));

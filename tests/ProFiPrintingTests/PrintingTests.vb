@@ -30,11 +30,12 @@ Imports SellaVia.Measurement
         End If
     End Sub
 
-    Private Shared Function Position(name As String, code As String, unitCase As Integer, h As Double, vEd As Double, withOpening As Boolean) As HDBPosition
+    Private Shared Function Position(name As String, code As String, unitCase As Integer, h As Double, vEd As Double, withOpening As Boolean, Optional slabType As EnumDictionary.SlabTyp = EnumDictionary.SlabTyp.Slab) As HDBPosition
         Dim p As New HDBPosition With {.Text = name}
         p.Common.DesignCode = code
         p.Common.UnitCase = unitCase
         p.Common.Product = EProduct.Pririra
+        p.Geometry.Slab.SlabType = slabType
         p.Geometry.Slab.Concrete = "C25/30"
         p.Geometry.Slab.h.Value(Linear.cm) = h
         p.Geometry.Slab.dm.Value(Linear.cm) = h - 4
@@ -49,11 +50,11 @@ Imports SellaVia.Measurement
     End Function
 
     ''' <summary>
-    ''' An ETA inner column with an opening, an ETAD edge column, and one whose calculation fails.
+    ''' An ETA inner column with an opening, an ETAD edge column in a double slab, and one whose calculation fails.
     ''' </summary>
     Private Shared ReadOnly Property Positions As HDBPosition()
         Get
-            Return {Position("ETAinner", "ETA", 1, 26, 900, True), Position("ETADedge", "ETAD", 2, 26, 450, False), Position("ETAfails", "ETA", 1, 14, 3000, False)}
+            Return {Position("ETAinner", "ETA", 1, 26, 900, True), Position("ETADedge", "ETAD", 2, 26, 450, False, EnumDictionary.SlabTyp.Double), Position("ETAfails", "ETA", 1, 14, 3000, False)}
         End Get
     End Property
 
@@ -153,6 +154,9 @@ Imports SellaVia.Measurement
                     Assert.AreEqual(6.7, WordBox("xs")(3) - WordBox("xs")(1), 1.3, "xs")
                     Assert.IsTrue(GreyShare(WordBox("Plan")) < 0.25, "The plan covers its title")
                     Assert.IsTrue(GreyShare({WordBox("Plan")(0), WordBox("Plan")(3), WordBox("xs")(2), WordBox("xs")(1)}) > 0.63, "The plan's lines print too wide")
+                ElseIf p.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.Double Then
+                    ' Page 2: the double slab's note above the plan's topmost text (the girders' spacing 18).
+                    Assert.IsTrue(WordBox("Shown")(3) <= WordBox("18")(1), "The plan covers the double slab's note")
                 End If
             Else
                 Assert.IsTrue(LowerHalfGrey() > 200, "The watermark is not on the printed page")
