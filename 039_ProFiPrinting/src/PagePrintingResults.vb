@@ -329,7 +329,7 @@ Friend Class PagePrintingResults : Inherits APrintingSubject
             vp.FormatConverter = AddressOf FormatConverter
 
             ' The plan starts below its title row (the title and the scale) and a double slab's note
-            ' row: its slab's fill would cover them.
+            ' row: the plan's drawing would cover them.
             locTop = p.Current.Y + p.HeightRow
             If _Pos.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.Double Then locTop += p.HeightRow
             locWidth = p.ClientBound.Width
