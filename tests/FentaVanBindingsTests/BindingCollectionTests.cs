@@ -1,4 +1,5 @@
 using System.ComponentModel;
+using FentaVan.Bindings.Managers;
 using FentaVan.Bindings.Storage;
 using Microsoft.VisualStudio.TestTools.UnitTesting;
 
@@ -33,6 +34,12 @@ namespace FentaVanBindingsTests
             Assert.AreEqual("none", viewModel.Text);
             viewModel.Text = "d";
             Assert.IsNull(model.Child);
+
+            // A manager's links are forced once its Source changes, also to null.
+            var manager = new BindingSourceManager<Item> { Source = model };
+            manager.AddOneWay(m => m.Text, () => viewModel.Text, "none");
+            manager.Source = null;
+            Assert.AreEqual("none", viewModel.Text);
         }
 
         [TestMethod]

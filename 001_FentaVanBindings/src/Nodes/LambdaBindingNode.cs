@@ -154,17 +154,23 @@ namespace FentaVan.Bindings.Nodes
                 throw new InvalidOperationException();
             }
 
-            // The source is compiled and read on every call, before the target chain is checked.
-            var sourceValue = m_bindingDescriptor.Source.Compile().Invoke();
+            // The source is compiled and read on every call where its chain is whole; a broken
+            // source chain gives DefaultValue, as a live binding does.
+            var sourceDependency = DependencyBuilder.CreateDependency(m_bindingDescriptor.Source);
+            var sourceValue = sourceDependency.IsChainBroken ? default(SourceType) : m_bindingDescriptor.Source.Compile().Invoke();
 
             TargetType targetValue;
             var targetDependency = DependencyBuilder.CreateDependency(m_bindingDescriptor.Target);
-            // If the target path cannot be resolved, Settings decides between skipping the write
-            // and writing DefaultValue.
+            // If the target path cannot be resolved, the write is skipped: here by Settings, else
+            // below, as no object owns the target member.
             if (targetDependency.IsChainBroken)
             {
                 if (this.Settings.SkipUpdateOnChainBroken) { return; }
 
+                targetValue = m_bindingDescriptor.DefaultValue;
+            }
+            else if (sourceDependency.IsChainBroken)
+            {
                 targetValue = m_bindingDescriptor.DefaultValue;
             }
             else if (m_bindingDescriptor.ForwardConverter != null)
@@ -181,6 +187,7 @@ namespace FentaVan.Bindings.Nodes
             // The value is set by reflection on the object that owns the last member of the target
             // path, so non-public members are written too.
             var nodeValue = targetDependency.LeafNode.ParentNode.NodeValue;
+            if (nodeValue == null) { return; }
             ReflectionExtensions.SetValue(targetDependency.LeafNode.ParentMember, nodeValue, targetValue, BindingFlags.Instance | BindingFlags.Public | BindingFlags.NonPublic);
         }
         #endregion
