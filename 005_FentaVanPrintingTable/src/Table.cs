@@ -106,6 +106,14 @@ namespace FentaVan.Printing.Table
             return maxRowsOnPage;
         }
 
+        private float GetSpanWidth(int col, int span)
+        {
+            float w = 0;
+            for (int j = col; j < col + span && j < Colums; j++)
+                w += ColumWidth[j];
+            return w;
+        }
+
         public void Draw(Graphics g, PageFrame pageFrame)
         {
             if (Rows < 1)
@@ -133,10 +141,10 @@ namespace FentaVan.Printing.Table
             {
                 int row2;
 
-                // Picks the last row for this page: either as many as fit, or the remaining rows
-                // if they all fit.
+                // Picks the last row for this page: either as many as fit but at least one, or the
+                // remaining rows if they all fit.
                 if (maxRowsOnPage <= row1 - row0)
-                    row2 = maxRowsOnPage + row0 - 1;
+                    row2 = Math.Max(maxRowsOnPage, 1) + row0 - 1;
                 else
                     row2 = row1;
 
@@ -162,9 +170,8 @@ namespace FentaVan.Printing.Table
                         {
                             rect.X = x;
                             rect.Y = y;
-                            // A spanning header cell is as wide as its own column times the span,
-                            // so spanned columns should share its width.
-                            rect.Width = ColumWidth[i] * HeaderCells[i].ColumnSpan;
+                            // A spanning header cell is as wide as the columns it spans together.
+                            rect.Width = GetSpanWidth(i, HeaderCells[i].ColumnSpan);
                             rect.Height = HeaderHeight;
                             g.FillRectangle(HeaderCells[i].Content.Background, rect);
                         }
@@ -181,7 +188,7 @@ namespace FentaVan.Printing.Table
                         {
                             rect.X = x;
                             rect.Y = y;
-                            rect.Width = ColumWidth[i] * HeaderCells[i].ColumnSpan;
+                            rect.Width = GetSpanWidth(i, HeaderCells[i].ColumnSpan);
                             rect.Height = HeaderHeight;
 
 
@@ -200,7 +207,7 @@ namespace FentaVan.Printing.Table
                             }
 
                         if ((HeaderCells[i] as Cell).IsDrawCellFrame)
-                            g.DrawRectangle(pen, x, y, ColumWidth[i] * HeaderCells[i].ColumnSpan, HeaderHeight);
+                            g.DrawRectangle(pen, x, y, GetSpanWidth(i, HeaderCells[i].ColumnSpan), HeaderHeight);
 
                         x += ColumWidth[i];
                     }
@@ -223,7 +230,7 @@ namespace FentaVan.Printing.Table
                             {
                                 rect.X = x;
                                 rect.Y = y;
-                                rect.Width = ColumWidth[i] * Cells[r, i].ColumnSpan;
+                                rect.Width = GetSpanWidth(i, Cells[r, i].ColumnSpan);
                                 rect.Height = RowsHeight[r];
 
                                 g.FillRectangle(Cells[r, i].Content.Background, rect);
@@ -242,7 +249,7 @@ namespace FentaVan.Printing.Table
                             {
                                 rect.X = x;
                                 rect.Y = y;
-                                rect.Width = ColumWidth[i] * Cells[r, i].ColumnSpan;
+                                rect.Width = GetSpanWidth(i, Cells[r, i].ColumnSpan);
                                 rect.Height = RowsHeight[r];
 
                                 Cells[r, i].Content.Draw(g, rect);
@@ -260,7 +267,7 @@ namespace FentaVan.Printing.Table
                                 }
 
                             if ((Cells[r, i] as Cell).IsDrawCellFrame)
-                                g.DrawRectangle(pen, x, y, ColumWidth[i] * Cells[r, i].ColumnSpan, RowsHeight[r]);
+                                g.DrawRectangle(pen, x, y, GetSpanWidth(i, Cells[r, i].ColumnSpan), RowsHeight[r]);
 
                             x += ColumWidth[i];
                         }
