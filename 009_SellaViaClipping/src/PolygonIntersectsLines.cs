@@ -91,6 +91,7 @@ namespace SellaVia.Clipping
 
             //Schnittpunkte so ordnen, dass die Punkte der beiden Geraden am Anfang und am Ende stehen 
             //Der Punkt der am Anfang der Geraden steht muss innerhalb des polygons liegen. z.B. Img7/2.pg14
+            intersectionPoints = intersectionPoints.OrderBy(n => Geo.Distance(p1, n)).ToList();
             double dx = intersectionPoints[1].X - intersectionPoints[0].X;
             double dy = intersectionPoints[1].Y - intersectionPoints[0].Y;
 
@@ -101,8 +102,8 @@ namespace SellaVia.Clipping
             else return null;
 
 
-            // This only checks which end p1 is on relative to the first two crossings; any further
-            // crossings keep the order IntersectionLinePolygon found them in.
+            // This checks which end p1 is on relative to the first two crossings; the crossings
+            // are already ordered by their distance from p1.
             if (d3 <= 0)
             {
                 intersectionPoints.Insert(0, p1);
@@ -228,6 +229,7 @@ namespace SellaVia.Clipping
             //Schnittpunkte so ordnen, dass die Punkte der beiden Geraden am Anfang und am Ende stehen 
             //Der Punkt der am Anfang der Geraden steht muss innerhalb des polygons liegen. z.B. Img7/2.pg14
             double d3 = 0.0;
+            intersectionPoints = intersectionPoints.OrderBy(n => Geo.Distance(p1, n)).ToList();
             double dx = intersectionPoints[1].X - intersectionPoints[0].X;
             double dy = intersectionPoints[1].Y - intersectionPoints[0].Y;
 

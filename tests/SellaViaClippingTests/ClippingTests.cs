@@ -33,6 +33,11 @@ namespace SellaViaClippingTests
             CollectionAssert.AreEqual(new[] { -5f, 0f, 4f, 6f, 10f, 15f }, outside.SelectMany(l => l).Select(p => p.X).OrderBy(x => x).ToArray());
             Assert.IsTrue(inside.Concat(outside).SelectMany(l => l).All(p => p.Y == 8));
             Assert.IsNull(PolygonIntersectsLines.GetLinesInSidePolygon(new PointF(-5, 20), new PointF(15, 20), opening));
+
+            // The same opening listed from the notch on, so its edges meet the line at 6, 4, 0, 10.
+            var fromNotch = opening.Skip(3).Concat(opening.Take(3)).ToList();
+            CollectionAssert.AreEqual(new[] { 0f, 4f, 6f, 10f }, PolygonIntersectsLines.GetLinesInSidePolygon(new PointF(-5, 8), new PointF(15, 8), fromNotch).SelectMany(l => l).Select(p => p.X).OrderBy(x => x).ToArray());
+            CollectionAssert.AreEqual(new[] { -5f, 0f, 4f, 6f, 10f, 15f }, PolygonIntersectsLines.GetLinesOutSidePolygon(new PointF(-5, 8), new PointF(15, 8), fromNotch).SelectMany(l => l).Select(p => p.X).OrderBy(x => x).ToArray());
         }
 
         [TestMethod]
