@@ -509,13 +509,13 @@ namespace Pririra.Calculation.ETA
                         int anzSparren;
                         if (Model.LatticeGirder.Direction == ELatticeGirderDirection.Horizontal)
                         {
-                            // Counting compares the exact length with the rounded group value
-                            // within 0.001.
-                            anzSparren = CADExportGirders.Where(n => n.BasePoint.X >= 0 && Math.Abs(n.Length - length) < 0.001).Count();
+                            // Counting rounds each length to whole mm the same way as the group
+                            // value.
+                            anzSparren = CADExportGirders.Where(n => n.BasePoint.X >= 0 && (int)Math.Round(n.Length, 0) == length).Count();
                         }
                         else
                         {
-                            anzSparren = CADExportGirders.Where(n => n.BasePoint.Y >= 0 && Math.Abs(n.Length - length) < 0.001).Count();
+                            anzSparren = CADExportGirders.Where(n => n.BasePoint.Y >= 0 && (int)Math.Round(n.Length, 0) == length).Count();
                         }
 
                         if (summary.Length > 0) summary += "; ";
@@ -532,11 +532,11 @@ namespace Pririra.Calculation.ETA
                         int anzSparren;
                         if (Model.LatticeGirder.Direction == ELatticeGirderDirection.Horizontal)
                         {
-                            anzSparren = CADExportGirders.Where(n => n.BasePoint.X < 0 && Math.Abs(n.Length - length) < 0.001).Count();
+                            anzSparren = CADExportGirders.Where(n => n.BasePoint.X < 0 && (int)Math.Round(n.Length, 0) == length).Count();
                         }
                         else
                         {
-                            anzSparren = CADExportGirders.Where(n => n.BasePoint.Y < 0 && Math.Abs(n.Length - length) < 0.001).Count();
+                            anzSparren = CADExportGirders.Where(n => n.BasePoint.Y < 0 && (int)Math.Round(n.Length, 0) == length).Count();
                         }
 
                         if (summary.Length > 0) summary += "; ";
