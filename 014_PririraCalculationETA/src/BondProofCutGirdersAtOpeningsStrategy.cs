@@ -162,7 +162,9 @@ namespace Pririra.Calculation.ETA
                 }
                 else
                 {
-                    newGirderLength = MathPlus.RoundDown<double>(directionLine.Length / 200) * 200;
+                    // The length runs from the new base below to the segment's end; 0.01 takes up
+                    // the float rounding of the segment's points.
+                    newGirderLength = MathPlus.RoundDown<double>((directionLine.Length - (MathPlus.RoundUp<int>(distance / 200) * 200 - distance) + 0.01) / 200) * 200;
                     if (newGirderLength < 1) return;
                     // A segment that starts past the girder start is rounded up to the next module
                     // boundary, so the new base stays on the original 200 mm grid; e.g. a distance

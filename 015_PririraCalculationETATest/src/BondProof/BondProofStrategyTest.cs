@@ -145,5 +145,14 @@ namespace Pririra.Calculation.ETA.Test.BondProof
 
 
 
+        [TestMethod]
+        public void CutAtOpeningKeepsTheGirderOutOfTheOpening()
+        {
+            // The girder 0..1100 leaves the opening (with its margin, -50..210) at 210; the piece kept starts at 400.
+            var opening = new OpeningModel(new ProFi.Project.Opening()) { xs = 80, ys = 0, dx = 220, dy = 200 };
+            var girder = new SimpleLatticeGirder(new Vector2D(0, 0), new Vector2D(1, 0), 1100, ProFi.Contracts.ELatticeGirderType.FDB, 120, 0);
+            var cut = new BondProofCutGirdersAtOpeningsStrategy(new List<IOpeningModel> { opening }, 400, double.MaxValue).CutGirdersAtOpenings(new List<ISimpleLatticeGirder> { girder });
+            Assert.IsTrue(cut[0].BasePoint.X >= 210 && cut[0].BasePoint.X + cut[0].Length <= 1100);
+        }
     }
 }
