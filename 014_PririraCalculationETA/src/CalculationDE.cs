@@ -215,6 +215,10 @@ namespace Pririra.Calculation.ETA
             {
                 this.SummaryCalculation();
             }
+            if (this.seismicCalculation != null)
+            {
+                baseCalculation.DIN4149 = true;
+            }
 
 
         }
