@@ -4,6 +4,7 @@ using System.Collections.Generic;
 using ProFi.Contracts;
 using ProFi.Project;
 using System.ComponentModel.Composition;
+using System.Threading;
 
 namespace Pririra.Calculation.ETA
 {
@@ -13,6 +14,7 @@ namespace Pririra.Calculation.ETA
 		#region "Private fields"
 
 		IOptionsService optionsService = ApplicationServices.Instance.GetService<IOptionsService>();
+		readonly ThreadLocal<List<ILatticeGirderArrangement>> arrangements = new ThreadLocal<List<ILatticeGirderArrangement>>(() => new List<ILatticeGirderArrangement>());
 		#endregion
 
 		public LatticeGirderArrangementCrosswiseStrategy()
@@ -21,7 +23,7 @@ namespace Pririra.Calculation.ETA
 		}
 
 		#region <<Properties>>
-		public List<ILatticeGirderArrangement> Arrangements { get; private set; }
+		public List<ILatticeGirderArrangement> Arrangements { get { return arrangements.Value; } private set { arrangements.Value = value; } }
 		#endregion
 
 		public ILatticeGirderArrangement GetArrangement(ILatticeGirderArrangementStrategyModel model)

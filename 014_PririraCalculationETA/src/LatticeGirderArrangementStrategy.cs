@@ -1,5 +1,6 @@
 using System.Collections.Generic;
 using System.ComponentModel.Composition;
+using System.Threading;
 using Pririra.Calculation.Contracts;
 using ProFi.Project;
 using ProFi.Contracts;
@@ -17,13 +18,14 @@ namespace Pririra.Calculation.ETA
   class LatticeGirderArrangementStrategy : ILatticeGirderArrangementStrategy
   {
     private IOptionsService optionsService = ApplicationServices.Instance.GetService<IOptionsService>();
+    private readonly ThreadLocal<List<ILatticeGirderArrangement>> arrangements = new ThreadLocal<List<ILatticeGirderArrangement>>(() => new List<ILatticeGirderArrangement>());
 
     public LatticeGirderArrangementStrategy()
     {
       this.Arrangements = new List<ILatticeGirderArrangement>();
     }
 
-    public List<ILatticeGirderArrangement> Arrangements { get; private set; }
+    public List<ILatticeGirderArrangement> Arrangements { get { return arrangements.Value; } private set { arrangements.Value = value; } }
 
     public ILatticeGirderArrangement GetArrangement(ILatticeGirderArrangementStrategyModel model)
     {

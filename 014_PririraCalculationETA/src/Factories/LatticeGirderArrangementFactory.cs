@@ -22,8 +22,8 @@ namespace Pririra.Calculation.ETA.Factories
 
         /// <summary>
         /// The instance is created lazily on first access and then shared by every caller in the
-        /// process. The strategies it holds keep mutable Arrangements lists, so concurrent
-        /// calculations share that state.
+        /// process. The strategies it holds keep their Arrangements lists per thread, so
+        /// calculations on different threads do not share them.
         /// </summary>
         private static LatticeGirderArrangementFactory m_singleton;
         

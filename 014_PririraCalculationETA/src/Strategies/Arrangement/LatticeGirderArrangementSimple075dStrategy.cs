@@ -1,5 +1,6 @@
 using System.Collections.Generic;
 using System.ComponentModel.Composition;
+using System.Threading;
 using Pririra.Calculation.Contracts;
 using Pririra.Contracts;
 using ProFi.Contracts;
@@ -19,7 +20,8 @@ namespace Pririra.Calculation.ETA.Strategies.Arrangement
             Arrangements = new List<ILatticeGirderArrangement>();
         }
 
-        public List<ILatticeGirderArrangement> Arrangements { get; private set; }
+        private readonly ThreadLocal<List<ILatticeGirderArrangement>> arrangements = new ThreadLocal<List<ILatticeGirderArrangement>>(() => new List<ILatticeGirderArrangement>());
+        public List<ILatticeGirderArrangement> Arrangements { get { return arrangements.Value; } private set { arrangements.Value = value; } }
 
 
         /// <summary>
