@@ -100,15 +100,15 @@ namespace Pririra.Calculation.ETA
                 }
             }
 
-            // Restores the case fields so later steps see the unrotated column: b and b1 are read
-            // for Y here, even though InitializeCase used a.
+            // Restores the case fields so later steps see the unrotated column: a is read for all
+            // four dimensions, as in InitializeCase.
             edgeDistanceE = model.Column.e;
             edgeDistanceC = model.Column.c;
 
-            columnDimensionY = model.Column.b;
-            columnDimensionY1 = model.Column.b1;
+            columnDimensionY = model.Column.a;
+            columnDimensionY1 = model.Column.a;
             columnDimensionX = model.Column.a;
-            columnDimensionX1 = model.Column.a1;
+            columnDimensionX1 = model.Column.a;
 
             tmp = offsetX0;
 
