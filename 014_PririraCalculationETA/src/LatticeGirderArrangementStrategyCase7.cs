@@ -96,14 +96,14 @@ namespace Pririra.Calculation.ETA
                 }
             }
 
-            // Restores the fields for later steps, now reading b and b1 for Y rather than a.
+            // Restores the fields for later steps, using the square side a as in InitializeCase.
             edgeDistanceE = model.Column.e;
             edgeDistanceC = model.Column.c;
 
-            columnDimensionY = model.Column.b;
-            columnDimensionY1 = model.Column.b1;
+            columnDimensionY = model.Column.a;
+            columnDimensionY1 = model.Column.a;
             columnDimensionX = model.Column.a;
-            columnDimensionX1 = model.Column.a1;
+            columnDimensionX1 = model.Column.a;
 
             tmp = offsetX0;
 

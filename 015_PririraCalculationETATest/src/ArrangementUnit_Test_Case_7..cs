@@ -5,6 +5,7 @@ using SellaVia.Measurement;
 using Microsoft.VisualStudio.TestTools.UnitTesting;
 using ProFi.Contracts;
 using System.Collections.Generic;
+using System.Linq;
 
 namespace Pririra.Calculation.ETA.Test
 {
@@ -654,6 +655,38 @@ namespace Pririra.Calculation.ETA.Test
         SVGHelper.CreateSVG(columnGeoModel, slabGeoModel, lattGirdModel,
                           arrangement, strategyArgs.ls_req, countArr);
       }
+    }
+
+    /// <summary>
+    /// A round corner column has only its diameter a, so b and b1 must not change the girders
+    /// laid out in the A direction (with a joint parallel to them).
+    /// </summary>
+    [TestMethod()]
+    [TestCategory("FDB II")]
+    public void TestCreateArrangementCase7_GirdersIgnoreB()
+    {
+      foreach (bool simple075d in new[] { false, true })
+      {
+        Assert.AreEqual(GirdersCase7(simple075d, 350), GirdersCase7(simple075d, 0), "Simple075d: " + simple075d);
+      }
+    }
+
+    private static string GirdersCase7(bool simple075d, double b)
+    {
+      ILatticeGirderArrangementStrategyModel strategyArgs = new LatticeGirderArrangementStrategyModel
+      {
+        Column = new ColumnGeometryModel { GeoCase = 7, a = 350, a1 = 350, b = b, b1 = b, c = 200, e = 200, PositionOfEdge = EPositionOfEdge.Top | EPositionOfEdge.Right },
+        Slab = new SlabGeometryModel { h = 250, d = 200, d_crit = 200, co = 20, cu = 20 },
+        LatticeGirder = new LatticeGirderModel { Direction = ELatticeGirderDirection.Horizontal, JointParallelToFDB = true, JointWidth = 40, JointVerticalAlignment = EJointVerticalAlignment.Top, DistanceBesideColumn = 40, DirectionOfLoad = EDirectionOfLoad.Compression },
+        ls_req = 560,
+        sc = 200,
+        AsReq = new List<double> { 1.265e+3, 6.325e+2, 6.325e+2, 1.87838180859884e+1 },
+        AsReqUaDelta1cm = new List<double> { 0 },
+        CircularRingWidths = new List<double> { 2.25e+2, 1.5e+2, 1.5e+2, 3.5e+1 }
+      };
+      LatticeGirderArrangementStrategyCaseBase strategy = simple075d ? new LatticeGirderArrangementSimple075dStrategyCase7() : (LatticeGirderArrangementStrategyCaseBase)new LatticeGirderArrangementStrategyCase7();
+      strategy.CreateArrangement(strategyArgs);
+      return string.Join(";", strategy.Arrangements.SelectMany(n => n.LatticeGirders).Select(g => g.BasePoint.X + "," + g.BasePoint.Y + "," + g.Length));
     }
 
     #endregion
