@@ -85,9 +85,9 @@ namespace Pririra.Calculation.ETA
             get
             {
                 if (seismicCalculation == null)
-                    return staticCalculation.IsRepeated;
+                    return staticCalculation.IsRepeated || (dynamicCalculation != null && dynamicCalculation.IsRepeated);
                 else
-                    return staticCalculation.IsRepeated || seismicCalculation.IsRepeated;
+                    return staticCalculation.IsRepeated || seismicCalculation.IsRepeated || (dynamicCalculation != null && dynamicCalculation.IsRepeated);
             }
         }
 
