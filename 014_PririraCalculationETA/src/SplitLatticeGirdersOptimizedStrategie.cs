@@ -45,9 +45,10 @@ namespace Pririra.Calculation.ETA
             set
             {
                 minLatticeGirderLength = value;
-                // Same step count for the minimum length. Example: 400 gives 2.
+                // The minimum is rounded up unless the remainder is within 1, so no piece is
+                // shorter than it. Example: 400 gives 2, 500 gives 3.
                 minLatticeGirderLengthMultiplesOf200 = (int)(minLatticeGirderLength / 200);
-                if (minLatticeGirderLengthMultiplesOf200 * 200 - minLatticeGirderLength > 1)
+                if (minLatticeGirderLength - minLatticeGirderLengthMultiplesOf200 * 200 > 1)
                 {
                     minLatticeGirderLengthMultiplesOf200++;
                 }
@@ -178,6 +179,7 @@ namespace Pririra.Calculation.ETA
         {
             List<int> anz = new List<int>();
 
+            max_nSeg = Math.Max(max_nSeg, min_nSeg);
             int length = req_nSeg * 200;
             int minL = min_nSeg * 200;
             int maxL = max_nSeg * 200;

@@ -92,5 +92,14 @@ namespace Pririra.Calculation.ETA.Test
                 Assert.AreEqual(item.Value.Item2, MaxLengthCount, $"Fehler bei der Anzahl der Langstücke mit der Länge {item.Key} mm");
             }
         }
+
+        [TestMethod]
+        public void SplitLatticeGirdersTest_LimitsOffTheGrid()
+        {
+            // No maximum (0) beside a minimum other than 400 mm, and a minimum between two multiples of 200.
+            var girder = new Pririra.Calculation.Contracts.LatticeGirderFDBII(new SellaVia.Math.Vector2D(0, 0), new SellaVia.Math.Vector2D(1, 0), 1200, 210);
+            Assert.IsTrue(new SplitLatticeGirdersOptimizedStrategie(600, 0).SplitLatticeGirderList(girder).TrueForAll(n => n.Length == 600));
+            Assert.IsTrue(new SplitLatticeGirdersOptimizedStrategie(500, 800).SplitLatticeGirderList(girder).TrueForAll(n => n.Length >= 500));
+        }
     }
 }
