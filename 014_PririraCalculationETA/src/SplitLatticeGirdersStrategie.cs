@@ -28,8 +28,8 @@ namespace Pririra.Calculation.ETA
             set
             {
                 maxLatticeGirderLength = value;
-                // Converts the length into a count of 200 steps, rounding up unless the remainder
-                // is within 1. Example: 1000.5 gives 5, while 1050 gives 6.
+                // Converts the length into a count of 200 steps, truncated so that no segment
+                // exceeds the maximum. Example: 1050 gives 5.
                 maxLatticeGirderLengthMultiplesOf200 = (int)(maxLatticeGirderLength / 200);
                 if ((maxLatticeGirderLengthMultiplesOf200 * 200 - maxLatticeGirderLength) > 1)
                 {
@@ -45,7 +45,7 @@ namespace Pririra.Calculation.ETA
             {
                 minLatticeGirderLength = value;
                 minLatticeGirderLengthMultiplesOf200 = (int)(minLatticeGirderLength / 200);
-                if ((minLatticeGirderLengthMultiplesOf200 * 200 - minLatticeGirderLength) > 1)
+                if ((minLatticeGirderLength - minLatticeGirderLengthMultiplesOf200 * 200) > 1)
                 {
                     minLatticeGirderLengthMultiplesOf200++;
                 }
