@@ -245,9 +245,13 @@ namespace Pririra.Calculation.Contracts
             // Rounding here is coarser (4 decimals) than in RotateAt.
             this.BasePoint.X = Math.Round(this.BasePoint.X, 4);
             this.BasePoint.Y = Math.Round(this.BasePoint.Y, 4);
-            // The direction is renormalized because the matrix may scale it. If the matrix also
-            // translates, the direction is shifted as if it were a point.
+            // The direction is renormalized because the matrix may scale it. The translation part
+            // of the matrix is taken off again, so the direction is not shifted like a point.
+            Vector2D origin = new Vector2D();
+            origin.Transform(matrix);
             Direction.Transform(matrix);
+            Direction.X -= origin.X;
+            Direction.Y -= origin.Y;
             Direction.Normalize();
             this.Direction.X = Math.Round(this.Direction.X, 4);
             this.Direction.Y = Math.Round(this.Direction.Y, 4);
