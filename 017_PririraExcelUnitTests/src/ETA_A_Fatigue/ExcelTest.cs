@@ -864,7 +864,8 @@ namespace Pririra.ExcelUnitTests.ETA_A_Fatigue
             Action<Exception> evaluateException = e =>
                                                   {
                                                       /*IL093 Testfehler auf bestandenen Test dokumentieren*/
-                                                      CalculationEU calc = (this.CalculationService.PririraCalculationStrategy as MultipleCalculation).DynamicCalculation as CalculationEU;
+                                                      MultipleCalculation multipleCalculation = this.CalculationService.PririraCalculationStrategy as MultipleCalculation;
+                                                      CalculationEU calc = multipleCalculation != null ? multipleCalculation.DynamicCalculation as CalculationEU : this.CalculationService.PririraCalculationStrategy as CalculationEU;
                                                       if (calc == null)
                                                       {
                                                           calc = (this.CalculationService.PririraCalculationStrategy as IDesignCodeMultipleCalculation).StaticCalculation as CalculationEU;
