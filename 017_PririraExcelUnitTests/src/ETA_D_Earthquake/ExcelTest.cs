@@ -604,13 +604,12 @@ namespace Pririra.ExcelUnitTests.ETA_D_Earthquake {
                                    $"{fqpn}.{property.Name}");
                 }
             } catch (Exception e) {
-                // This reads the static calculation, while the method that calls Compare takes
-                // SeismicCalculation as its fallback. For a multiple calculation, the status
-                // checked here can therefore come from a different calculation than the values
-                // that were compared.
+                // Like the method that calls Compare, this takes SeismicCalculation as its
+                // fallback, so the status checked here comes from the same calculation as the
+                // values that were compared.
                 var positionEU = CalculationService.PririraCalculationStrategy as CalculationEU;
                 if (positionEU==null){
-                    positionEU = ((IDesignCodeMultipleCalculation)CalculationService.PririraCalculationStrategy).StaticCalculation as CalculationEU;
+                    positionEU = ((MultipleCalculation)CalculationService.PririraCalculationStrategy).SeismicCalculation as CalculationEU;
                 }
 
                 // Deviations are logged only when the program's calculation reports OK and the
