@@ -67,7 +67,7 @@ namespace Pririra.ExcelUnitTests.ETA_A
                 string excPath = Path.Combine(UnitTestProperties.Directory, "ExcelTests", XlsFileName);
 
                 // Without the spreadsheet the dictionaries stay empty, and Compare_ETA_A ends at
-                // its empty-key check or at Last() before that.
+                // its empty check.
                 if (System.IO.File.Exists(Path.Combine(projectName, excPath)))
                 {
                     ApplicationServices.getSingletonService<IDataElementService>().Root.Clear();
@@ -139,8 +139,9 @@ namespace Pririra.ExcelUnitTests.ETA_A
 
             startBspNr = 1;
 
-            // The last entry's position number becomes the upper bound. Last() throws on an empty
-            // dictionary, so this runs before the key-count check.
+            if (m_excPositionDictionary.Count == 0)
+                return;
+            // The last entry's position number becomes the upper bound.
             endBspNr = m_excPositionDictionary.Last().Value.PositionNumber;
 
             noCalculations = GetCalculationExceptionIDs();

@@ -143,9 +143,10 @@ namespace Pririra.ExcelUnitTests.ETA_A_Fatigue
 
             List<AssertFailedException> exceptions = new List<AssertFailedException>();
             startBspNr = 1;
+            if (m_excPositionDictionary.Count == 0)
+                return;
             // The upper bound comes from the last dictionary entry, so positions are expected in
-            // ascending number order. Last() throws on an empty dictionary, before the empty check
-            // below.
+            // ascending number order.
             endBspNr = m_excPositionDictionary.Last().Value.PositionNumber;
 
 

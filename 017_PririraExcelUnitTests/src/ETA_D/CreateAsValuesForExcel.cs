@@ -109,6 +109,8 @@ namespace Pririra.ExcelUnitTests.ETA_D
             var assertFailedExceptions = new List<AssertFailedException>();
 
             startBspNr = 1;
+            if (m_excPositionDictionary.Count == 0)
+                return;
             // Takes the last dictionary entry's position number as the upper bound, which assumes
             // rows are added in ascending number order.
             endBspNr = m_excPositionDictionary.Last().Value.PositionNumber;

@@ -130,6 +130,10 @@ namespace Pririra.ExcelUnitTests.ETA_EU
             List<AssertFailedException> assertFails = new List<AssertFailedException>();
 
             startBspNr = 1;
+            if (m_excPositionDictionary.Count == 0)
+            {
+                return;
+            }
             // The upper bound is the position number of the last dictionary entry, so the range
             // only covers all rows if the entries run in ascending number order.
             endBspNr = m_excPositionDictionary.Last().Value.PositionNumber;

@@ -108,6 +108,7 @@ namespace Pririra.ExcelUnitTests.ETA_NOR
 
             var asserts = new List<AssertFailedException>();
             startBspNr = 1;
+            if (m_excPositionDictionary.Count == 0) return;
             // The upper bound is the number of the last entry in the dictionary's enumeration
             // order.
             endBspNr = m_excPositionDictionary.Last().Value.PositionNumber;

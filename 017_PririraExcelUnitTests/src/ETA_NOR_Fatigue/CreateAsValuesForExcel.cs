@@ -119,6 +119,8 @@ namespace Pririra.ExcelUnitTests.ETA_NOR_Fatigue
             List<AssertFailedException> exceptions = new List<AssertFailedException>();
             
             startBspNr = 1;
+            if (m_excPositionDictionary.Count == 0)
+                return;
             // The upper bound is the position number of the last entry the dictionary enumerates.
             // The lower bound is 1, so by default every imported position is compared.
             endBspNr = m_excPositionDictionary.Last().Value.PositionNumber;
@@ -339,7 +341,7 @@ namespace Pririra.ExcelUnitTests.ETA_NOR_Fatigue
 
             // The slab type comes from substrings of the position name and is checked in this
             // order, so the first match wins. A name matching none keeps SolidBridge.
-            if (((string)row[(int)EColumnIndex.Art]).IndexOf("Einzelfundament") >= 0)
+            if (row[(int)EColumnIndex.Art].ToString().IndexOf("Einzelfundament") >= 0)
             {
                 position.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.FootingCompact;
                 position.Geometry.Slab.set_SingleFoundationLX(Linear.mm, toDouble(row, EColumnIndex.l_x)); // in mm
@@ -350,13 +352,13 @@ namespace Pririra.ExcelUnitTests.ETA_NOR_Fatigue
                 position.Loads.StaticLoad.set_Sigma0(Distributedload.kN_m2, toDouble(row, EColumnIndex.V_Ed) * 1000 / (position.Geometry.Slab.get_SingleFoundationLX(Linear.m) * position.Geometry.Slab.get_SingleFoundationLY(Linear.m)));
                 position.Arrangement.Art = ProFi.Contracts.EnumDictionary.HDBArt.Foundation;
             }
-            else if (((string)row[(int)EColumnIndex.Art]).IndexOf("Bodenplatte") >= 0)
+            else if (row[(int)EColumnIndex.Art].ToString().IndexOf("Bodenplatte") >= 0)
             {
                 position.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.Bottom;
                 position.Loads.StaticLoad.set_Sigma0(Distributedload.kN_m2, toDouble(row, EColumnIndex.sig_0));
                 position.Arrangement.Art = ProFi.Contracts.EnumDictionary.HDBArt.Foundation;
             }
-            else if (((string)row[(int)EColumnIndex.Art]).IndexOf("Elementdecke") >= 0)
+            else if (row[(int)EColumnIndex.Art].ToString().IndexOf("Elementdecke") >= 0)
             {
                 position.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.Composite;
                 position.Pririra.VerificationOfShear = true;

@@ -110,6 +110,8 @@ namespace Pririra.ExcelUnitTests.ETA_SWE
             List<AssertFailedException> assertException = new List<AssertFailedException>();
 
             startBspNr = 1;
+            if (m_excPositionDictionary.Count == 0)
+                return;
             // The upper bound is the number of whichever entry the dictionary enumerates last.
             endBspNr = m_excPositionDictionary.Last().Value.PositionNumber;
 

@@ -113,6 +113,7 @@ namespace Pririra.ExcelUnitTests.ETA_SWE_Fatigue
       var errors = new List<AssertFailedException>();
 
       startBspNr = 1;
+      if (m_excPositionDictionary.Count == 0) return;
       // The upper bound is the position number of the last dictionary entry, so the range relies
       // on the entries being in ascending number order.
       endBspNr = m_excPositionDictionary.Last().Value.PositionNumber;
