@@ -346,7 +346,7 @@ namespace Pririra.ExcelUnitTests.ETA_A
 
                 case "AsReq":
                 case "AsC":
-                    return value * 0.0001;
+                    return Math.Abs(value) * 0.0001;
 
                 case "dui":
                     return 0.2;

@@ -359,7 +359,7 @@ namespace Pririra.ExcelUnitTests.ETA_D
                 case "VRdmax_u0": return value * 0.0001;
                 case "V_min": return value * 0.0001;
                 case "AsReq": return value * 0.0001;
-                case "AsC": return value * 0.0001;
+                case "AsC": return Math.Abs(value) * 0.0001;
 
                 case "dui": return 0.2;
                 case "BetaRed": return 0.000001;

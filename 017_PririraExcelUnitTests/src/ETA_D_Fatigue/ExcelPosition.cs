@@ -384,7 +384,7 @@ namespace Pririra.ExcelUnitTests.ETA_D_Fatigue
                 case "VRdmax_u0":
                 case "V_min":
                     // A relative tolerance becomes 0 when the expected value is 0, and negative
-                    // when the value is negative such as AsC at -1, so callers comparing those
+                    // when the value is negative, so callers comparing those
                     // values need an exact match or the absolute value.
                     return value * 0.0001;
 
@@ -394,7 +394,7 @@ namespace Pririra.ExcelUnitTests.ETA_D_Fatigue
 
                 case "AsReq":
                 case "AsC":
-                    return value * 0.0001;
+                    return Math.Abs(value) * 0.0001;
                 case "dui":
                     return 0.2;
                 case "roh":

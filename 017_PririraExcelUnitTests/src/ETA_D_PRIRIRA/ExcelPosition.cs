@@ -402,7 +402,7 @@ namespace Pririra.ExcelUnitTests.ETA_D_PRIRIRA
 					return value * 1e-4;
 				case "AsReq":
 				case "AsC":
-					return value * 1e-4;
+					return Math.Abs(value) * 1e-4;
 				case "dui":
 					return 0.2;
 				case "roh":

@@ -274,7 +274,7 @@ namespace Pririra.ExcelUnitTests.ETA_EU_Fatigue
           return value * 1E-4;
         case "AsReq":
         case "AsC":
-          return value * 1E-4;
+          return Math.Abs(value) * 1E-4;
         case "dui":
           return 2E-1;
         case "roh":

@@ -384,7 +384,7 @@ namespace Pririra.ExcelUnitTests.ETA_NOR
                 case "dui":
                     return 0.2;
                 case "AsC":
-                    return value * 1E-4;
+                    return Math.Abs(value) * 1E-4;
                 case "roh":
                     return 1E-7;
                 case "V_min":

@@ -234,7 +234,7 @@ namespace Pririra.ExcelUnitTests.ETA_SWE
                     return value * 0.0001;
                 case "AsReq":
                 case "AsC":
-                    return value * 0.0001;
+                    return Math.Abs(value) * 0.0001;
                 case "dui":
                     return 0.2;
                 case "roh":
