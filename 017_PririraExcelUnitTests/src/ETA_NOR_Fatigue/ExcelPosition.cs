@@ -485,10 +485,10 @@ namespace Pririra.ExcelUnitTests.ETA_NOR_Fatigue
                     return value * 0.0001;
                 case "ACrit1":
                 case "Acrit":
-                    return value * 0.0001;
+                    return Math.Abs(value) * 0.0001;
                 case "AsReq":
                 case nameof(AsC):
-                    return value * 0.0001;
+                    return Math.Abs(value) * 0.0001;
                 // Fixed absolute tolerance, independent of magnitude.
                 case "dui":
                     return 0.2;
