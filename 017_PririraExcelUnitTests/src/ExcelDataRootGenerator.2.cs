@@ -77,7 +77,7 @@ namespace Pririra.ExcelUnitTests
             hdbPosition.Common.Product = EProduct.Pririra;
             hdbPosition.Pririra.DirectionOfFDB = ELatticeGirderDirection.Horizontal;
             // Column 10 equal to "Stiel" means a linear load; any other text means a surface load.
-            hdbPosition.Pririra.DirectionOfLoad = ((string)row[10] == "Stiel") ? EDirectionOfLoad.Tension : EDirectionOfLoad.Compression;
+            hdbPosition.Pririra.DirectionOfLoad = (row[10] as string == "Stiel") ? EDirectionOfLoad.Tension : EDirectionOfLoad.Compression;
             hdbPosition.Pririra.DistanceBesideColumn.set_Value(Linear.mm, 39);
             hdbPosition.Pririra.DistanceToFaceOfColumn.set_Value(Linear.mm, 0);
             hdbPosition.Pririra.MaxLatticeGirderLength.set_Value(Linear.mm, 800);
@@ -85,9 +85,9 @@ namespace Pririra.ExcelUnitTests
             hdbPosition.Pririra.JointPerpendicularToFDB = false;
             hdbPosition.Pririra.UpperLoopOfDiagonals.set_Value(Linear.mm, 50);
             hdbPosition.Pririra.VerificationOfShear = false;
-            hdbPosition.Pririra.ParallelAligned = ((string)row[6] == "ja");
+            hdbPosition.Pririra.ParallelAligned = (row[6] as string == "ja");
             // Column 5 selects the strategy; unknown or empty text falls back to Default.
-            switch ((string)row[5])
+            switch (row[5] as string)
             {
                 case "parallel2":
                     hdbPosition.Pririra.ArrangementStrategy = EArrangementStrategy.Simple075d;
@@ -100,7 +100,7 @@ namespace Pririra.ExcelUnitTests
                     break;
             }
 
-            if ((string)row[3] == "Einzelfundament")
+            if (row[3] as string == "Einzelfundament")
             {
                 hdbPosition.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.FootingCompact;
                 hdbPosition.Geometry.Slab.set_SingleFoundationLX(Linear.mm, toDouble(row, EColumnIndex.l_x));
@@ -111,13 +111,13 @@ namespace Pririra.ExcelUnitTests
                 hdbPosition.Loads.StaticLoad.set_Sigma0(SellaVia.Measurement.Distributedload.kN_m2, toDouble(row, EColumnIndex.V_Ed) * 1000 / (hdbPosition.Geometry.Slab.get_SingleFoundationLX(Linear.m) * hdbPosition.Geometry.Slab.get_SingleFoundationLY(Linear.m)));
                 hdbPosition.Arrangement.Art = ProFi.Contracts.EnumDictionary.HDBArt.Foundation;
             }
-            else if ((string)row[3] == "Bodenplatte")
+            else if (row[3] as string == "Bodenplatte")
             {
                 hdbPosition.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.Bottom;
                 hdbPosition.Loads.StaticLoad.set_Sigma0(SellaVia.Measurement.Distributedload.kN_m2, toDouble(row, EColumnIndex.sig_0));
                 hdbPosition.Arrangement.Art = ProFi.Contracts.EnumDictionary.HDBArt.Foundation;
             }
-            else if((string)row[3] == "Elementdecke")
+            else if(row[3] as string == "Elementdecke")
             {
                 hdbPosition.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.Composite;
                 hdbPosition.Pririra.VerificationOfShear = true;

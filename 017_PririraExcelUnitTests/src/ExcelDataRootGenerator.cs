@@ -76,7 +76,7 @@ namespace Pririra.ExcelUnitTests {
 
 			position.Pririra.DirectionOfFDB = ELatticeGirderDirection.Horizontal;
             // Any value other than "Stiel" counts as a concrete wall.
-            position.Pririra.DirectionOfLoad = (string)row[(int)EColumnIndex.Laengskrafteinleitung] == "Stiel" ? EDirectionOfLoad.SteelColumn : EDirectionOfLoad.ConcreteWall;
+            position.Pririra.DirectionOfLoad = row[(int)EColumnIndex.Laengskrafteinleitung] as string == "Stiel" ? EDirectionOfLoad.SteelColumn : EDirectionOfLoad.ConcreteWall;
             position.Pririra.DistanceBesideColumn.set_Value(Linear.mm, 39);
             position.Pririra.DistanceToFaceOfColumn.set_Value(Linear.mm, 0);
             position.Pririra.MaxLatticeGirderLength.set_Value(Linear.mm, 800);
@@ -84,11 +84,11 @@ namespace Pririra.ExcelUnitTests {
 			position.Pririra.JointPerpendicularToFDB = false;
 			position.Pririra.UpperLoopOfDiagonals.set_Value(Linear.mm, 50);
 			position.Pririra.VerificationOfShear = false;
-            position.Pririra.ParallelAligned = (string)row[(int)EColumnIndex.Spannrichtungen_aufeinander_abgestimmt] == "ja";
+            position.Pririra.ParallelAligned = row[(int)EColumnIndex.Spannrichtungen_aufeinander_abgestimmt] as string == "ja";
 
             // Only "parallel2" and "orthogonal" are recognised; every other text, including empty,
             // gives Automatic.
-            switch ((string)row[(int)EColumnIndex.Anordnung])
+            switch (row[(int)EColumnIndex.Anordnung] as string)
             {
                 case "parallel2":
                     position.Pririra.ArrangementStrategy = EArrangementStrategy.Parellel;
@@ -102,7 +102,7 @@ namespace Pririra.ExcelUnitTests {
                     break;
             }
 
-            switch ((string)row[(int)EColumnIndex.Bauteil])
+            switch (row[(int)EColumnIndex.Bauteil] as string)
             {
                 case "Einzelfundament":
                     position.Geometry.Slab.SlabType = EnumDictionary.SlabTyp.Pad_footing;//Einzelfundament

@@ -81,7 +81,7 @@ namespace Pririra.ExcelUnitTests.ETA_A
             position.Name = (string)row[(int)EColumnIndex.Name]; position.Common.DesignCode = designCode; position.Common.UnitCase = System.Convert.ToInt32(row[(int)EColumnIndex.Fall]);
             position.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.Slab; position.Common.Product = EProduct.Pririra;
             // The load direction comes from fixed column 10, which is not taken from EColumnIndex.
-            position.Pririra.DirectionOfFDB = ELatticeGirderDirection.Horizontal; position.Pririra.DirectionOfLoad = (string)row[10] == "Stiel" ? EDirectionOfLoad.Tension : EDirectionOfLoad.Compression;
+            position.Pririra.DirectionOfFDB = ELatticeGirderDirection.Horizontal; position.Pririra.DirectionOfLoad = row[10] as string == "Stiel" ? EDirectionOfLoad.Tension : EDirectionOfLoad.Compression;
             position.Pririra.DistanceBesideColumn.set_Value(Linear.mm, 39);
             position.Pririra.DistanceToFaceOfColumn.set_Value(Linear.mm, 0);
             position.Pririra.MaxLatticeGirderLength.set_Value(Linear.mm, 800);
@@ -89,8 +89,8 @@ namespace Pririra.ExcelUnitTests.ETA_A
             position.Pririra.JointPerpendicularToFDB = false;
             position.Pririra.UpperLoopOfDiagonals.set_Value(Linear.mm, 50);
             position.Pririra.VerificationOfShear = false;
-            position.Pririra.ParallelAligned = (string)row[(int)EColumnIndex.ausgerichtet] == "ja";
-            switch ((string)row[(int)EColumnIndex.Anordnung])
+            position.Pririra.ParallelAligned = row[(int)EColumnIndex.ausgerichtet] as string == "ja";
+            switch (row[(int)EColumnIndex.Anordnung] as string)
             {
                 case "parallel2": position.Pririra.ArrangementStrategy = EArrangementStrategy.Simple075d; break;
                 case "orthogonal": position.Pririra.ArrangementStrategy = EArrangementStrategy.Crosswise; break;
@@ -98,7 +98,7 @@ namespace Pririra.ExcelUnitTests.ETA_A
             }
 
             // SlabType
-            if ((string)row[(int)EColumnIndex.Art] == "Einzelfundament")
+            if (row[(int)EColumnIndex.Art] as string == "Einzelfundament")
             {
                 position.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.FootingCompact;
                 position.Geometry.Slab.set_SingleFoundationLX(Linear.mm, this.toDouble(row, EColumnIndex.l_x));
@@ -110,14 +110,14 @@ namespace Pririra.ExcelUnitTests.ETA_A
 
                 position.Arrangement.Art = ProFi.Contracts.EnumDictionary.HDBArt.Foundation;
             }
-            else if ((string)row[(int)EColumnIndex.Art] == "Bodenplatte")
+            else if (row[(int)EColumnIndex.Art] as string == "Bodenplatte")
             {
                 position.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.Bottom;
                 position.Loads.StaticLoad.set_Sigma0(Distributedload.kN_m2, this.toDouble(row, EColumnIndex.sig_0));
 
                 position.Arrangement.Art = ProFi.Contracts.EnumDictionary.HDBArt.Foundation;
             }
-            else if ((string)row[(int)EColumnIndex.Art] == "Elementdecke")
+            else if (row[(int)EColumnIndex.Art] as string == "Elementdecke")
             {
                 position.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.Composite;
                 position.Pririra.VerificationOfShear = true;

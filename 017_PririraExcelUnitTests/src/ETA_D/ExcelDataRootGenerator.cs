@@ -86,7 +86,7 @@ namespace Pririra.ExcelUnitTests.ETA_D
             position.Common.Product = EProduct.Pririra;
             position.Pririra.DirectionOfFDB = ELatticeGirderDirection.Horizontal;
             // Only the exact text "Stiel" gives load direction X; any other text gives Y.
-            position.Pririra.DirectionOfLoad = (string)row[(int)EColumnIndex.Lasteinleitung] == "Stiel"
+            position.Pririra.DirectionOfLoad = row[(int)EColumnIndex.Lasteinleitung] as string == "Stiel"
                                                      ? EDirectionOfLoad.Tension
                                                      : EDirectionOfLoad.Compression;
             position.Pririra.DistanceBesideColumn.set_Value(Linear.mm, 39);
@@ -98,11 +98,11 @@ namespace Pririra.ExcelUnitTests.ETA_D
             position.Pririra.VerificationOfShear = false;
 
             // Only the exact text "ja" counts as parallel laid.
-            position.Pririra.ParallelAligned = (string)row[(int)EColumnIndex.ausgerichtet] == "ja";
+            position.Pririra.ParallelAligned = row[(int)EColumnIndex.ausgerichtet] as string == "ja";
 
             // Texts other than "parallel2" and "orthogonal", including empty cells, give constant
             // distance parallel arrangement.
-            switch ((string)row[(int)EColumnIndex.Anordnung])
+            switch (row[(int)EColumnIndex.Anordnung] as string)
             {
                 case "parallel2":
                     position.Pririra.ArrangementStrategy = EArrangementStrategy.Simple075d;
@@ -117,7 +117,7 @@ namespace Pririra.ExcelUnitTests.ETA_D
             }  
             
 
-            if ((string)row[(int)EColumnIndex.Art] == "Einzelfundament")
+            if (row[(int)EColumnIndex.Art] as string == "Einzelfundament")
             {
                 position.Geometry.Slab.SlabType = SlabTyp.FootingCompact;
                 position.Geometry.Slab.set_SingleFoundationLX(Linear.mm, toDouble(row, EColumnIndex.l_x));
@@ -127,14 +127,14 @@ namespace Pririra.ExcelUnitTests.ETA_D
                 position.Loads.StaticLoad.set_Sigma0(Distributedload.kN_m2, (toDouble(row, EColumnIndex.V_Ed) * 1000 / (position.Geometry.Slab.get_SingleFoundationLX(Linear.m) * position.Geometry.Slab.get_SingleFoundationLY(Linear.m))));
                 position.Arrangement.Art = HDBArt.Foundation;
             }
-            else if ((string)row[(int)EColumnIndex.Art] == "Bodenplatte")
+            else if (row[(int)EColumnIndex.Art] as string == "Bodenplatte")
             {
                 position.Geometry.Slab.SlabType = SlabTyp.Bottom;
                 position.Loads.StaticLoad.set_Sigma0(Distributedload.kN_m2, toDouble(row, EColumnIndex.sig_0));
                 position.Arrangement.Art = HDBArt.Foundation;
 
             }
-            else if ((string)row[(int)EColumnIndex.Art] == "Elementdecke")
+            else if (row[(int)EColumnIndex.Art] as string == "Elementdecke")
             {
                 position.Geometry.Slab.SlabType = SlabTyp.Composite;
                 position.Pririra.VerificationOfShear = true;

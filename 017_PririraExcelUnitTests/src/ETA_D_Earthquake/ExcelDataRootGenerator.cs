@@ -63,8 +63,7 @@ namespace Pririra.ExcelUnitTests.ETA_D_Earthquake
         public HDBPosition Convert(int excelRowId, DataRow row, string designCode)
         {
             HDBPosition forReturn = new HDBPosition();
-            // The name and text cells are cast directly, so an empty or numeric cell in columns 1,
-            // 3, 5, 6 or 10 throws.
+            // The name cell is cast directly, so an empty or numeric cell in column 1 throws.
             forReturn.Name = (string)row[1];
             forReturn.Common.DesignCode = designCode;
             forReturn.Common.UnitCase = System.Convert.ToInt32(row[2]);
@@ -76,7 +75,7 @@ namespace Pririra.ExcelUnitTests.ETA_D_Earthquake
 
             forReturn.Pririra.DirectionOfFDB = ELatticeGirderDirection.Horizontal;
             // Only the exact text Stiel gives a column load; anything else counts as a slab load.
-            forReturn.Pririra.DirectionOfLoad = (string)(row[10]) == "Stiel" ? EDirectionOfLoad.Tension : EDirectionOfLoad.Compression;
+            forReturn.Pririra.DirectionOfLoad = row[10] as string == "Stiel" ? EDirectionOfLoad.Tension : EDirectionOfLoad.Compression;
             forReturn.Pririra.DistanceBesideColumn.set_Value(Linear.mm, 39);
             forReturn.Pririra.DistanceToFaceOfColumn.set_Value(Linear.mm, 0);
             forReturn.Pririra.MaxLatticeGirderLength.set_Value(Linear.mm, 800.0);
@@ -84,9 +83,9 @@ namespace Pririra.ExcelUnitTests.ETA_D_Earthquake
             forReturn.Pririra.JointPerpendicularToFDB = false;
             forReturn.Pririra.UpperLoopOfDiagonals.set_Value(Linear.mm, 50);
             forReturn.Pririra.VerificationOfShear = false;
-            forReturn.Pririra.ParallelAligned = (string)row[6] == "ja";
+            forReturn.Pririra.ParallelAligned = row[6] as string == "ja";
             // Unknown or empty arrangement text falls back to Radial.
-            switch ((string)row[5])
+            switch (row[5] as string)
             {
                 case "parallel2":
                     forReturn.Pririra.ArrangementStrategy = EArrangementStrategy.Simple075d;
@@ -101,7 +100,7 @@ namespace Pririra.ExcelUnitTests.ETA_D_Earthquake
 
             rhoSimple rho;
 
-            var tragart = (string)row[3];
+            var tragart = row[3] as string;
             switch (tragart)
             {
                 case "Einzelfundament":

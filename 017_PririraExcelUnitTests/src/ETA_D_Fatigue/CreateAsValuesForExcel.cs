@@ -361,7 +361,7 @@ namespace Pririra.ExcelUnitTests.ETA_D_Fatigue
 
             // Only the exact text "Stiel" selects the unit-case direction. Anything else means
             // transverse.
-            position.Pririra.DirectionOfLoad = (string)row["Stiel"] == "Stiel" ? EDirectionOfLoad.Tension : EDirectionOfLoad.Compression;
+            position.Pririra.DirectionOfLoad = row["Stiel"] as string == "Stiel" ? EDirectionOfLoad.Tension : EDirectionOfLoad.Compression;
             position.Pririra.DistanceBesideColumn.set_Value(Linear.mm, 39);
             position.Pririra.DistanceToFaceOfColumn.set_Value(Linear.mm, 0);
             position.Pririra.MaxLatticeGirderLength.set_Value(Linear.mm, 800);
@@ -373,10 +373,10 @@ namespace Pririra.ExcelUnitTests.ETA_D_Fatigue
 
 
 
-            position.Pririra.ParallelAligned = (string)row["orth."] == "ja";
+            position.Pririra.ParallelAligned = row["orth."] as string == "ja";
             // Any Ausrichtung other than parallel2 or orthogonal, including an empty cell, falls
             // back to RadialQuadratic.
-            switch ((string)row["Ausrichtung"])
+            switch (row["Ausrichtung"] as string)
             {
                 case "parallel2":
                     position.Pririra.ArrangementStrategy = EArrangementStrategy.Simple075d;
@@ -391,7 +391,7 @@ namespace Pririra.ExcelUnitTests.ETA_D_Fatigue
 
             // Unrecognised Plattenart values keep FULLSLAB from above without the Elementdecke
             // bond-proof inputs.
-            if ((string)row["Plattenart"] == "Einzelfundament")
+            if (row["Plattenart"] as string == "Einzelfundament")
             {
                 position.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.FootingCompact;
                 position.Geometry.Slab.set_SingleFoundationLX(Linear.mm, toDouble(row, EColumnIndex.l_x));
@@ -402,13 +402,13 @@ namespace Pririra.ExcelUnitTests.ETA_D_Fatigue
                     (position.Geometry.Slab.get_SingleFoundationLX(Linear.m) * position.Geometry.Slab.get_SingleFoundationLY(Linear.m)));
                 position.Arrangement.Art = ProFi.Contracts.EnumDictionary.HDBArt.Foundation;
             }
-            else if ((string)row["Plattenart"] == "Bodenplatte")
+            else if (row["Plattenart"] as string == "Bodenplatte")
             {
                 position.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.Bottom;
                 position.Loads.StaticLoad.set_Sigma0(Distributedload.kN_m2, toDouble(row, EColumnIndex.sig_0));
                 position.Arrangement.Art = ProFi.Contracts.EnumDictionary.HDBArt.Foundation;
             }
-            else if ((string)row["Plattenart"] == "Elementdecke")
+            else if (row["Plattenart"] as string == "Elementdecke")
             {
                 position.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.Composite;
                 position.Pririra.VerificationOfShear = true;

@@ -298,7 +298,7 @@ namespace Pririra.ExcelUnitTests.ETA_D_PRIRIRA
             position.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.Slab;
             position.Common.Product = EProduct.Pririra;
             position.Pririra.DirectionOfFDB = ELatticeGirderDirection.Horizontal;
-            position.Pririra.DirectionOfLoad = (string)row[(int)EColumnIndex.Lasteinleitung] == "Stiel"? EDirectionOfLoad.Tension : EDirectionOfLoad.Compression;
+            position.Pririra.DirectionOfLoad = row[(int)EColumnIndex.Lasteinleitung] as string == "Stiel"? EDirectionOfLoad.Tension : EDirectionOfLoad.Compression;
             position.Pririra.DistanceBesideColumn.set_Value(Linear.mm, 39);
             position.Pririra.DistanceToFaceOfColumn.set_Value(Linear.mm, 0);
             position.Pririra.MaxLatticeGirderLength.set_Value(Linear.mm, 800);
@@ -306,8 +306,8 @@ namespace Pririra.ExcelUnitTests.ETA_D_PRIRIRA
             position.Pririra.JointPerpendicularToFDB = false;
             position.Pririra.UpperLoopOfDiagonals.set_Value(Linear.mm, 50);
             position.Pririra.VerificationOfShear = false;
-            position.Pririra.ParallelAligned = (string)row[(int)EColumnIndex.ausgerichtet] == "ja";
-            switch((string)row[(int)EColumnIndex.Anordnung]) {
+            position.Pririra.ParallelAligned = row[(int)EColumnIndex.ausgerichtet] as string == "ja";
+            switch(row[(int)EColumnIndex.Anordnung] as string) {
                 case "parallel2":
                 position.Pririra.ArrangementStrategy = EArrangementStrategy.Simple075d;
                 break;
@@ -320,7 +320,7 @@ namespace Pririra.ExcelUnitTests.ETA_D_PRIRIRA
                 break;
             }
 
-            if((string)row[(int)EColumnIndex.Art] == "Einzelfundament") {
+            if(row[(int)EColumnIndex.Art] as string == "Einzelfundament") {
                 position.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.FootingCompact;
                 position.Geometry.Slab.set_SingleFoundationLX(Linear.mm, toDouble(row, EColumnIndex.l_x));
                 position.Geometry.Slab.set_SingleFoundationLY(Linear.mm, toDouble(row, EColumnIndex.l_y));
@@ -330,12 +330,12 @@ namespace Pririra.ExcelUnitTests.ETA_D_PRIRIRA
                 position.Loads.StaticLoad.set_Sigma0(Distributedload.kN_m2, toDouble(row, EColumnIndex.V_Ed) * 1000 / (position.Geometry.Slab.get_SingleFoundationLX(Linear.m) * position.Geometry.Slab.get_SingleFoundationLY(Linear.m)));
                 position.Arrangement.Art = ProFi.Contracts.EnumDictionary.HDBArt.Foundation;
             }
-            else if((string)row[(int)EColumnIndex.Art] == "Bodenplatte") {
+            else if(row[(int)EColumnIndex.Art] as string == "Bodenplatte") {
                 position.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.Bottom;
                 position.Loads.StaticLoad.set_Sigma0(Distributedload.kN_m2, toDouble(row, EColumnIndex.sig_0));
                 position.Arrangement.Art = ProFi.Contracts.EnumDictionary.HDBArt.Foundation;
             }
-            else if((string)row[(int)EColumnIndex.Art] == "Elementdecke") {
+            else if(row[(int)EColumnIndex.Art] as string == "Elementdecke") {
                 position.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.Composite;
                 position.Pririra.VerificationOfShear = true;
                 position.Pririra.SurfaceRoughness = (row[(int)EColumnIndex.FugeArt].ToString() == "glatt")? ESurfaceRoughness.smooth:ESurfaceRoughness.rough;

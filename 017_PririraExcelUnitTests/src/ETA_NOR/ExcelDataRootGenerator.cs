@@ -79,7 +79,7 @@ namespace Pririra.ExcelUnitTests.ETA_NOR
             position.Common.Product = EProduct.Pririra;
             position.Pririra.DirectionOfFDB = ELatticeGirderDirection.Horizontal; //default
             // Only the exact text "Stiel" gives a wall load; any other value gives a slab load.
-            position.Pririra.DirectionOfLoad = ((string)row[(int)EColumnIndex.Lasteinleitung] == "Stiel") ? EDirectionOfLoad.Tension : EDirectionOfLoad.Compression;
+            position.Pririra.DirectionOfLoad = (row[(int)EColumnIndex.Lasteinleitung] as string == "Stiel") ? EDirectionOfLoad.Tension : EDirectionOfLoad.Compression;
             position.Pririra.DistanceBesideColumn.set_Value(Linear.mm, 39d); // default
             position.Pririra.DistanceToFaceOfColumn.set_Value(Linear.mm, 0d); // default
             position.Pririra.MaxLatticeGirderLength.set_Value(Linear.mm, 800d); //default
@@ -87,10 +87,10 @@ namespace Pririra.ExcelUnitTests.ETA_NOR
             position.Pririra.JointPerpendicularToFDB = false; // default
             position.Pririra.UpperLoopOfDiagonals.set_Value(Linear.mm, 50d); //default
             position.Pririra.VerificationOfShear = false; //default
-            position.Pririra.ParallelAligned = (string)row[(int)EColumnIndex.ausgerichtet] == "ja";
+            position.Pririra.ParallelAligned = row[(int)EColumnIndex.ausgerichtet] as string == "ja";
             // Any value other than "parallel2" or "orthogonal", including an empty cell, gives the
             // Parallel strategy.
-            switch ((string)row[(int)EColumnIndex.Anordnung])
+            switch (row[(int)EColumnIndex.Anordnung] as string)
             {
                 case "parallel2":
                     position.Pririra.ArrangementStrategy = EArrangementStrategy.Simple075d;
@@ -102,7 +102,7 @@ namespace Pririra.ExcelUnitTests.ETA_NOR
                     position.Pririra.ArrangementStrategy = EArrangementStrategy.Standard;
                     break;
             }
-            if ((string)row[(int)EColumnIndex.Art] == "Einzelfundament")
+            if (row[(int)EColumnIndex.Art] as string == "Einzelfundament")
             {
                 position.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.FootingCompact;
                 position.Geometry.Slab.set_SingleFoundationLX(Linear.mm, toDouble(row, EColumnIndex.l_x));
@@ -110,13 +110,13 @@ namespace Pririra.ExcelUnitTests.ETA_NOR
                 position.Loads.StaticLoad.set_Sigma0(Distributedload.kN_m2, toDouble(row, EColumnIndex.V_Ed) * 1000 / (position.Geometry.Slab.get_SingleFoundationLX(Linear.m) * position.Geometry.Slab.get_SingleFoundationLY(Linear.m)));
                 position.Arrangement.Art = ProFi.Contracts.EnumDictionary.HDBArt.Foundation;
             }
-            else if ((string)row[(int)EColumnIndex.Art] == "Bodenplatte")
+            else if (row[(int)EColumnIndex.Art] as string == "Bodenplatte")
             {
                 position.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.Bottom;
                 position.Loads.StaticLoad.set_Sigma0(Distributedload.kN_m2, toDouble(row, EColumnIndex.sig_0));
                 position.Arrangement.Art = ProFi.Contracts.EnumDictionary.HDBArt.Foundation;
             }
-            else if ((string)row[(int)EColumnIndex.Art] == "Elementdecke")
+            else if (row[(int)EColumnIndex.Art] as string == "Elementdecke")
             {
                 position.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.Composite;
                 position.Pririra.VerificationOfShear = true;

@@ -86,7 +86,7 @@ namespace Pririra.ExcelUnitTests.ETA_SWE
             //FDB-Richtung ist immer x
             pos.Pririra.DirectionOfFDB = ELatticeGirderDirection.Horizontal;
             //Richtung der Lasteinflussbreite
-            pos.Pririra.DirectionOfLoad = ((string)row[(int)EColumnIndex.Lasteinleitung] == "Stiel") ? EDirectionOfLoad.Tension : EDirectionOfLoad.Compression;
+            pos.Pririra.DirectionOfLoad = (row[(int)EColumnIndex.Lasteinleitung] as string == "Stiel") ? EDirectionOfLoad.Tension : EDirectionOfLoad.Compression;
             pos.Pririra.DistanceBesideColumn.set_Value(Linear.mm, 39);
             pos.Pririra.DistanceToFaceOfColumn.set_Value(Linear.mm, 0);
             //Maximale Gitterträgerlänge
@@ -102,9 +102,9 @@ namespace Pririra.ExcelUnitTests.ETA_SWE
 
 
             ////Verlegung parallel (J)
-            pos.Pririra.ParallelAligned = ((string)row[(int)EColumnIndex.ausgerichtet] == "ja");
+            pos.Pririra.ParallelAligned = (row[(int)EColumnIndex.ausgerichtet] as string == "ja");
             //Anordnungsstrategie
-            switch ((string)row[(int)EColumnIndex.Anordnung])
+            switch (row[(int)EColumnIndex.Anordnung] as string)
             {
                 case "parallel2":
                     pos.Pririra.ArrangementStrategy = EArrangementStrategy.Simple075d;
@@ -117,7 +117,7 @@ namespace Pririra.ExcelUnitTests.ETA_SWE
                     break;
             }
 
-            if ((string)row[(int)EColumnIndex.Art] == "Einzelfundament")
+            if (row[(int)EColumnIndex.Art] as string == "Einzelfundament")
             {
                 pos.Geometry.Slab.SlabType = SlabTyp.FootingCompact;
                 pos.Geometry.Slab.set_SingleFoundationLX(Linear.mm, toDouble(row, EColumnIndex.l_x));
@@ -128,13 +128,13 @@ namespace Pririra.ExcelUnitTests.ETA_SWE
                 pos.Loads.StaticLoad.set_Sigma0(Distributedload.kN_m2, toDouble(row, EColumnIndex.V_Ed) * 1000 / (pos.Geometry.Slab.get_SingleFoundationLX(Linear.m) * pos.Geometry.Slab.get_SingleFoundationLY(Linear.m)));
                 pos.Arrangement.Art = HDBArt.Foundation;
             }
-            else if ((string)row[(int)EColumnIndex.Art] == "Bodenplatte")
+            else if (row[(int)EColumnIndex.Art] as string == "Bodenplatte")
             {
                 pos.Geometry.Slab.SlabType = SlabTyp.Bottom;
                 pos.Loads.StaticLoad.set_Sigma0(Distributedload.kN_m2, toDouble(row, EColumnIndex.sig_0));
                 pos.Arrangement.Art = HDBArt.Foundation;
             }
-            else if ((string)row[(int)EColumnIndex.Art] == "Elementdecke")
+            else if (row[(int)EColumnIndex.Art] as string == "Elementdecke")
             {
                 pos.Geometry.Slab.SlabType = SlabTyp.Composite;
 

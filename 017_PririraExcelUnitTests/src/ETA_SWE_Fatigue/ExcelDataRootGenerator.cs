@@ -72,7 +72,7 @@ namespace Pririra.ExcelUnitTests.ETA_SWE_Fatigue
       hdbPosition.Common.Product = EProduct.Pririra;
       hdbPosition.Pririra.DirectionOfFDB = ProFi.Contracts.ELatticeGirderDirection.Horizontal;
       // Any value other than "Stiel" selects lattice direction.
-      hdbPosition.Pririra.DirectionOfLoad = ((string)row[(int)EColumnIndex.Lasteinleitung] == "Stiel") ? EDirectionOfLoad.Tension : EDirectionOfLoad.Compression;
+      hdbPosition.Pririra.DirectionOfLoad = (row[(int)EColumnIndex.Lasteinleitung] as string == "Stiel") ? EDirectionOfLoad.Tension : EDirectionOfLoad.Compression;
       hdbPosition.Pririra.DistanceBesideColumn.set_Value(Linear.mm, 39);
       hdbPosition.Pririra.DistanceToFaceOfColumn.set_Value(Linear.mm, 0);
       hdbPosition.Pririra.MaxLatticeGirderLength.set_Value(Linear.mm, 800);
@@ -81,8 +81,8 @@ namespace Pririra.ExcelUnitTests.ETA_SWE_Fatigue
       hdbPosition.Pririra.UpperLoopOfDiagonals.set_Value(Linear.mm, 50);
       hdbPosition.Pririra.VerificationOfShear = false;
 
-      hdbPosition.Pririra.ParallelAligned = ((string)row[(int)EColumnIndex.ausgerichtet] == "ja");
-      switch ((string)row[(int)EColumnIndex.Anordnung])
+      hdbPosition.Pririra.ParallelAligned = (row[(int)EColumnIndex.ausgerichtet] as string == "ja");
+      switch (row[(int)EColumnIndex.Anordnung] as string)
       {
         case "parallel2":
           hdbPosition.Pririra.ArrangementStrategy = ProFi.Contracts.EArrangementStrategy.Simple075d;
@@ -97,7 +97,7 @@ namespace Pririra.ExcelUnitTests.ETA_SWE_Fatigue
       }
 
       //Beton
-      if ((string)row[(int)EColumnIndex.Art] == "Einzelfundament")
+      if (row[(int)EColumnIndex.Art] as string == "Einzelfundament")
       {
         hdbPosition.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.FootingCompact;
         hdbPosition.Geometry.Slab.set_SingleFoundationLX(Linear.mm, toDouble(row, EColumnIndex.l_x));
@@ -107,13 +107,13 @@ namespace Pririra.ExcelUnitTests.ETA_SWE_Fatigue
         hdbPosition.Loads.StaticLoad.set_Sigma0(Distributedload.kN_m2, toDouble(row, EColumnIndex.V_Ed) * 1000 / (hdbPosition.Geometry.Slab.get_SingleFoundationLX(Linear.m) * hdbPosition.Geometry.Slab.get_SingleFoundationLY(Linear.m)));
         hdbPosition.Arrangement.Art = ProFi.Contracts.EnumDictionary.HDBArt.Foundation;
       }
-      else if ((string)row[(int)EColumnIndex.Art] == "Bodenplatte")
+      else if (row[(int)EColumnIndex.Art] as string == "Bodenplatte")
       {
         hdbPosition.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.Bottom;
         hdbPosition.Loads.StaticLoad.set_Sigma0(Distributedload.kN_m2, toDouble(row, EColumnIndex.sig_0));
         hdbPosition.Arrangement.Art = ProFi.Contracts.EnumDictionary.HDBArt.Foundation;
       }
-      else if ((string)row[(int)EColumnIndex.Art] == "Elementdecke")
+      else if (row[(int)EColumnIndex.Art] as string == "Elementdecke")
       {
         hdbPosition.Geometry.Slab.SlabType = ProFi.Contracts.EnumDictionary.SlabTyp.Composite;
         hdbPosition.Pririra.VerificationOfShear = true;
