@@ -34,11 +34,14 @@ namespace Pririra.Export
             // With no open model nothing is written and the culture is left unchanged.
             if (iViewController == null || iViewController.Model == null) return;
             this.position = iViewController.Model as HDBPosition;
+            if (this.position == null) return;
 
             CultureInfo originalCulture = Thread.CurrentThread.CurrentCulture;
             // Invariant culture keeps the decimal separator a point in every number written below;
             // the previous culture is put back after the file is written.
             Thread.CurrentThread.CurrentCulture = CultureInfo.InvariantCulture;
+            try
+            {
 
 
             StringBuilder sb = new StringBuilder();
@@ -74,7 +77,11 @@ namespace Pririra.Export
                 tw.Close();
             }
 
-            Thread.CurrentThread.CurrentCulture = originalCulture;
+            }
+            finally
+            {
+                Thread.CurrentThread.CurrentCulture = originalCulture;
+            }
         }
 
         private IETAResults GetStaticResults()

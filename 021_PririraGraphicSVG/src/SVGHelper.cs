@@ -170,6 +170,8 @@ namespace Pririra.GraphicSVG
             // separator would break the path data. The previous culture is put back once the
             // document has been saved.
             Thread.CurrentThread.CurrentCulture = CultureInfo.InvariantCulture; // prevent localized decimal separator
+            try
+            {
             var column = model.Column;
             var slab = model.Slab;
             var girder = model.LatticeGirder;
@@ -293,7 +295,11 @@ namespace Pririra.GraphicSVG
             doc.Add(svg);
 
             SaveArrangement(doc, no);
-            Thread.CurrentThread.CurrentCulture = _culture;
+            }
+            finally
+            {
+                Thread.CurrentThread.CurrentCulture = _culture;
+            }
         }
 
         /// <summary>
@@ -330,6 +336,8 @@ namespace Pririra.GraphicSVG
         {
             var _culture = Thread.CurrentThread.CurrentCulture;
             Thread.CurrentThread.CurrentCulture = CultureInfo.InvariantCulture; // prevent localized decimal separator
+            try
+            {
             
             var column = model.Column;
             var slab = model.Slab;
@@ -512,7 +520,11 @@ namespace Pririra.GraphicSVG
             doc.Add(svg);
 
             SaveSection(doc, no);
-            Thread.CurrentThread.CurrentCulture = _culture;
+            }
+            finally
+            {
+                Thread.CurrentThread.CurrentCulture = _culture;
+            }
         }
 
         /// <summary>

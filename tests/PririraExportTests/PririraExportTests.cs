@@ -164,5 +164,35 @@ namespace Pririra.Export.Tests
                 StringAssert.Contains(File.ReadAllText(Path.Combine(folder, written)), "<line", proxy.Name);
             }
         }
+
+        [TestMethod]
+        public void BondProofSummaryCountsGirdersCutAtTheEdge()
+        {
+            // An edge 130 cm beside the column cuts two of the shear girders to 618.7 mm.
+            HDBPosition position = (HDBPosition)services.GetService<ProFi.Contracts.IViewController>().Model;
+            position.Common.UnitCase = 3;
+            position.Geometry.Column.IsEdgeRight = true;
+            position.Geometry.Column.c.set_Value(Linear.cm, 130);
+            services.GetService<ICalculationService>().Start();
+            IETAResults results = ((IETAMultipleResults)position.Results).StaticResults;
+            int listed = results.BoundProofLatticeGirderAgainstShearSummary.Split(new[] { "; " }, StringSplitOptions.None).Sum(s => int.Parse(s.Substring(0, s.IndexOf(" x "))));
+            Assert.AreEqual(results.AdditionalCADExportGirders.Count, listed);
+        }
+
+        [TestMethod]
+        public void CADExportThatFailsPutsTheCultureBack()
+        {
+            System.Globalization.CultureInfo culture = System.Threading.Thread.CurrentThread.CurrentCulture;
+            System.Threading.Thread.CurrentThread.CurrentCulture = new System.Globalization.CultureInfo("de-DE");
+            try
+            {
+                Assert.ThrowsException<DirectoryNotFoundException>(() => services.GetService<IPririraService>().CADExport(Path.Combine(folder, "missing", "position.cad")));
+                Assert.AreEqual("de-DE", System.Threading.Thread.CurrentThread.CurrentCulture.Name);
+            }
+            finally
+            {
+                System.Threading.Thread.CurrentThread.CurrentCulture = culture;
+            }
+        }
     }
 }
