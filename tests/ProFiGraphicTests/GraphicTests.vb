@@ -108,6 +108,20 @@ Imports SellaVia.Measurement
         Assert.IsTrue(Items(Of vp_Dimensional_Line)(Picture).Any(Function(d) d.Text.Text = "a = 50"))
     End Sub
 
+    <TestMethod> Public Sub DrawnGirdersAndSpacingLinesFollowAColourChange()
+        Dim p = CalculatedPosition()
+        Dim results = DirectCast(p.Results, Pririra.Contracts.IETAMultipleResults).StaticResults
+        Dim colors As New Pririra.Graphic2D.ColorProxyController(Nothing)
+        Dim part As New vp_PartPicture(New vp_Viewport())
+        Pririra.Graphic2D.Factories.PlanFactory.AddArrangement(p, results.Arrangement, part, New List(Of Hardcodet.Util.Dependencies.LambdaBinding), colors)
+        colors.LatticeGirdersFDBIIColor = Color.Orange
+        colors.DimensionLineColor = Color.Magenta
+        ' Unbound and so left in the old colour: the doubled start mark of each girder and the
+        ' column-face line of the chain.
+        Assert.AreEqual(results.Arrangement.LatticeGirders.Count, Items(Of vp_Line)(part).Where(Function(l) l.LineColor = Color.DarkGreen).Count())
+        Assert.AreEqual(1, Items(Of vp_Dimensional_Line)(part).Where(Function(d) d.LineColor = Color.Blue).Count())
+    End Sub
+
     <TestMethod> Public Sub EditingADimensionWritesThePosition()
         Dim p = CalculatedPosition()
         Dim a = Items(Of vp_Dimensional_Line)(Picture).First(Function(d) d.ID = "a" AndAlso d.allowEdit)

@@ -111,7 +111,8 @@ namespace Pririra.Graphic2D.Factories
                 }
                 else {
                     line.LineColor = colorController.LatticeGirdersFDBIIColor;
-                    bindingList.Add(LambdaBinding.BindOneWay(() => colorController.LatticeGirdersFDBIIColor, () => line.LineColor));
+                    var boundLine = line;
+                    bindingList.Add(LambdaBinding.BindOneWay(() => colorController.LatticeGirdersFDBIIColor, () => boundLine.LineColor));
                 }
 
                 line.LineWidth = line.LineWidth * lineWithFactor;
@@ -150,7 +151,8 @@ namespace Pririra.Graphic2D.Factories
                 }
                 else {
                     line.LineColor = colorController.LatticeGirdersFDBIIColor;
-                    bindingList.Add(LambdaBinding.BindOneWay(() => colorController.LatticeGirdersFDBIIColor, () => line.LineColor));
+                    var boundLine = line;
+                    bindingList.Add(LambdaBinding.BindOneWay(() => colorController.LatticeGirdersFDBIIColor, () => boundLine.LineColor));
                 }
 
                 line.LineWidth = line.LineWidth * lineWithFactor;
@@ -165,7 +167,8 @@ namespace Pririra.Graphic2D.Factories
                 }
                 else {
                     line.LineColor = colorController.LatticeGirdersFDBIIColor;
-                    bindingList.Add(LambdaBinding.BindOneWay(() => colorController.LatticeGirdersFDBIIColor, () => line.LineColor));
+                    var boundLine = line;
+                    bindingList.Add(LambdaBinding.BindOneWay(() => colorController.LatticeGirdersFDBIIColor, () => boundLine.LineColor));
                 }
 
                 line.LineWidth = line.LineWidth * lineWithFactor;
@@ -180,7 +183,8 @@ namespace Pririra.Graphic2D.Factories
                 }
                 else {
                     line.LineColor = colorController.LatticeGirdersFDBIIColor;
-                    bindingList.Add(LambdaBinding.BindOneWay(() => colorController.LatticeGirdersFDBIIColor, () => line.LineColor));
+                    var boundLine = line;
+                    bindingList.Add(LambdaBinding.BindOneWay(() => colorController.LatticeGirdersFDBIIColor, () => boundLine.LineColor));
                 }
 
                 line.LineWidth = line.LineWidth * lineWithFactor;
@@ -197,7 +201,8 @@ namespace Pririra.Graphic2D.Factories
                 }
                 else {
                     line.LineColor = colorController.LatticeGirdersFDBIIColor;
-                    bindingList.Add(LambdaBinding.BindOneWay(() => colorController.LatticeGirdersFDBIIColor, () => line.LineColor));
+                    var boundLine = line;
+                    bindingList.Add(LambdaBinding.BindOneWay(() => colorController.LatticeGirdersFDBIIColor, () => boundLine.LineColor));
                 }
 
                 line.LineWidth = line.LineWidth * lineWithFactor;
