@@ -63,7 +63,7 @@ namespace Pririra.Graphic2D
                 return new DirectionalKey
                 {
                     Direction = lg.Direction,
-                    CrossProduct = new Vector2D(lg.BasePoint.X * lg.Direction.Y, lg.BasePoint.Y * lg.Direction.X)
+                    CrossProduct = new Vector2D(lg.BasePoint.X * lg.Direction.Y - lg.BasePoint.Y * lg.Direction.X, 0)
                 };
             }
 
@@ -82,8 +82,8 @@ namespace Pririra.Graphic2D
             var dictionary = lookup.ToDictionary(l => l.Key, e => e);
             foreach (var key in dictionary.Keys)
             {
-                // Sorting by distance of the base point from the origin orders each run outward.
-                yield return new LatticeGirderGroup(dictionary[key].OrderBy(lg => lg.BasePoint.Length));
+                // Sorting by the position of the base point along the direction orders each run from start to end.
+                yield return new LatticeGirderGroup(dictionary[key].OrderBy(lg => lg.BasePoint.X * lg.Direction.X + lg.BasePoint.Y * lg.Direction.Y));
             }            
         }
     }
