@@ -101,9 +101,10 @@ namespace Pririra.Graphic2D.Strategies
                 dl.LineColor = colorController.DimensionLineColor;
                 // The text stays fixed red, but the line colour follows later changes to
                 // DimensionLineColor through this binding.
+                var line = dl;
                 bindingList.Add(
                     LambdaBinding.BindOneWay<Color>(() => colorController.DimensionLineColor, 
-                        () => dl.LineColor));
+                        () => line.LineColor));
                 vp.Add(dl);
 
                 if (i == 1)
@@ -173,9 +174,10 @@ namespace Pririra.Graphic2D.Strategies
                     dl.SetValue(x, respectToList[to], x, respectToList[from], string.Empty);
                     dl.Text.Color = Color.Red;
                     dl.LineColor = colorController.DimensionLineColor;
+                    var line = dl;
                     bindingList.Add(
                         LambdaBinding.BindOneWay<Color>(() => colorController.DimensionLineColor, 
-                            () => dl.LineColor));
+                            () => line.LineColor));
                     vp.Add(dl);
                 }
 
@@ -193,9 +195,10 @@ namespace Pririra.Graphic2D.Strategies
                     ((vp_MidLine)dl).SetMidTextParallelX(x_s, respectToList[i], x_e, respectToList[i], Resource.Middle);
                     dl.Text.Color = Color.Red;
                     dl.LineColor = colorController.DimensionLineColor;
+                    var line = dl;
                     bindingList.Add(
                         LambdaBinding.BindOneWay<Color>(() => colorController.DimensionLineColor, 
-                            () => dl.LineColor));
+                            () => line.LineColor));
                     vp.Add(dl);
                 }
             }
@@ -235,9 +238,10 @@ namespace Pririra.Graphic2D.Strategies
                     dl.SetValue(x, respectToList[to], x, respectToList[from], string.Empty);
                     dl.Text.Color = Color.Red;
                     dl.LineColor = colorController.DimensionLineColor;
+                    var line = dl;
                     bindingList.Add(
                         LambdaBinding.BindOneWay<Color>(() => colorController.DimensionLineColor, 
-                            () => dl.LineColor));
+                            () => line.LineColor));
                     vp.Add(dl);
                 }
 
@@ -251,9 +255,10 @@ namespace Pririra.Graphic2D.Strategies
                     ((vp_MidLine)dl).SetMidTextParallelX(x_s, respectToList[i], x_e, respectToList[i], Resource.Middle);
                     dl.Text.Color = Color.Red;
                     dl.LineColor = colorController.DimensionLineColor;
+                    var line = dl;
                     bindingList.Add(
                         LambdaBinding.BindOneWay<Color>(() => colorController.DimensionLineColor, 
-                            () => dl.LineColor));
+                            () => line.LineColor));
                     vp.Add(dl);
                 }
             }
@@ -297,9 +302,10 @@ namespace Pririra.Graphic2D.Strategies
                 dl.SetValue(respectToList[to], y, respectToList[from], y, string.Empty);
                 dl.Text.Color = Color.Red;
                 dl.LineColor = colorController.DimensionLineColor;
+                var line = dl;
                 bindingList.Add(
                     LambdaBinding.BindOneWay<Color>(() => colorController.DimensionLineColor, 
-                        () => dl.LineColor));
+                        () => line.LineColor));
                 vp.Add(dl);
 
                 if (i == 1)
@@ -365,9 +371,10 @@ namespace Pririra.Graphic2D.Strategies
                     dl.SetValue(respectToList[to], y, respectToList[from], y, string.Empty);
                     dl.Text.Color = Color.Red;
                     dl.LineColor = colorController.DimensionLineColor;
+                    var line = dl;
                     bindingList.Add(
                         LambdaBinding.BindOneWay<Color>(() =>  colorController.DimensionLineColor, 
-                            () => dl.LineColor));
+                            () => line.LineColor));
                     vp.Add(dl);
                 }
                 respectToList = reset.Except(respectToList, doubleComparer).ToList();
@@ -380,9 +387,10 @@ namespace Pririra.Graphic2D.Strategies
                     ((vp_MidLine)dl).SetMidTextParallelY(respectToList[i], x_s, respectToList[i], x_e, Resource.Middle);
                     dl.Text.Color = Color.Red;
                     dl.LineColor = colorController.DimensionLineColor;
+                    var line = dl;
                     bindingList.Add(
                         LambdaBinding.BindOneWay<Color>(() => colorController.DimensionLineColor, 
-                            () => dl.LineColor));
+                            () => line.LineColor));
                     vp.Add(dl);
                 }
             }
@@ -417,9 +425,10 @@ namespace Pririra.Graphic2D.Strategies
                     dl.SetValue(respectToList[to], y, respectToList[from], y, string.Empty);
                     dl.Text.Color = Color.Red;
                     dl.LineColor = colorController.DimensionLineColor;
+                    var line = dl;
                     bindingList.Add(
                         LambdaBinding.BindOneWay<Color>(() => colorController.DimensionLineColor, 
-                            () => dl.LineColor));
+                            () => line.LineColor));
                     vp.Add(dl);
                 }
 
@@ -433,9 +442,10 @@ namespace Pririra.Graphic2D.Strategies
                     ((vp_MidLine)dl).SetMidTextParallelY(respectToList[i], x_s, respectToList[i], x_e, Resource.Middle);
                     dl.Text.Color = Color.Red;
                     dl.LineColor = colorController.DimensionLineColor;
+                    var line = dl;
                     bindingList.Add(
                         LambdaBinding.BindOneWay<Color>(() => colorController.DimensionLineColor, 
-                            () => dl.LineColor));
+                            () => line.LineColor));
                     vp.Add(dl);
                 }
             }
