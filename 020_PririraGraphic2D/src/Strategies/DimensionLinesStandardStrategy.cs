@@ -171,11 +171,10 @@ namespace Pririra.Graphic2D.Strategies
                             vp_dimensional_line.Text.Color = System.Drawing.Color.Red;
                             vp_dimensional_line.LineColor = colorController.DimensionLineColor;
 
-                            // The lambda captures the variable vp_dimensional_line, not the
-                            // current object. That variable is reassigned on the next pass, so
-                            // every binding made in this loop ends up pointing at the last line
-                            // created.
-                            bindingList.Add(LambdaBinding.BindOneWay(() => colorController.DimensionLineColor, () => vp_dimensional_line.LineColor));
+                            // The lambda captures a local that holds the current object, so each
+                            // binding made in this loop keeps pointing at its own line.
+                            var bound_line = vp_dimensional_line;
+                            bindingList.Add(LambdaBinding.BindOneWay(() => colorController.DimensionLineColor, () => bound_line.LineColor));
 
                             vp.Add(vp_dimensional_line);
                         }
@@ -232,14 +231,14 @@ namespace Pririra.Graphic2D.Strategies
                         y = y - vp_dimensional_line.Height;
                         for (int index = 1; index < commonLenghts.Count; index++)
                         {
-                            vp_dimensional_line = new vp_Dimensional_Line(ref vp_viewport);
-                            vp_dimensional_line.SetValue(commonLenghts[index - 1], y, commonLenghts[index], y, string.Empty);
-                            vp_dimensional_line.Text.Color = System.Drawing.Color.Red;
-                            vp_dimensional_line.LineColor = colorController.DimensionLineColor;
-                            // All these bindings capture the same loop variable, so after the loop
-                            // they refer to the last line created.
-                            bindingList.Add(LambdaBinding.BindOneWay(() => colorController.DimensionLineColor, () => vp_dimensional_line.LineColor));
-                            vp.Add(vp_dimensional_line);
+                            var spacing_line = new vp_Dimensional_Line(ref vp_viewport);
+                            spacing_line.SetValue(commonLenghts[index - 1], y, commonLenghts[index], y, string.Empty);
+                            spacing_line.Text.Color = System.Drawing.Color.Red;
+                            spacing_line.LineColor = colorController.DimensionLineColor;
+                            // Each binding captures a local created on its own pass, so every
+                            // binding refers to its own line.
+                            bindingList.Add(LambdaBinding.BindOneWay(() => colorController.DimensionLineColor, () => spacing_line.LineColor));
+                            vp.Add(spacing_line);
                         }
                         #endregion
                         #endregion
@@ -324,12 +323,12 @@ namespace Pririra.Graphic2D.Strategies
                         x = x + vp_dimensional_line.Height;
                         for (int index = 1; index < commonLenghts.Count; index++)
                         {
-                            vp_dimensional_line = new vp_Dimensional_Line(ref vp_viewport);
-                            vp_dimensional_line.SetValue(x, commonLenghts[index - 1], x, commonLenghts[index], string.Empty);
-                            vp_dimensional_line.Text.Color = System.Drawing.Color.Red;
-                            vp_dimensional_line.LineColor = colorController.DimensionLineColor;
-                            bindingList.Add(LambdaBinding.BindOneWay(() => colorController.DimensionLineColor, () => vp_dimensional_line.LineColor));
-                            vp.Add(vp_dimensional_line);
+                            var spacing_line = new vp_Dimensional_Line(ref vp_viewport);
+                            spacing_line.SetValue(x, commonLenghts[index - 1], x, commonLenghts[index], string.Empty);
+                            spacing_line.Text.Color = System.Drawing.Color.Red;
+                            spacing_line.LineColor = colorController.DimensionLineColor;
+                            bindingList.Add(LambdaBinding.BindOneWay(() => colorController.DimensionLineColor, () => spacing_line.LineColor));
+                            vp.Add(spacing_line);
                         }
                         #endregion
                         #endregion
@@ -390,12 +389,12 @@ namespace Pririra.Graphic2D.Strategies
                             y = y - vp_dimensional_line.Height;
                             for (int index = 1; index < commonLenghts.Count; index++)
                             {
-                                vp_dimensional_line = new vp_Dimensional_Line(ref vp_viewport);
-                                vp_dimensional_line.SetValue(commonLenghts[index - 1], y, commonLenghts[index], y, string.Empty);
-                                vp_dimensional_line.Text.Color = System.Drawing.Color.Red;
-                                vp_dimensional_line.LineColor = colorController.DimensionLineColor;
-                                bindingList.Add(LambdaBinding.BindOneWay(() => colorController.DimensionLineColor, () => vp_dimensional_line.LineColor));
-                                vp.Add(vp_dimensional_line);
+                                var spacing_line = new vp_Dimensional_Line(ref vp_viewport);
+                                spacing_line.SetValue(commonLenghts[index - 1], y, commonLenghts[index], y, string.Empty);
+                                spacing_line.Text.Color = System.Drawing.Color.Red;
+                                spacing_line.LineColor = colorController.DimensionLineColor;
+                                bindingList.Add(LambdaBinding.BindOneWay(() => colorController.DimensionLineColor, () => spacing_line.LineColor));
+                                vp.Add(spacing_line);
                             }
                             #endregion
                             #endregion
@@ -455,12 +454,12 @@ namespace Pririra.Graphic2D.Strategies
                             y = y + vp_dimensional_line.Height;
                             for (int index = 1; index < commonLenghts.Count; index++)
                             {
-                                vp_dimensional_line = new vp_Dimensional_Line(ref vp_viewport);
-                                vp_dimensional_line.SetValue(commonLenghts[index - 1], y, commonLenghts[index], y, string.Empty);
-                                vp_dimensional_line.Text.Color = System.Drawing.Color.Red;
-                                vp_dimensional_line.LineColor = colorController.DimensionLineColor;
-                                bindingList.Add(LambdaBinding.BindOneWay(() => colorController.DimensionLineColor, () => vp_dimensional_line.LineColor));
-                                vp.Add(vp_dimensional_line);
+                                var spacing_line = new vp_Dimensional_Line(ref vp_viewport);
+                                spacing_line.SetValue(commonLenghts[index - 1], y, commonLenghts[index], y, string.Empty);
+                                spacing_line.Text.Color = System.Drawing.Color.Red;
+                                spacing_line.LineColor = colorController.DimensionLineColor;
+                                bindingList.Add(LambdaBinding.BindOneWay(() => colorController.DimensionLineColor, () => spacing_line.LineColor));
+                                vp.Add(spacing_line);
                             }
                             #endregion
                             #endregion
@@ -541,12 +540,12 @@ namespace Pririra.Graphic2D.Strategies
                             x = x + vp_dimensional_line.Height;
                             for (int index = 1; index < commonLenghts.Count; index++)
                             {
-                                vp_dimensional_line = new vp_Dimensional_Line(ref vp_viewport);
-                                vp_dimensional_line.SetValue(x, commonLenghts[index - 1], x, commonLenghts[index], string.Empty);
-                                vp_dimensional_line.Text.Color = System.Drawing.Color.Red;
-                                vp_dimensional_line.LineColor = colorController.DimensionLineColor;
-                                bindingList.Add(LambdaBinding.BindOneWay(() => colorController.DimensionLineColor, () => vp_dimensional_line.LineColor));
-                                vp.Add(vp_dimensional_line);
+                                var spacing_line = new vp_Dimensional_Line(ref vp_viewport);
+                                spacing_line.SetValue(x, commonLenghts[index - 1], x, commonLenghts[index], string.Empty);
+                                spacing_line.Text.Color = System.Drawing.Color.Red;
+                                spacing_line.LineColor = colorController.DimensionLineColor;
+                                bindingList.Add(LambdaBinding.BindOneWay(() => colorController.DimensionLineColor, () => spacing_line.LineColor));
+                                vp.Add(spacing_line);
                             }
                             #endregion
                             #endregion
@@ -586,12 +585,12 @@ namespace Pririra.Graphic2D.Strategies
                             x = x - vp_dimensional_line.Height;
                             for (int index = 1; index < commonLenghts.Count; index++)
                             {
-                                vp_dimensional_line = new vp_Dimensional_Line(ref vp_viewport);
-                                vp_dimensional_line.SetValue(x, commonLenghts[index - 1], x, commonLenghts[index], string.Empty);
-                                vp_dimensional_line.Text.Color = System.Drawing.Color.Red;
-                                vp_dimensional_line.LineColor = colorController.DimensionLineColor;
-                                bindingList.Add(LambdaBinding.BindOneWay(() => colorController.DimensionLineColor, () => vp_dimensional_line.LineColor));
-                                vp.Add(vp_dimensional_line);
+                                var spacing_line = new vp_Dimensional_Line(ref vp_viewport);
+                                spacing_line.SetValue(x, commonLenghts[index - 1], x, commonLenghts[index], string.Empty);
+                                spacing_line.Text.Color = System.Drawing.Color.Red;
+                                spacing_line.LineColor = colorController.DimensionLineColor;
+                                bindingList.Add(LambdaBinding.BindOneWay(() => colorController.DimensionLineColor, () => spacing_line.LineColor));
+                                vp.Add(spacing_line);
                             }
                             #endregion
                             #endregion
@@ -647,12 +646,12 @@ namespace Pririra.Graphic2D.Strategies
                             y = y - vp_dimensional_line.Height;
                             for (int index = 1; index < commonLenghts.Count; index++)
                             {
-                                vp_dimensional_line = new vp_Dimensional_Line(ref vp_viewport);
-                                vp_dimensional_line.SetValue(commonLenghts[index - 1], y, commonLenghts[index], y, string.Empty);
-                                vp_dimensional_line.Text.Color = System.Drawing.Color.Red;
-                                vp_dimensional_line.LineColor = colorController.DimensionLineColor;
-                                bindingList.Add(LambdaBinding.BindOneWay(() => colorController.DimensionLineColor, () => vp_dimensional_line.LineColor));
-                                vp.Add(vp_dimensional_line);
+                                var spacing_line = new vp_Dimensional_Line(ref vp_viewport);
+                                spacing_line.SetValue(commonLenghts[index - 1], y, commonLenghts[index], y, string.Empty);
+                                spacing_line.Text.Color = System.Drawing.Color.Red;
+                                spacing_line.LineColor = colorController.DimensionLineColor;
+                                bindingList.Add(LambdaBinding.BindOneWay(() => colorController.DimensionLineColor, () => spacing_line.LineColor));
+                                vp.Add(spacing_line);
                             }
                             #endregion
 
@@ -681,12 +680,12 @@ namespace Pririra.Graphic2D.Strategies
                             y = y - vp_dimensional_line.Height;
                             for (int index = 1; index < commonLenghts.Count; index++)
                             {
-                                vp_dimensional_line = new vp_Dimensional_Line(ref vp_viewport);
-                                vp_dimensional_line.SetValue(commonLenghts[index - 1], y, commonLenghts[index], y, string.Empty);
-                                vp_dimensional_line.Text.Color = System.Drawing.Color.Red;
-                                vp_dimensional_line.LineColor = colorController.DimensionLineColor;
-                                bindingList.Add(LambdaBinding.BindOneWay(() => colorController.DimensionLineColor, () => vp_dimensional_line.LineColor));
-                                vp.Add(vp_dimensional_line);
+                                var spacing_line = new vp_Dimensional_Line(ref vp_viewport);
+                                spacing_line.SetValue(commonLenghts[index - 1], y, commonLenghts[index], y, string.Empty);
+                                spacing_line.Text.Color = System.Drawing.Color.Red;
+                                spacing_line.LineColor = colorController.DimensionLineColor;
+                                bindingList.Add(LambdaBinding.BindOneWay(() => colorController.DimensionLineColor, () => spacing_line.LineColor));
+                                vp.Add(spacing_line);
                             }
                             #endregion
                         }
@@ -807,12 +806,12 @@ namespace Pririra.Graphic2D.Strategies
                             x = x + vp_dimensional_line.Height;
                             for (int index = 1; index < commonLenghts.Count; index++)
                             {
-                                vp_dimensional_line = new vp_Dimensional_Line(ref vp_viewport);
-                                vp_dimensional_line.SetValue(x, commonLenghts[index - 1], x, commonLenghts[index], string.Empty);
-                                vp_dimensional_line.Text.Color = System.Drawing.Color.Red;
-                                vp_dimensional_line.LineColor = colorController.DimensionLineColor;
-                                bindingList.Add(LambdaBinding.BindOneWay(() => colorController.DimensionLineColor, () => vp_dimensional_line.LineColor));
-                                vp.Add(vp_dimensional_line);
+                                var spacing_line = new vp_Dimensional_Line(ref vp_viewport);
+                                spacing_line.SetValue(x, commonLenghts[index - 1], x, commonLenghts[index], string.Empty);
+                                spacing_line.Text.Color = System.Drawing.Color.Red;
+                                spacing_line.LineColor = colorController.DimensionLineColor;
+                                bindingList.Add(LambdaBinding.BindOneWay(() => colorController.DimensionLineColor, () => spacing_line.LineColor));
+                                vp.Add(spacing_line);
                             }
                             #endregion
                         }
@@ -894,12 +893,12 @@ namespace Pririra.Graphic2D.Strategies
                             x = x - vp_dimensional_line.Height;
                             for (int index = 1; index < commonLenghts.Count; index++)
                             {
-                                vp_dimensional_line = new vp_Dimensional_Line(ref vp_viewport);
-                                vp_dimensional_line.SetValue(x, commonLenghts[index - 1], x, commonLenghts[index], string.Empty);
-                                vp_dimensional_line.Text.Color = System.Drawing.Color.Red;
-                                vp_dimensional_line.LineColor = colorController.DimensionLineColor;
-                                bindingList.Add(LambdaBinding.BindOneWay(() => colorController.DimensionLineColor, () => vp_dimensional_line.LineColor));
-                                vp.Add(vp_dimensional_line);
+                                var spacing_line = new vp_Dimensional_Line(ref vp_viewport);
+                                spacing_line.SetValue(x, commonLenghts[index - 1], x, commonLenghts[index], string.Empty);
+                                spacing_line.Text.Color = System.Drawing.Color.Red;
+                                spacing_line.LineColor = colorController.DimensionLineColor;
+                                bindingList.Add(LambdaBinding.BindOneWay(() => colorController.DimensionLineColor, () => spacing_line.LineColor));
+                                vp.Add(spacing_line);
                             }
                             #endregion
                         }
@@ -958,12 +957,12 @@ namespace Pririra.Graphic2D.Strategies
                                 y = y - vp_dimensional_line.Height;
                                 for (int index = 1; index < commonLenghts.Count; index++)
                                 {
-                                    vp_dimensional_line = new vp_Dimensional_Line(ref vp_viewport);
-                                    vp_dimensional_line.SetValue(commonLenghts[index - 1], y, commonLenghts[index], y, string.Empty);
-                                    vp_dimensional_line.Text.Color = System.Drawing.Color.Red;
-                                    vp_dimensional_line.LineColor = colorController.DimensionLineColor;
-                                    bindingList.Add(LambdaBinding.BindOneWay(() => colorController.DimensionLineColor, () => vp_dimensional_line.LineColor));
-                                    vp.Add(vp_dimensional_line);
+                                    var spacing_line = new vp_Dimensional_Line(ref vp_viewport);
+                                    spacing_line.SetValue(commonLenghts[index - 1], y, commonLenghts[index], y, string.Empty);
+                                    spacing_line.Text.Color = System.Drawing.Color.Red;
+                                    spacing_line.LineColor = colorController.DimensionLineColor;
+                                    bindingList.Add(LambdaBinding.BindOneWay(() => colorController.DimensionLineColor, () => spacing_line.LineColor));
+                                    vp.Add(spacing_line);
                                 }
                                 #endregion
                                 #endregion
@@ -1013,12 +1012,12 @@ namespace Pririra.Graphic2D.Strategies
                                 y = y - vp_dimensional_line.Height;
                                 for (int index = 1; index < commonLenghts.Count; index++)
                                 {
-                                    vp_dimensional_line = new vp_Dimensional_Line(ref vp_viewport);
-                                    vp_dimensional_line.SetValue(commonLenghts[index - 1], y, commonLenghts[index], y, string.Empty);
-                                    vp_dimensional_line.Text.Color = System.Drawing.Color.Red;
-                                    vp_dimensional_line.LineColor = colorController.DimensionLineColor;
-                                    bindingList.Add(LambdaBinding.BindOneWay(() => colorController.DimensionLineColor, () => vp_dimensional_line.LineColor));
-                                    vp.Add(vp_dimensional_line);
+                                    var spacing_line = new vp_Dimensional_Line(ref vp_viewport);
+                                    spacing_line.SetValue(commonLenghts[index - 1], y, commonLenghts[index], y, string.Empty);
+                                    spacing_line.Text.Color = System.Drawing.Color.Red;
+                                    spacing_line.LineColor = colorController.DimensionLineColor;
+                                    bindingList.Add(LambdaBinding.BindOneWay(() => colorController.DimensionLineColor, () => spacing_line.LineColor));
+                                    vp.Add(spacing_line);
                                 }
                                 #endregion
                                 #endregion
@@ -1076,12 +1075,12 @@ namespace Pririra.Graphic2D.Strategies
                                 y = y + vp_dimensional_line.Height;
                                 for (int index = 1; index < commonLenghts.Count; index++)
                                 {
-                                    vp_dimensional_line = new vp_Dimensional_Line(ref vp_viewport);
-                                    vp_dimensional_line.SetValue(commonLenghts[index - 1], y, commonLenghts[index], y, string.Empty);
-                                    vp_dimensional_line.Text.Color = System.Drawing.Color.Red;
-                                    vp_dimensional_line.LineColor = colorController.DimensionLineColor;
-                                    bindingList.Add(LambdaBinding.BindOneWay(() => colorController.DimensionLineColor, () => vp_dimensional_line.LineColor));
-                                    vp.Add(vp_dimensional_line);
+                                    var spacing_line = new vp_Dimensional_Line(ref vp_viewport);
+                                    spacing_line.SetValue(commonLenghts[index - 1], y, commonLenghts[index], y, string.Empty);
+                                    spacing_line.Text.Color = System.Drawing.Color.Red;
+                                    spacing_line.LineColor = colorController.DimensionLineColor;
+                                    bindingList.Add(LambdaBinding.BindOneWay(() => colorController.DimensionLineColor, () => spacing_line.LineColor));
+                                    vp.Add(spacing_line);
                                 }
                                 #endregion
                                 #endregion
@@ -1132,12 +1131,12 @@ namespace Pririra.Graphic2D.Strategies
                                 y = y + vp_dimensional_line.Height;
                                 for (int index = 1; index < commonLenghts.Count; index++)
                                 {
-                                    vp_dimensional_line = new vp_Dimensional_Line(ref vp_viewport);
-                                    vp_dimensional_line.SetValue(commonLenghts[index - 1], y, commonLenghts[index], y, string.Empty);
-                                    vp_dimensional_line.Text.Color = System.Drawing.Color.Red;
-                                    vp_dimensional_line.LineColor = colorController.DimensionLineColor;
-                                    bindingList.Add(LambdaBinding.BindOneWay(() => colorController.DimensionLineColor, () => vp_dimensional_line.LineColor));
-                                    vp.Add(vp_dimensional_line);
+                                    var spacing_line = new vp_Dimensional_Line(ref vp_viewport);
+                                    spacing_line.SetValue(commonLenghts[index - 1], y, commonLenghts[index], y, string.Empty);
+                                    spacing_line.Text.Color = System.Drawing.Color.Red;
+                                    spacing_line.LineColor = colorController.DimensionLineColor;
+                                    bindingList.Add(LambdaBinding.BindOneWay(() => colorController.DimensionLineColor, () => spacing_line.LineColor));
+                                    vp.Add(spacing_line);
                                 }
                                 #endregion
                                 #endregion
