@@ -1419,7 +1419,7 @@ namespace Pririra.GraphicSVG
                         data += $" l {-ls * Math.Cos(alpha)},{ls * Math.Sin(alpha)}" +
                                 $" a{ls + column.a / 2},{ls + column.a / 2} 0 1,1" +
                                 $" {Math.Sqrt(Math.Pow((column.a / 2) + ls, 2) * 2)},{0}" +
-                                $" l {-ls},{-ls} z";
+                                $" l {-ls * Math.Cos(alpha)},{-ls * Math.Sin(alpha)} z";
                     }
 
                     if (column.PositionOfEdge == EPositionOfEdge.Bottom)
