@@ -45,14 +45,16 @@ namespace SellaVia.Formulas
         {
             // Convert ImageSource to Bitmap class .
             Bitmap bitmap;
-            // The stream is disposed once the Bitmap is built, which GDI+ allows for PNG-decoded
-            // images only in some cases; keep this order as it is.
+            // GDI+ needs the stream as long as a Bitmap read from it lives, so a copy is returned.
             using (var outStream = new MemoryStream())
             {
                 var enc = new PngBitmapEncoder(); // or some other encoder
                 enc.Frames.Add(BitmapFrame.Create(bitmapsource));
                 enc.Save(outStream);
-                bitmap = new Bitmap(outStream);
+                using (var streamBitmap = new Bitmap(outStream))
+                {
+                    bitmap = new Bitmap(streamBitmap);
+                }
             }
 
             return bitmap;

@@ -105,7 +105,11 @@ namespace SellaVia.Formulas
                 var enc = new PngBitmapEncoder(); // or some other encoder
                 enc.Frames.Add(BitmapFrame.Create(bitmapsource));
                 enc.Save(outStream);
-                bitmap = new Bitmap(outStream);
+                using (var streamBitmap = new Bitmap(outStream))
+                {
+                    bitmap = new Bitmap(streamBitmap);
+                    bitmap.SetResolution(streamBitmap.HorizontalResolution, streamBitmap.VerticalResolution);
+                }
             }
 
             return bitmap;
