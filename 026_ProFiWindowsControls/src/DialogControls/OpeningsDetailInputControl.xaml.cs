@@ -106,7 +106,7 @@ namespace ProFi.Windows.Controls.DialogControls
                 return;
 
             ListViewItem item = e.NewFocus as ListViewItem;
-            if (item == null)
+            if (item == null && e.NewFocus != null)
                 item = FindVisualParent<ListViewItem>(e.NewFocus as DependencyObject);
 
             if (item == null || !(item.Content is OpeningViewModel))
