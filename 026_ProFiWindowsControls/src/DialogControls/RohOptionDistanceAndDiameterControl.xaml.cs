@@ -69,8 +69,9 @@ namespace ProFi.Windows.Controls.DialogControls
                         }
                         else if (decimal.TryParse(cb.Text + this.decimalSeparators[e.Text[0]], out outputNumber))
                         {
-                            cb.Text = cb.Text.Insert(tb.SelectionStart, this.decimalSeparators[e.Text[0]]);
-                            tb.SelectionStart = tb.SelectionStart + 2;
+                            int caret = tb.SelectionStart;
+                            cb.Text = cb.Text.Insert(caret, this.decimalSeparators[e.Text[0]]);
+                            tb.SelectionStart = caret + 1;
                         }
 
                         e.Handled = true;
