@@ -78,7 +78,17 @@ namespace ProFi.FriLo.Services
 			CultureInfo myCultureInfo = Thread.CurrentThread.CurrentCulture;
 			Thread.CurrentThread.CurrentCulture = CultureInfo.InvariantCulture;
 
-			LoadFriLo();
+			try
+			{
+				LoadFriLo();
+			}
+			catch
+			{
+				Thread.CurrentThread.CurrentCulture = myCultureInfo;
+				viewController.Enabled = true;
+				viewController.Refresh();
+				throw;
+			}
 
 			Thread.CurrentThread.CurrentCulture = myCultureInfo;
 
@@ -975,7 +985,7 @@ namespace ProFi.FriLo.Services
 			ASC_wert = 0;
 			// A quoted text returns 0 without consuming it, so every later value on the line also
 			// reads as 0.
-			if (zeile[0] == '\'')
+			if (zeile.Length > 0 && zeile[0] == '\'')
 			{
 				// ist ein zusätzlicher Text
 				return ASC_wert;

@@ -1,5 +1,7 @@
+using System.Globalization;
 using System.IO;
 using System.Linq;
+using System.Threading;
 using Microsoft.VisualStudio.TestTools.UnitTesting;
 using ProFi.Contracts;
 using ProFi.Project;
@@ -116,8 +118,14 @@ namespace ProFi.Exchange.Tests
         public void LineItCannotReadEndsTheImport()
         {
             // A negative ratio is refused; a quoted text reads as 0, which a version line refuses.
+            var culture = Thread.CurrentThread.CurrentCulture;
+            Thread.CurrentThread.CurrentCulture = new CultureInfo("de-DE");
             Assert.ThrowsException<IOException>(() => Import("POS X", "AS1_B6 0, 24, -1, 0, 0"));
+            Assert.AreEqual("de-DE", Thread.CurrentThread.CurrentCulture.Name); // the import gives its culture back
+            Thread.CurrentThread.CurrentCulture = culture;
             Assert.ThrowsException<IOException>(() => Import("VER 'x' 3"));
+            // A line that ends early reads its missing values as 0.
+            Assert.AreEqual(540, Import("LOAD_B6 400, 1.15, 0, 1.35").Loads.StaticLoad.VEd.get_Value(Pointload.kN), 1e-9);
         }
     }
 }
