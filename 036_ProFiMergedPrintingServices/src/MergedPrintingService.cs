@@ -610,7 +610,12 @@ namespace ProFi.MergedPrinting.Services
             private void OnRunWorkerCompleted(object sender, RunWorkerCompletedEventArgs e)
             {
                 // Clears Position when iterate ends, whether it finished or was cancelled. The
-                // setter clears IsWaiting, so an OnPrintPage parked in wait() is released.
+                // setter clears IsWaiting, so an OnPrintPage parked in wait() is released. No
+                // further position follows, so the document ends after the current page.
+                if (e.Error != null)
+                    LogWriter.Write(ELogType.Error, e.Error);
+
+                PrintingObject.HasNextPosition = false;
                 PrintingObject.Position = null;
             }
 
@@ -976,6 +981,9 @@ namespace ProFi.MergedPrinting.Services
                         // across the whole job.
                         PageFrame.Page = 1;
                         ((IMergedPrintingItem)PrintingItem).Init(Position, PRINT_SUBJECT, PrintOptions, PageFrame);
+                        // Marks the position as printing before the print thread is released, so
+                        // iterate waits for its pages.
+                        IsPrinting = true;
                     }
 
                     // Cleared last, after the item is initialized, because this releases the print
@@ -1031,8 +1039,8 @@ namespace ProFi.MergedPrinting.Services
             private void OnPrintPage(object sender, System.Drawing.Printing.PrintPageEventArgs e)
             {
                 // Not in the middle of a position: block until iterate supplies the next
-                // calculated one.
-                if (!IsPrinting)
+                // calculated one. A cancelled job starts no iteration, so it does not wait.
+                if (!IsPrinting && !IsCanceled)
                     wait();
 
                 if (Position != null && !IsCanceled)
@@ -1057,9 +1065,9 @@ namespace ProFi.MergedPrinting.Services
                 }
 
                 // The position is finished, or none was set: continue the document only if iterate
-                // reported further positions.
+                // reported further positions and the job was not cancelled.
                 if (!IsPrinting)
-                    e.HasMorePages = HasNextPosition;
+                    e.HasMorePages = HasNextPosition && !IsCanceled;
             }
             #endregion
 

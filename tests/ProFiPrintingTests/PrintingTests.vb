@@ -298,6 +298,10 @@ Imports SellaVia.Measurement
         StringAssert.Contains(text, "ETAinner")
         StringAssert.Contains(text, "450.0kN")
         StringAssert.Contains(text, "900.0kN")
+        printingObject.Invoke("Cancel") ' the job cancelled, then its document rendered again (a preview): no page waits for a position
+        Dim again = CType(job.GetProperty("PrintDocument"), PrintDocument)
+        again.PrintController = New PreviewPrintController()
+        Assert.IsTrue(Tasks.Task.Run(Sub() again.Print()).Wait(60000))
     End Sub
 
     ''' <summary>Runs nothing posted to the printing thread: a UI thread busy printing runs it after the print, where this test ends.</summary>
