@@ -49,8 +49,8 @@ namespace ProFi.Options
 			if (Double.TryParse(value.ToString(), out Double mm))
 			{
 				mm = MeasurementBase<Linear, MeasurementUnit<Linear>>.Convert(mm, Linear.mm, MainLinearUnit);
-				// The "0" format drops all decimals, so the field always shows whole units.
-				return mm.ToString("0");
+				// The "0.###" format keeps up to three decimals, enough to show whole millimetres in metres.
+				return mm.ToString("0.###");
 			}
 			return String.Empty;
 		}
