@@ -164,5 +164,13 @@ Imports SellaVia.Measurement
                                        "3;P2;1;1;HDB-N 12/160-3/300;1", "4;P2;1;1;SSH 1 with anticorrosive coating;1", "No.;Marking;No. of comb./Total",
                                        "1;HDB-N 10/130-2/250;7", "2;HDB-N 12/160-3/300;1", "3;SSH 1 with anticorrosive coating;1"}, cells)
         End Using
+        ' The summary page: checking the separator box again announces the restored "." to the field bound to Separator.
+        Dim summary As Object = Activator.CreateInstance(partsList.GetType("ProFi.PartsList.ViewModel.SummaryPageViewModel"))
+        summary.Separator_IsChecked = True
+        summary.Separator_IsChecked = False
+        Dim raised As New List(Of String)
+        AddHandler DirectCast(summary, ComponentModel.INotifyPropertyChanged).PropertyChanged, Sub(s, e) raised.Add(e.PropertyName)
+        summary.Separator_IsChecked = True
+        CollectionAssert.Contains(raised, "Separator")
     End Sub
 End Class

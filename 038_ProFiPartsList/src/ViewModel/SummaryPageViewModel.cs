@@ -66,6 +66,8 @@ namespace ProFi.PartsList.ViewModel
         /// </summary>
         internal void OnLoaded(object sender, RoutedEventArgs e)
         {
+            if (null == m_listService)
+                return;
             var newPartsList = new PartsList.PartsList(m_listService.Positions);
             m_listService.PartsListy = newPartsList;
 
@@ -290,7 +292,7 @@ namespace ProFi.PartsList.ViewModel
                 if (value != this.Separator)
                 {
                     this.separator = value;
-                    this.firePropertyChangedEvent("Separator_Value");
+                    this.firePropertyChangedEvent("Separator");
                 }
             }
         }
