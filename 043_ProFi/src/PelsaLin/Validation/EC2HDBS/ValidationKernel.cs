@@ -126,8 +126,8 @@ namespace ProFi.Validation.EC2HDBS
 
             // Upper bound from slab height in mm, e.g. h = 250 gives 4 * 5 = 20 mm, so maxDa = 20.
             double max_da = 4.0 * Math.Sqrt(h / 10);
-            // Max throws if no list value fits, which happens when h is below about 39 mm.
-            maxDa = anchorDaList.Where(n => n < max_da + 0.001).Max();
+            // If no list value fits (h below about 62.5 mm), maxDa is 0 and any set diameter fails.
+            maxDa = anchorDaList.Where(n => n < max_da + 0.001).DefaultIfEmpty(0).Max();
             double AnchorDa = Position.AnchorConfigS.Da.get_Value(Linear.mm);
             return (AnchorDa >= da) && (AnchorDa <= maxDa);
         }
