@@ -283,6 +283,7 @@ namespace ProFi.Validation
                     Messages.Clear();
                     setMessageValueRange();
                     invoke(getAllCheckings());
+                    Changed++;
                     fireMessageListChanged();
                     break;
             }
