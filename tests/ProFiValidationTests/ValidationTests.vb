@@ -56,6 +56,10 @@ Imports SellaVia.Measurement
         v = Validate(pointColumn)
         Assert.AreEqual("29", Ids(v)) ' ERR_BgreaterA
         Assert.IsFalse(v.IsSuccess)
+
+        Dim wide = NewPosition("PL", 4) ' the larger column side above 2.8 * dm
+        wide.Geometry.Column.a.Value(Linear.mm) = 3 * wide.Geometry.Slab.dm.Value(Linear.mm)
+        Assert.IsTrue(Validate(wide).Messages.Any(Function(m) m.ID = 34)) ' ERR_DgreaterSOI_A
     End Sub
 
     <TestMethod> Public Sub SiaAnchorDiameterAndColumnPenetrationAreCheckedWithTheirTexts()
@@ -84,6 +88,10 @@ Imports SellaVia.Measurement
         v = Validate(spacing)
         Assert.AreEqual("64,76", Ids(v)) ' ERR_AnchorDistance_A1
         Assert.IsFalse(v.IsSuccess)
+        Dim thin = NewPosition("ETAD", EUnitCase.SI) ' the EC2 stud-rail kernel: a slab too thin for any listed diameter
+        thin.AnchorConfigS.Da.Value(Linear.mm) = 10
+        thin.GeometryS.Slab.H.Value(Linear.mm) = 50
+        Assert.IsTrue(Validate(thin).Messages.Any(Function(m) m.ID = 75)) ' ERR_AnchorDiameter
 
         Dim load = NewPosition("SIA 262", EUnitCase.SI)
         load.LoadsS.Right.PointA.Value(Linear.mm) = 200000 ' DataBase.xml: PointA 0 to 100000 mm

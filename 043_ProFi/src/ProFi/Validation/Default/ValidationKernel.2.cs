@@ -599,6 +599,22 @@ protected virtual bool checkVEdMin(HDBPosition position)
                                         "Slab.dm", string.Format(correctedMessage, "a", maxB));
                   break;
                 }
+              // The 2.8 dm rule checks the larger side only.
+              case EResultSpreadOfInfluence.Dm28:
+                {
+                  var text = getMaxDOnSpreadOfInfluenceText(Position, result);
+                  if (getMaxSpreadOfInfluencePropertyCase4(Position) == "Column.a")
+                  {
+                    Remove(EValidationMessageID.ERR_DgreaterSOI_B);
+                    Add(EValidationType.ERROR, EValidationMessageID.ERR_DgreaterSOI_A, "Column.a", "Slab.dm", text);
+                  }
+                  else
+                  {
+                    Remove(EValidationMessageID.ERR_DgreaterSOI_A);
+                    Add(EValidationType.ERROR, EValidationMessageID.ERR_DgreaterSOI_B, "Column.b", "Slab.dm", text);
+                  }
+                  break;
+                }
             }
             return;
           }
