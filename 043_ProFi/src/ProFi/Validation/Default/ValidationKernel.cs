@@ -46,9 +46,10 @@ namespace ProFi.Validation.Default
                     setMessageValueRange();
                     break;
                 case "IsHDBS":
-                    // Switching the product family empties the message list; the checks invoked
-                    // below then rebuild it from scratch.
+                    // Switching the product family empties the message list; all range checks and
+                    // the rule checks below then rebuild it from scratch.
                     Clear();
+                    setMessageValueRange();
                     break;
             }
             // Ranges for the HDBS product are keyed with an "HDBS." prefix, so the lookup key must
