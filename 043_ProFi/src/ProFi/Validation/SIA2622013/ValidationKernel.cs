@@ -236,7 +236,7 @@ namespace ProFi.Validation.SIA2622013
                 return false;
 
             var dv = getDV();
-            var minAB = Math.Min(Position.Geometry.Column.a.get_Value(MeasurementService.MainLinearUnit), Position.Geometry.Column.b.get_Value(MeasurementService.MainLinearUnit));
+            var minAB = Math.Min(Position.Geometry.Column.a.get_Value(Linear.mm), Position.Geometry.Column.b.get_Value(Linear.mm));
             // The property points to the smaller side; when a equals b, "Column.b" is reported.
             property = Position.Geometry.Column.a.get_Value(MeasurementService.MainLinearUnit) < Position.Geometry.Column.b.get_Value(MeasurementService.MainLinearUnit) ? "Column.a" : "Column.b";
             if (minAB > getDFactorRound(uc) * dv)
@@ -295,7 +295,7 @@ namespace ProFi.Validation.SIA2622013
             var code = Position.Common.DesignCode;
             if (code ==  "SIA 262" || code == "SIA 262 03" || code == "SIA 262:2013" || code == "SIA 262:2013 03")
             {
-                double a = position.Geometry.Column.a.get_Value(MeasurementService.MainLinearUnit);
+                double a = position.Geometry.Column.a.get_Value(Linear.mm);
                 var dv = getDV();
                 if (a > getSIADmAFactor(position) * dv)
                     return true;
@@ -308,7 +308,7 @@ namespace ProFi.Validation.SIA2622013
             var code = Position.Common.DesignCode;
             if (code == "SIA 262" || code == "SIA 262 03" || code == "SIA 262:2013" || code == "SIA 262:2013 03")
             {
-                double b = position.Geometry.Column.b.get_Value(MeasurementService.MainLinearUnit);
+                double b = position.Geometry.Column.b.get_Value(Linear.mm);
                 int uc = Position.Common.UnitCase;
                 // For unit cases 5 to 7, b is set to 1, so it only fails when dv is below 1/6 mm;
                 // in effect the b limit does not apply to those cases.
