@@ -116,9 +116,9 @@ namespace ProFi.Windows.ViewModels
             this.AddOneWay(() => cultureProvider.CurrentUICulture.Name, () => mainWindow.Input.Parameter.FdbCalculationOptionsDetailInput.YieldStrengthFyk.Header.Description, v => ProFi.Windows.ViewModels.Properties.Resources.YieldStrengthFdbII);
             this.AddOneWay(() => cultureProvider.CurrentUICulture.Name, () => mainWindow.Input.Parameter.FdbCalculationOptionsDetailInput.DistanceBesidesColumn.Header.Description, v => ProFi.Windows.ViewModels.Properties.Resources.DistanceBesidesColumn);
             this.AddOneWay(() => cultureProvider.CurrentUICulture.Name, () => mainWindow.Input.Parameter.FdbCalculationOptionsDetailInput.DistanceToFaceOfColumn.Header.Description, v => ProFi.Windows.ViewModels.Properties.Resources.DistanceToFaceOfColumn);
-            // The header of the general calculation options reads the same resource as the FDB
-            // options header above.
-            this.AddOneWay(() => cultureProvider.CurrentUICulture.Name, () => mainWindow.Input.Parameter.GeneralCalculationOptionsDetailInput.Header, v => ProFi.Windows.ViewModels.Properties.Resources.FDBIICalculationOptions);
+            // The header of the general calculation options reads the same resource as the common
+            // calculation options caption above.
+            this.AddOneWay(() => cultureProvider.CurrentUICulture.Name, () => mainWindow.Input.Parameter.GeneralCalculationOptionsDetailInput.Header, v => ProFi.Windows.ViewModels.Properties.Resources.CommonCalculationOptions);
             this.AddOneWay(() => cultureProvider.CurrentUICulture.Name, () => mainWindow.Input.Parameter.GeneralCalculationOptionsDetailInput.IsLoadDin4149.Header.Description, v => ProFi.Windows.ViewModels.Properties.Resources.DIN4149);
             this.AddOneWay(() => cultureProvider.CurrentUICulture.Name, () => mainWindow.Input.Parameter.GeneralCalculationOptionsDetailInput.PunchingShearForceEarthquake.Header.Description, v => ProFi.Windows.ViewModels.Properties.Resources.AppliedFactoredLoadSeismic);
             this.AddOneWay(() => cultureProvider.CurrentUICulture.Name, () => mainWindow.Input.Parameter.GeneralCalculationOptionsDetailInput.YieldStrengthFyk.Header.Description, v => ProFi.Windows.ViewModels.Properties.Resources.YieldStrength);
