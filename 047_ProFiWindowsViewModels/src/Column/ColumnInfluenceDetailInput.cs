@@ -15,6 +15,9 @@ namespace ProFi.Windows.ViewModels.Column
         private static readonly System.ComponentModel.PropertyChangedEventArgs m_autoIsCheckedArgs =
             new System.ComponentModel.PropertyChangedEventArgs("Auto_IsChecked");
 
+        private static readonly System.ComponentModel.PropertyChangedEventArgs m_manuellIsCheckedArgs =
+            new System.ComponentModel.PropertyChangedEventArgs("Manuell_IsChecked");
+
         private bool m_autoIsChecked;
 
         public ColumnInfluenceDetailInput()
@@ -35,6 +38,7 @@ namespace ProFi.Windows.ViewModels.Column
                 {
                     m_autoIsChecked = value;
                     firePropertyChangedEvent(m_autoIsCheckedArgs);
+                    firePropertyChangedEvent(m_manuellIsCheckedArgs);
                 }
             }
         }
@@ -42,7 +46,7 @@ namespace ProFi.Windows.ViewModels.Column
         public string Manuell_Description => "manuell";
 
         /// <summary>
-        /// Only Auto_IsChecked is ever announced as changed.
+        /// Announced as changed together with Auto_IsChecked.
         /// </summary>
         public bool Manuell_IsChecked
         {
