@@ -63,7 +63,12 @@ namespace ProFi.Windows.ViewModels.InfoArea.SpecificResults
                 textCreator.ExitFlowDocument();
                 var blocks = textCreator.Blocks;
                 for (var i = 0; i <= blocks.GetUpperBound(0); i++)
+                {
+                    var parentDocument = blocks[i].Parent as FlowDocument;
+                    if (parentDocument != null)
+                        parentDocument.Blocks.Remove(blocks[i]);
                     this.resultFlowDocument.Blocks.Add(blocks[i]);
+                }
                 return;
             }
 
