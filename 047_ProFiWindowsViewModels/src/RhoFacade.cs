@@ -164,7 +164,10 @@ namespace ProFi.Windows.ViewModels
                     }
                     // An empty property name is treated as "everything changed", so RhoProvider is
                     // re-read from the new controller's model right away.
-                    OnViewControllerChanged(value, new PropertyChangedEventArgs(string.Empty));
+                    if (m_viewController != null)
+                    {
+                        OnViewControllerChanged(value, new PropertyChangedEventArgs(string.Empty));
+                    }
                     firePropertyChangedEvent(m_viewControllerArgs);
                 }
             }
@@ -197,7 +200,10 @@ namespace ProFi.Windows.ViewModels
                     // Listeners see the new provider before the values are refreshed; the empty
                     // name then reloads all three ratios from it.
                     firePropertyChangedEvent(m_rhoProviderArgs);
-                    OnRhoChanged(value, new PropertyChangedEventArgs(string.Empty));
+                    if (m_rhoProvider != null)
+                    {
+                        OnRhoChanged(value, new PropertyChangedEventArgs(string.Empty));
+                    }
                 }
             }
         }
