@@ -362,7 +362,7 @@ namespace ProFi.Windows.ViewModels.Slab
                 var reinfArea = GetReinfAreaProvider();
                 // Text that does not parse is ignored and the model keeps its old value. Parsing
                 // follows the current culture's decimal separator.
-                if (double.TryParse(value, out var result) == true)
+                if (reinfArea != null && double.TryParse(value, out var result) == true)
                 {
                     // The model is only written when the value really changes, so that setting the
                     // same value again does not start a change and recalculation in the model.
@@ -388,7 +388,7 @@ namespace ProFi.Windows.ViewModels.Slab
             set
             {
                 var reinfArea = GetReinfAreaProvider();
-                if (double.TryParse(value, out var result) == true)
+                if (reinfArea != null && double.TryParse(value, out var result) == true)
                 {
                     if (reinfArea.get_asY(Measurement.Surface.cm2) != result)
                     {
