@@ -61,8 +61,7 @@ namespace ProFi.Windows.ViewModels
                         CollectionChangedEventManager.AddListener((INotifyCollectionChanged)m_items, this);
                     }
 
-                    // Items must not be null here: createView calls ToList on the items and would
-                    // throw.
+                    // A null Items value is rebuilt as an empty view by createView.
                     createView();
                     firePropertyChangedEvent(m_itemsArgs);
                 }
@@ -141,7 +140,7 @@ namespace ProFi.Windows.ViewModels
         {
             // Each rebuild wraps every item in a new item view model, so text and foreground are
             // recomputed from scratch.
-            var viewItems = m_items.ToList().ConvertAll(createComboBoxItem);
+            var viewItems = (m_items ?? Enumerable.Empty<T>()).ToList().ConvertAll(createComboBoxItem);
 
             // The current selection is carried into the new view so a rebuild keeps the chosen
             // item where it still exists.
@@ -179,9 +178,9 @@ namespace ProFi.Windows.ViewModels
                 {
                     // When the selected value is absent, selection snaps to the first item and the
                     // setter runs again with that item; with an empty view CurrentItem is null and
-                    // the cast result's Content access would throw.
+                    // the selection falls back to default(T).
                     View.MoveCurrentToFirst();
-                    SelectedItem = ((ComboBoxItemViewModel<T>)View.CurrentItem).Content;
+                    SelectedItem = View.CurrentItem is ComboBoxItemViewModel<T> first ? first.Content : default(T);
                 }
             }
 
