@@ -108,7 +108,7 @@ namespace ProFi.Windows.ViewModels
         /// <summary>
         /// Value can only be set from subclasses; outside callers change it by setting Text.
         /// </summary>
-        public new T Value { get => (T)base.Value; protected set => base.Value = value; }
+        public new T Value { get => base.Value == null ? default(T) : (T)base.Value; protected set => base.Value = value; }
 
         #endregion
 
