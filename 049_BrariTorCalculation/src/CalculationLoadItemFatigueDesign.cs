@@ -233,7 +233,7 @@ namespace BrariTor.Calculation
             VRdc = Math.Max(VRdc_1, VRdc_2);
 
             //has to be rounded because of VRd = 0,155 MPa and VEd = 0,152 MPa but would be for computer true (0.152 < 0.155)
-            bool checkStatic = Math.Round(VRdc / 1000, 1) < Math.Round(LoadItemModel.VEd / 1000);
+            bool checkStatic = Math.Round(VRdc / 1000, 1) < Math.Round(LoadItemModel.VEd / 1000, 1);
             #endregion 12.2.2018 Abbruchkriterium: VRdc unterschritten
 
             // Restore the basic VRdc. The larger value from the minimum-resistance formula is used
@@ -453,17 +453,18 @@ namespace BrariTor.Calculation
                 VEd_fat_Max = VEd_fat_Min;
                 VEd_fat_Min = VEd_fat_Max_Swap;
             }
-            //kfat = 0.5 + 0.45VEd_fat_Min/|VEd_fat_Max| <= 0.9
+            //kfat = 0.5 + 0.45VEd_fat_Min/|VEd_fat_Max| <= 0.9 (0.8 above fck 50)
+            double kfat = SlabModel.Concrete.fck <= 50 ? 0.9 : 0.8;
             if (VEd_fat_Min / VEd_fat_Max > 0)
             {
                 double VEd_to_VRdc_max = Math.Abs(VEd_fat_Max) / VRdc;
-                double kFat = Math.Min(0.9, 0.5 + 0.45 * Math.Abs(VEd_fat_Min) / VRdc);
+                double kFat = Math.Min(kfat, 0.5 + 0.45 * Math.Abs(VEd_fat_Min) / VRdc);
                 return VEd_to_VRdc_max / kFat;
             }
             else
             {
                 double VEd_to_VRdc_max = Math.Abs(VEd_fat_Max) / VRdc;
-                double kFat = Math.Min(0.9, 0.5 - Math.Abs(VEd_fat_Min) / VRdc);
+                double kFat = Math.Min(kfat, 0.5 - Math.Abs(VEd_fat_Min) / VRdc);
                 return VEd_to_VRdc_max / kFat;
             }
         }
