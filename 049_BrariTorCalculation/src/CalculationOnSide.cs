@@ -130,6 +130,7 @@ namespace BrariTor.Calculation
             // The largest x0 is taken as the element length, so x0 is measured from 0 at one end.
             // Both l_req values are capped by it.
             double maxLoadX0 = LoadItemModels.Max(n => n.x0); //elementLength
+            lx_req = 0;
             // Values at or below 0.0001 count as zero, which means no reinforced length is
             // required.
             if (calculationItem.lx_req > 0.0001)

@@ -248,6 +248,7 @@ internal class CalculationOnSideFatigueDesign : CalculationOnSide
     protected override void SetResults_sG_req_And_l_req(CalculationLoadItem calculationItem)
     {
         double totalLength = LoadItemModels.Max(n => n.x0);
+        lx_req = 0;
         // Values up to 0.0001 are treated as zero, so rounding noise does not trigger a reinforced
         // length.
         if (calculationItem.lx_req > 0.0001)
