@@ -363,7 +363,7 @@ namespace BrariTor.Calculation
             // (30 + 20 − 10) / 4000 = 0.01. An empty list throws here.
             double loadFirst = LoadItemModels.First().VEd;
             double loadLast = LoadItemModels.Last().VEd;
-            double loadBetween = LoadItemModels.Sum(n => n.VEd) - loadFirst - loadLast;
+            double loadBetween = LoadItemModels.Count > 1 ? LoadItemModels.Sum(n => n.VEd) - loadFirst - loadLast : 0;
             // The element length is also stored on the item. A zero length makes q infinite or NaN
             // in double arithmetic, with no exception.
             double elementLength = LoadItemModels.Max(n => n.x0);

@@ -39,7 +39,7 @@ internal class CalculationOnSideFatigueDesign : CalculationOnSide
         // Start and end ranges count twice and the inner ranges are subtracted once. For ranges
         // 10, 6, 10 over a length of 2, this gives (20 - (26 - 20)) / 2 = 7. With a single item,
         // First and Last are the same item, so its range counts twice.
-        calculationItem.q = (SumQStart_End - (SumVEd_max_min - SumQStart_End)) / totalLength;
+        calculationItem.q = (SumQStart_End - (LoadItemModels.Count() > 1 ? SumVEd_max_min - SumQStart_End : 0)) / totalLength;
         calculationItem.ElementLength = totalLength;
     }
 
