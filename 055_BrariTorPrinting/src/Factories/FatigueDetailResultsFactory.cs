@@ -547,9 +547,9 @@ namespace BrariTor.Printing.Factories
 
         private void CreateBoundProof()
         {
-            // The composite joint section is left out entirely only when both sides lack bond
+            // The composite joint section is left out entirely when either side lacks bond
             // proof results.
-            if(m_fatigueLeft.FatigueDetailResults.BondProofDetailResults is null && m_fatigueRight.FatigueDetailResults.BondProofDetailResults is null)
+            if(m_fatigueLeft.FatigueDetailResults.BondProofDetailResults is null || m_fatigueRight.FatigueDetailResults.BondProofDetailResults is null)
             {
                 return;
             }
