@@ -66,10 +66,12 @@ namespace BrariTor.Printing.Factories
         {
             get
             {
-                if (m_fatigueLeft != null && m_fatigueLeft.FatigueDetailResults.ShearDesignDetailResults.LatticeGriderAgainstShear.sG[Linear.cm] >= m_staticLeft.DetailResults.ShearDesignDetailResults.LatticeGriderAgainstShear.sG[Linear.cm])
-                    return m_fatigueLeft.FatigueDetailResults.ShearDesignDetailResults.LatticeGriderAgainstShear.sG[Linear.cm];
+                ILatticeGirderResults staticZt = m_staticLeft.DetailResults.ShearDesignDetailResults.LatticeGriderAgainstShear;
+                ILatticeGirderResults fatigueZt = m_fatigueLeft != null ? m_fatigueLeft.FatigueDetailResults.ShearDesignDetailResults.LatticeGriderAgainstShear : null;
+                if (fatigueZt != null && (staticZt == null || fatigueZt.sG[Linear.cm] >= staticZt.sG[Linear.cm]))
+                    return fatigueZt.sG[Linear.cm];
 
-                return m_staticLeft.DetailResults.ShearDesignDetailResults.LatticeGriderAgainstShear.sG[Linear.cm];
+                return staticZt.sG[Linear.cm];
             }
         }
 
@@ -77,16 +79,18 @@ namespace BrariTor.Printing.Factories
         {
             get
             {
-                if (m_fatigueRight != null && m_fatigueRight.FatigueDetailResults.ShearDesignDetailResults.LatticeGriderAgainstShear.sG[Linear.cm] >= m_staticRight.DetailResults.ShearDesignDetailResults.LatticeGriderAgainstShear.sG[Linear.cm])
-                    return m_fatigueRight.FatigueDetailResults.ShearDesignDetailResults.LatticeGriderAgainstShear.sG[Linear.cm];
+                ILatticeGirderResults staticZt = m_staticRight.DetailResults.ShearDesignDetailResults.LatticeGriderAgainstShear;
+                ILatticeGirderResults fatigueZt = m_fatigueRight != null ? m_fatigueRight.FatigueDetailResults.ShearDesignDetailResults.LatticeGriderAgainstShear : null;
+                if (fatigueZt != null && (staticZt == null || fatigueZt.sG[Linear.cm] >= staticZt.sG[Linear.cm]))
+                    return fatigueZt.sG[Linear.cm];
 
-                return m_staticRight.DetailResults.ShearDesignDetailResults.LatticeGriderAgainstShear.sG[Linear.cm];
+                return staticZt.sG[Linear.cm];
             }
         }
 
         /// <summary>
         /// The static shear girder is used first. The fatigue one is used only when the static one
-        /// is null, so m_fatigueLeft must not be null here whenever the static girder is missing.
+        /// is null and fatigue results exist.
         /// </summary>
         private ILatticeGirderResults left_zt
         {
@@ -94,7 +98,7 @@ namespace BrariTor.Printing.Factories
             {
                 ILatticeGirderResults zt = m_staticLeft.DetailResults.ShearDesignDetailResults.LatticeGriderAgainstShear;
 
-                if (zt == null && m_fatigueLeft.FatigueDetailResults.ShearDesignDetailResults.LatticeGriderAgainstShear != null)
+                if (zt == null && m_fatigueLeft != null && m_fatigueLeft.FatigueDetailResults.ShearDesignDetailResults.LatticeGriderAgainstShear != null)
                     zt = m_fatigueLeft.FatigueDetailResults.ShearDesignDetailResults.LatticeGriderAgainstShear;
 
                 return zt;
@@ -107,7 +111,7 @@ namespace BrariTor.Printing.Factories
             {
                 ILatticeGirderResults zt = m_staticRight.DetailResults.ShearDesignDetailResults.LatticeGriderAgainstShear;
 
-                if (zt == null && m_fatigueRight.FatigueDetailResults.ShearDesignDetailResults.LatticeGriderAgainstShear != null)
+                if (zt == null && m_fatigueRight != null && m_fatigueRight.FatigueDetailResults.ShearDesignDetailResults.LatticeGriderAgainstShear != null)
                     zt = m_fatigueRight.FatigueDetailResults.ShearDesignDetailResults.LatticeGriderAgainstShear;
 
                 return zt;
