@@ -690,9 +690,9 @@ namespace BrariTor.Printing.Factories
         /// </summary>
         private void CreateBoundProof()
         {
-            // The bond section is skipped only when both sides have no bond results. If just one
-            // side is missing, later lines dereference its null results.
-            if (m_staticLeft.DetailResults.BondProofDetailResults == null &&
+            // The bond section is skipped when either side has no bond results, because the
+            // lines below read the results of both sides.
+            if (m_staticLeft.DetailResults.BondProofDetailResults == null ||
                 m_staticRight.DetailResults.BondProofDetailResults == null)
                 return;
 
