@@ -61,10 +61,10 @@ namespace BrariTor.Printing.LoadArea
 
             var calculation = ServiceProvider.GetService<ICalculationService>();
 
-            var leftStatic = calculation.Results.Left.Rows[index].Static;
-            var leftFatigue = calculation.Results.Left.Rows[index].Fatigue;
-            var rightStatic = calculation.Results.Right.Rows[index].Static;
-            var rightFatigue = calculation.Results.Right.Rows[index].Fatigue;
+            var leftStatic = calculation.Results?.Left.Rows[index].Static;
+            var leftFatigue = calculation.Results?.Left.Rows[index].Fatigue;
+            var rightStatic = calculation.Results?.Right.Rows[index].Static;
+            var rightFatigue = calculation.Results?.Right.Rows[index].Fatigue;
 
             var result = new LoadAreaPrintingItem();
 
@@ -75,8 +75,9 @@ namespace BrariTor.Printing.LoadArea
             // null.
             if (leftFatigue != null && rightFatigue != null) result.Fatigue.AddRange(fatigueFactory.CreateDetailResults(loadArea, leftStatic, rightStatic, leftFatigue, rightFatigue));
 
-            // The graphic is always created, even when any of the four results is null.
-            result.Graphic = graphicFactory.CreateGraphicResults(position, loadArea, leftStatic, rightStatic, leftFatigue, rightFatigue);
+            // The graphic needs both static sides (there are none before a calculation); the
+            // fatigue results passed here may be null.
+            if (leftStatic != null && rightStatic != null) result.Graphic = graphicFactory.CreateGraphicResults(position, loadArea, leftStatic, rightStatic, leftFatigue, rightFatigue);
 
             return result;
         }
