@@ -57,19 +57,19 @@ namespace BrariTor.Printing.TableCells
         {
             // A 1 mm inset keeps the bottom texts off the cell borders.
             int margin = 1;
-            if (!string.IsNullOrEmpty(this.LeftText))
+            if (!string.IsNullOrEmpty(this.TopText))
             {
                 g.DrawString(this.TopText, this.Font, Brushes.Black, rect, this.TopFormat);
             }
 
-            if (!string.IsNullOrEmpty(this.LeftText))
+            if (!string.IsNullOrEmpty(this.MidLeftText))
             {
                 // Left half: for a 20 mm cell this is X to X+10.
                 RectangleF rect2 = new RectangleF(rect.X, rect.Y, rect.Width / 2, rect.Height);
                 g.DrawString(this.MidLeftText, this.Font, Brushes.Black, rect2, this.MidFormat);
             }
 
-            if (!string.IsNullOrEmpty(this.LeftText))
+            if (!string.IsNullOrEmpty(this.MidRightText))
             {
                 RectangleF rect2 = new RectangleF(rect.X + rect.Width / 2, rect.Y, rect.Width / 2, rect.Height);
                 g.DrawString(this.MidRightText, this.Font, Brushes.Black, rect2, this.MidFormat);
