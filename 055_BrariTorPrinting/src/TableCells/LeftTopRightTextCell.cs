@@ -53,7 +53,7 @@ namespace BrariTor.Printing.TableCells
         {
             int margin = 1;
 
-            if (!string.IsNullOrEmpty(this.LeftText))
+            if (!string.IsNullOrEmpty(this.TopText))
             {
                 // Plain titles go through DrawString. Anything that matches the tag pattern is
                 // drawn by FString, which interprets the markup.
