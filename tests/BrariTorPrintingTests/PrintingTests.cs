@@ -125,6 +125,18 @@ namespace BrariTorPrintingTests
         }
 
         [TestMethod]
+        public void FatigueJointShowsBothAnglesOfTheBaseGirder()
+        {
+            var position = Input("Pos P4", true);
+            // An E supplement girder has one angle; the EQ base girder laid along has 46° and 90°.
+            position.LatticeGirder.AdditionalLatticeGirderProperties.Type = ELatticeGirderType.E;
+            Services.GetService<ICalculationService>().Start();
+            var items = (System.Collections.IEnumerable)typeof(PrintServiceFactory).Assembly.GetType("BrariTor.Printing.LoadArea.LoadAreaPrintingItemFactory")
+                .GetMethod("CreateItems").Invoke(null, new object[] { Services, position });
+            Assert.IsTrue(items.Cast<object>().Any(i => ((System.Collections.Generic.List<string>)i.GetType().GetProperty("Fatigue").GetValue(i)).Any(l => l.Contains("46° und"))));
+        }
+
+        [TestMethod]
         public void PreviewPagesAreImagesOfTheReport()
         {
             var position = Input("Pos P3", false);

@@ -85,28 +85,27 @@ namespace BrariTor.Printing.DetailResult.Fatigue
                 };
 
                 // The angles come from the left side when it has results and otherwise from the
-                // right, so they are shown only once. The null check reads
-                // LatticeGriderAgainstShear, but the values are read through the selector, so both
-                // must point to the same results object.
-                if (leftResults.LatticeGriderAgainstShear.VRdiStarValuesResults != null)
+                // right, so they are shown only once. The null checks and the values are both read
+                // through the selector.
+                if (latticeGirderSelector(leftResults).VRdiStarValuesResults != null)
                 {
                     both.Texts.Alpha1 = ValueString(latticeGirderSelector(leftResults).VRdiStarValuesResults.Alpha1);
                     both.Values.Alpha1 = latticeGirderSelector(leftResults).VRdiStarValuesResults.Alpha1.get_Value(Degree.DEG);
 
                     // A second angle is printed only if it is positive; otherwise Alpha2 stays
                     // unset.
-                    if (leftResults.LatticeGriderAgainstShear.VRdiStarValuesResults.Alpha2.ValueSI > 0)
+                    if (latticeGirderSelector(leftResults).VRdiStarValuesResults.Alpha2.ValueSI > 0)
                     {
                         both.Texts.Alpha2 = ValueString(latticeGirderSelector(leftResults).VRdiStarValuesResults.Alpha2);
                         both.Values.Alpha2 = latticeGirderSelector(leftResults).VRdiStarValuesResults.Alpha2.get_Value(Degree.DEG);
                     }
                 }
-                else if (rightResults.LatticeGriderAgainstShear.VRdiStarValuesResults != null)
+                else if (latticeGirderSelector(rightResults).VRdiStarValuesResults != null)
                 {
                     both.Texts.Alpha1 = ValueString(latticeGirderSelector(rightResults).VRdiStarValuesResults.Alpha1);
                     both.Values.Alpha1 = latticeGirderSelector(rightResults).VRdiStarValuesResults.Alpha1.get_Value(Degree.DEG);
 
-                    if (rightResults.LatticeGriderAgainstShear.VRdiStarValuesResults.Alpha2.ValueSI > 0)
+                    if (latticeGirderSelector(rightResults).VRdiStarValuesResults.Alpha2.ValueSI > 0)
                     {
                         both.Texts.Alpha2 = ValueString(latticeGirderSelector(rightResults).VRdiStarValuesResults.Alpha2);
                         both.Values.Alpha2 = latticeGirderSelector(rightResults).VRdiStarValuesResults.Alpha2.get_Value(Degree.DEG);
