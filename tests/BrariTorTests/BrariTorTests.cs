@@ -83,6 +83,8 @@ namespace BrariTorTests
             Assert.AreEqual("Pos A (1)", copy.Name);
             Assert.AreEqual(expected, copy.GetXMLValues());
             Assert.AreEqual(expected, new Position(opened).GetXMLValues());
+            // A save into a missing folder fails, and the command reports it to its caller.
+            Assert.ThrowsException<InvalidOperationException>(() => viewController.SaveModelCommand.Execute(Path.Combine(fileName, "x.BrariTor")));
         }
 
         [TestMethod]

@@ -56,7 +56,10 @@ namespace BrariTor.Commands
                 throw new InvalidOperationException();
             }
 
-            SaveFile(parameter, dataElementService, xmlCompareService);
+            if (!SaveFile(parameter, dataElementService, xmlCompareService))
+            {
+                throw new InvalidOperationException("The document could not be saved.");
+            }
         }
 
         private bool SaveFile(string fileName, BrariTor.Services.IDataElementService dataElementService, IXmlCompareService xmlCompareService)
@@ -98,8 +101,8 @@ namespace BrariTor.Commands
             }
             catch (Exception ex)
             {
-                // Failures are only written to the error stream; Execute discards the returned
-                // false.
+                // Failures are written to the error stream; Execute turns the returned false
+                // into an exception.
                 Console.Error.WriteLine(ex.Message);
                 return false;
             }
