@@ -52,7 +52,7 @@ namespace BrariTor.Windows.ViewModels.util
 					{
 						CollectionChangedEventManager.AddListener((INotifyCollectionChanged)m_items, this);
 					}
-					// createView enumerates the items, so they must be non-null here.
+					// createView enumerates the items; null gives an empty view.
 					createView();
 					this.firePropertyChangedEvent(m_itemsArgs);
 				}
@@ -132,7 +132,7 @@ namespace BrariTor.Windows.ViewModels.util
 		/// </summary>
 		protected void createView()
 		{
-			var items = m_items.ToList().ConvertAll(this.createComboBoxItem);
+			var items = (m_items ?? Enumerable.Empty<T>()).ToList().ConvertAll(this.createComboBoxItem);
 			this.View = this.CreateNewView(items, SelectedItem);
 		}
 
