@@ -103,8 +103,8 @@ namespace BrariTor.Windows.ViewModels {
         }
 
         protected void createView() {
-            // Throws when Items is null, so createView must only run once a collection is set.
-            List<ComboBoxItemViewModel<T>> items = m_items.ToList().ConvertAll(createComboBoxItem);
+            // A null Items is treated as an empty collection.
+            List<ComboBoxItemViewModel<T>> items = (m_items ?? Enumerable.Empty<T>()).ToList().ConvertAll(createComboBoxItem);
             View = CreateNewView(items, SelectedItem);
         }
 
@@ -129,11 +129,12 @@ namespace BrariTor.Windows.ViewModels {
                     View.MoveCurrentTo(items.First());
                 } else {
                     // A selection not present in the list falls back to the first entry; with an
-                    // empty view CurrentItem is null and the cast yields a null Content.
+                    // empty view CurrentItem is null and the selection becomes default(T).
                     View.MoveCurrentToFirst();
                     // This assignment re-enters the setter, so the change event is raised for the
                     // fallback item and again when this call returns.
-                    SelectedItem = ((ComboBoxItemViewModel<T>) View.CurrentItem).Content;
+                    var fallback = View.CurrentItem as ComboBoxItemViewModel<T>;
+                    SelectedItem = (fallback != null) ? fallback.Content : default(T);
                 }
             }
             firePropertyChangedEvent(m_selectedItemArgs);
