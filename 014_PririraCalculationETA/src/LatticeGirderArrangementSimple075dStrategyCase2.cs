@@ -299,8 +299,8 @@ namespace Pririra.Calculation.ETA
                         lgPosition = firstDistanceFront;
 
                         // Rows beyond jointD on the positive side are left to the outer-girder
-                        // loop. Breaking here also leaves lgPosition at the last row placed, which
-                        // is where that loop continues from.
+                        // loop. Breaking here leaves lgPosition at the row that was not placed,
+                        // and that loop continues from there, as in the standard strategy.
                         if (lgPosition - columnDimensionY / 2 > jointD)
                         {
                             break;
