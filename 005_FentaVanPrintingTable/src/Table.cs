@@ -203,10 +203,10 @@ namespace FentaVan.Printing.Table
                                 if (j >= Colums)
                                     break;
 
-                                (HeaderCells[j] as Cell).IsDrawCellFrame = false;
+                                HeaderCells[j].IsDrawCellFrame = false;
                             }
 
-                        if ((HeaderCells[i] as Cell).IsDrawCellFrame)
+                        if (HeaderCells[i].IsDrawCellFrame)
                             g.DrawRectangle(pen, x, y, GetSpanWidth(i, HeaderCells[i].ColumnSpan), HeaderHeight);
 
                         x += ColumWidth[i];
@@ -263,10 +263,10 @@ namespace FentaVan.Printing.Table
                                     if (j >= Colums)
                                         break;
 
-                                    (Cells[r, j] as Cell).IsDrawCellFrame = false;
+                                    Cells[r, j].IsDrawCellFrame = false;
                                 }
 
-                            if ((Cells[r, i] as Cell).IsDrawCellFrame)
+                            if (Cells[r, i].IsDrawCellFrame)
                                 g.DrawRectangle(pen, x, y, GetSpanWidth(i, Cells[r, i].ColumnSpan), RowsHeight[r]);
 
                             x += ColumWidth[i];
