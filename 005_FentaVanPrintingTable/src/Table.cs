@@ -92,12 +92,12 @@ namespace FentaVan.Printing.Table
         {
             int maxRowsOnPage = 0;
 
-            double num = 0;
+            double usedHeight = 0;
 
             for (int i = row_Start; i < Rows; i++)
             {
-                num += RowsHeight[i];
-                if (num <= residualHeight)
+                usedHeight += RowsHeight[i];
+                if (usedHeight <= residualHeight)
                     maxRowsOnPage++;
                 else
                     break;
