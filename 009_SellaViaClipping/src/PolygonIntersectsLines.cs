@@ -148,7 +148,7 @@ namespace SellaVia.Clipping
 
                 PointD point = Geo.CutLines(polygon[i].X, polygon[i].Y, polygon[j].X, polygon[j].Y, p1.X, p1.Y, p2.X, p2.Y, true, true);
 
-                if ((object)point != null)
+                if (point != null)
                     intersectionPoints.Add(new PointF((float)point.X, (float)point.Y));
             }
 
