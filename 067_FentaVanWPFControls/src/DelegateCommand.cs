@@ -13,7 +13,7 @@ namespace FentaVan.WPF.Controls
         private readonly Func<object, bool> m_canExecute;
 
         public DelegateCommand(Action<object> execute)
-            : this(execute, (Func<object, bool>)null)
+            : this(execute, null)
         {
         }
 
