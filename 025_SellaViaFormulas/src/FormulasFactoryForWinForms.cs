@@ -62,7 +62,7 @@ namespace SellaVia.Formulas
             var translateMatrix = new System.Drawing.Drawing2D.Matrix();
             // Shifts the formula up by its vertical middle, so the caller's origin sits on its
             // centre line; for example Top 2 and Height 10 gives an offset of -7.
-            translateMatrix.Translate((float)0f, -(float)(group.Bounds.Top + (group.Bounds.Height / 2)));
+            translateMatrix.Translate(0f, -(float)(group.Bounds.Top + (group.Bounds.Height / 2)));
             System.Drawing.Drawing2D.Matrix transformMatrix = g.Transform;
             // Multiply prepends by default, so the shift applies in formula space before the
             // caller's existing transform.
