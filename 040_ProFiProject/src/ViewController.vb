@@ -472,14 +472,14 @@ Imports FentaVan.Extensions
   ''' be set.
   ''' </summary>
   Private Function GetMaxCopyNumber(ByVal text As String) As Integer
-    Dim text2 As String = String.Empty
+    Dim escapedText As String = String.Empty
     For Each c As Char In text
       If m_RegExMetaChar.Contains(c) Then
-        text2 &= "\"
+        escapedText &= "\"
       End If
-      text2 &= c
+      escapedText &= c
     Next
-    text = text2
+    text = escapedText
     ' Matches the name, optional spaces, an optional "(n)", optional spaces, then the end of the
     ' text.
     Dim sPattern As String = String.Format("{0} *(\((?<num>\d*)\))? *\z", text)
