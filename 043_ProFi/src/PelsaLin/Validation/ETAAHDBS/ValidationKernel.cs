@@ -27,32 +27,32 @@ namespace ProFi.Validation.ETAAHDBS
         {
             HDBPosition position = Position;
             // Tiered reinforcement lowers the upper cot theta limit from 2.5 to 1.667.
-            double num = ((IPositionHDBS)position).Material.IsTieredReinforcement
+            double maxCotTheta = ((IPositionHDBS)position).Material.IsTieredReinforcement
                 ? 1.667
                 : 2.5;
             double cotTheta = ((IPositionHDBS)position).Material.CotTheta;
             if (cotTheta < 1.0)
             {
                 // The lower limit is cot theta = 1.0, shown as 45.0°.
-                double num2 = Math.Atan(1.0) * 180.0 / Math.PI;
+                double dataMin = Math.Atan(1.0) * 180.0 / Math.PI;
                 Add(
                     EValidationType.ERROR,
                     EValidationMessageID.ERR_EC2_CotTheta_Range,
                     "HDBS.Material.CotTheta",
                     string.Empty,
-                    Ressource.ValueRangeRessource.IsLowerThan + $" {1.0:0.###} ({num2:0.0}°).");
+                    Ressource.ValueRangeRessource.IsLowerThan + $" {1.0:0.###} ({dataMin:0.0}°).");
             }
-            else if (cotTheta > num)
+            else if (cotTheta > maxCotTheta)
             {
                 // Converts the upper limit to an angle, e.g. 2.5 gives 21.8°, 1.667 gives about
                 // 31.0°.
-                double num3 = Math.Atan(1.0 / num) * 180.0 / Math.PI;
+                double dataMax = Math.Atan(1.0 / maxCotTheta) * 180.0 / Math.PI;
                 Add(
                     EValidationType.ERROR,
                     EValidationMessageID.ERR_EC2_CotTheta_Range,
                     "HDBS.Material.CotTheta",
                     string.Empty,
-                    Ressource.ValueRangeRessource.IsGreaterThan + $" {num:0.###} ({num3:0.0}°).");
+                    Ressource.ValueRangeRessource.IsGreaterThan + $" {maxCotTheta:0.###} ({dataMax:0.0}°).");
             }
             else
             {
