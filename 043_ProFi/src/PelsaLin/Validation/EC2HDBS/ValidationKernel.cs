@@ -272,10 +272,10 @@ namespace ProFi.Validation.EC2HDBS
         private void setMessageABgreaterD()
         {
             // Only the smaller column side is tested; the message names that side.
-            bool flag = checkABgreaterD(Position, Math.Min(Position.Geometry.Column.a.get_Value(MeasurementService.MainLinearUnit), Position.Geometry.Column.b.get_Value(MeasurementService.MainLinearUnit)));
+            bool result = checkABgreaterD(Position, Math.Min(Position.Geometry.Column.a.get_Value(MeasurementService.MainLinearUnit), Position.Geometry.Column.b.get_Value(MeasurementService.MainLinearUnit)));
             double factor = getDFactorRound(Position.Common.UnitCase);
             string name = ((Position.Geometry.Column.a.get_Value(MeasurementService.MainLinearUnit) > Position.Geometry.Column.b.get_Value(MeasurementService.MainLinearUnit)) ? "Column.b" : "Column.a");
-            if (flag)
+            if (result)
             {
                 Add(EValidationType.ERROR, EValidationMessageID.ERR_ABgreaterD, name, "Slab.dm", Ressource.ValueRangeRessource.IsGreaterThan + " Slab.dm * " + factor.ToString("0.0#"));
             }
