@@ -26,8 +26,8 @@ namespace ProFi.Validation.SIA262HDBS
         /// </summary>
         protected virtual void setMessageAnchorSx()
         {
-            var flag = checkAnchorSa1();
-            if (!flag)
+            var checkResult = checkAnchorSa1();
+            if (!checkResult)
             {
                 this.Add(EValidationType.ERROR, EValidationMessageID.ERR_AnchorDistance_A1, "HDBS.AnchorConfig.Sa", "HDBS.Slab.D", String.Format(DepencyRessource.TheAnchorDistanceMayNotBeGreaterThanDmdivTanAlpha));
             }
@@ -36,11 +36,11 @@ namespace ProFi.Validation.SIA262HDBS
 
             // The second check runs only if Sa is within d / tan(alpha). Otherwise
             // ERR_AnchorDistance_A2 is removed so it cannot show alongside A1.
-            if (flag)
+            if (checkResult)
             {
 
-                flag = checkAnchorSa2();
-                if (!flag)
+                checkResult = checkAnchorSa2();
+                if (!checkResult)
                     this.Add(EValidationType.ERROR, EValidationMessageID.ERR_AnchorDistance_A2, "HDBS.AnchorConfig.Sa", "HDBS.AnchorConfig.Da", String.Format(DepencyRessource.TheAnchorDistanceMayNotBeGreaterThan25dA));
                 else
                     this.Remove(EValidationMessageID.ERR_AnchorDistance_A2);
@@ -50,20 +50,20 @@ namespace ProFi.Validation.SIA262HDBS
 
             // The diameter warnings apply only when both Sa errors are clear. Both warnings are
             // removed on any error.
-            if (flag)
+            if (checkResult)
             {
 
                 // When Da is blank, this warns that small diameters cannot reach the entered Sa.
                 // maxDa and sx are in mm and are converted to the display unit for the message.
-                flag = checkAnchorSaWarning(out double maxDa, out double sx);
-                if (!flag)
+                checkResult = checkAnchorSaWarning(out double maxDa, out double sx);
+                if (!checkResult)
                     this.Add(EValidationType.WARNING, EValidationMessageID.WAR_AnchorDistance_A, "HDBS.AnchorConfig.Sa", "HDBS.AnchorConfig.Da", String.Format(DepencyRessource.AnchorDiameterLessThanDAreNotValidForAnchorDistanceSa, ConvertLinear(maxDa).Value(MeasurementService.MainLinearUnit), ConvertLinear(sx).Value(MeasurementService.MainLinearUnit), MeasurementService.MainLinearUnit.Symbol));
                 else
                     this.Remove(EValidationMessageID.WAR_AnchorDistance_A);
 
                 // The out variable sx is reused, so the message shows the Sa read by this check.
-                flag = checkAnchorMinSaWarning(out double minDa, out sx);
-                if (!flag)
+                checkResult = checkAnchorMinSaWarning(out double minDa, out sx);
+                if (!checkResult)
                     this.Add(EValidationType.WARNING, EValidationMessageID.WAR_AnchorDistance_AMin, "HDBS.AnchorConfig.Sa", "HDBS.AnchorConfig.Da", String.Format(DepencyRessource.AnchorDiameterLessThanDAreNotValidForAnchorDistanceSa, ConvertLinear(minDa).Value(MeasurementService.MainLinearUnit), ConvertLinear(sx).Value(MeasurementService.MainLinearUnit), MeasurementService.MainLinearUnit.Symbol));
                 else
                     this.Remove(EValidationMessageID.WAR_AnchorDistance_AMin);
@@ -279,8 +279,8 @@ namespace ProFi.Validation.SIA262HDBS
         protected virtual void setMessageAnchorSy()
         {
             // max is 0 when no matching option bit is set; it is used only in the message.
-            var flag = this.checkAnchorSy(out double max);
-            if (!flag)
+            var checkResult = this.checkAnchorSy(out double max);
+            if (!checkResult)
             {
                 Add(EValidationType.ERROR, EValidationMessageID.ERR_AnchorDistance_B, "HDBS.AnchorConfig.Sb",
                     "HDBS.Slab.H",
@@ -292,10 +292,10 @@ namespace ProFi.Validation.SIA262HDBS
 
             // The Da range error for Sb is cleared whenever the 400 mm limit fails, so only one Sb
             // error shows at a time.
-            if (flag)
+            if (checkResult)
             {
-                flag = checkAnchorSy2();
-                if (!flag)
+                checkResult = checkAnchorSy2();
+                if (!checkResult)
                     this.Add(EValidationType.ERROR, EValidationMessageID.ERR_AnchorDistance_B2, "HDBS.AnchorConfig.Sb", "HDBS.AnchorConfig.Da", String.Format(DepencyRessource.TheAnchorDistanceMayNotBeGreaterThan25dA));
                 else
                     this.Remove(EValidationMessageID.ERR_AnchorDistance_B2);
@@ -303,18 +303,18 @@ namespace ProFi.Validation.SIA262HDBS
             else
                 this.Remove(EValidationMessageID.ERR_AnchorDistance_B2);
 
-            if (flag)
+            if (checkResult)
             {
 
                 // The warnings reuse the Sa message text, filled with the Sb value.
-                flag = checkAnchorSbWarning(out double maxDa, out double sy);
-                if (!flag)
+                checkResult = checkAnchorSbWarning(out double maxDa, out double sy);
+                if (!checkResult)
                     this.Add(EValidationType.WARNING, EValidationMessageID.WAR_AnchorDistance_B, "HDBS.AnchorConfig.Sb", "HDBS.AnchorConfig.Da", String.Format(DepencyRessource.AnchorDiameterLessThanDAreNotValidForAnchorDistanceSa, ConvertLinear(maxDa).Value(MeasurementService.MainLinearUnit), ConvertLinear(sy).Value(MeasurementService.MainLinearUnit), MeasurementService.MainLinearUnit.Symbol));
                 else
                     this.Remove(EValidationMessageID.WAR_AnchorDistance_B);
 
-                flag = checkAnchorMinSbWarning(out double minDa, out sy);
-                if (!flag)
+                checkResult = checkAnchorMinSbWarning(out double minDa, out sy);
+                if (!checkResult)
                     this.Add(EValidationType.WARNING, EValidationMessageID.WAR_AnchorDistance_BMin, "HDBS.AnchorConfig.Sb", "HDBS.AnchorConfig.Da", String.Format(DepencyRessource.AnchorDiameterLessThanDAreNotValidForAnchorDistanceSa, ConvertLinear(minDa).Value(MeasurementService.MainLinearUnit), ConvertLinear(sy).Value(MeasurementService.MainLinearUnit), MeasurementService.MainLinearUnit.Symbol));
                 else
                     this.Remove(EValidationMessageID.WAR_AnchorDistance_BMin);
@@ -969,8 +969,8 @@ namespace ProFi.Validation.SIA262HDBS
         /// </summary>
         private void setMessageInnerLeverArm()
         {
-            var flag = checkInnerLeverArm();
-            if (!flag)
+            var checkResult = checkInnerLeverArm();
+            if (!checkResult)
             {
                 this.Add(EValidationType.ERROR, EValidationMessageID.ERR_InnerLeverArm, "HDBS.Slab.Z", "HDBS.Slab.D", String.Format(DepencyRessource.TheInnerLeverArmMayNotBeGreaterThanDmOrSmaller05Dm));
             }
