@@ -179,7 +179,7 @@ namespace ProFi.PartsList.PartsList
         {
             for (int i = 0; i < partsListSinglePositionsList.Count; i++)
             {
-                bool flag = true;
+                bool needsNewSumRow = true;
                 for (int j = 0; j < partsListSumOfPositionsList.Count; j++)
                 {
                     // Uses PartsListSumOfPositions.Equals, which matches a single row by
@@ -188,11 +188,11 @@ namespace ProFi.PartsList.PartsList
                     if (partsListSumOfPositionsList[j].Equals(partsListSinglePositionsList[i]))
                     {
                         (partsListSumOfPositionsList[j] as PartsListSumOfPositions).Add(partsListSinglePositionsList[i]);
-                        flag = false;
+                        needsNewSumRow = false;
                         break;
                     }
                 }
-                if (flag == true)
+                if (needsNewSumRow == true)
                 {
                     partsListSumOfPositionsList.Add(new PartsListSumOfPositions(partsListSumOfPositionsList.Count + 1, partsListSinglePositionsList[i]));
                 }
