@@ -70,8 +70,7 @@ Public Class DimensionLines
             If Collection.Count > 0 Then
                 Return DirectCast(Me.Collection(0), vp_Dimensional_Line).Height
             Else
-                Dim test As Single = (New vp_Dimensional_Line(Viewport)).Height
-                Return test
+                Return (New vp_Dimensional_Line(Viewport)).Height
             End If
         End Get
     End Property
