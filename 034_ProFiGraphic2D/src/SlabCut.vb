@@ -585,8 +585,8 @@ Public Class SlabCut
 
                If TypeOf Collection(i) Is DimensionLines OrElse TypeOf Collection(i) Is vp_Dimensional_Line Then
                    If TypeOf Collection(i) Is IMouseClick Then
-                       Dim mouseClicked = CType(CObj(Collection(i)), IMouseClick)
-                       CType(CObj(mouseClicked), IMouseOver).allowMouseOver = False
+                       Dim mouseClicked = CType(Collection(i), IMouseClick)
+                       CType(mouseClicked, IMouseOver).allowMouseOver = False
                        mouseClicked.allowMouseClick = False
                    End If
 
@@ -700,7 +700,7 @@ Public Class SlabCut
            For i As Integer = 0 To Collection.Count - 1
                Dim graphicalObject As vp_ViewBase = Collection(i)
                If GetType(vp_Dimensional_Line).IsAssignableFrom(graphicalObject.GetType()) Then
-                   Dim dimLine = CType(CObj(graphicalObject), vp_Dimensional_Line)
+                   Dim dimLine = CType(graphicalObject, vp_Dimensional_Line)
                    dimLine.LineColor = colorController.DimensionLineColor
                    m_bindings.Add(LambdaBinding.BindOneWay(Of Color)(Function() colorController.DimensionLineColor, Function() dimLine.LineColor))
                    Continue For

@@ -374,7 +374,7 @@ Imports FentaVan.Extensions
   ''' Kein print
   ''' </summary>
   Public Sub DataSelectedElementChanging(ByVal sender As Object, ByVal e As EventArgs) Implements IViewController.DataSelectedElementChanging
-    Dim eH As SellaVia.Data.HandledEventArgs = TryCast(CObj(e), SellaVia.Data.HandledEventArgs)
+    Dim eH As SellaVia.Data.HandledEventArgs = TryCast(e, SellaVia.Data.HandledEventArgs)
     If eH IsNot Nothing AndAlso Me.Model IsNot Nothing Then
       ' Handled is True exactly when CommitModelChanges returns False, i.e. the position was
       ' edited and the dialog answered Cancel, or no model.
