@@ -41,7 +41,7 @@ namespace ProFi.Windows.ViewModels
     private string m_title;
     private ILoadSaveService m_loadSaveService;
     private int radRibbonViewSelectedIndex;
-    private IList<Country> m_countries = (IList<Country>) new List<Country>();
+    private IList<Country> m_countries = new List<Country>();
     private IDesignCodeService designCodeService;
     private IPosition position;
     private IViewController viewController;
@@ -91,10 +91,10 @@ namespace ProFi.Windows.ViewModels
       this.viewController = this.ServiceProvider.GetService<IViewController>();
       // Attach runs before Model is read, so the position below reflects the attached controller.
       // A model that is not an IPosition leaves position null.
-      this.viewController.Attach((IView) this);
+      this.viewController.Attach(this);
       this.position = this.viewController.Model as IPosition;
-      this.PageSettings = new DelegateCommand((Action<object>) (p => this.ServiceProvider.GetService<IPrintingService>()?.PageSettings()));
-      this.PartsList = new DelegateCommand((Action<object>) (p => this.ServiceProvider.GetService<IPartsListManager>()?.Show(p)));
+      this.PageSettings = new DelegateCommand(p => this.ServiceProvider.GetService<IPrintingService>()?.PageSettings());
+      this.PartsList = new DelegateCommand(p => this.ServiceProvider.GetService<IPartsListManager>()?.Show(p));
       ExchangeGenerator exchangeGenerator = new ExchangeGenerator(serviceProvider);
       this.m_exchangeButtons = new ObservableCollection<DataExchangeButton>();
       // The order of the buttons here is the order they appear in the ribbon.
@@ -142,25 +142,25 @@ namespace ProFi.Windows.ViewModels
     /// Each caption fills Case_Format with its number, so a format such as "Case {0}" yields "Case
     /// 1" through "Case 10".
     /// </summary>
-    public string Case1_Description => string.Format(Properties.Resources.Case_Format, (object) "1");
+    public string Case1_Description => string.Format(Properties.Resources.Case_Format, "1");
 
-    public string Case2_Description => string.Format(Properties.Resources.Case_Format, (object) "2");
+    public string Case2_Description => string.Format(Properties.Resources.Case_Format, "2");
 
-    public string Case3_Description => string.Format(Properties.Resources.Case_Format, (object) "3");
+    public string Case3_Description => string.Format(Properties.Resources.Case_Format, "3");
 
-    public string Case4_Description => string.Format(Properties.Resources.Case_Format, (object) "4");
+    public string Case4_Description => string.Format(Properties.Resources.Case_Format, "4");
 
-    public string Case5_Description => string.Format(Properties.Resources.Case_Format, (object) "5");
+    public string Case5_Description => string.Format(Properties.Resources.Case_Format, "5");
 
-    public string Case6_Description => string.Format(Properties.Resources.Case_Format, (object) "6");
+    public string Case6_Description => string.Format(Properties.Resources.Case_Format, "6");
 
-    public string Case7_Description => string.Format(Properties.Resources.Case_Format, (object) "7");
+    public string Case7_Description => string.Format(Properties.Resources.Case_Format, "7");
 
-    public string Case8_Description => string.Format(Properties.Resources.Case_Format, (object) "8");
+    public string Case8_Description => string.Format(Properties.Resources.Case_Format, "8");
 
-    public string Case9_Description => string.Format(Properties.Resources.Case_Format, (object) "9");
+    public string Case9_Description => string.Format(Properties.Resources.Case_Format, "9");
 
-    public string Case10_Description => string.Format(Properties.Resources.Case_Format, (object) "10");
+    public string Case10_Description => string.Format(Properties.Resources.Case_Format, "10");
 
     public string PageSettings_Description => Text.PageSettings;
 
@@ -181,7 +181,7 @@ namespace ProFi.Windows.ViewModels
       {
         // The setter returns early on an unchanged value, so listeners are notified only on a real
         // change.
-        if (object.Equals((object) this.m_isBackstageOpen, (object) value))
+        if (object.Equals(this.m_isBackstageOpen, value))
           return;
         this.m_isBackstageOpen = value;
         this.firePropertyChangedEvent(MainMenu.m_isBackstageOpenArgs);
@@ -216,13 +216,13 @@ namespace ProFi.Windows.ViewModels
     /// Only enabled codes are listed. The list is re-queried on every read, so it picks up the
     /// service's current state.
     /// </summary>
-    public IEnumerable<IHDBDesignCode> DesignCodes => this.designCodeService.AvailableCodes.Cast<IHDBDesignCode>().Where<IHDBDesignCode>((Func<IHDBDesignCode, bool>) (n => n.Enabled));
+    public IEnumerable<IHDBDesignCode> DesignCodes => this.designCodeService.AvailableCodes.Cast<IHDBDesignCode>().Where(n => n.Enabled);
 
     public IHDBDesignCode SelectedDesignCode
     {
       // The service's code is cast to DesignCode first, so it must be that concrete type or the
       // cast throws.
-      get => (IHDBDesignCode) (DesignCode) this.designCodeService.Code;
+      get => (DesignCode) this.designCodeService.Code;
       set
       {
         // The comparison is by ID against the position, not the service. The service is switched
@@ -275,26 +275,26 @@ namespace ProFi.Windows.ViewModels
       // The out index is received but not used here.
       CultureInfoDisplayItem[] languages = languageCollector.GetLanguages(LanguageCollector.LanguageNameDisplay.NativeName, out index);
       string name = Thread.CurrentThread.CurrentCulture.Name;
-      ImageSource imageSource = (ImageSource) null;
-      for (int index1 = 0; index1 <= languages.Length - 1; ++index1)
+      ImageSource imageSource = null;
+      for (int i = 0; i <= languages.Length - 1; ++i)
       {
         // Only cultures whose name contains a hyphen are taken, such as "de-DE". Neutral cultures
         // like "de" have no country flag and are skipped.
-        if (languages[index1].CultureInfo.Name.IndexOf("-") > -1)
+        if (languages[i].CultureInfo.Name.IndexOf("-") > -1)
         {
-          imageSource = MainMenu.loadBitmap((Bitmap) languageCollector.GetNationalFlag(languages[index1].CultureInfo));
+          imageSource = MainMenu.loadBitmap((Bitmap) languageCollector.GetNationalFlag(languages[i].CultureInfo));
           if (imageSource == null)
           {
             // Without a flag, a blank white 16×16 image stands in, so every listed language still
             // has an image.
             Bitmap source = new Bitmap(16, 16);
-            Graphics.FromImage((Image) source).Clear(System.Drawing.Color.White);
+            Graphics.FromImage(source).Clear(System.Drawing.Color.White);
             imageSource = MainMenu.loadBitmap(source);
           }
           // A language is added only if ProgramProperties.UI_Languages lists its culture name. The
           // flag is built before this check either way.
-          if (ProgramProperties.UI_Languages.Contains(languages[index1].CultureInfo.Name))
-            this.m_countries.Add(new Country(languages[index1].CultureInfo, languages[index1].DisplayName, imageSource));
+          if (ProgramProperties.UI_Languages.Contains(languages[i].CultureInfo.Name))
+            this.m_countries.Add(new Country(languages[i].CultureInfo, languages[i].DisplayName, imageSource));
         }
       }
     }
@@ -302,7 +302,7 @@ namespace ProFi.Windows.ViewModels
     private static BitmapSource loadBitmap(Bitmap source)
     {
       // A null bitmap yields null, which the caller treats as "no flag".
-      return source != null ? Imaging.CreateBitmapSourceFromHBitmap(source.GetHbitmap(), IntPtr.Zero, System.Windows.Int32Rect.Empty, BitmapSizeOptions.FromEmptyOptions()) : (BitmapSource) null;
+      return source != null ? Imaging.CreateBitmapSourceFromHBitmap(source.GetHbitmap(), IntPtr.Zero, System.Windows.Int32Rect.Empty, BitmapSizeOptions.FromEmptyOptions()) : null;
     }
 
     public bool IsCase1
@@ -524,7 +524,7 @@ namespace ProFi.Windows.ViewModels
       EApplication source = EApplication.ProFi;
       EApplication target = EApplication.BrariTor;
       ExchangeGenerator dataGenerator = new ExchangeGenerator(this.ServiceProvider);
-      DataExchange.Create(source, target, (DataGenerator) dataGenerator).ToCommandLine("BrariTor-trunk\\bin\\Debug\\BrariTor.exe");
+      DataExchange.Create(source, target, dataGenerator).ToCommandLine("BrariTor-trunk\\bin\\Debug\\BrariTor.exe");
     }
   }
 }
