@@ -116,7 +116,7 @@ Public Class SlabCutGraphicSingleFoundation
         bar.MoveTo(p.X, p.Y)
 
         'Dimensionslinien einfügen
-        '#5347 Dimensionslinien für Bewehrungsstäbe bilden nur die statische Verankerung oder setzen der Laschen ab entsprechendem Werker (h = x1+x2+...) ab. Bei Winkellaschen die Dimensionslinien nun auch in der Skizze darstellen
+        'Dimensionslinien für Bewehrungsstäbe bilden nur die statische Verankerung oder setzen der Laschen ab entsprechendem Werker (h = x1+x2+...) ab. Bei Winkellaschen die Dimensionslinien nun auch in der Skizze darstellen
         setDimensionLines(bar)
 
     End Sub

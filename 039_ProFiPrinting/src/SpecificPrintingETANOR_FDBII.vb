@@ -41,7 +41,6 @@ Public Class SpecificPrintingETANOR_FDBII : Inherits SpecificPrintingETA_FDBII
   ''' <returns>True if an error occured</returns>
   ''' <remarks></remarks>
   Protected Overrides Function PrintRoh_LT_MinRoh(ByVal g As Drawing.Graphics, ByVal results As Contracts.IReinforcementRatioResult) As Boolean
-    'No Output since #10529
     Return False
   End Function
 
