@@ -270,7 +270,7 @@ Namespace HDBS
     Private m_da As IMeasurementProperty(Of Linear) = Nothing
     Private m_sa As IMeasurementProperty(Of Linear) = Nothing
     Private m_sb As IMeasurementProperty(Of Linear) = Nothing
-    Private m_inputOptions As EAnchorInputOption = CType(5, EAnchorInputOption)
+    Private m_inputOptions As EAnchorInputOption = EAnchorInputOption.AutoA Or EAnchorInputOption.AutoB
     ''' <summary>
     ''' These defaults hold for new instances and survive an XML load that lacks the element.
     ''' </summary>
