@@ -197,14 +197,14 @@ Public Class RequestManagerBase
                 SetRhoXY(request.Answer)
 
             Case "RhoAsxAsyOption"
-                Dim ast As Double = request.Answer.Params("asx")
-                Dim ass As Double = request.Answer.Params("asy")
+                Dim asx As Double = request.Answer.Params("asx")
+                Dim asy As Double = request.Answer.Params("asy")
 
                 ' Unlike SetRhoXY, this branch leaves the input option unchanged and writes
                 ' into the current provider cast to reinfArea.
                 Dim rhoXData As reinfArea = TryCast(Position.Geometry.Slab.RhoProvider, reinfArea)
-                rhoXData.AsX(Measurement.Surface.mm2) = ast
-                rhoXData.AsY(Measurement.Surface.mm2) = ass
+                rhoXData.AsX(Measurement.Surface.mm2) = asx
+                rhoXData.AsY(Measurement.Surface.mm2) = asy
 
         End Select
 
