@@ -155,8 +155,8 @@ Namespace HDBS
         ''' </summary>
         Private Sub SetDimensionLines()
 
-            ' ppp.X is a running cursor, so each segment starts where the previous one ended.
-            Dim ppp As New PointF(0.0, 0.0)
+            ' cursor.X moves along the rail, so each segment starts where the previous one ended.
+            Dim cursor As New PointF(0.0, 0.0)
             Dim colorProxy = m_serviceProvider.GetService(Of ColorProxyController)()
 
             ' Add the element dimension line
@@ -169,8 +169,8 @@ Namespace HDBS
 
                 Add(studRailElementDimension)
                 ' The first segment runs from the rail start to the first anchor.
-                studRailElementDimension.SetValue(ppp.X, ppp.Y, ppp.X + ConvertLinear(_studRailElement.Anchors(0).Distance).Value(measurementUnit), 0, "")
-                ppp.X += ConvertLinear(_studRailElement.Anchors(0).Distance).Value(measurementUnit)
+                studRailElementDimension.SetValue(cursor.X, cursor.Y, cursor.X + ConvertLinear(_studRailElement.Anchors(0).Distance).Value(measurementUnit), 0, "")
+                cursor.X += ConvertLinear(_studRailElement.Anchors(0).Distance).Value(measurementUnit)
             End If
 
             ' Add the anchor to anchor dimension line - only if there more than two anchors
@@ -196,8 +196,8 @@ Namespace HDBS
                 ' The line spans the summed spacings, but the label shows only the count and the
                 ' second anchor's spacing. Distances 50, 100, 100 and 100 mm give a 30 long
                 ' segment labelled 3x10 when the secondary unit is cm.
-                anchorsDimension.SetValue(ppp.X, ppp.Y, ppp.X + distAnchorToAnchor, 0, String.Format("{0}x{1}", _studRailElement.Anchors.Count - 1, MeasurementConverter(_studRailElement.Anchors(1).Distance)))
-                ppp.X += distAnchorToAnchor
+                anchorsDimension.SetValue(cursor.X, cursor.Y, cursor.X + distAnchorToAnchor, 0, String.Format("{0}x{1}", _studRailElement.Anchors.Count - 1, MeasurementConverter(_studRailElement.Anchors(1).Distance)))
+                cursor.X += distAnchorToAnchor
             Else
                 ' Exactly two anchors get one unlabelled segment. One anchor gets only the first
                 ' segment.
@@ -210,8 +210,8 @@ Namespace HDBS
                     m_bindings.Add(LambdaBinding.BindOneWay(Function() colorProxy.DimensionLineColor, Function() anchorsDimension.LineColor))
 
                     Add(anchorsDimension)
-                    anchorsDimension.SetValue(ppp.X, ppp.Y, ppp.X + ConvertLinear(_studRailElement.Anchors(1).Distance).Value(measurementUnit), 0, "")
-                    ppp.X += ConvertLinear(_studRailElement.Anchors(1).Distance).Value(measurementUnit)
+                    anchorsDimension.SetValue(cursor.X, cursor.Y, cursor.X + ConvertLinear(_studRailElement.Anchors(1).Distance).Value(measurementUnit), 0, "")
+                    cursor.X += ConvertLinear(_studRailElement.Anchors(1).Distance).Value(measurementUnit)
                 End If
             End If
 
@@ -224,8 +224,8 @@ Namespace HDBS
 
             Add(totalDimension)
             ' Always ends at Length. The segment covers whatever the segments before it left. With
-            ' no anchors, ppp.X is 0 and it spans the whole rail.
-            totalDimension.SetValue(ppp.X, ppp.Y, ppp.X + (ConvertLinear(_studRailElement.Length).Value(measurementUnit) - ppp.X), 0, "")
+            ' no anchors, cursor.X is 0 and it spans the whole rail.
+            totalDimension.SetValue(cursor.X, cursor.Y, cursor.X + (ConvertLinear(_studRailElement.Length).Value(measurementUnit) - cursor.X), 0, "")
 
         End Sub
 
