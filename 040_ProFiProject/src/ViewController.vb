@@ -374,7 +374,7 @@ Imports FentaVan.Extensions
   ''' Kein print
   ''' </summary>
   Public Sub DataSelectedElementChanging(ByVal sender As Object, ByVal e As EventArgs) Implements IViewController.DataSelectedElementChanging
-    Dim eH As SellaVia.Data.HandledEventArgs = TryCast(CObj(e), SellaVia.Data.HandledEventArgs)
+    Dim eH As SellaVia.Data.HandledEventArgs = TryCast(e, SellaVia.Data.HandledEventArgs)
     If eH IsNot Nothing AndAlso Me.Model IsNot Nothing Then
       ' Handled is True exactly when CommitModelChanges returns False, i.e. the position was
       ' edited and the dialog answered Cancel, or no model.
@@ -472,14 +472,14 @@ Imports FentaVan.Extensions
   ''' be set.
   ''' </summary>
   Private Function GetMaxCopyNumber(ByVal text As String) As Integer
-    Dim text2 As String = String.Empty
+    Dim escapedText As String = String.Empty
     For Each c As Char In text
       If m_RegExMetaChar.Contains(c) Then
-        text2 &= "\"
+        escapedText &= "\"
       End If
-      text2 &= c
+      escapedText &= c
     Next
-    text = text2
+    text = escapedText
     ' Matches the name, optional spaces, an optional "(n)", optional spaces, then the end of the
     ' text.
     Dim sPattern As String = String.Format("{0} *(\((?<num>\d*)\))? *\z", text)
