@@ -219,57 +219,57 @@ namespace Pririra.Calculation.ETA
                     // both sides, with no girder at either end. Example: b = 400,
                     // DistanceBesideColumn = 100 and two girders give spacing 600 / 3 = 200, at y
                     // = -100 and +100.
-                    double num = (2.0 * model.LatticeGirder.DistanceBesideColumn + columnDimensionY) / (numberOfFrontGirders + 1.0);
-                    double num2 = -(columnDimensionY / 2.0 + model.LatticeGirder.DistanceBesideColumn);
+                    double yGirdersDist = (2.0 * model.LatticeGirder.DistanceBesideColumn + columnDimensionY) / (numberOfFrontGirders + 1.0);
+                    double firstDistanceFront = -(columnDimensionY / 2.0 + model.LatticeGirder.DistanceBesideColumn);
                     double ls = this.GirderLengthFrontOfColumn(model.ls_req);
-                    // val is the minimum front-girder length, derived from 1.125 * d_crit. The
+                    // minLength is the minimum front-girder length, derived from 1.125 * d_crit. The
                     // actual length ls is never below it.
-                    double val = this.GirderLengthFrontOfColumn(model.Slab.d_crit * 1.125);
-                    ls = Math.Max(ls, val);
+                    double minLength = this.GirderLengthFrontOfColumn(model.Slab.d_crit * 1.125);
+                    ls = Math.Max(ls, minLength);
 
                     for (int numFrontGirders = 0; numFrontGirders < numberOfFrontGirders; numFrontGirders++)
                     {
-                        double num3 = num2 + (numFrontGirders + 1) * num;
+                        double itemDistance = firstDistanceFront + (numFrontGirders + 1) * yGirdersDist;
                         // A single front girder beyond YMax is pulled back onto YMax. The value is
                         // rounded to 4 decimals so the 0.0001 tolerance in the next check accepts
                         // it.
-                        if (num3 - columnDimensionY / 2.0 > YMax && numFrontGirders == 0 && numberOfFrontGirders == 1)  num3 = System.Math.Round(YMax + columnDimensionY / 2.0,4);
-                        if (num3 - columnDimensionY / 2.0 <= YMax + 0.0001)
+                        if (itemDistance - columnDimensionY / 2.0 > YMax && numFrontGirders == 0 && numberOfFrontGirders == 1)  itemDistance = System.Math.Round(YMax + columnDimensionY / 2.0,4);
+                        if (itemDistance - columnDimensionY / 2.0 <= YMax + 0.0001)
                         {
                             // Each front position gets a mirrored pair, one in front of each
                             // column face at distance dx, pointing away from the column.
-                            LatticeGirderFDBII latticeGirderFDB2 = new LatticeGirderFDBII(new Vector2D(columnDimensionX / 2.0 + dx, num3), new Vector2D(this.direktion), ls, h, model.LatticeGirder.UpperLoopOfDiagonals, model.LatticeGirder.DirectionOfLoad == EDirectionOfLoad.Compression);
+                            LatticeGirderFDBII latticeGirderFDB2 = new LatticeGirderFDBII(new Vector2D(columnDimensionX / 2.0 + dx, itemDistance), new Vector2D(this.direktion), ls, h, model.LatticeGirder.UpperLoopOfDiagonals, model.LatticeGirder.DirectionOfLoad == EDirectionOfLoad.Compression);
                             latticeGirderFDB2.IsInZoneC = true;
-                            latticeGirderFDB2.MinLength = val;
+                            latticeGirderFDB2.MinLength = minLength;
                             latticeGirderFDB2.IsFrontOfColumn = true;
                             LatticeGirderFDBII latticeGirderFDB3 = latticeGirderFDB2;
                             latticeGirderArrangement.LatticeGirders.Add(latticeGirderFDB3);
 
-                            LatticeGirderFDBII latticeGirderFDB4 = new LatticeGirderFDBII(new Vector2D(-columnDimensionX / 2.0 - dx, num3), new Vector2D(this.direktion * (-1.0)), ls, h, model.LatticeGirder.UpperLoopOfDiagonals, model.LatticeGirder.DirectionOfLoad == EDirectionOfLoad.Compression);
+                            LatticeGirderFDBII latticeGirderFDB4 = new LatticeGirderFDBII(new Vector2D(-columnDimensionX / 2.0 - dx, itemDistance), new Vector2D(this.direktion * (-1.0)), ls, h, model.LatticeGirder.UpperLoopOfDiagonals, model.LatticeGirder.DirectionOfLoad == EDirectionOfLoad.Compression);
                             latticeGirderFDB4.IsInZoneC = true;
-                            latticeGirderFDB4.MinLength = val;
+                            latticeGirderFDB4.MinLength = minLength;
                             latticeGirderFDB4.IsFrontOfColumn = true;
                             LatticeGirderFDBII latticeGirderFDB5 = latticeGirderFDB4;
                             latticeGirderArrangement.LatticeGirders.Add(latticeGirderFDB5);
                         }
-                        else if (numFrontGirders == numberOfFrontGirders - 1 && num3 - columnDimensionY / 2.0 > edgeDistance - cu - girderWidth / 2.0 + 0.0001)
+                        else if (numFrontGirders == numberOfFrontGirders - 1 && itemDistance - columnDimensionY / 2.0 > edgeDistance - cu - girderWidth / 2.0 + 0.0001)
                         {
                             double YMax2 = edgeDistance - cu - girderWidth / 2.0 + columnDimensionY / 2.0;
-                            double num5 = num2 + numFrontGirders * num;
+                            double previousItemDistance = firstDistanceFront + numFrontGirders * yGirdersDist;
                             // The replacement girder at the edge limit is placed only if it is at
                             // least 60 from the previous regular position.
-                            if (YMax2 - num5 >= 60.0)
+                            if (YMax2 - previousItemDistance >= 60.0)
                             {
                                 LatticeGirderFDBII latticeGirderFDB6 = new LatticeGirderFDBII(new Vector2D(columnDimensionX / 2.0 + dx, YMax2), new Vector2D(direktion), ls, h, model.LatticeGirder.UpperLoopOfDiagonals, model.LatticeGirder.DirectionOfLoad == EDirectionOfLoad.Compression);
                                 latticeGirderFDB6.IsInZoneC = true;
-                                latticeGirderFDB6.MinLength = val;
+                                latticeGirderFDB6.MinLength = minLength;
                                 latticeGirderFDB6.IsFrontOfColumn = true;
                                 LatticeGirderFDBII latticeGirderFDB7 = latticeGirderFDB6;
                                 latticeGirderArrangement.LatticeGirders.Add(latticeGirderFDB7);
 
                                 LatticeGirderFDBII latticeGirderFDB8 = new LatticeGirderFDBII(new Vector2D(-columnDimensionX / 2.0 - dx, YMax2), new Vector2D(direktion * (-1.0)), ls, h, model.LatticeGirder.UpperLoopOfDiagonals, model.LatticeGirder.DirectionOfLoad == EDirectionOfLoad.Compression);
                                 latticeGirderFDB8.IsInZoneC = true;
-                                latticeGirderFDB8.MinLength = val;
+                                latticeGirderFDB8.MinLength = minLength;
                                 latticeGirderFDB8.IsFrontOfColumn = true;
                                 LatticeGirderFDBII latticeGirderFDB9 = latticeGirderFDB8;
                                 latticeGirderArrangement.LatticeGirders.Add(latticeGirderFDB9);
@@ -283,82 +283,82 @@ namespace Pririra.Calculation.ETA
                     double ls3 = GirderLengthBesideOfColumn(model.Slab.d_crit + (columnDimensionX - defaultJointWidth) / 2.0 - offsetX0);
                     double ls4 = GirderLengthBesideOfColumn(model.Slab.d_crit + (columnDimensionX - defaultJointWidth) / 2.0 + offsetX0);
 
-                    double num6 = 0.0;
-                    num2 = columnDimensionY / 2.0 + DistanceBesideOfFirstGirder(model, numberOfBesidesGirders2);
-                    // num7 is the x position of the beside girders, at the joint edge corrected
+                    double lgPosition = 0.0;
+                    firstDistanceFront = columnDimensionY / 2.0 + DistanceBesideOfFirstGirder(model, numberOfBesidesGirders2);
+                    // jointW is the x position of the beside girders, at the joint edge corrected
                     // for the difference between a and a1.
-                    double num7 = defaultJointWidth / 2.0 + (columnDimensionX - columnDimensionX1) / 2.0;
+                    double jointW = defaultJointWidth / 2.0 + (columnDimensionX - columnDimensionX1) / 2.0;
 
                     // Continuous beside girders on the edge side (positive y). The first gap is
                     // 0.5 * d_crit when there are at most two girders, otherwise axisDistance.
                     // Every later gap is axisDistance.
                     for (int numBesideGirders = 0; numBesideGirders < numberOfBesidesGirders2; numBesideGirders++)
                     {
-                        // num6 keeps the last edge-side position, including the one that caused
+                        // lgPosition keeps the last edge-side position, including the one that caused
                         // the break. The additional-girder loop below continues from it.
-                        num6 = num2;
+                        lgPosition = firstDistanceFront;
                         // Stops at the first position beyond YMax, so the edge side may get fewer
                         // continuous girders than requested.
-                        if (num6 - columnDimensionY / 2.0 > YMax)
+                        if (lgPosition - columnDimensionY / 2.0 > YMax)
                         {
                             break;
                         }
                         LatticeGirderFDBII latticeGirderFDB;
-                        ls = Math.Max(ls3, BesidesGirderLength(num7 + offsetX0, num2, model.ls_req));
-                        latticeGirderFDB = new LatticeGirderFDBII(new Vector2D(num7 + offsetX0, num2), new Vector2D(direktion), ls, h, model.LatticeGirder.UpperLoopOfDiagonals, false);
+                        ls = Math.Max(ls3, BesidesGirderLength(jointW + offsetX0, firstDistanceFront, model.ls_req));
+                        latticeGirderFDB = new LatticeGirderFDBII(new Vector2D(jointW + offsetX0, firstDistanceFront), new Vector2D(direktion), ls, h, model.LatticeGirder.UpperLoopOfDiagonals, false);
                         latticeGirderFDB.IsInZoneC = true;
                         latticeGirderFDB.MinLength = ls3;
                         LatticeGirderFDBII latticeGirderFDB2 = latticeGirderFDB;
                         latticeGirderArrangement.LatticeGirders.Add(latticeGirderFDB2);
 
-                        ls = Math.Max(ls4, BesidesGirderLength(num7 - offsetX0, num2, model.ls_req));
-                        latticeGirderFDB = new LatticeGirderFDBII(new Vector2D(-num7 + offsetX0, num2), new Vector2D(direktion * -1.0), ls, h, model.LatticeGirder.UpperLoopOfDiagonals, false);
+                        ls = Math.Max(ls4, BesidesGirderLength(jointW - offsetX0, firstDistanceFront, model.ls_req));
+                        latticeGirderFDB = new LatticeGirderFDBII(new Vector2D(-jointW + offsetX0, firstDistanceFront), new Vector2D(direktion * -1.0), ls, h, model.LatticeGirder.UpperLoopOfDiagonals, false);
                         latticeGirderFDB.IsInZoneC = true;
                         latticeGirderFDB.MinLength = ls4;
                         latticeGirderFDB2 = latticeGirderFDB;
                         latticeGirderArrangement.LatticeGirders.Add(latticeGirderFDB2);
                         if (numBesideGirders == 0)
                         {
-                            num2 += ((numberOfBesidesGirders2 <= 2) ? (0.5 * model.Slab.d_crit) : axisDistance);
+                            firstDistanceFront += ((numberOfBesidesGirders2 <= 2) ? (0.5 * model.Slab.d_crit) : axisDistance);
                         }
                         else
                         {
-                            num2 += axisDistance;
+                            firstDistanceFront += axisDistance;
                         }
                     }
                     double YMax3 = 0.0;
-                    num2 = columnDimensionY / 2.0 + DistanceBesideOfFirstGirder(model, numberOfBesidesGirders2);
+                    firstDistanceFront = columnDimensionY / 2.0 + DistanceBesideOfFirstGirder(model, numberOfBesidesGirders2);
 
                     // The same continuous girders on the inner side (negative y). This side has no
                     // YMax limit, and YMax3 ends at the last position for the next loop.
                     for (int numBesideGirders = 0; numBesideGirders < numberOfBesidesGirders2; numBesideGirders++)
                     {
-                        YMax3 = num2;
-                        ls = Math.Max(ls3, BesidesGirderLength(num7 + offsetX0, num2, model.ls_req));
+                        YMax3 = firstDistanceFront;
+                        ls = Math.Max(ls3, BesidesGirderLength(jointW + offsetX0, firstDistanceFront, model.ls_req));
                         LatticeGirderFDBII latticeGirderFDB;
-                        latticeGirderFDB = new LatticeGirderFDBII(new Vector2D(num7 + offsetX0, -num2), new Vector2D(direktion), ls, h, model.LatticeGirder.UpperLoopOfDiagonals, false);
+                        latticeGirderFDB = new LatticeGirderFDBII(new Vector2D(jointW + offsetX0, -firstDistanceFront), new Vector2D(direktion), ls, h, model.LatticeGirder.UpperLoopOfDiagonals, false);
                         latticeGirderFDB.IsInZoneC = true;
                         latticeGirderFDB.MinLength = ls3;
                         LatticeGirderFDBII latticeGirderFDB2 = latticeGirderFDB;
                         latticeGirderArrangement.LatticeGirders.Add(latticeGirderFDB2);
 
-                        ls = Math.Max(ls4, BesidesGirderLength(num7 - offsetX0, num2, model.ls_req));
-                        latticeGirderFDB = new LatticeGirderFDBII(new Vector2D(-num7 + offsetX0, -num2), new Vector2D(direktion * -1.0), ls, h, model.LatticeGirder.UpperLoopOfDiagonals, false);
+                        ls = Math.Max(ls4, BesidesGirderLength(jointW - offsetX0, firstDistanceFront, model.ls_req));
+                        latticeGirderFDB = new LatticeGirderFDBII(new Vector2D(-jointW + offsetX0, -firstDistanceFront), new Vector2D(direktion * -1.0), ls, h, model.LatticeGirder.UpperLoopOfDiagonals, false);
                         latticeGirderFDB.IsInZoneC = true;
                         latticeGirderFDB.MinLength = ls4;
                         latticeGirderFDB2 = latticeGirderFDB;
                         latticeGirderArrangement.LatticeGirders.Add(latticeGirderFDB2);
                         if (numBesideGirders == 0)
                         {
-                            num2 += ((numberOfBesidesGirders2 <= 2) ? (0.5 * model.Slab.d_crit) : axisDistance);
+                            firstDistanceFront += ((numberOfBesidesGirders2 <= 2) ? (0.5 * model.Slab.d_crit) : axisDistance);
                         }
                         else
                         {
-                            num2 += axisDistance;
+                            firstDistanceFront += axisDistance;
                         }
                     }
                     // From here on, additional girders are spaced 0.75 * d_crit apart.
-                    num = 0.75 * model.Slab.d_crit;
+                    yGirdersDist = 0.75 * model.Slab.d_crit;
 
                     double ls1;
                     double ls2;
@@ -380,25 +380,25 @@ namespace Pririra.Calculation.ETA
                     // Adds girders on the edge side while another axisDistance step still stays
                     // within xMax. When a full spacing would overshoot, the girder is placed at
                     // the xMax limit.
-                    while (num6 + axisDistance - columnDimensionY / 2.0 <= xMax)
+                    while (lgPosition + axisDistance - columnDimensionY / 2.0 <= xMax)
                     {
-                        if (num6 + num + girderWidth / 4.0 - columnDimensionY / 2.0 > xMax)
+                        if (lgPosition + yGirdersDist + girderWidth / 4.0 - columnDimensionY / 2.0 > xMax)
                         {
-                            num6 = columnDimensionY / 2.0 + xMax - girderWidth / 4.0;
+                            lgPosition = columnDimensionY / 2.0 + xMax - girderWidth / 4.0;
                         }
                         else
                         {
-                            num6 += num;
+                            lgPosition += yGirdersDist;
                         }
-                        ls = BesidesGirderLength(num7 + offsetX0, num6, model.ls_req);
+                        ls = BesidesGirderLength(jointW + offsetX0, lgPosition, model.ls_req);
                         LatticeGirderFDBII latticeGirderFDB4;
-                        latticeGirderFDB4 = new LatticeGirderFDBII(new Vector2D(num7 + offsetX0, num6), new Vector2D(direktion), ls, h, model.LatticeGirder.UpperLoopOfDiagonals, false);
+                        latticeGirderFDB4 = new LatticeGirderFDBII(new Vector2D(jointW + offsetX0, lgPosition), new Vector2D(direktion), ls, h, model.LatticeGirder.UpperLoopOfDiagonals, false);
                         latticeGirderFDB4.MinLength = ls1;
                         LatticeGirderFDBII item = latticeGirderFDB4;
                         latticeGirderArrangement.LatticeGirders.Add(item);
 
-                        ls = BesidesGirderLength(num7 - offsetX0, num6, model.ls_req);
-                        latticeGirderFDB4 = new LatticeGirderFDBII(new Vector2D(-num7 + offsetX0, num6), new Vector2D(direktion * -1.0), ls, h, model.LatticeGirder.UpperLoopOfDiagonals, false);
+                        ls = BesidesGirderLength(jointW - offsetX0, lgPosition, model.ls_req);
+                        latticeGirderFDB4 = new LatticeGirderFDBII(new Vector2D(-jointW + offsetX0, lgPosition), new Vector2D(direktion * -1.0), ls, h, model.LatticeGirder.UpperLoopOfDiagonals, false);
                         latticeGirderFDB4.MinLength = ls2;
                         item = latticeGirderFDB4;
                         latticeGirderArrangement.LatticeGirders.Add(item);
@@ -410,7 +410,7 @@ namespace Pririra.Calculation.ETA
                     // always places at least one girder, marked as the outermost.
                     while (YMax3 + axisDistance - columnDimensionY / 2.0 <= model.ls_req || !isOutermostGirder)
                     {
-                        if (YMax3 + num + girderWidth / 4.0 - columnDimensionY / 2.0 > model.ls_req)
+                        if (YMax3 + yGirdersDist + girderWidth / 4.0 - columnDimensionY / 2.0 > model.ls_req)
                         {
                             double oldYMax3 = YMax3;
                             // The outermost girder sits at ls_req less a quarter girder width from
@@ -419,7 +419,7 @@ namespace Pririra.Calculation.ETA
                             YMax3 = columnDimensionY / 2.0 + model.ls_req - girderWidth / 4.0;
                             // A gap shorter than the regular spacing marks the outermost girder
                             // for central shortening.
-                            shortenCentrale = YMax3 - oldYMax3 < num;
+                            shortenCentrale = YMax3 - oldYMax3 < yGirdersDist;
                             if (YMax3 - oldYMax3 < axisDistance)
                             {
                                 YMax3 = oldYMax3 + axisDistance;
@@ -428,27 +428,27 @@ namespace Pririra.Calculation.ETA
                         }
                         else
                         {
-                            YMax3 += num;
+                            YMax3 += yGirdersDist;
                         }
 
-                        ls = BesidesGirderLength(num7 + offsetX0, YMax3, model.ls_req);
+                        ls = BesidesGirderLength(jointW + offsetX0, YMax3, model.ls_req);
                         // The shortened outermost girder gets minGirderLength only on a side whose
                         // offset condition holds. It uses offsetX0 > -1 here and offsetX0 < 1 for
                         // the other side.
                         if (shortenCentrale && offsetX0 > -1)
                             ls = minGirderLength;
 
-                        LatticeGirderFDBII latticeGirderFDB4 = new LatticeGirderFDBII(new Vector2D(num7 + offsetX0, -YMax3), new Vector2D(direktion), ls, h, model.LatticeGirder.UpperLoopOfDiagonals, false);
+                        LatticeGirderFDBII latticeGirderFDB4 = new LatticeGirderFDBII(new Vector2D(jointW + offsetX0, -YMax3), new Vector2D(direktion), ls, h, model.LatticeGirder.UpperLoopOfDiagonals, false);
                         latticeGirderFDB4.MinLength = ls1;
                         latticeGirderFDB4.IsOutermostGirder = isOutermostGirder;
                         LatticeGirderFDBII item = latticeGirderFDB4;
                         latticeGirderArrangement.LatticeGirders.Add(item);
 
-                        ls = BesidesGirderLength(num7 - offsetX0, YMax3, model.ls_req);
+                        ls = BesidesGirderLength(jointW - offsetX0, YMax3, model.ls_req);
                         if (shortenCentrale && offsetX0 < 1)
                             ls = minGirderLength;
 
-                        latticeGirderFDB4 = new LatticeGirderFDBII(new Vector2D(-num7 + offsetX0, -YMax3), new Vector2D(direktion * -1.0), ls, h, model.LatticeGirder.UpperLoopOfDiagonals, false);
+                        latticeGirderFDB4 = new LatticeGirderFDBII(new Vector2D(-jointW + offsetX0, -YMax3), new Vector2D(direktion * -1.0), ls, h, model.LatticeGirder.UpperLoopOfDiagonals, false);
                         latticeGirderFDB4.MinLength = ls2;
                         latticeGirderFDB4.IsOutermostGirder = isOutermostGirder;
                         item = latticeGirderFDB4;
@@ -540,7 +540,7 @@ namespace Pririra.Calculation.ETA
 
         #region creates Arrangements without double shear load cleats
         /// <summary>
-        /// Girders running in -y. The beside girders all start at num7, measured from the edge less
+        /// Girders running in -y. The beside girders all start at besideGirdersY, measured from the edge less
         /// the top cover returned by GetConcreteCoverTop_co.
         /// </summary>
         private void BuildArrangementsParallelB_withOut_JointPerpendicularToFDB(ILatticeGirderArrangementStrategyModel model, double h)
@@ -559,70 +559,70 @@ namespace Pririra.Calculation.ETA
                     base.Arrangements.Add(latticeGirderArrangement);
                     // Front girders are spread evenly over a plus the clearance on both sides, the
                     // same scheme as in ParallelA, but along x.
-                    double num5 = (2.0 * model.LatticeGirder.DistanceBesideColumn + this.columnDimensionX) / ((double)numberOfFrontGirders + 1.0);
+                    double xGirdersDist = (2.0 * model.LatticeGirder.DistanceBesideColumn + this.columnDimensionX) / ((double)numberOfFrontGirders + 1.0);
                     double dx = Math.Min(model.LatticeGirder.DistanceToFaceOfColumn, 0.35 * model.Slab.d_crit);
-                    double num6 = -(this.columnDimensionX / 2.0 + model.LatticeGirder.DistanceBesideColumn);
-                    // num7 is the common start y of the beside girders. It is the edge distance
+                    double xStart1 = -(this.columnDimensionX / 2.0 + model.LatticeGirder.DistanceBesideColumn);
+                    // besideGirdersY is the common start y of the beside girders. It is the edge distance
                     // plus half of b, less the cover.
-                    double num7 = edgeDistance + columnDimensionY / 2.0 - cu;
-                    double num8 = GirderLengthFrontOfColumn(model.ls_req);
-                    double val = GirderLengthFrontOfColumn(model.Slab.d_crit * 1.125);
-                    num8 = Math.Max(num8, val);
+                    double besideGirdersY = edgeDistance + columnDimensionY / 2.0 - cu;
+                    double ls = GirderLengthFrontOfColumn(model.ls_req);
+                    double minLength = GirderLengthFrontOfColumn(model.Slab.d_crit * 1.125);
+                    ls = Math.Max(ls, minLength);
                     for (int numFrontGirders = 0; numFrontGirders < numberOfFrontGirders; numFrontGirders++)
                     {
-                        Pririra.Calculation.Contracts.LatticeGirderFDBII latticeGirderFDBII = new Pririra.Calculation.Contracts.LatticeGirderFDBII(new Vector2D(num6 + ((double)numFrontGirders + 1.0) * num5, -columnDimensionY / 2.0 - dx), new Vector2D(direktion), num8, h, model.LatticeGirder.UpperLoopOfDiagonals, model.LatticeGirder.DirectionOfLoad == EDirectionOfLoad.Compression);
+                        Pririra.Calculation.Contracts.LatticeGirderFDBII latticeGirderFDBII = new Pririra.Calculation.Contracts.LatticeGirderFDBII(new Vector2D(xStart1 + ((double)numFrontGirders + 1.0) * xGirdersDist, -columnDimensionY / 2.0 - dx), new Vector2D(direktion), ls, h, model.LatticeGirder.UpperLoopOfDiagonals, model.LatticeGirder.DirectionOfLoad == EDirectionOfLoad.Compression);
                         latticeGirderFDBII.IsInZoneC = true;
-                        latticeGirderFDBII.MinLength = val;
+                        latticeGirderFDBII.MinLength = minLength;
                         latticeGirderFDBII.IsFrontOfColumn = true;
                         Pririra.Calculation.Contracts.LatticeGirderFDBII latticeGirderFDB12 = latticeGirderFDBII;
                         latticeGirderArrangement.LatticeGirders.Add(latticeGirderFDB12);
                     }
                     // Minimum length of the beside girders: the full depth from the edge past the
                     // column plus d_crit, rounded up in 200 steps.
-                    val = GirderLengthBesideOfColumn(edgeDistance + model.Slab.d_crit + columnDimensionY - cu);
+                    minLength = GirderLengthBesideOfColumn(edgeDistance + model.Slab.d_crit + columnDimensionY - cu);
                     double longGirderBesidesColumn1X = 0.0;
-                    num6 = this.columnDimensionX / 2.0 + DistanceBesideOfFirstGirder(model, numberOfBesidesGirders2);
+                    xStart1 = this.columnDimensionX / 2.0 + DistanceBesideOfFirstGirder(model, numberOfBesidesGirders2);
                     // Continuous beside girders on the positive-x side. Their first gap follows
                     // the same rule as in ParallelA.
                     for (int numBesideGirders = 0; numBesideGirders < numberOfBesidesGirders2; numBesideGirders++)
                     {
-                        num8 = Math.Max(val, BesidesGirderLength_withOut_JointPerpendicularToFDB(num6, defaultJointWidth / 2.0, model.ls_req));
-                        longGirderBesidesColumn1X = num6;
-                        Pririra.Calculation.Contracts.LatticeGirderFDBII latticeGirderFDBII = new Pririra.Calculation.Contracts.LatticeGirderFDBII(new Vector2D(num6, num7), new Vector2D(direktion), num8, h, model.LatticeGirder.UpperLoopOfDiagonals, false);
+                        ls = Math.Max(minLength, BesidesGirderLength_withOut_JointPerpendicularToFDB(xStart1, defaultJointWidth / 2.0, model.ls_req));
+                        longGirderBesidesColumn1X = xStart1;
+                        Pririra.Calculation.Contracts.LatticeGirderFDBII latticeGirderFDBII = new Pririra.Calculation.Contracts.LatticeGirderFDBII(new Vector2D(xStart1, besideGirdersY), new Vector2D(direktion), ls, h, model.LatticeGirder.UpperLoopOfDiagonals, false);
                         latticeGirderFDBII.IsInZoneC = true;
-                        latticeGirderFDBII.MinLength = val;
+                        latticeGirderFDBII.MinLength = minLength;
                         Pririra.Calculation.Contracts.LatticeGirderFDBII latticeGirderFDB3 = latticeGirderFDBII;
                         latticeGirderArrangement.LatticeGirders.Add(latticeGirderFDB3);
                         if (numBesideGirders == 0)
                         {
-                            num6 += ((numberOfBesidesGirders2 <= 2) ? (0.5 * model.Slab.d_crit) : axisDistance);
+                            xStart1 += ((numberOfBesidesGirders2 <= 2) ? (0.5 * model.Slab.d_crit) : axisDistance);
                         }
                         else
                         {
-                            num6 += axisDistance;
+                            xStart1 += axisDistance;
                         }
                     }
                     double longGirderBesidesColumn2X = 0.0;
-                    num6 = this.columnDimensionX / 2.0 + DistanceBesideOfFirstGirder(model, numberOfBesidesGirders2);
+                    xStart1 = this.columnDimensionX / 2.0 + DistanceBesideOfFirstGirder(model, numberOfBesidesGirders2);
                     for (int numBesideGirders = 0; numBesideGirders < numberOfBesidesGirders2; numBesideGirders++)
                     {
-                        num8 = Math.Max(val, Math.Max(val, BesidesGirderLength_withOut_JointPerpendicularToFDB(num6, defaultJointWidth / 2.0, model.ls_req)));
-                        longGirderBesidesColumn2X = num6;
-                        Pririra.Calculation.Contracts.LatticeGirderFDBII latticeGirderFDBII = new Pririra.Calculation.Contracts.LatticeGirderFDBII(new Vector2D(-num6, num7), new Vector2D(direktion), num8, h, model.LatticeGirder.UpperLoopOfDiagonals, false);
+                        ls = Math.Max(minLength, Math.Max(minLength, BesidesGirderLength_withOut_JointPerpendicularToFDB(xStart1, defaultJointWidth / 2.0, model.ls_req)));
+                        longGirderBesidesColumn2X = xStart1;
+                        Pririra.Calculation.Contracts.LatticeGirderFDBII latticeGirderFDBII = new Pririra.Calculation.Contracts.LatticeGirderFDBII(new Vector2D(-xStart1, besideGirdersY), new Vector2D(direktion), ls, h, model.LatticeGirder.UpperLoopOfDiagonals, false);
                         latticeGirderFDBII.IsInZoneC = true;
-                        latticeGirderFDBII.MinLength = val;
+                        latticeGirderFDBII.MinLength = minLength;
                         Pririra.Calculation.Contracts.LatticeGirderFDBII latticeGirderFDB6 = latticeGirderFDBII;
                         latticeGirderArrangement.LatticeGirders.Add(latticeGirderFDB6);
                         if (numBesideGirders == 0)
                         {
-                            num6 += ((numberOfBesidesGirders2 <= 2) ? (0.5 * model.Slab.d_crit) : axisDistance);
+                            xStart1 += ((numberOfBesidesGirders2 <= 2) ? (0.5 * model.Slab.d_crit) : axisDistance);
                         }
                         else
                         {
-                            num6 += axisDistance;
+                            xStart1 += axisDistance;
                         }
                     }
-                    num5 = 0.75 * model.Slab.d_crit;
+                    xGirdersDist = 0.75 * model.Slab.d_crit;
 
                     bool isShortenCentrally = false;
                     bool isOutermostGirder = false;
@@ -631,11 +631,11 @@ namespace Pririra.Calculation.ETA
                     // ParallelA.
                     while (longGirderBesidesColumn1X + axisDistance - columnDimensionX / 2.0 <= model.ls_req || !isOutermostGirder)
                     {
-                        if (longGirderBesidesColumn1X + num5 + girderWidth / 4.0 - columnDimensionX / 2.0 > model.ls_req)
+                        if (longGirderBesidesColumn1X + xGirdersDist + girderWidth / 4.0 - columnDimensionX / 2.0 > model.ls_req)
                         {
                             double oldYMax = longGirderBesidesColumn1X;
                             longGirderBesidesColumn1X = columnDimensionX / 2.0 + model.ls_req - girderWidth / 4.0;
-                            isShortenCentrally = longGirderBesidesColumn1X - oldYMax < num5;
+                            isShortenCentrally = longGirderBesidesColumn1X - oldYMax < xGirdersDist;
                             if (longGirderBesidesColumn1X - oldYMax < axisDistance)
                             {
                                 longGirderBesidesColumn1X = oldYMax + axisDistance;
@@ -644,13 +644,13 @@ namespace Pririra.Calculation.ETA
                         }
                         else
                         {
-                            longGirderBesidesColumn1X += num5;
+                            longGirderBesidesColumn1X += xGirdersDist;
                         }
-                        num8 = BesidesGirderLength_withOut_JointPerpendicularToFDB(longGirderBesidesColumn1X, defaultJointWidth / 2.0, model.ls_req);
+                        ls = BesidesGirderLength_withOut_JointPerpendicularToFDB(longGirderBesidesColumn1X, defaultJointWidth / 2.0, model.ls_req);
                         // An outermost girder with a short final gap gets minGirderLength.
-                        if (isShortenCentrally) num8 = minGirderLength;
+                        if (isShortenCentrally) ls = minGirderLength;
 
-                        Pririra.Calculation.Contracts.LatticeGirderFDBII latticeGirderFDBII = new Pririra.Calculation.Contracts.LatticeGirderFDBII(new Vector2D(longGirderBesidesColumn1X, num7), new Vector2D(direktion), num8, h, model.LatticeGirder.UpperLoopOfDiagonals, false);
+                        Pririra.Calculation.Contracts.LatticeGirderFDBII latticeGirderFDBII = new Pririra.Calculation.Contracts.LatticeGirderFDBII(new Vector2D(longGirderBesidesColumn1X, besideGirdersY), new Vector2D(direktion), ls, h, model.LatticeGirder.UpperLoopOfDiagonals, false);
                         latticeGirderFDBII.IsShortenCentrally = true;
                         latticeGirderFDBII.IsOutermostGirder = isOutermostGirder;
                         Pririra.Calculation.Contracts.LatticeGirderFDBII item = latticeGirderFDBII;
@@ -660,25 +660,25 @@ namespace Pririra.Calculation.ETA
                     isOutermostGirder = false;
                     while (longGirderBesidesColumn2X + axisDistance - columnDimensionX / 2.0 <= model.ls_req || !isOutermostGirder)
                     {
-                        if (longGirderBesidesColumn2X + num5 + girderWidth / 4.0 - columnDimensionX / 2.0 > model.ls_req)
+                        if (longGirderBesidesColumn2X + xGirdersDist + girderWidth / 4.0 - columnDimensionX / 2.0 > model.ls_req)
                         {
-                            double num15 = longGirderBesidesColumn2X;
+                            double oldYMax = longGirderBesidesColumn2X;
                             longGirderBesidesColumn2X = columnDimensionX / 2.0 + model.ls_req - girderWidth / 4.0;
-                            isShortenCentrally = longGirderBesidesColumn2X - num15 < num5;
-                            if (longGirderBesidesColumn2X - num15 < axisDistance)
+                            isShortenCentrally = longGirderBesidesColumn2X - oldYMax < xGirdersDist;
+                            if (longGirderBesidesColumn2X - oldYMax < axisDistance)
                             {
-                                longGirderBesidesColumn2X = num15 + axisDistance;
+                                longGirderBesidesColumn2X = oldYMax + axisDistance;
                             }
                             isOutermostGirder = true;
                         }
                         else
                         {
-                            longGirderBesidesColumn2X += num5;
+                            longGirderBesidesColumn2X += xGirdersDist;
                         }
-                        num8 = BesidesGirderLength_withOut_JointPerpendicularToFDB(longGirderBesidesColumn2X, defaultJointWidth / 2.0, model.ls_req);
-                        if (isShortenCentrally) num8 = minGirderLength;
+                        ls = BesidesGirderLength_withOut_JointPerpendicularToFDB(longGirderBesidesColumn2X, defaultJointWidth / 2.0, model.ls_req);
+                        if (isShortenCentrally) ls = minGirderLength;
 
-                        Pririra.Calculation.Contracts.LatticeGirderFDBII latticeGirderFDB9 = new Pririra.Calculation.Contracts.LatticeGirderFDBII(new Vector2D(-longGirderBesidesColumn2X, num7), new Vector2D(direktion), num8, h, model.LatticeGirder.UpperLoopOfDiagonals, false);
+                        Pririra.Calculation.Contracts.LatticeGirderFDBII latticeGirderFDB9 = new Pririra.Calculation.Contracts.LatticeGirderFDBII(new Vector2D(-longGirderBesidesColumn2X, besideGirdersY), new Vector2D(direktion), ls, h, model.LatticeGirder.UpperLoopOfDiagonals, false);
                         latticeGirderFDB9.IsShortenCentrally = true;
                         latticeGirderFDB9.IsOutermostGirder = isOutermostGirder;
                         Pririra.Calculation.Contracts.LatticeGirderFDBII item3 = latticeGirderFDB9;
@@ -756,13 +756,13 @@ namespace Pririra.Calculation.ETA
                     double xFrontOfColumn = Math.Min(model.LatticeGirder.DistanceToFaceOfColumn, 0.35 * model.Slab.d_crit);
                     double xStart1 = -(columnDimensionX / 2.0 + model.LatticeGirder.DistanceBesideColumn);
                     double ls = GirderLengthFrontOfColumn(model.ls_req);
-                    double val = GirderLengthFrontOfColumn(model.Slab.d_crit * 1.125);
-                    ls = Math.Max(ls, val);
+                    double minLength = GirderLengthFrontOfColumn(model.Slab.d_crit * 1.125);
+                    ls = Math.Max(ls, minLength);
                     for (int numFrontGirders = 0; numFrontGirders < numberOfFrontGirders; numFrontGirders++)
                     {
                         Pririra.Calculation.Contracts.LatticeGirderFDBII latticeGirderFDBII = new Pririra.Calculation.Contracts.LatticeGirderFDBII(new Vector2D(xStart1 + ((double)numFrontGirders + 1.0) * xGirdersDist, -columnDimensionY / 2.0 - xFrontOfColumn), new Vector2D(direktion), ls, h, model.LatticeGirder.UpperLoopOfDiagonals, model.LatticeGirder.DirectionOfLoad == EDirectionOfLoad.Compression);
                         latticeGirderFDBII.IsInZoneC = true;
-                        latticeGirderFDBII.MinLength = val;
+                        latticeGirderFDBII.MinLength = minLength;
                         latticeGirderFDBII.IsFrontOfColumn = true;
                         Pririra.Calculation.Contracts.LatticeGirderFDBII latticeGirderFDB12 = latticeGirderFDBII;
                         latticeGirderArrangement0.LatticeGirders.Add(latticeGirderFDB12);
