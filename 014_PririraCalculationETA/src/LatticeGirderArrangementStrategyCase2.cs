@@ -238,19 +238,17 @@ namespace Pririra.Calculation.ETA
                         {
                             // Each front position gets a mirrored pair, one in front of each
                             // column face at distance dx, pointing away from the column.
-                            LatticeGirderFDBII latticeGirderFDB2 = new LatticeGirderFDBII(new Vector2D(columnDimensionX / 2.0 + dx, itemDistance), new Vector2D(this.direktion), ls, h, model.LatticeGirder.UpperLoopOfDiagonals, model.LatticeGirder.DirectionOfLoad == EDirectionOfLoad.Compression);
-                            latticeGirderFDB2.IsInZoneC = true;
-                            latticeGirderFDB2.MinLength = minLength;
-                            latticeGirderFDB2.IsFrontOfColumn = true;
-                            LatticeGirderFDBII latticeGirderFDB3 = latticeGirderFDB2;
-                            latticeGirderArrangement.LatticeGirders.Add(latticeGirderFDB3);
+                            LatticeGirderFDBII girder1 = new LatticeGirderFDBII(new Vector2D(columnDimensionX / 2.0 + dx, itemDistance), new Vector2D(this.direktion), ls, h, model.LatticeGirder.UpperLoopOfDiagonals, model.LatticeGirder.DirectionOfLoad == EDirectionOfLoad.Compression);
+                            girder1.IsInZoneC = true;
+                            girder1.MinLength = minLength;
+                            girder1.IsFrontOfColumn = true;
+                            latticeGirderArrangement.LatticeGirders.Add(girder1);
 
-                            LatticeGirderFDBII latticeGirderFDB4 = new LatticeGirderFDBII(new Vector2D(-columnDimensionX / 2.0 - dx, itemDistance), new Vector2D(this.direktion * (-1.0)), ls, h, model.LatticeGirder.UpperLoopOfDiagonals, model.LatticeGirder.DirectionOfLoad == EDirectionOfLoad.Compression);
-                            latticeGirderFDB4.IsInZoneC = true;
-                            latticeGirderFDB4.MinLength = minLength;
-                            latticeGirderFDB4.IsFrontOfColumn = true;
-                            LatticeGirderFDBII latticeGirderFDB5 = latticeGirderFDB4;
-                            latticeGirderArrangement.LatticeGirders.Add(latticeGirderFDB5);
+                            LatticeGirderFDBII girder2 = new LatticeGirderFDBII(new Vector2D(-columnDimensionX / 2.0 - dx, itemDistance), new Vector2D(this.direktion * (-1.0)), ls, h, model.LatticeGirder.UpperLoopOfDiagonals, model.LatticeGirder.DirectionOfLoad == EDirectionOfLoad.Compression);
+                            girder2.IsInZoneC = true;
+                            girder2.MinLength = minLength;
+                            girder2.IsFrontOfColumn = true;
+                            latticeGirderArrangement.LatticeGirders.Add(girder2);
                         }
                         else if (numFrontGirders == numberOfFrontGirders - 1 && itemDistance - columnDimensionY / 2.0 > edgeDistance - cu - girderWidth / 2.0 + 0.0001)
                         {
@@ -260,19 +258,17 @@ namespace Pririra.Calculation.ETA
                             // least 60 from the previous regular position.
                             if (YMax2 - previousItemDistance >= 60.0)
                             {
-                                LatticeGirderFDBII latticeGirderFDB6 = new LatticeGirderFDBII(new Vector2D(columnDimensionX / 2.0 + dx, YMax2), new Vector2D(direktion), ls, h, model.LatticeGirder.UpperLoopOfDiagonals, model.LatticeGirder.DirectionOfLoad == EDirectionOfLoad.Compression);
-                                latticeGirderFDB6.IsInZoneC = true;
-                                latticeGirderFDB6.MinLength = minLength;
-                                latticeGirderFDB6.IsFrontOfColumn = true;
-                                LatticeGirderFDBII latticeGirderFDB7 = latticeGirderFDB6;
-                                latticeGirderArrangement.LatticeGirders.Add(latticeGirderFDB7);
+                                LatticeGirderFDBII girder1 = new LatticeGirderFDBII(new Vector2D(columnDimensionX / 2.0 + dx, YMax2), new Vector2D(direktion), ls, h, model.LatticeGirder.UpperLoopOfDiagonals, model.LatticeGirder.DirectionOfLoad == EDirectionOfLoad.Compression);
+                                girder1.IsInZoneC = true;
+                                girder1.MinLength = minLength;
+                                girder1.IsFrontOfColumn = true;
+                                latticeGirderArrangement.LatticeGirders.Add(girder1);
 
-                                LatticeGirderFDBII latticeGirderFDB8 = new LatticeGirderFDBII(new Vector2D(-columnDimensionX / 2.0 - dx, YMax2), new Vector2D(direktion * (-1.0)), ls, h, model.LatticeGirder.UpperLoopOfDiagonals, model.LatticeGirder.DirectionOfLoad == EDirectionOfLoad.Compression);
-                                latticeGirderFDB8.IsInZoneC = true;
-                                latticeGirderFDB8.MinLength = minLength;
-                                latticeGirderFDB8.IsFrontOfColumn = true;
-                                LatticeGirderFDBII latticeGirderFDB9 = latticeGirderFDB8;
-                                latticeGirderArrangement.LatticeGirders.Add(latticeGirderFDB9);
+                                LatticeGirderFDBII girder2 = new LatticeGirderFDBII(new Vector2D(-columnDimensionX / 2.0 - dx, YMax2), new Vector2D(direktion * (-1.0)), ls, h, model.LatticeGirder.UpperLoopOfDiagonals, model.LatticeGirder.DirectionOfLoad == EDirectionOfLoad.Compression);
+                                girder2.IsInZoneC = true;
+                                girder2.MinLength = minLength;
+                                girder2.IsFrontOfColumn = true;
+                                latticeGirderArrangement.LatticeGirders.Add(girder2);
                             }
                         }
                     }
@@ -308,15 +304,13 @@ namespace Pririra.Calculation.ETA
                         latticeGirderFDB = new LatticeGirderFDBII(new Vector2D(jointW + offsetX0, firstDistanceFront), new Vector2D(direktion), ls, h, model.LatticeGirder.UpperLoopOfDiagonals, false);
                         latticeGirderFDB.IsInZoneC = true;
                         latticeGirderFDB.MinLength = ls3;
-                        LatticeGirderFDBII latticeGirderFDB2 = latticeGirderFDB;
-                        latticeGirderArrangement.LatticeGirders.Add(latticeGirderFDB2);
+                        latticeGirderArrangement.LatticeGirders.Add(latticeGirderFDB);
 
                         ls = Math.Max(ls4, BesidesGirderLength(jointW - offsetX0, firstDistanceFront, model.ls_req));
                         latticeGirderFDB = new LatticeGirderFDBII(new Vector2D(-jointW + offsetX0, firstDistanceFront), new Vector2D(direktion * -1.0), ls, h, model.LatticeGirder.UpperLoopOfDiagonals, false);
                         latticeGirderFDB.IsInZoneC = true;
                         latticeGirderFDB.MinLength = ls4;
-                        latticeGirderFDB2 = latticeGirderFDB;
-                        latticeGirderArrangement.LatticeGirders.Add(latticeGirderFDB2);
+                        latticeGirderArrangement.LatticeGirders.Add(latticeGirderFDB);
                         if (numBesideGirders == 0)
                         {
                             firstDistanceFront += ((numberOfBesidesGirders2 <= 2) ? (0.5 * model.Slab.d_crit) : axisDistance);
@@ -339,15 +333,13 @@ namespace Pririra.Calculation.ETA
                         latticeGirderFDB = new LatticeGirderFDBII(new Vector2D(jointW + offsetX0, -firstDistanceFront), new Vector2D(direktion), ls, h, model.LatticeGirder.UpperLoopOfDiagonals, false);
                         latticeGirderFDB.IsInZoneC = true;
                         latticeGirderFDB.MinLength = ls3;
-                        LatticeGirderFDBII latticeGirderFDB2 = latticeGirderFDB;
-                        latticeGirderArrangement.LatticeGirders.Add(latticeGirderFDB2);
+                        latticeGirderArrangement.LatticeGirders.Add(latticeGirderFDB);
 
                         ls = Math.Max(ls4, BesidesGirderLength(jointW - offsetX0, firstDistanceFront, model.ls_req));
                         latticeGirderFDB = new LatticeGirderFDBII(new Vector2D(-jointW + offsetX0, -firstDistanceFront), new Vector2D(direktion * -1.0), ls, h, model.LatticeGirder.UpperLoopOfDiagonals, false);
                         latticeGirderFDB.IsInZoneC = true;
                         latticeGirderFDB.MinLength = ls4;
-                        latticeGirderFDB2 = latticeGirderFDB;
-                        latticeGirderArrangement.LatticeGirders.Add(latticeGirderFDB2);
+                        latticeGirderArrangement.LatticeGirders.Add(latticeGirderFDB);
                         if (numBesideGirders == 0)
                         {
                             firstDistanceFront += ((numberOfBesidesGirders2 <= 2) ? (0.5 * model.Slab.d_crit) : axisDistance);
@@ -391,17 +383,15 @@ namespace Pririra.Calculation.ETA
                             lgPosition += yGirdersDist;
                         }
                         ls = BesidesGirderLength(jointW + offsetX0, lgPosition, model.ls_req);
-                        LatticeGirderFDBII latticeGirderFDB4;
-                        latticeGirderFDB4 = new LatticeGirderFDBII(new Vector2D(jointW + offsetX0, lgPosition), new Vector2D(direktion), ls, h, model.LatticeGirder.UpperLoopOfDiagonals, false);
-                        latticeGirderFDB4.MinLength = ls1;
-                        LatticeGirderFDBII item = latticeGirderFDB4;
-                        latticeGirderArrangement.LatticeGirders.Add(item);
+                        LatticeGirderFDBII latticeGirderFDB;
+                        latticeGirderFDB = new LatticeGirderFDBII(new Vector2D(jointW + offsetX0, lgPosition), new Vector2D(direktion), ls, h, model.LatticeGirder.UpperLoopOfDiagonals, false);
+                        latticeGirderFDB.MinLength = ls1;
+                        latticeGirderArrangement.LatticeGirders.Add(latticeGirderFDB);
 
                         ls = BesidesGirderLength(jointW - offsetX0, lgPosition, model.ls_req);
-                        latticeGirderFDB4 = new LatticeGirderFDBII(new Vector2D(-jointW + offsetX0, lgPosition), new Vector2D(direktion * -1.0), ls, h, model.LatticeGirder.UpperLoopOfDiagonals, false);
-                        latticeGirderFDB4.MinLength = ls2;
-                        item = latticeGirderFDB4;
-                        latticeGirderArrangement.LatticeGirders.Add(item);
+                        latticeGirderFDB = new LatticeGirderFDBII(new Vector2D(-jointW + offsetX0, lgPosition), new Vector2D(direktion * -1.0), ls, h, model.LatticeGirder.UpperLoopOfDiagonals, false);
+                        latticeGirderFDB.MinLength = ls2;
+                        latticeGirderArrangement.LatticeGirders.Add(latticeGirderFDB);
                     }
 
                     bool shortenCentrale = false;
@@ -438,21 +428,19 @@ namespace Pririra.Calculation.ETA
                         if (shortenCentrale && offsetX0 > -1)
                             ls = minGirderLength;
 
-                        LatticeGirderFDBII latticeGirderFDB4 = new LatticeGirderFDBII(new Vector2D(jointW + offsetX0, -YMax3), new Vector2D(direktion), ls, h, model.LatticeGirder.UpperLoopOfDiagonals, false);
-                        latticeGirderFDB4.MinLength = ls1;
-                        latticeGirderFDB4.IsOutermostGirder = isOutermostGirder;
-                        LatticeGirderFDBII item = latticeGirderFDB4;
-                        latticeGirderArrangement.LatticeGirders.Add(item);
+                        LatticeGirderFDBII latticeGirderFDB = new LatticeGirderFDBII(new Vector2D(jointW + offsetX0, -YMax3), new Vector2D(direktion), ls, h, model.LatticeGirder.UpperLoopOfDiagonals, false);
+                        latticeGirderFDB.MinLength = ls1;
+                        latticeGirderFDB.IsOutermostGirder = isOutermostGirder;
+                        latticeGirderArrangement.LatticeGirders.Add(latticeGirderFDB);
 
                         ls = BesidesGirderLength(jointW - offsetX0, YMax3, model.ls_req);
                         if (shortenCentrale && offsetX0 < 1)
                             ls = minGirderLength;
 
-                        latticeGirderFDB4 = new LatticeGirderFDBII(new Vector2D(-jointW + offsetX0, -YMax3), new Vector2D(direktion * -1.0), ls, h, model.LatticeGirder.UpperLoopOfDiagonals, false);
-                        latticeGirderFDB4.MinLength = ls2;
-                        latticeGirderFDB4.IsOutermostGirder = isOutermostGirder;
-                        item = latticeGirderFDB4;
-                        latticeGirderArrangement.LatticeGirders.Add(item);
+                        latticeGirderFDB = new LatticeGirderFDBII(new Vector2D(-jointW + offsetX0, -YMax3), new Vector2D(direktion * -1.0), ls, h, model.LatticeGirder.UpperLoopOfDiagonals, false);
+                        latticeGirderFDB.MinLength = ls2;
+                        latticeGirderFDB.IsOutermostGirder = isOutermostGirder;
+                        latticeGirderArrangement.LatticeGirders.Add(latticeGirderFDB);
                     }
 
                     // Sorting by y places each left/right pair next to each other. The grading
@@ -574,8 +562,7 @@ namespace Pririra.Calculation.ETA
                         latticeGirderFDBII.IsInZoneC = true;
                         latticeGirderFDBII.MinLength = minLength;
                         latticeGirderFDBII.IsFrontOfColumn = true;
-                        Pririra.Calculation.Contracts.LatticeGirderFDBII latticeGirderFDB12 = latticeGirderFDBII;
-                        latticeGirderArrangement.LatticeGirders.Add(latticeGirderFDB12);
+                        latticeGirderArrangement.LatticeGirders.Add(latticeGirderFDBII);
                     }
                     // Minimum length of the beside girders: the full depth from the edge past the
                     // column plus d_crit, rounded up in 200 steps.
@@ -591,8 +578,7 @@ namespace Pririra.Calculation.ETA
                         Pririra.Calculation.Contracts.LatticeGirderFDBII latticeGirderFDBII = new Pririra.Calculation.Contracts.LatticeGirderFDBII(new Vector2D(xStart1, besideGirdersY), new Vector2D(direktion), ls, h, model.LatticeGirder.UpperLoopOfDiagonals, false);
                         latticeGirderFDBII.IsInZoneC = true;
                         latticeGirderFDBII.MinLength = minLength;
-                        Pririra.Calculation.Contracts.LatticeGirderFDBII latticeGirderFDB3 = latticeGirderFDBII;
-                        latticeGirderArrangement.LatticeGirders.Add(latticeGirderFDB3);
+                        latticeGirderArrangement.LatticeGirders.Add(latticeGirderFDBII);
                         if (numBesideGirders == 0)
                         {
                             xStart1 += ((numberOfBesidesGirders2 <= 2) ? (0.5 * model.Slab.d_crit) : axisDistance);
@@ -611,8 +597,7 @@ namespace Pririra.Calculation.ETA
                         Pririra.Calculation.Contracts.LatticeGirderFDBII latticeGirderFDBII = new Pririra.Calculation.Contracts.LatticeGirderFDBII(new Vector2D(-xStart1, besideGirdersY), new Vector2D(direktion), ls, h, model.LatticeGirder.UpperLoopOfDiagonals, false);
                         latticeGirderFDBII.IsInZoneC = true;
                         latticeGirderFDBII.MinLength = minLength;
-                        Pririra.Calculation.Contracts.LatticeGirderFDBII latticeGirderFDB6 = latticeGirderFDBII;
-                        latticeGirderArrangement.LatticeGirders.Add(latticeGirderFDB6);
+                        latticeGirderArrangement.LatticeGirders.Add(latticeGirderFDBII);
                         if (numBesideGirders == 0)
                         {
                             xStart1 += ((numberOfBesidesGirders2 <= 2) ? (0.5 * model.Slab.d_crit) : axisDistance);
@@ -653,8 +638,7 @@ namespace Pririra.Calculation.ETA
                         Pririra.Calculation.Contracts.LatticeGirderFDBII latticeGirderFDBII = new Pririra.Calculation.Contracts.LatticeGirderFDBII(new Vector2D(longGirderBesidesColumn1X, besideGirdersY), new Vector2D(direktion), ls, h, model.LatticeGirder.UpperLoopOfDiagonals, false);
                         latticeGirderFDBII.IsShortenCentrally = true;
                         latticeGirderFDBII.IsOutermostGirder = isOutermostGirder;
-                        Pririra.Calculation.Contracts.LatticeGirderFDBII item = latticeGirderFDBII;
-                        latticeGirderArrangement.LatticeGirders.Add(item);
+                        latticeGirderArrangement.LatticeGirders.Add(latticeGirderFDBII);
                     }
                     isShortenCentrally = false;
                     isOutermostGirder = false;
@@ -678,11 +662,10 @@ namespace Pririra.Calculation.ETA
                         ls = BesidesGirderLength_withOut_JointPerpendicularToFDB(longGirderBesidesColumn2X, defaultJointWidth / 2.0, model.ls_req);
                         if (isShortenCentrally) ls = minGirderLength;
 
-                        Pririra.Calculation.Contracts.LatticeGirderFDBII latticeGirderFDB9 = new Pririra.Calculation.Contracts.LatticeGirderFDBII(new Vector2D(-longGirderBesidesColumn2X, besideGirdersY), new Vector2D(direktion), ls, h, model.LatticeGirder.UpperLoopOfDiagonals, false);
-                        latticeGirderFDB9.IsShortenCentrally = true;
-                        latticeGirderFDB9.IsOutermostGirder = isOutermostGirder;
-                        Pririra.Calculation.Contracts.LatticeGirderFDBII item3 = latticeGirderFDB9;
-                        latticeGirderArrangement.LatticeGirders.Add(item3);
+                        Pririra.Calculation.Contracts.LatticeGirderFDBII latticeGirderFDBII = new Pririra.Calculation.Contracts.LatticeGirderFDBII(new Vector2D(-longGirderBesidesColumn2X, besideGirdersY), new Vector2D(direktion), ls, h, model.LatticeGirder.UpperLoopOfDiagonals, false);
+                        latticeGirderFDBII.IsShortenCentrally = true;
+                        latticeGirderFDBII.IsOutermostGirder = isOutermostGirder;
+                        latticeGirderArrangement.LatticeGirders.Add(latticeGirderFDBII);
                     }
                     // Sorted by x. Each position holds a single girder here, so the grading below
                     // steps by 2, not 4.
@@ -764,8 +747,7 @@ namespace Pririra.Calculation.ETA
                         latticeGirderFDBII.IsInZoneC = true;
                         latticeGirderFDBII.MinLength = minLength;
                         latticeGirderFDBII.IsFrontOfColumn = true;
-                        Pririra.Calculation.Contracts.LatticeGirderFDBII latticeGirderFDB12 = latticeGirderFDBII;
-                        latticeGirderArrangement0.LatticeGirders.Add(latticeGirderFDB12);
+                        latticeGirderArrangement0.LatticeGirders.Add(latticeGirderFDBII);
                     }
                     // The beside-girder minimum length grows by offsetY0, the joint shift in y.
                     double ls3 = GirderLengthBesideOfColumn(model.Slab.d_crit + (columnDimensionY - defaultJointWidth) / 2.0 + offsetY0);
@@ -781,8 +763,7 @@ namespace Pririra.Calculation.ETA
                         latticeGirderFDB = new LatticeGirderFDBII(new Vector2D(xStart1, offsetY0 - defaultJointWidth / 2.0), new Vector2D(direktion), ls, h, model.LatticeGirder.UpperLoopOfDiagonals, false);
                         latticeGirderFDB.IsInZoneC = true;
                         latticeGirderFDB.MinLength = ls3;
-                        LatticeGirderFDBII latticeGirderFDB2 = latticeGirderFDB;
-                        latticeGirderArrangement0.LatticeGirders.Add(latticeGirderFDB2);
+                        latticeGirderArrangement0.LatticeGirders.Add(latticeGirderFDB);
 
                         if (numBesideGirders == 0)
                         {
@@ -804,8 +785,7 @@ namespace Pririra.Calculation.ETA
                         latticeGirderFDB = new LatticeGirderFDBII(new Vector2D(-xStart1, offsetY0 - defaultJointWidth / 2.0), new Vector2D(direktion), ls, h, model.LatticeGirder.UpperLoopOfDiagonals, false);
                         latticeGirderFDB.IsInZoneC = true;
                         latticeGirderFDB.MinLength = ls3;
-                        LatticeGirderFDBII latticeGirderFDB2 = latticeGirderFDB;
-                        latticeGirderArrangement0.LatticeGirders.Add(latticeGirderFDB2);
+                        latticeGirderArrangement0.LatticeGirders.Add(latticeGirderFDB);
 
                         if (numBesideGirders == 0)
                         {
@@ -863,8 +843,7 @@ namespace Pririra.Calculation.ETA
                             latticeGirderFDB = new LatticeGirderFDBII(new Vector2D(YMax3, offsetY0 - defaultJointWidth / 2.0), new Vector2D(direktion), ls, h, model.LatticeGirder.UpperLoopOfDiagonals, false);
                             latticeGirderFDB.MinLength = ls1;
                             latticeGirderFDB.IsOutermostGirder = isOutermostGirder;
-                            LatticeGirderFDBII item = latticeGirderFDB;
-                            latticeGirderArrangement0.LatticeGirders.Add(item);
+                            latticeGirderArrangement0.LatticeGirders.Add(latticeGirderFDB);
                         }
                     }
                     shortenCentrale = false;
@@ -894,8 +873,7 @@ namespace Pririra.Calculation.ETA
                         latticeGirderFDB = new LatticeGirderFDBII(new Vector2D(-longGirderBesidesColumn2Y, offsetY0 - defaultJointWidth / 2.0), new Vector2D(direktion), ls, h, model.LatticeGirder.UpperLoopOfDiagonals, false);
                         latticeGirderFDB.MinLength = ls1;
                         latticeGirderFDB.IsOutermostGirder = isOutermostGirder;
-                        LatticeGirderFDBII item = latticeGirderFDB;
-                        latticeGirderArrangement0.LatticeGirders.Add(item);
+                        latticeGirderArrangement0.LatticeGirders.Add(latticeGirderFDB);
                     }
                     latticeGirderArrangement0.LatticeGirders = latticeGirderArrangement0.LatticeGirders.OrderBy((ILatticeGirder n) => n.BasePoint.X).ToList();
 
