@@ -547,7 +547,7 @@ namespace Pririra.Calculation.ETA
                     base.Arrangements.Add(latticeGirderArrangement);
                     // Front girders are spread evenly over a plus the clearance on both sides, the
                     // same scheme as in ParallelA, but along x.
-                    double xGirdersDist = (2.0 * model.LatticeGirder.DistanceBesideColumn + this.columnDimensionX) / ((double)numberOfFrontGirders + 1.0);
+                    double xGirdersDist = (2.0 * model.LatticeGirder.DistanceBesideColumn + this.columnDimensionX) / (numberOfFrontGirders + 1.0);
                     double dx = Math.Min(model.LatticeGirder.DistanceToFaceOfColumn, 0.35 * model.Slab.d_crit);
                     double xStart1 = -(this.columnDimensionX / 2.0 + model.LatticeGirder.DistanceBesideColumn);
                     // besideGirdersY is the common start y of the beside girders. It is the edge distance
@@ -558,7 +558,7 @@ namespace Pririra.Calculation.ETA
                     ls = Math.Max(ls, minLength);
                     for (int numFrontGirders = 0; numFrontGirders < numberOfFrontGirders; numFrontGirders++)
                     {
-                        Pririra.Calculation.Contracts.LatticeGirderFDBII latticeGirderFDBII = new Pririra.Calculation.Contracts.LatticeGirderFDBII(new Vector2D(xStart1 + ((double)numFrontGirders + 1.0) * xGirdersDist, -columnDimensionY / 2.0 - dx), new Vector2D(direktion), ls, h, model.LatticeGirder.UpperLoopOfDiagonals, model.LatticeGirder.DirectionOfLoad == EDirectionOfLoad.Compression);
+                        Pririra.Calculation.Contracts.LatticeGirderFDBII latticeGirderFDBII = new Pririra.Calculation.Contracts.LatticeGirderFDBII(new Vector2D(xStart1 + (numFrontGirders + 1.0) * xGirdersDist, -columnDimensionY / 2.0 - dx), new Vector2D(direktion), ls, h, model.LatticeGirder.UpperLoopOfDiagonals, model.LatticeGirder.DirectionOfLoad == EDirectionOfLoad.Compression);
                         latticeGirderFDBII.IsInZoneC = true;
                         latticeGirderFDBII.MinLength = minLength;
                         latticeGirderFDBII.IsFrontOfColumn = true;
@@ -735,7 +735,7 @@ namespace Pririra.Calculation.ETA
                 {
                     LatticeGirderArrangement latticeGirderArrangement0 = new LatticeGirderArrangement();
                     base.Arrangements.Add(latticeGirderArrangement0);
-                    double xGirdersDist = (2.0 * model.LatticeGirder.DistanceBesideColumn + columnDimensionX) / ((double)numberOfFrontGirders + 1.0);
+                    double xGirdersDist = (2.0 * model.LatticeGirder.DistanceBesideColumn + columnDimensionX) / (numberOfFrontGirders + 1.0);
                     double xFrontOfColumn = Math.Min(model.LatticeGirder.DistanceToFaceOfColumn, 0.35 * model.Slab.d_crit);
                     double xStart1 = -(columnDimensionX / 2.0 + model.LatticeGirder.DistanceBesideColumn);
                     double ls = GirderLengthFrontOfColumn(model.ls_req);
@@ -743,7 +743,7 @@ namespace Pririra.Calculation.ETA
                     ls = Math.Max(ls, minLength);
                     for (int numFrontGirders = 0; numFrontGirders < numberOfFrontGirders; numFrontGirders++)
                     {
-                        Pririra.Calculation.Contracts.LatticeGirderFDBII latticeGirderFDBII = new Pririra.Calculation.Contracts.LatticeGirderFDBII(new Vector2D(xStart1 + ((double)numFrontGirders + 1.0) * xGirdersDist, -columnDimensionY / 2.0 - xFrontOfColumn), new Vector2D(direktion), ls, h, model.LatticeGirder.UpperLoopOfDiagonals, model.LatticeGirder.DirectionOfLoad == EDirectionOfLoad.Compression);
+                        Pririra.Calculation.Contracts.LatticeGirderFDBII latticeGirderFDBII = new Pririra.Calculation.Contracts.LatticeGirderFDBII(new Vector2D(xStart1 + (numFrontGirders + 1.0) * xGirdersDist, -columnDimensionY / 2.0 - xFrontOfColumn), new Vector2D(direktion), ls, h, model.LatticeGirder.UpperLoopOfDiagonals, model.LatticeGirder.DirectionOfLoad == EDirectionOfLoad.Compression);
                         latticeGirderFDBII.IsInZoneC = true;
                         latticeGirderFDBII.MinLength = minLength;
                         latticeGirderFDBII.IsFrontOfColumn = true;
@@ -929,7 +929,7 @@ namespace Pririra.Calculation.ETA
                             {
                                 // Copies longer than the space available are cut to that space,
                                 // rounded down in 200 steps, and never below minGirderLength.
-                                latticeGirder.Length = Math.Max(minGirderLength, (double)(MathPlus.RoundDown<int>(maxLengthZoneD / 200.0) * 200));
+                                latticeGirder.Length = Math.Max(minGirderLength, MathPlus.RoundDown<int>(maxLengthZoneD / 200.0) * 200);
                             }
                         }
                     }
