@@ -105,19 +105,19 @@ namespace Pririra.Calculation.ETA
             // Girder lengths are whole multiples of 200 with one extra step added, and never below
             // minGirderLength. Example: ls 550 and diagonal distance 150 give ceil(2) + 1 = 3, so
             // the length is 600.
-            return Math.Max(minGirderLength, (double)((MathPlus.RoundUp<int>((ls - girderDiagonalDistance) / 200.0) + 1) * 200));
+            return Math.Max(minGirderLength, (MathPlus.RoundUp<int>((ls - girderDiagonalDistance) / 200.0) + 1) * 200);
         }
 
         protected double GirderLengthBesideOfColumn(double ls)
         {
-            return Math.Max(minGirderLength, (double)((MathPlus.RoundUp<int>(ls / 200.0) + 1) * 200));
+            return Math.Max(minGirderLength, (MathPlus.RoundUp<int>(ls / 200.0) + 1) * 200);
         }
 
         protected double GirderLengthBesideOfColumnZoneD(double ls)
         {
             // Unlike the two methods above, no extra 200 step is added here. Example: 550 rounds
             // up to 600 instead of 800.
-            return Math.Max(minGirderLength, (double)(MathPlus.RoundUp<int>(ls / 200.0) * 200));
+            return Math.Max(minGirderLength, MathPlus.RoundUp<int>(ls / 200.0) * 200);
         }
         protected override void BuildArrangements(ILatticeGirderArrangementStrategyModel model)
         {
@@ -702,7 +702,7 @@ namespace Pririra.Calculation.ETA
                             latticeGirderArrangement.LatticeGirders.Add(mirroredGirder);
                             if (mirroredGirder.Length > availableLength - 0.0001)
                             {
-                                mirroredGirder.Length = Math.Max(minGirderLength, (double)(MathPlus.RoundDown<int>(availableLength / 200.0) * 200));
+                                mirroredGirder.Length = Math.Max(minGirderLength, MathPlus.RoundDown<int>(availableLength / 200.0) * 200);
                             }
                         }
                     }
