@@ -104,7 +104,7 @@ namespace Pririra.Calculation.ETA
             // The distance beside the column is 0.35 * d_crit rounded down to whole millimetres,
             // for example 0.35 * 215 = 75.25 becomes 75. It is written back to the model, so later
             // reads see this value.
-            double distanceBesideColumn = (double)MathPlus.RoundDown(0.35 * model.Slab.d_crit, 0);
+            double distanceBesideColumn = MathPlus.RoundDown(0.35 * model.Slab.d_crit, 0);
             model.LatticeGirder.DistanceBesideColumn = distanceBesideColumn;
 
             double jointFrontDistance = 20;
@@ -2013,7 +2013,7 @@ namespace Pririra.Calculation.ETA
         /// </summary>
         protected virtual double DistanceBesideOfFirstGirder(ILatticeGirderArrangementStrategyModel model, int n)
         {
-            return (double)MathPlus.RoundDown(0.35 * model.Slab.d_crit, 0);
+            return MathPlus.RoundDown(0.35 * model.Slab.d_crit, 0);
         }
 
         /// <summary>
