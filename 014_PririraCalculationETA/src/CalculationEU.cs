@@ -1768,7 +1768,7 @@ namespace Pririra.Calculation.ETA
                         {
                             var proFiRequest = new ParameterRequest<OkRequest>("BondProofLatticeGriderDistanceToSmall", OkRequest.Ok);
                             proFiRequest.Params.Add("showHDBInfo", 0);
-                            proFiRequest.Params.Add("Product", (double)1);
+                            proFiRequest.Params.Add("Product", 1);
                             proFiRequest.Params.Add("SurfaceRoughness", (double)SurfaceRoughness);
                             if (IsDataWritingBack)
                             {
@@ -1779,7 +1779,7 @@ namespace Pririra.Calculation.ETA
                         break;
                     case 230:
                         ParameterRequest<OkRequest> bondProofVEdGreaterErrorRequest = new ParameterRequest<OkRequest>("BondProofLatticeGriderVEdGreaterVRdmax", OkRequest.Ok);
-                        bondProofVEdGreaterErrorRequest.Params.Add("Product", (double)1);
+                        bondProofVEdGreaterErrorRequest.Params.Add("Product", 1);
                         bondProofVEdGreaterErrorRequest.Params.Add("SurfaceRoughness", (double)SurfaceRoughness);
                         if (IsDataWritingBack)
                         {
