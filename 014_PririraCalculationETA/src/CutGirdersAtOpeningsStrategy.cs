@@ -193,35 +193,35 @@ namespace Pririra.Calculation.ETA
                 {
                     // Each segment is oriented so its first point is nearest the probe start, then
                     // the segments are ordered by that distance.
-                    PointF mnBasePoint1 = new PointF((float)v.X, (float)v.Y);
+                    PointF probeStart = new PointF((float)v.X, (float)v.Y);
                     pointsList.ForEach(n =>
                     {
-                        if (Geo.Distance(mnBasePoint1, n[0]) > Geo.Distance(mnBasePoint1, n[1]))
+                        if (Geo.Distance(probeStart, n[0]) > Geo.Distance(probeStart, n[1]))
                         {
-                            PointF st1 = n[1];
+                            PointF point = n[1];
                             n.Remove(n[1]);
-                            n.Insert(0, st1);
+                            n.Insert(0, point);
                         }
                     });
-                    List<List<PointF>> lineListSorted = pointsList.OrderBy(n => Geo.Distance(mnBasePoint1, n[0])).ToList();
+                    List<List<PointF>> lineListSorted = pointsList.OrderBy(n => Geo.Distance(probeStart, n[0])).ToList();
                     pointsList.Clear();
                     lineListSorted.ForEach(n => pointsList.Add(n));
                 }
             };
 
             Vector2D normalPlusParallel = normalUntil30 + parallel;
-            List<List<PointF>> list1 = PolygonIntersectsLines.GetLinesOutSidePolygon(new PointF((float)normalUntil30.X, (float)normalUntil30.Y), new PointF((float)normalPlusParallel.X, (float)normalPlusParallel.Y), openingPolygon);
-            sortList(list1, normalUntil30);
+            List<List<PointF>> outsideLines1 = PolygonIntersectsLines.GetLinesOutSidePolygon(new PointF((float)normalUntil30.X, (float)normalUntil30.Y), new PointF((float)normalPlusParallel.X, (float)normalPlusParallel.Y), openingPolygon);
+            sortList(outsideLines1, normalUntil30);
             Vector2D normalPlusParallelEcke = normalUntil30Ecke + parallel;
-            List<List<PointF>> list2 = PolygonIntersectsLines.GetLinesOutSidePolygon(new PointF((float)normalUntil30Ecke.X, (float)normalUntil30Ecke.Y), new PointF((float)normalPlusParallelEcke.X, (float)normalPlusParallelEcke.Y), openingPolygon);
-            sortList(list2, normalUntil30Ecke);
+            List<List<PointF>> outsideLines2 = PolygonIntersectsLines.GetLinesOutSidePolygon(new PointF((float)normalUntil30Ecke.X, (float)normalUntil30Ecke.Y), new PointF((float)normalPlusParallelEcke.X, (float)normalPlusParallelEcke.Y), openingPolygon);
+            sortList(outsideLines2, normalUntil30Ecke);
             // If either flank is completely inside the opening, the girder is removed.
-            if (list1 == null || list1.Count == 0 || (list2 == null || list2.Count == 0)) return;
+            if (outsideLines1 == null || outsideLines1.Count == 0 || (outsideLines2 == null || outsideLines2.Count == 0)) return;
 
-            if (list1.Count == 1 && list2.Count == 1)
+            if (outsideLines1.Count == 1 && outsideLines2.Count == 1)
             {
-                double distanceOfFirstLines = Geo.Distance((double)list1[0][0].X, (double)list1[0][0].Y, (double)list1[0][1].X, (double)list1[0][1].Y);
-                double distanceOfSeconsLines = Geo.Distance((double)list2[0][0].X, (double)list2[0][0].Y, (double)list2[0][1].X, (double)list2[0][1].Y);
+                double distanceOfFirstLines = Geo.Distance((double)outsideLines1[0][0].X, (double)outsideLines1[0][0].Y, (double)outsideLines1[0][1].X, (double)outsideLines1[0][1].Y);
+                double distanceOfSeconsLines = Geo.Distance((double)outsideLines2[0][0].X, (double)outsideLines2[0][0].Y, (double)outsideLines2[0][1].X, (double)outsideLines2[0][1].Y);
                 // When both flanks are single segments over the full length, the girder is
                 // untouched and kept as it is.
                 if (Math.Abs(distanceOfFirstLines - distanceOfSeconsLines) < 0.001 && Math.Abs(distanceOfFirstLines - girder.Length) < 0.001)
@@ -233,42 +233,42 @@ namespace Pririra.Calculation.ETA
                 // applied only if the segment does not start at the girder base.
                 if (distanceOfFirstLines <= distanceOfSeconsLines)
                 {
-                    divideAGirder1(list1[0][0], list1[0][1], normalUntil30, Geo.Distance(normalUntil30.X, normalUntil30.Y, (double)list1[0][0].X, (double)list1[0][0].Y) > 1.0);
+                    divideAGirder1(outsideLines1[0][0], outsideLines1[0][1], normalUntil30, Geo.Distance(normalUntil30.X, normalUntil30.Y, (double)outsideLines1[0][0].X, (double)outsideLines1[0][0].Y) > 1.0);
                 }
                 else
                 {
-                    divideAGirder1(list2[0][0], list2[0][1], normalUntil30Ecke, Geo.Distance(normalUntil30Ecke.X, normalUntil30Ecke.Y, (double)list2[0][0].X, (double)list2[0][0].Y) > 1.0);
+                    divideAGirder1(outsideLines2[0][0], outsideLines2[0][1], normalUntil30Ecke, Geo.Distance(normalUntil30Ecke.X, normalUntil30Ecke.Y, (double)outsideLines2[0][0].X, (double)outsideLines2[0][0].Y) > 1.0);
                 }
             }
 
             // Several segments on one side mean the opening lies inside the girder length. The
             // side with the smaller summed first two segments is split.
-            if (list1.Count > 1 || list2.Count > 1)
+            if (outsideLines1.Count > 1 || outsideLines2.Count > 1)
             {
                 List<List<PointF>> listToSplit = null;
                 Vector2D BasePoint = null;
-                if (list1.Count > 1 && list2.Count == 1)
+                if (outsideLines1.Count > 1 && outsideLines2.Count == 1)
                 {
-                    listToSplit = list1;
+                    listToSplit = outsideLines1;
                     BasePoint = normalUntil30;
                 }
-                if (list1.Count == 1 && list2.Count > 1)
+                if (outsideLines1.Count == 1 && outsideLines2.Count > 1)
                 {
-                    listToSplit = list2;
+                    listToSplit = outsideLines2;
                     BasePoint = normalUntil30Ecke;
                 }
-                if (list1.Count > 1 && list2.Count > 1)
+                if (outsideLines1.Count > 1 && outsideLines2.Count > 1)
                 {
-                    double gesLineListLeng1 = Geo.Distance(list1[0][0], list1[0][1]) + Geo.Distance(list1[1][0], list1[1][1]);
-                    double gesLineListLeng2 = Geo.Distance(list2[0][0], list2[0][1]) + Geo.Distance(list2[1][0], list2[1][1]);
-                    if (gesLineListLeng1 <= gesLineListLeng2)
+                    double summedLength1 = Geo.Distance(outsideLines1[0][0], outsideLines1[0][1]) + Geo.Distance(outsideLines1[1][0], outsideLines1[1][1]);
+                    double summedLength2 = Geo.Distance(outsideLines2[0][0], outsideLines2[0][1]) + Geo.Distance(outsideLines2[1][0], outsideLines2[1][1]);
+                    if (summedLength1 <= summedLength2)
                     {
-                        listToSplit = list1;
+                        listToSplit = outsideLines1;
                         BasePoint = normalUntil30;
                     }
                     else
                     {
-                        listToSplit = list2;
+                        listToSplit = outsideLines2;
                         BasePoint = normalUntil30Ecke;
                     }
                 }
@@ -297,14 +297,14 @@ namespace Pririra.Calculation.ETA
                 if (opening.dy < 0.0001)
                 {
                     PointF mittelPunkt = new PointF((float)opening.xs, (float)opening.ys);
-                    List<PointF> stringPointFList = new List<PointF>();
+                    List<PointF> points = new List<PointF>();
                     for (int step = 0; step < 64; ++step)
                     {
                         PointF bPoint = new PointF((float)(opening.xs + opening.dx / 2.0 + firstVerschnitSchritt), (float)mittelPunkt.Y);
                         Geo.DrivePoint_RAD(ref bPoint, mittelPunkt, angleStep * (double)step);
-                        stringPointFList.Add(bPoint);
+                        points.Add(bPoint);
                     }
-                    this.polygons.Add(stringPointFList);
+                    this.polygons.Add(points);
                 }
                 else
                 {
