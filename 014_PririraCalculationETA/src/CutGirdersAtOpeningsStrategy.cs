@@ -176,7 +176,7 @@ namespace Pririra.Calculation.ETA
                     if (newLength < 1) return;
                     int stepCount = MathPlus.RoundUp<int>(distanceToBasePoint / 200.0);
                     girder.Direction.Normalize();
-                    newBasePoint = girder.BasePoint + girder.Direction * (double)stepCount * 200.0;
+                    newBasePoint = girder.BasePoint + girder.Direction * stepCount * 200.0;
                 }
                 // Raised to the minimum length only when asked, so short end pieces can exceed the
                 // space they have.
@@ -220,8 +220,8 @@ namespace Pririra.Calculation.ETA
 
             if (outsideLines1.Count == 1 && outsideLines2.Count == 1)
             {
-                double distanceOfFirstLines = Geo.Distance((double)outsideLines1[0][0].X, (double)outsideLines1[0][0].Y, (double)outsideLines1[0][1].X, (double)outsideLines1[0][1].Y);
-                double distanceOfSeconsLines = Geo.Distance((double)outsideLines2[0][0].X, (double)outsideLines2[0][0].Y, (double)outsideLines2[0][1].X, (double)outsideLines2[0][1].Y);
+                double distanceOfFirstLines = Geo.Distance(outsideLines1[0][0].X, outsideLines1[0][0].Y, outsideLines1[0][1].X, outsideLines1[0][1].Y);
+                double distanceOfSeconsLines = Geo.Distance(outsideLines2[0][0].X, outsideLines2[0][0].Y, outsideLines2[0][1].X, outsideLines2[0][1].Y);
                 // When both flanks are single segments over the full length, the girder is
                 // untouched and kept as it is.
                 if (Math.Abs(distanceOfFirstLines - distanceOfSeconsLines) < 0.001 && Math.Abs(distanceOfFirstLines - girder.Length) < 0.001)
@@ -233,11 +233,11 @@ namespace Pririra.Calculation.ETA
                 // applied only if the segment does not start at the girder base.
                 if (distanceOfFirstLines <= distanceOfSeconsLines)
                 {
-                    divideAGirder1(outsideLines1[0][0], outsideLines1[0][1], normalUntil30, Geo.Distance(normalUntil30.X, normalUntil30.Y, (double)outsideLines1[0][0].X, (double)outsideLines1[0][0].Y) > 1.0);
+                    divideAGirder1(outsideLines1[0][0], outsideLines1[0][1], normalUntil30, Geo.Distance(normalUntil30.X, normalUntil30.Y, outsideLines1[0][0].X, outsideLines1[0][0].Y) > 1.0);
                 }
                 else
                 {
-                    divideAGirder1(outsideLines2[0][0], outsideLines2[0][1], normalUntil30Ecke, Geo.Distance(normalUntil30Ecke.X, normalUntil30Ecke.Y, (double)outsideLines2[0][0].X, (double)outsideLines2[0][0].Y) > 1.0);
+                    divideAGirder1(outsideLines2[0][0], outsideLines2[0][1], normalUntil30Ecke, Geo.Distance(normalUntil30Ecke.X, normalUntil30Ecke.Y, outsideLines2[0][0].X, outsideLines2[0][0].Y) > 1.0);
                 }
             }
 
@@ -275,7 +275,7 @@ namespace Pririra.Calculation.ETA
                 foreach (List<PointF> pointFList in listToSplit)
                 {
                     // Only the last segment is raised to the minimum length.
-                    divideAGirder1(pointFList[0], pointFList[1], BasePoint, (object)pointFList == listToSplit.Last<List<PointF>>());
+                    divideAGirder1(pointFList[0], pointFList[1], BasePoint, pointFList == listToSplit.Last());
                 }
             }
         }
@@ -301,7 +301,7 @@ namespace Pririra.Calculation.ETA
                     for (int step = 0; step < 64; ++step)
                     {
                         PointF bPoint = new PointF((float)(opening.xs + opening.dx / 2.0 + firstVerschnitSchritt), (float)mittelPunkt.Y);
-                        Geo.DrivePoint_RAD(ref bPoint, mittelPunkt, angleStep * (double)step);
+                        Geo.DrivePoint_RAD(ref bPoint, mittelPunkt, angleStep * step);
                         points.Add(bPoint);
                     }
                     this.polygons.Add(points);
