@@ -287,7 +287,7 @@ namespace Pririra.Calculation.ETA
             // Clearance of 20 added around each opening on every side.
             double firstVerschnitSchritt = 20;
             // This is 2π/64, so 64 steps make a full circle.
-            double angleStep = 0.09817477042468103;
+            double angleStep = Math.PI / 32;
 
             this.polygons.Clear();
             foreach (IOpeningModel opening in this.openings)
