@@ -752,13 +752,13 @@ namespace Pririra.Calculation.ETA
                     // The beside-girder minimum length grows by offsetY0, the joint shift in y.
                     double ls3 = GirderLengthBesideOfColumn(model.Slab.d_crit + (columnDimensionY - defaultJointWidth) / 2.0 + offsetY0);
 
-                    double YMax3 = 0.0;
+                    double longGirderBesidesColumn1X = 0.0;
                     xStart1 = columnDimensionX / 2.0 + DistanceBesideOfFirstGirder(model, numberOfBesidesGirders2);
 
                     for (int numBesideGirders = 0; numBesideGirders < numberOfBesidesGirders2; numBesideGirders++)
                     {
                         ls = Math.Max(ls3, BesidesGirderLength_with_JointPerpendicularToFDB(xStart1, defaultJointWidth / 2.0 - offsetY0, model.ls_req));
-                        YMax3 = xStart1;
+                        longGirderBesidesColumn1X = xStart1;
                         LatticeGirderFDBII latticeGirderFDB;
                         latticeGirderFDB = new LatticeGirderFDBII(new Vector2D(xStart1, offsetY0 - defaultJointWidth / 2.0), new Vector2D(direktion), ls, h, model.LatticeGirder.UpperLoopOfDiagonals, false);
                         latticeGirderFDB.IsInZoneC = true;
@@ -774,13 +774,13 @@ namespace Pririra.Calculation.ETA
                             xStart1 += axisDistance;
                         }
                     }
-                    double longGirderBesidesColumn2Y = 0.0;
+                    double longGirderBesidesColumn2X = 0.0;
                     xStart1 = columnDimensionX / 2.0 + DistanceBesideOfFirstGirder(model, numberOfBesidesGirders2);
 
                     for (int numBesideGirders = 0; numBesideGirders < numberOfBesidesGirders2; numBesideGirders++)
                     {
                         ls = Math.Max(ls3, BesidesGirderLength_with_JointPerpendicularToFDB(xStart1, defaultJointWidth / 2.0 - offsetY0, model.ls_req));
-                        longGirderBesidesColumn2Y = xStart1;
+                        longGirderBesidesColumn2X = xStart1;
                         LatticeGirderFDBII latticeGirderFDB;
                         latticeGirderFDB = new LatticeGirderFDBII(new Vector2D(-xStart1, offsetY0 - defaultJointWidth / 2.0), new Vector2D(direktion), ls, h, model.LatticeGirder.UpperLoopOfDiagonals, false);
                         latticeGirderFDB.IsInZoneC = true;
@@ -816,31 +816,31 @@ namespace Pririra.Calculation.ETA
                     bool isOutermostGirder = false;
                     // Same extension rule as the other builders, covering ls_req with at least one
                     // outermost girder.
-                    while (YMax3 + axisDistance - columnDimensionX / 2.0 <= model.ls_req || !isOutermostGirder)
+                    while (longGirderBesidesColumn1X + axisDistance - columnDimensionX / 2.0 <= model.ls_req || !isOutermostGirder)
                     {
-                        if (YMax3 + xGirdersDist + girderWidth / 4.0 - columnDimensionX / 2.0 > model.ls_req)
+                        if (longGirderBesidesColumn1X + xGirdersDist + girderWidth / 4.0 - columnDimensionX / 2.0 > model.ls_req)
                         {
-                            double oldYMax3 = YMax3;
-                            YMax3 = columnDimensionX / 2.0 + model.ls_req - girderWidth / 4.0;
-                            shortenCentrale = YMax3 - oldYMax3 < xGirdersDist;
-                            if (YMax3 - oldYMax3 < axisDistance)
+                            double oldYMax = longGirderBesidesColumn1X;
+                            longGirderBesidesColumn1X = columnDimensionX / 2.0 + model.ls_req - girderWidth / 4.0;
+                            shortenCentrale = longGirderBesidesColumn1X - oldYMax < xGirdersDist;
+                            if (longGirderBesidesColumn1X - oldYMax < axisDistance)
                             {
-                                YMax3 = oldYMax3 + axisDistance;
+                                longGirderBesidesColumn1X = oldYMax + axisDistance;
                             }
                             isOutermostGirder = true;
                         }
                         else
                         {
-                            YMax3 += xGirdersDist;
+                            longGirderBesidesColumn1X += xGirdersDist;
                         }
 
-                        ls = BesidesGirderLength_with_JointPerpendicularToFDB(YMax3, defaultJointWidth / 2.0 - offsetY0, model.ls_req);
+                        ls = BesidesGirderLength_with_JointPerpendicularToFDB(longGirderBesidesColumn1X, defaultJointWidth / 2.0 - offsetY0, model.ls_req);
                         if (shortenCentrale && offsetY0 < 1)
                             ls = minGirderLength;
 
                         {
                             LatticeGirderFDBII latticeGirderFDB;
-                            latticeGirderFDB = new LatticeGirderFDBII(new Vector2D(YMax3, offsetY0 - defaultJointWidth / 2.0), new Vector2D(direktion), ls, h, model.LatticeGirder.UpperLoopOfDiagonals, false);
+                            latticeGirderFDB = new LatticeGirderFDBII(new Vector2D(longGirderBesidesColumn1X, offsetY0 - defaultJointWidth / 2.0), new Vector2D(direktion), ls, h, model.LatticeGirder.UpperLoopOfDiagonals, false);
                             latticeGirderFDB.MinLength = ls1;
                             latticeGirderFDB.IsOutermostGirder = isOutermostGirder;
                             latticeGirderArrangement0.LatticeGirders.Add(latticeGirderFDB);
@@ -848,29 +848,29 @@ namespace Pririra.Calculation.ETA
                     }
                     shortenCentrale = false;
                     isOutermostGirder = false;
-                    while (longGirderBesidesColumn2Y + axisDistance - columnDimensionX / 2.0 <= model.ls_req || !isOutermostGirder)
+                    while (longGirderBesidesColumn2X + axisDistance - columnDimensionX / 2.0 <= model.ls_req || !isOutermostGirder)
                     {
-                        if (longGirderBesidesColumn2Y + xGirdersDist + girderWidth / 4.0 - columnDimensionX / 2.0 > model.ls_req)
+                        if (longGirderBesidesColumn2X + xGirdersDist + girderWidth / 4.0 - columnDimensionX / 2.0 > model.ls_req)
                         {
-                            double oldYMax = longGirderBesidesColumn2Y;
-                            longGirderBesidesColumn2Y = columnDimensionX / 2.0 + model.ls_req - girderWidth / 4.0;
-                            shortenCentrale = longGirderBesidesColumn2Y - oldYMax < xGirdersDist;
-                            if (longGirderBesidesColumn2Y - oldYMax < axisDistance)
+                            double oldYMax = longGirderBesidesColumn2X;
+                            longGirderBesidesColumn2X = columnDimensionX / 2.0 + model.ls_req - girderWidth / 4.0;
+                            shortenCentrale = longGirderBesidesColumn2X - oldYMax < xGirdersDist;
+                            if (longGirderBesidesColumn2X - oldYMax < axisDistance)
                             {
-                                longGirderBesidesColumn2Y = oldYMax + axisDistance;
+                                longGirderBesidesColumn2X = oldYMax + axisDistance;
                             }
                             isOutermostGirder = true;
                         }
                         else
                         {
-                            longGirderBesidesColumn2Y += xGirdersDist;
+                            longGirderBesidesColumn2X += xGirdersDist;
                         }
-                        ls = BesidesGirderLength_with_JointPerpendicularToFDB(longGirderBesidesColumn2Y, defaultJointWidth / 2.0 - offsetY0, model.ls_req);
+                        ls = BesidesGirderLength_with_JointPerpendicularToFDB(longGirderBesidesColumn2X, defaultJointWidth / 2.0 - offsetY0, model.ls_req);
                         if (shortenCentrale && offsetY0 < 1)
                             ls = minGirderLength;
 
                         LatticeGirderFDBII latticeGirderFDB;
-                        latticeGirderFDB = new LatticeGirderFDBII(new Vector2D(-longGirderBesidesColumn2Y, offsetY0 - defaultJointWidth / 2.0), new Vector2D(direktion), ls, h, model.LatticeGirder.UpperLoopOfDiagonals, false);
+                        latticeGirderFDB = new LatticeGirderFDBII(new Vector2D(-longGirderBesidesColumn2X, offsetY0 - defaultJointWidth / 2.0), new Vector2D(direktion), ls, h, model.LatticeGirder.UpperLoopOfDiagonals, false);
                         latticeGirderFDB.MinLength = ls1;
                         latticeGirderFDB.IsOutermostGirder = isOutermostGirder;
                         latticeGirderArrangement0.LatticeGirders.Add(latticeGirderFDB);
