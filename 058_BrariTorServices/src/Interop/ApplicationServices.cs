@@ -25,8 +25,8 @@ namespace BrariTor.Services.Interop
             // null for an unresolvable name, which Hashtable rejects as a key.
             foreach (ServiceConfig item in references)
             {
-                var kk = Type.GetType(item.KeyTypename);
-                m_hashTable.Add(kk, container.GetService(kk));
+                var keyType = Type.GetType(item.KeyTypename);
+                m_hashTable.Add(keyType, container.GetService(keyType));
             }
         }
         public void AddService(IService service)
