@@ -32,7 +32,7 @@ namespace BrariTor.Services.Configuration
 
         internal static ServiceConfig createServiceReference(XmlNode node)
         {
-            ServiceConfig reference = (ServiceConfig)null;
+            ServiceConfig reference = null;
             // Element names are matched case-insensitively; XML comments yield null and are
             // skipped by the caller, and any other element aborts reading the whole section.
             switch (node.Name.ToLower())
@@ -52,7 +52,7 @@ namespace BrariTor.Services.Configuration
 
         internal virtual void FromConfigSection(XmlNode node)
         {
-            XmlAttribute xmlAttribute = (XmlAttribute)null;
+            XmlAttribute xmlAttribute = null;
             xmlAttribute = node.Attributes["id"];
             if (xmlAttribute != null)
                 this.m_id = xmlAttribute.Value;

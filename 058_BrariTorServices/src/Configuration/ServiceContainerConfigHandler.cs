@@ -20,7 +20,7 @@ namespace BrariTor.Services.Configuration
 
         public ServiceContainerConfigHandler()
         {
-            this.m_configHandler = (IConfigurationSectionHandler)new ServicesConfigHandler();
+            this.m_configHandler = new ServicesConfigHandler();
             this.m_containerFactory = new ServiceContainerFactory();
         }
 
@@ -31,14 +31,14 @@ namespace BrariTor.Services.Configuration
             IServiceContainer serviceProvider = this.m_containerFactory.GetServiceProvider(references, out delayLoadingContainer);
             // The built-in services are added after the configured ones and would clash with a
             // configured entry using the same key type.
-            serviceProvider.AddService<IApplicationService>((IApplicationService)new ApplicationService(serviceProvider));
-            serviceProvider.AddService<IApplicationServices>((IApplicationServices)new ApplicationServices(serviceProvider, references));
-            serviceProvider.AddService<SellaVia.Common.IViewController>((SellaVia.Common.IViewController)new ViewController(serviceProvider));
+            serviceProvider.AddService<IApplicationService>(new ApplicationService(serviceProvider));
+            serviceProvider.AddService<IApplicationServices>(new ApplicationServices(serviceProvider, references));
+            serviceProvider.AddService<SellaVia.Common.IViewController>(new ViewController(serviceProvider));
 
             // This runs last, so late-initialising services can see the configured and built-in
             // services alike.
-            delayLoadingContainer.ForEach((Action<IDelayLoadService>)(service => service.OnContainerLoadFinished(serviceProvider)));
-            return (object)serviceProvider;
+            delayLoadingContainer.ForEach(service => service.OnContainerLoadFinished(serviceProvider));
+            return serviceProvider;
         }
     }
 }

@@ -30,7 +30,7 @@ namespace BrariTor.Services.Configuration
         {
             if (services == null)
                 throw new ArgumentNullException("services");
-            IServiceContainer serviceContainer = (IServiceContainer)new ServiceContainer();
+            IServiceContainer serviceContainer = new ServiceContainer();
             delayLoadingContainer = new List<IDelayLoadService>();
             // A failing service is logged to the console and skipped, so one bad entry does not
             // stop the rest from loading.
@@ -72,27 +72,24 @@ namespace BrariTor.Services.Configuration
                 // built.
                 if (typeof(IDelayLoadService).IsAssignableFrom(iservice.GetType()))
                     delayLoadingContainer.Add((IDelayLoadService)iservice);
-                services.AddService(serviceType, (object)iservice);
+                services.AddService(serviceType, iservice);
                 if (reference.AdditionalRegistrations != null)
                     reference.AdditionalRegistrations.ForEach(delegate (string ar)
                     {
                         // The same instance is registered under every extra type; a duplicate type
                         // throws and stops the remaining registrations for this entry.
                         serviceType = Type.GetType(ar);
-                        services.AddService(serviceType, (object)iservice);
+                        services.AddService(serviceType, iservice);
                     });
             }
         }
 
         private IService LoadService(Type type)
         {
-            if (type == (Type)null)
+            if (type == null)
                 throw new ArgumentNullException("Type is null.");
-            string str = type.FullName;
-
             try
             {
-                str = type.FullName;
                 // The type must have a public parameterless constructor and implement
                 // IServiceFactory; otherwise the 'as' cast yields null, the call throws, and the
                 // failure is logged and null is returned.
@@ -100,8 +97,8 @@ namespace BrariTor.Services.Configuration
             }
             catch (Exception ex)
             {
-                Console.WriteLine(ex.Message + " by Type " + str);
-                return (IService)null;
+                Console.WriteLine(ex.Message + " by Type " + type.FullName);
+                return null;
             }
         }
     }

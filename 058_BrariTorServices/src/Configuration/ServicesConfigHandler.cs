@@ -19,7 +19,7 @@ namespace BrariTor.Services.Configuration
                 if (reference != null)
                     serviceConfigList.Add(reference);
             }
-            return (object)serviceConfigList;
+            return serviceConfigList;
         }
     }
 }

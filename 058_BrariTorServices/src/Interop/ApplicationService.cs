@@ -25,7 +25,7 @@ namespace BrariTor.Services.Interop
         /// </summary>
         public R GetService<T, R>() where T : class, SellaVia.Common.IService, R where R : class
         {
-            return (R)(object)m_provider.GetService<T>();
+            return m_provider.GetService<T>();
         }
 
         public T GetService<T>() where T : class, SellaVia.Common.IService
