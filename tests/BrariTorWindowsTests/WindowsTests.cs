@@ -29,7 +29,7 @@ namespace BrariTorWindowsTests
         public static void Start(TestContext context)
         {
             s_startPosition = Services.GetService<PositionProvider>().Model;
-            var root = ((SellaVia.Services.IDataElementService)Services.GetService<IDataElementService>()).Root;
+            var root = Services.GetService<IDataElementService>().Root;
             s_documentPosition = root.RootComponent.List.OfType<IPosition>().FirstOrDefault();
         }
 

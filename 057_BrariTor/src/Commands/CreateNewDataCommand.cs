@@ -41,7 +41,7 @@ namespace BrariTor.Commands
             }
 
             var dataElementService = Services.GetService<IDataElementService>();
-            var root = ((SellaVia.Services.IDataElementService)dataElementService).Root;
+            var root = dataElementService.Root;
             root.Clear();
             dataElementService.Add(new Position { Name = "1" });
             // As after loading a file, the views hear the model from now on and are told of the

@@ -29,7 +29,7 @@ namespace BrariTor.Commands
                 throw new FileNotFoundException(null, parameter);
             }
 
-            var root = ((SellaVia.Services.IDataElementService)Services.GetService<IDataElementService>()).Root;
+            var root = Services.GetService<IDataElementService>().Root;
             var viewController = Services.GetService<IViewController>();
 
             // The views hear nothing while the file is read; Refresh updates them once at the end.
@@ -57,7 +57,7 @@ namespace BrariTor.Commands
         /// </summary>
         internal static void Baseline(IServiceProvider services)
         {
-            var root = ((SellaVia.Services.IDataElementService)services.GetService<IDataElementService>()).Root;
+            var root = services.GetService<IDataElementService>().Root;
             var xmlCompareService = services.GetService<IXmlCompareService>();
             if (xmlCompareService != null && root is IXmlProvider xmlProvider)
             {

@@ -66,7 +66,7 @@ namespace BrariTor.Commands
         {
             try
             {
-                var root = ((SellaVia.Services.IDataElementService)dataElementService).Root;
+                var root = dataElementService.Root;
 
                 // The calculation test is a plain substring search over the whole document XML, so
                 // the text appearing anywhere counts as a stored calculation.

@@ -251,9 +251,9 @@ namespace BrariTor.Services
         services.AddService(new PositionProvider(services.GetService<IViewController>(), false), true);
       }
       m_serviceProvider = services;
-      m_loadModelCommand.Services = services as IServiceProvider;
-      m_saveModelCommand.Services = services as IServiceProvider;
-      m_newModelCommand.Services = services as IServiceProvider;
+      m_loadModelCommand.Services = services;
+      m_saveModelCommand.Services = services;
+      m_newModelCommand.Services = services;
       // A new document is created at load time whenever the command allows it.
       if (m_newModelCommand.CanExecute(null))
       {
@@ -294,7 +294,7 @@ namespace BrariTor.Services
     /// </summary>
     private void OnLegacyPropertyChanged(object sender, PropertyChangedEventArgs args)
     {
-      ((SellaVia.Services.IDataElementService)m_serviceProvider.GetService<IDataElementService>()).Root.Changed = true;
+      m_serviceProvider.GetService<IDataElementService>().Root.Changed = true;
     }
     #endregion
   }
