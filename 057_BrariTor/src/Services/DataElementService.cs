@@ -260,7 +260,7 @@ namespace BrariTor.Services
       if (element is IModel)
       {
         var viewController = m_serviceProvider.GetService<IViewController>();
-        viewController.Model = (IModel)element;
+        viewController.Model = element;
         // Returns false when the controller did not keep the assigned model.
         return viewController.Model == element;
       }
