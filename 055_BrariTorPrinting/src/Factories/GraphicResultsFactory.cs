@@ -451,9 +451,9 @@ namespace BrariTor.Printing.Factories
                 // 300, right 260, and left spacing 40 against right 30, left becomes
                 // floor(240/20)*20 = 240. A tie shortens the right side.
                 if (zt_left_sG > zt_right_sG)
-                    left = (int)(MathPlus.RoundDown<int>((m_loadArea.Length[Linear.cm] - right) / 20) * 20);
+                    left = MathPlus.RoundDown<int>((m_loadArea.Length[Linear.cm] - right) / 20) * 20;
                 else
-                    right = (int)(MathPlus.RoundDown<int>((m_loadArea.Length[Linear.cm] - left) / 20) * 20);
+                    right = MathPlus.RoundDown<int>((m_loadArea.Length[Linear.cm] - left) / 20) * 20;
             }
 
             // The shortened value can drop to 0 or below when the other side alone fills the
