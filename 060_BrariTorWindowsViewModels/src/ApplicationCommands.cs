@@ -72,7 +72,7 @@ namespace BrariTor.Windows.ViewModels
         {
             // Captures the model before the dialog opens, so the print uses that same position
             // instance even if the dialog changes provider state.
-            var position = ((AbstractModelProvider<BrariTor.Project.IPosition>)m_serviceProvider.GetService<PositionProvider>()).Model;
+            var position = m_serviceProvider.GetService<PositionProvider>().Model;
             // Validation runs before printing; the summary dialog appears only when ShouldShow is
             // true, and printing then requires the user to accept it.
             var vm = new ValidationSummaryDialog(m_serviceProvider.GetService<IValidationService>().GetValidator<PositionProvider>().Validate(m_serviceProvider.GetService<PositionProvider>()), m_serviceProvider);
@@ -99,7 +99,7 @@ namespace BrariTor.Windows.ViewModels
         [Obsolete("Nur public als Workaround da eigene Commandbindings nicht funktionieren")]
         public void OnPrintPreviewExecuted(object sender, ExecutedRoutedEventArgs e)
         {
-            var position = ((AbstractModelProvider<BrariTor.Project.IPosition>)m_serviceProvider.GetService<PositionProvider>()).Model;
+            var position = m_serviceProvider.GetService<PositionProvider>().Model;
             var vm = new ValidationSummaryDialog(m_serviceProvider.GetService<IValidationService>().GetValidator<PositionProvider>().Validate(m_serviceProvider.GetService<PositionProvider>()), m_serviceProvider);
             var Print = new Action(() =>
             {

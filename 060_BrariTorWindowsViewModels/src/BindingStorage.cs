@@ -330,7 +330,7 @@ namespace BrariTor.Windows.ViewModels
             // sorting state belongs to that collection.
             m_positionBindings.AddOneWay(() => positionProvider.Model.LoadAreas, 
                                    () => mainWindow.Input.LoadAreaList.View, 
-                                   modelData => (ICollectionView) CollectionViewSource.GetDefaultView(modelData));
+                                   modelData => CollectionViewSource.GetDefaultView(modelData));
 
             m_positionBindings.AddOneWay(() => positionProvider.Model.Slab.IsFatigue,
                 () => mainWindow.Input.LoadAreaList.IsFatigue, false);
