@@ -21,7 +21,7 @@ namespace BrariTor.Services.Interop
         public ViewController(IServiceProvider provider)
         {
             m_source = provider.ThrowIfNull(nameof(provider)).GetService<IViewController>();
-            (m_source as INotifyPropertyChanged).AddHandler(OnSourceChanged);
+            m_source.AddHandler(OnSourceChanged);
         }
 
         // Properties
