@@ -587,11 +587,11 @@ namespace BrariTor.Calculation
                 VRdi = VRdi_MT + VRdi_ZT_temp;
             }
 
-            double VEdi_ForPlayer = 1d * LoadItemModel.VEd / (z * SlabModel.bw); //6,7 N/mm²
+            double VEdi_static = 1d * LoadItemModel.VEd / (z * SlabModel.bw); //6,7 N/mm²
 
             // VRdi_max is halved in place, so later reads of the property see the halved value.
             VRdi_max *= 0.5;
-            if (VEdi_ForPlayer > VRdi_max)
+            if (VEdi_static > VRdi_max)
             SetErrorCode(EErrorCode.vEd_static_GT_VRd_i_max_Div_2);
 
             // Overwrites any earlier error code.
