@@ -196,14 +196,14 @@ namespace BrariTor.Windows.ViewModels
             #endregion
 
             #region DeActivate all PlugIn
-            var dangerWaterSrv = m_serviceProvider.GetService<IPlugInService>();
+            var plugInSrv = m_serviceProvider.GetService<IPlugInService>();
             // The plug-in service and its list may be missing or empty; then nothing is
             // deactivated.
-            if (dangerWaterSrv != null && dangerWaterSrv.List != null && dangerWaterSrv.List.Count > 0)
+            if (plugInSrv != null && plugInSrv.List != null && plugInSrv.List.Count > 0)
             {
-                for (int i = 0; i < dangerWaterSrv.List.Count; i++)
+                for (int i = 0; i < plugInSrv.List.Count; i++)
                 {
-                    dangerWaterSrv.List[i].PlugIn.DeActivate();
+                    plugInSrv.List[i].PlugIn.DeActivate();
                 }
             }
             #endregion           
