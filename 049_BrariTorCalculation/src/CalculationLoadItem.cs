@@ -294,7 +294,7 @@ namespace BrariTor.Calculation
                 }
 
                 // Berechne den Gegenwert vom Gitterträgermax.
-                return max_sG = 1.0 / (1.0 / max_sG - 1.0 / LatticeGirderModel.LatticeGriderServiceability.sG);
+                return 1.0 / (1.0 / max_sG - 1.0 / LatticeGirderModel.LatticeGriderServiceability.sG);
             }
         }
 
