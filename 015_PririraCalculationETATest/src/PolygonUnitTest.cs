@@ -48,7 +48,7 @@ namespace Pririra.Calculation.ETA.Test
             Assert.AreEqual(17.7302, C2.X, 0.0001);
             Assert.AreEqual(13.1476, C2.Y, 0.0001);
 
-            Vector2D town1 = new Vector2D(C2);     //Town1
+            Vector2D origin1 = new Vector2D(C2);     //origin1
 
             Vector2D direction1 = new Vector2D(1, 0);
             direction1.Rotate(topChordAngle);
@@ -56,12 +56,12 @@ namespace Pririra.Calculation.ETA.Test
             // Gives the diagonal length that brings the top chord to height H minus the inset,
             // with the chord radii subtracted along the tilt.
             double distance1 = (H - girderBearingIn - (bottomChordHeight + topChordHeight) * (1 - Math.Cos(alpha))) / Math.Sin(alpha);
-            Vector2D C3 = town1 + direction1 * distance1;
+            Vector2D C3 = origin1 + direction1 * distance1;
             Assert.AreEqual(171.4712, C3.X, 0.0001);
             Assert.AreEqual(209.9271, C3.Y, 0.0001);
 
             Vector2D upperChordPoint1 = new Vector2D(C3);           //upperChordPoint1
-            Vector2D topChordExtensionDirection = (C3 - town1).Normal;
+            Vector2D topChordExtensionDirection = (C3 - origin1).Normal;
 
             Vector2D upperChordPoint = upperChordPoint1 + topChordExtensionDirection * topChordHeight;
             Assert.AreEqual(182.8974, upperChordPoint.X, 0.0001);
@@ -75,7 +75,7 @@ namespace Pririra.Calculation.ETA.Test
             Assert.AreEqual(199.2329, C4.Y, 0.0001);
 
 
-            Vector2D town2 = new Vector2D(C4);      //town2
+            Vector2D origin2 = new Vector2D(C4);      //origin2
             Vector2D direction2 = new Vector2D(1, 0);
             direction2.Rotate(bottomChordAngle);
             // The second diagonal runs downward, so its 83-degree direction is reversed.
@@ -84,12 +84,12 @@ namespace Pririra.Calculation.ETA.Test
             // The cosine uses pi - beta because the second diagonal leans the opposite way from
             // the first.
             double distance2 = (H - girderBearingIn - (bottomChordHeight + topChordHeight) * (1 - Math.Cos(Math.PI - beta))) / Math.Sin(beta);
-            Vector2D C5 = town2 + direction2 * distance2;
+            Vector2D C5 = origin2 + direction2 * distance2;
             Assert.AreEqual(176.4784, C5.X, 0.0001);
             Assert.AreEqual(29.7421, C5.Y, 0.0001);
 
             Vector2D upperChordPoint2 = new Vector2D(C5);           //upperChordPoint2
-            Vector2D bottomChordExtensionDirection = (C5 - town2).Normal;
+            Vector2D bottomChordExtensionDirection = (C5 - origin2).Normal;
             bottomChordExtensionDirection.Negate();
 
             Vector2D lowerChordPoint = upperChordPoint2 + bottomChordExtensionDirection * bottomChordHeight;
