@@ -217,10 +217,10 @@ namespace Pririra.Calculation.ETA.Test
 
             // The counter starts at zero and is incremented before each drawing, so images are
             // numbered from 1 in the order of Arrangements.
-            int aa = 0;
+            int cnt = 0;
             foreach (var arrangement in arrangementManager.Arrangements)
             {
-                aa++;
+                cnt++;
                 var count = 0;
                 foreach (var latticeGirder in arrangement.LatticeGirders)
                 {
@@ -232,7 +232,7 @@ namespace Pririra.Calculation.ETA.Test
                     latticeGirderModel,
                     arrangement,
                     model.ls_req,
-                    aa);
+                    cnt);
             }
         }
 
@@ -285,10 +285,10 @@ namespace Pririra.Calculation.ETA.Test
             var arrangementManager = new LatticeGirderArrangementStrategy();
             arrangementManager.GetArrangement(model);
 
-            int aa = 0;
+            int cnt = 0;
             foreach (var arrangement in arrangementManager.Arrangements)
             {
-                aa++;
+                cnt++;
                 var count = 0;
                 foreach (var latticeGirder in arrangement.LatticeGirders)
                 {
@@ -300,7 +300,7 @@ namespace Pririra.Calculation.ETA.Test
                     latticeGirderModel,
                     arrangement,
                     model.ls_req,
-                    aa);
+                    cnt);
             }
         }
 
@@ -348,10 +348,10 @@ namespace Pririra.Calculation.ETA.Test
             var arrangementManager = new LatticeGirderArrangementStrategy();
             arrangementManager.GetArrangement(model);
 
-            int aa = 0;
+            int cnt = 0;
             foreach (var arrangement in arrangementManager.Arrangements)
             {
-                aa++;
+                cnt++;
                 var count = 0;
                 foreach (var latticeGirder in arrangement.LatticeGirders)
                 {
@@ -363,7 +363,7 @@ namespace Pririra.Calculation.ETA.Test
                     latticeGirderModel,
                     arrangement,
                     model.ls_req,
-                    aa);
+                    cnt);
             }
         }
 
@@ -414,10 +414,10 @@ namespace Pririra.Calculation.ETA.Test
             var arrangementManager = new LatticeGirderArrangementStrategy();
             arrangementManager.GetArrangement(model);
 
-            int aa = 0;
+            int cnt = 0;
             foreach (var arrangement in arrangementManager.Arrangements)
             {
-                aa++;
+                cnt++;
                 var count = 0;
                 foreach (var latticeGirder in arrangement.LatticeGirders)
                 {
@@ -429,7 +429,7 @@ namespace Pririra.Calculation.ETA.Test
                     latticeGirderModel,
                     arrangement,
                     model.ls_req,
-                    aa);
+                    cnt);
             }
         }
 
@@ -482,17 +482,17 @@ namespace Pririra.Calculation.ETA.Test
             var arrangementManager = new LatticeGirderArrangementStrategy();
             arrangementManager.GetArrangement(model);
 
-            int aa = 0;
+            int cnt = 0;
             foreach (var arrangement in arrangementManager.Arrangements)
             {
-                aa++;
+                cnt++;
                 SVGHelper.CreateSVG(
                     columnModel,
                     slabModel,
                     latticeGirderModel,
                     arrangement,
                     model.ls_req,
-                    aa);
+                    cnt);
             }
         }
 
