@@ -35,7 +35,7 @@ namespace BrariTor.Calculation.Models
             // 0.12) ≈ 1.02.
             var nu = this.fck >= 55 ? 1 / (1.1 - this.fck / 500) : 1;
             // For C30/37: 0.85 * 30 / 1.5 = 17 N/mm².
-            this.fcd = 0.85 * this.fck / (this.GammaC * nu);
+            this.fcd = this.AlphaCC * this.fck / (this.GammaC * nu);
 
             // Two branches for the mean tensile strength; fck = 30 gives 0.21 * 30^(2/3) ≈ 2.03
             // N/mm², and so fctd ≈ 1.15 N/mm².
