@@ -303,7 +303,7 @@ namespace BrariTor.Calculation
                         // This load case adds a further 1.2 safety factor and records it in
                         // m_GAMMA_FAT.
                         m_GAMMA_FAT = 1.2;
-                        latticeGirderProperties.fyd /= 1.2;
+                        latticeGirderProperties.fyd /= m_GAMMA_FAT;
                     }
                     break;
             }
