@@ -303,7 +303,7 @@ namespace BrariTor.Calculation
                         // This load case adds a further 1.2 safety factor and records it in
                         // m_GAMMA_FAT.
                         m_GAMMA_FAT = 1.2;
-                        latticeGirderProperties.fyd /= 1.2;
+                        latticeGirderProperties.fyd /= m_GAMMA_FAT;
                     }
                     break;
             }
@@ -587,11 +587,11 @@ namespace BrariTor.Calculation
                 VRdi = VRdi_MT + VRdi_ZT_temp;
             }
 
-            double VEdi_ForPlayer = 1d * LoadItemModel.VEd / (z * SlabModel.bw); //6,7 N/mm²
+            double VEdi_static = 1d * LoadItemModel.VEd / (z * SlabModel.bw); //6,7 N/mm²
 
             // VRdi_max is halved in place, so later reads of the property see the halved value.
             VRdi_max *= 0.5;
-            if (VEdi_ForPlayer > VRdi_max)
+            if (VEdi_static > VRdi_max)
             SetErrorCode(EErrorCode.vEd_static_GT_VRd_i_max_Div_2);
 
             // Overwrites any earlier error code.
