@@ -64,6 +64,9 @@ Public Class LoadIncreaseService
             ' Detach from the old controller before storing the new one, so this service is
             ' never registered with two controllers.
             If Me.ViewController IsNot Nothing Then
+                If Me.currentLoadIncreaseProvider IsNot Nothing Then
+                    Me.ViewController.Detach(Me.currentLoadIncreaseProvider)
+                End If
                 Me.ViewController.Detach(Me)    '  #### (2) Abmeldung des Dienstes vom HDBViewcontroller
             End If
             Me.m_viewController = value
@@ -73,6 +76,13 @@ Public Class LoadIncreaseService
                 ' position follows the new controller's model. When the controller is set to
                 ' Nothing, position keeps its previous value.
                 Me.position = Me.m_viewController.Model
+                If Me.currentLoadIncreaseProvider IsNot Nothing Then
+                    Me.ViewController.Attach(Me.currentLoadIncreaseProvider)
+                End If
+            ElseIf Me.currentLoadIncreaseProvider IsNot Nothing Then
+                Me.currentLoadIncreaseProvider.Enabled = False
+                Me.currentLoadIncreaseProvider = Nothing
+                Me.OnPropertyChanged("LoadIncreaseProvider")
             End If
         End Set
     End Property
