@@ -242,9 +242,13 @@ Public MustInherit Class LoadIncreaseVockeBook525Base
         Me.ShearForce = Me.position.Loads.StaticLoad.VEd.Value(Pointload.kN)
         If Me.position.Loads.StaticLoad.IsMoment Then
             ' Example with Mx = 30 kNm, My = 40 kNm and VEd = 500 kN: M = 50 kNm and e = 0.1
-            ' m. With VEd = 0 the division gives Infinity, or NaN when M is also 0.
+            ' m. With VEd = 0 no eccentricity can be derived, so e is set to 0.
             Me.Moment = Math.Sqrt(Mx ^ 2 + My ^ 2)
-            Me.Eccentricity = Me.m_M / Me.m_Vd       ' effective eccentricity in m
+            If Math.Abs(Me.m_Vd) > eps Then
+                Me.Eccentricity = Me.m_M / Me.m_Vd       ' effective eccentricity in m
+            Else
+                Me.Eccentricity = 0
+            End If
         Else
             ' Writing the field directly skips the setter, so no "e" notification is raised
             ' and nothing is written back to the load.

@@ -21,6 +21,15 @@ Imports SellaVia.Measurement
         Assert.AreEqual(50, p.Loads.StaticLoad.LoadIncreasePercent, 0.001) ' β = 1.5 at an outer corner
     End Sub
 
+    <TestMethod> Public Sub MomentWithoutShearForceGivesNoEccentricity()
+        Dim p = NewPosition("HDB + DIN 1045-1", 2)
+        p.Loads.StaticLoad.VEd.Value(Pointload.kN) = 0
+        p.Loads.StaticLoad.Mx(PointMoment.kNm) = 30
+        p.Loads.StaticLoad.CalcOptions.GetCalcOption(Of IPerimeterOption)().InnerOptions = HDBDIN1045_1CalcOption.InnerPerimeterOptions.HDBApproval
+        Assert.AreEqual(0, p.Loads.StaticLoad.eOutOfCenter(Linear.m), 0.001)
+        Assert.AreEqual(0, p.Loads.StaticLoad.LoadIncreasePercent, 0.001) ' β = 1
+    End Sub
+
     <TestMethod> Public Sub OpeningShortensTheNetPerimeter()
         Dim p = NewPosition("ETAD", 1)
         p.Geometry.OpeningsList.Add(New Opening(Linear.Create(200, Linear.mm), Linear.Create(200, Linear.mm), Linear.Create(600, Linear.mm), Linear.Create(0, Linear.mm)))
