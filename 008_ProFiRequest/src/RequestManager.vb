@@ -346,7 +346,7 @@ Public Class RequestService
         RaiseEvent Requesting(sender, e)
 
         ' RequestManager is still Nothing here if no design code has matched yet.
-        RequestManager.RequestHandling(e.Request)
+        If RequestManager IsNot Nothing Then RequestManager.RequestHandling(e.Request)
     End Sub
 
 End Class
