@@ -251,8 +251,8 @@ Public Class RequestManagerBase
                 Dim sy As Double = request.Answer.Params("sy")
 
                 Dim rhoNxNyData As BarDistanceAndDiameter = TryCast(Position.Geometry.Slab.RhoProvider, BarDistanceAndDiameter)
-                rhoNxNyData.BarDistanceX(Measurement.Linear.mm) = sy
-                rhoNxNyData.BarDistanceY(Measurement.Linear.mm) = sx
+                rhoNxNyData.BarDistanceX(Measurement.Linear.mm) = sx
+                rhoNxNyData.BarDistanceY(Measurement.Linear.mm) = sy
 
             Case "RhoDsxDsyOption"
                 Dim dx As Double = request.Answer.Params("dsx")

@@ -61,6 +61,24 @@ Imports SellaVia.Measurement
         Assert.AreEqual(35, p.Loads.StaticLoad.LoadIncreasePercent, 0.001)
     End Sub
 
+    <TestMethod> Public Sub ProposedBarSpacingsKeepTheirDirections()
+        Dim proposed As IRequestOption = Nothing
+        Dim answer As IRequesting.RequestingEventHandler = Sub(s, e) If e.Request.ID = "RhoDxDyOptionsRequestMinRoh" Then proposed = CType(e.Request, IOptionsRequest).Answer
+        AddHandler Services.GetService(Of IRequestService)().Requesting, answer
+        Dim p = NewPosition("ETAD", 1)
+        p.Geometry.Slab.h.Value(Linear.cm) = 16
+        p.Geometry.Slab.dm.Value(Linear.cm) = 12
+        p.Geometry.Slab.ReinforcementInputOptionIndex = EInputOptionsReinforcement.BarDistanceAndDiameter
+        Dim bars = CType(p.Geometry.Slab.RhoProvider, BarDistanceAndDiameter)
+        bars.DiameterY(Linear.mm) = 8 ' thinner y bars: the proposed y spacing differs from the x one
+        p.Loads.StaticLoad.VEd.Value(Pointload.kN) = 500
+        Services.GetService(Of ICalculationService)().Start()
+        RemoveHandler Services.GetService(Of IRequestService)().Requesting, answer
+        Assert.AreNotEqual(CDbl(proposed.Params("sx")), CDbl(proposed.Params("sy")))
+        Assert.AreEqual(CDbl(proposed.Params("sx")), bars.BarDistanceX(Linear.mm), 0.001)
+        Assert.AreEqual(CDbl(proposed.Params("sy")), bars.BarDistanceY(Linear.mm), 0.001)
+    End Sub
+
     <TestMethod> Public Sub SwitchToABladeColumnAsksNothingAndChangesNoPosition()
         Dim asked As New List(Of String)
         Dim handler As IRequesting.RequestingEventHandler = Sub(s, e) asked.Add(e.Request.ID)
