@@ -441,6 +441,10 @@ Public Class PerimeterLineArcs
 
         Dim lPoints As New PointD
         Dim rPoints As New PointD
+        If points.Count > 0 Then
+            lPoints = New PointD(points(0).X, points(0).Y)
+            rPoints = New PointD(points(0).X, points(0).Y)
+        End If
         For i As Int32 = 0 To points.Count - 1
             lPoints.X = Math.Min(lPoints.X, points(i).X)
             lPoints.Y = Math.Min(lPoints.Y, points(i).Y)
