@@ -57,7 +57,7 @@ Public Class PerimeterService
 
     Protected Overridable Sub Dispose(disposing As Boolean)
         If disposedValue = False Then
-            If disposing Then
+            If disposing AndAlso Me.ServiceContainer IsNot Nothing Then
                 RemoveHandler Me.ServiceContainer.GetService(Of ICalculationService)().Cleared, AddressOf Calculation_Cleared
             End If
         End If
