@@ -79,7 +79,7 @@ Public Class VarNameService
         Get
             ' A non-empty unknown name yields Nothing. An empty name yields EMPTY only when it is
             ' not itself a stored key.
-            If m_varNameDictionary.ContainsKey(propertyName) Then
+            If propertyName IsNot Nothing AndAlso m_varNameDictionary.ContainsKey(propertyName) Then
                 Return m_varNameDictionary(propertyName)
             Else
                 If String.IsNullOrEmpty(propertyName) Then
