@@ -120,6 +120,7 @@ Public Class Studrail
     ''' </summary>
     Public Sub Create(xP As Double, yP As Double, Results As ICalculationResultsHDB, startDistance As Double, railType As StudRailType) Implements IStudRail.Create
         If Results Is Nothing Then Exit Sub
+        _RailType = railType
 
         Dim ein, aus, ges As Integer
         Dim Ein_Rail_Ele, Aus_Rail_Ele As String
