@@ -114,7 +114,7 @@ Imports SellaVia.Measurement
             ElseIf Mid(_Marking, 1, 2) = "33" Then
 
                 ' format type 33HDB-F-24-62-8/75-84-20
-                ms = Mid(_Marking, InStr(_Marking, "-") - 2)
+                ms = Mid(_Marking, InStr(InStr(_Marking, "-") + 1, _Marking, "-") + 1)
 
                 _StripThickness = 4
 
@@ -178,14 +178,14 @@ Imports SellaVia.Measurement
             Dim seriesReplacer As String = String.Empty
 
             'RegEx to find studrail-anchor series
-            Dim reg As String = String.Format("\d+x\d+")
+            Dim reg As String = String.Format("\d+x\d+/?")
 
             Dim r As Regex = New System.Text.RegularExpressions.Regex(reg)
             Dim m As Match = r.Match(ms)
 
-            If m.Success Then
+            While m.Success
 
-                ' "AxB" stands for A spacings of B, so "3x200" expands to "200/200/200/".
+                ' "AxB" stands for A spacings of B, so "3x200" or "3x200/" expands to "200/200/200/".
                 Dim digits As Integer = Regex.Match(m.Value, "\d+x").Value.Replace("x", "")
                 Dim spacings As Integer = Regex.Match(m.Value, "x\d+").Value.Replace("x", "")
 
@@ -195,9 +195,10 @@ Imports SellaVia.Measurement
                     seriesReplacer &= String.Format("{0}/", spacings)
                 Next
 
-            End If
+                ms = ms.Remove(m.Index, m.Length).Insert(m.Index, seriesReplacer)
+                m = r.Match(ms, m.Index + seriesReplacer.Length)
 
-            ms = Regex.Replace(ms, reg, seriesReplacer)
+            End While
 
         End If
 

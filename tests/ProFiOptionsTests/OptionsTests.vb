@@ -129,6 +129,14 @@ Imports SellaVia.Measurement
         Return p
     End Function
 
+    <TestMethod> Public Sub RailElementsReadTheirMarkingAndSpacingSeries()
+        Dim element As New StudrailElement()
+        element.Create(0, 0, "HDB-N 10/130-5/1000(50/2x100/2x300/150)", EnumDictionary.HDBArt.HDB20)
+        Assert.AreEqual("50 100 100 300 300", String.Join(" ", element.Anchors.Select(Function(a) a.Distance)))
+        element.Create(0, 0, "33HDB-F-24-2-125-380", EnumDictionary.HDBArt.HDB20) ' F-n-t-length after the type
+        Assert.AreEqual("2 380 60", String.Join(" ", element.Anchors.Count, element.Length, element.StripWidth))
+    End Sub
+
     <TestMethod> Public Sub PartsListOfTheCheckedPositionsAndItsExport()
         Controller.Root.Clear()
         Controller.Add(RailPosition("P1", 2, "HDB-N 10/130-2/250,HDB-N 10/130-2/250", "HDB-N 10/130-2/250"), True)
