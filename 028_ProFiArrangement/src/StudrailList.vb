@@ -18,8 +18,8 @@ Public Class StudrailList
     Private _RailList As New List(Of IStudRail)
     Private _Placing As ElementPlacing = ElementPlacing.None
     ''' <summary>
-    ''' -1 means not yet computed. Only Clear sets it back, so Add, Insert and Remove keep the
-    ''' cached count.
+    ''' -1 means not yet computed. Clear, Add, Insert, Remove and setting an item set it back so
+    ''' the count is computed again.
     ''' </summary>
     Private _IntermediateElementsCount As Integer = -1
     Private m_serviceContainer As IApplicationService
@@ -60,6 +60,7 @@ Public Class StudrailList
             Return _RailList.Item(index)
         End Get
         Set(value As IStudRail)
+            _IntermediateElementsCount = -1
             _RailList.Item(index) = value
             firePropertyChanged("Item")
         End Set
@@ -139,6 +140,7 @@ Public Class StudrailList
 
 #Region "interface IRailList"
     Public Sub Add(ByVal item As ProFi.Contracts.IStudRail) Implements ProFi.Contracts.IRailList.Add
+        _IntermediateElementsCount = -1
         _RailList.Add(item)
         firePropertyChanged("Add")
     End Sub
@@ -154,10 +156,11 @@ Public Class StudrailList
     End Function
 
     Public Sub CopyTo(ByVal array() As ProFi.Contracts.IStudRail, ByVal arrayIndex As Integer) Implements ProFi.Contracts.IRailList.CopyTo
-        _RailList.CopyTo(array)
+        _RailList.CopyTo(array, arrayIndex)
     End Sub
 
     Public Function Remove(ByVal item As ProFi.Contracts.IStudRail) As Boolean Implements ProFi.Contracts.IRailList.Remove
+        _IntermediateElementsCount = -1
         Return _RailList.Remove(item)
     End Function
 
@@ -166,10 +169,12 @@ Public Class StudrailList
     End Function
 
     Public Sub Insert(ByVal index As Integer, ByVal item As ProFi.Contracts.IStudRail) Implements ProFi.Contracts.IRailList.Insert
+        _IntermediateElementsCount = -1
         _RailList.Insert(index, item)
     End Sub
 
     Public Sub RemoveAt(ByVal index As Integer) Implements ProFi.Contracts.IRailList.RemoveAt
+        _IntermediateElementsCount = -1
         _RailList.RemoveAt(index)
     End Sub
 
@@ -187,6 +192,7 @@ Public Class StudrailList
 
     Public Sub AddFromXML(xmlNode As System.Xml.XmlNode) Implements ProFi.Contracts.IRailList.AddFromXML
         Dim rail As ProFi.Contracts.IStudRail = New ProFi.Arrangement.Studrail()
+        _IntermediateElementsCount = -1
         _RailList.Add(rail)
         Call CType(rail, SellaVia.Data.IDataXMLValues).SetXMLValues(xmlNode)
     End Sub

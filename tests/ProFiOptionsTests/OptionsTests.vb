@@ -137,6 +137,14 @@ Imports SellaVia.Measurement
         Assert.AreEqual("2 380 60", String.Join(" ", element.Anchors.Count, element.Length, element.StripWidth))
     End Sub
 
+    <TestMethod> Public Sub RailListCountsItsAreasAnewAfterAnAdd()
+        Dim list As New StudrailList(Services)
+        list.Add(New Studrail(New SellaVia.Math.Vector2D(100, 0), New SellaVia.Math.Vector2D(1, 0)))
+        Assert.AreEqual(0, list.IntermediateAreaCount)
+        list.Add(New Studrail(New SellaVia.Math.Vector2D(0, 100), New SellaVia.Math.Vector2D(0, 1)))
+        Assert.AreEqual(2, list.IntermediateAreaCount)
+    End Sub
+
     <TestMethod> Public Sub PartsListOfTheCheckedPositionsAndItsExport()
         Controller.Root.Clear()
         Controller.Add(RailPosition("P1", 2, "HDB-N 10/130-2/250,HDB-N 10/130-2/250", "HDB-N 10/130-2/250"), True)
