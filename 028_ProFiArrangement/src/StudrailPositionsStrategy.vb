@@ -229,6 +229,7 @@ Public MustInherit Class StudrailPositionsStrategyHDBBase
         For Each opening In Enumerable.Range(0, _Position.Geometry.OpeningsList.Count).Select(Function(i) _Position.Geometry.OpeningsList(i))
             Dim distZStudrailNearOpening = 180.0
             GetTangenteToOpening(opening, t1, t2)
+            If t1 Is Nothing Or t2 Is Nothing Then Continue For
             Dim tP1 As Vector2D = New Vector2D(t1)
             Dim tP2 As Vector2D = New Vector2D(t2)
             For i As Integer = studrailPositions.PositionList.Count - 1 To 0 Step -1
