@@ -198,7 +198,8 @@ Public MustInherit Class ASteelShearHeadCut
                 p_1.FillColor = colProxy.SteelShearHeadColor
                 ' The assignment sets the colour now. The binding keeps it in step with later
                 ' changes in the colour settings.
-                m_bindings.Add(LambdaBinding.BindOneWay(Function() colProxy.SteelShearHeadColor, Function() p_1.FillColor))
+                Dim pRight = p_1
+                m_bindings.Add(LambdaBinding.BindOneWay(Function() colProxy.SteelShearHeadColor, Function() pRight.FillColor))
 
             End If
 
@@ -271,7 +272,8 @@ Public MustInherit Class ASteelShearHeadCut
             Add(p_1)
             If colProxy IsNot Nothing Then
                 p_1.FillColor = colProxy.SteelShearHeadColor
-                m_bindings.Add(LambdaBinding.BindOneWay(Function() colProxy.SteelShearHeadColor, Function() p_1.FillColor))
+                Dim pRight = p_1
+                m_bindings.Add(LambdaBinding.BindOneWay(Function() colProxy.SteelShearHeadColor, Function() pRight.FillColor))
             End If
 
             Legend.Add(profile.Name)
