@@ -147,7 +147,7 @@ Public MustInherit Class ASteelShearHeadPlan : Inherits AbstractBindingPartPictu
         ' from those bounds.
         init(serviceContainer, profile, uProfile)
 
-        If showDimensionLines Then
+        If showDimensionLines AndAlso profile IsNot Nothing Then
 
             Dim A = profile.A.Value(m_measurementUnit)
             Dim E = profile.E.Value(m_measurementUnit)
