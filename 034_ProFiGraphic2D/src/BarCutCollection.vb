@@ -105,6 +105,7 @@ Public Class BarCutCollection
     End Property
 
     Public Sub Init(ByRef position As HDBPosition)
+        m_barList.Clear()
         Clear()
         m_position = position
     End Sub
