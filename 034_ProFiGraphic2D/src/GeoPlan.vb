@@ -155,8 +155,16 @@ Public Class GeoPlan
             End If
         End If
 
-        If m_withEventHandling Then
+        If m_withEventHandling AndAlso arrangement IsNot Nothing Then
             RemoveHandler arrangement.Changed, AddressOf arrangement_Changed
+        End If
+
+        If Me.Viewport IsNot Nothing Then
+            Me.Viewport.SubTransformationAeras.Remove(Me)
+        End If
+
+        If perimeterPlan isNot nothing Then
+            perimeterPlan.Dispose()
         End If
 
         If arrangement isNot nothing Then
@@ -741,9 +749,9 @@ Public Class GeoPlan
             ' example, top -400 with a support 30 high gives -(15-40) = 25.
             If Not perimeterBounds.IsEmpty Then
                 If SteelShearHead IsNot Nothing  AndAlso  steelHeadProfile IsNot Nothing AndAlso  steelHeadProfile.SteelShearHead IsNot Nothing  Then
-                    Dim vheigth As Double =  (perimeterBounds.Width /10) - (steelHeadProfile.SteelShearHead.X.Value(Linear.mm)/10)
-                    Dim vwidth As Double = SteelShearHead.Bounds.Width - (steelHeadProfile.SteelShearHead.X.Value(Linear.mm)/10)
-                    supportPerimeterDimensionLineParts.add(new DimensionLinePart(SteelShearHead.Bounds.Top - vwidth/2, vheigth/2, "", True, ""))
+                    Dim vheigth As Double =  (perimeterBounds.Height /10) - (steelHeadProfile.SteelShearHead.X.Value(Linear.mm)/10)
+                    Dim vwidth As Double = SteelShearHead.Bounds.Height - (steelHeadProfile.SteelShearHead.X.Value(Linear.mm)/10)
+                    supportPerimeterDimensionLineParts.add(new DimensionLinePart(SteelShearHead.Bounds.Top + vwidth/2, vheigth/2, "", False, ""))
                 Else
                     If support.isUp Then
                         supportPerimeterDimensionLineParts.add(new DimensionLinePart(Support.Bounds.Top, - (Support.Bounds.Height/2 + perimeterBounds.top/10), "", False, ""))
