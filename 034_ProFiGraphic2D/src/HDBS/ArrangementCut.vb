@@ -408,9 +408,11 @@ Namespace HDBS
                     Next
 
                     'Hilfsanschlüsse (innerhalb des Stabelements)
-                    For Each anchor As IAnchor In outMostRightStudRailElement.Anchors
-                        distance = distance + anchor.Distance
-                    Next
+                    If Not outMostRightStudRailElement Is Nothing Then
+                        For Each anchor As IAnchor In outMostRightStudRailElement.Anchors
+                            distance = distance + anchor.Distance
+                        Next
+                    End If
                 End If
             Else
                 If Not outMostLeftStudRail Is Nothing Then
@@ -422,9 +424,11 @@ Namespace HDBS
                     Next
 
                     'Hilfsanschlüsse (innerhalb des Stabelements)
-                    For Each anchor As IAnchor In outMostLeftStudRailElement.Anchors
-                        distance = distance + anchor.Distance
-                    Next
+                    If Not outMostLeftStudRailElement Is Nothing Then
+                        For Each anchor As IAnchor In outMostLeftStudRailElement.Anchors
+                            distance = distance + anchor.Distance
+                        Next
+                    End If
                 End If
 
             End If
