@@ -111,6 +111,9 @@ Public Class ArrangementPlan
     End Sub
 
     Public Overrides Sub Clear()
+        For Each rail As StudRailPlan In Collection.OfType(Of StudRailPlan)()
+            rail.Clear()
+        Next
         MyBase.Clear()
 
     End Sub

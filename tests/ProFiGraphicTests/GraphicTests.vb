@@ -244,6 +244,30 @@ Imports SellaVia.Measurement
         Assert.IsTrue(Pixels().Count(Function(c) c <> Color.White.ToArgb()) > 20000)
     End Sub
 
+    <TestMethod> Public Sub ARemovedRailOfAWallNoLongerAnswersTheMouse()
+        Dim wall As New HDBPosition
+        wall.Common.UnitCase = 101
+        wall.RailList = New ProFi.Arrangement.StudrailList(Services)
+        Services.GetService(Of IViewController)().Model = wall
+        wall.GeometryS.Slab.SlabWidthOption = ESlabWidthOption.ActualWidth
+        Dim rail As New ProFi.Arrangement.Studrail(New SellaVia.Math.Vector2D(500, 0), New SellaVia.Math.Vector2D(1, 0)) With {.Marking = "HDB-N 10/130-2/250"}
+        Dim element As New ProFi.Arrangement.StudrailElement()
+        element.Create(0, 0, rail.Marking, EnumDictionary.HDBArt.HDB20)
+        rail.Elements.Add(element)
+        wall.RailList.Add(rail)
+        graphic.ZoomAll()
+        Pixels()
+        Dim plan = Items(Of ProFi.Graphic2D.HDBS.ArrangementPlan)(Picture).Single()
+        plan.CreateArrangement()
+        Dim b = Items(Of ProFi.Graphic2D.HDBS.StudRailPlan)(plan).Single().Bounds
+        Dim vp = Picture.Viewport
+        Dim over As New MouseEventArgs(MouseButtons.None, 0, CInt(vp.DeviceX(b.X + b.Width / 2)), CInt(vp.DeviceY(b.Y + b.Height / 2)), 0)
+        Assert.IsNotNull(vp.FindMouseOver(over))
+        wall.RailList.Remove(rail)
+        plan.CreateArrangement()
+        Assert.IsNull(vp.FindMouseOver(over))
+    End Sub
+
     Private Shared Function Member(Of T)(name As String) As T
         Return DirectCast(GetType(frmHDBViewEdit).GetProperty(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(view), T)
     End Function

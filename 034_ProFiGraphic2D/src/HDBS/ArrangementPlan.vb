@@ -111,6 +111,9 @@ Namespace HDBS
         End Sub
 
         Public Overrides Sub Clear()
+            For Each rail As StudRailPlan In Collection.OfType(Of StudRailPlan)()
+                rail.Clear()
+            Next
             MyBase.Clear()
         End Sub
 
@@ -536,6 +539,8 @@ Namespace HDBS
         End Sub
 
         Public Overrides Sub Clear()
+            Me.allowMouseOver = False
+            Me.allowMouseClick = False
             MyBase.Clear()
         End Sub
 
