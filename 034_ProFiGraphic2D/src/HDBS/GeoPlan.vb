@@ -333,7 +333,7 @@ Public Class GeoPlan
                 Case "Slab.Beff"
                     Dim result As IEnumerable(Of vp_Dimensional_Line) = Me.dimLinesStructuralComponent.Collection.OfType(Of vp_Dimensional_Line).Where(Function(n) n.ID = "beff")
                     result.ToList().ForEach(Sub(n)
-                                                HighlightDimensionLine(True, n, Me.dimLinesStructuralComponent, "Support.T")
+                                                HighlightDimensionLine(True, n, Me.dimLinesStructuralComponent, "Slab.Beff")
                                             End Sub)
             End Select
         End If
@@ -352,7 +352,7 @@ Public Class GeoPlan
                 Case "Slab.Beff"
                     Dim result As IEnumerable(Of vp_Dimensional_Line) = Me.dimLinesStructuralComponent.Collection.OfType(Of vp_Dimensional_Line).Where(Function(n) n.ID = "beff")
                     result.ToList().ForEach(Sub(n)
-                                                HighlightDimensionLine(False, n, Me.dimLinesStructuralComponent, "Support.T")
+                                                HighlightDimensionLine(False, n, Me.dimLinesStructuralComponent, "Slab.Beff")
                                             End Sub)
             End Select
         End If
