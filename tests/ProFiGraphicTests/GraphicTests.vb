@@ -244,6 +244,17 @@ Imports SellaVia.Measurement
         Assert.IsTrue(Pixels().Count(Function(c) c <> Color.White.ToArgb()) > 20000)
     End Sub
 
+    <TestMethod> Public Sub ANegativeShearForceOfAWallIsDrawnBelowTheAxis()
+        Dim wall As New HDBPosition
+        wall.Common.UnitCase = 101
+        wall.LoadsS.Right.VEd.Value(Lineload.kN_m) = -125
+        Dim path As New ProFi.Graphic2D.HDBS.ShearForcePathCutRight(New vp_Viewport(), Services, False)
+        path.Init(wall)
+        ' Red stands for a negative value.
+        Dim negative = Items(Of vp_Line)(path).Where(Function(l) l.LineColor = Color.Red).ToList()
+        Assert.IsTrue(negative.Count > 0 AndAlso negative.All(Function(l) l.EndPoint.Y < 0))
+    End Sub
+
     <TestMethod> Public Sub ARemovedRailOfAWallNoLongerAnswersTheMouse()
         Dim wall As New HDBPosition
         wall.Common.UnitCase = 101

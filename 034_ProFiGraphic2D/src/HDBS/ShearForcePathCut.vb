@@ -196,9 +196,9 @@ Namespace HDBS
                     ' Scales VEd to m_maxHeight. For example, VEd = 100 kN/m and Beff = 2 m give
                     ' 200 kN in the kN branch, so the factor is 50 / 200 = 0.25. In line-load mode
                     ' the values are per metre because AddValue divides by Beff.
-                    m_HeightFactor = m_maxHeight / (loads.VEd.Value(Lineload.kN_m))
+                    m_HeightFactor = m_maxHeight / Math.Abs(loads.VEd.Value(Lineload.kN_m))
                 Else
-                    m_HeightFactor = m_maxHeight / (loads.VEd.Value(Lineload.kN_m) * _pos.Geometry.Slab.Beff.Value(Linear.m))
+                    m_HeightFactor = m_maxHeight / Math.Abs(loads.VEd.Value(Lineload.kN_m) * _pos.Geometry.Slab.Beff.Value(Linear.m))
                 End If
             End If
 
