@@ -24,11 +24,11 @@ Public Class SlabHelper
             rails = serviceContainer.GetService(Of IArrangementService)().StudRailList
             If Not rails Is Nothing Then
                 If rails.Count > 0 Then
-                    ' The first rail sets the range from its insert point alone. Its direction and
-                    ' length are not applied.
+                    ' The first rail seeds the range from its insert point. Its direction and
+                    ' length are then applied in the loop like every other rail.
                     minXCoordinate = rails.Item(0).InsertPoint.X
                     maxXCoordinate = rails.Item(0).InsertPoint.X
-                    For i As Integer = 1 To rails.Count - 1
+                    For i As Integer = 0 To rails.Count - 1
                         ' Only angles of exactly 90, 0 and 180 are handled, and a rail at any
                         ' other angle leaves the range unchanged. At 0 the rail runs towards +X
                         ' and at 180 towards −X, so its length widens that side.
