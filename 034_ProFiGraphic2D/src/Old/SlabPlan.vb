@@ -173,7 +173,7 @@ Namespace Old
           If Me.column.IsEdgeLeft OrElse column.IsEdgeRight Then
 
             'Rand
-            b = Me.slab.dm.Value(measurementUnit) * hmMultiplicator + Me.column.b.Value(measurementUnit)
+            b = Me.slab.dm.Value(measurementUnit) * hmMultiplicator + Me.column.a.Value(measurementUnit)
           Else
             'Innen
             b = 2 * (Me.slab.dm.Value(measurementUnit) * hmMultiplicator) + Me.column.a.Value(measurementUnit)
@@ -186,7 +186,7 @@ Namespace Old
             h = Me.slab.dm.Value(measurementUnit) * hmMultiplicator + Me.column.b.Value(measurementUnit)
           Else
             'Innen
-            h = 2 * (Me.slab.dm.Value(measurementUnit) * hmMultiplicator) + Me.column.a.Value(measurementUnit)
+            h = 2 * (Me.slab.dm.Value(measurementUnit) * hmMultiplicator) + Me.column.b.Value(measurementUnit)
           End If
 
       End Select
