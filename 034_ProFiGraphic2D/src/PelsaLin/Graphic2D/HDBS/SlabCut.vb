@@ -179,7 +179,8 @@ Namespace HDBS
                 ' This scale makes the left and right loads together span arrowmaxheight. For
                 ' example, loads of 100 and 300 over 24 give 0.06 per unit, so the arrows are 6
                 ' and 18.
-                Dim VEdMiddle = arrowmaxheight / (pos.Loads.Left.VEd.Value(VEdUnit) + pos.Loads.Right.VEd.Value(VEdUnit))
+                Dim VEdSum = pos.Loads.Left.VEd.Value(VEdUnit) + pos.Loads.Right.VEd.Value(VEdUnit)
+                Dim VEdMiddle = If(VEdSum = 0, 0.0, arrowmaxheight / VEdSum)
 
                 ' Scaled arrows are clamped to 10–90 % of the usable height, which is 2.4 to 21.6
                 ' for a height of 24. This keeps a small load visible and stops a large one
