@@ -29,7 +29,7 @@ Public Class PositionMarking
 
     Public Sub SetValues(ByVal x As Double, ByVal y As Double, ByVal posNumber As String, ByVal posMarking As String) Implements IMarking.SetValues
         Clear()
-        m_positionNumber = posMarking
+        m_positionNumber = posNumber
 
         Dim circle As New vp_Circle()
         Add(circle)
