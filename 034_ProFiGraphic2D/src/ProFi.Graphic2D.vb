@@ -463,7 +463,7 @@ Public Class Graphic2D
           Init()
 				Case "Common.UnitCase" 'new unit case is set
 					' A new unit case discards any mirror or rotation applied to the plan.
-					Me._Plan.Transformation = New Matrix()
+					If _Plan IsNot Nothing Then Me._Plan.Transformation = New Matrix()
           Init()
         Case "IsHDBS" 'change of Slab geometry
           ResetCutAndPlan()
