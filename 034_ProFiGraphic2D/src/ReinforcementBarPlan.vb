@@ -20,6 +20,7 @@ Public Class ReinforcementBarPlan : Inherits vp_PartPicture
   Public Sub New(ByVal bar As IReinforcementBar, ByVal alpha As Integer, ByVal viewPort As vp_Viewport, ByVal offSet As PointF)
 
     Me.Viewport = viewPort
+    _alpha = alpha
     ' alpha must be 0-255; FromArgb and the Byte conversion reject other values.
     Me.Color1 = System.Drawing.Color.FromArgb(alpha, System.Drawing.Color.Gray)
     Me.Color2 = System.Drawing.Color.FromArgb(alpha, System.Drawing.Color.LightGray)
@@ -35,6 +36,7 @@ Public Class ReinforcementBarPlan : Inherits vp_PartPicture
     contur.SetValue(0, -bar.Diameter / 20, bar.Length / 10, bar.Diameter / 20)
     ' AngleBetween returns an unsigned angle in degrees, 0-180.
     Dim angle As Double = Vector3D.AngleBetween(bar.Direction, New Vector3D(1, 0, 0))
+    If bar.Direction.Y < 0 Then angle = -angle
     ' The bar is rotated about the origin before Move, so it turns about its own start and not
     ' about the insertion point.
     contur.Drive(New vp_Point, angle)
@@ -67,21 +69,22 @@ Public Class ReinforcementBarPlan : Inherits vp_PartPicture
         Me.Viewport.TransformPoint(poly.Point(i))
         m_PointArr(i) = New PointF(poly.Point(i).XDraw, poly.Point(i).YDraw)
       Next
-      Dim lastPoint As New PointF(poly.Point(0).XDraw * (1 + (poly.Point((poly.Count - 1)).XDraw / poly.Point(0).XDraw - 1) / 2), poly.Point(0).YDraw * (1 + (poly.Point((poly.Count - 1)).YDraw / poly.Point(0).YDraw - 1) / 2))
+      Dim lastPoint As New PointF((poly.Point(0).XDraw + poly.Point((poly.Count - 1)).XDraw) / 2, (poly.Point(0).YDraw + poly.Point((poly.Count - 1)).YDraw) / 2)
 
       Dim path As GraphicsPath = New GraphicsPath()
-      ' X0 * (1 + (Xn / X0 - 1) / 2) equals (X0 + Xn) / 2, the midpoint of the first and last
-      ' screen point. For example, 100 and 140 give 120. This zero-size ellipse sets the
-      ' gradient centre.
-      path.AddEllipse(New RectangleF(CType(poly.Point(0).XDraw * (1 + (poly.Point((poly.Count - 1)).XDraw / poly.Point(0).XDraw - 1) / 2), Single), _
-                                     CType(poly.Point(0).YDraw * (1 + (poly.Point((poly.Count - 1)).YDraw / poly.Point(0).YDraw - 1) / 2), Single), _
-                                     0, 0))
+      ' lastPoint is (X0 + Xn) / 2, (Y0 + Yn) / 2, the midpoint of the first and last
+      ' screen point. For example, 100 and 140 give 120. The brush path is the polygon itself
+      ' and this midpoint sets the gradient centre.
+      path.AddPolygon(m_PointArr)
       Dim pthGrBrush As PathGradientBrush = New PathGradientBrush(path)
+      pthGrBrush.CenterPoint = lastPoint
       pthGrBrush.CenterColor = Color1
       Dim colors() As Color = {Color2}
       pthGrBrush.SurroundColors = colors
 
       g.FillPolygon(pthGrBrush, m_PointArr)
+      pthGrBrush.Dispose()
+      path.Dispose()
     End If
 
   End Sub
