@@ -189,7 +189,11 @@ Public Class SlabCut
                End If
                m_penetrationLine.SetPoint(0, polygon.Point(2).X, polygon.Point(2).Y)
                m_penetrationLine.SetPointDelta(1, 0, column.PenetrationDepth.Value(measurementUnit))
-               m_penetrationLine.SetPointDelta(2, -column.a.Value(measurementUnit), 0)
+               If useColumnB Then
+                   m_penetrationLine.SetPointDelta(2, -column.b.Value(measurementUnit), 0)
+               Else
+                   m_penetrationLine.SetPointDelta(2, -column.a.Value(measurementUnit), 0)
+               End If
            End If
 
            LineLeft.SetValue(polygon.Point(0), polygon.Point(5))
@@ -356,7 +360,7 @@ Public Class SlabCut
                ElseIf steelShearHeadCut IsNot Nothing Then
                    dimdistTop.Add(New DimensionLinePart(cs, barCut.Distance + barCut.Width - barCut.LastDistance, String.Empty, True, ""))
                Else
-                   dimdistTop.Add(New DimensionLinePart(bars(0).Distance + cs, barCut.Distance + barCut.Width - barCut.LastDistance, String.Empty, True, ""))
+                   dimdistTop.Add(New DimensionLinePart(cs, barCut.Distance + barCut.Width - barCut.LastDistance - cs, String.Empty, True, ""))
                End If
 
                Dim yPosVert As Double = 0.0
