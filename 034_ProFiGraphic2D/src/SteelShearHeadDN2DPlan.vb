@@ -64,8 +64,9 @@ Public Class SteelShearHeadDN2DPlan
         ' SteelShearHeadColor.
         If (Not ReferenceEquals(controller, Nothing)) Then
             rect.FillColor = controller.SteelShearHeadColor
+            Dim target As vp_Rectangle = rect
             m_bindings.Add(LambdaBinding.BindOneWay(Function() controller.SteelShearHeadColor, Function() _
-                                                                                                       rect.FillColor))
+                                                                                                       target.FillColor))
         End If
         ' Centred rectangle of width D1 and length e. Moving it by (b+D1)/2 puts its inner
         ' face at x=-b/2, so the two bars leave a gap of width b.
@@ -76,13 +77,15 @@ Public Class SteelShearHeadDN2DPlan
         Add(rect)
         If (Not ReferenceEquals(controller, Nothing)) Then
             rect.FillColor = controller.SteelShearHeadColor
+            Dim target As vp_Rectangle = rect
             m_bindings.Add(LambdaBinding.BindOneWay(Function() controller.SteelShearHeadColor, Function() _
-                                                                                                       rect.FillColor))
+                                                                                                       target.FillColor))
         End If
         If (Not ReferenceEquals(controller, Nothing)) Then
             rect.FillColor = controller.SteelShearHeadColor
+            Dim target As vp_Rectangle = rect
             m_bindings.Add(LambdaBinding.BindOneWay(Function() controller.SteelShearHeadColor, Function() _
-                                                                                                       rect.FillColor))
+                                                                                                       target.FillColor))
         End If
         rect.SetValue(-D1 / 2, -e / 2, D1 / 2, e / 2)
         rect.Move((b + D1) / 2, 0)
@@ -96,8 +99,9 @@ Public Class SteelShearHeadDN2DPlan
         Add(rect)
         If (Not ReferenceEquals(controller, Nothing)) Then
             rect.FillColor = controller.SteelShearHeadColor
+            Dim target As vp_Rectangle = rect
             m_bindings.Add(LambdaBinding.BindOneWay(Function() controller.SteelShearHeadColor, Function() _
-                                                                                                       rect.FillColor))
+                                                                                                       target.FillColor))
         End If
         rect.SetValue(-d12 / 2, -D1 / 2, d12 / 2, D1 / 2)
         ' |e-d12|/2 equals (e+b)/4+D1/2, which is the midpoint between b/2+D1 and e/2.
@@ -108,8 +112,9 @@ Public Class SteelShearHeadDN2DPlan
         Add(rect)
         If (Not ReferenceEquals(controller, Nothing)) Then
             rect.FillColor = controller.SteelShearHeadColor
+            Dim target As vp_Rectangle = rect
             m_bindings.Add(LambdaBinding.BindOneWay(Function() controller.SteelShearHeadColor, Function() _
-                                                                                                       rect.FillColor))
+                                                                                                       target.FillColor))
         End If
         ' This middle piece of width b bridges the gap between the two bars. With the arms it
         ' completes a row running from -e/2 to e/2.
@@ -120,8 +125,9 @@ Public Class SteelShearHeadDN2DPlan
         Add(rect)
         If (Not ReferenceEquals(controller, Nothing)) Then
             rect.FillColor = controller.SteelShearHeadColor
+            Dim target As vp_Rectangle = rect
             m_bindings.Add(LambdaBinding.BindOneWay(Function() controller.SteelShearHeadColor, Function() _
-                                                                                                       rect.FillColor))
+                                                                                                       target.FillColor))
         End If
         rect.SetValue(-d12 / 2, -D1 / 2, d12 / 2, D1 / 2)
         rect.Move(Math.Abs(e - d12) / 2, (b + D1) / 2)
@@ -131,8 +137,9 @@ Public Class SteelShearHeadDN2DPlan
         Add(rect)
         If (Not ReferenceEquals(controller, Nothing)) Then
             rect.FillColor = controller.SteelShearHeadColor
+            Dim target As vp_Rectangle = rect
             m_bindings.Add(LambdaBinding.BindOneWay(Function() controller.SteelShearHeadColor, Function() _
-                                                                                                       rect.FillColor))
+                                                                                                       target.FillColor))
         End If
         rect.SetValue(-d12 / 2, -D1 / 2, d12 / 2, D1 / 2)
         rect.Move(-Math.Abs(e - d12) / 2, -(b + D1) / 2)
@@ -142,8 +149,9 @@ Public Class SteelShearHeadDN2DPlan
         Add(rect)
         If (Not ReferenceEquals(controller, Nothing)) Then
             rect.FillColor = controller.SteelShearHeadColor
+            Dim target As vp_Rectangle = rect
             m_bindings.Add(LambdaBinding.BindOneWay(Function() controller.SteelShearHeadColor, Function() _
-                                                                                                       rect.FillColor))
+                                                                                                       target.FillColor))
         End If
         rect.SetValue(-b / 2, -D1 / 2, b / 2, D1 / 2)
         rect.Move(0, -(b + D1) / 2)
@@ -153,8 +161,9 @@ Public Class SteelShearHeadDN2DPlan
         Add(rect)
         If (Not ReferenceEquals(controller, Nothing)) Then
             rect.FillColor = controller.SteelShearHeadColor
+            Dim target As vp_Rectangle = rect
             m_bindings.Add(LambdaBinding.BindOneWay(Function() controller.SteelShearHeadColor, Function() _
-                                                                                                       rect.FillColor))
+                                                                                                       target.FillColor))
         End If
         rect.SetValue(-d12 / 2, -D1 / 2, d12 / 2, D1 / 2)
         rect.Move(Math.Abs(e - d12) / 2, -(b + D1) / 2)

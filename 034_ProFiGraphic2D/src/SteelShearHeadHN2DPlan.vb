@@ -76,7 +76,8 @@ Public Class SteelShearHeadHN2DPlan
         ' registered.
         If colors IsNot Nothing Then
             f.FillColor = colors.SteelShearHeadColor
-            m_bindings.Add(LambdaBinding.BindOneWay(Of Color)(Function() colors.SteelShearHeadColor, Function() f.FillColor))
+            Dim target As vp_Rectangle = f
+            m_bindings.Add(LambdaBinding.BindOneWay(Of Color)(Function() colors.SteelShearHeadColor, Function() target.FillColor))
         End If
         ' The flange is centred on the origin, wt wide and B tall.
         f.SetValue(-wt / 2, -B / 2, wt / 2, B / 2)
@@ -87,7 +88,8 @@ Public Class SteelShearHeadHN2DPlan
         Me.Add(f)
         If colors IsNot Nothing Then
             f.FillColor = colors.SteelShearHeadColor
-            m_bindings.Add(LambdaBinding.BindOneWay(Of Color)(Function() colors.SteelShearHeadColor, Function() f.FillColor))
+            Dim target As vp_Rectangle = f
+            m_bindings.Add(LambdaBinding.BindOneWay(Of Color)(Function() colors.SteelShearHeadColor, Function() target.FillColor))
         End If
         f.SetValue(-wa / 2, -tft / 2, wa / 2, tft / 2)
         ' Centred at x = -(wa + wt)/2 so the rib starts at the flange face; with the numbers above
@@ -98,7 +100,8 @@ Public Class SteelShearHeadHN2DPlan
         Me.Add(f)
         If colors IsNot Nothing Then
             f.FillColor = colors.SteelShearHeadColor
-            m_bindings.Add(LambdaBinding.BindOneWay(Of Color)(Function() colors.SteelShearHeadColor, Function() f.FillColor))
+            Dim target As vp_Rectangle = f
+            m_bindings.Add(LambdaBinding.BindOneWay(Of Color)(Function() colors.SteelShearHeadColor, Function() target.FillColor))
         End If
         f.SetValue(-wa / 2, -tft / 2, wa / 2, tft / 2)
         f.Move((wa + wt) / 2, -d / 2 - tft / 2)
@@ -106,7 +109,8 @@ Public Class SteelShearHeadHN2DPlan
         Me.Add(f)
         If colors IsNot Nothing Then
             f.FillColor = colors.SteelShearHeadColor
-            m_bindings.Add(LambdaBinding.BindOneWay(Of Color)(Function() colors.SteelShearHeadColor, Function() f.FillColor))
+            Dim target As vp_Rectangle = f
+            m_bindings.Add(LambdaBinding.BindOneWay(Of Color)(Function() colors.SteelShearHeadColor, Function() target.FillColor))
         End If
         f.SetValue(-wa / 2, -tft / 2, wa / 2, tft / 2)
         f.Move(-(wa + wt) / 2, d / 2 + tft / 2)
@@ -114,7 +118,8 @@ Public Class SteelShearHeadHN2DPlan
         Me.Add(f)
         If colors IsNot Nothing Then
             f.FillColor = colors.SteelShearHeadColor
-            m_bindings.Add(LambdaBinding.BindOneWay(Of Color)(Function() colors.SteelShearHeadColor, Function() f.FillColor))
+            Dim target As vp_Rectangle = f
+            m_bindings.Add(LambdaBinding.BindOneWay(Of Color)(Function() colors.SteelShearHeadColor, Function() target.FillColor))
         End If
         f.SetValue(-wa / 2, -tft / 2, wa / 2, tft / 2)
         f.Move((wa + wt) / 2, d / 2 + tft / 2)
@@ -206,7 +211,7 @@ Public Class SteelShearHeadOpening
         ' The shape is built around the origin first and then shifted, so p becomes the circle
         ' centre.
         init(r)
-        MyBase.Move(p.X, p.Y)
+        Me.Move(p.X, p.Y)
 
     End Sub
 
