@@ -85,6 +85,8 @@ Public Class StudRailPlan
     Public Overrides Sub Clear()
         MyBase.Clear()
         DirectCast(Viewport, IDragHandler).Remove(DirectCast(Me, IDragable))
+        Me.allowMouseOver = False
+        Me.allowMouseClick = False
     End Sub
 
 #Region "IMouseOver"
