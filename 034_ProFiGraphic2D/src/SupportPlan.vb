@@ -283,6 +283,7 @@ Public Class SupportPlan
 
                     If Not cp Is Nothing Then
                         c.FillColor = cp.ColumnColor
+                        m_bindings.Clear()
                         m_bindings.Add(LambdaBinding.BindOneWay(Function() cp.ColumnColor, Function() c.FillColor))
                     End If
 
