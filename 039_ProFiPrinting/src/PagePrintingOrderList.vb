@@ -59,6 +59,7 @@ Friend Class PagePrintingOrderList
 		Page_.OutTextRow(g, String.Format("{0}", My.Resources.OrderListRessource.HALFENHDBOrderList))
 		' Restore the default font so the rows after the title are not printed in bold.
 		Page_.Font = defaultFont
+		boldFont.Dispose()
 		Page_.Row += 1
 		Page_.LineRow(g)
 
@@ -66,8 +67,8 @@ Friend Class PagePrintingOrderList
 
 		DrawPositionsTableHeader(g, Tabs)
 
-		' Elements must not be Nothing here, although the constructor allows it.
-		Do Until m_elementIndex >= Elements.Count
+		' Elements of Nothing is treated as an empty list, as the constructor allows it.
+		Do Until Elements Is Nothing OrElse m_elementIndex >= Elements.Count
 			Dim elem = Elements(m_elementIndex)
 
 			' Position
@@ -219,9 +220,12 @@ Friend Class PagePrintingOrderList
 			height -= 2 * PageFrame.HeightRow
 
 			' einzelne Bilder auslesen
-			Dim imgHDBShearRail = Image.FromStream(getImageStream("SIA.OrderList.0.jpg"))
-			Dim imgRISSStudRail = Image.FromStream(getImageStream("SIA.OrderList.1.jpg"))
-			Dim imgCombinationHDBEuropilz = Image.FromStream(getImageStream("SIA.OrderList.2.jpg"))
+			Dim streamHDBShearRail = getImageStream("SIA.OrderList.0.jpg")
+			Dim streamRISSStudRail = getImageStream("SIA.OrderList.1.jpg")
+			Dim streamCombinationHDBEuropilz = getImageStream("SIA.OrderList.2.jpg")
+			Dim imgHDBShearRail = Image.FromStream(streamHDBShearRail)
+			Dim imgRISSStudRail = Image.FromStream(streamRISSStudRail)
+			Dim imgCombinationHDBEuropilz = Image.FromStream(streamCombinationHDBEuropilz)
 
 			' Bild einfuegen
 			Dim imageWidth As Single = height * (imgHDBShearRail.Width / imgHDBShearRail.Height)
@@ -237,6 +241,13 @@ Friend Class PagePrintingOrderList
 			imageWidth = height * (imgCombinationHDBEuropilz.Width / imgCombinationHDBEuropilz.Height)
 			imageLeft = PageFrame.ClientBound.Left + imageColWidth * 2
 			g.DrawImage(imgCombinationHDBEuropilz, imageLeft, PageFrame.Current.Y, imageWidth, CSng(height))
+
+			imgHDBShearRail.Dispose()
+			imgRISSStudRail.Dispose()
+			imgCombinationHDBEuropilz.Dispose()
+			streamHDBShearRail.Dispose()
+			streamRISSStudRail.Dispose()
+			streamCombinationHDBEuropilz.Dispose()
 
 		End If
 	End Sub
