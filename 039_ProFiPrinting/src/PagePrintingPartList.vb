@@ -37,6 +37,7 @@ Friend Class PagePrintingPartList
 		Page_.Font = boldFont
 		Page_.OutTextRow(g, String.Format("{0}", My.Resources.PartsListRessource.HALFENHDBPartsList))
 		Page_.Font = defaultFont
+		boldFont.Dispose()
 		Page_.Row += 2
 
 		DrawPositionsTableHeader(g, Tabs)
@@ -137,6 +138,7 @@ Friend Class PagePrintingPartList
 		Page_.Font = boldFont
 		Page_.OutTextMultiRowf(g, $"{My.Resources.PartsListRessource.HALFENHDBPartsListComposition}")
 		Page_.Font = defaultFont
+		boldFont.Dispose()
 		Page_.Row += 2
 
 		DrawSumTableHeader(g, Tabs)
