@@ -285,7 +285,7 @@ Friend Class PagePrintingResults : Inherits APrintingSubject
 
             'Zirkulare Abhängigkeit CurrentBound ändert Viewport, üblicherweise ist nur
             'die Rückwirkung eines Viewport auf die CurrentBound interessant....
-            locHeight = locWidth / GeoCut.Bounds.Width * GeoCut.Bounds.Height
+            locHeight = System.Math.Min(locWidth / GeoCut.Bounds.Width * GeoCut.Bounds.Height, locHeight)
             GeoCut.Viewport.Size(locLeft, locTop, locWidth, locHeight, False)
 
             GeoCut.Reset()
