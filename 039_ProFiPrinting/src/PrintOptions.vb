@@ -34,6 +34,7 @@ Public Class PrintOptions
 		result.PrintSideNotation.SidePreFix = PrintSideNotation.SidePreFix
 		result.PrintSideNotation.SideStartNumber = PrintSideNotation.SideStartNumber
 		result.PrintSideNotation.SideSuffix = PrintSideNotation.SideSuffix
+		result.PrintSideNotation.Separator = PrintSideNotation.Separator
 		result.Date = [Date]
 		Return result
 	End Function
