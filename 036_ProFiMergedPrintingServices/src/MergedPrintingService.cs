@@ -1195,6 +1195,7 @@ namespace ProFi.MergedPrinting.Services
                     System.Convert.ToInt32(height));
                 // Draw the image.
                 e.Graphics.DrawImage(bmp, dest_rect,0,0,System.Convert.ToInt32(bmp.Width),System.Convert.ToInt32(bmp.Height),System.Drawing.GraphicsUnit.Pixel);
+                bmp.Dispose();
 
                 //Draw the box for all
                 System.Drawing.Rectangle PrintAbleRect = new System.Drawing.Rectangle(m_printer.MarginBounds.Left, m_printer.MarginBounds.Top, m_printer.MarginBounds.Width, m_printer.MarginBounds.Height);

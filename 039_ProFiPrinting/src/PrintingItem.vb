@@ -303,6 +303,7 @@ Public Class PrintingItem : Implements IPrintingItem
           System.Windows.Forms.MessageBox.Show(ex.Message, "Exception", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
         ' The range is reset so the next dialog opens with the full range again.
+        dialogPrint.PrinterSettings.PrintRange = PrintRange.AllPages
         dialogPrint.PrinterSettings.FromPage = dialogPrint.PrinterSettings.MinimumPage
         dialogPrint.PrinterSettings.ToPage = dialogPrint.PrinterSettings.MaximumPage
 
@@ -478,14 +479,17 @@ Public Class PrintingItem : Implements IPrintingItem
 
     Dim previewController As New PreviewPrintController
     m_printDocument.PrintController = previewController
-    m_printDocument.Print()
+    Try
+      m_printDocument.Print()
+    Finally
+      m_printDocument.PrintController = previousController
+    End Try
 
     Dim pageInfos As PreviewPageInfo() = previewController.GetPreviewPageInfo()
     For i As Integer = 0 To pageInfos.GetUpperBound(0)
       images.Add(pageInfos(i).Image)
     Next
 
-    m_printDocument.PrintController = previousController
     Return images
   End Function
 
@@ -510,7 +514,9 @@ Public Class PrintingItem : Implements IPrintingItem
 
     Dim proFiLogo As System.Drawing.Bitmap = My.Resources.Resources.ProFi
     If (Me.PrintOptions.ColorBlackWhite) Then
+      Dim colorLogo As System.Drawing.Bitmap = proFiLogo
       proFiLogo = proFiLogo.GrayScaleGdi()
+      colorLogo.Dispose()
     End If
     ' Pixels divided by dpi, times 25.4, gives millimetres; for example, 300 px at 96 dpi is
     ' about 79.4 mm.
@@ -527,6 +533,7 @@ Public Class PrintingItem : Implements IPrintingItem
                    CType(proFiLogoWidth, Integer), CType(proFiLogoHeight, Integer))
     e.Graphics.DrawImage(proFiLogo, proFiLogoRectangle, 0, 0, CType(proFiLogo.Width, Integer), CType(proFiLogo.Height, Integer), GraphicsUnit.Pixel)
 
+    proFiLogo.Dispose()
     proFiLogo = My.Resources.Resources.PRIRIRA_Logo
     proFiLogoWidth = CType(proFiLogo.Width / proFiLogo.HorizontalResolution * 25.4, Single)
     proFiLogoHeight = CType(proFiLogo.Height / proFiLogo.VerticalResolution * 25.4, Single)
@@ -539,6 +546,7 @@ Public Class PrintingItem : Implements IPrintingItem
                    CType(proFiLogoWidth, Integer), CType(proFiLogoHeight, Integer))
     e.Graphics.DrawImage(proFiLogo, proFiLogoRectangle, 0, 0, CType(proFiLogo.Width, Integer), CType(proFiLogo.Height, Integer), GraphicsUnit.Pixel)
 
+    proFiLogo.Dispose()
     Dim rect As New Rectangle(m_printer.MarginBounds.Left, m_printer.MarginBounds.Top, m_printer.MarginBounds.Width, m_printer.MarginBounds.Height)
     e.Graphics.DrawRectangle(framePen, rect)
 
