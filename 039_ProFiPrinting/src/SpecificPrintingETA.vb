@@ -575,7 +575,6 @@ Public Class SpecificPrintingETA
                 Dim valuePerLine = 5
                 Dim local_lentext As String
                 .OutTextRowf(g, B(BondVerification.CaluclatedPerimeter))
-                .OutTextRowf(g, V("l", "u"), False)
                 Dim lenHead As Double = 15
                 Dim lenColUnit As Double = 20
                 Dim colWidth As Double = 20

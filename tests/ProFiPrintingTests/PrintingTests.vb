@@ -167,6 +167,14 @@ Imports SellaVia.Measurement
         Next
     End Sub
 
+    <TestMethod()> Public Sub OpeningsAreListedInTheFormatOfTheirUnit()
+        Dim p = Position("ETAopening", "ETA", 1, 26, 900, False)
+        p.Geometry.OpeningsList.Add(New Opening(Linear.Create(12.34, Linear.cm), Linear.Create(20, Linear.cm), Linear.Create(80, Linear.cm), Linear.Create(0, Linear.cm)))
+        Services.GetService(Of IDesignCodeService)().SetCodeAsString(p.Common.DesignCode)
+        ' Opening 1 with dx, dy, xs and ys in cm, one decimal at most (12.34 as 12.3).
+        Assert.IsTrue(PrintToPdf(EPrintSubject.Results, Calculated(p), p.Text).Contains("112.320800"), "Opening 1 is not listed as 1 12.3 20 80 0")
+    End Sub
+
     <TestMethod()> Public Sub PreviewPagesAreSavedAsImages()
         Dim folder = Path.Combine(Path.GetTempPath(), "ProFiPrintingTests", Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(folder)
