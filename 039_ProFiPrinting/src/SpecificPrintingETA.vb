@@ -450,11 +450,17 @@ Public Class SpecificPrintingETA
                 If .Page = .PageOfRow(.Row) Then
                     ' Height is scaled by the image's aspect ratio; "/" is floating division.
                     ' Example: a 300×150 image drawn 10 wide is 5 high.
-                    g.DrawImage(My.Resources.UZ_HDB_300, New RectangleF(CSng(p.X), CSng(p.Y), CSng(10), CSng(10 * My.Resources.UZ_HDB_300.Height / My.Resources.UZ_HDB_300.Width)))
+                    Using img = My.Resources.UZ_HDB_300
+                        g.DrawImage(img, New RectangleF(CSng(p.X), CSng(p.Y), CSng(10), CSng(10 * img.Height / img.Width)))
+                    End Using
                     p.X += 15
-                    g.DrawImage(My.Resources.UZ_HDB264_300, New RectangleF(CSng(p.X), CSng(p.Y), CSng(10), CSng(10 * My.Resources.UZ_HDB264_300.Height / My.Resources.UZ_HDB264_300.Width)))
+                    Using img = My.Resources.UZ_HDB264_300
+                        g.DrawImage(img, New RectangleF(CSng(p.X), CSng(p.Y), CSng(10), CSng(10 * img.Height / img.Width)))
+                    End Using
                     p.X += 15
-                    g.DrawImage(My.Resources.RAL_6582, New RectangleF(CSng(p.X), CSng(p.Y), CSng(9), CSng(9 * My.Resources.RAL_6582.Height / My.Resources.RAL_6582.Width)))
+                    Using img = My.Resources.RAL_6582
+                        g.DrawImage(img, New RectangleF(CSng(p.X), CSng(p.Y), CSng(9), CSng(9 * img.Height / img.Width)))
+                    End Using
                 End If
                 ' Reserves 20 units below the marks so following text does not overlap them.
                 .SetRowAtCurrentY(p.Y + 20)
