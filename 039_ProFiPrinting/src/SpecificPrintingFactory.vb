@@ -101,7 +101,6 @@ Public Class SpecificPrintingFactory
                         Exit For
                     End If
                 Next
-                bGeometryCaseOK = myHdbSpecificPrintingAttribute.GeometryCases.IndexOf(geometryCase.Trim()) < 0
             End If
 
             bDesignCodeOK = False
