@@ -92,8 +92,8 @@ Inherits SpecificPrintingETA
     End Sub
 
     ''' <summary>
-    ''' If any section throws, the sections after it are skipped, and the blank row below is still
-    ''' written.
+    ''' If any section throws, its message is printed, the sections after it are skipped, and the
+    ''' blank row below is still written.
     ''' </summary>
     Public Overrides Sub PrintInput(g As System.Drawing.Graphics, Page As Integer)
         With _PageFrame
@@ -109,7 +109,7 @@ Inherits SpecificPrintingETA
                 PrintOpenings(g)
 
             Catch ex As System.Exception
-
+                .OutTextRow(g, ex.Message)
             End Try
             .OutTextRow(False)
         End With

@@ -83,7 +83,7 @@ Public Class SpecificShortPrintingETA_FDBII
 
 	Public Overrides Sub PrintInput(g As System.Drawing.Graphics, Page As Integer)
 		With Me._PageFrame
-			' Any exception in a section is swallowed, and the sections after it are skipped.
+			' An exception in a section prints its message, and the sections after it are skipped.
 			' The closing LineRow still prints. Wrong RhoProvider casts and a missing static
 			' result in PrintReinforcement end up here.
 			Try
@@ -98,7 +98,7 @@ Public Class SpecificShortPrintingETA_FDBII
 				Me.PrintReinforcement(g)
 				Me.PrintOpenings(g)
 			Catch ex As Exception
-
+				.OutTextRow(g, ex.Message)
 			End Try
 
 			.LineRow(g)
