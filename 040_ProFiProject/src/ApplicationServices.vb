@@ -81,10 +81,11 @@ Public Class ApplicationServices
 
 
     Public Shared Sub Destroy(ByVal obj As ProFi.Contracts.IApplicationService)
-        ' Clearing obj only clears the parameter. m_singleton still holds the disposed registry,
-        ' so Instance keeps returning it with an empty list.
+        ' Clearing obj only clears the parameter, so the shared reference is released as well
+        ' when obj is the current registry.
         If obj Is Nothing = False Then
             obj.Dispose()
+            If obj Is m_singleton Then m_singleton = Nothing
             obj = Nothing
         End If
     End Sub
@@ -212,7 +213,7 @@ Public Class ApplicationServices
 
     Public Sub AddService_ApplicationServices(ByVal serviceType As System.Type) Implements SellaVia.Common.IApplicationServices.AddService
 
-        If Me.GetService(serviceType) Is Nothing Then
+        If Me.GetService(serviceType) Is Nothing AndAlso _ServiceContainer.GetService(serviceType) Is Nothing Then
             ' Needs a parameterless constructor and an SellaVia.Common.IService result, else this
             ' throws.
             Dim newService As SellaVia.Common.IService = CType(Activator.CreateInstance(serviceType), SellaVia.Common.IService)
@@ -404,7 +405,7 @@ Public Class ApplicationServices
                                                                        , ProFi.Contracts.IService)
                 If pfs IsNot Nothing Then
 
-                    If m_serviceContainer.Contains(pfs) = False Then
+                    If m_serviceContainer.Exists(Function(s) s.GetType() Is type) = False Then
                         AddHandler m_loadFinishedEvent, AddressOf pfs.OnApplicationServiceLoadFinished
 
                         m_serviceContainer.Add(pfs)
