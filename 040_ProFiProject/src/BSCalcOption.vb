@@ -190,7 +190,7 @@ Public Class BSCalcOption
         Set(ByVal value As LoadIncreaseCalculationOptions)
             If (Not value = m_loadIncreaseCalculationOption) Then
                 m_loadIncreaseCalculationOption = value
-                OnPropertyChanged("DetailLoadIncreaseInputOption")
+                OnPropertyChanged("LoadIncreaseCalculationOption")
             End If
         End Set
     End Property
