@@ -13,8 +13,8 @@ Public Class BondProof : Implements IModel
 
 
     ''' <summary>
-    ''' Field initializers run before this body, so both girders already exist here. Only these
-    ''' two initial instances get the forwarding handlers below.
+    ''' Field initializers run before this body, so both girders already exist here. The
+    ''' forwarding handlers below go on these initial instances; the setters move them on replace.
     ''' </summary>
     Public Sub New()
         _LatticeGriderAgainstShear.r(Linear.m) = 1
@@ -102,7 +102,11 @@ Public Class BondProof : Implements IModel
             ' Compares references, so assigning a different instance with equal values still
             ' raises a change.
             If _LatticeGriderServiceability IsNot value Then
+                Dim oldGrider As LatticeGrider = TryCast(_LatticeGriderServiceability, LatticeGrider)
+                If oldGrider IsNot Nothing Then RemoveHandler oldGrider.PropertyChanged, AddressOf LatticeGriderServiceability_PropertyChanged
                 _LatticeGriderServiceability = value
+                Dim newGrider As LatticeGrider = TryCast(value, LatticeGrider)
+                If newGrider IsNot Nothing Then AddHandler newGrider.PropertyChanged, AddressOf LatticeGriderServiceability_PropertyChanged
                 OnPropertyChanged("LatticeGriderServiceability")
             End If
         End Set
@@ -114,7 +118,11 @@ Public Class BondProof : Implements IModel
         End Get
         Set(value As ILatticeGrider)
             If _LatticeGriderAgainstShear IsNot value Then
+                Dim oldGrider As LatticeGrider = TryCast(_LatticeGriderAgainstShear, LatticeGrider)
+                If oldGrider IsNot Nothing Then RemoveHandler oldGrider.PropertyChanged, AddressOf LatticeGriderAgainstShear_PropertyChanged
                 _LatticeGriderAgainstShear = value
+                Dim newGrider As LatticeGrider = TryCast(value, LatticeGrider)
+                If newGrider IsNot Nothing Then AddHandler newGrider.PropertyChanged, AddressOf LatticeGriderAgainstShear_PropertyChanged
                 OnPropertyChanged("LatticeGriderAgainstShear")
             End If
         End Set
