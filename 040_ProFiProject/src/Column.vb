@@ -298,11 +298,10 @@ Public Class Column
             Return _isEdgeUp
         End Get
         Set(value As Boolean)
-            ' An event is raised only when an edge becomes True. Clearing an edge is silent,
-            ' so listeners do not see flags being turned off.
+            ' An event is raised whenever an edge changes, whether it is set or cleared.
             If _isEdgeUp <> value Then
                 _isEdgeUp = value
-                If value Then OnPropertyChanged("IsEdgeUp")
+                OnPropertyChanged("IsEdgeUp")
             End If
         End Set
     End Property
@@ -314,7 +313,7 @@ Public Class Column
         Set(value As Boolean)
             If _isEdgeDown <> value Then
                 _isEdgeDown = value
-                If value Then OnPropertyChanged("IsEdgeDown")
+                OnPropertyChanged("IsEdgeDown")
             End If
         End Set
     End Property
@@ -326,7 +325,7 @@ Public Class Column
         Set(value As Boolean)
             If _isEdgeLeft <> value Then
                 _isEdgeLeft = value
-                If value Then OnPropertyChanged("IsEdgeLeft")
+                OnPropertyChanged("IsEdgeLeft")
             End If
         End Set
     End Property
@@ -338,7 +337,7 @@ Public Class Column
         Set(value As Boolean)
             If _isEdgeRight <> value Then
                 _isEdgeRight = value
-                If value Then OnPropertyChanged("IsEdgeRight")
+                OnPropertyChanged("IsEdgeRight")
             End If
         End Set
     End Property
