@@ -57,6 +57,7 @@ Public Class Combinations
 
         If Me._lastGeomentryCase = geometryCase = False Then
             Call Me.fill_ListOfArrangementOptions(geometryCase)
+            Me._lastGeomentryCase = geometryCase
         End If
 
     End Sub
@@ -243,7 +244,7 @@ Public Class Combinations
         Me._elementsArrangement = Me.GetXMLAttribut(Of String)(xmlNode, "ElementsArrangement", Me._elementsArrangement, success)
         ' A stored arrangement containing "Sonder" is replaced by "auto", so such a value
         ' never survives a load.
-        If Me._elementsArrangement.Contains("Sonder") Then
+        If Not Me._elementsArrangement Is Nothing AndAlso Me._elementsArrangement.Contains("Sonder") Then
             Me._elementsArrangement = "auto"
         End If
 

@@ -32,6 +32,13 @@ Imports SellaVia.Measurement
         Assert.IsInstanceOfType(p.Options.Current, GetType(SIA262_2013Option))
     End Sub
 
+    <TestMethod> Public Sub ChosenArrangementStaysWhenTheDesignCodeChanges()
+        Dim p As New HDBPosition
+        p.Arrangement.Combinations.ElementsArrangement = "A 12"
+        p.Common.DesignCode = "SIA 262:2013"
+        Assert.AreEqual("A 12", p.Arrangement.Combinations.ElementsArrangement)
+    End Sub
+
     <TestMethod> Public Sub SavedPositionOpensWithTheSameValues()
         Root.Clear()
         Dim p As New HDBPosition With {.Text = "P1"}
