@@ -40,13 +40,16 @@ Public Class CreateNewDataCommand
         '--------------------
         ' try loading template and clear otherwise
         dataElementService.IsLoadingTemplate = True
-        ' If the template cannot be loaded, the data and the view are cleared so the new data
-        ' set starts empty.
-        If Not LoadTemplate() Then
-            dataElementService.Root.Clear()
-            projectController.Clear()
-        End If
-        dataElementService.IsLoadingTemplate = False
+        Try
+            ' If the template cannot be loaded, the data and the view are cleared so the new data
+            ' set starts empty.
+            If Not LoadTemplate() Then
+                dataElementService.Root.Clear()
+                projectController.Clear()
+            End If
+        Finally
+            dataElementService.IsLoadingTemplate = False
+        End Try
     End Sub
 
 #End Region 'Comand
