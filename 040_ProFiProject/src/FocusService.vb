@@ -91,11 +91,11 @@ Friend Class FocusService : Implements ProFi.Contracts.IFocusService
     End Function
 
     Public Overrides Function GetHashCode() As Integer
-        Return MyBase.GetHashCode()
+        Return Me.Name.GetHashCode()
     End Function
 
     Public Sub Dispose() Implements IFocusService.Dispose
-
+        Me.ViewController = Nothing
     End Sub
 
     Public Sub OnApplicationServiceLoadFinished(sender As Contracts.IApplicationService) Implements Contracts.IService.OnApplicationServiceLoadFinished
