@@ -133,7 +133,11 @@ Public Class GeneralStatements : Implements SellaVia.Data.IDataXMLValues, SellaV
         xmlString &= ValueString("DesignCode", _DesignCode)
         ' Concrete is the only element with two attributes: the name in value and the modulus in
         ' EModul.
-        xmlString &= String.Format("<Concrete value=""{0}"" EModul=""{1}""/>", _Concrete.Name, _Concrete.EModul.ToString())
+        If _Concrete IsNot Nothing Then
+            xmlString &= String.Format("<Concrete value=""{0}"" EModul=""{1}""/>", _Concrete.Name, _Concrete.EModul.ToString())
+        Else
+            xmlString &= "<Concrete value="""" EModul=""0""/>"
+        End If
         xmlString &= ValueString("FireProtection", _FireProtection.ToString())
         xmlString &= ValueString("CuttingType", _CuttingType.ToString())
         xmlString &= "</Parameter>"
