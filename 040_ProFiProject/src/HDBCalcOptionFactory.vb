@@ -82,7 +82,7 @@ Imports ProFi.Contracts
                     Next
                 Else
                     gCase = True
-                    Dim s() As String = att.GeometryCases.Replace("\-", "^").Split("^")
+                    Dim s() As String = att.GeometryCases.Replace("\-", "^").Split(New Char() {"^"c, ","c})
                     For Idx As Integer = 0 To s.GetUpperBound(0)
                         If geo.Equals(s(Idx).Trim) Then
                             gCase = False
@@ -90,7 +90,6 @@ Imports ProFi.Contracts
                         End If
 
                     Next
-                    gCase = att.GeometryCases.IndexOf(geo.Trim) < 0
                 End If
             End If
 
