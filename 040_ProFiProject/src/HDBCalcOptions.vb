@@ -110,16 +110,18 @@ Public Class HDBCalcOptions
         ' Each option writes its own elements inside one CalcOptions wrapper, and SetXMLValues
         ' reads them back from that wrapper.
         xmlString &= "<CalcOptions>"
-        For i As Integer = 0 To _CalcOptions.Count - 1
-            ' Every option must implement IDataXMLValues, or the cast throws InvalidCastException.
-            xmlString &= CType(_CalcOptions(i), SellaVia.Data.IDataXMLValues).GetXMLValues()
-        Next
+        If (Not _CalcOptions Is Nothing) Then
+            For i As Integer = 0 To _CalcOptions.Count - 1
+                ' Every option must implement IDataXMLValues, or the cast throws InvalidCastException.
+                xmlString &= CType(_CalcOptions(i), SellaVia.Data.IDataXMLValues).GetXMLValues()
+            Next
+        End If
         xmlString &= "</CalcOptions>"
 
         Return xmlString
     End Function
     Public Sub SetXMLValues(xmlNode As System.Xml.XmlNode) Implements SellaVia.Data.IDataXMLValues.SetXMLValues
-        If (Not xmlNode Is Nothing) Then
+        If (Not xmlNode Is Nothing) AndAlso (Not _CalcOptions Is Nothing) Then
             ' The options read from the CalcOptions child, not from xmlNode itself.
             Dim node As System.Xml.XmlNode = xmlNode.SelectSingleNode("CalcOptions")
 
