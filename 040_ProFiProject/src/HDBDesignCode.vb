@@ -45,8 +45,8 @@ Public Class HDBDesignCode
                 OnDesignCodeChanged()
                 ' The cast is outside the Try. A code that is not a DesignCode throws here.
                 Dim newCode = CType(mCode, DesignCode)
-                ' Any exception while setting units is dropped, so the concrete check below still
-                ' runs.
+                ' Any exception while setting units is traced and not rethrown, so the concrete
+                ' check below still runs.
                 Try
                     ' The flag is True only while OnApplicationServiceLoadFinished runs. At
                     ' startup the saved unit settings win, and the new code's units are only the
@@ -78,6 +78,7 @@ Public Class HDBDesignCode
                         End If
                     End If
                 Catch ex As Exception
+                    Trace.WriteLine(ex.ToString, "DesignCode")
 
                 End Try
 
@@ -235,7 +236,7 @@ Public Class HDBDesignCode
     End Function
 
     Public Overrides Function GetHashCode() As Integer
-        Return MyBase.GetHashCode
+        Return Me.Name.GetHashCode
     End Function
 
     ' IDisposable
