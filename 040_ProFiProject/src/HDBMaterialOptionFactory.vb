@@ -135,7 +135,6 @@ Public Class HDBMatreialOptionFactory
                         Exit For
                     End If
                 Next
-                isGeoCase = attribute.GeometryCases.IndexOf(geocaseStr.Trim()) < 0
             End If
 
             '   Prüfen ob Cso im aktuellen code erlaubt ist
