@@ -28,9 +28,11 @@ Public Class HDBMaterialOptions
         ' Option values are written inside one MaterialOptions element, in list order. Every item
         ' must implement IDataXMLValues, or the cast throws.
         result = result & "<" & "MaterialOptions" & ">"
-        For i = 0 To _MaterialOptions.Count - 1
-            result = result & CType(_MaterialOptions.Item(i), SellaVia.Data.IDataXMLValues).GetXMLValues
-        Next
+        If _MaterialOptions IsNot Nothing Then
+            For i = 0 To _MaterialOptions.Count - 1
+                result = result & CType(_MaterialOptions.Item(i), SellaVia.Data.IDataXMLValues).GetXMLValues
+            Next
+        End If
         result = result & "</" & "MaterialOptions" & ">"
 
         Return result
@@ -44,6 +46,9 @@ Public Class HDBMaterialOptions
             ' options. If the element is absent this is Nothing, and the options shown return
             ' without changes.
             xmlActorOptions = xmlNode.SelectSingleNode("MaterialOptions")
+            If _MaterialOptions Is Nothing Then
+                Exit Sub
+            End If
             For i = 0 To _MaterialOptions.Count - 1
                 ' Only IModel items are hooked, and those are cast to INotifyPropertyChanged.
                 If TypeOf _MaterialOptions.Item(i) Is SellaVia.Common.IModel Then
