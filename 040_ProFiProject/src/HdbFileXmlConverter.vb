@@ -578,18 +578,18 @@ Public Class HdbFileXmlConverter : Implements IFileXMLConverter
         If calcOptionS = "1" Then
           Dim Ved As Double = 0
 
-          If Double.TryParse(strVED, Ved) Then
-            Dim Kg As Double = Convert.ToDouble(Data(1))
-            Dim Kq As Double = Convert.ToDouble(Data(2))
+          If Double.TryParse(strVED, NumberStyles.Float, ci.NumberFormat, Ved) Then
+            Dim Kg As Double = Convert.ToDouble(Data(1), ci)
+            Dim Kq As Double = Convert.ToDouble(Data(2), ci)
             ' Kg and Kq are percentages of VEd, still in kN at this point. For example, VEd 500
             ' with Kg 60 and Kq 40 gives Vg "300.0" and Vq "200.0", and these later become
             ' 300000.0 and 200000.0 N. The ordering matters: the kN→N conversion below must run
             ' after this split. The "#0.0#" rounding also happens here, before conversion, so
             ' 333.333 kN becomes "333.33" and then 333330.0 N.
             Dim Vg As Double = Ved / 100.0 * Kg
-            strVg = Vg.ToString("#0.0#")
+            strVg = Vg.ToString("#0.0#", ci)
             Dim Vq As Double = Ved / 100.0 * Kq
-            strVq = Vq.ToString("#0.0#")
+            strVq = Vq.ToString("#0.0#", ci)
           End If
         ElseIf calcOptionS = "2" Then
           If Data.Length >= 5 Then

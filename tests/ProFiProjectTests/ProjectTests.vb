@@ -92,4 +92,22 @@ Imports SellaVia.Measurement
         Assert.IsNotNull(licence, "the licence service comes with ProFi.Project")
         Assert.IsTrue(licence.RemainingTime < 0)
     End Sub
+
+    <TestMethod> Public Sub OldHdbLoadSplitIsConvertedOnAMachineWithADecimalComma()
+        OldHdbFileOpensConverted()
+        File.WriteAllText(FileName & ".hdb", File.ReadAllText(FileName & ".hdb").Replace("gp=""0""", "gp=""1;60;40"""))
+        Dim culture = Globalization.CultureInfo.CurrentCulture
+        Globalization.CultureInfo.CurrentCulture = New Globalization.CultureInfo("de-DE")
+        StructurePosition.PositionTag = "HDB_CALCULATION"
+        Try
+            Root.Load(FileName & ".hdb")
+        Finally
+            StructurePosition.PositionTag = "CALCULATION"
+            Globalization.CultureInfo.CurrentCulture = culture
+        End Try
+        Dim q = DirectCast(Root.RootComponent.List.Single(), HDBPosition)
+        Assert.AreEqual(300, q.Loads.StaticLoad.Vg(Pointload.kN), 0.001)
+        Assert.AreEqual(200, q.Loads.StaticLoad.Vq(Pointload.kN), 0.001)
+    End Sub
+
 End Class
