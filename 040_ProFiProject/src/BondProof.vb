@@ -19,6 +19,8 @@ Public Class BondProof : Implements IModel
     Public Sub New()
         _LatticeGriderAgainstShear.r(Linear.m) = 1
         _LatticeGriderAgainstShear.LatticeGriderType = ELatticeGriderType.LatticeGrider
+        ' This type has no angle table, so its angle stays at 45 degrees.
+        _LatticeGriderAgainstShear.Alfa(Degree.DEG) = 45
         ' Copies the value b has at this moment. Later changes to b do not carry over to
         ' Height.
         _LatticeGriderAgainstShear.Height(Linear.mm) = _LatticeGriderAgainstShear.b(Linear.mm)

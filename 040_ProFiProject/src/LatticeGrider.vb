@@ -16,14 +16,15 @@ Public Class LatticeGrider
 #Region "Konstruktor"
 
     ''' <summary>
-    ''' Alfa is set here directly rather than derived from the 90 mm default height, so the
-    ''' stored angle may differ from the table value for that height.
+    ''' Alfa is set here directly and then derived from the 90 mm default height, so the
+    ''' stored angle matches the table value for that height.
     ''' </summary>
     Sub New()
         _ds.Value(Linear.mm) = 5
         _alfa.Value(Degree.DEG) = 45
         _B.Value(Linear.mm) = 200
         _r.Value(Linear.mm) = 625
+        RefreshAlfa()
     End Sub
 #End Region
 
@@ -255,17 +256,19 @@ Public Class LatticeGrider
             Return _Height.Value(unit)
         End Get
         Set(value As Double)
-            ' The Height event fires before RefreshHeight replaces the value with a table key.
-            ' Listeners reading Height inside that event see the value as entered, not the
-            ' snapped one. For example, a KT height of 95 mm sets Alfa to 0, and the stored
-            ' height then becomes 60 mm.
+            ' In inclination mode the Height event fires before RefreshHeight replaces the value
+            ' with a table key. Listeners reading Height inside that event see the value as
+            ' entered, not the snapped one. In height mode the entered height is kept; for
+            ' example, a KT height of 95 mm sets Alfa to 0 and the stored height stays 95 mm.
             If _Height.Value(unit) <> value Then
                 _Height.Value(unit) = value
                 OnPropertyChanged("Height")
                 ' RefreshAlfa must run first because RefreshHeight works from the resulting
                 ' Alfa.
                 RefreshAlfa()
-                RefreshHeight()
+                If _InputInclinationDiagonalBar = Contracts.EInputInclinationDiagonalBar.InputInclination Then
+                    RefreshHeight()
+                End If
             End If
         End Set
     End Property

@@ -39,6 +39,14 @@ Imports SellaVia.Measurement
         Assert.AreEqual("A 12", p.Arrangement.Combinations.ElementsArrangement)
     End Sub
 
+    <TestMethod> Public Sub LatticeGirderKeepsTheEnteredHeightWithItsTableAngle()
+        Dim g As New LatticeGrider
+        Assert.AreEqual(46, g.Alfa(Degree.DEG), 0.001, "the angle of the default 90 mm")
+        g.Height(Linear.mm) = 240
+        Assert.AreEqual(240, g.Height(Linear.mm), 0.001)
+        Assert.AreEqual(71, g.Alfa(Degree.DEG), 0.001)
+    End Sub
+
     <TestMethod> Public Sub SavedPositionOpensWithTheSameValues()
         Root.Clear()
         Dim p As New HDBPosition With {.Text = "P1"}
