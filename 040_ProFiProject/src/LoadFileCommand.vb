@@ -83,32 +83,38 @@ Public Class LoadFileCommand
             Dim model = controller.Model
             ' The controller is cleared, disabled and detached from its model while the data
             ' loads. The previous model is restored afterwards only if loading set no new one.
-            controller.Clear()
-            controller.Enabled = False
-            controller.Model = Nothing
+            Try
+                controller.Clear()
+                controller.Enabled = False
+                controller.Model = Nothing
 
-            ' Reading data from storage and set data 
-            If fileName.Length > 0 Then
-                ' Older format. The extension is compared in lower case, so ".HDB" also
-                ' matches.
-                If Path.GetExtension(fileName).ToLower.Equals(".hdb") Then
-                    Dim positionTag = StructurePosition.PositionTag
-                    Dim componentTag = StructureComponent.ComponentTag
-                    ' The shared tags are switched to the element names of the older format
-                    ' for this one load. They are restored afterwards so later loads and saves
-                    ' use the normal tags.
-                    StructurePosition.PositionTag = "HDB_CALCULATION"
-                    StructureComponent.ComponentTag = "HDB_COMPONENT"
-                    data.Load(fileName)
-                    StructurePosition.PositionTag = positionTag
-                    StructureComponent.ComponentTag = componentTag
-                Else
-                    data.Load(fileName)
+                ' Reading data from storage and set data 
+                If fileName.Length > 0 Then
+                    ' Older format. The extension is compared in lower case, so ".HDB" also
+                    ' matches.
+                    If Path.GetExtension(fileName).ToLower.Equals(".hdb") Then
+                        Dim positionTag = StructurePosition.PositionTag
+                        Dim componentTag = StructureComponent.ComponentTag
+                        ' The shared tags are switched to the element names of the older format
+                        ' for this one load. They are restored afterwards so later loads and saves
+                        ' use the normal tags.
+                        StructurePosition.PositionTag = "HDB_CALCULATION"
+                        StructureComponent.ComponentTag = "HDB_COMPONENT"
+                        Try
+                            data.Load(fileName)
+                        Finally
+                            StructurePosition.PositionTag = positionTag
+                            StructureComponent.ComponentTag = componentTag
+                        End Try
+                    Else
+                        data.Load(fileName)
+                    End If
                 End If
-            End If
-            If (controller.Model Is Nothing) Then controller.Model = model
-            controller.Enabled = True
-            controller.Refresh()
+            Finally
+                If (controller.Model Is Nothing) Then controller.Model = model
+                controller.Enabled = True
+                controller.Refresh()
+            End Try
             data.Changed = False
             ' A calculation starts only for a file the user opened whose selected element is
             ' an HDBPosition. It does not start during template loading or while a new
