@@ -60,7 +60,7 @@ Public Class MapService : Implements IMapService, IView
     End Function
 
     Public Overrides Function GetHashCode() As Integer
-        Return MyBase.GetHashCode()
+        Return Me.Name.GetHashCode()
     End Function
 
 #End Region
