@@ -7,6 +7,7 @@ Public Class NotifyPropertyChanged
 
 #Region "Fields"
 
+    <NonSerialized>
     Private m_propertyChanged As Global.System.ComponentModel.PropertyChangedEventHandler
 
 #End Region 'Fields
