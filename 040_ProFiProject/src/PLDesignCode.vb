@@ -19,7 +19,7 @@ Public Class PLDesignCode
     End Property
 
     Public Overrides Function ToString() As String
-        Return "HDB - AT"
+        Return "HDB - PL"
     End Function
 
     Public Overrides ReadOnly Property ContryCode As Integer
