@@ -153,6 +153,12 @@ Public Class Pririra
         If Not Object.ReferenceEquals(m_UpperLoopOfDiagonals, Nothing) Then
             AddHandler m_UpperLoopOfDiagonals.PropertyChanged, AddressOf OnMeasurementPropertyChanged
         End If
+        If Not Object.ReferenceEquals(m_YieldStrengthFykFDBII, Nothing) Then
+            AddHandler m_YieldStrengthFykFDBII.PropertyChanged, AddressOf OnMeasurementPropertyChanged
+        End If
+        If Not Object.ReferenceEquals(m_YieldStrengthFyk, Nothing) Then
+            AddHandler m_YieldStrengthFyk.PropertyChanged, AddressOf OnMeasurementPropertyChanged
+        End If
         If Not Object.ReferenceEquals(m_distanceBesideColumn, Nothing) Then
             AddHandler m_distanceBesideColumn.PropertyChanged, AddressOf OnMeasurementPropertyChanged
         End If

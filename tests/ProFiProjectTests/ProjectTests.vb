@@ -118,4 +118,13 @@ Imports SellaVia.Measurement
         Assert.AreEqual(200, q.Loads.StaticLoad.Vq(Pointload.kN), 0.001)
     End Sub
 
+    <TestMethod> Public Sub CopiedPositionLeavesListenersBehindAndReportsItsYieldStrength()
+        Dim p As New HDBPosition
+        Dim seen As New List(Of String)
+        AddHandler p.Pririra.YieldStrengthFyk.PropertyChanged, Sub(s, e) seen.Add(e.PropertyName)
+        Dim copy = DirectCast(p.Clone(), HDBPosition)
+        AddHandler copy.Pririra.PropertyChanged, Sub(s, e) seen.Add(e.PropertyName)
+        copy.Pririra.YieldStrengthFyk.Value(Distributedload.N_mm2) = 550
+        Assert.AreEqual("Pririra.Value|Pririra.YieldStrengthFyk", String.Join("|", seen))
+    End Sub
 End Class
