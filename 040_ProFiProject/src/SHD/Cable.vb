@@ -120,9 +120,10 @@ Namespace SHD
     ''' <remarks></remarks>
     Public Property CablePath As String Implements ProFi.Contracts.ICable.CablePath
         Set(value As String)
-            ' Changing the path raises no event.
             If _cablepath <> value Then
                 _cablepath = value
+
+                OnPropertyChanged("CablePath")
             End If
         End Set
         Get
