@@ -298,6 +298,9 @@ Public Class SIA2622013TotalCollapseMaterialOption
 
         If dictionary.Contains(Me.GetType.ToString & ".IsReinforcementInsteadSecuring") Then dictionary.Remove(Me.GetType.ToString & ".IsReinforcementInsteadSecuring")
         dictionary.Add(Me.GetType.ToString & ".IsReinforcementInsteadSecuring", Me.IsReinforcementInsteadSecuring)
+
+        If dictionary.Contains(Me.GetType.ToString & ".IsAsres_necessary") Then dictionary.Remove(Me.GetType.ToString & ".IsAsres_necessary")
+        dictionary.Add(Me.GetType.ToString & ".IsAsres_necessary", Me.IsAsres_necessary)
     End Sub
 
     ''' <summary>
@@ -316,6 +319,7 @@ Public Class SIA2622013TotalCollapseMaterialOption
         ' becomes 4.
         If dictionary.Contains(Me.GetType.ToString & ".ReinforcementInclination") Then Me.ReinforcementInclination = CInt(dictionary.Item(Me.GetType.ToString & ".ReinforcementInclination"))
         If dictionary.Contains(Me.GetType.ToString & ".IsReinforcementInsteadSecuring") Then Me.IsReinforcementInsteadSecuring = CBool(dictionary.Item(Me.GetType.ToString & ".IsReinforcementInsteadSecuring"))
+        If dictionary.Contains(Me.GetType.ToString & ".IsAsres_necessary") Then Me.IsAsres_necessary = CBool(dictionary.Item(Me.GetType.ToString & ".IsAsres_necessary"))
 
     End Sub
 
