@@ -136,10 +136,14 @@ Public Class SIA262CalcOption
 		If dictionary.Contains(GetType(SIA262CalcOption).ToString & ".LD") Then
 			dictionary.Remove(GetType(SIA262CalcOption).ToString & ".LD")
 		End If
+		If dictionary.Contains(GetType(SIA262CalcOption).ToString & ".ColumnType") Then
+			dictionary.Remove(GetType(SIA262CalcOption).ToString & ".ColumnType")
+		End If
 		dictionary.Add(GetType(SIA262CalcOption).ToString & ".LA", m_LA)
 		dictionary.Add(GetType(SIA262CalcOption).ToString & ".LB", m_LB)
 		dictionary.Add(GetType(SIA262CalcOption).ToString & ".LC", m_LC)
 		dictionary.Add(GetType(SIA262CalcOption).ToString & ".LD", m_LD)
+		dictionary.Add(GetType(SIA262CalcOption).ToString & ".ColumnType", m_ColumnType)
 	End Sub
 	Public Overloads Overrides Sub setValues(ByVal dictionary As System.Collections.IDictionary)
 		MyBase.setValues(dictionary)
@@ -156,6 +160,9 @@ Public Class SIA262CalcOption
 		End If
 		If dictionary.Contains(GetType(SIA262CalcOption).ToString & ".LD") Then
 			m_LD = dictionary.Item(GetType(SIA262CalcOption).ToString & ".LD")
+		End If
+		If dictionary.Contains(GetType(SIA262CalcOption).ToString & ".ColumnType") Then
+			m_ColumnType = CType(dictionary.Item(GetType(SIA262CalcOption).ToString & ".ColumnType"), ColumnTypeKeSIA)
 		End If
 	End Sub
 
