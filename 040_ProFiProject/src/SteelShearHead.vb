@@ -139,10 +139,9 @@ Public Class SteelShearHead
             Return _Marking
         End Get
         Set(value As String)
-            ' Unlike the other setters, no PropertyChanged is raised here, so bound views are
-            ' not told about a new marking.
             If _Marking <> value Then
                 _Marking = value
+                OnPropertyChanged("Marking")
             End If
         End Set
     End Property
