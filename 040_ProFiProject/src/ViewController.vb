@@ -480,9 +480,9 @@ Imports FentaVan.Extensions
       escapedText &= c
     Next
     text = escapedText
-    ' Matches the name, optional spaces, an optional "(n)", optional spaces, then the end of the
-    ' text.
-    Dim sPattern As String = String.Format("{0} *(\((?<num>\d*)\))? *\z", text)
+    ' Matches, from the start of the text, the name, optional spaces, an optional "(n)", optional
+    ' spaces, then the end of the text.
+    Dim sPattern As String = String.Format("\A{0} *(\((?<num>\d*)\))? *\z", text)
     Dim maxNumber As Integer = -1
     Dim mt As Match
     Dim allKnowPositions = Root.CurrentComponent.List.OfType(Of HDBPosition).Where(Function(item As HDBPosition)

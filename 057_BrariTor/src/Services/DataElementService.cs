@@ -270,8 +270,8 @@ namespace BrariTor.Services
     #endregion
     /// <summary>
     /// Returns -1 when no position matches, 0 when only an unnumbered one matches, and otherwise
-    /// the highest number. Only Position items count. The pattern is anchored at the end only, so
-    /// "Old Pos (4)" also matches the base "Pos".
+    /// the highest number. Only Position items count. The pattern is anchored at both ends, so
+    /// "Old Pos (4)" does not match the base "Pos".
     /// </summary>
     private int GetMaxCopyNumber(string text)
     {
@@ -286,7 +286,7 @@ namespace BrariTor.Services
         para += ch.ToString();
       }
       text = para;
-      var regName = string.Format(@"{0} *(\((?<num>\d*)\))? *\z", text);
+      var regName = string.Format(@"\A{0} *(\((?<num>\d*)\))? *\z", text);
       Match match = null;
       var max = -1;
       Root.CurrentComponent.List.OfType<Position>().Where(item =>
