@@ -34,7 +34,8 @@ Public Class ReinforcementBarPlan : Inherits vp_PartPicture
     ' Sizes are scaled by 1/10, and Diameter/20 is half the height. For example, Diameter 12 and
     ' Length 2000 give 0..200 by -0.6..0.6.
     contur.SetValue(0, -bar.Diameter / 20, bar.Length / 10, bar.Diameter / 20)
-    ' AngleBetween returns an unsigned angle in degrees, 0-180.
+    ' AngleBetween returns an unsigned angle in degrees, 0-180, so the sign is taken from the
+    ' Y direction.
     Dim angle As Double = Vector3D.AngleBetween(bar.Direction, New Vector3D(1, 0, 0))
     If bar.Direction.Y < 0 Then angle = -angle
     ' The bar is rotated about the origin before Move, so it turns about its own start and not
@@ -69,15 +70,14 @@ Public Class ReinforcementBarPlan : Inherits vp_PartPicture
         Me.Viewport.TransformPoint(poly.Point(i))
         m_PointArr(i) = New PointF(poly.Point(i).XDraw, poly.Point(i).YDraw)
       Next
-      Dim lastPoint As New PointF((poly.Point(0).XDraw + poly.Point((poly.Count - 1)).XDraw) / 2, (poly.Point(0).YDraw + poly.Point((poly.Count - 1)).YDraw) / 2)
+      ' The midpoint of the first and last screen point; for example, 100 and 140 give 120.
+      Dim midPoint As New PointF((poly.Point(0).XDraw + poly.Point(poly.Count - 1).XDraw) / 2, (poly.Point(0).YDraw + poly.Point(poly.Count - 1).YDraw) / 2)
 
       Dim path As GraphicsPath = New GraphicsPath()
-      ' lastPoint is (X0 + Xn) / 2, (Y0 + Yn) / 2, the midpoint of the first and last
-      ' screen point. For example, 100 and 140 give 120. The brush path is the polygon itself
-      ' and this midpoint sets the gradient centre.
+      ' The brush path is the polygon itself and the midpoint sets the gradient centre.
       path.AddPolygon(m_PointArr)
       Dim pthGrBrush As PathGradientBrush = New PathGradientBrush(path)
-      pthGrBrush.CenterPoint = lastPoint
+      pthGrBrush.CenterPoint = midPoint
       pthGrBrush.CenterColor = Color1
       Dim colors() As Color = {Color2}
       pthGrBrush.SurroundColors = colors
