@@ -171,8 +171,8 @@ Public Class SlabCut
            Else
                polygon.SetPoint(0, 0, -slab.h.Value(measurementUnit) / 2 - support.Value(measurementUnit))
                ' Only for this product, girder direction and unit cases outside 5 to 7 does the
-               ' column width come from b instead of a. Points 1 and 5 have to use the same width
-               ' so that point 5 returns to x = 0.
+               ' column width come from b instead of a. Points 1 and 5 and the penetration line
+               ' have to use the same width so that point 5 and the line return to x = 0.
                Dim useColumnB = m_position.Common.Product = EProduct.Pririra And m_position.Pririra.DirectionOfFDB.Equals(ELatticeGirderDirection.Vertical) And (m_position.Common.UnitCase < 5 Or m_position.Common.UnitCase > 7)
                If useColumnB Then
                    polygon.SetPointDelta(1, column.b.Value(measurementUnit), 0)
