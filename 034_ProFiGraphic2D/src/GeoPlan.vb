@@ -144,8 +144,8 @@ Public Class GeoPlan
     End Sub
 
     ''' <summary>
-    ''' Unsubscribes the same handlers the constructor added, then disposes the child plans that
-    ''' own their own subscriptions.
+    ''' Unsubscribes the same handlers the constructor added and leaves the viewport's
+    ''' sub-transformation areas, then disposes the child plans that own their own subscriptions.
     ''' </summary>
     Public Sub Dispose()
         If m_withEventHandling Then
