@@ -448,10 +448,10 @@ Public MustInherit Class SpecificPrintingBase
       For n% = 0 To openingList.Count - 1
         Dim v1(10) As String
         v1(0) = String.Format("{0}", n + 1)
-        v1(1) = String.Format("{0}", openingList(n).dx(locAppMeasureUnit.MainLinearUnit).ToString(locAppMeasureUnit.Format(CType((locAppMeasureUnit.MainLinearUnit), MeasurementUnit))))
-        v1(2) = String.Format("{0}", openingList(n).dy(locAppMeasureUnit.MainLinearUnit).ToString(locAppMeasureUnit.Format(CType((locAppMeasureUnit.MainLinearUnit), MeasurementUnit))))
-        v1(3) = String.Format("{0}", openingList(n).xs(locAppMeasureUnit.MainLinearUnit).ToString(locAppMeasureUnit.Format(CType((locAppMeasureUnit.MainLinearUnit), MeasurementUnit))))
-        v1(4) = String.Format("{0}", openingList(n).ys(locAppMeasureUnit.MainLinearUnit).ToString(locAppMeasureUnit.Format(CType((locAppMeasureUnit.MainLinearUnit), MeasurementUnit))))
+        v1(1) = F(openingList(n).dx(locAppMeasureUnit.MainLinearUnit), locAppMeasureUnit.MainLinearUnit)
+        v1(2) = F(openingList(n).dy(locAppMeasureUnit.MainLinearUnit), locAppMeasureUnit.MainLinearUnit)
+        v1(3) = F(openingList(n).xs(locAppMeasureUnit.MainLinearUnit), locAppMeasureUnit.MainLinearUnit)
+        v1(4) = F(openingList(n).ys(locAppMeasureUnit.MainLinearUnit), locAppMeasureUnit.MainLinearUnit)
         .OutTextRowf(g, String.Format(templ, v1(0), v1(1), v1(2), v1(3), v1(4)))
       Next
 
