@@ -67,7 +67,7 @@ Friend Class PagePrintingOrderList
 
 		DrawPositionsTableHeader(g, Tabs)
 
-		' Elements of Nothing is treated as an empty list, as the constructor allows it.
+		' The constructor allows Elements to be Nothing; it then prints no rows.
 		Do Until Elements Is Nothing OrElse m_elementIndex >= Elements.Count
 			Dim elem = Elements(m_elementIndex)
 
