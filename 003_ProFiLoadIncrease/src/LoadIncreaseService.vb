@@ -61,8 +61,8 @@ Public Class LoadIncreaseService
         End Get
 
         Set(value As ProFi.Contracts.IViewController)
-            ' Detach from the old controller before storing the new one, so this service is
-            ' never registered with two controllers.
+            ' Detach this service and its provider from the old controller before storing the
+            ' new one, so neither is registered with two controllers.
             If Me.ViewController IsNot Nothing Then
                 If Me.currentLoadIncreaseProvider IsNot Nothing Then
                     Me.ViewController.Detach(Me.currentLoadIncreaseProvider)
@@ -73,8 +73,9 @@ Public Class LoadIncreaseService
             '   #### (2) Anmeldung des Dienstes beim HDBViewcontroller
             If Me.ViewController IsNot Nothing Then
                 Me.ViewController.Attach(Me)          ' Anmelden des Dienstes (2)
-                ' position follows the new controller's model. When the controller is set to
-                ' Nothing, position keeps its previous value.
+                ' position follows the new controller's model and the provider moves along.
+                ' When the controller is set to Nothing, position keeps its previous value and
+                ' the provider is disabled and dropped.
                 Me.position = Me.m_viewController.Model
                 If Me.currentLoadIncreaseProvider IsNot Nothing Then
                     Me.ViewController.Attach(Me.currentLoadIncreaseProvider)
