@@ -77,8 +77,8 @@ Public Class VarNameService
     ''' </summary>
     Public ReadOnly Property Items(propertyName As String) As IVarNameWrapper Implements IVarNameService.Items
         Get
-            ' A non-empty unknown name yields Nothing. An empty name yields EMPTY only when it is
-            ' not itself a stored key.
+            ' A non-empty unknown name yields Nothing. Nothing yields EMPTY, and so does an empty
+            ' name when it is not itself a stored key.
             If propertyName IsNot Nothing AndAlso m_varNameDictionary.ContainsKey(propertyName) Then
                 Return m_varNameDictionary(propertyName)
             Else
