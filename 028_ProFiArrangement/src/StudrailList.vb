@@ -18,8 +18,8 @@ Public Class StudrailList
     Private _RailList As New List(Of IStudRail)
     Private _Placing As ElementPlacing = ElementPlacing.None
     ''' <summary>
-    ''' -1 means not yet computed. Clear, Add, Insert, Remove and setting an item set it back so
-    ''' the count is computed again.
+    ''' -1 means not yet computed. Every change to the rail list sets it back, so the count is
+    ''' computed again.
     ''' </summary>
     Private _IntermediateElementsCount As Integer = -1
     Private m_serviceContainer As IApplicationService
