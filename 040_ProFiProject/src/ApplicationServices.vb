@@ -81,8 +81,8 @@ Public Class ApplicationServices
 
 
     Public Shared Sub Destroy(ByVal obj As ProFi.Contracts.IApplicationService)
-        ' Clearing obj only clears the parameter, so the shared reference is released as well
-        ' when obj is the current registry.
+        ' Clearing obj only clears the parameter. When obj is the shared registry, m_singleton
+        ' is released too, so Instance builds a new registry.
         If obj Is Nothing = False Then
             obj.Dispose()
             If obj Is m_singleton Then m_singleton = Nothing
