@@ -16,8 +16,8 @@ Public Class LatticeGrider
 #Region "Konstruktor"
 
     ''' <summary>
-    ''' Alfa is set here directly and then derived from the 90 mm default height, so the
-    ''' stored angle matches the table value for that height.
+    ''' Alfa starts at 45° and is then derived from the 90 mm default height, so the stored
+    ''' angle is the table value for that height.
     ''' </summary>
     Sub New()
         _ds.Value(Linear.mm) = 5
