@@ -19,7 +19,8 @@ Public Class BondProof : Implements IModel
     Public Sub New()
         _LatticeGriderAgainstShear.r(Linear.m) = 1
         _LatticeGriderAgainstShear.LatticeGriderType = ELatticeGriderType.LatticeGrider
-        ' This type has no angle table, so its angle stays at 45 degrees.
+        ' This type has no angle table, so the angle taken from the KT table is set back to 45
+        ' degrees.
         _LatticeGriderAgainstShear.Alfa(Degree.DEG) = 45
         ' Copies the value b has at this moment. Later changes to b do not carry over to
         ' Height.
