@@ -162,7 +162,7 @@ Public Class SIA262CalcOption
 			m_LD = dictionary.Item(GetType(SIA262CalcOption).ToString & ".LD")
 		End If
 		If dictionary.Contains(GetType(SIA262CalcOption).ToString & ".ColumnType") Then
-			m_ColumnType = CType(dictionary.Item(GetType(SIA262CalcOption).ToString & ".ColumnType"), ColumnTypeKeSIA)
+			m_ColumnType = dictionary.Item(GetType(SIA262CalcOption).ToString & ".ColumnType")
 		End If
 	End Sub
 
