@@ -2086,8 +2086,13 @@ namespace Pririra.Calculation.ETA
                         }
                     }
 
-                    // damageGirders must not be empty, because First and Last throw on an empty
-                    // list.
+                    // With no back girders pointing away from the joint there is nothing to
+                    // lengthen, and First and Last would throw on the empty list.
+                    if (damageGirders.Count == 0)
+                    {
+                        return;
+                    }
+
                     ILatticeGirder firstGirder = damageGirders.First();
 
                     // The first and last girders must span from their base point to the far column
@@ -2136,6 +2141,11 @@ namespace Pririra.Calculation.ETA
 
                             (girder as LatticeGirderFDBII).Length = (girder as LatticeGirderFDBII).Length + additionalXValue;
                         }
+                    }
+
+                    if (damageGirders.Count == 0)
+                    {
+                        return;
                     }
 
                     ILatticeGirder firstGirder = damageGirders.First();
