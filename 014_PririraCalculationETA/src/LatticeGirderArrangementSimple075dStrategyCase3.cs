@@ -61,10 +61,10 @@ namespace Pririra.Calculation.ETA
 				{
 					switch (model.LatticeGirder.JointVerticalAlignment)
 					{
-						case EJointVerticalAlignment.Bottom:
+						case EJointVerticalAlignment.Top:
 							this.offsetY0 = (this.columnDimensionX1 - model.LatticeGirder.JointWidth) / 2;
 							break;
-						case EJointVerticalAlignment.Top:
+						case EJointVerticalAlignment.Bottom:
 							this.offsetY0 = -(this.columnDimensionX1 - model.LatticeGirder.JointWidth) / 2;
 							break;
 					}
@@ -90,10 +90,10 @@ namespace Pririra.Calculation.ETA
 				{
 					switch (model.LatticeGirder.JointVerticalAlignment)
 					{
-						case EJointVerticalAlignment.Bottom:
+						case EJointVerticalAlignment.Top:
 							this.offsetY0 = (this.columnDimensionX1 - model.LatticeGirder.JointWidth) / 2;
 							break;
-						case EJointVerticalAlignment.Top:
+						case EJointVerticalAlignment.Bottom:
 							this.offsetY0 = -(this.columnDimensionX1 - model.LatticeGirder.JointWidth) / 2;
 							break;
 					}

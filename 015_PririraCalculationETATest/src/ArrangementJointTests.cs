@@ -46,5 +46,30 @@ namespace Pririra.Calculation.ETA.Test
             Assert.AreNotEqual(0, Arrange(new LatticeGirderArrangementCrosswiseStrategy(), 3, EPositionOfEdge.Left, true,
                 ELatticeGirderDirection.Horizontal, false, EJointVerticalAlignment.Center, EJointHorizontalAlignment.Right).Count);
         }
+
+        /// <summary>
+        /// Simple 0.75d, case 3: a top joint lies at +Y as in the standard case 3, a bottom one at
+        /// -Y, and a centered one stays on the axis. Column b1 = 500 and joint 40 put the top
+        /// joint between Y = 210 and 250.
+        /// </summary>
+        [TestMethod]
+        [TestCategory("FDB II")]
+        public void Simple075dCase3JointSideFollowsAlignment()
+        {
+            foreach (var (alignment, y) in new[] { (EJointVerticalAlignment.Top, 250.0), (EJointVerticalAlignment.Center, 20.0), (EJointVerticalAlignment.Bottom, -210.0) })
+            {
+                var girders = Arrange(new LatticeGirderArrangementSimple075dStrategy(), 3, EPositionOfEdge.Left, false,
+                    ELatticeGirderDirection.Vertical, false, alignment, EJointHorizontalAlignment.Center)[0].LatticeGirders;
+                // The lowest back girder pointing to +Y starts at the joint's upper side.
+                Assert.AreEqual(y, girders.Where(n => !n.IsFrontOfColumn && n.Direction.Y > 0).Min(n => n.BasePoint.Y), 0.001, alignment.ToString());
+            }
+
+            // A parallel joint on horizontal girders: the top one shortens the lower front girder,
+            // as in the standard case 3.
+            var front = Arrange(new LatticeGirderArrangementSimple075dStrategy(), 3, EPositionOfEdge.Left, false,
+                ELatticeGirderDirection.Horizontal, true, EJointVerticalAlignment.Top, EJointHorizontalAlignment.Center)[0].LatticeGirders.Where(n => n.IsFrontOfColumn).ToList();
+            Assert.AreEqual(400, front.Single(n => n.BasePoint.Y < 0).Length, 0.001);
+            Assert.AreEqual(800, front.Single(n => n.BasePoint.Y > 0).Length, 0.001);
+        }
     }
 }
