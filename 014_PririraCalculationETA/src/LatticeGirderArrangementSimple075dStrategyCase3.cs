@@ -127,8 +127,8 @@ namespace Pririra.Calculation.ETA
 			}
 
 			offsetX = this.offsetX0;
-			this.offsetX0 = this.offsetY0;
-			this.offsetY0 = -offsetX;
+			this.offsetX0 = -this.offsetY0;
+			this.offsetY0 = offsetX;
 		}
 
 		/// <summary>
@@ -153,8 +153,8 @@ namespace Pririra.Calculation.ETA
 			}
 
 			offsetX = this.offsetX0;
-			this.offsetX0 = this.offsetY0;
-			this.offsetY0 = -offsetX;
+			this.offsetX0 = -this.offsetY0;
+			this.offsetY0 = offsetX;
 		}
 	}
 }
