@@ -138,10 +138,10 @@ namespace Pririra.Calculation.ETA
                 }
             }
 
-            // The same exchange is applied again after the turn.
+            // The exchange is undone after the turn: (x, y) -> (-y, x).
             temp = offsetX0;
-            offsetX0 = offsetY0;
-            offsetY0 = -temp;
+            offsetX0 = -offsetY0;
+            offsetY0 = temp;
         }
 
         /// <summary>
@@ -166,8 +166,8 @@ namespace Pririra.Calculation.ETA
                 }
             }
             temp = offsetX0;
-            offsetX0 = offsetY0;
-            offsetY0 = -temp;
+            offsetX0 = -offsetY0;
+            offsetY0 = temp;
 
 
         }
