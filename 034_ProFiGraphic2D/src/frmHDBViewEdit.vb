@@ -225,7 +225,9 @@ Public Class frmHDBViewEdit
             VisibilityController.ReinforcementGridVisibility = Not VisibilityController.ReinforcementGridVisibility
         ElseIf (e.ClickedItem Is ReinforcementGridOptionsToolStripButton) Then
             Dim reinforcementGridService As IReinforcementGridService = _ReinforcementGridService
-            reinforcementGridService.ShowReinforcementGridOptionsDialog()
+            If reinforcementGridService IsNot Nothing Then
+                reinforcementGridService.ShowReinforcementGridOptionsDialog()
+            End If
         ElseIf (e.ClickedItem Is PerimeterToolStripButton) Then
             VisibilityController.PerimeterVisibility = Not VisibilityController.PerimeterVisibility
         ElseIf (e.ClickedItem Is CircleRingToolstripButton) Then

@@ -100,6 +100,11 @@ Imports SellaVia.Measurement
         Next
     End Sub
 
+    <TestMethod> Public Sub GridOptionsWithoutAGridServiceDoNothing()
+        Assert.IsNull(Services.GetService(GetType(IReinforcementGridService)))
+        view.Execute("ReinforcementGridOptions")
+    End Sub
+
     <TestMethod> Public Sub LengthUnitOfTheLabelsFollowsTheView()
         CalculatedPosition()
         DirectCast(view, IGraphic2D).LinearUnit = Linear.mm
