@@ -77,6 +77,7 @@ Public Class Studrail
 
     Public Sub MoveDrive(dx As Double, dy As Double, angle As Double, Drehpunkt As SellaVia.Math.Vector2D) Implements IStudRail.MoveDrive
         m_Direction.Rotate(angle)
+        If Drehpunkt IsNot Nothing Then m_InsertPoint.RotateAt(angle, Drehpunkt)
         m_InsertPoint.X += dx
         m_InsertPoint.Y += dy
     End Sub

@@ -145,6 +145,14 @@ Imports SellaVia.Measurement
         Assert.AreEqual(2, list.IntermediateAreaCount)
     End Sub
 
+    <TestMethod> Public Sub RailTurnsItsInsertPointAboutThePivot()
+        Dim rail As New Studrail(New SellaVia.Math.Vector2D(100, 0), New SellaVia.Math.Vector2D(1, 0))
+        rail.MoveDrive(10, 0, 90, New SellaVia.Math.Vector2D(0, 0))
+        Assert.AreEqual(10, rail.InsertPoint.X, 0.001)
+        Assert.AreEqual(100, rail.InsertPoint.Y, 0.001)
+        Assert.AreEqual(90, rail.Direction.Angle, 0.001)
+    End Sub
+
     <TestMethod> Public Sub PartsListOfTheCheckedPositionsAndItsExport()
         Controller.Root.Clear()
         Controller.Add(RailPosition("P1", 2, "HDB-N 10/130-2/250,HDB-N 10/130-2/250", "HDB-N 10/130-2/250"), True)
