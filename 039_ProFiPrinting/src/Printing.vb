@@ -357,15 +357,19 @@ Public Class Printing
             m_ResultPrintImages.Clear()
             Dim Options As IPrintOption = PrintingItem.PrintOptions
             ' The preview options are swapped in only for this render. The caller's options are
-            ' put back afterwards, so Print and PreView keep their own settings.
+            ' put back afterwards, even when the render throws, so Print and PreView keep their
+            ' own settings.
             PrintingItem.PrintOptions = _PreViewResultPrintOptions
 
-            ' The list is replaced, not refilled. A reference taken earlier from ResultPrintImages
-            ' still points to the old, cleared list.
-            m_ResultPrintImages = PrintingItem.PrintEMF(EPrintSubject.Results, Position, ServiceContainer)
-            PrintingItem.PrintOptions = Options
+            Try
+                ' The list is replaced, not refilled. A reference taken earlier from ResultPrintImages
+                ' still points to the old, cleared list.
+                m_ResultPrintImages = PrintingItem.PrintEMF(EPrintSubject.Results, Position, ServiceContainer)
+            Finally
+                PrintingItem.PrintOptions = Options
 
-            isPrintImagesRefresh = False
+                isPrintImagesRefresh = False
+            End Try
         End SyncLock
     End Sub
 

@@ -195,6 +195,19 @@ Imports SellaVia.Measurement
         Assert.AreEqual(29700, BitConverter.ToInt32(emf, 36), 300)
     End Sub
 
+    <TestMethod()> Public Sub FailedRefreshOfThePreviewImagesPutsThePrintOptionsBack()
+        Dim printing = Services.GetService(Of IPrintingService)()
+        Dim options = printing.Options
+        Services.GetService(Of IViewController)().Model = Nothing ' no position: the render throws
+        Try
+            printing.PrintImagesRefresh()
+        Catch ex As NullReferenceException
+        End Try
+        Assert.AreSame(options, printing.Options)
+        ' Print and PreView wait while this is set.
+        Assert.IsFalse(CBool(New PrivateObject(printing).GetField("isPrintImagesRefresh")))
+    End Sub
+
     <TestMethod()> Public Sub MarginsOfThePageSetupAreKeptForTheNextPrint()
         Dim printer = CType(Item().GetField("m_printer"), SellaVia.Print_PHYSICAL)
         Dim left = printer.Margins.Left
