@@ -6,7 +6,7 @@ Imports ProFi.Contracts
 Imports ProFi.Project
 Imports SellaVia.Common
 
-<HdbSpecificPrinting(0, "1,2,3,4,5,6,7,8,9,10", "ETANOR")> Public Class SpecificShortPrintingETANOR_FDBII
+<HdbSpecificPrinting(0, "1,2,3,4,5,6,7,8,9,10", "ETANOR", False, EProduct.Pririra)> Public Class SpecificShortPrintingETANOR_FDBII
     Inherits SpecificShortPrintingETA_FDBII
 
     Protected Overrides Sub PrintMaterial(ByRef g As Graphics)

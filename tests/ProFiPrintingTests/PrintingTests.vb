@@ -208,6 +208,21 @@ Imports SellaVia.Measurement
         Assert.IsFalse(CBool(New PrivateObject(printing).GetField("isPrintImagesRefresh")))
     End Sub
 
+    <TestMethod()> Public Sub NorwegianShortPrintoutIsThatOfTheLatticeGirders()
+        Dim p = Position("NORshort", "ETANOR", 1, 26, 900, False)
+        p.Geometry.Slab.Concrete = "B35"
+        Services.GetService(Of IDesignCodeService)().SetCodeAsString(p.Common.DesignCode)
+        Dim options = Services.GetService(Of IPrintingService)().Options
+        Dim longPrinting = options.LongPrinting
+        options.LongPrinting = False
+        Try
+            ' Not the stud rails' short page: the girders' results at the outer perimeter.
+            StringAssert.Contains(PrintToPdf(EPrintSubject.Results, Calculated(p), p.Text), "ResultsAtTheOuterPerimeter")
+        Finally
+            options.LongPrinting = longPrinting
+        End Try
+    End Sub
+
     <TestMethod()> Public Sub MarginsOfThePageSetupAreKeptForTheNextPrint()
         Dim printer = CType(Item().GetField("m_printer"), SellaVia.Print_PHYSICAL)
         Dim left = printer.Margins.Left
