@@ -496,7 +496,7 @@ Inherits SpecificPrintingETA
                     PrintLine(g, V("v", "Rd,c,out,2"), String.Concat(V("v", "min"), String.Format(" = {0:0.0000}/", results.InnerPerimeter.vmin_Factor), V(S("g"), "C"), Dot, "k", T("3/2"), Dot, V("f", "ck"), T("1/2")), V(results.OuterPerimeter.vmin_a_m2, locAppMeasureUnit.DistributedloadUnit, True, ""), True)
                     compareS = GetCompareChar(results.OuterPerimeter.VRdc_a, Ved)
                     rhs = String.Format(V(Ved, locAppMeasureUnit.PointloadUnit, True, "") & " = " & V("V", "Ed") & Dot & betaRedSymbol)
-                    PrintLine(g, String.Concat(V("V", "Rd,c,out"), " = </ITA/max/> {", V("v", "Rd,c,out,1"), "; ", V("v", "Rd,c,out,2"), "} ", Dot, V("u", "out, prov"), Dot, "d = ", V(results.OuterPerimeter.VRdc_aAddDeltaVEd, locAppMeasureUnit.PointloadUnit, True, "")), compareS, rhs)
+                    PrintLine(g, String.Concat(V("V", "Rd,c,out"), " = </ITA/max/> {", V("v", "Rd,c,out,1"), "; ", V("v", "Rd,c,out,2"), "} ", Dot, V("u", "out, prov"), Dot, "d = ", V(results.OuterPerimeter.VRdc_a, locAppMeasureUnit.PointloadUnit, True, "")), compareS, rhs)
             End Select
 
             'Bemessung aus DIN4149 Seismisch oder Fatique nachweis
