@@ -17,7 +17,7 @@ Imports ProFi_ETA_II
 Imports SellaVia.Common.Tools
 
 
-<HdbSpecificPrinting(0, "1,2,3,4,5,6,7,8,9,10", "ETAA")> Partial Public Class SpecificShortPrintingETAA_FDBII
+<HdbSpecificPrinting(0, "1,2,3,4,5,6,7,8,9,10", "ETAA", False, EProduct.Pririra)> Partial Public Class SpecificShortPrintingETAA_FDBII
 
 
     Inherits SpecificShortPrintingETA_FDBII
