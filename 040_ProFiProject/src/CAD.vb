@@ -131,6 +131,16 @@ Public Class CAD
             Dim node As Xml.XmlNode = xmlNode.SelectSingleNode("CAD")
             If node IsNot Nothing Then
 
+                ' The rails are read into the list the position holds; without one they cannot be
+                ' made here, as only the arrangement knows the list's type.
+                Dim sl As Xml.XmlNode = node.SelectSingleNode("StudRailList")
+                If sl IsNot Nothing AndAlso _StudRailList IsNot Nothing Then
+                    _StudRailList.Clear()
+                    For Each rail As Xml.XmlNode In sl.SelectNodes("StudRail")
+                        _StudRailList.AddFromXML(rail)
+                    Next
+                End If
+
                 Dim ll As Xml.XmlNode = node.SelectSingleNode("LatticeGirderList")
                 If ll IsNot Nothing Then
                     ' The list is replaced only when the element exists. Children for which the

@@ -127,4 +127,17 @@ Imports SellaVia.Measurement
         copy.Pririra.YieldStrengthFyk.Value(Distributedload.N_mm2) = 550
         Assert.AreEqual("Pririra.Value|Pririra.YieldStrengthFyk", String.Join("|", seen))
     End Sub
+
+    <TestMethod> Public Sub StudRailsReadBackReplaceTheRailsHeld()
+        Dim saved As New CAD With {.StudRailList = New ProFi.Arrangement.StudrailList(Services)}
+        saved.StudRailList.Add(New ProFi.Arrangement.Studrail(New SellaVia.Math.Vector2D(150, 0), New SellaVia.Math.Vector2D(1, 0)))
+        Dim doc As New XmlDocument
+        doc.LoadXml("<Position>" & saved.GetXMLValues() & "</Position>")
+        Dim loaded As New CAD With {.StudRailList = New ProFi.Arrangement.StudrailList(Services)}
+        loaded.StudRailList.Add(New ProFi.Arrangement.Studrail())
+        loaded.StudRailList.Add(New ProFi.Arrangement.Studrail())
+        loaded.SetXMLValues(doc.DocumentElement)
+        Assert.AreEqual(1, loaded.StudRailList.Count)
+        Assert.AreEqual(150, loaded.StudRailList(0).InsertPoint.X, 0.001)
+    End Sub
 End Class
