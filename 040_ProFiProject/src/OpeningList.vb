@@ -106,10 +106,12 @@ Imports SellaVia.Measurement
     End Sub
 
     ''' <summary>
-    ''' No change notification is raised for a reordering.
+    ''' Orders the openings by the angle of (xs, ys) around the origin, from 0 up to 2*PI, as the
+    ''' rail positions are ordered. No change notification is raised for a reordering.
     ''' </summary>
     Public Sub Sort()
-        _List.Sort()
+        Dim angle As Func(Of Opening, Double) = Function(o) (Math.Atan2(o.ys(Linear.mm), o.xs(Linear.mm)) + 2.0 * Math.PI) Mod (2.0 * Math.PI)
+        _List.Sort(Function(a, b) angle(a).CompareTo(angle(b)))
     End Sub
 
     ''' <summary>

@@ -140,4 +140,13 @@ Imports SellaVia.Measurement
         Assert.AreEqual(1, loaded.StudRailList.Count)
         Assert.AreEqual(150, loaded.StudRailList(0).InsertPoint.X, 0.001)
     End Sub
+
+    <TestMethod> Public Sub OpeningsSortByTheirAngleAroundTheColumn()
+        Dim list As New OpeningList
+        For Each xy In {({0, -500}), ({0, 500}), ({500, 0})}
+            list.Add(New Opening(Linear.Create(100, Linear.mm), Linear.Create(100, Linear.mm), Linear.Create(xy(0), Linear.mm), Linear.Create(xy(1), Linear.mm)))
+        Next
+        list.Sort()
+        Assert.AreEqual("500|0 0|500 0|-500", String.Join(" ", Enumerable.Range(0, 3).Select(Function(i) list(i).xs(Linear.mm) & "|" & list(i).ys(Linear.mm))))
+    End Sub
 End Class
