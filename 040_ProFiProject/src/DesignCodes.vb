@@ -222,7 +222,7 @@ Public Class SWEDesignCode
         ' C28/35 and C32/40 appear only in this code.
         MyBase.Concrete.Add(New Concrete("C28/35", 32000))
         MyBase.Concrete.Add(New Concrete("C30/37", 33600))
-        MyBase.Concrete.Add(New Concrete("C32/40", 32000))
+        MyBase.Concrete.Add(New Concrete("C32/40", 33600))
         MyBase.Concrete.Add(New Concrete("C35/45", 35000))
         MyBase.Concrete.Add(New Concrete("C40/50", 36300))
         MyBase.Concrete.Add(New Concrete("C45/55", 37500))

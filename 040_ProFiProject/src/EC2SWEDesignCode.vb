@@ -39,7 +39,7 @@ Public Class EC2SWEDesignCode
         Me.Concrete.Add(New Concrete("C25/30", 32000))
         Me.Concrete.Add(New Concrete("C28/35", 32000))
         Me.Concrete.Add(New Concrete("C30/37", 33600))
-        Me.Concrete.Add(New Concrete("C32/40", 32000))
+        Me.Concrete.Add(New Concrete("C32/40", 33600))
         Me.Concrete.Add(New Concrete("C35/45", 35000))
         Me.Concrete.Add(New Concrete("C40/50", 36300))
         Me.Concrete.Add(New Concrete("C45/55", 37500))

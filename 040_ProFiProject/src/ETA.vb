@@ -200,7 +200,7 @@ Public Class ETADesignCode
 
     Concrete.Add(New Concrete("C28/35", 32000))
     Concrete.Add(New Concrete("C30/37", 33600))
-    Concrete.Add(New Concrete("C32/40", 32000))
+    Concrete.Add(New Concrete("C32/40", 33600))
     Concrete.Add(New Concrete("C35/45", 35000))
     Concrete.Add(New Concrete("C40/50", 36300))
     Concrete.Add(New Concrete("C45/55", 37500))
@@ -332,7 +332,7 @@ Public Class ETAADesignCode
 
     Concrete.Add(New Concrete("C28/35", 32000))
     Concrete.Add(New Concrete("C30/37", 33600))
-    Concrete.Add(New Concrete("C32/40", 32000))
+    Concrete.Add(New Concrete("C32/40", 33600))
     Concrete.Add(New Concrete("C35/45", 35000))
     Concrete.Add(New Concrete("C40/50", 36300))
     Concrete.Add(New Concrete("C45/55", 37500))
@@ -465,7 +465,7 @@ Public Class ETASWEDesignCode
 
     Concrete.Add(New Concrete("C28/35", 32000))
     Concrete.Add(New Concrete("C30/37", 33600))
-    Concrete.Add(New Concrete("C32/40", 32000))
+    Concrete.Add(New Concrete("C32/40", 33600))
     Concrete.Add(New Concrete("C35/45", 35000))
     Concrete.Add(New Concrete("C40/50", 36300))
     Concrete.Add(New Concrete("C45/55", 37500))
