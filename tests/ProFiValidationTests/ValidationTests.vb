@@ -40,6 +40,21 @@ Imports SellaVia.Measurement
         Assert.AreEqual("", Ids(v))
     End Sub
 
+    <TestMethod> Public Sub RefreshChecksThePositionAgain()
+        Dim p = NewPosition("ETAD")
+        p.Pririra.DistanceToFaceOfColumn.Value(Linear.mm) = p.Geometry.Slab.dm.Value(Linear.mm) ' above 0.35 * dx
+        Dim v = Validate(p)
+        Dim units = Services.GetService(Of IMeasurementService)()
+        Dim unit = units.MainLinearUnit
+        units.MainLinearUnit = If(unit Is Linear.mm, Linear.cm, Linear.mm) ' the position does not change
+        Try
+            v.refresh()
+            StringAssert.EndsWith(v.Messages.Single(Function(m) m.ID = 114).Text, " " & units.MainLinearUnit.Symbol & ")") ' ERR_FDBII_Dm_DistanceToFaceOfColumn
+        Finally
+            units.MainLinearUnit = unit
+        End Try
+    End Sub
+
     <TestMethod> Public Sub EachFaultOfAnEtaPositionGivesItsOwnMessage()
         Dim opening = NewPosition("ETAD") ' an opening inside the column: a warning
         opening.Geometry.OpeningsList.Add(New Opening(Linear.Create(50, Linear.mm), Linear.Create(0, Linear.mm), Linear.Create(100, Linear.mm), Linear.Create(100, Linear.mm)))

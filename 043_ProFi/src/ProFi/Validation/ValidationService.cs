@@ -263,12 +263,12 @@ namespace ProFi.Validation
         #region IView-Interface
 
         /// <summary>
-        /// Re-runs the "IModel" handling through the PropertyChangedEventArgs overload, not the
-        /// dependency-property override.
+        /// Re-runs the "IModel" handling of ModelPropertyChanged: a new model becomes the Position,
+        /// an unchanged one is checked again by the active kernel.
         /// </summary>
         public void refresh()
         {
-            this.OnPropertyChanged(this, new PropertyChangedEventArgs("IModel"));
+            this.ModelPropertyChanged(this, new PropertyChangedEventArgs("IModel"));
         }
 
         bool enabled = true;
