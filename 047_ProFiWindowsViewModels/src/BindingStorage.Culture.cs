@@ -87,7 +87,7 @@ namespace ProFi.Windows.ViewModels
             this.AddOneWay(() => cultureProvider.CurrentUICulture.Name, () => mainWindow.Input.Project.ProjectDetailInput.Website.Header.Description, v => ProFi.Windows.ViewModels.Properties.Resources.Website);
             // The reinforcement input option has both a caption binding and a list-refresh
             // handler, like the other choice fields.
-            this.AddOneWay(() => cultureProvider.CurrentUICulture.Name, () => mainWindow.Input.Slab.ReinforcementDetailInput.ReinforcementInputOption.Header.Description, v => ProFi.Windows.ViewModels.Properties.Resources.Editor);
+            this.AddOneWay(() => cultureProvider.CurrentUICulture.Name, () => mainWindow.Input.Slab.ReinforcementDetailInput.ReinforcementInputOption.Header.Description, v => ProFi.Windows.ViewModels.Properties.Resources.InputOptions);
             cultureProvider.AddHandler((sender, args) => mainWindow.Input.Slab.ReinforcementDetailInput.ReinforcementInputOption.Content.RefreshLanguage(), "CurrentUICulture");
             // This overload passes more arguments along with the text: a unit string made from the
             // cm² unit symbol followed by "/m", plus the "a" and "sx" parts. The unit is built in
