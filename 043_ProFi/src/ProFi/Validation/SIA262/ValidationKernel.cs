@@ -33,7 +33,7 @@ namespace ProFi.Validation.SIA262
         /// <returns></returns>
         protected override int getSIADmAFactor(HDBPosition position)
         {
-            // These are the Dm factors per unit case. Cases 2, 3, 8 and 9 differ from
+            // These are the Dm factors per unit case. Cases 2, 3 and 9 differ from
             // getSIADmBFactor, because a and b swap roles. An unknown case yields 0.
             switch (position.Common.UnitCase)
             {
