@@ -73,5 +73,42 @@ namespace BrariTorCalculationTests
             Assert.AreEqual(0, left[1].Static.Notices.Count);
             Assert.AreEqual(isFatigue, left[1].Fatigue?.Footnotes.Contains(ENoticesID.VEd_GT_VRdc_AND_VEd_LE_05VRdmax) ?? false);
         }
+
+        private static ICalculationService Calculate(ELatticeGirderType type, double distance, double load)
+        {
+            var container = new ServiceContainer();
+            var viewController = (IViewController)new ViewControllerFactory().CreateService();
+            var service = (ICalculationService)new CalculationServiceFactory().CreateService();
+            container.AddService(typeof(IViewController), viewController);
+            service.OnContainerLoadFinished(container);
+            var position = new Position();
+            position.Slab.Concrete = "C30/37";
+            position.Slab.ConcreteCover[Linear.mm] = 20;
+            position.Slab.Height[Linear.mm] = 200;
+            position.Slab.StaticHeight[Linear.mm] = 170;
+            position.LatticeGirder.AssemblingLatticeGirderProperties.Type = type;
+            position.LatticeGirder.AssemblingLatticeGirderProperties.Height[Linear.mm] = 160;
+            position.LatticeGirder.AssemblingLatticeGirderProperties.Diagonal[Linear.mm] = 5;
+            position.LatticeGirder.AssemblingGirderDistance[Linear.mm] = distance;
+            position.LatticeGirder.AdditionalLatticeGirderProperties.Type = ELatticeGirderType.EQ;
+            position.LatticeGirder.AdditionalLatticeGirderProperties.Height[Linear.mm] = 160;
+            position.LatticeGirder.AdditionalLatticeGirderProperties.Diagonal[Linear.mm] = 7;
+            var area = position.LoadAreas.AddNew();
+            area.Length[Linear.m] = 4;
+            area.ShearForceLeft[Lineload.kN_m] = area.ShearForceRight[Lineload.kN_m] = load;
+            area.BendingReinforcementLeft[Surface.mm2] = area.BendingReinforcementRight[Surface.mm2] = 300;
+            viewController.Enabled = true;
+            viewController.Model = position;
+            service.Start();
+            return service;
+        }
+
+        [TestMethod]
+        public void AssemblingGirderWithoutSpacingAddsNoBondResistance()
+        {
+            var e = Calculate(ELatticeGirderType.E, 0, 60).Results.Left.Rows[0].Static;
+            var eq = Calculate(ELatticeGirderType.EQ, 0, 60).Results.Left.Rows[0].Static;
+            Assert.AreEqual(eq.VRd[Lineload.kN_m], e.VRd[Lineload.kN_m], 0.001);
+        }
     }
 }

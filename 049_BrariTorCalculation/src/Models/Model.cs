@@ -216,19 +216,22 @@ namespace BrariTor.Calculation.Models
                 case ELatticeGirderType.EV:
                     this._fyd = 365.21739130434787;
                     this.AlphaGeo1_RAD = ValueFactoty.Alpha(this.h, this.LatticeGriderType);
-                    switch (this.latticeGirderDirection)
-                    {
-                        case ELatticeGirderDirection.along:
-                            // Two diagonals of ds_DIA per spacing sG over the 200 width; sG = 0
-                            // here divides by zero, unlike the other types.
-                            this._Roh = 2.0 * HDFunc.PI * Math.Pow(this.ds_DIA, 2) / 4.0 / 200.0 / this.sG;
-                            break;
-                        case ELatticeGirderDirection.across:
-                            // Push-down takes four diagonal sections scaled by the sine of the
-                            // diagonal angle.
-                            this._Roh = 2.0 * 2.0 * HDFunc.PI * Math.Pow(this.ds_DIA, 2) / 4.0 / 200.0 / this.sG * Math.Sin(this.AlphaGeo1_RAD);
-                            break;
-                    }
+                    // A non-positive spacing, as for the other types, gives a ratio of zero.
+                    if (this.sG > 0)
+                        switch (this.latticeGirderDirection)
+                        {
+                            case ELatticeGirderDirection.along:
+                                // Two diagonals of ds_DIA per spacing sG over the 200 width.
+                                this._Roh = 2.0 * HDFunc.PI * Math.Pow(this.ds_DIA, 2) / 4.0 / 200.0 / this.sG;
+                                break;
+                            case ELatticeGirderDirection.across:
+                                // Push-down takes four diagonal sections scaled by the sine of the
+                                // diagonal angle.
+                                this._Roh = 2.0 * 2.0 * HDFunc.PI * Math.Pow(this.ds_DIA, 2) / 4.0 / 200.0 / this.sG * Math.Sin(this.AlphaGeo1_RAD);
+                                break;
+                        }
+                    else
+                        this._Roh = 0;
                     break;
                 case ELatticeGirderType.FIL:
                     throw new NotImplementedException();
