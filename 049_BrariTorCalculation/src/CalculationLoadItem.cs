@@ -1905,7 +1905,7 @@ namespace BrariTor.Calculation
 
                         var Gitterträgerabstand_m = LatticeGirderModel?.LatticeGriderServiceability.sG ??
                             double.PositiveInfinity;
-                        var Gitterträgerabstand_s = LatticeGirderModel?.LatticeGriderAgainstShear.sG ??
+                        var Gitterträgerabstand_s = LatticeGirderModel?.LatticeGriderAgainstShear?.sG ??
                             double.PositiveInfinity;
 
 
@@ -2369,10 +2369,11 @@ namespace BrariTor.Calculation
 
             // The serviceability girder counts toward the length only within its spacing limit.
             // Its capacity is limited to the smallest VRds_max/3.
-            if ((direction == ELatticeGirderDirection.along &&
+            if (LatticeGirderModel.LatticeGriderServiceability.sG > 0.0 &&
+                ((direction == ELatticeGirderDirection.along &&
                  LatticeGirderModel.LatticeGriderServiceability.sG <= 400.001) ||
                 (direction == ELatticeGirderDirection.across &&
-                 LatticeGirderModel.LatticeGriderServiceability.sG <= Math.Min(200.0, z * cotTheta)))
+                 LatticeGirderModel.LatticeGriderServiceability.sG <= Math.Min(200.0, z * cotTheta))))
             {
                 double val_2 = LatticeGriderServiceability_VRdsValues.Sum(n => n.VRds);
                 val_2 = Math.Min(val_2, LatticeGriderServiceability_VRdsValues.Min(n => n.VRds_max / 3.0));

@@ -104,6 +104,13 @@ namespace BrariTorCalculationTests
         }
 
         [TestMethod]
+        public void AssemblingGirderWithoutSpacingNeedsExtraGirdersForShear()
+        {
+            var row = Calculate(ELatticeGirderType.EQ, 0, 150).Results.Left.Rows[0].Static;
+            Assert.AreEqual(1070, row.l_req[Linear.mm], 0.001);
+        }
+
+        [TestMethod]
         public void AssemblingGirderWithoutSpacingAddsNoBondResistance()
         {
             var e = Calculate(ELatticeGirderType.E, 0, 60).Results.Left.Rows[0].Static;
