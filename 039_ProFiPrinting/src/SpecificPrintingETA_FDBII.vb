@@ -1223,7 +1223,7 @@ Inherits SpecificPrintingETA
                 ' give 10 cm²/m. The X value is shown for both the x and y labels.
                 rho = (String.Format("({0}</bot/{1}/> = {2}</bot/{3}/> = {4} {5}/m)", locVarNameService.Items("reinfArea.asX").Name, locVarNameService.Items("reinfArea.asX").Index, locVarNameService.Items("reinfArea.asY").Name, locVarNameService.Items("reinfArea.asY").Index, F(Surface.Convert(Pos.Geometry.Slab.RhoProvider.GetRohX * Pos.Geometry.Slab.dm.Value(Linear.cm), Surface.cm2, locAppMeasureUnit.AsSurfaceUnit), locAppMeasureUnit.Format(locAppMeasureUnit.AsSurfaceUnit)), locAppMeasureUnit.AsSurfaceUnit.Symbol))
                 rhoX = "%"
-                _PageFrame.OutTextRowf(g, String.Format("{3}</TAB/{0}/>{4}</BOT/{5}/> ({8}{9} %)</TAB/{1}/>=</TAB/{2}/>{6} {7}", tabDescription, tabVarname, tabEquals, My.Resources.InputRessource.ReinforcementRatio, locVarNameService.Items("rhoSimple.Rho").Name, locVarNameService.Items("rhoSimple.Rho").Index, asProv, rhoX & " " & rho, compare(Pos.Geometry.Slab.RhoProvider.GetRoh(), results.MaxRho), results.MaxRho.ToString("0.0##")))
+                _PageFrame.OutTextRowf(g, String.Format("{3}</TAB/{0}/>{4}</BOT/{5}/>{8}</TAB/{1}/>=</TAB/{2}/>{6} {7}", tabDescription, tabVarname, tabEquals, My.Resources.InputRessource.ReinforcementRatio, locVarNameService.Items("rhoSimple.Rho").Name, locVarNameService.Items("rhoSimple.Rho").Index, asProv, rhoX & " " & rho, If(results Is Nothing, "", " (" & compare(Pos.Geometry.Slab.RhoProvider.GetRoh(), results.MaxRho) & results.MaxRho.ToString("0.0##") & " %)")))
 
 
         End Select

@@ -463,11 +463,11 @@ Public Class SpecificShortPrintingETA_FDBII
 				Dim sLabel = "(" & String.Format("{0}</bot/{1}/> = {2}</bot/{3}/> = {4} {5}/m", locVarNameService.Items("reinfArea.asX").Name, locVarNameService.Items("reinfArea.asX").Index, locVarNameService.Items("reinfArea.asY").Name, locVarNameService.Items("reinfArea.asY").Index,
 									  F(SellaVia.Measurement.MeasurementBase(Of SellaVia.Measurement.Surface, SellaVia.Measurement.MeasurementUnit(Of SellaVia.Measurement.Surface)).Convert(Me.Pos.Geometry.Slab.RhoProvider.GetRohX * Me.Pos.Geometry.Slab.dm.Value(SellaVia.Measurement.Linear.cm), SellaVia.Measurement.Surface.cm2, locAppMeasureUnit.AsSurfaceUnit), locAppMeasureUnit.Format(locAppMeasureUnit.AsSurfaceUnit)), locAppMeasureUnit.AsSurfaceUnit.Symbol) & ")"
 				sunit = "%"
-				' Placeholders 8 and 9 put the relation and MaxRho in parentheses after the
-				' symbol, e.g. "(< 2.0 %)". Here MaxRho uses "0.0##", while the other input
-				' options use "0.00".
-				Me._PageFrame.OutTextRowf(g, String.Format("{3}</TAB/{0}/>{4}</BOT/{5}/> ({8}{9} %)</TAB/{1}/>=</TAB/{2}/>{6} {7}", Me.tabDescription, Me.tabVarname, Me.tabEquals, My.Resources.InputRessource.ReinforcementRatio, locVarNameService.Items("rhoSimple.Rho").Name, locVarNameService.Items("rhoSimple.Rho").Index,
-											  svalue, sunit & " " & sLabel, PrintRelation(Me.Pos.Geometry.Slab.RhoProvider.GetRoh, result.MaxRho), result.MaxRho.ToString("0.0##")))
+				' Placeholder 8 puts the relation and MaxRho in parentheses after the symbol,
+				' e.g. "(< 2.0 %)", and is empty without a result. Here MaxRho uses "0.0##",
+				' while the other input options use "0.00".
+				Me._PageFrame.OutTextRowf(g, String.Format("{3}</TAB/{0}/>{4}</BOT/{5}/>{8}</TAB/{1}/>=</TAB/{2}/>{6} {7}", Me.tabDescription, Me.tabVarname, Me.tabEquals, My.Resources.InputRessource.ReinforcementRatio, locVarNameService.Items("rhoSimple.Rho").Name, locVarNameService.Items("rhoSimple.Rho").Index,
+											  svalue, sunit & " " & sLabel, If(result Is Nothing, "", " (" & PrintRelation(Me.Pos.Geometry.Slab.RhoProvider.GetRoh, result.MaxRho) & result.MaxRho.ToString("0.0##") & " %)")))
 
 		End Select
 

@@ -223,6 +223,23 @@ Imports SellaVia.Measurement
         End Try
     End Sub
 
+    <TestMethod()> Public Sub ReinforcementRatioIsPrintedBeforeTheCalculation()
+        Dim p = Position("ETAinput", "ETA", 1, 26, 900, False)
+        Services.GetService(Of IDesignCodeService)().SetCodeAsString(p.Common.DesignCode)
+        Services.GetService(Of IViewController)().Model = p ' a new position, not yet calculated
+        Dim options = Services.GetService(Of IPrintingService)().Options
+        Dim longPrinting = options.LongPrinting
+        Try
+            For Each isLong In {True, False}
+                options.LongPrinting = isLong
+                ' The ratio's line with As = ρ·d = 22 cm²/m, no maximum without a result.
+                StringAssert.Contains(PrintToPdf(EPrintSubject.Results, p, p.Text), "22.0cm²/m)", "Long printing " & isLong)
+            Next
+        Finally
+            options.LongPrinting = longPrinting
+        End Try
+    End Sub
+
     <TestMethod()> Public Sub MarginsOfThePageSetupAreKeptForTheNextPrint()
         Dim printer = CType(Item().GetField("m_printer"), SellaVia.Print_PHYSICAL)
         Dim left = printer.Margins.Left
