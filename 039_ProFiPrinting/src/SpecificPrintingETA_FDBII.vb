@@ -653,7 +653,7 @@ Inherits SpecificPrintingETA
                         End If
 
                         'Bewehrungstabelle ausgeben
-                        If Not Pos.Pririra.IsFatigueDesign Then
+                        If Not Pos.Pririra.IsFatigueDesign OrElse GetDynamicResults() Is Nothing Then
                             PrintTable(g, results)
                         Else
                             PrintTableFatique(g, results)
