@@ -1241,7 +1241,7 @@ Inherits SpecificPrintingETA
                 Traeger200Exist = results.Arrangement.LatticeGirders.Where(Function(n) Math.Abs(n.Length - 200) < 0.001).Count
             End If
 
-            Dim girderLines As IEnumerable(Of String) = results.GirdersCount.Select(Function(n)
+            Dim girderLines As IEnumerable(Of String) = results?.GirdersCount.Select(Function(n)
                                                                                ' "- 400?\z" matches names ending in "- 40" or "-
                                                                                ' 400". Such entries get the 1) marker only if a
                                                                                ' length-200 girder with that exact name exists.
@@ -1252,7 +1252,7 @@ Inherits SpecificPrintingETA
                                                                                End If
                                                                            End Function)
 
-            If girderLines.Count > 0 Then
+            If Not girderLines Is Nothing AndAlso girderLines.Count > 0 Then
 
                 Dim sz = g.MeasureString(My.Resources.InputRessource.TypeChosen & ": ", .Font)
                 Dim column0Width As Double = sz.Width
