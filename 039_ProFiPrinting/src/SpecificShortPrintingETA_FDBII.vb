@@ -417,7 +417,7 @@ Public Class SpecificShortPrintingETA_FDBII
 
 				svalue = Me.F(Me.Pos.Geometry.Slab.RhoProvider.GetRoh, "0.00")
 				sunit = "%"
-				sunit &= PrintRelation(Me.Pos.Geometry.Slab.RhoProvider.GetRoh, result.MaxRho) & F(result.MaxRho, "0.00") & " %"
+				If Not result Is Nothing Then sunit &= PrintRelation(Me.Pos.Geometry.Slab.RhoProvider.GetRoh, result.MaxRho) & F(result.MaxRho, "0.00") & " %"
 				Me.PrintLine(g, My.Resources.InputRessource.ReinforcementRatio, locVarNameService.Items("rhoSimple.Rho").Name, locVarNameService.Items("rhoSimple.Rho").Index, svalue, sunit)
 
 			Case Project.EInputOptionsReinforcement.BarCountAndDiameter
@@ -433,7 +433,7 @@ Public Class SpecificShortPrintingETA_FDBII
 
 				svalue = Me.F(Me.Pos.Geometry.Slab.RhoProvider.GetRoh, "0.00")
 				sunit = "%"
-				sunit &= PrintRelation(Me.Pos.Geometry.Slab.RhoProvider.GetRoh, result.MaxRho) & F(result.MaxRho, "0.00") & " %"
+				If Not result Is Nothing Then sunit &= PrintRelation(Me.Pos.Geometry.Slab.RhoProvider.GetRoh, result.MaxRho) & F(result.MaxRho, "0.00") & " %"
 				Me.PrintLine(g, My.Resources.InputRessource.ReinforcementRatio, locVarNameService.Items("rhoSimple.Rho").Name, locVarNameService.Items("rhoSimple.Rho").Index, svalue, sunit)
 
 			Case Project.EInputOptionsReinforcement.BarDistanceAndDiameter
@@ -451,7 +451,7 @@ Public Class SpecificShortPrintingETA_FDBII
 
 				svalue = Me.F(Me.Pos.Geometry.Slab.RhoProvider.GetRoh, "0.00")
 				sunit = "%"
-				sunit &= PrintRelation(Me.Pos.Geometry.Slab.RhoProvider.GetRoh, result.MaxRho) & F(result.MaxRho, "0.00") & " %"
+				If Not result Is Nothing Then sunit &= PrintRelation(Me.Pos.Geometry.Slab.RhoProvider.GetRoh, result.MaxRho) & F(result.MaxRho, "0.00") & " %"
 				Me.PrintLine(g, My.Resources.InputRessource.ReinforcementRatio, locVarNameService.Items("rhoSimple.Rho").Name, locVarNameService.Items("rhoSimple.Rho").Index, svalue, sunit)
 
 			Case Project.EInputOptionsReinforcement.Ratio

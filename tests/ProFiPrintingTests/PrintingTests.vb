@@ -235,6 +235,9 @@ Imports SellaVia.Measurement
                 ' The ratio's line with As = ρ·d = 22 cm²/m, no maximum without a result.
                 StringAssert.Contains(PrintToPdf(EPrintSubject.Results, p, p.Text), "22.0cm²/m)", "Long printing " & isLong)
             Next
+            ' The short printout's ratio line under the reinforcement areas.
+            p.Geometry.Slab.ReinforcementInputOptionIndex = ProFi.Project.EInputOptionsReinforcement.Area
+            StringAssert.Contains(PrintToPdf(EPrintSubject.Results, p, p.Text), "Rho=0.46%")
         Finally
             options.LongPrinting = longPrinting
         End Try
