@@ -287,8 +287,9 @@ Public Class ApplicationServices
     ''' </summary>
     Private Sub LoadAssemblyServices()
 
-        ' Any exception is only written to the console. Loading stops there, and the registry
-        ' keeps whatever was added up to that point.
+        ' A reference or scanned type that fails is written to the console and skipped, and
+        ' loading goes on. Any other exception is only written to the console; loading stops
+        ' there, and the registry keeps whatever was added up to that point.
         Try
             Dim serviceList As IList(Of ServiceReference) = getServiceReferenceList()
 
@@ -299,7 +300,11 @@ Public Class ApplicationServices
             End If
 
             For Each reference As ServiceReference In serviceList
-                LoadService(reference)
+                Try
+                    LoadService(reference)
+                Catch ex As System.Exception
+                    Console.WriteLine(ex.Message & " by Type " & reference?.ImplementationTypename)
+                End Try
             Next
 
             Load(GetType(ApplicationServices).Assembly)
@@ -333,7 +338,7 @@ Public Class ApplicationServices
             If Me.CurrentRuntime <= reference.MaximalRuntimeLevel Then
                 ' Assembly.Load throws if the assembly is missing. GetType returns Nothing for an
                 ' unknown type name, and LoadService(Type) then throws before its own Try. Either
-                ' way the outer catch ends loading, so every later reference is skipped.
+                ' way the loop in LoadAssemblyServices skips this reference and loads the next.
                 Dim service As ProFi.Contracts.IService = LoadService(System.Reflection.Assembly.Load(reference.AssemblyName).GetType(reference.ImplementationTypename))
 
                 If service IsNot Nothing Then
@@ -398,11 +403,15 @@ Public Class ApplicationServices
 
         For Each type As Type In types
             ' Every type here implementing IService except this class is created with its
-            ' parameterless constructor. A type that cannot be created throws and ends the
-            ' remaining loading.
+            ' parameterless constructor. A type that cannot be created is written to the console
+            ' and skipped.
             If Not type Is Me.GetType AndAlso type.GetInterface(GetType(ProFi.Contracts.IService).FullName) IsNot Nothing Then
-                Dim pfs As ProFi.Contracts.IService = TryCast(Activator.CreateInstance(type) _
-                                                                       , ProFi.Contracts.IService)
+                Dim pfs As ProFi.Contracts.IService = Nothing
+                Try
+                    pfs = TryCast(Activator.CreateInstance(type), ProFi.Contracts.IService)
+                Catch ex As Exception
+                    Console.WriteLine(ex.Message & " by Type " & type.FullName)
+                End Try
                 If pfs IsNot Nothing Then
 
                     If m_serviceContainer.Exists(Function(s) s.GetType() Is type) = False Then

@@ -19,6 +19,23 @@ Imports SellaVia.Measurement
         Assert.AreSame(DirectCast(codes.Code, DesignCode).MainLinearUnit, Services.GetService(Of AppMeasureUnit)().MainLinearUnit)
     End Sub
 
+    <TestMethod> Public Sub ServicesAfterOneThatCannotBeLoadedStillLoad()
+        Dim config = FileName & ".config"
+        File.WriteAllText(config, "<configuration><configSections><section name=""Services"" type=""ProFi.Project.ServicesConfigHandler, ProFi.Project"" /></configSections><Services>" &
+            "<service type=""ProFi.Contracts.IMapService"" assembly=""ProFi.Missing"" implementationType=""ProFi.Missing.MapServiceFactory"" id=""Missing"" />" &
+            "<service type=""ProFi.Contracts.IMapService"" assembly=""ProFi.Project"" implementationType=""ProFi.Project.MapServiceFactory"" id=""Map"" /></Services></configuration>")
+        Dim domain = AppDomain.CreateDomain("Services", Nothing, New AppDomainSetup With {.ApplicationBase = AppDomain.CurrentDomain.BaseDirectory, .ConfigurationFile = config})
+        Try
+            domain.DoCallBack(Sub()
+                                  Dim loaded = ApplicationServices.GetInstance()
+                                  AppDomain.CurrentDomain.SetData("Loaded", (loaded.GetService(Of IMapService)() IsNot Nothing) & "|" & (loaded.GetService(Of IViewController)() IsNot Nothing))
+                              End Sub)
+            Assert.AreEqual("True|True", domain.GetData("Loaded"))
+        Finally
+            AppDomain.Unload(domain)
+        End Try
+    End Sub
+
     <TestMethod> Public Sub ChangesOfUnitCaseAndDesignCodeRefillThePosition()
         Dim p As New HDBPosition
         Controller.Model = p
