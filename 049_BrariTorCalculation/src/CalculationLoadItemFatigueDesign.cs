@@ -693,8 +693,8 @@ namespace BrariTor.Calculation
                 }
             }
 
-            // Round up to a multiple of 10 mm, as for the shear-force length.
-            m_lx_req_BondProof = ((m_lx_req_BondProof / 10).RoundUp<int>(0)) * 10;
+            // Round up to a multiple of 10 mm, as for the shear-force length; q = 0 keeps an infinite length.
+            m_lx_req_BondProof = ((m_lx_req_BondProof / 10).RoundUp<double>(0)) * 10;
         }
         #endregion Überarbeitete Methode für Schubbemessung
     }

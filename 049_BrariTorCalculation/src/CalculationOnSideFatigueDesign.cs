@@ -256,7 +256,7 @@ internal class CalculationOnSideFatigueDesign : CalculationOnSide
             if (calculationItem.LatticeGirderModel.LatticeGriderServiceability.LatticeGirderDirection == ELatticeGirderDirection.across)
             {
                 //lattice girders are mounted perpendicular to the exceeding of lx_req:
-                lx_req = Math.Min(totalLength, MathPlus.RoundUp<int>(calculationItem.lx_req / 200) * 200);
+                lx_req = Math.Min(totalLength, MathPlus.RoundUp<double>(calculationItem.lx_req / 200) * 200);
             }
             else
             {

@@ -74,7 +74,7 @@ namespace BrariTorCalculationTests
             Assert.AreEqual(isFatigue, left[1].Fatigue?.Footnotes.Contains(ENoticesID.VEd_GT_VRdc_AND_VEd_LE_05VRdmax) ?? false);
         }
 
-        private static ICalculationService Calculate(ELatticeGirderType type, double distance, double load)
+        private static ICalculationService Calculate(ELatticeGirderType type, double distance, double load, System.Action<ISlab, ILoadArea> change = null)
         {
             var container = new ServiceContainer();
             var viewController = (IViewController)new ViewControllerFactory().CreateService();
@@ -97,6 +97,7 @@ namespace BrariTorCalculationTests
             area.Length[Linear.m] = 4;
             area.ShearForceLeft[Lineload.kN_m] = area.ShearForceRight[Lineload.kN_m] = load;
             area.BendingReinforcementLeft[Surface.mm2] = area.BendingReinforcementRight[Surface.mm2] = 300;
+            change?.Invoke(position.Slab, area);
             viewController.Enabled = true;
             viewController.Model = position;
             service.Start();
@@ -116,6 +117,21 @@ namespace BrariTorCalculationTests
             var e = Calculate(ELatticeGirderType.E, 0, 60).Results.Left.Rows[0].Static;
             var eq = Calculate(ELatticeGirderType.EQ, 0, 60).Results.Left.Rows[0].Static;
             Assert.AreEqual(eq.VRd[Lineload.kN_m], e.VRd[Lineload.kN_m], 0.001);
+        }
+
+        [DataTestMethod]
+        [DataRow(false)]
+        [DataRow(true)]
+        public void FatigueBondWithoutDistributedLoadNeedsGirdersOverTheWholeLength(bool across)
+        {
+            var service = Calculate(ELatticeGirderType.EQ, 625, 150, (slab, area) =>
+            {
+                slab.IsFatigue = true;
+                area.ShearForceLeftMax[Lineload.kN_m] = area.ShearForceRightMin[Lineload.kN_m] = 150;
+                area.ShearForceLeftMin[Lineload.kN_m] = area.ShearForceRight[Lineload.kN_m] = area.ShearForceRightMax[Lineload.kN_m] = 15;
+                area.ShearLoadAcrossToLatticeGirderLengthways = across;
+            });
+            Assert.AreEqual(4000, service.Results.Left.Rows[0].Fatigue.l_req[Linear.mm], 0.001);
         }
     }
 }
