@@ -92,7 +92,7 @@ namespace Pririra.ExcelUnitTests.ETA_SWE_Fatigue
           break;
         default:
           // Any value other than "parallel2" or "orthogonal", including empty, selects Parallel.
-          hdbPosition.Pririra.ArrangementStrategy = ProFi.Contracts.EArrangementStrategy.Crosswise;
+          hdbPosition.Pririra.ArrangementStrategy = ProFi.Contracts.EArrangementStrategy.Standard;
           break;
       }
 
